@@ -1,0 +1,57 @@
+Partial Class Calc
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents PnlGenericd As System.Windows.Forms.Panel
+    Friend WithEvents TxtBxGenericd As System.Windows.Forms.TextBox
+    Friend WithEvents LblGenericd As System.Windows.Forms.Label
+    Friend WithEvents PnlGenericPins As System.Windows.Forms.Panel
+    Friend WithEvents LblGenericPosOffset As System.Windows.Forms.Label
+    Friend WithEvents TxtBxGenericPosOffset As System.Windows.Forms.TextBox
+    Friend WithEvents CboBxGenericPinNo As System.Windows.Forms.ComboBox
+    Friend WithEvents LblGenericPinNo As System.Windows.Forms.Label
+    Friend WithEvents LblGenericCnt As System.Windows.Forms.Label
+    Friend WithEvents TxtBxGenericRowPitch As System.Windows.Forms.TextBox
+    Friend WithEvents LblGenericPos As System.Windows.Forms.Label
+    Friend WithEvents TxtBxGenericPosPitch As System.Windows.Forms.TextBox
+    Friend WithEvents LblGenericPitch As System.Windows.Forms.Label
+    Friend WithEvents LblGenericRows As System.Windows.Forms.Label
+    Friend WithEvents TxtBxGenericPosCnt As System.Windows.Forms.TextBox
+    Friend WithEvents LblGenericTtlPins As System.Windows.Forms.Label
+    Friend WithEvents TxtBxGenericTtlPins As System.Windows.Forms.TextBox
+    Friend WithEvents TxtBxGenericRowCnt As System.Windows.Forms.TextBox
+    Friend WithEvents GrpBxGenericMtg As System.Windows.Forms.GroupBox
+    Friend WithEvents PnlGenericMtgPinPatrn As System.Windows.Forms.Panel
+    Friend WithEvents NumUDGenericMtgHolePatrn As System.Windows.Forms.NumericUpDown
+    Friend WithEvents LblGenericMtgHolePatrnImage As System.Windows.Forms.Label
+    Friend WithEvents LblGenericMtgHolePatrn As System.Windows.Forms.Label
+    Friend WithEvents PnlGenericMd As System.Windows.Forms.Panel
+    Friend WithEvents TxtBxGenericMd As System.Windows.Forms.TextBox
+    Friend WithEvents LblGenericMd As System.Windows.Forms.Label
+    Friend WithEvents PnlGenericMtgPlate As System.Windows.Forms.Panel
+    Friend WithEvents ChkBxGenericMtgPlate As System.Windows.Forms.CheckBox
+    Friend WithEvents LblGenericMtgPlate As System.Windows.Forms.Label
+    Friend WithEvents PnlGenericM1b As System.Windows.Forms.Panel
+    Friend WithEvents TxtBxGenericM1b As System.Windows.Forms.TextBox
+    Friend WithEvents LblGenericM1b As System.Windows.Forms.Label
+    Friend WithEvents PnlGenericM1a As System.Windows.Forms.Panel
+    Friend WithEvents TxtBxGenericM1a As System.Windows.Forms.TextBox
+    Friend WithEvents LblGenericM1a As System.Windows.Forms.Label
+    Friend WithEvents PnlGenericMB As System.Windows.Forms.Panel
+    Friend WithEvents TxtBxGenericMB As System.Windows.Forms.TextBox
+    Friend WithEvents LblGenericMB As System.Windows.Forms.Label
+    Friend WithEvents PnlGenericMA As System.Windows.Forms.Panel
+    Friend WithEvents TxtBxGenericMA As System.Windows.Forms.TextBox
+    Friend WithEvents LblGenericMA As System.Windows.Forms.Label
+    Friend WithEvents GrpBxGenericKey As System.Windows.Forms.GroupBox
+    Friend WithEvents PnlGenericKeyHolePatrn As System.Windows.Forms.Panel
+    Friend WithEvents NumUDGenericKeyHolePatrn As System.Windows.Forms.NumericUpDown
+    Friend WithEvents LblGenericKeyHolePatrnImage As System.Windows.Forms.Label
+    Friend WithEvents LblGenericKeyHolePatrn As System.Windows.Forms.Label
+    Friend WithEvents PnlGenericKd2 As System.Windows.Forms.Panel
+    Friend WithEvents TxtBxGenericKd2 As System.Windows.Forms.TextBox
+    Friend WithEvents LblGenericKd2 As System.Windows.Forms.Label
+    Friend WithEvents PnlGenericKd1 As System.Windows.Forms.Panel
+    Friend WithEvents TxtBxGenericKd1 As System.Windows.Forms.TextBox
+    Friend WithEvents LblGenericKd1 As System.Windows.Forms.Label
+    Friend WithEvents PnlGenericK1b As System.Windows.Forms.Panel
+End Class

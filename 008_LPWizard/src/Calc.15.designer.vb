@@ -1,0 +1,53 @@
+Partial Class Calc
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents LblW2NomTol As System.Windows.Forms.Label
+    Friend WithEvents TxtBxW2NomTol As System.Windows.Forms.TextBox
+    Friend WithEvents PnlTCNomTol As System.Windows.Forms.Panel
+    Friend WithEvents TxtBxTCtolP As System.Windows.Forms.TextBox
+    Friend WithEvents TxtBxTCtolM As System.Windows.Forms.TextBox
+    Private WithEvents LblTCNomTol As System.Windows.Forms.Label
+    Friend WithEvents TxtBxTCNomTol As System.Windows.Forms.TextBox
+    Friend WithEvents PnlTabRNomTol As System.Windows.Forms.Panel
+    Friend WithEvents TxtBxRttolP As System.Windows.Forms.TextBox
+    Friend WithEvents TxtBxRttolM As System.Windows.Forms.TextBox
+    Private WithEvents LblTabRtNomTol As System.Windows.Forms.Label
+    Friend WithEvents TxtBxTabRtNomTol As System.Windows.Forms.TextBox
+    Friend WithEvents PnlTabFNomTol As System.Windows.Forms.Panel
+    Friend WithEvents TxtBxFttolP As System.Windows.Forms.TextBox
+    Friend WithEvents TxtBxFttolM As System.Windows.Forms.TextBox
+    Private WithEvents LblTabFtNomTol As System.Windows.Forms.Label
+    Friend WithEvents TxtBxTabFtNomTol As System.Windows.Forms.TextBox
+    Friend WithEvents PnlMNomTol As System.Windows.Forms.Panel
+    Friend WithEvents TxtBxMtolM As System.Windows.Forms.TextBox
+    Friend WithEvents TxtBxMtolP As System.Windows.Forms.TextBox
+    Private WithEvents LblMNomTol As System.Windows.Forms.Label
+    Friend WithEvents TxtBxMNomTol As System.Windows.Forms.TextBox
+    Friend WithEvents PnlT2NomTol As System.Windows.Forms.Panel
+    Friend WithEvents TxtBxT2tolM As System.Windows.Forms.TextBox
+    Friend WithEvents TxtBxT2tolP As System.Windows.Forms.TextBox
+    Private WithEvents LblT2NomTol As System.Windows.Forms.Label
+    Friend WithEvents TxtBxT2nom As System.Windows.Forms.TextBox
+    Friend WithEvents PnlT1NomTol As System.Windows.Forms.Panel
+    Friend WithEvents TxtBxT1tolM As System.Windows.Forms.TextBox
+    Friend WithEvents TxtBxT1tolP As System.Windows.Forms.TextBox
+    Friend WithEvents LblT1NomTol As System.Windows.Forms.Label
+    Friend WithEvents TxtBxT1NomTol As System.Windows.Forms.TextBox
+    Friend WithEvents PnlT3NomTol As System.Windows.Forms.Panel
+    Friend WithEvents TxtBxT3tolM As System.Windows.Forms.TextBox
+    Friend WithEvents TxtBxT3tolP As System.Windows.Forms.TextBox
+    Friend WithEvents LblT3NomTol As System.Windows.Forms.Label
+    Friend WithEvents TxtBxT3nom As System.Windows.Forms.TextBox
+    Friend WithEvents Pnld2NomTol As System.Windows.Forms.Panel
+    Friend WithEvents TxtBxd2tolM As System.Windows.Forms.TextBox
+    Friend WithEvents TxtBxd2tolP As System.Windows.Forms.TextBox
+    Private WithEvents Lbld2NomTol As System.Windows.Forms.Label
+    Friend WithEvents TxtBxd2NomTol As System.Windows.Forms.TextBox
+    Friend WithEvents PnlD1NomTol As System.Windows.Forms.Panel
+    Friend WithEvents TxtBxD1tolM As System.Windows.Forms.TextBox
+    Friend WithEvents TxtBxD1tolP As System.Windows.Forms.TextBox
+    Private WithEvents LblD1NomTol As System.Windows.Forms.Label
+    Friend WithEvents TxtBxD1NomTol As System.Windows.Forms.TextBox
+    Friend WithEvents PnlMinMax As System.Windows.Forms.Panel
+    Friend WithEvents PnlSnom As System.Windows.Forms.Panel
+End Class

@@ -1,0 +1,65 @@
+Partial Class Calc
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents PnlW2 As System.Windows.Forms.Panel
+    Friend WithEvents LblW2 As System.Windows.Forms.Label
+    Friend WithEvents TxtBxW2min As System.Windows.Forms.TextBox
+    Friend WithEvents TxtBxW2max As System.Windows.Forms.TextBox
+    Friend WithEvents PnlA As System.Windows.Forms.Panel
+    Friend WithEvents TxtBxAmin As System.Windows.Forms.TextBox
+    Friend WithEvents TxtBxAmax As System.Windows.Forms.TextBox
+    Friend WithEvents LblA As System.Windows.Forms.Label
+    Friend WithEvents Pnld2 As System.Windows.Forms.Panel
+    Friend WithEvents TxtBxd2min As System.Windows.Forms.TextBox
+    Friend WithEvents TxtBxd2max As System.Windows.Forms.TextBox
+    Friend WithEvents Lbld2 As System.Windows.Forms.Label
+    Friend WithEvents PnlD1 As System.Windows.Forms.Panel
+    Friend WithEvents TxtBxD1min As System.Windows.Forms.TextBox
+    Friend WithEvents TxtBxD1max As System.Windows.Forms.TextBox
+    Friend WithEvents LblD1 As System.Windows.Forms.Label
+    Friend WithEvents PnlK As System.Windows.Forms.Panel
+    Friend WithEvents TxtBxKmax As System.Windows.Forms.TextBox
+    Friend WithEvents TxtBxKmin As System.Windows.Forms.TextBox
+    Friend WithEvents LblK As System.Windows.Forms.Label
+    Friend WithEvents PnlMinMaxNotSrchOpt As System.Windows.Forms.Panel
+    Friend WithEvents LblMinMaxNotSrchOpt As System.Windows.Forms.Label
+    Friend WithEvents PnlMinMaxOptional As System.Windows.Forms.Panel
+    Friend WithEvents LblOptional As System.Windows.Forms.Label
+    Friend WithEvents PnlTabF As System.Windows.Forms.Panel
+    Friend WithEvents TxtBxTabFt As System.Windows.Forms.TextBox
+    Friend WithEvents LblTabFt As System.Windows.Forms.Label
+    Friend WithEvents PnlM As System.Windows.Forms.Panel
+    Friend WithEvents TxtBxMmin As System.Windows.Forms.TextBox
+    Friend WithEvents TxtBxMmax As System.Windows.Forms.TextBox
+    Friend WithEvents LblM As System.Windows.Forms.Label
+    Friend WithEvents PnlTCnom As System.Windows.Forms.Panel
+    Friend WithEvents TxtBxTCnom As System.Windows.Forms.TextBox
+    Friend WithEvents LblTCnom As System.Windows.Forms.Label
+    Friend WithEvents PnlTabR As System.Windows.Forms.Panel
+    Friend WithEvents TxtBxTabRt As System.Windows.Forms.TextBox
+    Friend WithEvents LblTabRt As System.Windows.Forms.Label
+    Friend WithEvents PnlCompWire As System.Windows.Forms.Panel
+    Friend WithEvents CboBxCompWireGa As System.Windows.Forms.ComboBox
+    Friend WithEvents LblCompWire As System.Windows.Forms.Label
+    Friend WithEvents LblCompWireGauge As System.Windows.Forms.Label
+    Friend WithEvents LblCompWireDia As System.Windows.Forms.Label
+    Friend WithEvents TxtBxCompWireDia As System.Windows.Forms.TextBox
+    Friend WithEvents PnlCompHdr As System.Windows.Forms.Panel
+    Friend WithEvents PnlHdrNotSrchOpt As System.Windows.Forms.Panel
+    Friend WithEvents Lbl_GAsrchOpt As System.Windows.Forms.Label
+    Friend WithEvents ChkBxPullBk As System.Windows.Forms.CheckBox
+    Friend WithEvents Pnl_GAPinPatrn As System.Windows.Forms.Panel
+    Friend WithEvents NumUDPinPatrn As System.Windows.Forms.NumericUpDown
+    Friend WithEvents LblPinPatrnImage As System.Windows.Forms.Label
+    Friend WithEvents LblPinPatrn As System.Windows.Forms.Label
+    Friend WithEvents ChkBxTab As System.Windows.Forms.CheckBox
+    Friend WithEvents ChkBxFid As System.Windows.Forms.CheckBox
+    Friend WithEvents PnlTtlPins As System.Windows.Forms.Panel
+    Friend WithEvents LblTtlPins As System.Windows.Forms.Label
+    Friend WithEvents TxtBxSigPins As System.Windows.Forms.TextBox
+    Friend WithEvents PnlXcludeTab As System.Windows.Forms.Panel
+    Friend WithEvents LblXcludeTab As System.Windows.Forms.Label
+    Friend WithEvents PnlPitch As System.Windows.Forms.Panel
+    Friend WithEvents TxtBxPitch As System.Windows.Forms.TextBox
+
+End Class

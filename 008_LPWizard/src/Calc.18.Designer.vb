@@ -1,0 +1,67 @@
+Partial Class Calc
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents LblPitch As System.Windows.Forms.Label
+    Friend WithEvents PnlPins As System.Windows.Forms.Panel
+    Friend WithEvents TxtBxPinPkg As System.Windows.Forms.TextBox
+    Friend WithEvents LblPinPkg As System.Windows.Forms.Label
+    Friend WithEvents PnlABPins As System.Windows.Forms.Panel
+    Friend WithEvents TxtBxPinsB As System.Windows.Forms.TextBox
+    Friend WithEvents LblABsize As System.Windows.Forms.Label
+    Friend WithEvents TxtBxPinsA As System.Windows.Forms.TextBox
+    Friend WithEvents LblABPins As System.Windows.Forms.Label
+    Friend WithEvents LblPinsA As System.Windows.Forms.Label
+    Friend WithEvents LblPinsB As System.Windows.Forms.Label
+    Friend WithEvents PnlPullBk As System.Windows.Forms.Panel
+    Friend WithEvents LblPullBk As System.Windows.Forms.Label
+    Friend WithEvents TxtBxPullBk As System.Windows.Forms.TextBox
+    Friend WithEvents PnlCompCboA As System.Windows.Forms.Panel
+    Friend WithEvents CboBxCompA As System.Windows.Forms.ComboBox
+    Friend WithEvents LblCompCboA As System.Windows.Forms.Label
+    Friend WithEvents PnlCompCbo2 As System.Windows.Forms.Panel
+    Friend WithEvents CboBxComp2 As System.Windows.Forms.ComboBox
+    Friend WithEvents LblCompCbo2 As System.Windows.Forms.Label
+    Friend WithEvents PnlCompCbo1 As System.Windows.Forms.Panel
+    Friend WithEvents CboBxComp1 As System.Windows.Forms.ComboBox
+    Friend WithEvents LblCompCbo1 As System.Windows.Forms.Label
+    Friend WithEvents PnlCompCboB As System.Windows.Forms.Panel
+    Friend WithEvents CboBxCompB As System.Windows.Forms.ComboBox
+    Friend WithEvents LblCompCboB As System.Windows.Forms.Label
+    Friend WithEvents PnlL1L2Pins As System.Windows.Forms.Panel
+    Friend WithEvents LblL1L2Size As System.Windows.Forms.Label
+    Friend WithEvents TxtBxL2Pins As System.Windows.Forms.TextBox
+    Friend WithEvents TxtBxL1Pins As System.Windows.Forms.TextBox
+    Friend WithEvents LBlL1L2Pins As System.Windows.Forms.Label
+    Friend WithEvents LblL1Pins As System.Windows.Forms.Label
+    Friend WithEvents LblL2Pins As System.Windows.Forms.Label
+    Friend WithEvents PnlBGABallType As System.Windows.Forms.Panel
+    Friend WithEvents CboBxBallType As System.Windows.Forms.ComboBox
+    Friend WithEvents LblBGABallType As System.Windows.Forms.Label
+    Friend WithEvents PnlLGALeadType As System.Windows.Forms.Panel
+    Friend WithEvents CboBxLGALeadType As System.Windows.Forms.ComboBox
+    Friend WithEvents LblLGALeadShp As System.Windows.Forms.Label
+    Friend WithEvents PnlBGABall As System.Windows.Forms.Panel
+    Friend WithEvents TxtBxBGABall As System.Windows.Forms.TextBox
+    Friend WithEvents LblBGABallNom As System.Windows.Forms.Label
+    Friend WithEvents Pnl_GAPins As System.Windows.Forms.Panel
+    Friend WithEvents CboBx_GAAlpha As System.Windows.Forms.ComboBox
+    Friend WithEvents Lbl_GAAlpha As System.Windows.Forms.Label
+    Friend WithEvents LblBGACount As System.Windows.Forms.Label
+    Friend WithEvents TxtBx_GARowPitch As System.Windows.Forms.TextBox
+    Friend WithEvents Lbl_GACol As System.Windows.Forms.Label
+    Friend WithEvents TxtBx_GAColPitch As System.Windows.Forms.TextBox
+    Friend WithEvents TxtBx_GARowCnt As System.Windows.Forms.TextBox
+    Friend WithEvents LblBGAPitch As System.Windows.Forms.Label
+    Friend WithEvents Lbl_GARow As System.Windows.Forms.Label
+    Friend WithEvents TxtBx_GAColCnt As System.Windows.Forms.TextBox
+    Friend WithEvents LblBGATtlPins As System.Windows.Forms.Label
+    Friend WithEvents TxtBx_GATtlPins As System.Windows.Forms.TextBox
+    Friend WithEvents PnlAlign As System.Windows.Forms.Panel
+    Friend WithEvents TxtBxAlign As System.Windows.Forms.TextBox
+    Friend WithEvents LblAlign As System.Windows.Forms.Label
+    Friend WithEvents PnlMtgHole As System.Windows.Forms.Panel
+    Friend WithEvents GrpBxSatVias As System.Windows.Forms.GroupBox
+    Friend WithEvents PnlMtgSatVia As System.Windows.Forms.Panel
+    Friend WithEvents TxtBxMtgSatViaOffset As System.Windows.Forms.TextBox
+
+End Class

@@ -1,0 +1,56 @@
+Partial Class Calc
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents ChkBxOriginOnCY As System.Windows.Forms.CheckBox
+    Friend WithEvents LblDrftBdyOtl As System.Windows.Forms.Label
+    Friend WithEvents TxtBxDrftBdyOtl As System.Windows.Forms.TextBox
+    Friend WithEvents LblDrftCyLn As System.Windows.Forms.Label
+    Friend WithEvents TxtBxDrftCyLn As System.Windows.Forms.TextBox
+    Friend WithEvents LblAsyTxtHmin As System.Windows.Forms.Label
+    Friend WithEvents TxtBxAsyTxtHmin As System.Windows.Forms.TextBox
+    Friend WithEvents LblAsyTxtHmax As System.Windows.Forms.Label
+    Friend WithEvents LblAsyLineW As System.Windows.Forms.Label
+    Friend WithEvents LblSilkTxtH As System.Windows.Forms.Label
+    Friend WithEvents TxtBxAsyTxtHmax As System.Windows.Forms.TextBox
+    Friend WithEvents LblSilkLineW As System.Windows.Forms.Label
+    Friend WithEvents TxtBxAsyLnW As System.Windows.Forms.TextBox
+    Friend WithEvents TxtBxSilkTxtH As System.Windows.Forms.TextBox
+    Friend WithEvents TxtBxSilkLnW As System.Windows.Forms.TextBox
+    Friend WithEvents RadBtnDraftDflt As System.Windows.Forms.RadioButton
+    Friend WithEvents RadBtnDraftUsr As System.Windows.Forms.RadioButton
+    Friend WithEvents GrpBxRules As System.Windows.Forms.GroupBox
+    Friend WithEvents RadBtnRlsUsr As System.Windows.Forms.RadioButton
+    Friend WithEvents RadBtnRlsDflt As System.Windows.Forms.RadioButton
+    Friend WithEvents PnlStgRules As System.Windows.Forms.Panel
+    Friend WithEvents PnlTrmAtK As System.Windows.Forms.Panel
+    Friend WithEvents TxtBxTrmAtK As System.Windows.Forms.TextBox
+    Friend WithEvents LblTrmAtK As System.Windows.Forms.Label
+    Friend WithEvents PnlWeb As System.Windows.Forms.Panel
+    Friend WithEvents TxtBxWeb As System.Windows.Forms.TextBox
+    Friend WithEvents LblWeb As System.Windows.Forms.Label
+    Friend WithEvents PnlSilkPad As System.Windows.Forms.Panel
+    Friend WithEvents TxtBxSilkPad As System.Windows.Forms.TextBox
+    Friend WithEvents LblRlsSilkPad As System.Windows.Forms.Label
+    Friend WithEvents PnlMinG As System.Windows.Forms.Panel
+    Friend WithEvents LblRlsMinG As System.Windows.Forms.Label
+    Friend WithEvents TxtBxMinG As System.Windows.Forms.TextBox
+    Friend WithEvents ChkBxStgHinName As System.Windows.Forms.CheckBox
+    Friend WithEvents BtnCompDemo As System.Windows.Forms.Button
+    Friend WithEvents BtnCompRst As System.Windows.Forms.Button
+    Friend WithEvents LblUnits As System.Windows.Forms.Label
+    Friend WithEvents PanelAll As System.Windows.Forms.Panel
+    Friend WithEvents PanelBottom As System.Windows.Forms.Panel
+    Friend WithEvents PctrBxViewer As LPWControlLibrary.ViewPane
+    Friend WithEvents Splitter1 As System.Windows.Forms.Splitter
+    Friend WithEvents PanelTop As System.Windows.Forms.Panel
+    Friend WithEvents DGVSearch As System.Windows.Forms.DataGridView
+    Friend WithEvents ButtonCloseSearch As System.Windows.Forms.Button
+    Friend WithEvents ButtonlibList As System.Windows.Forms.Button
+    Friend WithEvents CboBxLibFiles As System.Windows.Forms.ComboBox
+    Friend WithEvents ImageListWarn As System.Windows.Forms.ImageList
+    Friend WithEvents PnlGenericMtg As System.Windows.Forms.Panel
+    Friend WithEvents PctrBxGeneric As System.Windows.Forms.PictureBox
+    Friend WithEvents PnlGenericH As System.Windows.Forms.Panel
+    Friend WithEvents TxtBxGenericH As System.Windows.Forms.TextBox
+    Friend WithEvents LblGenericH As System.Windows.Forms.Label
+End Class

@@ -1,0 +1,57 @@
+Partial Class Pref
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents BtnLyrDispAsyT As System.Windows.Forms.Button
+    Friend WithEvents BtnLyrDispSilkT As System.Windows.Forms.Button
+    Friend WithEvents BtnLyrDispPMT As System.Windows.Forms.Button
+    Friend WithEvents BtnLyrDispSMB As System.Windows.Forms.Button
+    Friend WithEvents BtnLyrDispSMT As System.Windows.Forms.Button
+    Friend WithEvents BtnLyrDispPadB As System.Windows.Forms.Button
+    Friend WithEvents BtnLyrDispPadIP As System.Windows.Forms.Button
+    Friend WithEvents BtnLyrDispPadT As System.Windows.Forms.Button
+    Friend WithEvents LblLyrBG As System.Windows.Forms.Label
+    Friend WithEvents LblLyrPrint As System.Windows.Forms.Label
+    Friend WithEvents LblLyrDisp As System.Windows.Forms.Label
+    Friend WithEvents LblLyrIncl As System.Windows.Forms.Label
+    Friend WithEvents GrpBxGlobal As System.Windows.Forms.GroupBox
+    Friend WithEvents CbobxUnits As System.Windows.Forms.ComboBox
+    Friend WithEvents LblUnits As System.Windows.Forms.Label
+    Friend WithEvents TabControlGlobal As System.Windows.Forms.TabControl
+    Friend WithEvents TabPageRules As System.Windows.Forms.TabPage
+    Friend WithEvents TxtBxUsrMinG As System.Windows.Forms.TextBox
+    Friend WithEvents TxtBxUsrWeb As System.Windows.Forms.TextBox
+    Friend WithEvents TxtBxUsrSilkPad As System.Windows.Forms.TextBox
+    Friend WithEvents RadBtnDfltRules As System.Windows.Forms.RadioButton
+    Friend WithEvents RadBtnUsrRules As System.Windows.Forms.RadioButton
+    Friend WithEvents TxtBxDfltMinG As System.Windows.Forms.TextBox
+    Friend WithEvents LblRlsWeb As System.Windows.Forms.Label
+    Friend WithEvents LblRlsSilkPad As System.Windows.Forms.Label
+    Friend WithEvents TxtBxDfltWeb As System.Windows.Forms.TextBox
+    Friend WithEvents TxtBxDfltSilkPad As System.Windows.Forms.TextBox
+    Friend WithEvents LblRlsMinG As System.Windows.Forms.Label
+    Friend WithEvents TabPageDraft As System.Windows.Forms.TabPage
+    Friend WithEvents ChkBxDfltXonCY As System.Windows.Forms.CheckBox
+    Friend WithEvents LblXonCY As System.Windows.Forms.Label
+    Friend WithEvents TxtBxUsrBodyOtl As System.Windows.Forms.TextBox
+    Friend WithEvents ChkBxXonCY As System.Windows.Forms.CheckBox
+    Friend WithEvents LblDrftBodyOtl As System.Windows.Forms.Label
+    Friend WithEvents TxtBxDfltBodyOtl As System.Windows.Forms.TextBox
+    Friend WithEvents TxtBxUsrCyLn As System.Windows.Forms.TextBox
+    Friend WithEvents LblDrftCyLn As System.Windows.Forms.Label
+    Friend WithEvents TxtBxDfltCyLn As System.Windows.Forms.TextBox
+    Friend WithEvents TxtBxUsrAsyTxtHmin As System.Windows.Forms.TextBox
+    Friend WithEvents LblDrftAsyTxtHmin As System.Windows.Forms.Label
+    Friend WithEvents TxtBxdfltAsyTxtHmin As System.Windows.Forms.TextBox
+    Friend WithEvents RadBtnDfltDrft As System.Windows.Forms.RadioButton
+    Friend WithEvents TxtBxUsrPMTabPct As System.Windows.Forms.TextBox
+    Friend WithEvents RadBtnUsrDrft As System.Windows.Forms.RadioButton
+    Friend WithEvents TxtBxUsrSilkLnW As System.Windows.Forms.TextBox
+    Friend WithEvents TxtBxDfltSilkLnW As System.Windows.Forms.TextBox
+    Friend WithEvents TxtBxUsrAsyTxtHmax As System.Windows.Forms.TextBox
+    Friend WithEvents TxtBxDfltSilkTxtH As System.Windows.Forms.TextBox
+    Friend WithEvents TxtBxUsrAsyLnW As System.Windows.Forms.TextBox
+    Friend WithEvents TxtBxDfltAsyLnW As System.Windows.Forms.TextBox
+    Friend WithEvents LblDrftPMTabpct As System.Windows.Forms.Label
+    Friend WithEvents TxtBxDfltAsyTxtHmax As System.Windows.Forms.TextBox
+    Friend WithEvents TxtBxUsrSilkTxtH As System.Windows.Forms.TextBox
+End Class

@@ -1,0 +1,370 @@
+Option Explicit On
+Imports LPCore
+Imports System.IO
+Imports LP_Misc.Utilities
+Imports LP_Misc.Dimensions
+Imports System.Math
+
+Partial Public Class WizIO
+    Inherits System.Windows.Forms.Form
+
+    'Additional variables used to hold Maximum values in Labels (Captions)
+
+#Region "Pads"
+
+    ''' <summary>
+    ''' Switches the Pads layer range between standard (maximum 30) and extended (maximum 250). It
+    ''' does nothing while InhibitInp is set, so then neither the Maximum limits nor the label
+    ''' change.
+    ''' </summary>
+    Private Sub ChkBxPadsExtLyr_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ChkBxPadsExtLyr.CheckedChanged
+        Dim layer As Integer
+
+        If (InhibitInp = True) Then Exit Sub
+
+        If (ChkBxPadsExtLyr.Checked = False) Then
+            layer = 30
+        Else
+            layer = 250
+        End If
+
+        ' strPadsMaxLyr holds the caption prefix, so the label reads that prefix followed by "30"
+        ' or "250".
+        LblPadsExtLyrs.Text = strPadsMaxLyr & layer.ToString
+        ' Maximum must be set before any Value below. Assigning a Value above Maximum throws
+        ' ArgumentOutOfRangeException. Lowering Maximum to 30 first clamps any larger current
+        ' value down to 30.
+        NumUDPadsSMT.Maximum = layer
+        NumUDPadsSMB.Maximum = layer
+        NumUDPadsPMT.Maximum = layer
+        NumUDPadsPMB.Maximum = layer
+        NumUDPadsSST.Maximum = layer
+        NumUDPadsSSB.Maximum = layer
+        NumUDPadsRDT.Maximum = layer
+        NumUDPadsPTT.Maximum = layer
+        NumUDPadsADT.Maximum = layer
+        NumUDPadsADB.Maximum = layer
+        NumUDPadsCY.Maximum = layer
+        NumUDPads3D.Maximum = layer
+
+        ' LyrNos index per control: 0 SMT, 1 SMB, 2 PMT, 3 PMB, 4 SST, 5 SSB, 6 ADT, 7 ADB, 8 CY,
+        ' 9 3D, 10 RDT, 11 PTT. The same mapping is used in both branches and by the defaults
+        ' button.
+        If (ChkBxPadsExtLyr.Checked = False) Then 'layer numbers should be in the Range (1 - 30)
+            SetPadsNonExtendedLayer(NumUDPadsSMT, DfltPref.Wzrd.CadTool.Pads.LyrNos(0))
+            SetPadsNonExtendedLayer(NumUDPadsSMB, DfltPref.Wzrd.CadTool.Pads.LyrNos(1))
+            SetPadsNonExtendedLayer(NumUDPadsPMT, DfltPref.Wzrd.CadTool.Pads.LyrNos(2))
+            SetPadsNonExtendedLayer(NumUDPadsPMB, DfltPref.Wzrd.CadTool.Pads.LyrNos(3))
+            SetPadsNonExtendedLayer(NumUDPadsSST, DfltPref.Wzrd.CadTool.Pads.LyrNos(4))
+            SetPadsNonExtendedLayer(NumUDPadsSSB, DfltPref.Wzrd.CadTool.Pads.LyrNos(5))
+
+            ' The user's stored value decides what happens to RDT. A value above 1 goes through
+            ' the layer setter with the default, while 0 or 1 is written unchanged.
+            layer = UsrPref.Wzrd.CadTool.Pads.LyrNos(10)
+            If layer > 1 Then
+                SetPadsNonExtendedLayer(NumUDPadsRDT, DfltPref.Wzrd.CadTool.Pads.LyrNos(10))
+            Else
+                ' NumericUpDown.Value is Decimal, hence CDec.
+                NumUDPadsRDT.Value = CDec(layer)
+            End If
+
+            ' PTT follows the same rule as RDT: only a stored value above 1 is passed through the
+            ' setter.
+            layer = UsrPref.Wzrd.CadTool.Pads.LyrNos(11)
+            If layer > 1 Then
+                SetPadsNonExtendedLayer(NumUDPadsPTT, DfltPref.Wzrd.CadTool.Pads.LyrNos(11))
+            Else
+                NumUDPadsPTT.Value = CDec(layer)
+            End If
+
+            SetPadsNonExtendedLayer(NumUDPadsADT, DfltPref.Wzrd.CadTool.Pads.LyrNos(6))
+            SetPadsNonExtendedLayer(NumUDPadsADB, DfltPref.Wzrd.CadTool.Pads.LyrNos(7))
+            SetPadsNonExtendedLayer(NumUDPadsCY, DfltPref.Wzrd.CadTool.Pads.LyrNos(8))
+            SetPadsNonExtendedLayer(NumUDPads3D, DfltPref.Wzrd.CadTool.Pads.LyrNos(9))
+        Else
+            ' In extended mode the user's own stored numbers are used rather than the defaults.
+            SetPadsExtendedLayer(NumUDPadsSMT, UsrPref.Wzrd.CadTool.Pads.LyrNos(0))
+            SetPadsExtendedLayer(NumUDPadsSMB, UsrPref.Wzrd.CadTool.Pads.LyrNos(1))
+            SetPadsExtendedLayer(NumUDPadsPMT, UsrPref.Wzrd.CadTool.Pads.LyrNos(2))
+            SetPadsExtendedLayer(NumUDPadsPMB, UsrPref.Wzrd.CadTool.Pads.LyrNos(3))
+            SetPadsExtendedLayer(NumUDPadsSST, UsrPref.Wzrd.CadTool.Pads.LyrNos(4))
+            SetPadsExtendedLayer(NumUDPadsSSB, UsrPref.Wzrd.CadTool.Pads.LyrNos(5))
+
+            layer = UsrPref.Wzrd.CadTool.Pads.LyrNos(10)
+            If layer > 1 Then
+                SetPadsExtendedLayer(NumUDPadsRDT, UsrPref.Wzrd.CadTool.Pads.LyrNos(10))
+            Else
+                NumUDPadsRDT.Value = CDec(layer)
+            End If
+
+            layer = UsrPref.Wzrd.CadTool.Pads.LyrNos(11)
+            If layer > 1 Then
+                SetPadsExtendedLayer(NumUDPadsPTT, UsrPref.Wzrd.CadTool.Pads.LyrNos(11))
+            Else
+                NumUDPadsPTT.Value = CDec(layer)
+            End If
+
+            SetPadsExtendedLayer(NumUDPadsADT, UsrPref.Wzrd.CadTool.Pads.LyrNos(6))
+            SetPadsExtendedLayer(NumUDPadsADB, UsrPref.Wzrd.CadTool.Pads.LyrNos(7))
+            SetPadsExtendedLayer(NumUDPadsCY, UsrPref.Wzrd.CadTool.Pads.LyrNos(8))
+            SetPadsExtendedLayer(NumUDPads3D, UsrPref.Wzrd.CadTool.Pads.LyrNos(9))
+        End If
+    End Sub
+
+    ''' <summary>
+    ''' Restores the default Pads layer numbers and resets the extended checkbox to the user's
+    ''' stored choice.
+    ''' </summary>
+    Private Sub ButtonPadsLayerDflt_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ButtonPadsLayerDflt.Click
+        Dim layer As Integer
+
+        ' Setting Checked below would otherwise run ChkBxPadsExtLyr_CheckedChanged and reload the
+        ' values this method is about to overwrite. Because that handler is skipped, the Maximum
+        ' limits keep their current range. Each value assigned here must fit within it, or the
+        ' assignment throws.
+        InhibitInp = True
+
+        ChkBxPadsExtLyr.Checked = UsrPref.Wzrd.CadTool.Pads.ExtLyr
+
+        If (ChkBxPadsExtLyr.Checked = False) Then 'layer numbers should be in the Range (1 - 30)
+            ' In extended mode every default is shifted up by 100, e.g. a default of 21 becomes
+            ' 121.
+            layer = 0
+        Else
+            layer = 100
+        End If
+
+        NumUDPadsSMT.Value = CInt(DfltPref.Wzrd.CadTool.Pads.LyrNos(0)) + layer
+        NumUDPadsSMB.Value = CInt(DfltPref.Wzrd.CadTool.Pads.LyrNos(1)) + layer
+        NumUDPadsPMT.Value = CInt(DfltPref.Wzrd.CadTool.Pads.LyrNos(2)) + layer
+        NumUDPadsPMB.Value = CInt(DfltPref.Wzrd.CadTool.Pads.LyrNos(3)) + layer
+        NumUDPadsSST.Value = CInt(DfltPref.Wzrd.CadTool.Pads.LyrNos(4)) + layer
+        NumUDPadsSSB.Value = CInt(DfltPref.Wzrd.CadTool.Pads.LyrNos(5)) + layer
+        NumUDPadsRDT.Value = CInt(DfltPref.Wzrd.CadTool.Pads.LyrNos(10))
+        ' RDT is only shifted when its default is above 1, so a default of 0 or 1 stays as it is
+        ' in both modes.
+        If NumUDPadsRDT.Value > 1 Then NumUDPadsRDT.Value += layer
+        NumUDPadsPTT.Value = CInt(DfltPref.Wzrd.CadTool.Pads.LyrNos(11)) + layer
+        NumUDPadsADT.Value = CInt(DfltPref.Wzrd.CadTool.Pads.LyrNos(6)) + layer
+        NumUDPadsADB.Value = CInt(DfltPref.Wzrd.CadTool.Pads.LyrNos(7)) + layer
+        NumUDPadsCY.Value = CInt(DfltPref.Wzrd.CadTool.Pads.LyrNos(8)) + layer
+        NumUDPads3D.Value = CInt(DfltPref.Wzrd.CadTool.Pads.LyrNos(9)) + layer
+
+        ' Must be reset here, or later clicks on the checkbox would be ignored.
+        InhibitInp = False
+    End Sub
+
+#End Region
+
+#Region "Pasc"
+
+    'Called on clicking a different Pasc version in the CboBxPascVer, this turns on/off the
+    'Alphanumeric Group and sets the screen boundaries
+    Private Sub CboBxPascVer_SelectionChangeCommitted(ByVal sender As Object, ByVal e As System.EventArgs) Handles CboBxPascVer.SelectionChangeCommitted
+        ' SelectionChangeCommitted fires only when the user picks an entry, not when SelectedIndex
+        ' is set in code. The compatibility check therefore runs for user choices only.
+        ChkCanDo(DfltPref.Wzrd.CadTool.Pads.Versions(CboBxPascVer.SelectedIndex)) 'Compatibility check
+    End Sub
+
+    ''' <summary>
+    ''' Runs for both user and code changes of the version. Versions 4 to 9 show the alphanumeric
+    ''' group, and all others hide it. The group box and the form are then resized to match.
+    ''' </summary>
+    Private Sub CboBxPascVer_SelectedIndexChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles CboBxPascVer.SelectedIndexChanged
+        Dim iGap As Integer
+
+        iGap = 8
+
+        ' Or evaluates every comparison. The matching is by displayed name, so the combo's items
+        ' must show the same text as those Versions entries.
+        If CboBxPascVer.SelectedItem.ToString = DfltPref.Wzrd.CadTool.Pads.Versions(4).Name Or _
+            CboBxPascVer.SelectedItem.ToString = DfltPref.Wzrd.CadTool.Pads.Versions(5).Name Or _
+            CboBxPascVer.SelectedItem.ToString = DfltPref.Wzrd.CadTool.Pads.Versions(6).Name Or _
+            CboBxPascVer.SelectedItem.ToString = DfltPref.Wzrd.CadTool.Pads.Versions(7).Name Or _
+            CboBxPascVer.SelectedItem.ToString = DfltPref.Wzrd.CadTool.Pads.Versions(8).Name Or _
+            CboBxPascVer.SelectedItem.ToString = DfltPref.Wzrd.CadTool.Pads.Versions(9).Name Then
+
+            GrpBxPASCAlpha.Visible = True
+            ' Fits the outer group to the bottom of its last visible inner group plus an 8 pixel
+            ' margin. The positions are relative to GrpBxPasc.
+            GrpBxPasc.Height = GrpBxPASCAlpha.Location.Y + GrpBxPASCAlpha.Height + iGap
+        Else
+            GrpBxPASCAlpha.Visible = False
+            GrpBxPasc.Height = GrpBxPASCLyrs.Location.Y + GrpBxPASCLyrs.Height + iGap
+        End If
+
+        iGap = 40
+        ' The form is sized to the bottom of GrpBxPasc plus 40 pixels.
+        AdjFormHeight(GrpBxPasc.Location.Y + GrpBxPasc.Size.Height + iGap)
+    End Sub
+
+    'Called on typing into the Pasc TxtBoxes, this clear the ErrorProviders
+    Private Sub TxtBxPascDir_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TxtBxPascDir.TextChanged
+        ' The tooltip shows the full path, which may not fit in the box.
+        ToolTip1.SetToolTip(TxtBxPascDir, TxtBxPascDir.Text)
+        ' An empty string removes the error icon.
+        ErrorProvider1.SetError(TxtBxPascDir, "")
+    End Sub
+
+    'Called on Click of the BtnPascDir to browse to the File Directory for Pasc
+    Private Sub BtnPascDir_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BtnPascDir.Click
+        ' Cleared explicitly because setting the same text again does not raise TextChanged, which
+        ' is the other place the error is cleared.
+        ErrorProvider1.SetError(TxtBxPascDir, "")
+        TxtBxPascDir.Text = GetFolder()
+    End Sub
+
+    ''' <summary>
+    ''' Same range switch as the Pads handler, applied to the Pasc controls and the Pads_Ascii
+    ''' preferences. The ordering rule for Maximum before Value applies here too.
+    ''' </summary>
+    Private Sub ChkBxPascExtLyr_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ChkBxPascExtLyr.CheckedChanged
+        Dim layer As Integer
+
+        If (InhibitInp = True) Then Exit Sub
+
+        If (ChkBxPascExtLyr.Checked = False) Then
+            layer = 30
+        Else
+            layer = 250
+        End If
+
+        LblPascLyrs.Text = strPascMaxLyr & layer.ToString
+        NumUDPascSMT.Maximum = layer
+        NumUDPascSMB.Maximum = layer
+        NumUDPascPMT.Maximum = layer
+        NumUDPascPMB.Maximum = layer
+        NumUDPascSST.Maximum = layer
+        NumUDPascSSB.Maximum = layer
+        NumUDPascRDT.Maximum = layer
+        NumUDPascPTT.Maximum = layer
+        NumUDPascADT.Maximum = layer
+        NumUDPascADB.Maximum = layer
+        NumUDPascCY.Maximum = layer
+        NumUDPasc3D.Maximum = layer
+
+        If (ChkBxPascExtLyr.Checked = False) Then 'layer numbers should be in the Range (1 - 30)
+            SetPadsNonExtendedLayer(NumUDPascSMT, DfltPref.Wzrd.CadTool.Pads_Ascii.LyrNos(0))
+            SetPadsNonExtendedLayer(NumUDPascSMB, DfltPref.Wzrd.CadTool.Pads_Ascii.LyrNos(1))
+            SetPadsNonExtendedLayer(NumUDPascPMT, DfltPref.Wzrd.CadTool.Pads_Ascii.LyrNos(2))
+            SetPadsNonExtendedLayer(NumUDPascPMB, DfltPref.Wzrd.CadTool.Pads_Ascii.LyrNos(3))
+            SetPadsNonExtendedLayer(NumUDPascSST, DfltPref.Wzrd.CadTool.Pads_Ascii.LyrNos(4))
+            SetPadsNonExtendedLayer(NumUDPascSSB, DfltPref.Wzrd.CadTool.Pads_Ascii.LyrNos(5))
+
+            ' As with Pads, only a stored RDT or PTT value above 1 goes through the setter; 0 or 1
+            ' is kept.
+            layer = UsrPref.Wzrd.CadTool.Pads_Ascii.LyrNos(10)
+            If layer > 1 Then
+                SetPadsNonExtendedLayer(NumUDPascRDT, DfltPref.Wzrd.CadTool.Pads_Ascii.LyrNos(10))
+            Else
+                NumUDPascRDT.Value = CDec(layer)
+            End If
+
+            layer = UsrPref.Wzrd.CadTool.Pads_Ascii.LyrNos(11)
+            If layer > 1 Then
+                SetPadsNonExtendedLayer(NumUDPascPTT, DfltPref.Wzrd.CadTool.Pads_Ascii.LyrNos(11))
+            Else
+                NumUDPascPTT.Value = CDec(layer)
+            End If
+
+            SetPadsNonExtendedLayer(NumUDPascADT, DfltPref.Wzrd.CadTool.Pads_Ascii.LyrNos(6))
+            SetPadsNonExtendedLayer(NumUDPascADB, DfltPref.Wzrd.CadTool.Pads_Ascii.LyrNos(7))
+            SetPadsNonExtendedLayer(NumUDPascCY, DfltPref.Wzrd.CadTool.Pads_Ascii.LyrNos(8))
+            SetPadsNonExtendedLayer(NumUDPasc3D, DfltPref.Wzrd.CadTool.Pads_Ascii.LyrNos(9))
+        Else
+            SetPadsExtendedLayer(NumUDPascSMT, UsrPref.Wzrd.CadTool.Pads_Ascii.LyrNos(0))
+            SetPadsExtendedLayer(NumUDPascSMB, UsrPref.Wzrd.CadTool.Pads_Ascii.LyrNos(1))
+            SetPadsExtendedLayer(NumUDPascPMT, UsrPref.Wzrd.CadTool.Pads_Ascii.LyrNos(2))
+            SetPadsExtendedLayer(NumUDPascPMB, UsrPref.Wzrd.CadTool.Pads_Ascii.LyrNos(3))
+            SetPadsExtendedLayer(NumUDPascSST, UsrPref.Wzrd.CadTool.Pads_Ascii.LyrNos(4))
+            SetPadsExtendedLayer(NumUDPascSSB, UsrPref.Wzrd.CadTool.Pads_Ascii.LyrNos(5))
+
+            layer = UsrPref.Wzrd.CadTool.Pads_Ascii.LyrNos(10)
+            If layer > 1 Then
+                SetPadsExtendedLayer(NumUDPascRDT, UsrPref.Wzrd.CadTool.Pads_Ascii.LyrNos(10))
+            Else
+                NumUDPascRDT.Value = CDec(layer)
+            End If
+
+            layer = UsrPref.Wzrd.CadTool.Pads_Ascii.LyrNos(11)
+            If layer > 1 Then
+                SetPadsExtendedLayer(NumUDPascPTT, UsrPref.Wzrd.CadTool.Pads_Ascii.LyrNos(11))
+            Else
+                NumUDPascPTT.Value = CDec(layer)
+            End If
+
+            SetPadsExtendedLayer(NumUDPascADT, UsrPref.Wzrd.CadTool.Pads_Ascii.LyrNos(6))
+            SetPadsExtendedLayer(NumUDPascADB, UsrPref.Wzrd.CadTool.Pads_Ascii.LyrNos(7))
+            SetPadsExtendedLayer(NumUDPascCY, UsrPref.Wzrd.CadTool.Pads_Ascii.LyrNos(8))
+            SetPadsExtendedLayer(NumUDPasc3D, UsrPref.Wzrd.CadTool.Pads_Ascii.LyrNos(9))
+        End If
+    End Sub
+
+    Private Sub ButtonPascLayerDflt_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BtnPascDflts.Click
+        Dim layer As Integer
+
+        ' Suppresses the checkbox handlers while Checked and the values are set, as in the Pads
+        ' defaults button.
+        InhibitInp = True
+
+        ChkBxPascExtLyr.Checked = UsrPref.Wzrd.CadTool.Pads_Ascii.ExtLyr
+
+        If ChkBxPadsExtLyr.Checked = False Then 'layer numbers should be in the Range (1 - 30)
+            layer = 0
+        Else
+            layer = 100
+        End If
+
+        NumUDPadsSMT.Value = CInt(DfltPref.Wzrd.CadTool.Pads.LyrNos(0)) + layer
+        NumUDPadsSMB.Value = CInt(DfltPref.Wzrd.CadTool.Pads.LyrNos(1)) + layer
+        NumUDPadsPMT.Value = CInt(DfltPref.Wzrd.CadTool.Pads.LyrNos(2)) + layer
+        NumUDPadsPMB.Value = CInt(DfltPref.Wzrd.CadTool.Pads.LyrNos(3)) + layer
+        NumUDPadsSST.Value = CInt(DfltPref.Wzrd.CadTool.Pads.LyrNos(4)) + layer
+        NumUDPadsSSB.Value = CInt(DfltPref.Wzrd.CadTool.Pads.LyrNos(5)) + layer
+        NumUDPadsRDT.Value = CInt(DfltPref.Wzrd.CadTool.Pads.LyrNos(10))
+        If NumUDPadsRDT.Value > 1 Then NumUDPadsRDT.Value += layer
+        ' Here PTT, like RDT, is shifted only when its default is above 1.
+        NumUDPadsPTT.Value = CInt(DfltPref.Wzrd.CadTool.Pads.LyrNos(11))
+        If NumUDPadsPTT.Value > 1 Then NumUDPadsPTT.Value += layer
+        NumUDPadsADT.Value = CInt(DfltPref.Wzrd.CadTool.Pads.LyrNos(6)) + layer
+        NumUDPadsADB.Value = CInt(DfltPref.Wzrd.CadTool.Pads.LyrNos(7)) + layer
+        NumUDPadsCY.Value = CInt(DfltPref.Wzrd.CadTool.Pads.LyrNos(8)) + layer
+        NumUDPads3D.Value = CInt(DfltPref.Wzrd.CadTool.Pads.LyrNos(9)) + layer
+
+        InhibitInp = False
+    End Sub
+
+#End Region
+
+#Region "XCAM"
+
+    Private Sub BtnXCAMDir_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BtnXCAMDir.Click
+        ' Cleared before the dialog because an unchanged path would not raise TextChanged.
+        ErrorProvider1.SetError(TxtBxXCAMDir, "")
+        TxtBxXCAMDir.Text = GetFolder()
+    End Sub
+
+    'Called on typing into the XCAM TxtBoxes, this clear the ErrorProviders
+    Private Sub TxtBxXCAMDir_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TxtBxXCAMDir.TextChanged
+        ToolTip1.SetToolTip(TxtBxXCAMDir, TxtBxXCAMDir.Text)
+        ErrorProvider1.SetError(TxtBxXCAMDir, "")
+    End Sub
+
+#End Region
+
+#Region "Support Routines"
+    ''' <summary>
+    ''' Shows the folder browser and returns SelectedPath. The dialog result is not checked: on
+    ''' Cancel, SelectedPath keeps its previous value (empty on first use), and that value is still
+    ''' returned to the caller.
+    ''' </summary>
+    Private Function GetFolder() As String
+
+        FolderBrowserDialog1.ShowDialog()
+        Return (FolderBrowserDialog1.SelectedPath)
+
+    End Function
+
+#End Region
+
+End Class
