@@ -47,28 +47,28 @@ Public Class IPC7x51PadstackLandShape
         Dim NewCorner As New IPC7x51PadstackLandShapeCorner
         With NewCorner
             .CornerShapeType = IPC7x51CornersShapeType.Rounded
-            .CornerType = PrilaRo.PCBFunctions.CornerSwitchType.ulCorner
+            .CornerType = PrilaRo.PCBFunctions.CornerSwitchType.UpperLeft
         End With
         If Corners Is Nothing Then Corners = New List(Of IPC7x51PadstackLandShapeCorner)
         Corners.Add(NewCorner)
         NewCorner = New IPC7x51PadstackLandShapeCorner
         With NewCorner
             .CornerShapeType = IPC7x51CornersShapeType.Rounded
-            .CornerType = PrilaRo.PCBFunctions.CornerSwitchType.urCorner
+            .CornerType = PrilaRo.PCBFunctions.CornerSwitchType.UpperRight
         End With
         If Corners Is Nothing Then Corners = New List(Of IPC7x51PadstackLandShapeCorner)
         Corners.Add(NewCorner)
         NewCorner = New IPC7x51PadstackLandShapeCorner
         With NewCorner
             .CornerShapeType = IPC7x51CornersShapeType.Rounded
-            .CornerType = PrilaRo.PCBFunctions.CornerSwitchType.blCorner
+            .CornerType = PrilaRo.PCBFunctions.CornerSwitchType.LowerLeft
         End With
         If Corners Is Nothing Then Corners = New List(Of IPC7x51PadstackLandShapeCorner)
         Corners.Add(NewCorner)
         NewCorner = New IPC7x51PadstackLandShapeCorner
         With NewCorner
             .CornerShapeType = IPC7x51CornersShapeType.Rounded
-            .CornerType = PrilaRo.PCBFunctions.CornerSwitchType.brCorner
+            .CornerType = PrilaRo.PCBFunctions.CornerSwitchType.LowerRight
         End With
         If Corners Is Nothing Then Corners = New List(Of IPC7x51PadstackLandShapeCorner)
         Corners.Add(NewCorner)
@@ -174,13 +174,13 @@ Public Class IPC7x51PadstackLandShape
                 With .Captures(0)
                     Select Case .ToString
                         Case "ul"
-                            SwitchType = PrilaRo.PCBFunctions.CornerSwitchType.ulCorner
+                            SwitchType = PrilaRo.PCBFunctions.CornerSwitchType.UpperLeft
                         Case "ur"
-                            SwitchType = PrilaRo.PCBFunctions.CornerSwitchType.urCorner
+                            SwitchType = PrilaRo.PCBFunctions.CornerSwitchType.UpperRight
                         Case "bl"
-                            SwitchType = PrilaRo.PCBFunctions.CornerSwitchType.blCorner
+                            SwitchType = PrilaRo.PCBFunctions.CornerSwitchType.LowerLeft
                         Case "br"
-                            SwitchType = PrilaRo.PCBFunctions.CornerSwitchType.brCorner
+                            SwitchType = PrilaRo.PCBFunctions.CornerSwitchType.LowerRight
                         Case Else : Throw New System.Exception
                     End Select
                     CornerDataFound = True
@@ -416,10 +416,10 @@ Public Class IPC7x51PadstackLandShapeCorner
                 Case IPC7x51PadstackNameFunctions.IPC7x51CornersShapeType.Rounded : ToString = "r"
             End Select
             Select Case CornerType
-                Case PrilaRo.PCBFunctions.CornerSwitchType.ulCorner : ToString &= "ul"
-                Case PrilaRo.PCBFunctions.CornerSwitchType.urCorner : ToString &= "ur"
-                Case PrilaRo.PCBFunctions.CornerSwitchType.blCorner : ToString &= "bl"
-                Case PrilaRo.PCBFunctions.CornerSwitchType.brCorner : ToString &= "br"
+                Case PrilaRo.PCBFunctions.CornerSwitchType.UpperLeft : ToString &= "ul"
+                Case PrilaRo.PCBFunctions.CornerSwitchType.UpperRight : ToString &= "ur"
+                Case PrilaRo.PCBFunctions.CornerSwitchType.LowerLeft : ToString &= "bl"
+                Case PrilaRo.PCBFunctions.CornerSwitchType.LowerRight : ToString &= "br"
             End Select
             If CornerBoolean Then
                 ToString = ToString + "1"

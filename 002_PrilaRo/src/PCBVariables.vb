@@ -76,6 +76,12 @@ Public Enum PadsVersion
     PowerPCB_V2005_0
     PowerPCB_V2005_2
     PowerPCB_V2007_0
+    PowerPCB_V9_5
+    PowerPCB_V9_5_3
+    PowerPCB_V2005_8_4
+    PowerPCB_VX_0
+    PowerPCB_VX_1
+    PowerPCB_VX_2
 End Enum
 
 Public Enum AngularUnits
@@ -142,6 +148,9 @@ Public Enum PcadVersion
     Pcad2002
     Pcad2004
     Pcad2006
+    PcadLight
+    PcadLight2005
+    Pcad452
 End Enum
 
 Public Enum PCBFormat

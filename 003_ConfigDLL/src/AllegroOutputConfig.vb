@@ -75,7 +75,7 @@ Public Class AllegroOutputConfig
     ''' LibraryGenerate is not set here, so a new object starts with it False.
     ''' </summary>
     Private Sub GenerateDefaultInfo()
-        _Version = AllegroVersion.ALLEGRO_160
+        _Version = AllegroVersion.Allegro16_0
         AllegroAsOrcad = True
         AllegroImport = False
         AllegroGraphics = True
@@ -242,7 +242,7 @@ Public Class AllegroOutputConfig
     Public Sub New()
         GenerateDefaultInfo()
         ElementName = "Allegro"
-        Format = PCBFormat.PCBFORMAT_ALLEGRO
+        Format = PCBFormat.Allegro
 
         If PCBVariables.NewAllegroVersion = True Then
             NewCodeVersion = True

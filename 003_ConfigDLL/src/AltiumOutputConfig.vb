@@ -189,6 +189,6 @@ Public Class AltiumOutputConfig
         ' Defaults come from shared state and are applied before ElementName and Format are set.
         GenerateDefaultInfo()
         ElementName = "Altium"
-        Format = PCBFormat.PCBFORMAT_ALTIUM
+        Format = PCBFormat.Altium
     End Sub
 End Class

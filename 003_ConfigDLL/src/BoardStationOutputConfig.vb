@@ -106,7 +106,7 @@ Public Class BoardStationOutputConfig
     Public Sub New()
         GenerateDefaultInfo()
         ElementName = "Boardstation"
-        Format = PCBFormat.PCBFORMAT_BOARDSTATION
+        Format = PCBFormat.Boardstation
     End Sub
 
 End Class

@@ -47,7 +47,7 @@ Public Module ConfigFunctions
             ' PrilaRo.PCBVariables, not from this method's parameters. Every call in this
             ' method does the same. A caller that changes those shared values before calling
             ' changes all entries at once.
-            Config.Add_PadsOutputFormat(PrilaRo.PadsVersion.PADS_VERSION_PADS9_5, _
+            Config.Add_PadsOutputFormat(PrilaRo.PadsVersion.PowerPCB_V9_5, _
                                         Not PrilaRo.PCBVariables.DoExportAscii, _
                                         usrLayerNameSilk, usrLayerNameSilkb, usrLayerNameSilkName, usrLayerNameSilkType, _
                                         usrLayerNameCY, usrLayerName3D, usrLayerNameAssy, usrLayerNameAssyb, _
@@ -56,7 +56,7 @@ Public Module ConfigFunctions
                                         PrilaRo.PCBVariables.DoDirectImport, _
                                         PrilaRo.PCBVariables.DoDirectoryStructure, _
                                         LibraryDirectory)
-            Config.Add_PadsOutputFormat(PrilaRo.PadsVersion.PADS_VERSION_PADS9_5_3, _
+            Config.Add_PadsOutputFormat(PrilaRo.PadsVersion.PowerPCB_V9_5_3, _
                                         Not PrilaRo.PCBVariables.DoExportAscii, _
                                         usrLayerNameSilk, usrLayerNameSilkb, usrLayerNameSilkName, usrLayerNameSilkType, _
                                         usrLayerNameCY, usrLayerName3D, usrLayerNameAssy, usrLayerNameAssyb, _
@@ -65,7 +65,7 @@ Public Module ConfigFunctions
                                         PrilaRo.PCBVariables.DoDirectImport, _
                                         PrilaRo.PCBVariables.DoDirectoryStructure, _
                                         LibraryDirectory)
-            Config.Add_PadsOutputFormat(PrilaRo.PadsVersion.PADS_VERSION_PADS_2005, _
+            Config.Add_PadsOutputFormat(PrilaRo.PadsVersion.PowerPCB_V2005_0, _
                                         Not PrilaRo.PCBVariables.DoExportAscii, _
                                         usrLayerNameSilk, usrLayerNameSilkb, usrLayerNameSilkName, usrLayerNameSilkType, _
                                         usrLayerNameCY, usrLayerName3D, usrLayerNameAssy, usrLayerNameAssyb, _
@@ -74,7 +74,7 @@ Public Module ConfigFunctions
                                         PrilaRo.PCBVariables.DoDirectImport, _
                                         PrilaRo.PCBVariables.DoDirectoryStructure, _
                                         LibraryDirectory)
-            Config.Add_PadsOutputFormat(PrilaRo.PadsVersion.PADS_VERSION_PADS_2005_8_4, _
+            Config.Add_PadsOutputFormat(PrilaRo.PadsVersion.PowerPCB_V2005_8_4, _
                                         Not PrilaRo.PCBVariables.DoExportAscii, _
                                         usrLayerNameSilk, usrLayerNameSilkb, usrLayerNameSilkName, usrLayerNameSilkType, _
                                         usrLayerNameCY, usrLayerName3D, usrLayerNameAssy, usrLayerNameAssyb, _
@@ -85,7 +85,7 @@ Public Module ConfigFunctions
                                         LibraryDirectory)
             ' VX 0 and VX 1 close the guarded part of the first pass. VX 2 follows outside the
             ' check so that it survives concise mode.
-            Config.Add_PadsOutputFormat(PrilaRo.PadsVersion.PADS_VERSION_VX_0, _
+            Config.Add_PadsOutputFormat(PrilaRo.PadsVersion.PowerPCB_VX_0, _
                                         Not PrilaRo.PCBVariables.DoExportAscii, _
                                         usrLayerNameSilk, usrLayerNameSilkb, usrLayerNameSilkName, usrLayerNameSilkType, _
                                         usrLayerNameCY, usrLayerName3D, usrLayerNameAssy, usrLayerNameAssyb, _
@@ -94,7 +94,7 @@ Public Module ConfigFunctions
                                         PrilaRo.PCBVariables.DoDirectImport, _
                                         PrilaRo.PCBVariables.DoDirectoryStructure, _
                                         LibraryDirectory)
-            Config.Add_PadsOutputFormat(PrilaRo.PadsVersion.PADS_VERSION_VX_1, _
+            Config.Add_PadsOutputFormat(PrilaRo.PadsVersion.PowerPCB_VX_1, _
                                         Not PrilaRo.PCBVariables.DoExportAscii, _
                                         usrLayerNameSilk, usrLayerNameSilkb, usrLayerNameSilkName, usrLayerNameSilkType, _
                                         usrLayerNameCY, usrLayerName3D, usrLayerNameAssy, usrLayerNameAssyb, _
@@ -107,7 +107,7 @@ Public Module ConfigFunctions
         ' This call sits outside both Concise checks, so VX 2 with Not DoExportAscii is always
         ' added. With Concise False it is the seventh entry, and with Concise True it is the only
         ' one.
-        Config.Add_PadsOutputFormat(PrilaRo.PadsVersion.PADS_VERSION_VX_2, _
+        Config.Add_PadsOutputFormat(PrilaRo.PadsVersion.PowerPCB_VX_2, _
                                     Not PrilaRo.PCBVariables.DoExportAscii, _
                                     usrLayerNameSilk, usrLayerNameSilkb, usrLayerNameSilkName, usrLayerNameSilkType, _
                                     usrLayerNameCY, usrLayerName3D, usrLayerNameAssy, usrLayerNameAssyb, _
@@ -121,7 +121,7 @@ Public Module ConfigFunctions
         ' Config therefore ends up holding each version under both settings, whichever way
         ' DoExportAscii is set.
         If Not Concise Then
-            Config.Add_PadsOutputFormat(PrilaRo.PadsVersion.PADS_VERSION_PADS9_5, _
+            Config.Add_PadsOutputFormat(PrilaRo.PadsVersion.PowerPCB_V9_5, _
                                         PrilaRo.PCBVariables.DoExportAscii, _
                                         usrLayerNameSilk, usrLayerNameSilkb, usrLayerNameSilkName, usrLayerNameSilkType, _
                                         usrLayerNameCY, usrLayerName3D, usrLayerNameAssy, usrLayerNameAssyb, _
@@ -130,7 +130,7 @@ Public Module ConfigFunctions
                                         PrilaRo.PCBVariables.DoDirectImport, _
                                         PrilaRo.PCBVariables.DoDirectoryStructure, _
                                         LibraryDirectory)
-            Config.Add_PadsOutputFormat(PrilaRo.PadsVersion.PADS_VERSION_PADS9_5_3, _
+            Config.Add_PadsOutputFormat(PrilaRo.PadsVersion.PowerPCB_V9_5_3, _
                                         PrilaRo.PCBVariables.DoExportAscii, _
                                         usrLayerNameSilk, usrLayerNameSilkb, usrLayerNameSilkName, usrLayerNameSilkType, _
                                         usrLayerNameCY, usrLayerName3D, usrLayerNameAssy, usrLayerNameAssyb, _
@@ -139,7 +139,7 @@ Public Module ConfigFunctions
                                         PrilaRo.PCBVariables.DoDirectImport, _
                                         PrilaRo.PCBVariables.DoDirectoryStructure, _
                                         LibraryDirectory)
-            Config.Add_PadsOutputFormat(PrilaRo.PadsVersion.PADS_VERSION_PADS_2005, _
+            Config.Add_PadsOutputFormat(PrilaRo.PadsVersion.PowerPCB_V2005_0, _
                                         PrilaRo.PCBVariables.DoExportAscii, _
                                         usrLayerNameSilk, usrLayerNameSilkb, usrLayerNameSilkName, usrLayerNameSilkType, _
                                         usrLayerNameCY, usrLayerName3D, usrLayerNameAssy, usrLayerNameAssyb, _
@@ -148,7 +148,7 @@ Public Module ConfigFunctions
                                         PrilaRo.PCBVariables.DoDirectImport, _
                                         PrilaRo.PCBVariables.DoDirectoryStructure, _
                                         LibraryDirectory)
-            Config.Add_PadsOutputFormat(PrilaRo.PadsVersion.PADS_VERSION_PADS_2005_8_4, _
+            Config.Add_PadsOutputFormat(PrilaRo.PadsVersion.PowerPCB_V2005_8_4, _
                                         PrilaRo.PCBVariables.DoExportAscii, _
                                         usrLayerNameSilk, usrLayerNameSilkb, usrLayerNameSilkName, usrLayerNameSilkType, _
                                         usrLayerNameCY, usrLayerName3D, usrLayerNameAssy, usrLayerNameAssyb, _
@@ -157,7 +157,7 @@ Public Module ConfigFunctions
                                         PrilaRo.PCBVariables.DoDirectImport, _
                                         PrilaRo.PCBVariables.DoDirectoryStructure, _
                                         LibraryDirectory)
-            Config.Add_PadsOutputFormat(PrilaRo.PadsVersion.PADS_VERSION_VX_0, _
+            Config.Add_PadsOutputFormat(PrilaRo.PadsVersion.PowerPCB_VX_0, _
                                         PrilaRo.PCBVariables.DoExportAscii, _
                                         usrLayerNameSilk, usrLayerNameSilkb, usrLayerNameSilkName, usrLayerNameSilkType, _
                                         usrLayerNameCY, usrLayerName3D, usrLayerNameAssy, usrLayerNameAssyb, _
@@ -166,7 +166,7 @@ Public Module ConfigFunctions
                                         PrilaRo.PCBVariables.DoDirectImport, _
                                         PrilaRo.PCBVariables.DoDirectoryStructure, _
                                         LibraryDirectory)
-            Config.Add_PadsOutputFormat(PrilaRo.PadsVersion.PADS_VERSION_VX_1, _
+            Config.Add_PadsOutputFormat(PrilaRo.PadsVersion.PowerPCB_VX_1, _
                                         PrilaRo.PCBVariables.DoExportAscii, _
                                         usrLayerNameSilk, usrLayerNameSilkb, usrLayerNameSilkName, usrLayerNameSilkType, _
                                         usrLayerNameCY, usrLayerName3D, usrLayerNameAssy, usrLayerNameAssyb, _
@@ -177,7 +177,7 @@ Public Module ConfigFunctions
                                         LibraryDirectory)
             ' Last entry of the second pass. Only here does VX 2 get the unnegated flag, so
             ' concise mode never produces it.
-            Config.Add_PadsOutputFormat(PrilaRo.PadsVersion.PADS_VERSION_VX_2, _
+            Config.Add_PadsOutputFormat(PrilaRo.PadsVersion.PowerPCB_VX_2, _
                                         PrilaRo.PCBVariables.DoExportAscii, _
                                         usrLayerNameSilk, usrLayerNameSilkb, usrLayerNameSilkName, usrLayerNameSilkType, _
                                         usrLayerNameCY, usrLayerName3D, usrLayerNameAssy, usrLayerNameAssyb, _
@@ -511,13 +511,13 @@ Public Module ConfigFunctions
                         Optional ByVal DirectoryStructure As Boolean = True)
         ' Version comes first, then five names and five maps, each in the order silk, courtyard,
         ' assembly, paste, solder. There are no bottom layers.
-        Config.Add_PcadOutputFormat(PrilaRo.PcadVersion.PCAD_VERSION_PCAD_2004, usrLayerNameSilk, usrLayerNameCY, usrLayerNameAssembly, _
+        Config.Add_PcadOutputFormat(PrilaRo.PcadVersion.Pcad2004, usrLayerNameSilk, usrLayerNameCY, usrLayerNameAssembly, _
                             usrLayerNamePmask, usrLayerNameSmask, LayerMapSilk, LayerMapCY, LayerMapAssembly, LayerMapPmask, LayerMapSmask, _
                             DirectImport, DirectoryStructure, LibraryDirectory)
-        Config.Add_PcadOutputFormat(PrilaRo.PcadVersion.PCAD_VERSION_PCAD_LIGHT, usrLayerNameSilk, usrLayerNameCY, usrLayerNameAssembly, _
+        Config.Add_PcadOutputFormat(PrilaRo.PcadVersion.PcadLight, usrLayerNameSilk, usrLayerNameCY, usrLayerNameAssembly, _
                             usrLayerNamePmask, usrLayerNameSmask, LayerMapSilk, LayerMapCY, LayerMapAssembly, LayerMapPmask, LayerMapSmask, _
                             DirectImport, DirectoryStructure, LibraryDirectory)
-        Config.Add_PcadOutputFormat(PrilaRo.PcadVersion.PCAD_VERSION_PCAD_LIGHT_2005, usrLayerNameSilk, usrLayerNameCY, usrLayerNameAssembly, _
+        Config.Add_PcadOutputFormat(PrilaRo.PcadVersion.PcadLight2005, usrLayerNameSilk, usrLayerNameCY, usrLayerNameAssembly, _
                            usrLayerNamePmask, usrLayerNameSmask, LayerMapSilk, LayerMapCY, LayerMapAssembly, LayerMapPmask, LayerMapSmask, _
                            DirectImport, DirectoryStructure, LibraryDirectory)
     End Sub

@@ -68,7 +68,7 @@ Public Class PadsOutputConfig
     ''' value it assigns, including values read from XML.
     ''' </summary>
     Public Sub GenerateDefaultInfo()
-        Version = PrilaRo.PadsVersion.Pads2005
+        Version = PrilaRo.PadsVersion.PowerPCB_V2005_0
         usrLayerNameSilk = PrilaRo.PCBVariables.usrPadsLayerSilk
         usrLayerNameSilkName = PrilaRo.PCBVariables.usrPadsLayerSilkName
         usrLayerNameSilkType = PrilaRo.PCBVariables.usrPadsLayerSilkType

@@ -650,7 +650,7 @@ Public Class OutputFormatConfig
     ''' </summary>
     Private Sub GenerateDefaultInfo()
         DirectoryStructure = True
-        OutputUnits = Units.Thousandths
+        OutputUnits = Units.Mils
         Layer_map_silk = Nothing
         Layer_map_assembly = Nothing
         Layer_map_assemblyb = Nothing

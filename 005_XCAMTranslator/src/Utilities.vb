@@ -14,7 +14,7 @@ Module Utilities
         '##################################################################################################
         '# Purpose: Just a way of having a common way of displaying minor exceptions trapped by Try ... Catch blocks.
         '##################################################################################################
-        Trace.TraceWarning(ex.ToString)
+        LP_Misc.Utility.ReportExceptionCatched(ex)
 
     End Sub
 End Module

@@ -6,6 +6,15 @@ namespace LP_Misc
 {
     public class Utility
     {
+        /// <summary>
+        /// The common way of reporting minor exceptions trapped by try ... catch blocks: logged as a
+        /// trace warning, not rethrown. The VB modules Utilities of the translator and the wizard hand on here.
+        /// </summary>
+        public static void ReportExceptionCatched(Exception ex)
+        {
+            System.Diagnostics.Trace.TraceWarning(ex.ToString());
+        }
+
         public static string BuildLPVersion(Version version)
         {
             string value;

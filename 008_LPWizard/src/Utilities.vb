@@ -31,7 +31,7 @@ Module Utilities
 
     Public Sub ReportExceptionCatched(ByRef ex As Exception)
         ' Logs the full exception text as a trace warning and does not rethrow.
-        Trace.TraceWarning(ex.ToString())
+        LP_Misc.Utility.ReportExceptionCatched(ex)
     End Sub
 
     ''' <summary>

@@ -8,6 +8,7 @@
  * _layerColors must be set before mouse input arrives.
  */
 using System;
+using static LP_Misc.Utility;
 using System.Collections.Generic;
 using System.Drawing;
 using System.IO;
