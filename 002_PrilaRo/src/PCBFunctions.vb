@@ -392,6 +392,18 @@ Public Module PCBFunctions
                 VersionText = "PADS 9.3"
             Case PadsVersion.PowerPCB_V9_4
                 VersionText = "PADS 9.4"
+            Case PadsVersion.PowerPCB_V9_5
+                VersionText = "PADS 9.5"
+            Case PadsVersion.PowerPCB_V9_5_3
+                VersionText = "PADS 9.5.3"
+            Case PadsVersion.PowerPCB_V2005_8_4
+                VersionText = "PADS 2005 8.4"
+            Case PadsVersion.PowerPCB_VX_0
+                VersionText = "PADS VX.0"
+            Case PadsVersion.PowerPCB_VX_1
+                VersionText = "PADS VX.1"
+            Case PadsVersion.PowerPCB_VX_2
+                VersionText = "PADS VX.2"
         End Select
         Return VersionText
     End Function
@@ -432,6 +444,18 @@ Public Module PCBFunctions
                 VersionEnum = PadsVersion.PowerPCB_V9_3
             Case "PADS 9.4"
                 VersionEnum = PadsVersion.PowerPCB_V9_4
+            Case "PADS 9.5"
+                VersionEnum = PadsVersion.PowerPCB_V9_5
+            Case "PADS 9.5.3"
+                VersionEnum = PadsVersion.PowerPCB_V9_5_3
+            Case "PADS 2005 8.4"
+                VersionEnum = PadsVersion.PowerPCB_V2005_8_4
+            Case "PADS VX.0"
+                VersionEnum = PadsVersion.PowerPCB_VX_0
+            Case "PADS VX.1"
+                VersionEnum = PadsVersion.PowerPCB_VX_1
+            Case "PADS VX.2"
+                VersionEnum = PadsVersion.PowerPCB_VX_2
         End Select
         Return VersionEnum
     End Function
@@ -448,6 +472,12 @@ Public Module PCBFunctions
                 VersionText = "2004"
             Case PcadVersion.Pcad2006
                 VersionText = "2006"
+            Case PcadVersion.PcadLight
+                VersionText = "Light"
+            Case PcadVersion.PcadLight2005
+                VersionText = "Light 2005"
+            Case PcadVersion.Pcad452
+                VersionText = "4.5.2"
         End Select
         Return VersionText
     End Function
@@ -461,6 +491,12 @@ Public Module PCBFunctions
                 VersionEnum = PcadVersion.Pcad2004
             Case "2006"
                 VersionEnum = PcadVersion.Pcad2006
+            Case "Light"
+                VersionEnum = PcadVersion.PcadLight
+            Case "Light 2005"
+                VersionEnum = PcadVersion.PcadLight2005
+            Case "4.5.2"
+                VersionEnum = PcadVersion.Pcad452
         End Select
         Return VersionEnum
     End Function

@@ -5,7 +5,7 @@ Option Compare Text
 Imports System.Diagnostics
 Imports System.Xml
 Imports PrilaRo
-Imports GeometryDLL
+Imports Geometry
 Imports System.Math
 Imports System.Drawing
 Imports System.Drawing.Drawing2D
@@ -151,14 +151,14 @@ Public Class XCAMGraphicPlacement
 
         'Change the units for this LandPatternGraphicPlacement object
         Select Case uType
-            Case UnitType.eUnits : ExtractUnits = xUnits
-            Case UnitType.rUnits : ReadUnits = xUnits
-            Case UnitType.sUnits : StoreUnits = xUnits
+            Case UnitType.Extract : ExtractUnits = xUnits
+            Case UnitType.Read : ReadUnits = xUnits
+            Case UnitType.Store : StoreUnits = xUnits
         End Select
 
-        ' Children get the same change only when Recurse is RecursionType.None, and they receive
+        ' Children get the same change only when Recurse is RecursionType.NoRecurse, and they receive
         ' that same value. Any other value changes this object's units alone.
-        If Recurse = RecursionType.None Then
+        If Recurse = RecursionType.NoRecurse Then
             If Graphic IsNot Nothing Then
                 Graphic.ChangeUnits(uType, xUnits, Recurse)
             End If
@@ -332,7 +332,7 @@ Public Class XCAMGraphicPlacement
 
     End Sub
 
-    Public Sub New(Optional ByVal Format As PCBFormat = PCBFormat.Unknown, Optional ByVal rUnits As Units = Units.Inches, Optional ByVal sUnits As Units = Units.Inches, Optional ByVal eUnits As Units = Units.Inches)
+    Public Sub New(Optional ByVal Format As PCBFormat = PCBFormat.None, Optional ByVal rUnits As Units = Units.Inches, Optional ByVal sUnits As Units = Units.Inches, Optional ByVal eUnits As Units = Units.Inches)
         MyBase.New(Format, rUnits, sUnits, eUnits)
 
         'Set the name that will appear as the XML tag for this data.  This is also used as the XML
@@ -384,14 +384,14 @@ Public Class XCAMGraphicPlacements
 
         'Change the units for this LandPatternGraphicPlacements object
         Select Case uType
-            Case UnitType.eUnits : ExtractUnits = xUnits
-            Case UnitType.rUnits : ReadUnits = xUnits
-            Case UnitType.sUnits : StoreUnits = xUnits
+            Case UnitType.Extract : ExtractUnits = xUnits
+            Case UnitType.Read : ReadUnits = xUnits
+            Case UnitType.Store : StoreUnits = xUnits
         End Select
 
         ' Same rule as for a single placement: the list passes the change to its entries only when
         ' Recurse is None.
-        If Recurse = RecursionType.None Then
+        If Recurse = RecursionType.NoRecurse Then
 
             If GraphicPlacements IsNot Nothing Then
                 Dim GraphicPlacement As XCAMGraphicPlacement
@@ -434,9 +434,9 @@ Public Class XCAMGraphicPlacements
                 ' Child elements with any other name are skipped.
                 Select Case current.Name
                     Case "GraphicPlacement"
-                        ' Each placement starts with PCBFormat.Unknown and inch units, not this
+                        ' Each placement starts with PCBFormat.None and inch units, not this
                         ' list's units.
-                        Dim GraphicPlacement As New XCAMGraphicPlacement(PCBFormat.Unknown)
+                        Dim GraphicPlacement As New XCAMGraphicPlacement(PCBFormat.None)
 
                         'Read the LandPatternGraphicPlacement
                         GraphicPlacement.Read(current)
@@ -487,7 +487,7 @@ Public Class XCAMGraphicPlacements
     End Sub
 
 
-    Public Sub New(Optional ByVal Format As PCBFormat = PCBFormat.Unknown, Optional ByVal rUnits As Units = Units.Inches, Optional ByVal sUnits As Units = Units.Inches, Optional ByVal eUnits As Units = Units.Inches)
+    Public Sub New(Optional ByVal Format As PCBFormat = PCBFormat.None, Optional ByVal rUnits As Units = Units.Inches, Optional ByVal sUnits As Units = Units.Inches, Optional ByVal eUnits As Units = Units.Inches)
         MyBase.New(Format, rUnits, sUnits, eUnits)
 
         'Set the name that will appear as the XML tag for this data.  This is also used as the XML
@@ -589,13 +589,13 @@ Public Class XCAMGraphics
 
         'Change the units for this LandPatternGraphics object
         Select Case uType
-            Case UnitType.eUnits : ExtractUnits = xUnits
-            Case UnitType.rUnits : ReadUnits = xUnits
-            Case UnitType.sUnits : StoreUnits = xUnits
+            Case UnitType.Extract : ExtractUnits = xUnits
+            Case UnitType.Read : ReadUnits = xUnits
+            Case UnitType.Store : StoreUnits = xUnits
         End Select
 
         ' Graphics receive the change only when Recurse is None, as with the other lists.
-        If Recurse = RecursionType.None Then
+        If Recurse = RecursionType.NoRecurse Then
 
             If Graphics IsNot Nothing Then
                 Dim LandPatternGraphic As XCAMGraphic
@@ -638,9 +638,9 @@ Public Class XCAMGraphics
                 Select Case current.Name
                     Case "Graphic"
 
-                        ' Each graphic is read with PCBFormat.Unknown and inch units, whatever
+                        ' Each graphic is read with PCBFormat.None and inch units, whatever
                         ' this list's settings are.
-                        Dim Graphic As New XCAMGraphic(PCBFormat.Unknown, Units.Inches, Units.Inches, Units.Inches)
+                        Dim Graphic As New XCAMGraphic(PCBFormat.None, Units.Inches, Units.Inches, Units.Inches)
 
                         'Read the LandPatternGraphic
                         Graphic.Read(current, Nothing, Nothing)
@@ -691,7 +691,7 @@ Public Class XCAMGraphics
 
     End Sub
 
-    Public Sub New(Optional ByVal Format As PCBFormat = PCBFormat.Unknown, Optional ByVal rUnits As Units = Units.Inches, Optional ByVal sUnits As Units = Units.Inches, Optional ByVal eUnits As Units = Units.Inches)
+    Public Sub New(Optional ByVal Format As PCBFormat = PCBFormat.None, Optional ByVal rUnits As Units = Units.Inches, Optional ByVal sUnits As Units = Units.Inches, Optional ByVal eUnits As Units = Units.Inches)
         MyBase.New(Format, rUnits, sUnits, eUnits)
 
         'Set the name that will appear as the XML tag for this data.  This is also used as the XML
@@ -827,13 +827,13 @@ Public Class XCAMHole
 
         'Change the units for this Hole object
         Select Case uType
-            Case UnitType.eUnits : ExtractUnits = xUnits
-            Case UnitType.rUnits : ReadUnits = xUnits
-            Case UnitType.sUnits : StoreUnits = xUnits
+            Case UnitType.Extract : ExtractUnits = xUnits
+            Case UnitType.Read : ReadUnits = xUnits
+            Case UnitType.Store : StoreUnits = xUnits
         End Select
 
         ' Primitive and padstack follow the same rule: they change only when Recurse is None.
-        If Recurse = RecursionType.None Then
+        If Recurse = RecursionType.NoRecurse Then
 
             If Primitive IsNot Nothing Then
                 Primitive.ChangeUnits(uType, xUnits, Recurse)

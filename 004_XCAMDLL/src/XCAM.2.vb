@@ -107,7 +107,7 @@ Public Class XCAMCircleArtwork
                 StoreUnits = xUnits
         End Select
 
-        If (Recurse = RecursionType.Recursive) Then
+        If (Recurse = RecursionType.Recurse) Then
             If (Not (Primitive Is Nothing)) Then Primitive.ChangeUnits(uType, xUnits, Recurse)
         End If
     End Sub

@@ -2,7 +2,7 @@ Option Compare Text
 
 Imports System.Xml
 Imports PrilaRo
-Imports PCBGeometryDLL
+Imports Geometry
 
 ''' <summary>
 ''' Rectangle artwork placed at X, Y. Its size comes from the linked XCAMRectangle primitive.
@@ -47,14 +47,14 @@ Public Class XCAMRectangleArtwork
     ''' </summary>
     Public Overrides Sub ChangeUnits(uType As UnitType, xUnits As Units, Recurse As RecursionType)
         Select Case uType
-            Case UnitType.File
+            Case UnitType.Extract
                 Me.ExtractUnits = xUnits
-            Case UnitType.Reading
+            Case UnitType.Read
                 Me.ReadUnits = xUnits
-            Case UnitType.Storage
+            Case UnitType.Store
                 Me.StoreUnits = xUnits
         End Select
-        If Recurse = RecursionType.Full Then
+        If Recurse = RecursionType.Recurse Then
             If Not Me.Primitive Is Nothing Then
                 Me.Primitive.ChangeUnits(uType, xUnits, Recurse)
             End If

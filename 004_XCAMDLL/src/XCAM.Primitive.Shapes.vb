@@ -2,7 +2,7 @@ Option Compare Text
 
 Imports System.Xml
 Imports PrilaRo
-Imports PCBGeometryDLL
+Imports Geometry
 
 ''' <summary>
 ''' List of rectangle primitives, read from and written as a "Rectangles" element with one

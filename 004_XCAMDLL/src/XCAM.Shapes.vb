@@ -3,7 +3,7 @@ Option Compare Text
 Imports System.Xml
 Imports PrilaRo
 Imports IPC7x51PadstackName
-Imports PCBGeometryDLL
+Imports Geometry
 
 ''' <summary>
 ''' Base for shapes that hold primitives and artwork. The constructor sets ElementName to

@@ -160,6 +160,23 @@ Public Class XCAM
     End Function
 
     ''' <summary>
+    ''' Grows Extents to take in NewExtents. Both use the Y-up layout of the Extents functions:
+    ''' X is the left edge, Y the top edge, and Height runs down from Y. An all-zero Extents is
+    ''' the unset start and takes NewExtents as it is.
+    ''' </summary>
+    Public Shared Sub ExpandExtents(ByRef Extents As RectangleF, ByVal NewExtents As RectangleF)
+        If Extents = RectangleF.Empty Then
+            Extents = NewExtents
+            Exit Sub
+        End If
+        Dim Left As Single = Math.Min(Extents.X, NewExtents.X)
+        Dim Top As Single = Math.Max(Extents.Y, NewExtents.Y)
+        Dim Right As Single = Math.Max(Extents.X + Extents.Width, NewExtents.X + NewExtents.Width)
+        Dim Bottom As Single = Math.Min(Extents.Y - Extents.Height, NewExtents.Y - NewExtents.Height)
+        Extents = New RectangleF(Left, Top, Right - Left, Top - Bottom)
+    End Sub
+
+    ''' <summary>
     ''' Returns Nothing rather than an empty list when nothing is found. With ReadEntireFile the
     ''' file is read into this object, and the list holds the file name if there are top-level land
     ''' patterns, every library name, and the names of boards that have land patterns. Items already
@@ -229,7 +246,7 @@ Public Class XCAM
 
         ' Only FullRecursion passes the change down. Otherwise only this object's own units
         ' change.
-        If Recurse = PrilaRo.RecursionType.FullRecursion Then
+        If Recurse = PrilaRo.RecursionType.Recurse Then
             Dim MyBoard As XCAMBoard
             If Boards IsNot Nothing Then
                 For Each MyBoard In Boards

@@ -205,9 +205,9 @@ Public Class XCAMBoard
             Case UnitType.Store : Me.StoreUnits = xUnits
         End Select
 
-        ' The children get the same arguments only when Recurse is RecursionType.None. Any other
+        ' The children get the same arguments only when Recurse is RecursionType.NoRecurse. Any other
         ' value changes this board alone.
-        If Recurse = RecursionType.None Then
+        If Recurse = RecursionType.NoRecurse Then
             If Not Me.LandPatterns Is Nothing Then Me.LandPatterns.ChangeUnits(uType, xUnits, Recurse)
             If Not Me.Graphics Is Nothing Then Me.Graphics.ChangeUnits(uType, xUnits, Recurse)
             If Not Me.LandPatternPlacements Is Nothing Then Me.LandPatternPlacements.ChangeUnits(uType, xUnits, Recurse)
@@ -310,7 +310,7 @@ Public Class XCAMBoard
                 myXMLAttribute.Value = Me.Name
                 .SetAttributeNode(myXMLAttribute)
             End If
-            If Me.BoardUnits <> Units.Undefined Then
+            If Me.BoardUnits <> Units.None Then
                 myXMLAttribute = XMLDoc.CreateAttribute("Units")
                 myXMLAttribute.Value = PCBFunctions.ConvertUnitsToString(Me.BoardUnits)
                 .SetAttributeNode(myXMLAttribute)

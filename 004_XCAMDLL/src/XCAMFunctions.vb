@@ -13,11 +13,11 @@ Public Module XCAMFunctions
     ''' </summary>
     Public Sub CreateIPC7x51RectanglePad(ByVal Pad As IPC7x51PadstackName.IPC7x51PadstackPad, ByVal xRectangle As XCAMRectangle)
         If (xRectangle.CornerStyle = XCAMCornerStyle.Round AndAlso xRectangle.Width = (xRectangle.CornerLength * 2.0)) Then
-            Pad.ShapeType = IPC7x51PadstackName.IPC7x51PadstackNameFunctions.IPC7x51PadstackNameShapeType.O
+            Pad.ShapeType = IPC7x51PadstackName.IPC7x51PadstackNameFunctions.IPC7x51PadstackNameShapeType.Oblong
             Pad.Length = xRectangle.Length
             Pad.Width = xRectangle.Width
         Else
-            Pad.ShapeType = IPC7x51PadstackName.IPC7x51PadstackNameFunctions.IPC7x51PadstackNameShapeType.Square_Q_
+            Pad.ShapeType = IPC7x51PadstackName.IPC7x51PadstackNameFunctions.IPC7x51PadstackNameShapeType.Rectangle
             Pad.Length = xRectangle.Length
             Pad.Width = xRectangle.Width
         End If
@@ -27,7 +27,7 @@ Public Module XCAMFunctions
     ''' </summary>
     Public Sub CreateIPC7x51SquarePad(ByVal Pad As IPC7x51PadstackName.IPC7x51PadstackPad, ByVal xSquare As XCAMSquare)
         'IPC7x51
-        Pad.ShapeType = IPC7x51PadstackName.IPC7x51PadstackNameFunctions.IPC7x51PadstackNameShapeType.Q
+        Pad.ShapeType = IPC7x51PadstackName.IPC7x51PadstackNameFunctions.IPC7x51PadstackNameShapeType.Square
         Pad.Diameter = xSquare.Size
     End Sub
     ''' <summary>
@@ -40,10 +40,10 @@ Public Module XCAMFunctions
         'IPC7x51
         Dim r As RectangleF = xPoly.Extents
         If (r.Width = r.Height) Then
-            Pad.ShapeType = IPC7x51PadstackName.IPC7x51PadstackNameFunctions.IPC7x51PadstackNameShapeType.Q
+            Pad.ShapeType = IPC7x51PadstackName.IPC7x51PadstackNameFunctions.IPC7x51PadstackNameShapeType.Square
             Pad.Diameter = r.Width
         Else
-            Pad.ShapeType = IPC7x51PadstackName.IPC7x51PadstackNameFunctions.IPC7x51PadstackNameShapeType.Square_Q_
+            Pad.ShapeType = IPC7x51PadstackName.IPC7x51PadstackNameFunctions.IPC7x51PadstackNameShapeType.Rectangle
             Pad.Length = r.Width
             Pad.Width = r.Height
         End If
@@ -84,7 +84,7 @@ Public Module XCAMFunctions
             If (xPad.Primitive Is Nothing = False) Then
                 Select Case xPad.Primitive.Type
                     Case XCAMPrimitiveType.Circle
-                        Pad.ShapeType = IPC7x51PadstackName.IPC7x51PadstackNameFunctions.IPC7x51PadstackNameShapeType.Circle
+                        Pad.ShapeType = IPC7x51PadstackName.IPC7x51PadstackNameFunctions.IPC7x51PadstackNameShapeType.Circular
                         Dim xCircle As XCAMCircle = DirectCast(xPad.Primitive, XCAMCircle)
                         Pad.Diameter = xCircle.Diameter
                     Case XCAMPrimitiveType.Rectangle

@@ -14,7 +14,7 @@ Public Class XCAMGraphic
     ''' Records the unit setting for one stage only; no coordinates are converted here and Recurse
     ''' is not used.
     ''' </summary>
-    Overrides Sub ChangeUnits(ByVal uType As PrilaRo.UnitType, ByVal xUnits As PrilaRo.Units, Optional ByVal Recurse As PrilaRo.RecursionType = Nothing)
+    Overrides Sub ChangeUnits(ByVal uType As PrilaRo.UnitType, ByVal xUnits As PrilaRo.Units, ByVal Recurse As PrilaRo.RecursionType)
         Select Case uType
             Case PrilaRo.UnitType.Extract
                 ExtractUnits = xUnits
@@ -112,7 +112,7 @@ Public Class XCAMGraphic
     ''' <summary>
     ''' Defaults to the Future format with millimetres for reading, storing and extracting.
     ''' </summary>
-    Public Sub New(Optional ByVal Format As PrilaRo.PCBFormat = PrilaRo.PCBFormat.Future, Optional ByVal rUnits As PrilaRo.Units = PrilaRo.Units.Millimeters, Optional ByVal sUnits As PrilaRo.Units = PrilaRo.Units.Millimeters, Optional ByVal eUnits As PrilaRo.Units = PrilaRo.Units.Millimeters)
+    Public Sub New(Optional ByVal Format As PrilaRo.PCBFormat = PrilaRo.PCBFormat.None, Optional ByVal rUnits As PrilaRo.Units = PrilaRo.Units.Millimeters, Optional ByVal sUnits As PrilaRo.Units = PrilaRo.Units.Millimeters, Optional ByVal eUnits As PrilaRo.Units = PrilaRo.Units.Millimeters)
         MyBase.New(Format, rUnits, sUnits, eUnits)
         ElementName = "Graphic"
     End Sub

@@ -941,11 +941,11 @@ Public Class XCAMLandPattern
         ' LandPatternUnits follows every call, whatever uType is.
         LandPatternUnits = xUnits
         Select Case uType
-            Case UnitType.ExtractUnits
+            Case UnitType.Extract
                 ExtractUnits = xUnits
-            Case UnitType.ReadUnits
+            Case UnitType.Read
                 ReadUnits = xUnits
-            Case UnitType.StoreUnits
+            Case UnitType.Store
                 StoreUnits = xUnits
         End Select
 
@@ -1128,7 +1128,7 @@ Public Class XCAMLandPattern
         End If
 
         ' Written only when StoreUnits is known, but the value written is LandPatternUnits.
-        If StoreUnits <> Units.Unknown_Units Then
+        If StoreUnits <> Units.None Then
             Attribute = XMLDoc.CreateAttribute("Units")
             Attribute.Value = PCBFunctions.ConvertUnitsToString(LandPatternUnits)
             Node.SetAttributeNode(Attribute)
@@ -1269,7 +1269,7 @@ Public Class XCAMLandPattern
 
 #Region "Inits"
 
-    Public Sub New(Optional ByVal Format As PCBFormat = 3, Optional ByVal rUnits As Units = Units.mm, Optional ByVal sUnits As Units = Units.mm, Optional ByVal eUnits As Units = Units.mm)
+    Public Sub New(Optional ByVal Format As PCBFormat = 3, Optional ByVal rUnits As Units = Units.Millimeters, Optional ByVal sUnits As Units = Units.Millimeters, Optional ByVal eUnits As Units = Units.Millimeters)
 
         MyBase.New(Format, rUnits, sUnits, eUnits)
         ' -1 marks Height and Clearance as unset for GenerateNode. Height goes through its setter,

@@ -41,7 +41,7 @@ Public Class XCAMLandPatternPlacement
                 StoreUnits = xUnits
         End Select
 
-        If Recurse = RecursionType.Children Then
+        If Recurse = RecursionType.Recurse Then
             'Recurse through all children
             '... For LandPattern
             If Not LandPattern Is Nothing Then LandPattern.ChangeUnits(uType, xUnits, Recurse)

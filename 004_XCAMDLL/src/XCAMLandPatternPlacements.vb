@@ -37,7 +37,7 @@ Public Class XCAMLandPatternPlacements
                 StoreUnits = xUnits
         End Select
 
-        If Recurse = RecursionType.Children Then
+        If Recurse = RecursionType.Recurse Then
             'Recurse through all children
             '... For each LandPatternPlacement
             If Not LandPatternPlacements Is Nothing Then

@@ -153,7 +153,7 @@ Public Class XCAMLandPatterns
                 StoreUnits = xUnits
         End Select
 
-        If Recurse = RecursionType.Children Then
+        If Recurse = RecursionType.Recurse Then
             'Recurse through all children
             '... For each landpattern
             If Not LandPatterns Is Nothing Then

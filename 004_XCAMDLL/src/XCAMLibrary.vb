@@ -230,17 +230,17 @@ Public Class XCAMLibrary
         Dim I1 As Integer
 
         Select Case uType
-            Case UnitType.TExtractUnits
+            Case UnitType.Extract
                 ExtractUnits = xUnits
-            Case UnitType.TReadUnits
+            Case UnitType.Read
                 ReadUnits = xUnits
-            Case UnitType.TStoreUnits
+            Case UnitType.Store
                 StoreUnits = xUnits
         End Select
 
         ' Land patterns are updated only when Recurse is Stop, and they receive the same Recurse
         ' value. Library-level primitives and padstacks keep their old units.
-        If Recurse = RecursionType.Stop Then
+        If Recurse = RecursionType.NoRecurse Then
             If _LandPatterns Is Nothing = False Then
                 For I1 = 0 To _LandPatterns.NumLandPatterns - 1
                     Dim xLandPattern As XCAMLandPattern = FindLandPattern(I1)
@@ -582,7 +582,7 @@ Public Class XCAMLibrary
                     Case "LandPatterns"
                         ' Land patterns are read with fixed TXCAM and Mil settings, not this
                         ' library's units.
-                        tLandPatterns = New XCAMLandPatterns(PCBFormat.TXCAM, Units.Mil, Units.Mil, Units.Mil)
+                        tLandPatterns = New XCAMLandPatterns(PCBFormat.XCAM, Units.Mils, Units.Mils, Units.Mils)
                         ' _Primitives and _Padstacks are passed as they stand at this point. The
                         ' Primitives and Padstacks elements must therefore come before
                         ' LandPatterns. GenerateNode writes them in that order.
@@ -669,7 +669,7 @@ Public Class XCAMLibrary
 
     End Sub
 
-    Public Sub New(Optional ByVal Format As PCBFormat = PCBFormat.TXCAM, Optional ByVal rUnits As Units = Units.Mil, Optional ByVal sUnits As Units = Units.Mil, Optional ByVal eUnits As Units = Units.Mil)
+    Public Sub New(Optional ByVal Format As PCBFormat = PCBFormat.XCAM, Optional ByVal rUnits As Units = Units.Mils, Optional ByVal sUnits As Units = Units.Mils, Optional ByVal eUnits As Units = Units.Mils)
         Call MyBase.New(Format, rUnits, sUnits, eUnits)
 
         ' This must match the root element name for Read to accept the document.

@@ -86,11 +86,11 @@ Public Class XCAMLine
     Public Overrides Sub ChangeUnits(ByVal uType As UnitType, ByVal xUnits As Units, ByVal Recurse As RecursionType)
         ' Only the unit setting changes here. The stored end-point numbers are not converted.
         Select Case uType
-            Case UnitType.TExtractUnits
+            Case UnitType.Extract
                 ExtractUnits = xUnits
-            Case UnitType.TReadUnits
+            Case UnitType.Read
                 ReadUnits = xUnits
-            Case UnitType.TStoreUnits
+            Case UnitType.Store
                 StoreUnits = xUnits
         End Select
     End Sub

@@ -176,17 +176,17 @@ Public Class XCAMPadstack
         Return PadVal
     End Function
 
-    Public Overrides Sub ChangeUnits(ByVal uType As UnitType, ByVal xUnits As Units, ByVal Recurse As RecursionType)
+    Public Sub ChangeUnits(ByVal uType As UnitType, ByVal xUnits As Units, ByVal Recurse As RecursionType)
         'Need to recurse through all pads on this padstack and all coordinates and components on each pad
         Select Case uType
-            Case UnitType.ReadUnits
+            Case UnitType.Read
                 ReadUnits = xUnits
-            Case UnitType.StoreUnits
+            Case UnitType.Store
                 StoreUnits = xUnits
-            Case UnitType.ExtractUnits
+            Case UnitType.Extract
                 ExtractUnits = xUnits
         End Select
-        If Recurse = RecursionType.False Then
+        If Recurse = RecursionType.NoRecurse Then
             If Pads IsNot Nothing Then
                 Dim p As XCAMPad
                 For Each p In Pads
@@ -447,7 +447,7 @@ Public Class XCAMPadstack
         End If
     End Function
 
-    Public Overrides Function GenerateNode(ByVal XMLDoc As XmlDocument) As XmlNode
+    Public Function GenerateNode(ByVal XMLDoc As XmlDocument) As XmlNode
         Dim NewNode As XmlElement = XMLDoc.CreateElement(ElementName)
         Dim NewAttrib As XmlAttribute
         ' Attributes are written only for values that are set, so reading the node back leaves

@@ -174,17 +174,17 @@ Public Class XCAMPadstacks
         End If
     End Sub
 
-    Public Overrides Sub ChangeUnits(ByVal uType As UnitType, ByVal xUnits As Units, ByVal Recurse As RecursionType)
+    Public Sub ChangeUnits(ByVal uType As UnitType, ByVal xUnits As Units, ByVal Recurse As RecursionType)
         'Need to recurse through all padstacks in this collection
         Select Case uType
-            Case UnitType.ReadUnits
+            Case UnitType.Read
                 ReadUnits = xUnits
-            Case UnitType.StoreUnits
+            Case UnitType.Store
                 StoreUnits = xUnits
-            Case UnitType.ExtractUnits
+            Case UnitType.Extract
                 ExtractUnits = xUnits
         End Select
-        If Recurse = RecursionType.False Then
+        If Recurse = RecursionType.NoRecurse Then
             If Padstacks IsNot Nothing Then
                 Dim p As XCAMPadstack
                 For Each p In Padstacks
@@ -234,7 +234,7 @@ Public Class XCAMPadstacks
         End If
     End Function
 
-    Public Overrides Function GenerateNode(ByVal XMLDoc As XmlDocument) As XmlNode
+    Public Function GenerateNode(ByVal XMLDoc As XmlDocument) As XmlNode
         Dim NewNode As XmlElement = XMLDoc.CreateElement(ElementName)
         Dim NewChildNode As XmlNode
         If Padstacks IsNot Nothing Then

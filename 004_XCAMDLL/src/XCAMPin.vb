@@ -177,7 +177,7 @@ Public Class XCAMPin
         Return xArtwork
     End Function
     ''' <summary>
-    ''' Sets one of the three unit settings. The artworks follow only with RecursionType.Recursive;
+    ''' Sets one of the three unit settings. The artworks follow only with RecursionType.Recurse;
     ''' otherwise they keep their own units.
     ''' </summary>
     Public Overloads Sub ChangeUnits(ByVal uType As UnitType, ByVal xUnits As Units, ByVal Recurse As RecursionType)
@@ -189,7 +189,7 @@ Public Class XCAMPin
             Case UnitType.Store
                 StoreUnits = xUnits
         End Select
-        If Recurse = RecursionType.Recursive Then
+        If Recurse = RecursionType.Recurse Then
             If Artworks IsNot Nothing Then
                 For Each Artwork As XCAMArtwork In Artworks
                     Artwork.ChangeUnits(uType, xUnits, Recurse)

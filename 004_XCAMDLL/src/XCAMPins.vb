@@ -223,7 +223,7 @@ Public Class XCAMPins
             Case UnitType.Store
                 StoreUnits = xUnits
         End Select
-        If Recurse = RecursionType.Recursive Then
+        If Recurse = RecursionType.Recurse Then
             If Pins IsNot Nothing Then
                 For Each Pin As XCAMPin In Pins
                     Pin.ChangeUnits(uType, xUnits, Recurse)

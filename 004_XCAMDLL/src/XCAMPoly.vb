@@ -93,7 +93,7 @@ Public Class XCAMPoly
         If PathDirection = Direction.None Then
             If xLine.EndPointY > CurrentPoint.Y Then                                'If the LineTo point is greater than the current point then continue along
                 Compass = CompassDirection.North
-                PathDirection = Direction.Positive
+                PathDirection = Direction.Counterclockwise
                 NumCompassChanges += 1
                 SouthEastCornerLength = NorthDistanceTravelled
                 NorthDistanceTravelled += xLine.EndPointY - CurrentPoint.Y
@@ -102,11 +102,11 @@ Public Class XCAMPoly
             ElseIf xLine.EndPointY < CurrentPoint.Y Then
                 Result = False
             End If
-        ElseIf PathDirection = Direction.Negative Then
+        ElseIf PathDirection = Direction.Clockwise Then
             Result = False
-        ElseIf PathDirection = Direction.Positive Then
+        ElseIf PathDirection = Direction.Counterclockwise Then
             Compass = CompassDirection.North
-            PathDirection = Direction.Positive
+            PathDirection = Direction.Counterclockwise
             NumCompassChanges += 1
             SouthEastCornerLength = NorthDistanceTravelled
             NorthDistanceTravelled += xLine.EndPointY - CurrentPoint.Y
@@ -125,7 +125,7 @@ Public Class XCAMPoly
         If PathDirection = Direction.None Then
             If xLine.EndPointX > CurrentPoint.X Then                                'If the LineTo point is greater than the current point then continue along
                 Compass = CompassDirection.East
-                PathDirection = Direction.Negative
+                PathDirection = Direction.Clockwise
                 NumCompassChanges += 1
                 NorthWestCornerLength = EastDistanceTravelled
                 EastDistanceTravelled += xLine.EndPointX - CurrentPoint.X
@@ -134,15 +134,15 @@ Public Class XCAMPoly
             ElseIf xLine.EndPointX < CurrentPoint.X Then
                 Result = False
             End If
-        ElseIf PathDirection = Direction.Negative Then
+        ElseIf PathDirection = Direction.Clockwise Then
             Compass = CompassDirection.East
-            PathDirection = Direction.Negative
+            PathDirection = Direction.Clockwise
             NumCompassChanges += 1
             NorthWestCornerLength = EastDistanceTravelled
             EastDistanceTravelled += xLine.EndPointX - CurrentPoint.X
             NorthWestCornerSwitch = OptionalBoolean.oTrue
             NorthEdge = xLine.EndPointY
-        ElseIf PathDirection = Direction.Positive Then
+        ElseIf PathDirection = Direction.Counterclockwise Then
             Result = False
         Else : Result = False
         End If
@@ -158,7 +158,7 @@ Public Class XCAMPoly
         If PathDirection = Direction.None Then
             If xLine.EndPointX > CurrentPoint.X Then                                'If the LineTo point is greater than the current point then continue along
                 Compass = CompassDirection.North
-                PathDirection = Direction.Negative
+                PathDirection = Direction.Clockwise
                 NumCompassChanges += 1
                 SouthWestCornerLength = NorthDistanceTravelled
                 NorthDistanceTravelled += xLine.EndPointY - CurrentPoint.Y
@@ -167,15 +167,15 @@ Public Class XCAMPoly
             ElseIf xLine.EndPointX < CurrentPoint.X Then
                 Result = False
             End If
-        ElseIf PathDirection = Direction.Negative Then
+        ElseIf PathDirection = Direction.Clockwise Then
             Compass = CompassDirection.North
-            PathDirection = Direction.Negative
+            PathDirection = Direction.Clockwise
             NumCompassChanges += 1
             SouthWestCornerLength = NorthDistanceTravelled
             NorthDistanceTravelled += xLine.EndPointY - CurrentPoint.Y
             SouthWestCornerSwitch = OptionalBoolean.oTrue
             WestEdge = xLine.EndPointX
-        ElseIf PathDirection = Direction.Positive Then
+        ElseIf PathDirection = Direction.Counterclockwise Then
             Result = False
         Else : Result = False
         End If
@@ -190,7 +190,7 @@ Public Class XCAMPoly
         If PathDirection = Direction.None Then
             If xLine.EndPointX < CurrentPoint.X Then
                 Compass = CompassDirection.West
-                PathDirection = Direction.Positive
+                PathDirection = Direction.Counterclockwise
                 NumCompassChanges += 1
                 NorthEastCornerLength = WestDistanceTravelled
                 WestDistanceTravelled += CurrentPoint.X - xLine.EndPointX
@@ -199,11 +199,11 @@ Public Class XCAMPoly
             ElseIf xLine.EndPointX < CurrentPoint.X Then
                 Result = False
             End If
-        ElseIf PathDirection = Direction.Negative Then
+        ElseIf PathDirection = Direction.Clockwise Then
             Result = False
-        ElseIf PathDirection = Direction.Positive Then
+        ElseIf PathDirection = Direction.Counterclockwise Then
             Compass = CompassDirection.West
-            PathDirection = Direction.Positive
+            PathDirection = Direction.Counterclockwise
             NumCompassChanges += 1
             NorthEastCornerLength = WestDistanceTravelled
             WestDistanceTravelled += CurrentPoint.X - xLine.EndPointX
@@ -223,7 +223,7 @@ Public Class XCAMPoly
         If PathDirection = Direction.None Then
             If xLine.EndPointX < CurrentPoint.X Then
                 Compass = CompassDirection.South
-                PathDirection = Direction.Negative
+                PathDirection = Direction.Clockwise
                 NumCompassChanges += 1
                 NorthEastCornerLength = SouthDistanceTravelled
                 SouthDistanceTravelled += CurrentPoint.Y - xLine.EndPointY
@@ -232,15 +232,15 @@ Public Class XCAMPoly
             ElseIf xLine.EndPointX < CurrentPoint.X Then
                 Result = False
             End If
-        ElseIf PathDirection = Direction.Negative Then
+        ElseIf PathDirection = Direction.Clockwise Then
             Compass = CompassDirection.South
-            PathDirection = Direction.Negative
+            PathDirection = Direction.Clockwise
             NumCompassChanges += 1
             NorthEastCornerLength = SouthDistanceTravelled
             SouthDistanceTravelled += CurrentPoint.Y - xLine.EndPointY
             NorthEastCornerSwitch = OptionalBoolean.oTrue
             EastEdge = xLine.EndPointX
-        ElseIf PathDirection = Direction.Positive Then
+        ElseIf PathDirection = Direction.Counterclockwise Then
             Result = False
         Else : Result = False
         End If
@@ -256,7 +256,7 @@ Public Class XCAMPoly
         If PathDirection = Direction.None Then
             If xLine.EndPointX > CurrentPoint.X Then                                'If the LineTo point is greater than the current point then continue along
                 Compass = CompassDirection.East
-                PathDirection = Direction.Positive
+                PathDirection = Direction.Counterclockwise
                 NumCompassChanges += 1
                 SouthWestCornerLength = EastDistanceTravelled
                 EastDistanceTravelled += xLine.EndPointX - CurrentPoint.X
@@ -265,11 +265,11 @@ Public Class XCAMPoly
             ElseIf xLine.EndPointX < CurrentPoint.X Then
                 Result = False
             End If
-        ElseIf PathDirection = Direction.Negative Then
+        ElseIf PathDirection = Direction.Clockwise Then
             Result = False
-        ElseIf PathDirection = Direction.Positive Then
+        ElseIf PathDirection = Direction.Counterclockwise Then
             Compass = CompassDirection.East
-            PathDirection = Direction.Positive
+            PathDirection = Direction.Counterclockwise
             NumCompassChanges += 1
             SouthWestCornerLength = EastDistanceTravelled
             EastDistanceTravelled += xLine.EndPointX - CurrentPoint.X
@@ -288,7 +288,7 @@ Public Class XCAMPoly
         If PathDirection = Direction.None Then
             If xLine.EndPointX < CurrentPoint.X Then
                 Compass = CompassDirection.South
-                PathDirection = Direction.Negative
+                PathDirection = Direction.Clockwise
                 NumCompassChanges += 1
                 NorthWestCornerLength = SouthDistanceTravelled
                 SouthDistanceTravelled += CurrentPoint.Y - xLine.EndPointY
@@ -297,15 +297,15 @@ Public Class XCAMPoly
             ElseIf xLine.EndPointX < CurrentPoint.X Then
                 Result = False
             End If
-        ElseIf PathDirection = Direction.Negative Then
+        ElseIf PathDirection = Direction.Clockwise Then
             Compass = CompassDirection.South
-            PathDirection = Direction.Negative
+            PathDirection = Direction.Clockwise
             NumCompassChanges += 1
             NorthWestCornerLength = SouthDistanceTravelled
             SouthDistanceTravelled += CurrentPoint.Y - xLine.EndPointY
             NorthWestCornerSwitch = OptionalBoolean.oTrue
             WestEdge = xLine.EndPointX
-        ElseIf PathDirection = Direction.Positive Then
+        ElseIf PathDirection = Direction.Counterclockwise Then
             Result = False
         Else : Result = False
         End If
@@ -321,7 +321,7 @@ Public Class XCAMPoly
         If PathDirection = Direction.None Then
             If xLine.EndPointX < CurrentPoint.X Then
                 Compass = CompassDirection.West
-                PathDirection = Direction.Negative
+                PathDirection = Direction.Clockwise
                 NumCompassChanges += 1
                 SouthEastCornerLength = WestDistanceTravelled
                 WestDistanceTravelled += CurrentPoint.X - xLine.EndPointX
@@ -330,15 +330,15 @@ Public Class XCAMPoly
             ElseIf xLine.EndPointX < CurrentPoint.X Then
                 Result = False
             End If
-        ElseIf PathDirection = Direction.Negative Then
+        ElseIf PathDirection = Direction.Clockwise Then
             Compass = CompassDirection.West
-            PathDirection = Direction.Negative
+            PathDirection = Direction.Clockwise
             NumCompassChanges += 1
             SouthEastCornerLength = WestDistanceTravelled
             WestDistanceTravelled += CurrentPoint.X - xLine.EndPointX
             SouthEastCornerSwitch = OptionalBoolean.oTrue
             SouthEdge = xLine.EndPointY
-        ElseIf PathDirection = Direction.Positive Then
+        ElseIf PathDirection = Direction.Counterclockwise Then
             Result = False
         Else : Result = False
         End If
@@ -356,7 +356,7 @@ Public Class XCAMPoly
         If PathDirection = Direction.None Then
             If xLine.EndPointX > CurrentPoint.X Then                                'If the LineTo point is greater than the current point then continue along
                 Compass = CompassDirection.East
-                PathDirection = Direction.Negative
+                PathDirection = Direction.Clockwise
                 NumCompassChanges += 1
                 ' Here the distance is added before the corner length is taken, so the recorded
                 ' corner length includes this segment. This is the reverse of the order used when
@@ -367,27 +367,27 @@ Public Class XCAMPoly
                 NorthEdge = xLine.EndPointX
             ElseIf xLine.EndPointX < CurrentPoint.X Then
                 Compass = CompassDirection.West
-                PathDirection = Direction.Positive
+                PathDirection = Direction.Counterclockwise
                 NumCompassChanges += 1
                 WestDistanceTravelled += CurrentPoint.Y - xLine.EndPointY
                 NorthEastCornerLength = WestDistanceTravelled
                 NorthEastCornerStyle = XCAMCornerStyle.Straight
                 NorthEdge = xLine.EndPointX
             End If
-        ElseIf PathDirection = Direction.Negative Then
+        ElseIf PathDirection = Direction.Clockwise Then
             If xLine.EndPointX > CurrentPoint.X Then                                'If the LineTo point is greater than the current point then continue along
                 Compass = CompassDirection.East
-                PathDirection = Direction.Negative
+                PathDirection = Direction.Clockwise
                 NumCompassChanges += 1
                 EastDistanceTravelled += xLine.EndPointY - CurrentPoint.Y
                 NorthWestCornerLength = EastDistanceTravelled
                 NorthWestCornerStyle = XCAMCornerStyle.Straight
                 NorthEdge = xLine.EndPointX
             End If
-        ElseIf PathDirection = Direction.Positive Then
+        ElseIf PathDirection = Direction.Counterclockwise Then
             If xLine.EndPointX < CurrentPoint.X Then
                 Compass = CompassDirection.West
-                PathDirection = Direction.Positive
+                PathDirection = Direction.Counterclockwise
                 NumCompassChanges += 1
                 WestDistanceTravelled += CurrentPoint.Y - xLine.EndPointY
                 NorthEastCornerLength = WestDistanceTravelled
@@ -407,7 +407,7 @@ Public Class XCAMPoly
         If PathDirection = Direction.None Then
             If xLine.EndPointX > CurrentPoint.X Then                                'If the LineTo point is greater than the current point then continue along
                 Compass = CompassDirection.East
-                PathDirection = Direction.Positive
+                PathDirection = Direction.Counterclockwise
                 NumCompassChanges += 1
                 EastDistanceTravelled += xLine.EndPointY - CurrentPoint.Y
                 SouthWestCornerLength = EastDistanceTravelled
@@ -415,27 +415,27 @@ Public Class XCAMPoly
                 SouthEdge = xLine.EndPointX
             ElseIf xLine.EndPointX < CurrentPoint.X Then
                 Compass = CompassDirection.West
-                PathDirection = Direction.Negative
+                PathDirection = Direction.Clockwise
                 NumCompassChanges += 1
                 WestDistanceTravelled += CurrentPoint.Y - xLine.EndPointY
                 SouthEastCornerLength = WestDistanceTravelled
                 SouthEastCornerStyle = XCAMCornerStyle.Straight
                 SouthEdge = xLine.EndPointX
             End If
-        ElseIf PathDirection = Direction.Negative Then
+        ElseIf PathDirection = Direction.Clockwise Then
             If xLine.EndPointX < CurrentPoint.X Then
                 Compass = CompassDirection.West
-                PathDirection = Direction.Negative
+                PathDirection = Direction.Clockwise
                 NumCompassChanges += 1
                 WestDistanceTravelled += CurrentPoint.Y - xLine.EndPointY
                 SouthEastCornerLength = WestDistanceTravelled
                 SouthEastCornerStyle = XCAMCornerStyle.Straight
                 SouthEdge = xLine.EndPointX
             End If
-        ElseIf PathDirection = Direction.Positive Then
+        ElseIf PathDirection = Direction.Counterclockwise Then
             If xLine.EndPointX > CurrentPoint.X Then                                'If the LineTo point is greater than the current point then continue along
                 Compass = CompassDirection.East
-                PathDirection = Direction.Positive
+                PathDirection = Direction.Counterclockwise
                 NumCompassChanges += 1
                 EastDistanceTravelled += xLine.EndPointY - CurrentPoint.Y
                 SouthWestCornerLength = EastDistanceTravelled
@@ -455,7 +455,7 @@ Public Class XCAMPoly
         If PathDirection = Direction.None Then
             If xLine.EndPointY > CurrentPoint.Y Then                                'If the LineTo point is greater than the current point then continue along
                 Compass = CompassDirection.North
-                PathDirection = Direction.Positive
+                PathDirection = Direction.Counterclockwise
                 NumCompassChanges += 1
                 NorthDistanceTravelled += xLine.EndPointY - CurrentPoint.Y
                 SouthEastCornerLength = NorthDistanceTravelled
@@ -463,27 +463,27 @@ Public Class XCAMPoly
                 EastEdge = xLine.EndPointX
             ElseIf xLine.EndPointY < CurrentPoint.Y Then
                 Compass = CompassDirection.South
-                PathDirection = Direction.Negative
+                PathDirection = Direction.Clockwise
                 NumCompassChanges += 1
                 SouthDistanceTravelled += CurrentPoint.Y - xLine.EndPointY
                 NorthEastCornerLength = NorthDistanceTravelled
                 NorthEastCornerStyle = XCAMCornerStyle.Straight
                 EastEdge = xLine.EndPointX
             End If
-        ElseIf PathDirection = Direction.Negative Then
+        ElseIf PathDirection = Direction.Clockwise Then
             If xLine.EndPointY < CurrentPoint.Y Then
                 Compass = CompassDirection.South
-                PathDirection = Direction.Negative
+                PathDirection = Direction.Clockwise
                 NumCompassChanges += 1
                 SouthDistanceTravelled += CurrentPoint.Y - xLine.EndPointY
                 NorthEastCornerLength = SouthDistanceTravelled
                 NorthEastCornerStyle = XCAMCornerStyle.Straight
                 EastEdge = xLine.EndPointX
             End If
-        ElseIf PathDirection = Direction.Positive Then
+        ElseIf PathDirection = Direction.Counterclockwise Then
             If xLine.EndPointY > CurrentPoint.Y Then                                'If the LineTo point is greater than the current point then continue along
                 Compass = CompassDirection.South
-                PathDirection = Direction.Positive
+                PathDirection = Direction.Counterclockwise
                 NumCompassChanges += 1
                 NorthDistanceTravelled += xLine.EndPointY - CurrentPoint.Y
                 SouthEastCornerLength = NorthDistanceTravelled
@@ -504,7 +504,7 @@ Public Class XCAMPoly
         If PathDirection = Direction.None Then
             If xLine.EndPointY > CurrentPoint.Y Then                                'If the LineTo point is greater than the current point then continue along
                 Compass = CompassDirection.North
-                PathDirection = Direction.Negative
+                PathDirection = Direction.Clockwise
                 NumCompassChanges += 1
                 NorthDistanceTravelled += xLine.EndPointY - CurrentPoint.Y
                 SouthWestCornerLength = NorthDistanceTravelled
@@ -512,27 +512,27 @@ Public Class XCAMPoly
                 WestEdge = xLine.EndPointX
             ElseIf xLine.EndPointY < CurrentPoint.Y Then
                 Compass = CompassDirection.South
-                PathDirection = Direction.Positive
+                PathDirection = Direction.Counterclockwise
                 NumCompassChanges += 1
                 SouthDistanceTravelled += CurrentPoint.Y - xLine.EndPointY
                 NorthWestCornerLength = NorthDistanceTravelled
                 NorthWestCornerStyle = XCAMCornerStyle.Straight
                 WestEdge = xLine.EndPointX
             End If
-        ElseIf PathDirection = Direction.Negative Then
+        ElseIf PathDirection = Direction.Clockwise Then
             If xLine.EndPointY > CurrentPoint.Y Then                                'If the LineTo point is greater than the current point then continue along
                 Compass = CompassDirection.North
-                PathDirection = Direction.Negative
+                PathDirection = Direction.Clockwise
                 NumCompassChanges += 1
                 NorthDistanceTravelled += xLine.EndPointY - CurrentPoint.Y
                 SouthWestCornerLength = NorthDistanceTravelled
                 SouthWestCornerStyle = XCAMCornerStyle.Straight
                 WestEdge = xLine.EndPointX
             End If
-        ElseIf PathDirection = Direction.Positive Then
+        ElseIf PathDirection = Direction.Counterclockwise Then
             If xLine.EndPointY < CurrentPoint.Y Then
                 Compass = CompassDirection.South
-                PathDirection = Direction.Positive
+                PathDirection = Direction.Counterclockwise
                 NumCompassChanges += 1
                 SouthDistanceTravelled += CurrentPoint.Y - xLine.EndPointY
                 NorthWestCornerLength = NorthDistanceTravelled
@@ -611,22 +611,22 @@ Public Class XCAMPoly
         ElseIf Compass = CompassDirection.East Then
             If PathDirection = Direction.None Then
                 Result = Process45DegreeAngle(xLine, CurrentPoint, NorthDistanceTravelled, EastDistanceTravelled, Compass)
-                PathDirection = Direction.Positive
-            ElseIf PathDirection = Direction.Positive Then
+                PathDirection = Direction.Counterclockwise
+            ElseIf PathDirection = Direction.Counterclockwise Then
                 Result = Process45DegreeAngle(xLine, CurrentPoint, NorthDistanceTravelled, EastDistanceTravelled, Compass)
-            ElseIf PathDirection = Direction.Negative Then
+            ElseIf PathDirection = Direction.Clockwise Then
                 Result = False
             Else : Result = False
             End If
         ElseIf Compass = CompassDirection.North Then
             If PathDirection = Direction.None Then
                 Result = Process45DegreeAngle(xLine, CurrentPoint, NorthDistanceTravelled, EastDistanceTravelled, Compass)
-                PathDirection = Direction.Negative
-            ElseIf PathDirection = Direction.Positive Then
+                PathDirection = Direction.Clockwise
+            ElseIf PathDirection = Direction.Counterclockwise Then
                 Result = False
-            ElseIf PathDirection = Direction.Negative Then
+            ElseIf PathDirection = Direction.Clockwise Then
                 Result = Process45DegreeAngle(xLine, CurrentPoint, NorthDistanceTravelled, EastDistanceTravelled, Compass)
-                PathDirection = Direction.Negative
+                PathDirection = Direction.Clockwise
             Else : Result = False
             End If
         ElseIf Compass = CompassDirection.South Then
@@ -646,10 +646,10 @@ Public Class XCAMPoly
         ElseIf Compass = CompassDirection.West Then
             If PathDirection = Direction.None Then
                 Result = Process135DegreeAngle(xLine, CurrentPoint, NorthDistanceTravelled, EastDistanceTravelled, Compass)
-                PathDirection = Direction.Negative
-            ElseIf PathDirection = Direction.Positive Then
+                PathDirection = Direction.Clockwise
+            ElseIf PathDirection = Direction.Counterclockwise Then
                 Result = False
-            ElseIf PathDirection = Direction.Negative Then
+            ElseIf PathDirection = Direction.Clockwise Then
                 Result = Process135DegreeAngle(xLine, CurrentPoint, NorthDistanceTravelled, EastDistanceTravelled, Compass)
             Else : Result = False
             End If
@@ -658,10 +658,10 @@ Public Class XCAMPoly
         ElseIf Compass = CompassDirection.North Then
             If PathDirection = Direction.None Then
                 Result = Process135DegreeAngle(xLine, CurrentPoint, NorthDistanceTravelled, EastDistanceTravelled, Compass)
-                PathDirection = Direction.Positive
-            ElseIf PathDirection = Direction.Positive Then
+                PathDirection = Direction.Counterclockwise
+            ElseIf PathDirection = Direction.Counterclockwise Then
                 Result = Process135DegreeAngle(xLine, CurrentPoint, NorthDistanceTravelled, EastDistanceTravelled, Compass)
-            ElseIf PathDirection = Direction.Negative Then
+            ElseIf PathDirection = Direction.Clockwise Then
                 Result = False
             Else : Result = False
             End If
@@ -683,10 +683,10 @@ Public Class XCAMPoly
         ElseIf Compass = CompassDirection.West Then
             If PathDirection = Direction.None Then
                 Result = Process225DegreeAngle(xLine, CurrentPoint, NorthDistanceTravelled, EastDistanceTravelled, Compass)
-                PathDirection = Direction.Positive
-            ElseIf PathDirection = Direction.Positive Then
+                PathDirection = Direction.Counterclockwise
+            ElseIf PathDirection = Direction.Counterclockwise Then
                 Result = Process225DegreeAngle(xLine, CurrentPoint, NorthDistanceTravelled, EastDistanceTravelled, Compass)
-            ElseIf PathDirection = Direction.Negative Then
+            ElseIf PathDirection = Direction.Clockwise Then
                 Result = False
             Else : Result = False
             End If
@@ -697,10 +697,10 @@ Public Class XCAMPoly
         ElseIf Compass = CompassDirection.South Then
             If PathDirection = Direction.None Then
                 Result = Process225DegreeAngle(xLine, CurrentPoint, NorthDistanceTravelled, EastDistanceTravelled, Compass)
-                PathDirection = Direction.Negative
-            ElseIf PathDirection = Direction.Positive Then
+                PathDirection = Direction.Clockwise
+            ElseIf PathDirection = Direction.Counterclockwise Then
                 Result = False
-            ElseIf PathDirection = Direction.Negative Then
+            ElseIf PathDirection = Direction.Clockwise Then
                 Result = Process225DegreeAngle(xLine, CurrentPoint, NorthDistanceTravelled, EastDistanceTravelled, Compass)
             Else : Result = False
             End If
@@ -724,10 +724,10 @@ Public Class XCAMPoly
         ElseIf Compass = CompassDirection.East Then
             If PathDirection = Direction.None Then
                 Result = Process315DegreeAngle(xLine, CurrentPoint, NorthDistanceTravelled, EastDistanceTravelled, Compass)
-                PathDirection = Direction.Negative
-            ElseIf PathDirection = Direction.Positive Then
+                PathDirection = Direction.Clockwise
+            ElseIf PathDirection = Direction.Counterclockwise Then
                 Result = False
-            ElseIf PathDirection = Direction.Negative Then
+            ElseIf PathDirection = Direction.Clockwise Then
                 Result = Process315DegreeAngle(xLine, CurrentPoint, NorthDistanceTravelled, EastDistanceTravelled, Compass)
             Else : Result = False
             End If
@@ -736,10 +736,10 @@ Public Class XCAMPoly
         ElseIf Compass = CompassDirection.South Then
             If PathDirection = Direction.None Then
                 Result = Process315DegreeAngle(xLine, CurrentPoint, NorthDistanceTravelled, EastDistanceTravelled, Compass)
-                PathDirection = Direction.Positive
-            ElseIf PathDirection = Direction.Positive Then
+                PathDirection = Direction.Counterclockwise
+            ElseIf PathDirection = Direction.Counterclockwise Then
                 Result = Process315DegreeAngle(xLine, CurrentPoint, NorthDistanceTravelled, EastDistanceTravelled, Compass)
-            ElseIf PathDirection = Direction.Negative Then
+            ElseIf PathDirection = Direction.Clockwise Then
                 Result = False
             Else : Result = False
             End If

@@ -127,18 +127,18 @@ Public Class XCAMPolyArtwork
         ' Only the unit setting named by uType changes. Any other value changes nothing here but
         ' is still passed on when recursing.
         Select Case uType
-            Case PrilaRo.UnitType.ExtractUnits
+            Case PrilaRo.UnitType.Extract
                 ExtractUnits = xUnits
-            Case PrilaRo.UnitType.ReadUnits
+            Case PrilaRo.UnitType.Read
                 ReadUnits = xUnits
-            Case PrilaRo.UnitType.StoreUnits
+            Case PrilaRo.UnitType.Store
                 StoreUnits = xUnits
             Case Else
         End Select
 
         ' Recursive passes the same unit change down to the poly, so the poly's units follow the
         ' artwork's.
-        If Recurse = RecursionType.Recursive AndAlso Primitive IsNot Nothing Then
+        If Recurse = RecursionType.Recurse AndAlso Primitive IsNot Nothing Then
             Primitive.ChangeUnits(uType, xUnits, Recurse)
         End If
     End Sub

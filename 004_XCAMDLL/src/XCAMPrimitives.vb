@@ -419,20 +419,20 @@ Public Class XCAMPrimitives
     End Sub
 
     ''' <summary>
-    ''' Sets one of the three unit kinds on this object. With RecursionType.All the change is passed
+    ''' Sets one of the three unit kinds on this object. With RecursionType.Recurse the change is passed
     ''' to each item in the Primitives list. The typed collections are not visited here.
     ''' </summary>
     Public Sub ChangeUnits(ByVal uType As UnitType, ByVal xUnits As Units, ByVal Recurse As RecursionType)
         Select Case uType
-            Case UnitType.eUnits
+            Case UnitType.Extract
                 ExtractUnits = xUnits
-            Case UnitType.rUnits
+            Case UnitType.Read
                 ReadUnits = xUnits
-            Case UnitType.sUnits
+            Case UnitType.Store
                 StoreUnits = xUnits
         End Select
 
-        If Recurse = RecursionType.All Then
+        If Recurse = RecursionType.Recurse Then
             If Primitives IsNot Nothing Then
                 For Each xPrimitive As XCAMPrimitive In Primitives
                     xPrimitive.ChangeUnits(uType, xUnits, Recurse)

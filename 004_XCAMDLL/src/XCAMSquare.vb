@@ -1,7 +1,7 @@
 Option Compare Text
 Imports System.Xml
 Imports PrilaRo
-Imports Geometry.Geometry
+Imports Geometry
 
 ''' <summary>
 ''' Square pad primitive. The three corner lists are indexed 0 upper left, 1 upper right, 2 lower

@@ -103,17 +103,17 @@ Public Class XCAMTextArtwork
         ' Only the unit setting changes. Stored lengths are not converted, so changing StoreUnits
         ' changes what Height and Width return.
         Select Case uType
-            Case PrilaRo.UnitType.ExtractedUnits
+            Case PrilaRo.UnitType.Extract
                 ExtractUnits = xUnits
-            Case PrilaRo.UnitType.ReadUnits
+            Case PrilaRo.UnitType.Read
                 ReadUnits = xUnits
-            Case PrilaRo.UnitType.StoreUnits
+            Case PrilaRo.UnitType.Store
                 StoreUnits = xUnits
         End Select
 
         ' Primitive is updated only for ShallowRecursion. Any other RecursionType leaves it with
         ' its own units.
-        If Recurse = PrilaRo.RecursionType.ShallowRecursion Then
+        If Recurse = PrilaRo.RecursionType.Recurse Then
             If Not (Primitive Is Nothing) Then
                 Primitive.ChangeUnits(uType, xUnits, Recurse)
             End If

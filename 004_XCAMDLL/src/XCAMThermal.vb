@@ -96,11 +96,11 @@ Public Class XCAMThermal
         ' Only the setting changes, and stored values are not converted. A thermal holds no child
         ' primitive, so Recurse is not used.
         Select Case uType
-            Case PrilaRo.UnitType.ExtractedUnits
+            Case PrilaRo.UnitType.Extract
                 ExtractUnits = xUnits
-            Case PrilaRo.UnitType.ReadUnits
+            Case PrilaRo.UnitType.Read
                 ReadUnits = xUnits
-            Case PrilaRo.UnitType.StoreUnits
+            Case PrilaRo.UnitType.Store
                 StoreUnits = xUnits
         End Select
     End Sub

@@ -51,7 +51,7 @@ Public Class XCAMTrans
                 System.IO.Directory.CreateDirectory(xOutputConfig.LibraryDirectory)
             End If
 
-            DisplayStatus_TS(TranslationStatus.Translating)
+            DisplayStatus_TS(TranslationStatus.TranslatingData)
 
             ' LibraryGenerate writes the whole library to one file named after the library.
             ' Otherwise each land pattern goes to its own file named after the pattern, so two
@@ -92,7 +92,7 @@ Public Class XCAMTrans
         If Not xInputConfig Is Nothing Then
             xXCAM = New XCAM
             xXCAM.ProgressBar = ProgressBar
-            DisplayStatus_TS(PrilaRo.TranslationStatus.Reading)
+            DisplayStatus_TS(PrilaRo.TranslationStatus.ReadingInput)
             xXCAM.Read(Path.Combine(xInputConfig.LibraryDirectory, LibraryName & ".XML"))
         End If
     End Sub

@@ -212,9 +212,9 @@ Public Class XCAMUserData
 
 #Region "Constructor"
     ''' <summary>
-    ''' With no arguments the format is PCBFormat.Other and all three units are Inch.
+    ''' With no arguments the format is PCBFormat.None and all three units are Inch.
     ''' </summary>
-    Sub New(Optional ByVal Format As PCBFormat = PCBFormat.Other, Optional ByVal rUnits As Units = Units.Inch, Optional ByVal sUnits As Units = Units.Inch, Optional ByVal eUnits As Units = Units.Inch)
+    Sub New(Optional ByVal Format As PCBFormat = PCBFormat.None, Optional ByVal rUnits As Units = Units.Inches, Optional ByVal sUnits As Units = Units.Inches, Optional ByVal eUnits As Units = Units.Inches)
 
         MyBase.New(Format, rUnits, sUnits, eUnits)
         ' Read only accepts a node with this name, and GenerateNode uses it for the element it
@@ -373,9 +373,9 @@ Public Class XCAMUserDefinedData
             Case UnitType.Store
                 StoreUnits = xUnits
         End Select
-        ' Only RecursionType.All passes the change on to every entry. Any other recursion type
+        ' Only RecursionType.Recurse passes the change on to every entry. Any other recursion type
         ' changes this object alone.
-        If Recurse = RecursionType.All Then
+        If Recurse = RecursionType.Recurse Then
             If Not UserDatas Is Nothing Then
                 Dim xxUserData As XCAMUserData
                 For Each xxUserData In UserDatas
@@ -579,7 +579,7 @@ Public Class XCAMUserDefinedData
 #End Region
 
 #Region "Constructor"
-    Sub New(Optional ByVal Format As PCBFormat = PCBFormat.Other, Optional ByVal rUnits As Units = Units.Inch, Optional ByVal sUnits As Units = Units.Inch, Optional ByVal eUnits As Units = Units.Inch)
+    Sub New(Optional ByVal Format As PCBFormat = PCBFormat.None, Optional ByVal rUnits As Units = Units.Inches, Optional ByVal sUnits As Units = Units.Inches, Optional ByVal eUnits As Units = Units.Inches)
 
         MyBase.New(Format, rUnits, sUnits, eUnits)
         ' Read only accepts a node with this name, and GenerateNode uses it for the element it

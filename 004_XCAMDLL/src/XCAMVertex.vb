@@ -81,7 +81,7 @@ Public Class XCAMVertex
     Sub New(ByVal tX As Double, ByVal tY As Double, ByVal tRotationAngle As Double)
         MyBase.New(tX, tY)
         RotationAngle = tRotationAngle
-        RotationDirection = Direction.NoDirection
+        RotationDirection = Direction.None
         ' A positive angle means counterclockwise and a negative angle means clockwise. For
         ' example, 90 gives CounterClockWise, -90 gives ClockWise and 0 gives NoDirection.
         If RotationAngle > 0 Then
@@ -107,7 +107,7 @@ Public Class XCAMVertex
     Sub New(ByVal tX As Double, ByVal tY As Double)
         MyBase.New(tX, tY)
 
-        RotationDirection = Direction.NoDirection
+        RotationDirection = Direction.None
         AbsoluteAngle = 0
         RotationAngle = 0
     End Sub
@@ -131,7 +131,7 @@ Public Class XCAMVertex
     Sub New(ByVal tPoint As XCAMPoint)
         MyBase.New(tPoint)
 
-        RotationDirection = Direction.NoDirection
+        RotationDirection = Direction.None
         AbsoluteAngle = 0
         RotationAngle = 0
     End Sub
@@ -140,7 +140,7 @@ Public Class XCAMVertex
     Sub New()
         MyBase.New()
 
-        RotationDirection = Direction.NoDirection
+        RotationDirection = Direction.None
         AbsoluteAngle = 0
         RotationAngle = 0
     End Sub

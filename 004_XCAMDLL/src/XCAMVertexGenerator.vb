@@ -1034,7 +1034,7 @@ Public Class XCAMVertexGenerator
 
         Dim PolygonContinues As Boolean = True
 
-        If PathDirection = PrilaRo.Direction.Unknown Then
+        If PathDirection = PrilaRo.Direction.None Then
 
             If xVertex.Y > PreviousVertex.Y Then
 
@@ -1092,7 +1092,7 @@ Public Class XCAMVertexGenerator
 
         Dim PolygonContinues As Boolean = True
 
-        If PathDirection = PrilaRo.Direction.Unknown Then
+        If PathDirection = PrilaRo.Direction.None Then
 
             If xVertex.X > PreviousVertex.X Then
 
@@ -1151,7 +1151,7 @@ Public Class XCAMVertexGenerator
 
         Dim PolygonContinues As Boolean = True
 
-        If PathDirection = PrilaRo.Direction.Unknown Then
+        If PathDirection = PrilaRo.Direction.None Then
 
             If xVertex.X > PreviousVertex.X Then
 
@@ -1208,7 +1208,7 @@ Public Class XCAMVertexGenerator
 
         Dim PolygonContinues As Boolean = True
 
-        If PathDirection = PrilaRo.Direction.Unknown Then
+        If PathDirection = PrilaRo.Direction.None Then
 
             If xVertex.X < PreviousVertex.X Then
 
@@ -1265,7 +1265,7 @@ Public Class XCAMVertexGenerator
 
         Dim PolygonContinues As Boolean = True
 
-        If PathDirection = PrilaRo.Direction.Unknown Then
+        If PathDirection = PrilaRo.Direction.None Then
 
             If xVertex.X < PreviousVertex.X Then
 
@@ -1322,7 +1322,7 @@ Public Class XCAMVertexGenerator
 
         Dim PolygonContinues As Boolean = True
 
-        If PathDirection = PrilaRo.Direction.Unknown Then
+        If PathDirection = PrilaRo.Direction.None Then
 
             If xVertex.X > PreviousVertex.X Then
 
@@ -1380,7 +1380,7 @@ Public Class XCAMVertexGenerator
 
         Dim PolygonContinues As Boolean = True
 
-        If PathDirection = PrilaRo.Direction.Unknown Then
+        If PathDirection = PrilaRo.Direction.None Then
 
             If xVertex.X < PreviousVertex.X Then
 
@@ -1437,7 +1437,7 @@ Public Class XCAMVertexGenerator
 
         Dim PolygonContinues As Boolean = True
 
-        If PathDirection = PrilaRo.Direction.Unknown Then
+        If PathDirection = PrilaRo.Direction.None Then
 
             If xVertex.X < PreviousVertex.X Then
 
@@ -1501,7 +1501,7 @@ Public Class XCAMVertexGenerator
 
         Dim PolygonContinues As Boolean = True
 
-        If PathDirection = PrilaRo.Direction.Unknown Then
+        If PathDirection = PrilaRo.Direction.None Then
 
             If xVertex.X > PreviousVertex.X Then
 
@@ -1587,7 +1587,7 @@ Public Class XCAMVertexGenerator
 
         Dim PolygonContinues As Boolean = True
 
-        If PathDirection = PrilaRo.Direction.Unknown Then
+        If PathDirection = PrilaRo.Direction.None Then
 
             If xVertex.X > PreviousVertex.X Then
 
@@ -1673,7 +1673,7 @@ Public Class XCAMVertexGenerator
 
         Dim PolygonContinues As Boolean = True
 
-        If PathDirection = PrilaRo.Direction.Unknown Then
+        If PathDirection = PrilaRo.Direction.None Then
 
             If xVertex.Y > PreviousVertex.Y Then
 
@@ -1759,7 +1759,7 @@ Public Class XCAMVertexGenerator
 
         Dim PolygonContinues As Boolean = True
 
-        If PathDirection = PrilaRo.Direction.Unknown Then
+        If PathDirection = PrilaRo.Direction.None Then
 
             If xVertex.Y > PreviousVertex.Y Then
 
@@ -1944,7 +1944,7 @@ Public Class XCAMVertexGenerator
 
         ElseIf Compass = CompassDirection.East Then
 
-            If PathDirection = PrilaRo.Direction.Unknown Then
+            If PathDirection = PrilaRo.Direction.None Then
 
                 PolygonContinues = Process45DegreeAngle(xVertex, PreviousVertex, NorthDistanceTravelled, EastDistanceTravelled, Compass)
 
@@ -1969,7 +1969,7 @@ Public Class XCAMVertexGenerator
 
         ElseIf Compass = CompassDirection.North Then
 
-            If PathDirection = PrilaRo.Direction.Unknown Then
+            If PathDirection = PrilaRo.Direction.None Then
 
                 PolygonContinues = Process45DegreeAngle(xVertex, PreviousVertex, NorthDistanceTravelled, EastDistanceTravelled, Compass)
 
@@ -2029,7 +2029,7 @@ Public Class XCAMVertexGenerator
 
         ElseIf Compass = CompassDirection.West Then
 
-            If PathDirection = PrilaRo.Direction.Unknown Then
+            If PathDirection = PrilaRo.Direction.None Then
 
                 PolygonContinues = Process135DegreeAngle(xVertex, PreviousVertex, NorthDistanceTravelled, EastDistanceTravelled, Compass)
                 PathDirection = PrilaRo.Direction.Clockwise
@@ -2059,7 +2059,7 @@ Public Class XCAMVertexGenerator
 
         ElseIf Compass = CompassDirection.North Then
 
-            If PathDirection = PrilaRo.Direction.Unknown Then
+            If PathDirection = PrilaRo.Direction.None Then
 
                 PolygonContinues = Process135DegreeAngle(xVertex, PreviousVertex, NorthDistanceTravelled, EastDistanceTravelled, Compass)
                 PathDirection = PrilaRo.Direction.CounterClockwise
@@ -2120,7 +2120,7 @@ Public Class XCAMVertexGenerator
 
         ElseIf Compass = CompassDirection.West Then
 
-            If PathDirection = PrilaRo.Direction.Unknown Then
+            If PathDirection = PrilaRo.Direction.None Then
 
                 PolygonContinues = Process225DegreeAngle(xVertex, PreviousVertex, NorthDistanceTravelled, EastDistanceTravelled, Compass)
                 PathDirection = PrilaRo.Direction.CounterClockwise
@@ -2154,7 +2154,7 @@ Public Class XCAMVertexGenerator
 
         ElseIf Compass = CompassDirection.South Then
 
-            If PathDirection = PrilaRo.Direction.Unknown Then
+            If PathDirection = PrilaRo.Direction.None Then
 
                 PolygonContinues = Process225DegreeAngle(xVertex, PreviousVertex, NorthDistanceTravelled, EastDistanceTravelled, Compass)
                 PathDirection = PrilaRo.Direction.Clockwise
@@ -2214,7 +2214,7 @@ Public Class XCAMVertexGenerator
 
         ElseIf Compass = CompassDirection.East Then
 
-            If PathDirection = PrilaRo.Direction.Unknown Then
+            If PathDirection = PrilaRo.Direction.None Then
 
                 PolygonContinues = Process315DegreeAngle(xVertex, PreviousVertex, NorthDistanceTravelled, EastDistanceTravelled, Compass)
                 PathDirection = PrilaRo.Direction.Clockwise
@@ -2241,7 +2241,7 @@ Public Class XCAMVertexGenerator
 
         ElseIf Compass = CompassDirection.South Then
 
-            If PathDirection = PrilaRo.Direction.Unknown Then
+            If PathDirection = PrilaRo.Direction.None Then
 
                 PolygonContinues = Process315DegreeAngle(xVertex, PreviousVertex, NorthDistanceTravelled, EastDistanceTravelled, Compass)
                 PathDirection = PrilaRo.Direction.CounterClockwise
@@ -2587,7 +2587,7 @@ Public Class XCAMVertexGenerator
 
         SquareSize = 0
         Compass = CompassDirection.None
-        PathDirection = PrilaRo.Direction.Unknown
+        PathDirection = PrilaRo.Direction.None
         PolygonCompleted = False
         NumCompassChanges = 0
         NorthDistanceTravelled = 0
@@ -2610,7 +2610,7 @@ Public Class XCAMVertexGenerator
 
             ' A list that opens with an arc vertex is never walked. It comes back with
             ' PrimitiveType None, which DetermineShape turns into a Poly.
-            If xVertexes(LoopIndex).RotationDirection = PrilaRo.Direction.Unknown Then
+            If xVertexes(LoopIndex).RotationDirection = PrilaRo.Direction.None Then
 
                 Dim PreviousPolyVertex As XCAMVertex
                 PreviousPolyVertex = xVertexes(LoopIndex)
@@ -2625,7 +2625,7 @@ Public Class XCAMVertexGenerator
 
                     'It's important to determine if a vertex is sitting on the rotational origin
                     'or just apparently at the rotational origin but with instructions to travel somewhere.
-                    If LoopIndex <> xVertexes.Count AndAlso xVertex.RotationDirection = PrilaRo.Direction.Unknown Then
+                    If LoopIndex <> xVertexes.Count AndAlso xVertex.RotationDirection = PrilaRo.Direction.None Then
 
                         ' The first vertex only seeds PreviousVertex. After that the tests run in
                         ' a fixed order: vertical, horizontal, then slope. A repeated point (same
@@ -2791,7 +2791,7 @@ Public Class XCAMVertexGenerator
                 ' direction and lands exactly on the first. This is the layout
                 ' GenerateVertexes_Poly emits in StartPoint_Center_Angle_EndPoint mode: rim start,
                 ' center, rim end.
-                If Vertex3.RotationDirection <> PrilaRo.Direction.Unknown Then
+                If Vertex3.RotationDirection <> PrilaRo.Direction.None Then
 
                     If Vertex1.X = Vertex3.X And Vertex1.Y = Vertex3.Y Then
 

@@ -217,34 +217,42 @@ Public Module AllegroFunctions
     End Enum
 
     ''' <summary>
-    ''' Padstack editor gives mils 3 places and millimetres 4; every other editor gives millimetres
-    ''' 3 and mils 4. Inches and any unlisted unit always get 4.
+    ''' Decimal places for values sent to an editor form. The drawing editor uses 3 for ENGLISH and
+    ''' METRIC and 0 for MILS and MICRONS. The parameter editor uses 5 and 2, and any other editor 5
+    ''' and 1. Units not named, such as CENTIMETERS, get 5 in every editor. For example, a padstack
+    ''' width of 15.26 in MILS is written as 15.3.
     ''' </summary>
-    Public Function DetermineDecimalPlaces(ByVal tUnits As Units, ByVal EditorType As AllegroEditorType) As Integer
+    Public Function DetermineDecimalPlaces(ByVal tUnits As PrilaRo.Units, ByVal EditorType As AllegroEditorType) As Integer
         Select Case EditorType
-            Case AllegroEditorType.PadstackEditor
+            Case AllegroEditorType.DrawingEditor
                 Select Case tUnits
-                    Case Units.Inches
-                        Return 4
-                    Case Units.Mils
+                    Case PrilaRo.Units.ENGLISH, PrilaRo.Units.METRIC
                         Return 3
-                    Case Units.Millimeters
-                        Return 4
+                    Case PrilaRo.Units.MILS, PrilaRo.Units.MICRONS
+                        Return 0
                     Case Else
-                        Return 4
+                        Return 5
+                End Select
+            Case AllegroEditorType.ParameterEditor
+                Select Case tUnits
+                    Case PrilaRo.Units.ENGLISH, PrilaRo.Units.METRIC
+                        Return 5
+                    Case PrilaRo.Units.MILS, PrilaRo.Units.MICRONS
+                        Return 2
+                    Case Else
+                        Return 5
                 End Select
             Case Else
                 Select Case tUnits
-                    Case Units.Inches
-                        Return 4
-                    Case Units.Mils
-                        Return 4
-                    Case Units.Millimeters
-                        Return 3
+                    Case PrilaRo.Units.ENGLISH, PrilaRo.Units.METRIC
+                        Return 5
+                    Case PrilaRo.Units.MILS, PrilaRo.Units.MICRONS
+                        Return 1
                     Case Else
-                        Return 4
+                        Return 5
                 End Select
         End Select
+        Return 5
     End Function
     ''' <summary>
     ''' Only padstack names are changed; every other file type comes back as passed. For a padstack,

@@ -81,7 +81,7 @@ Public Class OrcadLayoutComp
     End Sub
 
     '############################################################    
-    Public Sub Read(ByVal Parser As WelleRoParser, ByRef MyLine As String)
+    Public Sub Read(ByVal Parser As PCBMatrixParser, ByRef MyLine As String)
         'begin parsing
         If Parser.StartsWith(MyLine, "^\(Comp") Then
             Parser.Eat_String(MyLine, "^\(Comp")

@@ -506,7 +506,7 @@ Public Class OrcadLayoutMinFile
         Export = xLibrary
     End Function
     Sub Read(ByVal Filename As String, ByVal ProgressBar As ProgressBar)
-        Dim oScript As New WelleRoParser(Filename)
+        Dim oScript As New PCBMatrixParser(Filename)
         Dim sLine As String = oScript.ReadLine
         Dim Symbols As List(Of OrcadLayoutSymbol) = Nothing
         Dim Obstacles As List(Of OrcadLayoutObstacle) = Nothing

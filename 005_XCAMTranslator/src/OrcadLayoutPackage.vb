@@ -18,7 +18,7 @@ Public Class OrcadLayoutPackagePin
     ''' The fields must come in the order function, name, gate swap group, pin swap group. Any field
     ''' that fails to parse is traced and then throws, so a partly read pin is never returned.
     ''' </summary>
-    Public Sub Read(ByVal Parser As WelleRoParser, ByRef MyLine As String)
+    Public Sub Read(ByVal Parser As PCBMatrixParser, ByRef MyLine As String)
         'begin parsing
         If Parser.StartsWith(MyLine, "^\(P") Then
             Parser.Eat_String(MyLine, "^\(P")
@@ -127,7 +127,7 @@ Public Class OrcadLayoutPackage
 
     End Sub
     '############################################################
-    Public Sub Read(ByVal Parser As WelleRoParser, ByRef MyLine As String)
+    Public Sub Read(ByVal Parser As PCBMatrixParser, ByRef MyLine As String)
         'begin parsing
         If Parser.StartsWith(MyLine, "^\(Package") Then
             Parser.Eat_String(MyLine, "^\(Package")

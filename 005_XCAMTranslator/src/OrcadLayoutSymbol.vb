@@ -133,7 +133,7 @@ Public Class OrcadLayoutSymbol
     ''' MyLine is consumed as tokens are eaten. Tokens are read until the closing ')', and any
     ''' unrecognised token throws.
     ''' </summary>
-    Public Sub Read(ByVal Parser As WelleRoParser, ByRef MyLine As String)
+    Public Sub Read(ByVal Parser As PCBMatrixParser, ByRef MyLine As String)
         Dim tempUID1 As Integer
         Dim tempUID2 As Integer
         Dim tempUID3 As Integer

@@ -43,7 +43,7 @@ Public Class OrcadLayoutVertex
     ''' The direction prefix is optional. Without one, Direction keeps its current value. The '(' X
     ''' Y ')' part is required and throws if missing.
     ''' </summary>
-    Public Sub Read(ByVal Parser As WelleRoParser, ByRef MyLine As String)
+    Public Sub Read(ByVal Parser As PCBMatrixParser, ByRef MyLine As String)
         If Parser.StartsWith(MyLine, "^\(CCW\)") Then
             Parser.Eat_String(MyLine, "^\(CCW\)")
             Me.Direction = PrilaRo.Direction.CCW

@@ -81,7 +81,6 @@ Partial Public Class RSI
 
     End Sub
 
-    Delegate Sub UpdateProgressDelegate(ByVal Total As Integer, ByVal Count As Integer)
 
     Protected Sub UpdateProgress_TS(ByVal Total As Integer, ByVal Count As Integer)
         '                   ' allows safe access to controls in a 2nd thread

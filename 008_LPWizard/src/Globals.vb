@@ -45,6 +45,7 @@ Module Globals
     ''' This equals 1000 / 25.4 because one mil is 0.0254 mm. So 1 mm gives about 39.370 mil.
     ''' </summary>
     Public Convmm2Mil As Double = 39.37007874015748
+    Public Const Zero As Double = 0
 #End Region
 
 #Region " SiliconExpert "
@@ -173,6 +174,18 @@ Module Globals
     <Serializable()> Public Enum LeadShp : Round : Square : Oblong : Rect : DRect : End Enum
     <Serializable()> Public Enum HoleShape : Round : Slot : End Enum
     <Serializable()> Public Enum iUnit : Milimeters : Micrometers : Inches : Mils : End Enum
+    ''' <summary>
+    ''' Field positions in a component data line, as read by Extract (position 0 holds the type).
+    ''' PLC, QFNV10 and PLCV10 are the legacy layouts, QFN the V10.5 one.
+    ''' </summary>
+    <Serializable()> Public Enum PLC : Pin1Location = 1 : Order : SignalType : SignalPositions : Pitch : A : B : Num : L1Min : L1Max : L2Min : L2Max : T1Min : T1Max : W1Min : W1Max : AMin : AMax : BMin : BMax : HMax : End Enum
+    <Serializable()> Public Enum PLCV10 : Pin1Location = 1 : Order : SignalType : SignalPositions : Pitch : A : B : Num : A2 : B2 : L1Min : L1Max : L2Min : L2Max : W1Min : W1Max : AMin : AMax : BMin : BMax : HMax : End Enum
+    <Serializable()> Public Enum QFNV10 : Pin1Location = 1 : Order : SignalType : SignalPositions : Pitch : A : B : Num : pullback : L1Min : L1Max : L2Min : L2Max : T2Max : T3Max : AMin : AMax : BMin : BMax : HMax : End Enum
+    <Serializable()> Public Enum QFN : Lshp = 1 : Pin1Location : Order : SignalType : SignalPositions : Pitch : A : B : Num : pullback : T1Min : T1Max : T2Min : T2Max : W1Min : W1Max : T3Max : T4Max : T5Nom : T6Nom : AMin : AMax : BMin : BMax : HMax : End Enum
+    <Serializable()> Public Enum QFP : Pin1Location = 1 : Order : SignalType : SignalPositions : Fid : Pitch : A : B : Sig : L1Min : L1Max : L2Min : L2Max : T1Min : T1Max : W1Min : W1Max : T2Max : T3Max : AMin : AMax : BMin : BMax : HMax : K : End Enum
+    <Serializable()> Public Enum HDR : Lshp = 1 : MountStyle : SignalType : SignalPositions : Alpha : ROW : RowPitch : Col : ColPitch : Num : Pin : AMin : AMax : BMin : BMax : T1min : T1Max : W1min : W1Max : HMax : H2Max : dMin : dMax : End Enum
+    <Serializable()> Public Enum SIP : Pin1Location = 1 : Order : SignalType : SignalPositions : Pitch : Num : SigTtl : T1Min : T1Max : W1Min : W1Max : AMin : AMax : BMin : BMax : HMax : H2Max : K : End Enum
+    <Serializable()> Public Enum [TO] : Pin1Location = 1 : Order : SignalType : SignalPositions : MountStyle : Pitch : Num : SigTtl : T1Nom : W3Nom : T1Min : T1Max : W1Min : W1Max : T2Min : T2Max : AMin : AMax : BMin : BMax : WVaries : M : NotSure_M : d2Min_6225 : d2Max_6225 : K : End Enum
 #End Region
 #Region " User's Defined Preference Variables "
     Public ThisType As String

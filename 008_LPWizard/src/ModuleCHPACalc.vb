@@ -10,7 +10,6 @@ Partial Module ModuleCHPACalc
 
     Dim CornerPins() As Integer
     Dim ValueToRound As Double
-    Dim PadExtentsB As Double
     Dim SilkRef As LPCore.Data.Structures.sRect
     Dim AssyRef As LPCore.Data.Structures.sRect
     Dim PinsAreEqual As Boolean

@@ -384,10 +384,6 @@ Partial Module ModuleHdrCalc
 
 #Region "Structures:"
 
-	Private Structure sHdrPin
-		Dim loc As Double
-		Dim show As Boolean
-	End Structure
 
 #End Region ' Structures
 

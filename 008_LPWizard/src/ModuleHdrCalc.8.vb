@@ -9,11 +9,6 @@ Partial Module ModuleHdrCalc
     REM // Local Data Structures
     REM /////////////////////////////////////////////////////////////////////
     ' used to determine if a front view pin should be drawn.
-    Structure sHdrPin
-        Dim X As Double
-        Dim Y As Double
-        Dim show As Boolean
-    End Structure
 
     REM /////////////////////////////////////////////////////////////////////
     REM // Local Module Variables

@@ -5,7 +5,7 @@ Imports LPCore.Data.Structures
 ''' <summary>
 ''' Module fields are shared, so every calculation reuses one copy.
 ''' </summary>
-Module ModuleTwoPinCalc
+Partial Module ModuleTwoPinCalc
 
     ' Misc core variables
     Private n As Double

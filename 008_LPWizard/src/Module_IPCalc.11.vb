@@ -7,18 +7,13 @@ Imports LP_Misc
 Imports LPWControlLib
 Imports LPCore
 
-Module Module_IPCalc
+Partial Module Module_IPCalc
 
     ''' <summary>
     ''' Only the size fields of SilkRef are used, and only by AddTh_OscSilk, which overwrites both
     ''' each call.
     ''' </summary>
     Dim SilkRef As Data.Structures.sRect
-    ''' <summary>
-    ''' CornerPins is read, not filled, in this module. The TH_OSC branch of AddLandDimens needs
-    ''' indexes 0 and 1 set before it runs.
-    ''' </summary>
-    Dim CornerPins() As Data.Structures.sLoc
 
     ''' <summary>
     ''' Traces the oscillator outline as one closed polygon with three rounded corners and a square
