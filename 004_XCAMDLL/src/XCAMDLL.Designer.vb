@@ -23,7 +23,7 @@ Partial Class XCAMDLL
     <System.Diagnostics.DebuggerStepThrough()> _
     Private Sub InitializeComponent()
         Me.lblXCAM = New System.Windows.Forms.Label
-        Me.ConfigDLL1 = New System.Windows.Forms.UserControl
+        Me.ConfigDLL1 = New ConfigDLL.ConfigDLL
         Me.PrilaRo1 = New PrilaRo.PrilaRo
         Me.SuspendLayout()
         '
@@ -65,7 +65,7 @@ Partial Class XCAMDLL
 
     End Sub
     Friend WithEvents lblXCAM As System.Windows.Forms.Label
-    Friend WithEvents ConfigDLL1 As System.Windows.Forms.UserControl
+    Friend WithEvents ConfigDLL1 As ConfigDLL.ConfigDLL
     Friend WithEvents PrilaRo1 As PrilaRo.PrilaRo
 
 End Class
