@@ -23,6 +23,7 @@ Public Enum Units
     Basic
     Metric
     Parent
+    Nanometers
 End Enum
 
 Public Enum Direction

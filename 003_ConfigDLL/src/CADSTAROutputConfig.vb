@@ -7,6 +7,8 @@ Option Compare Text
 Public Class CADSTAROutputConfig
     Inherits OutputFormatConfig
 
+    Public Property LibraryGenerate() As Boolean
+
     Public Sub New()
         MyBase.New()
         ElementName = "CADSTAR"

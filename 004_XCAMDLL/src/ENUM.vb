@@ -36,6 +36,8 @@ Public Enum XCAMTextSource
     RefDes
     PartType
     Value
+    PatternName
+    Validation
 End Enum
 
 Public Enum XCAMPinElementType

@@ -191,7 +191,7 @@ Public Class XCAMLandPattern
     ''' Adds a Padstack
     ''' </summary>
     ''' <param name="xPadstack">The Padstack to be added</param>
-    Public Sub Add(ByVal xPadstack As XCAMPadstack)
+    Public Overloads Sub Add(ByVal xPadstack As XCAMPadstack)
 
         ' Each collection is created on first use with this land pattern's current format and
         ' units.
@@ -222,7 +222,7 @@ Public Class XCAMLandPattern
     ''' </summary>
     ''' <param name="xPin">The Pin to add</param>
     ''' <remarks>See the XCAMPin Class for more information</remarks>
-    Public Sub Add(ByVal xPin As XCAMPin)
+    Public Overloads Sub Add(ByVal xPin As XCAMPin)
 
         If Pins Is Nothing Then
             Pins = New XCAMPins(Format, ReadUnits, StoreUnits, ExtractUnits)
@@ -235,7 +235,7 @@ Public Class XCAMLandPattern
     ''' Adds an XCAMUserData to the UserDefinedData Collection
     ''' </summary>
     ''' <param name="xUserData">The user-defined data</param>
-    Public Sub Add(ByVal xUserData As XCAMUserData)
+    Public Overloads Sub Add(ByVal xUserData As XCAMUserData)
 
         If UserDefinedData Is Nothing Then
             UserDefinedData = New XCAMUserDefinedData(Format, ReadUnits, StoreUnits, ExtractUnits)

@@ -186,7 +186,7 @@ Public Class XCAMPadstack
             Case UnitType.Extract
                 ExtractUnits = xUnits
         End Select
-        If Recurse = RecursionType.NoRecurse Then
+        If Recurse = RecursionType.Recurse Then
             If Pads IsNot Nothing Then
                 Dim p As XCAMPad
                 For Each p In Pads

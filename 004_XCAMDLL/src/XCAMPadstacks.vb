@@ -184,7 +184,7 @@ Public Class XCAMPadstacks
             Case UnitType.Extract
                 ExtractUnits = xUnits
         End Select
-        If Recurse = RecursionType.NoRecurse Then
+        If Recurse = RecursionType.Recurse Then
             If Padstacks IsNot Nothing Then
                 Dim p As XCAMPadstack
                 For Each p In Padstacks

@@ -106,7 +106,8 @@ namespace LPWControlLibrary
         {
             ZOOM,
             PAN,
-            SELECT
+            SELECT,
+            None
         }
 
         public Mode WorkMode { get; set; }
