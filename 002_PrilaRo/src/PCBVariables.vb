@@ -83,6 +83,7 @@ Public Enum PadsVersion
     PowerPCB_VX_0
     PowerPCB_VX_1
     PowerPCB_VX_2
+    Unknown
 End Enum
 
 Public Enum AngularUnits
@@ -134,6 +135,7 @@ Public Enum AllegroVersion
     Allegro16_2
     Allegro16_3
     Allegro16_5
+    Undefined
 End Enum
 
 Public Enum PCBVersion

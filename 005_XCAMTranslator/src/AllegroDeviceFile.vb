@@ -6,10 +6,9 @@ Option Strict On
 Imports System
 Imports System.IO
 
-Imports XCAM
 Imports XCAMDLL
 
-Imports PCBMatrix
+Imports XCAMTranslator
 Imports PrilaRo
 
 Imports ConfigDLL

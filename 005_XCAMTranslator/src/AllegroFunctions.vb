@@ -226,7 +226,7 @@ Public Module AllegroFunctions
         Select Case EditorType
             Case AllegroEditorType.DrawingEditor
                 Select Case tUnits
-                    Case PrilaRo.Units.ENGLISH, PrilaRo.Units.METRIC
+                    Case PrilaRo.Units.Inches, PrilaRo.Units.METRIC
                         Return 3
                     Case PrilaRo.Units.MILS, PrilaRo.Units.MICRONS
                         Return 0
@@ -235,7 +235,7 @@ Public Module AllegroFunctions
                 End Select
             Case AllegroEditorType.ParameterEditor
                 Select Case tUnits
-                    Case PrilaRo.Units.ENGLISH, PrilaRo.Units.METRIC
+                    Case PrilaRo.Units.Inches, PrilaRo.Units.METRIC
                         Return 5
                     Case PrilaRo.Units.MILS, PrilaRo.Units.MICRONS
                         Return 2
@@ -244,7 +244,7 @@ Public Module AllegroFunctions
                 End Select
             Case Else
                 Select Case tUnits
-                    Case PrilaRo.Units.ENGLISH, PrilaRo.Units.METRIC
+                    Case PrilaRo.Units.Inches, PrilaRo.Units.METRIC
                         Return 5
                     Case PrilaRo.Units.MILS, PrilaRo.Units.MICRONS
                         Return 1
@@ -283,11 +283,11 @@ Public Module AllegroFunctions
     Public Function VersionIs16(ByVal Version As AllegroVersion) As Boolean
         Dim bVersionIs16 As Boolean = False
         Select Case Version
-            Case AllegroVersion.A16, _
-            AllegroVersion.A16_1, _
-            AllegroVersion.A16_2, _
-            AllegroVersion.A16_3, _
-            AllegroVersion.A16_5
+            Case AllegroVersion.Allegro16_0, _
+            AllegroVersion.Allegro16_01, _
+            AllegroVersion.Allegro16_2, _
+            AllegroVersion.Allegro16_3, _
+            AllegroVersion.Allegro16_5
                 bVersionIs16 = True
         End Select
         Return bVersionIs16
@@ -418,11 +418,11 @@ Public Module AllegroFunctions
         'Could be worse than this. There are two different methods to get the
         'drawing size.
 
-        If Version = AllegroVersion.A16 Or _
-           Version = AllegroVersion.A16_1 Or _
-           Version = AllegroVersion.A16_2 Or _
-           Version = AllegroVersion.A16_3 Or _
-           Version = AllegroVersion.A16_5 Then
+        If Version = AllegroVersion.Allegro16_0 Or _
+           Version = AllegroVersion.Allegro16_01 Or _
+           Version = AllegroVersion.Allegro16_2 Or _
+           Version = AllegroVersion.Allegro16_3 Or _
+           Version = AllegroVersion.Allegro16_5 Then
 
             'If the file is a shape symbol the General edit command is not issued.
             If FileType <> AllegroFunctions.AllegroFileType.ShapeSymbol Then
@@ -447,7 +447,7 @@ Public Module AllegroFunctions
             ScriptFile.AddCommandPrmEditY(-Extents.Height / 2)
             ScriptFile.AddCommandDone(AllegroEditorType.ParameterEditor)
             ScriptFile.AddCommandSetWindow(AllegroWindowType.PCB)
-        ElseIf Version = AllegroVersion.V15_1 Then
+        ElseIf Version = AllegroVersion.Allegro15_1 Then
             ' This version sets the drawing type in the same form, Shape for shape symbols and
             ' Package otherwise, instead of skipping the general edit command.
             ScriptFile.AddCommandDrawingParameter()
@@ -468,14 +468,14 @@ Public Module AllegroFunctions
             ScriptFile.AddCommandDrawingY(-Extents.Height / 2)
             ScriptFile.AddCommandDone(AllegroEditorType.DrawingEditor)
             ScriptFile.AddCommandSetWindow(AllegroWindowType.PCB)
-        ElseIf Version = AllegroVersion.V14_2 Or _
-                Version = AllegroVersion.V15 Or _
-                Version = AllegroVersion.V16_0 Or _
-                Version = AllegroVersion.V16_0s106 Or _
-                Version = AllegroVersion.V16_1s009 Or _
-                Version = AllegroVersion.V16_1s028 Or _
-                Version = AllegroVersion.V16_2s010 Or _
-                Version = AllegroVersion.V16_3s011 Then
+        ElseIf Version = AllegroVersion.Allegro14_2 Or _
+                Version = AllegroVersion.Allegro15_0 Or _
+                Version = AllegroVersion.Allegro16_0 Or _
+                Version = AllegroVersion.Allegro16_0 Or _
+                Version = AllegroVersion.Allegro16_01 Or _
+                Version = AllegroVersion.Allegro16_01 Or _
+                Version = AllegroVersion.Allegro16_2 Or _
+                Version = AllegroVersion.Allegro16_3 Then
 
             ' These versions set size through generic form commands, then set the origin in a
             ' second pass through the status and drawing forms.

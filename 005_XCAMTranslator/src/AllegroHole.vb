@@ -62,7 +62,7 @@ Public Class AllegroHole
                 ' leaves HoleType unchanged.
                 If xRect.CornerStyle = XCAMCornerStyle.Round And xRect.Width / 2 = xRect.CornerLength Then
                     Me.HoleType = AllegroFunctions.AllegroHoleType.OvalSlot
-                ElseIf xRect.CornerStyle = XCAMCornerStyle.Square Then
+                ElseIf xRect.CornerStyle = XCAMCornerStyle.Straight Then
                     Me.HoleType = AllegroFunctions.AllegroHoleType.RectangleSlot
                 End If
 
@@ -73,7 +73,7 @@ Public Class AllegroHole
                 Me.HoleWidth = xSquare.Size
                 If xSquare.CornerStyle = XCAMCornerStyle.Round And xSquare.Size / 2 = xSquare.CornerLength Then
                     Me.HoleType = AllegroFunctions.AllegroHoleType.OvalSlot
-                ElseIf xSquare.CornerStyle = XCAMCornerStyle.Square Then
+                ElseIf xSquare.CornerStyle = XCAMCornerStyle.Straight Then
                     Me.HoleType = AllegroFunctions.AllegroHoleType.RectangleSlot
                 End If
 

@@ -221,7 +221,7 @@ Public Class AllegroLibrary
                                                 AllegroScriptFileType.Dra, aOutputConfig)
         BuildUnnamedBrd.AddCommandNew()
         BuildUnnamedBrd.AddCommandNewDrawFillin(GetUnnamedBrdExtString(aOutputConfig), AllegroFileType.Board)
-        If aOutputConfig.Version = AllegroVersion.ver_10_0 Or aOutputConfig.Version = AllegroVersion.ver_10_2 Then
+        If aOutputConfig.Version = AllegroVersion.Allegro13_6 Or aOutputConfig.Version = AllegroVersion.Allegro14_0 Then
             BuildUnnamedBrd.AddCommandSave()
         Else
             BuildUnnamedBrd.AddCommandSaveAs()
@@ -238,7 +238,7 @@ Public Class AllegroLibrary
                                                AllegroScriptFileType.Board, aOutputConfig)
         BuildReloadBrd.AddCommandOpen()
         BuildReloadBrd.AddCommandFillin(GetUnnamedBrdExtString(aOutputConfig))
-        If aOutputConfig.Version = AllegroVersion.ver_10_0 Or aOutputConfig.Version = AllegroVersion.ver_10_2 Then
+        If aOutputConfig.Version = AllegroVersion.Allegro13_6 Or aOutputConfig.Version = AllegroVersion.Allegro14_0 Then
             BuildReloadBrd.AddCommandSave()
             BuildReloadBrd.AddCommandFillin(AllegroYN.Yes)
         Else

@@ -21,8 +21,8 @@ Partial Public Class AllegroLibrary_Old
     ''' "done".
     ''' </summary>
     Private Sub writeFilledPolyPath(ByRef scr As Integer, ByRef poly As polygon, ByRef width As Double)
-        If aVersion = PrilaRo.AllegroVersion.ALLEGRO_13_5 Or aVersion = PrilaRo.AllegroVersion.ALLEGRO_13_6 Or _
-        aVersion = PrilaRo.AllegroVersion.ALLEGRO_14_0 Then
+        If aVersion = PrilaRo.AllegroVersion.Allegro13_6 Or aVersion = PrilaRo.AllegroVersion.Allegro13_6 Or _
+        aVersion = PrilaRo.AllegroVersion.Allegro14_0 Then
 
             PrintLine(scr, "add fshape")
         Else
@@ -32,16 +32,16 @@ Partial Public Class AllegroLibrary_Old
         PrintLine(scr, "FORM mini class etch")
         PrintLine(scr, "FORM mini subclass top")
 
-        If Not aVersion = PrilaRo.AllegroVersion.ALLEGRO_13_5 And _
-           Not aVersion = PrilaRo.AllegroVersion.ALLEGRO_13_6 And Not aVersion = PrilaRo.AllegroVersion.ALLEGRO_14_0 Then
+        If Not aVersion = PrilaRo.AllegroVersion.Allegro13_6 And _
+           Not aVersion = PrilaRo.AllegroVersion.Allegro13_6 And Not aVersion = PrilaRo.AllegroVersion.Allegro14_0 Then
             PrintLine(scr, "FORM mini dyns_fill_type Static solid")
         End If
 
         PrintLine(scr, "setwindow pcb")
         WritePolyShape(scr, poly)
 
-        If aVersion = PrilaRo.AllegroVersion.ALLEGRO_13_5 Or aVersion = PrilaRo.AllegroVersion.ALLEGRO_13_6 Or _
-                aVersion = PrilaRo.AllegroVersion.ALLEGRO_14_0 Then
+        If aVersion = PrilaRo.AllegroVersion.Allegro13_6 Or aVersion = PrilaRo.AllegroVersion.Allegro13_6 Or _
+                aVersion = PrilaRo.AllegroVersion.Allegro14_0 Then
             PrintLine(scr, "shape fill")
         Else
             PrintLine(scr, "done")
@@ -253,14 +253,14 @@ Partial Public Class AllegroLibrary_Old
             PrintLine(scr, "done")
         Else 'write asGeometry polygon
             'check if BOTTOM subclasses CLASSES MUST BE CHECKED
-            If (aVersion = PrilaRo.AllegroVersion.Allegro_16_0 Or _
-                 aVersion = PrilaRo.AllegroVersion.Allegro_16_0_2 Or aVersion = PrilaRo.AllegroVersion.Allegro_16_3 Or _
-                 (aVersion = PrilaRo.AllegroVersion.Allegro_16_5 And isFilled) Or _
-                 (aVersion = PrilaRo.AllegroVersion.Allegro_16_6 And isFilled)) _
+            If (aVersion = PrilaRo.AllegroVersion.Allegro16_0 Or _
+                 aVersion = PrilaRo.AllegroVersion.Allegro16_01 Or aVersion = PrilaRo.AllegroVersion.Allegro16_3 Or _
+                 (aVersion = PrilaRo.AllegroVersion.Allegro16_5 And isFilled) Or _
+                 (aVersion = PrilaRo.AllegroVersion.Allegro16_5 And isFilled)) _
                  And (subclass = "PLACE_BOUND_TOP" Or subclass = "PLACE_BOUND_BOTTOM") Then
 
-                If aVersion = PrilaRo.AllegroVersion.ALLEGRO_13_5 Or aVersion = PrilaRo.AllegroVersion.ALLEGRO_13_6 _
-                Or aVersion = PrilaRo.AllegroVersion.ALLEGRO_14_0 Then
+                If aVersion = PrilaRo.AllegroVersion.Allegro13_6 Or aVersion = PrilaRo.AllegroVersion.Allegro13_6 _
+                Or aVersion = PrilaRo.AllegroVersion.Allegro14_0 Then
                     If isFilled Then
                         PrintLine(scr, "add fshape")
                     Else
@@ -279,28 +279,28 @@ Partial Public Class AllegroLibrary_Old
                     asubclass = "DFA_BOUND_TOP"
                 End If
                 PrintLine(scr, "FORM mini subclass " & asubclass)
-                If (aVersion = PrilaRo.AllegroVersion.Allegro_16_0 Or _
-                    aVersion = PrilaRo.AllegroVersion.Allegro_16_0_2 Or _
-                    aVersion = PrilaRo.AllegroVersion.Allegro_16_3 Or _
-                 (aVersion = PrilaRo.AllegroVersion.Allegro_16_5 And isFilled) Or _
-                 (aVersion = PrilaRo.AllegroVersion.Allegro_16_6 And isFilled)) Then
+                If (aVersion = PrilaRo.AllegroVersion.Allegro16_0 Or _
+                    aVersion = PrilaRo.AllegroVersion.Allegro16_01 Or _
+                    aVersion = PrilaRo.AllegroVersion.Allegro16_3 Or _
+                 (aVersion = PrilaRo.AllegroVersion.Allegro16_5 And isFilled) Or _
+                 (aVersion = PrilaRo.AllegroVersion.Allegro16_5 And isFilled)) Then
                     PrintLine(scr, "FORM mini dyns_fill_type Static solid")
                     PrintLine(scr, "FORM mini dyns_grid None")
                     PrintLine(scr, "FORM mini dyns_lock_mode Line")
-                ElseIf (aVersion = PrilaRo.AllegroVersion.Allegro_16_0 Or _
-                     aVersion = PrilaRo.AllegroVersion.Allegro_16_0_2 Or _
-                     aVersion = PrilaRo.AllegroVersion.Allegro_16_3 Or _
-                 (aVersion = PrilaRo.AllegroVersion.Allegro_16_5 And isFilled) Or _
-                 (aVersion = PrilaRo.AllegroVersion.Allegro_16_6 And isFilled)) Then
+                ElseIf (aVersion = PrilaRo.AllegroVersion.Allegro16_0 Or _
+                     aVersion = PrilaRo.AllegroVersion.Allegro16_01 Or _
+                     aVersion = PrilaRo.AllegroVersion.Allegro16_3 Or _
+                 (aVersion = PrilaRo.AllegroVersion.Allegro16_5 And isFilled) Or _
+                 (aVersion = PrilaRo.AllegroVersion.Allegro16_5 And isFilled)) Then
                     PrintLine(scr, "FORM mini dyns_fill_type unfilled")
                     PrintLine(scr, "FORM mini dyns_lock_mode line")
                 End If
                 PrintLine(scr, "setwindow pcb")
                 WritePolyShape(scr, poly)
 
-                If (aVersion = PrilaRo.AllegroVersion.ALLEGRO_13_0 Or aVersion = PrilaRo.AllegroVersion.ALLEGRO_13_5 Or _
-                    aVersion = PrilaRo.AllegroVersion.ALLEGRO_13_6 Or _
-                    aVersion = PrilaRo.AllegroVersion.ALLEGRO_14_0) And isFilled Then
+                If (aVersion = PrilaRo.AllegroVersion.Allegro13_6 Or aVersion = PrilaRo.AllegroVersion.Allegro13_6 Or _
+                    aVersion = PrilaRo.AllegroVersion.Allegro13_6 Or _
+                    aVersion = PrilaRo.AllegroVersion.Allegro14_0) And isFilled Then
                     PrintLine(scr, "shape fill")
                 Else
                     PrintLine(scr, "done")
@@ -308,8 +308,8 @@ Partial Public Class AllegroLibrary_Old
                 PrintLine(scr, "")
             End If 'END check if BOTTOM subclasses
 
-            If aVersion = PrilaRo.AllegroVersion.ALLEGRO_13_5 Or aVersion = PrilaRo.AllegroVersion.ALLEGRO_13_6 _
-                Or aVersion = PrilaRo.AllegroVersion.ALLEGRO_14_0 Then
+            If aVersion = PrilaRo.AllegroVersion.Allegro13_6 Or aVersion = PrilaRo.AllegroVersion.Allegro13_6 _
+                Or aVersion = PrilaRo.AllegroVersion.Allegro14_0 Then
                 If isFilled Then
                     PrintLine(scr, "add fshape")
                 Else
@@ -325,13 +325,13 @@ Partial Public Class AllegroLibrary_Old
             ' The fill type, grid and lock mode lines are only written for versions other than
             ' 13.5, 13.6 and 14.0. For those three versions the fill comes from "add fshape" and
             ' "shape fill" instead.
-            If Not aVersion = PrilaRo.AllegroVersion.ALLEGRO_13_5 And aVersion <> PrilaRo.AllegroVersion.ALLEGRO_13_6 And _
-               aVersion <> PrilaRo.AllegroVersion.ALLEGRO_14_0 And isFilled Then
+            If Not aVersion = PrilaRo.AllegroVersion.Allegro13_6 And aVersion <> PrilaRo.AllegroVersion.Allegro13_6 And _
+               aVersion <> PrilaRo.AllegroVersion.Allegro14_0 And isFilled Then
                 PrintLine(scr, "FORM mini dyns_fill_type Static solid")
                 PrintLine(scr, "FORM mini dyns_grid None")
                 PrintLine(scr, "FORM mini dyns_lock_mode Line")
-            ElseIf aVersion <> PrilaRo.AllegroVersion.ALLEGRO_13_5 And aVersion <> PrilaRo.AllegroVersion.ALLEGRO_13_6 And _
-                   aVersion <> PrilaRo.AllegroVersion.ALLEGRO_14_0 And Not isFilled Then
+            ElseIf aVersion <> PrilaRo.AllegroVersion.Allegro13_6 And aVersion <> PrilaRo.AllegroVersion.Allegro13_6 And _
+                   aVersion <> PrilaRo.AllegroVersion.Allegro14_0 And Not isFilled Then
                 PrintLine(scr, "FORM mini dyns_fill_type unfilled")
                 PrintLine(scr, "FORM mini dyns_lock_mode line")
             End If
@@ -339,8 +339,8 @@ Partial Public Class AllegroLibrary_Old
             PrintLine(scr, "setwindow pcb")
             WritePolyShape(scr, poly)
 
-            If (aVersion = PrilaRo.AllegroVersion.ALLEGRO_13_5 Or aVersion = PrilaRo.AllegroVersion.ALLEGRO_13_6 Or _
-                aVersion = PrilaRo.AllegroVersion.ALLEGRO_14_0) And isFilled Then
+            If (aVersion = PrilaRo.AllegroVersion.Allegro13_6 Or aVersion = PrilaRo.AllegroVersion.Allegro13_6 Or _
+                aVersion = PrilaRo.AllegroVersion.Allegro14_0) And isFilled Then
                 PrintLine(scr, "shape fill")
             Else
                 PrintLine(scr, "done")

@@ -1,8 +1,8 @@
 Option Compare Text
 
-Imports pcbMatrix
+Imports XCAMTranslator
 Imports PrilaRo
-Imports XCAM.XCAMHelperFunctions
+Imports XCAMDLL
 Imports System.Text.RegularExpressions
 
 Partial Public Class AllegroLibrary_Old
@@ -121,14 +121,14 @@ ErrHandler:
                 PrintLine(scr, "add pin")
                 PrintLine(scr, "setwindow form.mini")
                 ' ALG_16 uses the field name padname, and other versions use pad_name.
-                If aVersion <> AllegroVersion.ALG_16 Then
+                If aVersion <> AllegroVersion.Allegro16_0 Then
                     PrintLine(scr, "FORM mini pad_name " & fixAllegroStr(pins(pinIndex).padstackName, 2, False, aVersion))
                 Else
                     PrintLine(scr, "FORM mini padname " & fixAllegroStr(pins(pinIndex).padstackName, 2, False, aVersion))
                 End If
                 PrintLine(scr, "FORM mini next_pin_number " & pinNumStr)
                 PrintLine(scr, "FORM mini rotate_pin " & CStr(Math.Round(pins(pinIndex).insertPoint.angle, 2)))
-                If aVersion <> AllegroVersion.ALG_16 Then
+                If aVersion <> AllegroVersion.Allegro16_0 Then
                     PrintLine(scr, "FORM mini offsetx 0.00")
                     PrintLine(scr, "FORM mini offsety 0.00")
                 End If
@@ -242,7 +242,7 @@ ErrHandler:
 
                 If pinAccum <> ThisPadName Then
                     pinAccum = ThisPadName
-                    If aVersion <> AllegroVersion.ALG_16 Then
+                    If aVersion <> AllegroVersion.Allegro16_0 Then
                         PrintLine(scr, "FORM mini pad_name " & pinAccum)
                     Else
                         PrintLine(scr, "FORM mini padname " & pinAccum)
@@ -286,7 +286,7 @@ ErrHandler:
 
                 ' Offsets are reset only on the pin that opened the "add pin" command, and never
                 ' for ALG_16.
-                If aVersion <> AllegroVersion.ALG_16 And IssueAddPin_ForNextPin And pins(pinIndex).pinType = "ELECTRICAL" Then
+                If aVersion <> AllegroVersion.Allegro16_0 And IssueAddPin_ForNextPin And pins(pinIndex).pinType = "ELECTRICAL" Then
                     PrintLine(scr, "FORM mini offsetx 0.00")
                     PrintLine(scr, "FORM mini offsety 0.00")
                     bHasSetWindowPCB = True

@@ -1,6 +1,6 @@
 Option Compare Text
 Imports System.IO
-Imports XCAM
+Imports XCAMDLL
 Imports PrilaRo
 Imports LP_Misc
 Imports System.Math
@@ -115,8 +115,8 @@ errorHandler:
             PrintLine(UnnamedBrdScr, "newdrawfillin " & quoteString("unnamed.brd") & " " & quoteString("Board"))
             ' ALG10 through ALG14 store the new board with save. Other versions need save_as plus
             ' the file name.
-            If aVersion = AllegroVersion.ALG10 Or aVersion = AllegroVersion.ALG11 Or aVersion = AllegroVersion.ALG12 Or aVersion = AllegroVersion.ALG13 _
-            Or aVersion = AllegroVersion.ALG14 Then
+            If aVersion = AllegroVersion.Allegro13_6 Or aVersion = AllegroVersion.Allegro14_0 Or aVersion = AllegroVersion.Allegro14_1 Or aVersion = AllegroVersion.Allegro14_2 _
+            Or aVersion = AllegroVersion.Allegro15_0 Then
                 PrintLine(UnnamedBrdScr, "save")
             Else
                 PrintLine(UnnamedBrdScr, "save_as")
@@ -137,10 +137,10 @@ errorHandler:
         PrintLine(BrdScr, "fillin " & Chr(34) & "unnamed.brd" & Chr(34))
         ' The ALG10/11 and ALG12 to 14 branches write the same lines. Other versions need save_as
         ' with the name before the yes confirmation.
-        If aVersion = AllegroVersion.ALG10 Or aVersion = AllegroVersion.ALG11 Then
+        If aVersion = AllegroVersion.Allegro13_6 Or aVersion = AllegroVersion.Allegro14_0 Then
             PrintLine(BrdScr, "save")
             PrintLine(BrdScr, "fillin yes")
-        ElseIf aVersion = AllegroVersion.ALG12 Or aVersion = AllegroVersion.ALG13 Or aVersion = AllegroVersion.ALG14 Then
+        ElseIf aVersion = AllegroVersion.Allegro14_1 Or aVersion = AllegroVersion.Allegro14_2 Or aVersion = AllegroVersion.Allegro15_0 Then
             PrintLine(BrdScr, "save")
             PrintLine(BrdScr, "fillin yes")
         Else
@@ -289,8 +289,8 @@ errorhandler:
                         PrintLine(scr, "trapsize 3")
                         ' generaledit is written before property edit only for ALG10 through
                         ' ALG14.
-                        If aVersion = AllegroVersion.ALG10 Or aVersion = AllegroVersion.ALG11 Or aVersion = AllegroVersion.ALG12 Or aVersion = AllegroVersion.ALG13 _
-                        Or aVersion = AllegroVersion.ALG14 Then
+                        If aVersion = AllegroVersion.Allegro13_6 Or aVersion = AllegroVersion.Allegro14_0 Or aVersion = AllegroVersion.Allegro14_1 Or aVersion = AllegroVersion.Allegro14_2 _
+                        Or aVersion = AllegroVersion.Allegro15_0 Then
                             PrintLine(scr, "generaledit")
                         End If
                         PrintLine(scr, "property edit")

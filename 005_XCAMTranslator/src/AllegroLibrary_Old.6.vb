@@ -75,8 +75,8 @@ Partial Public Class AllegroLibrary_Old
         Dim a As String = Nothing
         ' For these releases LibraryGenerate is forced to False, whatever the caller passed. This
         ' version list is repeated in writeAllegroComplexApertures and must be kept the same.
-        If aVersion = AllegroVersion.release_8 Or aVersion = AllegroVersion.release_15 Or _
-                aVersion = AllegroVersion.release_151 Or aVersion = AllegroVersion.release_15_07 Or aVersion = AllegroVersion.release_162 Then
+        If aVersion = AllegroVersion.Allegro16_0 Or aVersion = AllegroVersion.Allegro16_01 Or _
+                aVersion = AllegroVersion.Allegro16_2 Or aVersion = AllegroVersion.Allegro16_3 Or aVersion = AllegroVersion.Allegro16_5 Then
             LibraryGenerate = False
         End If
 
@@ -153,11 +153,11 @@ UnknownError:
 
                 PrintLine(fnum, "new")
                 ' release_0 names the drawing without the .dra extension and uses the type SHAPE.
-                If Not aVersion = AllegroVersion.release_0 Then
+                If Not aVersion = AllegroVersion.Allegro13_6 Then
                     PrintLine(fnum, "newdrawfillin " & Chr(34) & b.complexPads(A).shapeName & ".dra" & Chr(34) & " " & Chr(34) & "Shape Symbol" & Chr(34))
                     PrintLine(fnum, "setwindow pcb")
                     ' These releases use the prmed command and form instead of drawing param.
-                    If Not aVersion = AllegroVersion.release_8 And Not aVersion = AllegroVersion.release_15 And Not aVersion = AllegroVersion.release_151 And Not aVersion = AllegroVersion.release_15_07 And Not aVersion = AllegroVersion.release_162 Then
+                    If Not aVersion = AllegroVersion.Allegro16_0 And Not aVersion = AllegroVersion.Allegro16_01 And Not aVersion = AllegroVersion.Allegro16_2 And Not aVersion = AllegroVersion.Allegro16_3 And Not aVersion = AllegroVersion.Allegro16_5 Then
                         PrintLine(fnum, "drawing param")
                     Else
                         PrintLine(fnum, "prmed")
@@ -167,7 +167,7 @@ UnknownError:
                     PrintLine(fnum, "drawing param")
                 End If
 
-                If Not aVersion = AllegroVersion.release_8 And Not aVersion = AllegroVersion.release_15 And Not aVersion = AllegroVersion.release_151 And Not aVersion = AllegroVersion.release_15_07 And Not aVersion = AllegroVersion.release_162 Then
+                If Not aVersion = AllegroVersion.Allegro16_0 And Not aVersion = AllegroVersion.Allegro16_01 And Not aVersion = AllegroVersion.Allegro16_2 And Not aVersion = AllegroVersion.Allegro16_3 And Not aVersion = AllegroVersion.Allegro16_5 Then
                     PrintLine(fnum, "setwindow form.drawing")
                     PrintLine(fnum, "FORM drawing type Shape")
                 Else

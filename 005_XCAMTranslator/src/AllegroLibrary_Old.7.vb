@@ -1,7 +1,7 @@
 Option Compare Text
 
 Imports System.IO
-Imports PrilaRo.XCAM
+Imports XCAMDLL
 
 Partial Public Class AllegroLibrary_Old
     Inherits RSI
@@ -10,7 +10,7 @@ Partial Public Class AllegroLibrary_Old
     ''' Writes one pad designer script per padstack and adds a pad_designer line for each to aBat.
     ''' Returns 1 once every padstack has been handled, or -103 when an error stops the loop.
     ''' </summary>
-    Private Function writeAllegroPadstacks(ByRef b As PrilaRo.XCAM.doc, ByVal UpperCase As Boolean) As Integer
+    Private Function writeAllegroPadstacks(ByRef b As doc, ByVal UpperCase As Boolean) As Integer
         'This subroutine writes all individual padstacks to Allegro padstack designer
         On Error GoTo ErrHandler
 
@@ -84,15 +84,15 @@ Partial Public Class AllegroLibrary_Old
             ' Any unit not listed falls back to Millimeter.
             units = Nothing
             'Write documents units
-            If b.docUnits = PrilaRo.Units.MM Then
+            If b.docUnits = PrilaRo.Units.Millimeters Then
                 units = "Millimeter"
-            ElseIf b.docUnits = PrilaRo.Units.MIL Then
+            ElseIf b.docUnits = PrilaRo.Units.Mils Then
                 units = "Mils"
-            ElseIf b.docUnits = PrilaRo.Units.UM Then
+            ElseIf b.docUnits = PrilaRo.Units.Microns Then
                 units = "Micron"
-            ElseIf b.docUnits = PrilaRo.Units.Inch Then
+            ElseIf b.docUnits = PrilaRo.Units.Inches Then
                 units = "Inch"
-            ElseIf b.docUnits = PrilaRo.Units.CM Then
+            ElseIf b.docUnits = PrilaRo.Units.Centimeters Then
                 units = "Centimeter"
             Else
                 units = "Millimeter"
@@ -102,15 +102,15 @@ Partial Public Class AllegroLibrary_Old
             PrintLine(k, units)
 
             'Determine about of spacing in fillin statement
-            If (Not aVersion = PrilaRo.AllegroVersion.Allegro144) And _
-                (Not aVersion = PrilaRo.AllegroVersion.Allegro150) And _
-                (Not aVersion = PrilaRo.AllegroVersion.Allegro160) And _
-                (Not aVersion = PrilaRo.AllegroVersion.Allegro162) And _
-                (Not aVersion = PrilaRo.AllegroVersion.Allegro164) And _
-                (Not aVersion = PrilaRo.AllegroVersion.Allegro165) Then
+            If (Not aVersion = PrilaRo.AllegroVersion.Allegro14_2) And _
+                (Not aVersion = PrilaRo.AllegroVersion.Allegro15_0) And _
+                (Not aVersion = PrilaRo.AllegroVersion.Allegro16_0) And _
+                (Not aVersion = PrilaRo.AllegroVersion.Allegro16_2) And _
+                (Not aVersion = PrilaRo.AllegroVersion.Allegro16_3) And _
+                (Not aVersion = PrilaRo.AllegroVersion.Allegro16_5) Then
                 ' The extra yes is written only for releases outside this list and only for metric
                 ' units, meaning neither Inch nor MIL.
-                If Not b.docUnits = PrilaRo.Units.Inch And Not b.docUnits = PrilaRo.Units.MIL Then
+                If Not b.docUnits = PrilaRo.Units.Inches And Not b.docUnits = PrilaRo.Units.Mils Then
                     PrintLine(k, "fillin yes")
                 End If
             End If
@@ -182,9 +182,9 @@ completecomplex:
                         b.padstacks(i).padforms(j).layer = -2) And toeprint = True Then
                         ' The releases listed here address grid rows by layer name. Allegro144,
                         ' 150 and 160 use numbered rows and subclass names instead.
-                        If (Not aVersion = PrilaRo.AllegroVersion.Allegro144) And _
-                            (Not aVersion = PrilaRo.AllegroVersion.Allegro150) And _
-                            (Not aVersion = PrilaRo.AllegroVersion.Allegro160) Then
+                        If (Not aVersion = PrilaRo.AllegroVersion.Allegro14_2) And _
+                            (Not aVersion = PrilaRo.AllegroVersion.Allegro15_0) And _
+                            (Not aVersion = PrilaRo.AllegroVersion.Allegro16_0) Then
                             PrintLine(k, "FORM padedit grid row begin_layer")
                             PrintLine(k, "FORM padedit grid change begin_layer,begin_layer TOP")
                         Else
@@ -193,9 +193,9 @@ completecomplex:
                         End If
                     ElseIf (b.padstacks(i).padforms(j).layer = b.geometry(0).maxLayers Or _
                         b.padstacks(i).padforms(j).layer = 0) And toeprint = False And tH = True Then
-                        If (Not aVersion = PrilaRo.AllegroVersion.Allegro144) And _
-                            (Not aVersion = PrilaRo.AllegroVersion.Allegro150) And _
-                            (Not aVersion = PrilaRo.AllegroVersion.Allegro160) Then
+                        If (Not aVersion = PrilaRo.AllegroVersion.Allegro14_2) And _
+                            (Not aVersion = PrilaRo.AllegroVersion.Allegro15_0) And _
+                            (Not aVersion = PrilaRo.AllegroVersion.Allegro16_0) Then
                             PrintLine(k, "FORM padedit grid row end_layer")
                             PrintLine(k, "FORM padedit grid change end_layer,end_layer BOTTOM")
                         Else
@@ -203,25 +203,25 @@ completecomplex:
                             PrintLine(k, "FORM padedit grid change end_layer_subclass_name 'BOTTOM'")
                         End If
                     ElseIf b.padstacks(i).padforms(j).layer = padsSoldermaskTopLayer Then
-                        If (Not aVersion = PrilaRo.AllegroVersion.Allegro144) And _
-                            (Not aVersion = PrilaRo.AllegroVersion.Allegro150) And _
-                            (Not aVersion = PrilaRo.AllegroVersion.Allegro160) Then
+                        If (Not aVersion = PrilaRo.AllegroVersion.Allegro14_2) And _
+                            (Not aVersion = PrilaRo.AllegroVersion.Allegro15_0) And _
+                            (Not aVersion = PrilaRo.AllegroVersion.Allegro16_0) Then
                             PrintLine(k, "FORM padedit grid row SOLDERMASK_TOP")
                         Else
                             PrintLine(k, "FORM padedit grid row 4")
                         End If
                     ElseIf b.padstacks(i).padforms(j).layer = padsSoldermaskBottomLayer Then
-                        If (Not aVersion = PrilaRo.AllegroVersion.Allegro144) And _
-                            (Not aVersion = PrilaRo.AllegroVersion.Allegro150) And _
-                            (Not aVersion = PrilaRo.AllegroVersion.Allegro160) Then
+                        If (Not aVersion = PrilaRo.AllegroVersion.Allegro14_2) And _
+                            (Not aVersion = PrilaRo.AllegroVersion.Allegro15_0) And _
+                            (Not aVersion = PrilaRo.AllegroVersion.Allegro16_0) Then
                             PrintLine(k, "FORM padedit grid row SOLDERMASK_BOTTOM")
                         Else
                             PrintLine(k, "FORM padedit grid row 5")
                         End If
                     ElseIf b.padstacks(i).padforms(j).layer = padsPastemaskLayer Then
-                        If (Not aVersion = PrilaRo.AllegroVersion.Allegro144) And _
-                            (Not aVersion = PrilaRo.AllegroVersion.Allegro150) And _
-                            (Not aVersion = PrilaRo.AllegroVersion.Allegro160) Then
+                        If (Not aVersion = PrilaRo.AllegroVersion.Allegro14_2) And _
+                            (Not aVersion = PrilaRo.AllegroVersion.Allegro15_0) And _
+                            (Not aVersion = PrilaRo.AllegroVersion.Allegro16_0) Then
                             PrintLine(k, "FORM padedit grid row PASTEMASK_TOP")
                         Else
                             PrintLine(k, "FORM padedit grid row 6")
@@ -230,9 +230,9 @@ completecomplex:
                             (b.padstacks(i).padforms(j).layer > 1 And _
                             b.padstacks(i).padforms(j).layer < b.geometry(0).maxLayers)) _
                             And toeprint = False And tH = False And sld = False Then
-                        If (Not aVersion = PrilaRo.AllegroVersion.Allegro144) And _
-                            (Not aVersion = PrilaRo.AllegroVersion.Allegro150) And _
-                            (Not aVersion = PrilaRo.AllegroVersion.Allegro160) Then
+                        If (Not aVersion = PrilaRo.AllegroVersion.Allegro14_2) And _
+                            (Not aVersion = PrilaRo.AllegroVersion.Allegro15_0) And _
+                            (Not aVersion = PrilaRo.AllegroVersion.Allegro16_0) Then
                             PrintLine(k, "FORM padedit grid row begin_layer")
                             PrintLine(k, "FORM padedit grid change begin_layer,1 INNER")
                         Else
@@ -368,7 +368,7 @@ smdnext:
                 PrintLine(k, "FORM padedit layers")
                 ' In the through-hole branch only Allegro144 uses numbered rows for TOP and
                 ' BOTTOM. Every later padform below selects numbered rows whatever the version.
-                If Not aVersion = PrilaRo.AllegroVersion.Allegro144 Then
+                If Not aVersion = PrilaRo.AllegroVersion.Allegro14_2 Then
                     PrintLine(k, "FORM padedit grid row begin_layer")
                     PrintLine(k, "FORM padedit grid change begin_layer,begin_layer TOP")
                     PrintLine(k, "FORM padedit grid row end_layer")

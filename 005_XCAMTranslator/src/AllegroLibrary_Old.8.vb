@@ -137,7 +137,7 @@ Partial Public Class AllegroLibrary_Old
 
             ' Newer Allegro versions set the package type through the prmed form; older ones use
             ' the drawing parameter form instead.
-            If aVersion = PrilaRo.AllegroVersion.ALLEGRO_16_5 Or aVersion = PrilaRo.AllegroVersion.ALLEGRO_16_6 Or aVersion = PrilaRo.AllegroVersion.ALLEGRO_17_2 Or aVersion = PrilaRo.AllegroVersion.ALLEGRO_17_4 Or aVersion = PrilaRo.AllegroVersion.ALLEGRO_23_1 Then
+            If aVersion = PrilaRo.AllegroVersion.Allegro16_0 Or aVersion = PrilaRo.AllegroVersion.Allegro16_01 Or aVersion = PrilaRo.AllegroVersion.Allegro16_2 Or aVersion = PrilaRo.AllegroVersion.Allegro16_3 Or aVersion = PrilaRo.AllegroVersion.Allegro16_5 Then
                 PrintLine([lib], "generaledit")
                 PrintLine([lib], "prmed")
                 PrintLine([lib], "setwindow Form.prmedit")
@@ -159,7 +159,7 @@ Partial Public Class AllegroLibrary_Old
             drawing_unit_size_header(b, [lib], symEnty, symExtx, symExtX2, symEnty2, numSym)
             PrintLine([lib], "setwindow pcb")
 
-            If aVersion = PrilaRo.AllegroVersion.ALLEGRO_16_5 Or aVersion = PrilaRo.AllegroVersion.ALLEGRO_16_6 Or aVersion = PrilaRo.AllegroVersion.ALLEGRO_17_2 Or aVersion = PrilaRo.AllegroVersion.ALLEGRO_17_4 Or aVersion = PrilaRo.AllegroVersion.ALLEGRO_23_1 Then
+            If aVersion = PrilaRo.AllegroVersion.Allegro16_0 Or aVersion = PrilaRo.AllegroVersion.Allegro16_01 Or aVersion = PrilaRo.AllegroVersion.Allegro16_2 Or aVersion = PrilaRo.AllegroVersion.Allegro16_3 Or aVersion = PrilaRo.AllegroVersion.Allegro16_5 Then
                 PrintLine([lib], "generaledit")
             End If
 

@@ -40,7 +40,7 @@ Partial Public Class AllegroLibrary_Old
 		Dim set14 As Double
 		Dim set15 As Double
 
-		If b.docUnits = Units.mm Then
+		If b.docUnits = Units.Millimeters Then
 			' Each unit table holds the same fifteen sizes. The mm values are the mils values
 			' times 0.0254, for example 50 mils = 1.27 mm.
 			set1 = 0.7874
@@ -58,7 +58,7 @@ Partial Public Class AllegroLibrary_Old
 			set13 = 5.715
 			set14 = 6.35
 			set15 = 12.7
-		ElseIf b.docUnits = Units.thousandth_in Then
+		ElseIf b.docUnits = Units.Mils Then
 			set1 = 31.0
 			set2 = 50.0
 			set3 = 63.0
@@ -74,7 +74,7 @@ Partial Public Class AllegroLibrary_Old
 			set13 = 225.0
 			set14 = 250.0
 			set15 = 500.0
-		ElseIf b.docUnits = Units.inch Then
+		ElseIf b.docUnits = Units.Inches Then
 			set1 = 0.031
 			set2 = 0.05
 			set3 = 0.063
@@ -90,7 +90,7 @@ Partial Public Class AllegroLibrary_Old
 			set13 = 0.225
 			set14 = 0.25
 			set15 = 0.5
-		ElseIf b.docUnits = Units.micron Then
+		ElseIf b.docUnits = Units.Microns Then
 			set1 = 787.4
 			set2 = 1270.0
 			set3 = 1600.2
@@ -106,7 +106,7 @@ Partial Public Class AllegroLibrary_Old
 			set13 = 5715.0
 			set14 = 6350.0
 			set15 = 12700.0
-		ElseIf b.docUnits = Units.cm Then
+		ElseIf b.docUnits = Units.Centimeters Then
 			' The cm values are rounded to four places, so a height right at a bound can fall
 			' on the other side than it would in mm. For example, 0.16 cm is used where mm has
 			' 1.6002.
@@ -299,9 +299,9 @@ Partial Public Class AllegroLibrary_Old
 		If objType = 3 Then
 			' The length limit depends on the target version: 31, 255, or 18 for any version
 			' not listed.
-			If aVersion = AllegroVersion.v16_3 Or aVersion = AllegroVersion.v16_4_or_16_5 Or aVersion = AllegroVersion.v16_6 Or aVersion = AllegroVersion.v17_1 Or aVersion = AllegroVersion.v17_2 Or aVersion = AllegroVersion.v17_4 Then
+			If aVersion = AllegroVersion.Allegro15_0 Or aVersion = AllegroVersion.Allegro15_1 Or aVersion = AllegroVersion.Allegro15_2 Or aVersion = AllegroVersion.Allegro15_5 Or aVersion = AllegroVersion.Allegro15_51 Or aVersion = AllegroVersion.Allegro15_7 Then
 				newLen = 31
-			ElseIf aVersion = AllegroVersion.v18_0 Or aVersion = AllegroVersion.v172 Or aVersion = AllegroVersion.ADPC Or aVersion = AllegroVersion.ADPCB Or aVersion = AllegroVersion.ADPE Then
+			ElseIf aVersion = AllegroVersion.Allegro16_0 Or aVersion = AllegroVersion.Allegro16_01 Or aVersion = AllegroVersion.Allegro16_2 Or aVersion = AllegroVersion.Allegro16_3 Or aVersion = AllegroVersion.Allegro16_5 Then
 				newLen = 255
 			Else
 				newLen = 18
@@ -344,9 +344,9 @@ Partial Public Class AllegroLibrary_Old
 			If fixedStr <> prevStr Then
 				strRenamed = True
 			End If
-			If aVersion = AllegroVersion.v16_3 Or aVersion = AllegroVersion.v16_4_or_16_5 Or aVersion = AllegroVersion.v16_6 Or aVersion = AllegroVersion.v17_1 Or aVersion = AllegroVersion.v17_2 Or aVersion = AllegroVersion.v17_4 Then
+			If aVersion = AllegroVersion.Allegro15_0 Or aVersion = AllegroVersion.Allegro15_1 Or aVersion = AllegroVersion.Allegro15_2 Or aVersion = AllegroVersion.Allegro15_5 Or aVersion = AllegroVersion.Allegro15_51 Or aVersion = AllegroVersion.Allegro15_7 Then
 				newLen = 18
-			ElseIf aVersion = AllegroVersion.v18_0 Or aVersion = AllegroVersion.v172 Or aVersion = AllegroVersion.ADPC Or aVersion = AllegroVersion.ADPCB Or aVersion = AllegroVersion.ADPE Then
+			ElseIf aVersion = AllegroVersion.Allegro16_0 Or aVersion = AllegroVersion.Allegro16_01 Or aVersion = AllegroVersion.Allegro16_2 Or aVersion = AllegroVersion.Allegro16_3 Or aVersion = AllegroVersion.Allegro16_5 Then
 				newLen = 31
 			Else
 				newLen = 18
@@ -426,7 +426,7 @@ Partial Public Class AllegroLibrary_Old
 		' Five millimetres of margin, converted to the document units, is added on every side.
 		' The extents are ByRef, so the caller sees the widened box. For mm extents 0..10 the
 		' result is -5..15, a width of 20.
-		padding = PrilaRo.PCBFunctions.ConvertUnits(5.0#, Units.mm, b.docUnits)
+		padding = PrilaRo.PCBFunctions.ConvertUnits(5.0#, Units.Millimeters, b.docUnits)
 		xmin = xmin - padding
 		xmax = xmax + padding
 		ymin = ymin - padding
@@ -440,22 +440,22 @@ Partial Public Class AllegroLibrary_Old
 		stratHeight = BoxHeight.ToString("0.00##")
 
 		stratUnit = Nothing
-		If b.docUnits = Units.mm Then
+		If b.docUnits = Units.Millimeters Then
 			stratUnit = "Millimeter"
-		ElseIf b.docUnits = Units.thousandth_in Then
+		ElseIf b.docUnits = Units.Mils Then
 			stratUnit = "Mils"
-		ElseIf b.docUnits = Units.micron Then
+		ElseIf b.docUnits = Units.Microns Then
 			stratUnit = "Micron"
-		ElseIf b.docUnits = Units.inch Then
+		ElseIf b.docUnits = Units.Inches Then
 			stratUnit = "Inch"
-		ElseIf b.docUnits = Units.cm Then
+		ElseIf b.docUnits = Units.Centimeters Then
 			stratUnit = "Centimeter"
 		Else : stratUnit = "Millimeter"
 		End If
 
 		'Write "prmedit" or "drawing" depending on version
 		MsgBox("edit, " & b.docUnits)
-		If aVersion = AllegroVersion.v18_0 Or aVersion = AllegroVersion.v172 Or aVersion = AllegroVersion.ADPC Or aVersion = AllegroVersion.ADPCB Or aVersion = AllegroVersion.ADPE Then
+		If aVersion = AllegroVersion.Allegro16_0 Or aVersion = AllegroVersion.Allegro16_01 Or aVersion = AllegroVersion.Allegro16_2 Or aVersion = AllegroVersion.Allegro16_3 Or aVersion = AllegroVersion.Allegro16_5 Then
 			Print(scr, "FORM prmedit units ")
 			PrintLine(scr, stratUnit)
 			PrintLine(scr, "FORM prmedit accuracy 4")

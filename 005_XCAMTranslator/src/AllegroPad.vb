@@ -301,7 +301,7 @@ Public Class AllegroPad
                 ' The prefix reflects the lower-right corner style only. Round replaces the whole
                 ' prefix with the shorter "cr" instead of appending to it.
                 Select Case xRectangle.LowerRightCornerStyle()
-                    Case XCAMCornerStyle.Rectangular
+                    Case XCAMCornerStyle.Straight
                         tPrefix = tPrefix & "dr"
                     Case XCAMCornerStyle.Round
                         tPrefix = "cr"
@@ -689,42 +689,42 @@ Public Class AllegroPad
                     PrimitiveType = AllegroFunctions.AllegroPrimitiveType.Pad
                 Case XCAMPrimitiveType.Square
                     xSquare = DirectCast(xPad.Primitive, XCAMSquare)
-                    If xSquare.CornerStyle = XCAMCornerStyle.Sauare Or _
-                       (xSquare.CornerStyle = XCAMCornerStyle.Fillet And xSquare.CornerLength = 0) Then
+                    If xSquare.CornerStyle = XCAMCornerStyle.Straight Or _
+                       (xSquare.CornerStyle = XCAMCornerStyle.Round And xSquare.CornerLength = 0) Then
                         GeometryType = AllegroGeometryType.Square
                         Width = xSquare.Size
                         Height = xSquare.Size
                         xOffset = 0
                         yOffset = 0
                         PrimitiveType = AllegroFunctions.AllegroPrimitiveType.Pad
-                    ElseIf xSquare.CornerStyle = XCAMCornerStyle.Fillet And xSquare.Size = xSquare.CornerLength / 2 Then
+                    ElseIf xSquare.CornerStyle = XCAMCornerStyle.Round And xSquare.Size = xSquare.CornerLength / 2 Then
                         GeometryType = AllegroGeometryType.Oblong
                         Width = xSquare.Size
                         Height = xSquare.Size
                         xOffset = 0
                         yOffset = 0
                         PrimitiveType = AllegroFunctions.AllegroPrimitiveType.Pad
-                    ElseIf xSquare.CornerStyle = XCAMCornerStyle.Fillet Or xSquare.CornerStyle = XCAMCornerStyle.Round Then
+                    ElseIf xSquare.CornerStyle = XCAMCornerStyle.Round Or xSquare.CornerStyle = XCAMCornerStyle.Round Then
                         GeometryType = AllegroGeometryType.Shape
                     End If
                 Case XCAMPrimitiveType.Rectangle
                     xRectangle = DirectCast(xPad.Primitive, XCAMRectangle)
-                    If xRectangle.CornerStyle = XCAMCornerStyle.Sauare Or _
-                       (xRectangle.CornerStyle() = XCAMCornerStyle.Fillet And xRectangle.CornerLength = 0) Then
+                    If xRectangle.CornerStyle = XCAMCornerStyle.Straight Or _
+                       (xRectangle.CornerStyle() = XCAMCornerStyle.Round And xRectangle.CornerLength = 0) Then
                         GeometryType = AllegroGeometryType.Rectangle
                         Width = xRectangle.Length
                         Height = xRectangle.Width
                         xOffset = 0
                         yOffset = 0
                         PrimitiveType = AllegroFunctions.AllegroPrimitiveType.Pad
-                    ElseIf xRectangle.CornerStyle = XCAMCornerStyle.Fillet And xRectangle.Width = xRectangle.CornerLength * 2 Then
+                    ElseIf xRectangle.CornerStyle = XCAMCornerStyle.Round And xRectangle.Width = xRectangle.CornerLength * 2 Then
                         GeometryType = AllegroGeometryType.Oblong
                         Width = xRectangle.Length
                         Height = xRectangle.Width
                         xOffset = 0
                         yOffset = 0
                         PrimitiveType = AllegroFunctions.AllegroPrimitiveType.Pad
-                    ElseIf xRectangle.CornerStyle() = XCAMCornerStyle.Fillet Or xRectangle.CornerStyle = XCAMCornerStyle.Round Then
+                    ElseIf xRectangle.CornerStyle() = XCAMCornerStyle.Round Or xRectangle.CornerStyle = XCAMCornerStyle.Round Then
                         GeometryType = AllegroGeometryType.Shape
                     End If
             End Select
@@ -791,29 +791,29 @@ Public Class AllegroPad
                         xSquare = DirectCast(xPad.Primitive, XCAMSquare)
                         ' A fillet with zero corner length has no rounding, so it is written as a
                         ' plain square.
-                        If xSquare.CornerStyle = XCAMCornerStyle.Sauare Or _
-                           (xSquare.CornerStyle = XCAMCornerStyle.Fillet And xSquare.CornerLength = 0) Then
+                        If xSquare.CornerStyle = XCAMCornerStyle.Straight Or _
+                           (xSquare.CornerStyle = XCAMCornerStyle.Round And xSquare.CornerLength = 0) Then
                             GeometryType = AllegroGeometryType.Square
                             Width = xSquare.Size
                             Height = xSquare.Size
                             xOffset = 0
                             yOffset = 0
                             PrimitiveType = AllegroFunctions.AllegroPrimitiveType.Pad
-                        ElseIf xSquare.CornerStyle = XCAMCornerStyle.Fillet And xSquare.Size = xSquare.CornerLength / 2 Then
+                        ElseIf xSquare.CornerStyle = XCAMCornerStyle.Round And xSquare.Size = xSquare.CornerLength / 2 Then
                             GeometryType = AllegroGeometryType.Oblong
                             Width = xSquare.Size
                             Height = xSquare.Size
                             xOffset = 0
                             yOffset = 0
                             PrimitiveType = AllegroFunctions.AllegroPrimitiveType.Pad
-                        ElseIf xSquare.CornerStyle = XCAMCornerStyle.Fillet Or xSquare.CornerStyle = XCAMCornerStyle.Round Then
+                        ElseIf xSquare.CornerStyle = XCAMCornerStyle.Round Or xSquare.CornerStyle = XCAMCornerStyle.Round Then
                             GeometryType = AllegroGeometryType.Shape
                         End If
                     Case XCAMPrimitiveType.Rectangle
                         xRectangle = DirectCast(xPad.Primitive, XCAMRectangle)
                         ' A fillet with zero corner length is a plain rectangle.
-                        If xRectangle.CornerStyle = XCAMCornerStyle.Sauare Or _
-                           (xRectangle.CornerStyle() = XCAMCornerStyle.Fillet And xRectangle.CornerLength = 0) Then
+                        If xRectangle.CornerStyle = XCAMCornerStyle.Straight Or _
+                           (xRectangle.CornerStyle() = XCAMCornerStyle.Round And xRectangle.CornerLength = 0) Then
                             ' The editor's Width takes the CAM Length, and its Height takes the
                             ' CAM Width.
                             GeometryType = AllegroGeometryType.Rectangle
@@ -822,14 +822,14 @@ Public Class AllegroPad
                             xOffset = 0
                             yOffset = 0
                             PrimitiveType = AllegroFunctions.AllegroPrimitiveType.Pad
-                        ElseIf xRectangle.CornerStyle = XCAMCornerStyle.Fillet And xRectangle.Width = xRectangle.CornerLength * 2 Then
+                        ElseIf xRectangle.CornerStyle = XCAMCornerStyle.Round And xRectangle.Width = xRectangle.CornerLength * 2 Then
                             GeometryType = AllegroGeometryType.Oblong
                             Width = xRectangle.Length
                             Height = xRectangle.Width
                             xOffset = 0
                             yOffset = 0
                             PrimitiveType = AllegroFunctions.AllegroPrimitiveType.Pad
-                        ElseIf xRectangle.CornerStyle() = XCAMCornerStyle.Fillet Or xRectangle.CornerStyle = XCAMCornerStyle.Round Then
+                        ElseIf xRectangle.CornerStyle() = XCAMCornerStyle.Round Or xRectangle.CornerStyle = XCAMCornerStyle.Round Then
                             ' Any other filleted or round corners need a custom shape symbol. An
                             ' existing symbol built from an equal rectangle is reused.
                             GeometryType = AllegroGeometryType.Shape
@@ -849,7 +849,7 @@ Public Class AllegroPad
                             End If
                             ShapeSymbol = gShapeSymbol
 
-                        ElseIf xRectangle.CornerStyle = XCAMCornerStyle.Rectangular AndAlso xRectangle.CornerStyles IsNot Nothing Then
+                        ElseIf xRectangle.CornerStyle = XCAMCornerStyle.Mixed AndAlso xRectangle.CornerStyles IsNot Nothing Then
                             ' Builds a per-corner code: S for a square corner and R for a fillet.
                             ' Other styles add no letter, so the code can be shorter than four
                             ' characters. For example, [Square, Fillet, Square, Fillet] gives
@@ -857,9 +857,9 @@ Public Class AllegroPad
                             tCornerStyleString = ""
                             For Each tCornerStyle In xRectangle.CornerStyles
                                 Select Case tCornerStyle
-                                    Case XCAMCornerStyle.Sauare
+                                    Case XCAMCornerStyle.Straight
                                         tCornerStyleString = tCornerStyleString & "S"
-                                    Case XCAMCornerStyle.Fillet
+                                    Case XCAMCornerStyle.Round
                                         tCornerStyleString = tCornerStyleString & "R"
                                 End Select
                             Next

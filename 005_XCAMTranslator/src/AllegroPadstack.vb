@@ -109,7 +109,7 @@ Public Class AllegroPadstack
         AddCommandUnits(AllegroEditorType.PadstackEditor, AllegroFileType.Padstack, PadstackUnits)
         ' The "yes" answer after the units command is written only for versions outside this list,
         ' and only when the units are neither user-defined nor undefined.
-        If VersionNumber <> AllegroVersion.SPB15_2 And VersionNumber <> AllegroVersion.SPB16_0 And VersionNumber <> AllegroVersion.SPB16_2 And VersionNumber <> AllegroVersion.SPB16_3 And VersionNumber <> AllegroVersion.SPB16_5 And VersionNumber <> AllegroVersion.SPB16_6 And PadstackUnits <> Units.User_Defined And PadstackUnits <> Units.Undefined Then
+        If VersionNumber <> AllegroVersion.Allegro15_2 And VersionNumber <> AllegroVersion.Allegro16_0 And VersionNumber <> AllegroVersion.Allegro16_2 And VersionNumber <> AllegroVersion.Allegro16_3 And VersionNumber <> AllegroVersion.Allegro16_5 And VersionNumber <> AllegroVersion.Allegro16_01 And PadstackUnits <> Units.None And PadstackUnits <> Units.None Then
             AddCommandFillin(AllegroYN.Yes)
         End If
         AddCommandPadEditDecimalPlaces(PadstackUnits)
@@ -383,7 +383,7 @@ Public Class AllegroPadstack
             ' pads.
             If Not xPin.Artworks Is Nothing Then
                 For Each aArtwork As XCAMArtwork In xPin.Artworks
-                    If aArtwork.Type <> XCAMArtworkType.Extent And aArtwork.Type <> XCAMArtworkType.Text Then
+                    If aArtwork.Type <> XCAMArtworkType.Hole And aArtwork.Type <> XCAMArtworkType.Text Then
                         Dim xLayer As String = aArtwork.DetermineLayer
                         If Not CheckIfLayerHandled(LayersHandled, xLayer) Then
                             xArtworks = FindArtworks(xPin.Artworks, xLayer)

@@ -213,7 +213,7 @@ Public Class AllegroPart
         LayersUsed = Nothing
         For Each xArtwork In xArtworks
             ' Ensure that the shape contains a value.
-            If xArtwork.Type = XCAMDLL.XCAMArtworkType.TextArtworkType AndAlso xArtwork.Primitive IsNot Nothing Then
+            If xArtwork.Type = XCAMDLL.XCAMArtworkType.Text AndAlso xArtwork.Primitive IsNot Nothing Then
                 ' Find the first reference_des artwork and the first device_type
                 cAddLabel = True
                 xTextArtwork = DirectCast(xArtwork, XCAMDLL.XCAMTextArtwork)
@@ -221,20 +221,20 @@ Public Class AllegroPart
                 xText = DirectCast(xArtwork.Primitive, XCAMDLL.XCAMText)
                 cLayer = DetermineSubclass(xTextArtwork.Layer)
                 ' Only get the labels we care about
-                If xText.Source = XCAMDLL.XCAMTextSource.ReferenceDesignator Or _
-                   xText.Source = XCAMDLL.XCAMTextSource.DeviceType Then
-                    If xText.Source = XCAMDLL.XCAMTextSource.ReferenceDesignator And xRefDesArtwork Is Nothing Then
+                If xText.Source = XCAMDLL.XCAMTextSource.RefDes Or _
+                   xText.Source = XCAMDLL.XCAMTextSource.PartType Then
+                    If xText.Source = XCAMDLL.XCAMTextSource.RefDes And xRefDesArtwork Is Nothing Then
                         ' Store the original text so we can check for duplicates later
                         xRefDesArtwork = xTextArtwork
-                    ElseIf xText.Source = XCAMDLL.XCAMTextSource.ReferenceDesignator And xRefDesArtwork IsNot Nothing Then
+                    ElseIf xText.Source = XCAMDLL.XCAMTextSource.RefDes And xRefDesArtwork IsNot Nothing Then
                         ' Check for duplicate
                         If FindLayer(LayersUsed, MapSubclassToAllegroLayer(cLayer, aOutputConfig)) Then
                             cAddLabel = False
                         End If
-                    ElseIf xText.Source = XCAMDLL.XCAMTextSource.DeviceType And xDevTypeArtwork Is Nothing Then
+                    ElseIf xText.Source = XCAMDLL.XCAMTextSource.PartType And xDevTypeArtwork Is Nothing Then
                         xDevTypeArtwork = xTextArtwork
 
-                    ElseIf xText.Source = XCAMDLL.XCAMTextSource.DeviceType And xDevTypeArtwork IsNot Nothing Then
+                    ElseIf xText.Source = XCAMDLL.XCAMTextSource.PartType And xDevTypeArtwork IsNot Nothing Then
                         If FindLayer(LayersUsed, MapSubclassToAllegroLayer(cLayer, aOutputConfig)) Then
                             cAddLabel = False
                         End If
@@ -263,9 +263,9 @@ Public Class AllegroPart
         xText = DirectCast(xTextArtwork.Primitive, XCAMDLL.XCAMText)
         ' Constant text is skipped. Reference designators become ref-des labels, and every other
         ' source becomes a device label.
-        If xText.Source <> XCAMDLL.XCAMTextSource.TextConstant Then
+        If xText.Source <> XCAMDLL.XCAMTextSource.Value Then
             Subclass = DetermineSubclass(xTextArtwork.Layer)
-            If xText.Source = XCAMDLL.XCAMTextSource.ReferenceDesignator Then
+            If xText.Source = XCAMDLL.XCAMTextSource.RefDes Then
                 DefineSubclass("ref_des", MapSubclassToAllegroLayer(Subclass, aOutputConfig), aOutputConfig)
             Else
                 DefineSubclass("device_type", MapSubclassToAllegroLayer(Subclass, aOutputConfig), aOutputConfig)
@@ -276,7 +276,7 @@ Public Class AllegroPart
                 Layer = MapSubclassToAllegroLayer(Subclass, aOutputConfig)
                 ' A label is placed only when both the subclass and its mapped layer exist.
                 If Layer IsNot Nothing Then
-                    If xText.Source = XCAMDLL.XCAMTextSource.ReferenceDesignator Then
+                    If xText.Source = XCAMDLL.XCAMTextSource.RefDes Then
                         AddCommandLabel(AllegroFunctions.AllegroLabelType.RefDes)
                     Else
                         AddCommandLabel(AllegroFunctions.AllegroLabelType.Device)
@@ -286,7 +286,7 @@ Public Class AllegroPart
                     AddCommandMiniAngle(xTextArtwork.Rotation)
                     AddCommandMiniMirror(False)
                     AddCommandMiniTextJustification(AllegroFunctions.AllegroTextJustType.Center)
-                    If xText.Source = XCAMDLL.XCAMTextSource.ReferenceDesignator Then
+                    If xText.Source = XCAMDLL.XCAMTextSource.RefDes Then
                         AddCommandMiniClass(AllegroFunctions.AllegroLabelType.RefDes)
                     Else
                         AddCommandMiniClass(AllegroFunctions.AllegroLabelType.Device)
@@ -296,7 +296,7 @@ Public Class AllegroPart
                     ' Placeholder text "REF" or "DEV" is picked at the origin, raised by half the
                     ' text height. A height of 50 puts it at (0, 25).
                     AddCommandPick(0, CDbl(xTextArtwork.Height / CDbl(2)))
-                    If xText.Source = XCAMDLL.XCAMTextSource.ReferenceDesignator Then
+                    If xText.Source = XCAMDLL.XCAMTextSource.RefDes Then
                         AddCommandText("REF")
                     Else
                         AddCommandText("DEV")
@@ -410,9 +410,9 @@ Public Class AllegroPart
         Dim MaxLength As Integer = 18
 
         Select Case aVersion
-            Case PrilaRo.AllegroVersion.Allegro_14_0, PrilaRo.AllegroVersion.Allegro_14_2, PrilaRo.AllegroVersion.Allegro_14_3, PrilaRo.AllegroVersion.Allegro_15_1, PrilaRo.AllegroVersion.Allegro_15_2, PrilaRo.AllegroVersion.Allegro_16_0
+            Case PrilaRo.AllegroVersion.Allegro14_0, PrilaRo.AllegroVersion.Allegro14_2, PrilaRo.AllegroVersion.Allegro14_1, PrilaRo.AllegroVersion.Allegro15_1, PrilaRo.AllegroVersion.Allegro15_2, PrilaRo.AllegroVersion.Allegro16_0
                 MaxLength = 18
-            Case PrilaRo.AllegroVersion.Allegro_16_2, PrilaRo.AllegroVersion.Allegro_16_3, PrilaRo.AllegroVersion.Allegro_16_5, PrilaRo.AllegroVersion.Allegro_16_6, PrilaRo.AllegroVersion.Allegro_17_0
+            Case PrilaRo.AllegroVersion.Allegro16_2, PrilaRo.AllegroVersion.Allegro16_3, PrilaRo.AllegroVersion.Allegro16_5, PrilaRo.AllegroVersion.Allegro16_5, PrilaRo.AllegroVersion.Allegro16_5
                 MaxLength = 31
         End Select
 
@@ -580,7 +580,7 @@ Public Class AllegroPart
             AVersion = aOutputConfig.Version
             PinName = Nothing
             xPadstackName = ""
-            xPinType = XCAMDLL.XCAMPinType.UndefinedType
+            xPinType = XCAMDLL.XCAMPinType.None
             PreviousPinName = ""
             Rotation = -1000
             FirstPass = True
@@ -612,7 +612,7 @@ Public Class AllegroPart
                     PreviousPinName = PinName
                     ' Only through-hole pins get an explicit number, and only when the name breaks
                     ' the sequence. After "A1", a pin "A2" needs none, but "B1" or "A5" does.
-                    If PreviousPinPrefix <> PinName And aPin.PinType = XCAMDLL.XCAMPinType.ThroughHole Then
+                    If PreviousPinPrefix <> PinName And aPin.PinType = XCAMDLL.XCAMPinType.Electrical Then
                         AddCommandMiniNextPinNumber(PreviousPinName)
                         NeedToSwitchToPCBWindow = True
                     End If
@@ -620,7 +620,7 @@ Public Class AllegroPart
                     ' Pin rotation plus the rotation of its first pad. Example: a pin at 90 with
                     ' its pad at 0 gives 90.
                     AbsoluteRotation = aPin.Rotation + DetermineCurrentRotation(aPin.Padstack)
-                    If Rotation <> AbsoluteRotation And aPin.PinType = XCAMDLL.XCAMPinType.ThroughHole Then
+                    If Rotation <> AbsoluteRotation And aPin.PinType = XCAMDLL.XCAMPinType.Electrical Then
                         ' The rotate command takes an increment, so the first one counts from 0
                         ' and later ones by the difference. Going from 90 to 270 writes 180.
                         If Rotation = -1000 Then Rotation = 0
@@ -635,8 +635,8 @@ Public Class AllegroPart
                     ' pads are marked mechanical; every other type is not.
                     If xPinType <> aPin.PinType Then
                         xPinType = aPin.PinType
-                        If aPin.PinType = XCAMDLL.XCAMPinType.NonPlatedThroughHole Or
-                           aPin.PinType = XCAMDLL.XCAMPinType.MechanicalPad Then
+                        If aPin.PinType = XCAMDLL.XCAMPinType.Mechanical Or
+                           aPin.PinType = XCAMDLL.XCAMPinType.Mechanical Then
                             AddCommandPinTypeMechanical(True)
                         Else
                             AddCommandPinTypeMechanical(False)
@@ -646,8 +646,8 @@ Public Class AllegroPart
 
                     ' Zero offsets are written once, and only when the first placed pin is
                     ' through-hole.
-                    If AVersion <> PrilaRo.AllegroVersion.Allegro_UNDEFINED And FirstPass = True And
-                       aPin.PinType = XCAMDLL.XCAMPinType.ThroughHole Then
+                    If AVersion <> PrilaRo.AllegroVersion.Undefined And FirstPass = True And
+                       aPin.PinType = XCAMDLL.XCAMPinType.Electrical Then
                         AddCommandMiniOffsetX(0)
                         AddCommandMiniOffsetY(0)
                         NeedToSwitchToPCBWindow = True

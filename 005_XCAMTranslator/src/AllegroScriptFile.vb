@@ -337,7 +337,7 @@ Public Class AllegroScriptFile
                 sCommand += "4"
             Case PrilaRo.Units.MILS
                 sCommand += "2"
-            Case PrilaRo.Units.ENGLISH
+            Case PrilaRo.Units.Inches
                 sCommand += "3"
             Case PrilaRo.Units.MICRONS
                 sCommand += "1"
@@ -1037,7 +1037,7 @@ Public Class AllegroScriptFile
         Dim sCommand As String = "FORM mini height_max " & Height
 
         Select Case tUnits
-            Case PrilaRo.Units.ENGLISH
+            Case PrilaRo.Units.Inches
                 sCommand += "in"
             Case PrilaRo.Units.MICRONS
                 sCommand += "u"
@@ -1195,7 +1195,7 @@ Public Class AllegroScriptFile
                 If FileType <> AllegroFileType.Padstack Then
                     sCommand += "s"
                 End If
-            Case PrilaRo.Units.ENGLISH
+            Case PrilaRo.Units.Inches
                 sCommand += "Inch"
             Case PrilaRo.Units.CENTIMETERS
                 sCommand += "Centimeter"
@@ -2009,23 +2009,23 @@ Public Class AllegroScriptFile
         End If
 
         Select Case xArtwork.Type
-            Case XCAMDLL.XCAMArtworkType.XCAMRectangleArtwork
+            Case XCAMDLL.XCAMArtworkType.Rectangle
                 Dim xRectangleArtwork As XCAMDLL.XCAMRectangleArtwork = CType(xArtwork, XCAMDLL.XCAMRectangleArtwork)
                 Dim xRectangle As XCAMDLL.XCAMRectangle = CType(xRectangleArtwork.Primitive, XCAMDLL.XCAMRectangle)
                 Dim xSubclass As String = DetermineSubclass(Layer)
 
                 If Not xSubclass Is Nothing Then
                     Dim xVertexGenerator = New XCAMDLL.XCAMVertexGenerator
-                    xVertexGenerator.Type = XCAMDLL.XCAMVertexType.SubcadType
+                    xVertexGenerator.Type = XCAMDLL.XCAMVertexType.StartPoint_Center_Angle_EndPoint
                     Dim xVertexes As List(Of XCAMDLL.XCAMVertex) = _
-                    xVertexGenerator.GenerateVertexes_4SidedShape(New XCAMDLL.XCAMPoint(xGraphicCenter.X, xGraphicCenter.Y), xRectangleArtwork.Rotation, xRectangle.Length, xRectangle.Width, XCAMDLL.XCAMCornerStyle.Square, -1, Nothing)
+                    xVertexGenerator.GenerateVertexes_4SidedShape(New XCAMDLL.XCAMPoint(xGraphicCenter.X, xGraphicCenter.Y), xRectangleArtwork.Rotation, xRectangle.Length, xRectangle.Width, XCAMDLL.XCAMCornerStyle.Straight, -1, Nothing)
 
                     ' Layer is passed as the class so the rectangle dispatcher can recognise ROUTE
                     ' KEEPOUT.
                     BuildDraScriptFileRectangle(xVertexes, aOutputConfig, Layer, xSubclass, xRectangleArtwork.LineWidth, xRectangleArtwork.Filled)
                 End If
 
-            Case XCAMDLL.XCAMArtworkType.XCAMCircleArtwork
+            Case XCAMDLL.XCAMArtworkType.Circle
                 Dim xCircleArtwork As XCAMDLL.XCAMCircleArtwork = CType(xArtwork, XCAMDLL.XCAMCircleArtwork)
                 Dim xCircle As XCAMDLL.XCAMCircle = CType(xCircleArtwork.Primitive, XCAMDLL.XCAMCircle)
                 Dim xSubclass As String = DetermineSubclass(Layer)
@@ -2033,7 +2033,7 @@ Public Class AllegroScriptFile
                 If Not xSubclass Is Nothing Then
                     Dim xVertexGenerator = New XCAMDLL.XCAMVertexGenerator
 
-                    xVertexGenerator.Type = XCAMDLL.XCAMVertexType.SubcadType
+                    xVertexGenerator.Type = XCAMDLL.XCAMVertexType.StartPoint_Center_Angle_EndPoint
 
                     ' Only a sweep of exactly 360 is a full circle. Any other sweep, including one
                     ' above 360, is drawn as an arc.
@@ -2053,7 +2053,7 @@ Public Class AllegroScriptFile
                     End If
                 End If
 
-            Case XCAMDLL.XCAMArtworkType.XCAMLineArtwork
+            Case XCAMDLL.XCAMArtworkType.Line
                 Dim xLineArtwork As XCAMDLL.XCAMLineArtwork = CType(xArtwork, XCAMDLL.XCAMLineArtwork)
                 Dim xLine As XCAMDLL.XCAMLine = CType(xLineArtwork.Primitive, XCAMDLL.XCAMLine)
                 Dim xSubclass As String = DetermineSubclass(Layer)
@@ -2061,7 +2061,7 @@ Public Class AllegroScriptFile
                 If Not xSubclass Is Nothing Then
                     Dim xVertexGenerator = New XCAMDLL.XCAMVertexGenerator
 
-                    xVertexGenerator.Type = XCAMDLL.XCAMVertexType.SubcadType
+                    xVertexGenerator.Type = XCAMDLL.XCAMVertexType.StartPoint_Center_Angle_EndPoint
 
                     Dim xVertexes As List(Of XCAMDLL.XCAMVertex) = _
                         xVertexGenerator.GenerateVertexes_Line(New XCAMDLL.XCAMPoint(xGraphicCenter.X, xGraphicCenter.Y), New XCAMDLL.XCAMPoint(xLine.EndPointX, xLine.EndPointY), xLineArtwork.Rotation)
@@ -2070,29 +2070,29 @@ Public Class AllegroScriptFile
                     BuildDraScriptFileLine(xVertexes(0), xVertexes(1), "PACKAGE GEOMETRY", xSubclass, aOutputConfig, xLineArtwork.LineWidth)
                 End If
 
-            Case XCAMDLL.XCAMArtworkType.XCAMPolyArtwork
+            Case XCAMDLL.XCAMArtworkType.Poly
                 Dim xPolyArtwork As XCAMDLL.XCAMPolyArtwork = CType(xArtwork, XCAMDLL.XCAMPolyArtwork)
                 Dim xPoly As XCAMDLL.XCAMPoly = CType(xPolyArtwork.Primitive, XCAMDLL.XCAMPoly)
                 Dim xSubclass As String = DetermineSubclass(Layer)
 
                 If Not xSubclass Is Nothing Then
                     Dim xVertexGenerator = New XCAMDLL.XCAMVertexGenerator()
-                    xVertexGenerator.Type = XCAMDLL.XCAMVertexType.SubcadType
+                    xVertexGenerator.Type = XCAMDLL.XCAMVertexType.StartPoint_Center_Angle_EndPoint
                     Dim xVertexes As List(Of XCAMDLL.XCAMVertex) = xVertexGenerator.GenerateVertexes_Poly(New XCAMDLL.XCAMPoint(xGraphicCenter.X, xGraphicCenter.Y), xPolyArtwork.Rotation, xPoly, xPolyArtwork.LineWidth, xPolyArtwork.Filled)
 
                     BuildDraScriptFilePoly(xVertexes, aOutputConfig, Layer, xSubclass, xPolyArtwork.LineWidth, xPolyArtwork.Filled)
                 End If
 
-            Case XCAMDLL.XCAMArtworkType.XCAMSquareArtwork
+            Case XCAMDLL.XCAMArtworkType.Square
                 Dim xSquareArtwork As XCAMDLL.XCAMSquareArtwork = CType(xArtwork, XCAMDLL.XCAMSquareArtwork)
                 Dim xSquare As XCAMDLL.XCAMSquare = CType(xSquareArtwork.Primitive, XCAMDLL.XCAMSquare)
                 Dim xSubclass As String = DetermineSubclass(Layer)
 
                 If Not xSubclass Is Nothing Then
                     Dim xVertexGenerator = New XCAMDLL.XCAMVertexGenerator()
-                    xVertexGenerator.Type = XCAMDLL.XCAMVertexType.SubcadType
+                    xVertexGenerator.Type = XCAMDLL.XCAMVertexType.StartPoint_Center_Angle_EndPoint
                     ' A square is built as a rectangle with both sides equal to Size.
-                    Dim xVertexes As List(Of XCAMDLL.XCAMVertex) = xVertexGenerator.GenerateVertexes_4SidedShape(New XCAMDLL.XCAMPoint(xGraphicCenter.X, xGraphicCenter.Y), xSquareArtwork.Rotation, xSquare.Size, xSquare.Size, XCAMDLL.XCAMCornerStyle.Square, -1, Nothing)
+                    Dim xVertexes As List(Of XCAMDLL.XCAMVertex) = xVertexGenerator.GenerateVertexes_4SidedShape(New XCAMDLL.XCAMPoint(xGraphicCenter.X, xGraphicCenter.Y), xSquareArtwork.Rotation, xSquare.Size, xSquare.Size, XCAMDLL.XCAMCornerStyle.Straight, -1, Nothing)
 
                     BuildDraScriptFileRectangle(xVertexes, aOutputConfig, Layer, xSubclass, xSquareArtwork.LineWidth, xSquareArtwork.Filled)
                 End If

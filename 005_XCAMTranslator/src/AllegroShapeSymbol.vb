@@ -6,12 +6,11 @@ Option Strict On
 Imports System
 Imports System.Drawing
 
-Imports XCAM
 Imports XCAMDLL
 
 Imports ConfigDLL
 
-Imports PCBMatrix
+Imports XCAMTranslator
 Imports PrilaRo
 
 ''' <summary>

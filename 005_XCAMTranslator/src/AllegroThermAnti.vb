@@ -6,7 +6,7 @@ Option Explicit On
 
 Imports XCAMDLL
 Imports ConfigDLL
-Imports PCBMatrix
+Imports XCAMTranslator
 
 Public Class AllegroThermAnti
 

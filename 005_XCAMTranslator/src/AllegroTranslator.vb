@@ -37,7 +37,7 @@ Public Class AllegroTranslator : Inherits Translator
                                          ByVal aOutputConfig As ConfigDLL.AllegroOutputConfig)
         If Not xXCAM Is Nothing Then
             Dim aAllegro As AllegroLibrary = Nothing
-            DisplayStatus_TS(TranslationStatus.Importing)
+            DisplayStatus_TS(TranslationStatus.ReadingInput)
             If Not xXCAM.Libraries Is Nothing Then
                 Dim Library As XCAMDLL.XCAMLibrary
                 For Each Library In xXCAM.Libraries
@@ -72,7 +72,7 @@ Public Class AllegroTranslator : Inherits Translator
         If Not aAllegros Is Nothing Then
             ' Resets the bar to 0 of 100 before writing starts.
             UpdateProgress_TS(100, 0)
-            DisplayStatus_TS(TranslationStatus.Writing)
+            DisplayStatus_TS(TranslationStatus.WritingOutput)
             For Each aAllegro In aAllegros
                 aAllegro.Write()
                 NumPartsTranslated += aAllegro.NumParts

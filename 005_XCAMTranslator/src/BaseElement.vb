@@ -270,7 +270,7 @@ Public Class PadsArc
         ' For ASCII or A2006_PADS_5 the angle is written in tenths of a degree as a whole number.
         ' For example, 45.25 becomes 452.5, which Math.Round rounds to even, giving 452. Other
         ' versions write degrees to one decimal, so 45.25 is written as 45.2.
-        If PadsFunctions.IsAscii(Version) Or (Version = PadsVersion.A2006_PADS_5) Then
+        If PadsFunctions.IsAscii(Version) Or (Version = PadsVersion.PowerPCB_LibraryPartDecalsV2007) Then
             ' ASCII FORMAT
             ' These angles should be in tenths of degrees for ASCII ONLY
             StreamWrite.Write(Convert.ToString(System.Math.Round(AB * 10, 0)))
@@ -278,7 +278,7 @@ Public Class PadsArc
             StreamWrite.Write(Convert.ToString(System.Math.Round(AB, 1)))
         End If
         StreamWrite.Write(" ")
-        If PadsFunctions.IsAscii(Version) Or (Version = PadsVersion.A2006_PADS_5) Then
+        If PadsFunctions.IsAscii(Version) Or (Version = PadsVersion.PowerPCB_LibraryPartDecalsV2007) Then
             ' ASCII FORMAT
             ' These angles should be in tenths of degrees for ASCII ONLY
             StreamWrite.Write(Convert.ToString(System.Math.Round(AA * 10, 0)))

@@ -41,7 +41,7 @@ Public Class CADSTARCopperCode
 #Region "Write Functions"
     Public Overrides Sub Write(ByVal CADSTARFile As System.IO.StreamWriter, ByRef Indent As Integer)
 
-        IndentAscii(CADSTARFile, Indent)
+        CADSTARFunctions.IndentAscii(CADSTARFile, Indent)
 
         ' CInt rounds the scaled value half to even, so a product of 12.5 is written as 12 and
         ' 13.5 as 14. A product outside the Int32 range throws OverflowException.

@@ -89,7 +89,7 @@ Public Class CADSTARPadCode
     ''' Clearance and ReliefWidth are not written.
     ''' </summary>
     Public Overrides Sub Write(ByVal CADSTARFile As System.IO.StreamWriter, ByRef Indent As Integer)
-        IndentAscii(CADSTARFile, Indent)
+        CADSTARFunctions.IndentAscii(CADSTARFile, Indent)
         CADSTARFile.WriteLine("(PADCODE " & Me.PadCode & " """ & Me.PadCodeName & """")
         Indent += 1
         If Me.FirstPad IsNot Nothing Then Me.FirstPad.Write(CADSTARFile, Indent)
@@ -101,7 +101,7 @@ Public Class CADSTARPadCode
             Next
         End If
         Indent -= 1
-        IndentAscii(CADSTARFile, Indent)
+        CADSTARFunctions.IndentAscii(CADSTARFile, Indent)
         CADSTARFile.WriteLine(")")
     End Sub
 
@@ -163,11 +163,11 @@ Public Class CADSTARAttrName
     End Property
 
     Public Overrides Sub Write(ByVal CADSTARFile As System.IO.StreamWriter, ByRef Indent As Integer)
-        IndentAscii(CADSTARFile, Indent)
+        CADSTARFunctions.IndentAscii(CADSTARFile, Indent)
         ' The number is written with an AT prefix, so attribute 3 becomes AT3.
         CADSTARFile.WriteLine("(ATTRNAME AT" & Me.AttrNameNumber & " """ & Me.Name & """")
         Indent += 1
-        IndentAscii(CADSTARFile, Indent)
+        CADSTARFunctions.IndentAscii(CADSTARFile, Indent)
         CADSTARFile.Write("(ATTROWNER ")
         Select Case Me.Owner
             Case CADSTARAttributeOwnerType.AllItems
@@ -180,7 +180,7 @@ Public Class CADSTARAttrName
                 CADSTARFile.WriteLine("TESTPOINT)")
         End Select
         Indent -= 1
-        IndentAscii(CADSTARFile, Indent)
+        CADSTARFunctions.IndentAscii(CADSTARFile, Indent)
         CADSTARFile.WriteLine(")")
     End Sub
 
@@ -391,7 +391,7 @@ Public Class CADSTARCodeDefinitions
     End Sub
 
     Public Sub Write(ByVal CADSTARFile As System.IO.StreamWriter, ByRef Indent As Integer)
-        IndentAscii(CADSTARFile, Indent)
+        CADSTARFunctions.IndentAscii(CADSTARFile, Indent)
         CADSTARFile.WriteLine("(CODEDEFS")
         Indent += 1
         If Me.CodeDefinitions IsNot Nothing Then
@@ -401,7 +401,7 @@ Public Class CADSTARCodeDefinitions
             Next
         End If
         Indent -= 1
-        IndentAscii(CADSTARFile, Indent)
+        CADSTARFunctions.IndentAscii(CADSTARFile, Indent)
         CADSTARFile.WriteLine(")")
     End Sub
 
@@ -582,12 +582,12 @@ Public Class CADSTARTechnology
     End Sub
 
     Public Sub Write(ByVal CADSTARFile As System.IO.StreamWriter, ByRef Indent As Integer)
-        IndentAscii(CADSTARFile, Indent)
+        CADSTARFunctions.IndentAscii(CADSTARFile, Indent)
         CADSTARFile.WriteLine("(TECHNOLOGY")
         Indent += 1
         ' With Units set to None the UNITS entry is left out entirely.
         If Me.Units <> CADSTARUnits.None Then
-            IndentAscii(CADSTARFile, Indent)
+            CADSTARFunctions.IndentAscii(CADSTARFile, Indent)
             CADSTARFile.Write("(UNITS ")
             Select Case Me.Units
                 Case CADSTARUnits.Centimeters
@@ -603,29 +603,29 @@ Public Class CADSTARTechnology
             End Select
             CADSTARFile.WriteLine(")")
         End If
-        IndentAscii(CADSTARFile, Indent)
+        CADSTARFunctions.IndentAscii(CADSTARFile, Indent)
         CADSTARFile.WriteLine("(UNITSPRECISION " & Me.UnitsPrecision & ")")
-        IndentAscii(CADSTARFile, Indent)
+        CADSTARFunctions.IndentAscii(CADSTARFile, Indent)
         CADSTARFile.WriteLine("(INTERLINEGAP " & Me.InterLineGap & ")")
-        IndentAscii(CADSTARFile, Indent)
+        CADSTARFunctions.IndentAscii(CADSTARFile, Indent)
         CADSTARFile.WriteLine("(BARLINEGAP " & Me.BarLineGap & ")")
-        IndentAscii(CADSTARFile, Indent)
+        CADSTARFunctions.IndentAscii(CADSTARFile, Indent)
         CADSTARFile.WriteLine("(ANGULARPRECISION " & Me.AngularPrecision & ")")
-        IndentAscii(CADSTARFile, Indent)
+        CADSTARFunctions.IndentAscii(CADSTARFile, Indent)
         CADSTARFile.WriteLine("(MAXPHYSLAYER " & Me.MaxPhysLayer & ")")
-        IndentAscii(CADSTARFile, Indent)
+        CADSTARFunctions.IndentAscii(CADSTARFile, Indent)
         ' CInt rounds each scaled coordinate to the nearest integer, with halves going to the even
         ' one, so 2.5 is written as 2.
         CADSTARFile.WriteLine("(DESIGNORIGIN (PT " & CInt(Me.DesignOriginX * CADSTAR_Multiplier) & " " & CInt(Me.DesignOriginY * CADSTAR_Multiplier) & "))")
-        IndentAscii(CADSTARFile, Indent)
+        CADSTARFunctions.IndentAscii(CADSTARFile, Indent)
         ' The second point holds the width and height, not the upper-right corner.
         CADSTARFile.WriteLine("(DESIGNAREA (PT " & CInt(Me.DesignAreaLowerLeftX * CADSTAR_Multiplier) & " " & CInt(Me.DesignAreaLowerLeftY * CADSTAR_Multiplier) & ") (PT " & CInt(Me.DesignAreaWidth * CADSTAR_Multiplier) & " " & CInt(Me.DesignAreaHeight * CADSTAR_Multiplier) & "))")
-        IndentAscii(CADSTARFile, Indent)
+        CADSTARFunctions.IndentAscii(CADSTARFile, Indent)
         ' The limits are already integers, so the product is written without being passed through
         ' CInt.
         CADSTARFile.WriteLine("(DESIGNLIMIT (PT " & (Me.DesignLimitX * CADSTAR_Multiplier) & " " & (Me.DesignLimitY * CADSTAR_Multiplier) & "))")
         Indent -= 1
-        IndentAscii(CADSTARFile, Indent)
+        CADSTARFunctions.IndentAscii(CADSTARFile, Indent)
         CADSTARFile.WriteLine(")")
     End Sub
 
@@ -687,7 +687,7 @@ Public Class CADSTARAssignments
     ''' section set to Nothing is skipped.
     ''' </summary>
     Public Sub Write(ByVal CADSTARFile As System.IO.StreamWriter, ByRef Indent As Integer)
-        IndentAscii(CADSTARFile, Indent)
+        CADSTARFunctions.IndentAscii(CADSTARFile, Indent)
         CADSTARFile.WriteLine("(ASSIGNMENTS")
         Indent += 1
         If Me.LayerDefinitions IsNot Nothing Then
@@ -700,7 +700,7 @@ Public Class CADSTARAssignments
             Me.Technology.Write(CADSTARFile, Indent)
         End If
         Indent -= 1
-        IndentAscii(CADSTARFile, Indent)
+        CADSTARFunctions.IndentAscii(CADSTARFile, Indent)
         CADSTARFile.WriteLine(")")
     End Sub
 
@@ -746,7 +746,7 @@ Public Class CADSTARSymDefList
     End Sub
 
     Public Sub Write(ByVal CADSTARFile As System.IO.StreamWriter, ByRef Indent As Integer)
-        IndentAscii(CADSTARFile, Indent)
+        CADSTARFunctions.IndentAscii(CADSTARFile, Indent)
         CADSTARFile.Write("(SYMDEFLIST")
         If Me.Symbols IsNot Nothing Then
             ' Continuation lines are indented two levels past SYMDEFLIST and restored after the
@@ -762,13 +762,13 @@ Public Class CADSTARSymDefList
                     CADSTARFile.WriteLine()
                     ' No indent follows the last symbol because the closing parenthesis writes its
                     ' own indent below.
-                    If Counter <> Me.Symbols.Count Then IndentAscii(CADSTARFile, Indent)
+                    If Counter <> Me.Symbols.Count Then CADSTARFunctions.IndentAscii(CADSTARFile, Indent)
                 Else
                     CADSTARFile.Write(" ")
                 End If
             Next
             Indent -= 2
-            IndentAscii(CADSTARFile, Indent)
+            CADSTARFunctions.IndentAscii(CADSTARFile, Indent)
         End If
         CADSTARFile.WriteLine(")")
     End Sub
@@ -829,7 +829,7 @@ Public Class CADSTARFolder
     End Sub
 
     Public Sub Write(ByVal CADSTARFile As System.IO.StreamWriter, ByRef Indent As Integer)
-        IndentAscii(CADSTARFile, Indent)
+        CADSTARFunctions.IndentAscii(CADSTARFile, Indent)
         Select Case Me.FolderType
             ' Every normal folder is written with F0, the root, as its parent, so the hierarchy
             ' written is only one level deep.
@@ -843,7 +843,7 @@ Public Class CADSTARFolder
             Me.SymDefList.Write(CADSTARFile, Indent)
         End If
         Indent -= 1
-        IndentAscii(CADSTARFile, Indent)
+        CADSTARFunctions.IndentAscii(CADSTARFile, Indent)
         CADSTARFile.WriteLine(")")
     End Sub
 
@@ -923,7 +923,7 @@ Public Class CADSTARHierarchy
     End Sub
 
     Public Sub Write(ByVal CADSTARFile As System.IO.StreamWriter, ByRef Indent As Integer)
-        IndentAscii(CADSTARFile, Indent)
+        CADSTARFunctions.IndentAscii(CADSTARFile, Indent)
         CADSTARFile.WriteLine("(HIERARCHY")
         Indent += 1
         Dim Folder As CADSTARFolder
@@ -933,7 +933,7 @@ Public Class CADSTARHierarchy
             Folder.Write(CADSTARFile, Indent)
         Next
         Indent -= 1
-        IndentAscii(CADSTARFile, Indent)
+        CADSTARFunctions.IndentAscii(CADSTARFile, Indent)
         CADSTARFile.WriteLine(")")
     End Sub
 

@@ -43,18 +43,18 @@ Public Class CADSTARHatch
     ''' parenthesis, so the caller sees the same level on return.
     ''' </summary>
     Public Sub Write(ByVal CADSTARFile As System.IO.StreamWriter, ByRef Indent As Integer)
-        IndentAscii(CADSTARFile, Indent)
+        CADSTARFunctions.IndentAscii(CADSTARFile, Indent)
 
         CADSTARFile.WriteLine("(HATCH " & HatchStep)
         Indent += 1
 
-        IndentAscii(CADSTARFile, Indent)
+        CADSTARFunctions.IndentAscii(CADSTARFile, Indent)
 
         ' Angle is scaled by 1000 and rounded by CInt, so 22.5 is written as 22500 and any part
         ' below a thousandth is lost.
         CADSTARFile.WriteLine("(ORIENT " & CInt(Angle * 1000) & ") " & CInt(LineWidth * CADSTAR_Multiplier))
         Indent -= 1
-        IndentAscii(CADSTARFile, Indent)
+        CADSTARFunctions.IndentAscii(CADSTARFile, Indent)
 
         CADSTARFile.WriteLine(")")
     End Sub
@@ -122,7 +122,7 @@ Public Class CADSTARHatchCode
 
 #Region "Write Functions"
     Public Overrides Sub Write(ByVal CADSTARFile As System.IO.StreamWriter, ByRef Indent As Integer)
-        IndentAscii(CADSTARFile, Indent)
+        CADSTARFunctions.IndentAscii(CADSTARFile, Indent)
 
         CADSTARFile.WriteLine("(HATCHCODE" & " HC" & HatchCodeNumber & " " & Chr(34) & HatchCodeName & Chr(34))
         Indent += 1
@@ -135,7 +135,7 @@ Public Class CADSTARHatchCode
         End If
         Indent -= 1
 
-        IndentAscii(CADSTARFile, Indent)
+        CADSTARFunctions.IndentAscii(CADSTARFile, Indent)
         CADSTARFile.WriteLine(")")
     End Sub
 #End Region

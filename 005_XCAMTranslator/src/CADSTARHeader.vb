@@ -38,11 +38,11 @@ Public Class CADSTARHeader
     ''' it passed in.
     ''' </summary>
     Public Overloads Sub Write(ByVal CADSTARFile As IO.StreamWriter, ByRef Indent As Integer)
-        IndentAscii(CADSTARFile, Indent)
+        CADSTARFunctions.IndentAscii(CADSTARFile, Indent)
         CADSTARFile.WriteLine("(HEADER")
         Indent += 1
 
-        IndentAscii(CADSTARFile, Indent)
+        CADSTARFunctions.IndentAscii(CADSTARFile, Indent)
         CADSTARFile.Write("(FORMAT ")
         ' Any other FormatType writes no keyword, which leaves only the version numbers after
         ' "(FORMAT ".
@@ -57,31 +57,31 @@ Public Class CADSTARHeader
         CADSTARFile.Write(LibraryVersionMinor)
         CADSTARFile.WriteLine(")")
 
-        IndentAscii(CADSTARFile, Indent)
+        CADSTARFunctions.IndentAscii(CADSTARFile, Indent)
         CADSTARFile.WriteLine("(JOBFILE """ & JobFile & """)")
 
-        IndentAscii(CADSTARFile, Indent)
+        CADSTARFunctions.IndentAscii(CADSTARFile, Indent)
         CADSTARFile.WriteLine("(JOBTITLE """ & JobTitle & """)")
 
-        IndentAscii(CADSTARFile, Indent)
+        CADSTARFunctions.IndentAscii(CADSTARFile, Indent)
         CADSTARFile.WriteLine("(GENERATOR """ & Generator & """)")
 
-        IndentAscii(CADSTARFile, Indent)
+        CADSTARFunctions.IndentAscii(CADSTARFile, Indent)
         CADSTARFile.WriteLine("(RESOLUTION")
         Indent += 1
 
-        IndentAscii(CADSTARFile, Indent)
+        CADSTARFunctions.IndentAscii(CADSTARFile, Indent)
         CADSTARFile.WriteLine("(METRIC HUNDREDTH MICRON)")
         Indent -= 1
 
-        IndentAscii(CADSTARFile, Indent)
+        CADSTARFunctions.IndentAscii(CADSTARFile, Indent)
         CADSTARFile.WriteLine(")")
 
-        IndentAscii(CADSTARFile, Indent)
+        CADSTARFunctions.IndentAscii(CADSTARFile, Indent)
         CADSTARFile.WriteLine("(TIMESTAMP " & TimeStamp & ")")
         Indent -= 1
 
-        IndentAscii(CADSTARFile, Indent)
+        CADSTARFunctions.IndentAscii(CADSTARFile, Indent)
         CADSTARFile.WriteLine(")")
     End Sub
 #End Region

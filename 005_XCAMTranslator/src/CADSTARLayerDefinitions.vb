@@ -25,7 +25,7 @@ Public Class CADSTARLayerStackup
     ''' each code is followed by a space, and a line break comes after every 10th code.
     ''' </summary>
     Public Overloads Sub Write(ByVal CADSTARFile As IO.StreamWriter, ByRef Indent As Integer)
-        IndentAscii(CADSTARFile, Indent)
+        CADSTARFunctions.IndentAscii(CADSTARFile, Indent)
         CADSTARFile.Write("(LAYERSTACK")
 
         If Layers IsNot Nothing Then
@@ -39,7 +39,7 @@ Public Class CADSTARLayerStackup
                     CADSTARFile.WriteLine()
                     If AddTab Then
                         Indent += 2
-                        IndentAscii(CADSTARFile, Indent)
+                        CADSTARFunctions.IndentAscii(CADSTARFile, Indent)
                         AddTab = False
                     End If
                 Else
@@ -49,7 +49,7 @@ Public Class CADSTARLayerStackup
             If Not AddTab Then Indent -= 2
         End If
 
-        IndentAscii(CADSTARFile, Indent)
+        CADSTARFunctions.IndentAscii(CADSTARFile, Indent)
         CADSTARFile.WriteLine(")")
 
     End Sub
@@ -81,7 +81,7 @@ Public Class CADSTARLayerInfo
 
 #Region "Public Methods"
     Public Overloads Sub Write(ByVal CADSTARFile As IO.StreamWriter, ByRef Indent As Integer)
-        IndentAscii(CADSTARFile, Indent)
+        CADSTARFunctions.IndentAscii(CADSTARFile, Indent)
         CADSTARFile.Write("(")
         Select Case LayerType
             Case CADSTARLayerType.AllDoc
@@ -98,7 +98,7 @@ Public Class CADSTARLayerInfo
                 CADSTARFile.WriteLine("ELEC " & ElectricalNumber)
                 Indent += 1
 
-                IndentAscii(CADSTARFile, Indent)
+                CADSTARFunctions.IndentAscii(CADSTARFile, Indent)
                 If Bias <> CADSTARBiasType.None Then
                     CADSTARFile.Write("(BIAS ")
                     Select Case Bias
@@ -107,11 +107,11 @@ Public Class CADSTARLayerInfo
                     End Select
                 End If
 
-                IndentAscii(CADSTARFile, Indent)
+                CADSTARFunctions.IndentAscii(CADSTARFile, Indent)
                 CADSTARFile.WriteLine("(LAYERHEIGHT " & LayerHeight & ")")
                 Indent -= 1
 
-                IndentAscii(CADSTARFile, Indent)
+                CADSTARFunctions.IndentAscii(CADSTARFile, Indent)
             Case CADSTARLayerType.JumperLayer
                 CADSTARFile.Write("JUMPERLAYER")
             Case CADSTARLayerType.NoLayer
@@ -157,7 +157,7 @@ Public Class CADSTARLayer
     ''' writes an empty DESCRIPTION clause.
     ''' </summary>
     Public Overloads Sub Write(ByVal CADSTARFile As IO.StreamWriter, ByRef Indent As Integer)
-        IndentAscii(CADSTARFile, Indent)
+        CADSTARFunctions.IndentAscii(CADSTARFile, Indent)
         CADSTARFile.WriteLine("(LAYER LAY" & LayerNumber & " """ & LayerName & """")
         Indent += 1
 
@@ -165,13 +165,13 @@ Public Class CADSTARLayer
         If LayerInfo IsNot Nothing Then LayerInfo.Write(CADSTARFile, Indent)
 
         If Description IsNot Nothing Then
-            IndentAscii(CADSTARFile, Indent)
+            CADSTARFunctions.IndentAscii(CADSTARFile, Indent)
             CADSTARFile.WriteLine("(DESCRIPTION """ & Description & """)")
         End If
 
         ' With no subtype set, no LASUBTYP clause is written at all.
         If LayerSubType <> CADSTARLayerSubType.None Then
-            IndentAscii(CADSTARFile, Indent)
+            CADSTARFunctions.IndentAscii(CADSTARFile, Indent)
             CADSTARFile.Write("(LASUBTYP ")
             Select Case LayerSubType
                 Case CADSTARLayerSubType.Assembly
@@ -188,7 +188,7 @@ Public Class CADSTARLayer
         End If
 
         Indent -= 1
-        IndentAscii(CADSTARFile, Indent)
+        CADSTARFunctions.IndentAscii(CADSTARFile, Indent)
         CADSTARFile.WriteLine(")")
     End Sub
 #End Region
@@ -257,7 +257,7 @@ Public Class CADSTARLayerDefinitions
     ''' The stackup is written before the layer list, and the layers keep their Add order.
     ''' </summary>
     Public Overloads Sub Write(ByVal CADSTARFile As IO.StreamWriter, ByRef Indent As Integer)
-        IndentAscii(CADSTARFile, Indent)
+        CADSTARFunctions.IndentAscii(CADSTARFile, Indent)
         CADSTARFile.WriteLine("(LAYERDEFS")
         Indent += 1
 
@@ -271,7 +271,7 @@ Public Class CADSTARLayerDefinitions
 
         Indent -= 1
 
-        IndentAscii(CADSTARFile, Indent)
+        CADSTARFunctions.IndentAscii(CADSTARFile, Indent)
         CADSTARFile.WriteLine(")")
 
     End Sub

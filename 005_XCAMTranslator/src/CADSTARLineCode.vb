@@ -14,14 +14,14 @@ Public Class CADSTARLineCode
 
 #Region "Public Methods"
     Public Overrides Sub Write(ByVal CADSTARFile As IO.StreamWriter, ByRef Indent As Integer)
-        IndentAscii(CADSTARFile, Indent)
+        CADSTARFunctions.IndentAscii(CADSTARFile, Indent)
         ' The width is scaled by 100000 into the header's hundredth-micron resolution, so 1.0
         ' becomes 100000 units (1 mm), and 0.25 becomes 25000. CInt rounds ties to even and throws
         ' OverflowException for values above about 21474.8.
         CADSTARFile.WriteLine("(LINECODE LC" & LineCodeNumber & " """ & LineCodeName & """ " & CInt(LineCodeValue * CADSTAR_Multiplier))
         Indent += 1
 
-        IndentAscii(CADSTARFile, Indent)
+        CADSTARFunctions.IndentAscii(CADSTARFile, Indent)
         CADSTARFile.Write("(STYLE")
 
         ' Only Solid writes a keyword. Any other style gives "(STYLE)".
@@ -33,7 +33,7 @@ Public Class CADSTARLineCode
         CADSTARFile.WriteLine(")")
         Indent -= 1
 
-        IndentAscii(CADSTARFile, Indent)
+        CADSTARFunctions.IndentAscii(CADSTARFile, Indent)
         CADSTARFile.WriteLine(")")
     End Sub
 #End Region

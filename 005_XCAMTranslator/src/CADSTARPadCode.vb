@@ -53,7 +53,7 @@ Public Class CADSTARPadCodePadCircle
 
 #Region "Write Functions"
     Public Overrides Sub Write(ByVal CADSTARFile As System.IO.StreamWriter, ByRef Indent As Integer)
-        IndentAscii(CADSTARFile, Indent)
+        CADSTARFunctions.IndentAscii(CADSTARFile, Indent)
 
         ' A round pad has no rotation option, so the record always closes on the same line, for
         ' example "(ROUND 150)".
@@ -91,19 +91,19 @@ Public Class CADSTARPadCodePadSquare
 
 #Region "Write Functions"
     Public Overrides Sub Write(ByVal CADSTARFile As System.IO.StreamWriter, ByRef Indent As Integer)
-        IndentAscii(CADSTARFile, Indent)
+        CADSTARFunctions.IndentAscii(CADSTARFile, Indent)
 
         CADSTARFile.Write("(SQUARE " & CInt(Size * CADSTAR_Multiplier))
         ' ORIENT is written only for a non-zero angle, so an unrotated pad carries no orientation
         ' record and closes on the same line.
         If Angle <> 0 Then
             Indent += 1
-            IndentAscii(CADSTARFile, Indent)
+            CADSTARFunctions.IndentAscii(CADSTARFile, Indent)
 
             ' Angle is scaled by 1000 and rounded, so 22.5 is written as 22500.
             CADSTARFile.WriteLine("(ORIENT " & CInt(Angle * 1000) & ")")
             Indent -= 1
-            IndentAscii(CADSTARFile, Indent)
+            CADSTARFunctions.IndentAscii(CADSTARFile, Indent)
 
         End If
         CADSTARFile.WriteLine(")")
@@ -162,18 +162,18 @@ Public Class CADSTARPadCodePadRectangle
 
 #Region "Write Functions"
     Public Overrides Sub Write(ByVal CADSTARFile As System.IO.StreamWriter, ByRef Indent As Integer)
-        IndentAscii(CADSTARFile, Indent)
+        CADSTARFunctions.IndentAscii(CADSTARFile, Indent)
 
         ' All three figures use the same CADSTAR_Multiplier scaling and CInt half-to-even
         ' rounding.
         CADSTARFile.Write("(RECTANGLE " & CInt(Size * CADSTAR_Multiplier) & " " & CInt(LeftLength * CADSTAR_Multiplier) & " " & CInt(RightLength * CADSTAR_Multiplier))
         If Angle <> 0 Then
             Indent += 1
-            IndentAscii(CADSTARFile, Indent)
+            CADSTARFunctions.IndentAscii(CADSTARFile, Indent)
 
             CADSTARFile.WriteLine("(ORIENT " & CInt(Angle * 1000) & ")")
             Indent -= 1
-            IndentAscii(CADSTARFile, Indent)
+            CADSTARFunctions.IndentAscii(CADSTARFile, Indent)
 
         End If
         CADSTARFile.WriteLine(")")
@@ -240,17 +240,17 @@ Public Class CADSTARPadCodePadRoundedRectangle
 
 #Region "Write Functions"
     Public Overrides Sub Write(ByVal CADSTARFile As System.IO.StreamWriter, ByRef Indent As Integer)
-        IndentAscii(CADSTARFile, Indent)
+        CADSTARFunctions.IndentAscii(CADSTARFile, Indent)
 
         ' InternalFeature follows the two lengths and is scaled the same way as the other figures.
         CADSTARFile.Write("(ROUNDED " & CInt(Size * CADSTAR_Multiplier) & " " & CInt(LeftLength * CADSTAR_Multiplier) & " " & CInt(RightLength * CADSTAR_Multiplier) & " " & CInt(InternalFeature * CADSTAR_Multiplier))
         If Angle <> 0 Then
             Indent += 1
-            IndentAscii(CADSTARFile, Indent)
+            CADSTARFunctions.IndentAscii(CADSTARFile, Indent)
 
             CADSTARFile.WriteLine("(ORIENT " & CInt(Angle * 1000) & ")")
             Indent -= 1
-            IndentAscii(CADSTARFile, Indent)
+            CADSTARFunctions.IndentAscii(CADSTARFile, Indent)
 
         End If
         CADSTARFile.WriteLine(")")
@@ -307,15 +307,15 @@ Public Class CADSTARPadCodePadBullet
 
 #Region "Write Functions"
     Public Overrides Sub Write(ByVal CADSTARFile As System.IO.StreamWriter, ByRef Indent As Integer)
-        IndentAscii(CADSTARFile, Indent)
+        CADSTARFunctions.IndentAscii(CADSTARFile, Indent)
 
         CADSTARFile.WriteLine("(BULLET " & CInt(Size * CADSTAR_Multiplier) & " " & CInt(LeftLength * CADSTAR_Multiplier) & " " & CInt(RightLength * CADSTAR_Multiplier))
         If Angle <> 0 Then
             Indent += 1
-            IndentAscii(CADSTARFile, Indent)
+            CADSTARFunctions.IndentAscii(CADSTARFile, Indent)
             CADSTARFile.WriteLine("(ORIENT " & CInt(Angle * 1000) & ")")
             Indent -= 1
-            IndentAscii(CADSTARFile, Indent)
+            CADSTARFunctions.IndentAscii(CADSTARFile, Indent)
         End If
         CADSTARFile.WriteLine(")")
     End Sub
@@ -353,14 +353,14 @@ Public Class CADSTARPadCodePadDiamond
 
 #Region "Write Functions"
     Public Overrides Sub Write(ByVal CADSTARFile As System.IO.StreamWriter, ByRef Indent As Integer)
-        IndentAscii(CADSTARFile, Indent)
+        CADSTARFunctions.IndentAscii(CADSTARFile, Indent)
         CADSTARFile.WriteLine("(DIAMOND " & CInt(Size * CADSTAR_Multiplier))
         If Angle <> 0 Then
             Indent += 1
-            IndentAscii(CADSTARFile, Indent)
+            CADSTARFunctions.IndentAscii(CADSTARFile, Indent)
             CADSTARFile.WriteLine("(ORIENT " & CInt(Angle * 1000) & ")")
             Indent -= 1
-            IndentAscii(CADSTARFile, Indent)
+            CADSTARFunctions.IndentAscii(CADSTARFile, Indent)
         End If
         CADSTARFile.WriteLine(")")
     End Sub
@@ -416,7 +416,7 @@ Public Class CADSTARPadCodePadFinger
 
 #Region "Write Functions"
     Public Overrides Sub Write(ByVal CADSTARFile As System.IO.StreamWriter, ByRef Indent As Integer)
-        IndentAscii(CADSTARFile, Indent)
+        CADSTARFunctions.IndentAscii(CADSTARFile, Indent)
 
         CADSTARFile.Write("(FINGER " & CInt(Size * CADSTAR_Multiplier) & " " & CInt(LeftLength * CADSTAR_Multiplier) & " " & CInt(RightLength * CADSTAR_Multiplier))
         If Angle <> 0 Then
@@ -424,10 +424,10 @@ Public Class CADSTARPadCodePadFinger
             ' deeper than the FINGER record.
             CADSTARFile.WriteLine()
             Indent += 1
-            IndentAscii(CADSTARFile, Indent)
+            CADSTARFunctions.IndentAscii(CADSTARFile, Indent)
             CADSTARFile.WriteLine("(ORIENT " & CInt(Angle * 1000) & ")")
             Indent -= 1
-            IndentAscii(CADSTARFile, Indent)
+            CADSTARFunctions.IndentAscii(CADSTARFile, Indent)
         End If
         CADSTARFile.WriteLine(")")
     End Sub
@@ -465,15 +465,15 @@ Public Class CADSTARPadCodePadOctagon
 
 #Region "Write Functions"
     Public Overrides Sub Write(ByVal CADSTARFile As System.IO.StreamWriter, ByRef Indent As Integer)
-        IndentAscii(CADSTARFile, Indent)
+        CADSTARFunctions.IndentAscii(CADSTARFile, Indent)
 
         CADSTARFile.WriteLine("(OCTAGON " & CInt(Size * CADSTAR_Multiplier))
         If Angle <> 0 Then
             Indent += 1
-            IndentAscii(CADSTARFile, Indent)
+            CADSTARFunctions.IndentAscii(CADSTARFile, Indent)
             CADSTARFile.WriteLine("(ORIENT " & CInt(Angle * 1000) & ")")
             Indent -= 1
-            IndentAscii(CADSTARFile, Indent)
+            CADSTARFunctions.IndentAscii(CADSTARFile, Indent)
         End If
         CADSTARFile.WriteLine(")")
     End Sub
@@ -522,14 +522,14 @@ Public Class CADSTARPadCodeDrill
 
 #Region "Write Functions"
     Public Sub Write(ByVal CADSTARFile As System.IO.StreamWriter, ByRef Indent As Integer)
-        IndentAscii(CADSTARFile, Indent)
+        CADSTARFunctions.IndentAscii(CADSTARFile, Indent)
         CADSTARFile.Write("(DRILL " & CInt(DrillDiameter * CADSTAR_Multiplier))
         ' CADSTARPlatedType.None writes no plating option, so the record closes on the same line.
         ' Plated and NonPlated each add one nested line before the closing parenthesis.
         If Plated <> CADSTARPlatedType.None Then
             CADSTARFile.WriteLine()
             Indent += 1
-            IndentAscii(CADSTARFile, Indent)
+            CADSTARFunctions.IndentAscii(CADSTARFile, Indent)
             Select Case Plated
                 Case CADSTARPlatedType.NonPlated
                     CADSTARFile.WriteLine("(NONPLATED)")
@@ -537,7 +537,7 @@ Public Class CADSTARPadCodeDrill
                     CADSTARFile.WriteLine("(PLATED)")
             End Select
             Indent -= 1
-            IndentAscii(CADSTARFile, Indent)
+            CADSTARFunctions.IndentAscii(CADSTARFile, Indent)
         End If
         CADSTARFile.WriteLine(")")
     End Sub
@@ -609,7 +609,7 @@ Public Class CADSTARPadCodeReAssign
 
 #Region "Write Functions"
     Public Sub Write(ByVal CADSTARFile As System.IO.StreamWriter, ByRef Indent As Integer)
-        IndentAscii(CADSTARFile, Indent)
+        CADSTARFunctions.IndentAscii(CADSTARFile, Indent)
 
         ' The layer number is appended directly after LAY, so layer 3 gives "(PADREASSIGN LAY3".
         CADSTARFile.WriteLine("(PADREASSIGN LAY" & LayerNumber)
@@ -620,7 +620,7 @@ Public Class CADSTARPadCodeReAssign
         If Pad IsNot Nothing Then Pad.Write(CADSTARFile, Indent)
         Indent -= 2
 
-        IndentAscii(CADSTARFile, Indent)
+        CADSTARFunctions.IndentAscii(CADSTARFile, Indent)
 
         CADSTARFile.WriteLine(")")
     End Sub

@@ -58,7 +58,7 @@ Public Class CADSTARTextCode
 
 #Region "Write Functions"
     Public Overrides Sub Write(ByVal CADSTARFile As System.IO.StreamWriter, ByRef Indent As Integer)
-        IndentAscii(CADSTARFile, Indent)
+        CADSTARFunctions.IndentAscii(CADSTARFile, Indent)
         ' A Nothing Name concatenates as an empty string, so it is written as a pair of empty
         ' quotes.
         CADSTARFile.WriteLine("(TEXTCODE" & " TC" & TextCodeNumber & " " & Chr(34) & Name & Chr(34) & " " & CInt(LineWidth * CADSTAR_Multiplier) & " " & CInt(Height * CADSTAR_Multiplier) & " " & CInt(Width * CADSTAR_Multiplier) & ")")
@@ -109,7 +109,7 @@ Public Class CADSTARSpacingCode
 
 #Region "Write Functions"
     Public Overrides Sub Write(ByVal CADSTARFile As System.IO.StreamWriter, ByRef Indent As Integer)
-        IndentAscii(CADSTARFile, Indent)
+        CADSTARFunctions.IndentAscii(CADSTARFile, Indent)
 
         ' Value is scaled and then rounded half to even by CInt. For example, a product of 12.5 is
         ' written as 12.

@@ -383,7 +383,7 @@ Public Class CADSTARSymbolDefinition
 
                         If UsableLayer(xOutlineArtwork.Layer) Then
                             xOutlineVertexGen = New XCAMVertexGenerator
-                            xOutlineVertexGen.Type = XCAMVertexType.External
+                            xOutlineVertexGen.Type = XCAMVertexType.AllPoints
                             xOutlineVertexes = xOutlineVertexGen.GenerateVertexes_4SidedShape(New XCAMPoint(xOutlineArtwork.X + OriginX, _
                                                                                                             xOutlineArtwork.Y + OriginY), _
                                                                                                             xOutlineArtwork.Rotation, _
@@ -400,7 +400,7 @@ Public Class CADSTARSymbolDefinition
                         xSquare = xSquareArtwork.Primitive
                         If UsableLayer(xSquareArtwork.Layer) Then
                             xSquareVertexGen = New XCAMVertexGenerator
-                            xSquareVertexGen.Type = XCAMVertexType.External
+                            xSquareVertexGen.Type = XCAMVertexType.AllPoints
                             xSquareVertexes = xSquareVertexGen.GenerateVertexes_4SidedShape(New XCAMPoint(xSquareArtwork.X + OriginX, _
                                                                                                           xSquareArtwork.Y + OriginY), _
                                                                                                           xSquareArtwork.Rotation, _
@@ -417,7 +417,7 @@ Public Class CADSTARSymbolDefinition
                         xLine = xLineArtwork.Primitive
                         If UsableLayer(xLineArtwork.Layer) Then
                             xLineVertexGen = New XCAMVertexGenerator
-                            xLineVertexGen.Type = XCAMVertexType.External
+                            xLineVertexGen.Type = XCAMVertexType.AllPoints
                             xLineVertexes = xLineVertexGen.GenerateVertexes_Line(New XCAMPoint(xLineArtwork.X + OriginX, _
                                                                                                 xLineArtwork.Y + OriginY), _
                                                                                                 New XCAMPoint(xLine.EndPointX, xLine.EndPointY), _
@@ -437,7 +437,7 @@ Public Class CADSTARSymbolDefinition
                             xPolyVertexGen = New XCAMVertexGenerator
                             ' Poly vertexes use the Center type while the other shapes use
                             ' External. Whether the poly is closed comes from the primitive.
-                            xPolyVertexGen.Type = XCAMVertexType.Center
+                            xPolyVertexGen.Type = XCAMVertexType.StartPoint_Center_Angle_EndPoint
                             xPolyVertexes = xPolyVertexGen.GenerateVertexes_Poly(New XCAMPoint(xPolyArtwork.X + OriginX, _
                                                                                                 xPolyArtwork.Y + OriginY), _
                                                                                                 xPolyArtwork.Rotation, _
@@ -534,7 +534,7 @@ Public Class CADSTARSymbolDefinition
                         AddPadToPadCode(xPad, tmpPadCodePadCircle, tmpPadCode, LayerDefinitions, Drilled)
                     ElseIf xPad.Primitive.Type = XCAMPrimitiveType.Rectangle Then
                         Dim xRect As XCAMRectangle = xPad.Primitive
-                        If xRect.CornerStyle = XCAMCornerStyle.Cut Then
+                        If xRect.CornerStyle = XCAMCornerStyle.Chamfer Then
                             'Finger Pad
                             If xRect.CornerLength = xRect.Width / 2 Then
                                 'Finger Pad
@@ -561,7 +561,7 @@ Public Class CADSTARSymbolDefinition
                         End If
                     ElseIf xPad.Primitive.Type = XCAMPrimitiveType.Square Then
                         Dim xSquare As XCAMSquare = xPad.Primitive
-                        If xSquare.CornerStyle = XCAMCornerStyle.Cut Then
+                        If xSquare.CornerStyle = XCAMCornerStyle.Chamfer Then
                             If xSquare.CornerLength = xSquare.Size / 2 Then
                                 'Diamond Pad
                                 Dim tmpPadCodePadDiamond As CADSTARPadCodePadDiamond = New CADSTARPadCodePadDiamond(Format, ReadUnits, StoreUnits, ExtractUnits)
@@ -707,7 +707,7 @@ Public Class CADSTARSymbolDefinition
     End Sub
     Public Overloads Sub Write(CADSTARFile As StreamWriter, ByRef Indent As Integer)
         'As the Symbol Definitions shouldn't have their own Indent, Write the SymDef here and start the indent in the next line
-        IndentAscii(CADSTARFile, Indent)
+        CADSTARFunctions.IndentAscii(CADSTARFile, Indent)
         ' Coordinates are scaled by CADSTAR_Multiplier and converted with CInt. CInt rounds halves
         ' to the nearest even integer, so 2.5 becomes 2.
         CADSTARFile.WriteLine("(SYMDEF L" & SymbolNumber & " " + Chr(34) & SymbolName & Chr(34) & " " + Chr(34) & Unknown + Chr(34) & " (PT " & CInt(Me.PlacementPointX * CADSTAR_Multiplier) & " " & CInt(Me.PlacementPointY * CADSTAR_Multiplier) & ")")
@@ -715,7 +715,7 @@ Public Class CADSTARSymbolDefinition
         ' closing parenthesis gives the caller back its own indent.
         Indent = Indent + 1
 
-        IndentAscii(CADSTARFile, Indent)
+        CADSTARFunctions.IndentAscii(CADSTARFile, Indent)
         ' The height is rounded to 5 decimals before scaling, which limits floating-point noise in
         ' the integer output.
         CADSTARFile.WriteLine("(SYMHEIGHT " & CInt(Math.Round(Me.SymbolHeight, 5) * CADSTAR_Multiplier) & ")")
@@ -730,7 +730,7 @@ Public Class CADSTARSymbolDefinition
         End If
 
         Indent = Indent - 1
-        IndentAscii(CADSTARFile, Indent)
+        CADSTARFunctions.IndentAscii(CADSTARFile, Indent)
         CADSTARFile.WriteLine(")")
     End Sub
     Public Sub New(ByVal Format As PCBFormat, ByVal rUnits As Units, ByVal sUnits As Units, ByVal eUnits As Units)

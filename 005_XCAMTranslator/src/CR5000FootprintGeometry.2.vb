@@ -62,7 +62,7 @@ Public Class CR5000FootprintGeometry
                 Dim cRectangle As CR5000FootprintGeometryRectangle
 
                 ' Is our rectangle actually an oblong?
-                If (xRectangle.CornerStyle = XCAMDLL.XCAMCornerStyle.Rounded) And (xRectangle.Width = (xRectangle.CornerLength * 2)) Then
+                If (xRectangle.CornerStyle = XCAMDLL.XCAMCornerStyle.Round) And (xRectangle.Width = (xRectangle.CornerLength * 2)) Then
                     ' Create the oblong
                     cOblong = New CR5000FootprintGeometryOblong(xPad.Format, xPad.ReadUnits, xPad.StoreUnits, xPad.ExtractUnits)
 
@@ -118,7 +118,7 @@ Public Class CR5000FootprintGeometry
     ''' </summary>
     Public Overloads Sub Write(ByVal CR5000File As System.IO.StreamWriter, ByRef Indent As Integer)
         ' Indent our file
-        IndentAscii(CR5000File, Indent)
+        CR5000Functions.IndentAscii(CR5000File, Indent)
 
         ' Begin our geometry
         CR5000File.WriteLine("(geometry")
@@ -135,7 +135,7 @@ Public Class CR5000FootprintGeometry
             Indent -= 2
 
             ' Indent our file
-            IndentAscii(CR5000File, Indent)
+            CR5000Functions.IndentAscii(CR5000File, Indent)
         End If
 
         ' End our geometry

@@ -32,17 +32,17 @@ Public Class CR5000FootprintGeometryCircle
     End Sub
 
     Public Overrides Sub Write(ByVal CR5000File As System.IO.StreamWriter, ByRef Indent As Integer)
-        IndentAscii(CR5000File, Indent)
+        CR5000Functions.IndentAscii(CR5000File, Indent)
         ' CInt rounds halves to even and throws OverflowException above Integer range, which means
         ' scaled inputs beyond about 21474.8.
         CR5000File.WriteLine("(circle " & CInt(Radius * CR5000_Multiplier))
         ' Without an Offset only the radius is written, with no pt line.
         If Not Offset Is Nothing Then
             Indent = Indent + 2
-            IndentAscii(CR5000File, Indent)
+            CR5000Functions.IndentAscii(CR5000File, Indent)
             CR5000File.WriteLine("(pt " & CInt(Offset.X * CR5000_Multiplier) & " " & CInt(Offset.Y * CR5000_Multiplier) & ")")
             Indent = Indent - 2
-            IndentAscii(CR5000File, Indent)
+            CR5000Functions.IndentAscii(CR5000File, Indent)
         End If
         CR5000File.WriteLine(")")
     End Sub
@@ -200,30 +200,30 @@ Public Class CR5000FootprintGeometryRectangle
     End Sub
 
     Public Overrides Sub Write(ByVal CR5000File As System.IO.StreamWriter, ByRef Indent As Integer)
-        IndentAscii(CR5000File, Indent)
+        CR5000Functions.IndentAscii(CR5000File, Indent)
         CR5000File.WriteLine("(rectangle ")
         ' Without an Offset none of the size or angle lines are written, only the opening and
         ' closing of the rectangle.
         If Not Offset Is Nothing Then
             Indent = Indent + 2
-            IndentAscii(CR5000File, Indent)
+            CR5000Functions.IndentAscii(CR5000File, Indent)
             CR5000File.WriteLine("(pt " & CInt(Offset.X * CR5000_Multiplier) & " " & CInt(Offset.Y * CR5000_Multiplier) & ")")
-            IndentAscii(CR5000File, Indent)
+            CR5000Functions.IndentAscii(CR5000File, Indent)
             CR5000File.WriteLine("(width " & CInt(Width * CR5000_Multiplier) & ")")
-            IndentAscii(CR5000File, Indent)
+            CR5000Functions.IndentAscii(CR5000File, Indent)
             CR5000File.WriteLine("(height " & CInt(Length * CR5000_Multiplier) & ")")
-            IndentAscii(CR5000File, Indent)
+            CR5000Functions.IndentAscii(CR5000File, Indent)
             ' The angle is scaled the same way as the lengths, so a rotation of 45 is written as
             ' 4500000.
             CR5000File.WriteLine("(rAngle " & CInt(rAngle * CR5000_Multiplier) & ")")
-            IndentAscii(CR5000File, Indent)
+            CR5000Functions.IndentAscii(CR5000File, Indent)
             CR5000File.WriteLine("(outlineWidth " & CInt(OutlineWidth * CR5000_Multiplier) & ")")
-            IndentAscii(CR5000File, Indent)
+            CR5000Functions.IndentAscii(CR5000File, Indent)
             CR5000File.WriteLine("(fillWidth " & CInt(FillWidth * CR5000_Multiplier) & ")")
-            IndentAscii(CR5000File, Indent)
+            CR5000Functions.IndentAscii(CR5000File, Indent)
             CR5000File.WriteLine("(fillAngle " & CInt(FillAngle * CR5000_Multiplier) & ")")
             Indent = Indent - 2
-            IndentAscii(CR5000File, Indent)
+            CR5000Functions.IndentAscii(CR5000File, Indent)
         End If
         CR5000File.WriteLine(")")
     End Sub

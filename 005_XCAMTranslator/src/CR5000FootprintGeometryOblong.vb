@@ -75,9 +75,9 @@ Public Class CR5000FootprintGeometryOblong
         P2Y = 0
 
         ' Create our two points
-        Me.Point1 = New PrilaRo.Coord(P1X, P1Y, PrilaRo.PCBFormat.Imperial, PrilaRo.Units.Inches, PrilaRo.Units.Inches, PrilaRo.Units.Inches)
+        Me.Point1 = New PrilaRo.Coord(P1X, P1Y, PrilaRo.PCBFormat.CR5000, PrilaRo.Units.Inches, PrilaRo.Units.Inches, PrilaRo.Units.Inches)
         ' Both points are created in imperial inches whatever units the source pad carries.
-        Me.Point2 = New PrilaRo.Coord(P2X, P2Y, PrilaRo.PCBFormat.Imperial, PrilaRo.Units.Inches, PrilaRo.Units.Inches, PrilaRo.Units.Inches)
+        Me.Point2 = New PrilaRo.Coord(P2X, P2Y, PrilaRo.PCBFormat.CR5000, PrilaRo.Units.Inches, PrilaRo.Units.Inches, PrilaRo.Units.Inches)
 
         ' Do we need to offset?
         If (X <> 0) Or (Y <> 0) Then
@@ -97,7 +97,7 @@ Public Class CR5000FootprintGeometryOblong
     ''' </summary>
     Public Overrides Sub Write(ByVal CR5000File As System.IO.StreamWriter, ByRef Indent As Integer)
         ' Indent our file
-        IndentAscii(CR5000File, Indent)
+        CR5000Functions.IndentAscii(CR5000File, Indent)
 
         ' Write the beginning of our oblong
         CR5000File.WriteLine("(oblong ")
@@ -106,19 +106,19 @@ Public Class CR5000FootprintGeometryOblong
         Indent += 2
 
         ' Indent our file
-        IndentAscii(CR5000File, Indent)
+        CR5000Functions.IndentAscii(CR5000File, Indent)
 
         ' Write our width
         CR5000File.WriteLine("(width " & CInt(Me.Width * CR5000_Multiplier) & ")")
 
         ' Indent our file
-        IndentAscii(CR5000File, Indent)
+        CR5000Functions.IndentAscii(CR5000File, Indent)
 
         ' Write point 1
         CR5000File.WriteLine("(PT " & CInt(Me.Point1.X * CR5000_Multiplier) & " " & CInt(Me.Point1.Y * CR5000_Multiplier) & ")")
 
         ' Indent our file
-        IndentAscii(CR5000File, Indent)
+        CR5000Functions.IndentAscii(CR5000File, Indent)
 
         ' Write point 2
         CR5000File.WriteLine("(PT " & CInt(Me.Point2.X * CR5000_Multiplier) & " " & CInt(Me.Point2.Y * CR5000_Multiplier) & ")")
@@ -127,7 +127,7 @@ Public Class CR5000FootprintGeometryOblong
         Indent -= 2
 
         ' Indent our file
-        IndentAscii(CR5000File, Indent)
+        CR5000Functions.IndentAscii(CR5000File, Indent)
 
         ' Write the end of our oblong
         CR5000File.WriteLine(")")

@@ -37,7 +37,7 @@ Public Class CR5000Layer
     End Property
 
     Public Sub Write(ByVal CR5000File As System.IO.StreamWriter, ByRef Indent As Integer)
-        IndentAscii(CR5000File, Indent)
+        CR5000Functions.IndentAscii(CR5000File, Indent)
         CR5000File.Write("(layer " & Name)
 
         ' When Type is None the line is just "(layer NAME)", with no type clause.
@@ -234,7 +234,7 @@ Public Class CR5000FootprintLayer
     End Sub
 
     Public Sub Write(ByVal CR5000File As System.IO.StreamWriter, ByRef Indent As Integer)
-        IndentAscii(CR5000File, Indent)
+        CR5000Functions.IndentAscii(CR5000File, Indent)
         CR5000File.WriteLine("(footprintLayer")
         Indent = Indent + 2
 
@@ -246,7 +246,7 @@ Public Class CR5000FootprintLayer
         End If
 
         Indent = Indent - 2
-        IndentAscii(CR5000File, Indent)
+        CR5000Functions.IndentAscii(CR5000File, Indent)
         CR5000File.WriteLine(")")
     End Sub
 

@@ -156,7 +156,7 @@ Public Class CR5000FootprintPad
                     Dim VertexGenerator As New XCAMDLL.XCAMVertexGenerator
 
                     ' Create our vertexes
-                    VertexGenerator.Type = XCAMDLL.XCAMVertexType._2D
+                    VertexGenerator.Type = XCAMDLL.XCAMVertexType.StartPoint_Center_Angle_EndPoint
                     ' Length is passed before Width, in the order the generator takes them.
                     Vertexes = VertexGenerator.GenerateVertexes_4SidedShape(New XCAMDLL.XCAMPoint(xPad.X, xPad.Y), xPad.Rotation, xRectangle.Length, xRectangle.Width, xRectangle.CornerStyle(), xRectangle.CornerLength(), xRectangle.CornerSwitch)
 
@@ -165,7 +165,7 @@ Public Class CR5000FootprintPad
                     Dim VertexGenerator As New XCAMDLL.XCAMVertexGenerator
 
                     ' Create our vertexes
-                    VertexGenerator.Type = XCAMDLL.XCAMVertexType._2D
+                    VertexGenerator.Type = XCAMDLL.XCAMVertexType.StartPoint_Center_Angle_EndPoint
                     ' A square uses Size for both sides.
                     Vertexes = VertexGenerator.GenerateVertexes_4SidedShape(New XCAMDLL.XCAMPoint(xPad.X, xPad.Y), xPad.Rotation, xSquare.Size, xSquare.Size, xSquare.CornerStyle(), xSquare.CornerLength(), xSquare.CornerSwitch)
                 Case XCAMDLL.XCAMPrimitiveType.Poly
@@ -173,7 +173,7 @@ Public Class CR5000FootprintPad
                     Dim VertexGenerator As New XCAMDLL.XCAMVertexGenerator
 
                     ' Create our vertexes
-                    VertexGenerator.Type = XCAMDLL.XCAMVertexType._2D
+                    VertexGenerator.Type = XCAMDLL.XCAMVertexType.StartPoint_Center_Angle_EndPoint
                     Vertexes = VertexGenerator.GenerateVertexes_Poly(New XCAMDLL.XCAMPoint(xPad.X, xPad.Y), xPad.Rotation, xPoly, 0, xPad.Filled)
             End Select
         End If
@@ -200,7 +200,7 @@ Public Class CR5000FootprintPad
     ''' </summary>
     Public Overloads Sub Write(ByVal CR5000File As System.IO.StreamWriter, ByRef Indent As Integer)
         ' Indent our file
-        IndentAscii(CR5000File, Indent)
+        CR5000Functions.IndentAscii(CR5000File, Indent)
 
         ' Begin our pad
         CR5000File.WriteLine("(PAD " & Me.Name)
@@ -209,25 +209,25 @@ Public Class CR5000FootprintPad
         Indent += 1
 
         ' Indent our file
-        IndentAscii(CR5000File, Indent)
+        CR5000Functions.IndentAscii(CR5000File, Indent)
 
         ' Write our cuser
         CR5000File.WriteLine(";(cuser " & Me.cUser & ")")
 
         ' Indent our file
-        IndentAscii(CR5000File, Indent)
+        CR5000Functions.IndentAscii(CR5000File, Indent)
 
         ' Write our uuser
         CR5000File.WriteLine(";(uuser " & Me.uUser & ")")
 
         ' Indent our file
-        IndentAscii(CR5000File, Indent)
+        CR5000Functions.IndentAscii(CR5000File, Indent)
 
         ' Write our ctime
         CR5000File.WriteLine(";(ctime " & Me.cTime & ")")
 
         ' Indent our file
-        IndentAscii(CR5000File, Indent)
+        CR5000Functions.IndentAscii(CR5000File, Indent)
 
         ' Write our utime
         CR5000File.WriteLine(";(uTime " & Me.uTime & ")")
@@ -236,7 +236,7 @@ Public Class CR5000FootprintPad
         Indent += 1
 
         ' Indent our file
-        IndentAscii(CR5000File, Indent)
+        CR5000Functions.IndentAscii(CR5000File, Indent)
 
         ' Write our photo
         CR5000File.Write("(photo")
@@ -249,7 +249,7 @@ Public Class CR5000FootprintPad
         CR5000File.WriteLine(")")
 
         ' Indent our file
-        IndentAscii(CR5000File, Indent)
+        CR5000Functions.IndentAscii(CR5000File, Indent)
 
         ' Write our panel use
         CR5000File.Write("(panelUse ")
@@ -266,7 +266,7 @@ Public Class CR5000FootprintPad
         Indent -= 2
 
         ' Indent our file
-        IndentAscii(CR5000File, Indent)
+        CR5000Functions.IndentAscii(CR5000File, Indent)
 
         ' Write the end of the pad
         CR5000File.WriteLine(")")

@@ -85,7 +85,7 @@ Public Class CR5000FootprintPads
     ''' </summary>
     Public Overloads Sub Write(ByVal CR5000File As System.IO.StreamWriter, ByRef Indent As Integer)
         ' Indent our file
-        IndentAscii(CR5000File, Indent)
+        CR5000Functions.IndentAscii(CR5000File, Indent)
 
         ' Begin our pads
         CR5000File.WriteLine("(pads")
@@ -104,7 +104,7 @@ Public Class CR5000FootprintPads
         Indent -= 2
 
         ' Indent our file
-        IndentAscii(CR5000File, Indent)
+        CR5000Functions.IndentAscii(CR5000File, Indent)
 
         ' End our pads
         CR5000File.WriteLine(")")

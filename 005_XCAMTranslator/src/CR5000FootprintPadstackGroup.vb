@@ -6,13 +6,13 @@ Public Class CR5000FootprintPadstackGroup
     Inherits PrilaRo.PCBAtom
 
     Public Sub Write(ByVal CR5000File As System.IO.StreamWriter, ByRef Indent As Integer)
-        IndentAscii(CR5000File, Indent)
+        CR5000Functions.IndentAscii(CR5000File, Indent)
         CR5000File.WriteLine("(padstackGroups")
         Indent = Indent + 2
-        IndentAscii(CR5000File, Indent)
+        CR5000Functions.IndentAscii(CR5000File, Indent)
         CR5000File.WriteLine("(padstackGroup default)")
         Indent = Indent - 2
-        IndentAscii(CR5000File, Indent)
+        CR5000Functions.IndentAscii(CR5000File, Indent)
         CR5000File.WriteLine(")")
     End Sub
 

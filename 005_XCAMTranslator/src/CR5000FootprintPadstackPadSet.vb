@@ -40,7 +40,7 @@ Public Class CR5000FootprintPadstackPadSet
     ''' </summary>
     Public Overloads Sub Write(ByVal CR5000File As System.IO.StreamWriter, ByRef Indent As Integer)
         ' Indent our file
-        IndentAscii(CR5000File, Indent)
+        CR5000Functions.IndentAscii(CR5000File, Indent)
 
         ' Write our padset
         CR5000File.WriteLine("(padSet (footLayer " & Me.Layer.Name & ")")
@@ -51,13 +51,13 @@ Public Class CR5000FootprintPadstackPadSet
             Indent += 2
 
             ' Indent our file
-            IndentAscii(CR5000File, Indent)
+            CR5000Functions.IndentAscii(CR5000File, Indent)
 
             ' Write our connect pad name
             CR5000File.WriteLine("(connect   (pad " & Me.PadName & "))")
 
             ' Indent our file
-            IndentAscii(CR5000File, Indent)
+            CR5000Functions.IndentAscii(CR5000File, Indent)
 
             ' Write our noconnect pad name
             CR5000File.WriteLine("(noconnect (pad " & Me.PadName & "))")
@@ -67,7 +67,7 @@ Public Class CR5000FootprintPadstackPadSet
         End If
 
         ' Indent our file
-        IndentAscii(CR5000File, Indent)
+        CR5000Functions.IndentAscii(CR5000File, Indent)
 
         ' End our padset
         CR5000File.WriteLine(")")

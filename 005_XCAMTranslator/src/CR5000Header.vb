@@ -95,17 +95,17 @@ Public Class CR5000Header
     ''' ByRef, so it must be back at its starting value on return.
     ''' </summary>
     Public Sub Write(ByVal CR5000File As System.IO.StreamWriter, ByRef Indent As Integer)
-        IndentAscii(CR5000File, Indent)
+        CR5000Functions.IndentAscii(CR5000File, Indent)
         CR5000File.WriteLine("(header")
         Indent = Indent + 2
 
-        IndentAscii(CR5000File, Indent)
+        CR5000Functions.IndentAscii(CR5000File, Indent)
         CR5000File.WriteLine("(version " & Version & ")")
 
         ' When Units is None the unit line is left out entirely. DBUNIT is the only value the
         ' Select writes.
         If Not Units = CR5000Units.None Then
-            IndentAscii(CR5000File, Indent)
+            CR5000Functions.IndentAscii(CR5000File, Indent)
             CR5000File.Write("(unit")
 
             Select Case Units
@@ -114,25 +114,25 @@ Public Class CR5000Header
             End Select
         End If
 
-        IndentAscii(CR5000File, Indent)
+        CR5000Functions.IndentAscii(CR5000File, Indent)
         CR5000File.WriteLine("(timezone " & TimeZone & ")")
 
-        IndentAscii(CR5000File, Indent)
+        CR5000Functions.IndentAscii(CR5000File, Indent)
         CR5000File.WriteLine("; (ctime " & cTime & ")")
 
-        IndentAscii(CR5000File, Indent)
+        CR5000Functions.IndentAscii(CR5000File, Indent)
         CR5000File.WriteLine("; (utime " & uTime & ")")
 
-        IndentAscii(CR5000File, Indent)
+        CR5000Functions.IndentAscii(CR5000File, Indent)
         CR5000File.WriteLine("; (cuser " & cUser & ")")
 
-        IndentAscii(CR5000File, Indent)
+        CR5000Functions.IndentAscii(CR5000File, Indent)
         ' Only uuser is quoted, because its default value contains spaces.
         CR5000File.WriteLine("; (uuser """ & uUser & """)")
 
         ' Restoring Indent keeps the caller's level unchanged for the next sibling block.
         Indent = Indent - 2
-        IndentAscii(CR5000File, Indent)
+        CR5000Functions.IndentAscii(CR5000File, Indent)
         CR5000File.WriteLine(")")
     End Sub
 

@@ -60,7 +60,7 @@ Public Class CR5000PadstackHole
     ''' </summary>
     Public Overloads Sub Write(ByVal CR5000File As System.IO.StreamWriter, ByRef Indent As Integer)
         ' Indent our file
-        IndentAscii(CR5000File, Indent)
+        CR5000Functions.IndentAscii(CR5000File, Indent)
 
         ' Begin our hole
         CR5000File.WriteLine("(hole (footlayer " & Me.Layer.Name & ")")
@@ -75,7 +75,7 @@ Public Class CR5000PadstackHole
         Indent -= 2
 
         ' Indent our file
-        IndentAscii(CR5000File, Indent)
+        CR5000Functions.IndentAscii(CR5000File, Indent)
 
         ' End our hole
         CR5000File.WriteLine(")")

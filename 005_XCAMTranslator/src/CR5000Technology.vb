@@ -43,7 +43,7 @@ Public Class CR5000Technology
     End Sub
 
     Public Sub Write(ByVal CR5000File As System.IO.StreamWriter, ByRef Indent As Integer)
-        IndentAscii(CR5000File, Indent)
+        CR5000Functions.IndentAscii(CR5000File, Indent)
         CR5000File.WriteLine("(technology " & Name)
         Indent = Indent + 2
 
@@ -54,7 +54,7 @@ Public Class CR5000Technology
         End If
 
         Indent = Indent - 2
-        IndentAscii(CR5000File, Indent)
+        CR5000Functions.IndentAscii(CR5000File, Indent)
         CR5000File.WriteLine(")")
     End Sub
 

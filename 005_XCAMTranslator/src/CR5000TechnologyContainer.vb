@@ -60,7 +60,7 @@ Public Class CR5000TechnologyContainer
     End Sub
 
     Public Sub Write(ByVal CR5000File As System.IO.StreamWriter, ByRef Indent As Integer)
-        IndentAscii(CR5000File, Indent)
+        CR5000Functions.IndentAscii(CR5000File, Indent)
         CR5000File.WriteLine("(technologyContainer")
         Indent = Indent + 2
 
@@ -72,7 +72,7 @@ Public Class CR5000TechnologyContainer
         End If
 
         Indent = Indent - 2
-        IndentAscii(CR5000File, Indent)
+        CR5000Functions.IndentAscii(CR5000File, Indent)
         CR5000File.WriteLine(")")
     End Sub
 

@@ -13,7 +13,7 @@ Public Class CR5000Translator : Inherits Translator
 
         ' Geometry is converted to millimetres first, matching the MM units assigned to every
         ' library built below.
-        xXCAM.ChangeUnits(PrilaRo.UnitType.eBoardPCB, PrilaRo.Units.MM, RecursionType.None)
+        xXCAM.ChangeUnits(PrilaRo.UnitType.Extract, PrilaRo.Units.Millimeters, RecursionType.NoRecurse)
         If xXCAM IsNot Nothing Then
             DisplayStatus_TS(TranslationStatus.ReadingInput)
 
@@ -25,9 +25,9 @@ Public Class CR5000Translator : Inherits Translator
                     If crOutputConfig.LibraryGenerate Then
                         Dim CR5000Library As CR5000Library = New CR5000Library(crOutputConfig)
 
-                        CR5000Library.ReadUnits = PrilaRo.Units.MM
-                        CR5000Library.StoreUnits = PrilaRo.Units.MM
-                        CR5000Library.ExtractUnits = PrilaRo.Units.MM
+                        CR5000Library.ReadUnits = PrilaRo.Units.Millimeters
+                        CR5000Library.StoreUnits = PrilaRo.Units.Millimeters
+                        CR5000Library.ExtractUnits = PrilaRo.Units.Millimeters
                         CR5000Library.LibraryName = Library.Name
 
                         ' Import copies the whole library, so all of its land patterns end up in
@@ -49,9 +49,9 @@ Public Class CR5000Translator : Inherits Translator
 
                             CR5000Library = New CR5000Library(crOutputConfig)
 
-                            CR5000Library.ReadUnits = PrilaRo.Units.MM
-                            CR5000Library.StoreUnits = PrilaRo.Units.MM
-                            CR5000Library.ExtractUnits = PrilaRo.Units.MM
+                            CR5000Library.ReadUnits = PrilaRo.Units.Millimeters
+                            CR5000Library.StoreUnits = PrilaRo.Units.Millimeters
+                            CR5000Library.ExtractUnits = PrilaRo.Units.Millimeters
 
                             ' Each output library is named after its land pattern, so duplicate
                             ' land pattern names give duplicate library names.
@@ -75,9 +75,9 @@ Public Class CR5000Translator : Inherits Translator
                 For Each LandPattern As XCAMLandPattern In xXCAM.LandPatterns
                     CR5000LibraryLP = New CR5000Library(crOutputConfig)
 
-                    CR5000LibraryLP.ReadUnits = PrilaRo.Units.MM
-                    CR5000LibraryLP.StoreUnits = PrilaRo.Units.MM
-                    CR5000LibraryLP.ExtractUnits = PrilaRo.Units.MM
+                    CR5000LibraryLP.ReadUnits = PrilaRo.Units.Millimeters
+                    CR5000LibraryLP.StoreUnits = PrilaRo.Units.Millimeters
+                    CR5000LibraryLP.ExtractUnits = PrilaRo.Units.Millimeters
 
 
                     CR5000LibraryLP.LibraryName = LandPattern.Name

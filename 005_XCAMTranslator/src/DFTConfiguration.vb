@@ -538,7 +538,7 @@ Public Class PadsDFTConfiguration
                     ' Only METRIC is recognised. Any other value leaves Units unchanged, which is
                     ' its default enum value unless it was set before.
                     If Str = "METRIC" Then
-                        Me.Units = PrilaRo.Units.MILLIMETER
+                        Me.Units = PrilaRo.Units.Millimeters
                     End If
                     ' This branch consumes a single line, so it advances MyLine itself.
                     MyLine = Parser.ReadLine()
@@ -576,7 +576,7 @@ Public Class PadsDFTConfiguration
         StreamWrite.WriteLine("DFT_CONFIGURATION PARENT")
         StreamWrite.WriteLine("{")
         StreamWrite.Write("UNITS ")
-        If Me.Units = PrilaRo.Units.MILLIMETER Then
+        If Me.Units = PrilaRo.Units.Millimeters Then
             StreamWrite.WriteLine("METRIC")
         End If
         ' A block that is Nothing, for example because it was absent when read, is left out

@@ -176,7 +176,7 @@ Public Class EagleLibrary
 		Me.Add(New EagleScriptComment(" PCB Matrix"))
 		Me.Add(New EagleScriptSetWireBend(2))
 		' The inch grid matches the inch units passed to the base class in the constructor.
-		Me.Add(New EagleScriptGrid(PrilaRo.Units.inch))
+		Me.Add(New EagleScriptGrid(PrilaRo.Units.Inches))
 		Me.Add(New EagleScriptSetColorLayer(EagleLayer.tStop, EagleColor.Cyan))
 		Me.Add(New EagleScriptSetColorLayer(EagleLayer.tCream, EagleColor.LCyan))
 		Me.Add(New EagleScriptSetColorLayer(EagleLayer.tKeepout, EagleColor.LMagenta))
@@ -243,10 +243,10 @@ Public Class EagleLibrary
 			tmpPadstack = xPin.Padstack
 			tmpCopper = tmpPadstack.FindPad("TOP")
 			If Not tmpCopper Is Nothing Then
-				tmpMountedSide = PrilaRo.Side.Primary
+				tmpMountedSide = PrilaRo.Side.Top
 			Else
 				tmpCopper = tmpPadstack.FindPad("BOTTOM")
-				If Not tmpCopper Is Nothing Then tmpMountedSide = PrilaRo.Side.Secondary
+				If Not tmpCopper Is Nothing Then tmpMountedSide = PrilaRo.Side.Bottom
 			End If
 		End If
 		Return tmpMountedSide
@@ -263,7 +263,7 @@ Public Class EagleLibrary
 		tmpHole = xPin.FindFirstHole()
 
 		If Not tmpHole Is Nothing Then	' a hole is found: through-hole or unmounted hole
-			If xPin.PinType = XCAMDLL.XCAMPinType.Hole Then ' unmounted hole
+			If xPin.PinType = XCAMDLL.XCAMPinType.Mechanical Then ' unmounted hole
 				tmpPadType = EaglePadType.Hole
 			Else  ' through-hole
 				tmpPadType = EaglePadType.ThroughHole
@@ -338,7 +338,7 @@ Public Class EagleLibrary
 					Roundness = 0
 					' A square with R corners on all four switches counts as fully round (100),
 					' whatever its corner length.
-					If (tmpSquare.CornerStyle = XCAMDLL.XCAMCornerStyle.R And tmpSquare.CornerSwitch(0) And tmpSquare.CornerSwitch(1) And tmpSquare.CornerSwitch(2) And tmpSquare.CornerSwitch(3)) Then
+					If (tmpSquare.CornerStyle = XCAMDLL.XCAMCornerStyle.Round And tmpSquare.CornerSwitch(0) And tmpSquare.CornerSwitch(1) And tmpSquare.CornerSwitch(2) And tmpSquare.CornerSwitch(3)) Then
 						Roundness = 100
 					End If
 				Case XCAMDLL.XCAMPrimitiveType.Rectangle
@@ -346,7 +346,7 @@ Public Class EagleLibrary
 					Length = tmpRectangle.Length
 					Width = tmpRectangle.Width
 					Roundness = 0
-					If (tmpRectangle.CornerStyle = XCAMDLL.XCAMCornerStyle.R) And (tmpRectangle.CornerSwitch(0)) And (tmpRectangle.CornerSwitch(1)) And (tmpRectangle.CornerSwitch(2)) And (tmpRectangle.CornerSwitch(3)) Then
+					If (tmpRectangle.CornerStyle = XCAMDLL.XCAMCornerStyle.Round) And (tmpRectangle.CornerSwitch(0)) And (tmpRectangle.CornerSwitch(1)) And (tmpRectangle.CornerSwitch(2)) And (tmpRectangle.CornerSwitch(3)) Then
 						' Roundness is the corner length as a percentage of half the width. A
 						' rectangle 0.04 wide with corner length 0.01 gives 0.01 / 0.02 * 100 =
 						' 50. It stays 0 unless the corner style is R and all four corner switches
@@ -367,7 +367,7 @@ Public Class EagleLibrary
 		Shape = Nothing
 
 		' determine the pad shape
-		If MountedSide = PrilaRo.Side.Secondary Then
+		If MountedSide = PrilaRo.Side.Bottom Then
 			tmpCopper = xPadstack.FindPad("BOTTOM")
 			If Not tmpCopper Is Nothing Then
 				DetermineShape(tmpCopper, Shape)
@@ -417,7 +417,7 @@ Public Class EagleLibrary
 						If tmpLayer = EagleLayer.tStop Or tmpLayer = EagleLayer.bStop Then CustomSoldermask = True
 
 						tmpVG = New XCAMDLL.XCAMVertexGenerator()
-						tmpVG.Type = XCAMDLL.XCAMVertexType.FCVertex
+						tmpVG.Type = XCAMDLL.XCAMVertexType.StartPoint_Angle_EndPoint
 						tmpVertices = tmpVG.GenerateVertexes_4SidedShape(New XCAMDLL.XCAMPoint(xPin.X + tmpRectangleArtwork.X, xPin.Y + tmpRectangleArtwork.Y), tmpRectangleArtwork.Rotation, tmpRectangle.Length, tmpRectangle.Width, tmpRectangle.CornerStyle, tmpRectangle.CornerLength, tmpRectangle.CornerSwitch)
 						' The last vertex is overwritten with the first so the outline closes
 						' exactly. This assumes the generator returned at least one vertex.
@@ -436,7 +436,7 @@ Public Class EagleLibrary
 						If tmpLayer = EagleLayer.tStop Or tmpLayer = EagleLayer.bStop Then CustomSoldermask = True
 
 						tmpVG = New XCAMDLL.XCAMVertexGenerator()
-						tmpVG.Type = XCAMDLL.XCAMVertexType.FCVertex
+						tmpVG.Type = XCAMDLL.XCAMVertexType.StartPoint_Angle_EndPoint
 						tmpVertices = tmpVG.GenerateVertexes_4SidedShape(New XCAMDLL.XCAMPoint(xPin.X + tmpSquareArtwork.X, xPin.Y + tmpSquareArtwork.Y), tmpSquareArtwork.Rotation, tmpSquare.Size, tmpSquare.Size, tmpSquare.CornerStyle, tmpSquare.CornerLength, tmpSquare.CornerSwitch)
 						tmpVertices(tmpVertices.Count - 1).X = tmpVertices(0).X
 						tmpVertices(tmpVertices.Count - 1).Y = tmpVertices(0).Y
@@ -453,7 +453,7 @@ Public Class EagleLibrary
 						If tmpLayer = EagleLayer.tStop Or tmpLayer = EagleLayer.bStop Then CustomSoldermask = True
 
 						tmpVG = New XCAMDLL.XCAMVertexGenerator()
-						tmpVG.Type = XCAMDLL.XCAMVertexType.FCVertex
+						tmpVG.Type = XCAMDLL.XCAMVertexType.StartPoint_Angle_EndPoint
 						tmpVertices = tmpVG.GenerateVertexes_Poly(New XCAMDLL.XCAMPoint(xPin.X + tmpPolyArtwork.X, xPin.Y + tmpPolyArtwork.Y), tmpPolyArtwork.Rotation, tmpPoly, tmpPolyArtwork.LineWidth, tmpPolyArtwork.Filled)
 						' Open polys keep their generated end point, so they are not closed.
 						If tmpPoly.Closed Then
@@ -511,7 +511,7 @@ Public Class EagleLibrary
 				tmpPrimitive = New XCAMDLL.XCAMRectangle(xPin.Format, xPin.ReadUnits, xPin.StoreUnits, xPin.ExtractUnits, tmpOriginalPrimitive.Length, tmpOriginalPrimitive.Width, tmpOriginalPrimitive.CornerStyle, tmpOriginalPrimitive.CornerLength, tmpOriginalPrimitive.CornerSwitch(0), tmpOriginalPrimitive.CornerSwitch(1), tmpOriginalPrimitive.CornerSwitch(2), tmpOriginalPrimitive.CornerSwitch(3), True, True, True, True)
 
 				tmpVG = New XCAMDLL.XCAMVertexGenerator()
-				tmpVG.Type = XCAMDLL.XCAMVertexType.FCVertex
+				tmpVG.Type = XCAMDLL.XCAMVertexType.StartPoint_Angle_EndPoint
 				tmpVertices = tmpVG.GenerateVertexes_4SidedShape(New XCAMDLL.XCAMPoint(xPin.X + tmpArtwork.X, xPin.Y + tmpArtwork.Y), tmpRotation, tmpPrimitive.Length, tmpPrimitive.Width, tmpPrimitive.CornerStyle, tmpPrimitive.CornerLength, tmpPrimitive.CornerSwitch)
 
 			Case XCAMDLL.XCAMPrimitiveType.Square
@@ -523,7 +523,7 @@ Public Class EagleLibrary
 				tmpPrimitive = New XCAMDLL.XCAMRectangle(xPin.Format, xPin.ReadUnits, xPin.StoreUnits, xPin.ExtractUnits, tmpOriginalPrimitive.Size, tmpOriginalPrimitive.Size, tmpOriginalPrimitive.CornerStyle, tmpOriginalPrimitive.CornerLength, tmpOriginalPrimitive.CornerSwitch(0), tmpOriginalPrimitive.CornerSwitch(1), tmpOriginalPrimitive.CornerSwitch(2), tmpOriginalPrimitive.CornerSwitch(3), True, True, True, True)
 
 				tmpVG = New XCAMDLL.XCAMVertexGenerator()
-				tmpVG.Type = XCAMDLL.XCAMVertexType.FCVertex
+				tmpVG.Type = XCAMDLL.XCAMVertexType.StartPoint_Angle_EndPoint
 				tmpVertices = tmpVG.GenerateVertexes_4SidedShape(New XCAMDLL.XCAMPoint(xPin.X + tmpArtwork.X, xPin.Y + tmpArtwork.Y), tmpRotation, tmpPrimitive.Length, tmpPrimitive.Width, tmpPrimitive.CornerStyle, tmpPrimitive.CornerLength, tmpPrimitive.CornerSwitch)
 
 			Case Else
@@ -624,7 +624,7 @@ Public Class EagleLibrary
 
 							' The pad is placed on the layer of its mounted side. Selecting that
 							' layer first keeps CurrentLayer in step with the emitted pad.
-							If tmpMountedSide = PrilaRo.Side.Secondary Then
+							If tmpMountedSide = PrilaRo.Side.Bottom Then
 								CheckCurrentLayer(CurrentLayer, EagleLayer.Bottom)
 							Else
 								CheckCurrentLayer(CurrentLayer, EagleLayer.Top)
@@ -722,7 +722,7 @@ Public Class EagleLibrary
 								tmpLayer = Map_EagleLayer(tmpLineArtwork.Layer)
 								Call CheckCurrentLayer(CurrentLayer, tmpLayer)
 								tmpVG = New XCAMDLL.XCAMVertexGenerator()
-								tmpVG.Type = XCAMDLL.XCAMVertexType.FCVertex
+								tmpVG.Type = XCAMDLL.XCAMVertexType.StartPoint_Angle_EndPoint
 								tmpVertices = tmpVG.GenerateVertexes_Line(New XCAMDLL.XCAMPoint(tmpLineArtwork.X, tmpLineArtwork.Y), New XCAMDLL.XCAMPoint(tmpLine.EndPointX, tmpLine.EndPointY), tmpLineArtwork.Rotation)
 								tmpPolygon = New EagleScriptPolygon(tmpLayer, tmpVertices, tmpLineArtwork.LineWidth, False)
 								Me.Add(tmpPolygon)
@@ -734,7 +734,7 @@ Public Class EagleLibrary
 								tmpLayer = Map_EagleLayer(tmpPolyArtwork.Layer)
 								Call CheckCurrentLayer(CurrentLayer, tmpLayer)
 								tmpVG = New XCAMDLL.XCAMVertexGenerator()
-								tmpVG.Type = XCAMDLL.XCAMVertexType.FCVertex
+								tmpVG.Type = XCAMDLL.XCAMVertexType.StartPoint_Angle_EndPoint
 								tmpVertices = tmpVG.GenerateVertexes_Poly(New XCAMDLL.XCAMPoint(tmpPolyArtwork.X, tmpPolyArtwork.Y), tmpPolyArtwork.Rotation, tmpPoly, tmpPolyArtwork.LineWidth, tmpPolyArtwork.Filled)
 								If tmpPoly.Closed Then
 									tmpVertices(tmpVertices.Count - 1).X = tmpVertices(0).X
@@ -750,7 +750,7 @@ Public Class EagleLibrary
 								tmpLayer = Map_EagleLayer(tmpRectangleArtwork.Layer)
 								Call CheckCurrentLayer(CurrentLayer, tmpLayer)
 								tmpVG = New XCAMDLL.XCAMVertexGenerator()
-								tmpVG.Type = XCAMDLL.XCAMVertexType.FCVertex
+								tmpVG.Type = XCAMDLL.XCAMVertexType.StartPoint_Angle_EndPoint
 								tmpVertices = tmpVG.GenerateVertexes_4SidedShape(New XCAMDLL.XCAMPoint(tmpRectangleArtwork.X, tmpRectangleArtwork.Y), tmpRectangleArtwork.Rotation, tmpRectangle.Length, tmpRectangle.Width, tmpRectangle.CornerStyle, tmpRectangle.CornerLength, tmpRectangle.CornerSwitch)
 								tmpVertices(tmpVertices.Count - 1).X = tmpVertices(0).X
 								tmpVertices(tmpVertices.Count - 1).Y = tmpVertices(0).Y
@@ -764,7 +764,7 @@ Public Class EagleLibrary
 								tmpLayer = Map_EagleLayer(tmpSquareArtwork.Layer)
 								Call CheckCurrentLayer(CurrentLayer, tmpLayer)
 								tmpVG = New XCAMDLL.XCAMVertexGenerator()
-								tmpVG.Type = XCAMDLL.XCAMVertexType.FCVertex
+								tmpVG.Type = XCAMDLL.XCAMVertexType.StartPoint_Angle_EndPoint
 								tmpVertices = tmpVG.GenerateVertexes_4SidedShape(New XCAMDLL.XCAMPoint(tmpSquareArtwork.X, tmpSquareArtwork.Y), tmpSquareArtwork.Rotation, tmpSquare.Size, tmpSquare.Size, tmpSquare.CornerStyle, tmpSquare.CornerLength, tmpSquare.CornerSwitch)
 								tmpVertices(tmpVertices.Count - 1).X = tmpVertices(0).X
 								tmpVertices(tmpVertices.Count - 1).Y = tmpVertices(0).Y
@@ -786,11 +786,11 @@ Public Class EagleLibrary
 								' In Eagle, ">NAME" and ">VALUE" are placeholders replaced by the
 								' part's name and value. Sources not listed here leave Text unset.
 								Select Case tmpText.Source
-									Case XCAMDLL.XCAMTextSource.Fixed
+									Case XCAMDLL.XCAMTextSource.RefDes
 										tmpScriptText.Text = ">NAME"
-									Case XCAMDLL.XCAMTextSource.ATTRIBUTE
+									Case XCAMDLL.XCAMTextSource.PartType
 										tmpScriptText.Text = ">VALUE"
-									Case XCAMDLL.XCAMTextSource.String
+									Case XCAMDLL.XCAMTextSource.Value
 										tmpScriptText.Text = tmpText.Value
 								End Select
 								Me.Add(tmpScriptText)
@@ -884,7 +884,7 @@ Public Class EagleLibrary
 	''' afterwards does not affect it.
 	''' </summary>
 	Public Sub New(ByVal ConfigFormat As ConfigDLL.EagleOutputConfig)
-		MyBase.New(PrilaRo.PCBFormat.Eagle, PrilaRo.Units.inch, PrilaRo.Units.inch, PrilaRo.Units.inch)
+		MyBase.New(PrilaRo.PCBFormat.Eagle, PrilaRo.Units.Inches, PrilaRo.Units.Inches, PrilaRo.Units.Inches)
 
 		Call ImportHeader()
 		Me.Config = ConfigFormat

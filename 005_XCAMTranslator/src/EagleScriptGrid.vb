@@ -25,9 +25,9 @@ Public Class EagleScriptGrid
         ScriptStream.Write("Grid ")
         ' A Units value other than mm or inch matches no case and produces "Grid ;".
         Select Case Units
-            Case PrilaRo.Units.mm
+            Case PrilaRo.Units.Millimeters
                 ScriptStream.Write("mm")
-            Case PrilaRo.Units.inch
+            Case PrilaRo.Units.Inches
                 ScriptStream.Write("inch")
         End Select
         Me.TerminateScriptLine(ScriptStream)

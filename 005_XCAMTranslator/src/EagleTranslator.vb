@@ -6,7 +6,7 @@ Public Class EagleTranslator
 #Region "Divers"
     Public Sub Translate_XCAM_To_Eagle(ByVal xXCAM As XCAMDLL.XCAM, ByRef Eagle As List(Of EagleLibrary), ByVal eOutputConfig As ConfigDLL.EagleOutputConfig)
         If xXCAM IsNot Nothing Then
-            DisplayStatus_TS(PrilaRo.TranslationStatus.BEGIN_LIBRARY_CONVERSION)
+            DisplayStatus_TS(PrilaRo.TranslationStatus.TranslatingData)
             ' Only libraries depend on LibraryGenerate. Land patterns below are converted
             ' regardless of that flag.
             If xXCAM.Libraries IsNot Nothing AndAlso eOutputConfig.LibraryGenerate Then
@@ -41,7 +41,7 @@ Public Class EagleTranslator
     Public Sub Translate_XCAM_To_Eagle(ByVal xLibrary As XCAMDLL.XCAMLibrary, ByRef Eagle As List(Of EagleLibrary), ByVal eOutputConfig As ConfigDLL.EagleOutputConfig)
         Dim eaglibrary As EagleLibrary
         If xLibrary IsNot Nothing Then
-            DisplayStatus_TS(PrilaRo.TranslationStatus.BEGIN_LIBRARY_CONVERSION)
+            DisplayStatus_TS(PrilaRo.TranslationStatus.TranslatingData)
             If eOutputConfig.LibraryGenerate Then
                 eaglibrary = New EagleLibrary(eOutputConfig)
                 eaglibrary.LibraryName = xLibrary.Name
@@ -60,7 +60,7 @@ Public Class EagleTranslator
 
     Public Sub Translate_Eagle_To_File(ByVal Eagle As List(Of EagleLibrary))
         If Eagle IsNot Nothing Then
-            DisplayStatus_TS(PrilaRo.TranslationStatus.BEGIN_FILE_GENERATION)
+            DisplayStatus_TS(PrilaRo.TranslationStatus.WritingOutput)
             For Each library As EagleLibrary In Eagle
                 If Directory.Exists(library.Config.LibraryDirectory) = False Then
                     Directory.CreateDirectory(library.Config.LibraryDirectory)

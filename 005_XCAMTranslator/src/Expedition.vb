@@ -236,7 +236,7 @@ Public Class ExpeditionTranslator
         If xXCAM Is Nothing Then
             Return
         End If
-        DisplayStatus_TS(TranslationStatus.Translating)
+        DisplayStatus_TS(TranslationStatus.TranslatingData)
         WizardVersion = xXCAM.GetWizardVersion
         If xXCAM.Libraries IsNot Nothing Then
             For Each Library In xXCAM.Libraries
@@ -285,7 +285,7 @@ Public Class ExpeditionTranslator
         If xLibrary Is Nothing Then
             Return
         End If
-        DisplayStatus_TS(TranslationStatus.Translating)
+        DisplayStatus_TS(TranslationStatus.TranslatingData)
         Dim ExpeditionLib As New ExpeditionLibrary(crOutputConfig)
 
         ExpeditionLib.LibraryName = xLibrary.Name
@@ -304,7 +304,7 @@ Public Class ExpeditionTranslator
         If (Expedition Is Nothing) Then
             Return
         End If
-        DisplayStatus_TS(TranslationStatus.Writing)
+        DisplayStatus_TS(TranslationStatus.WritingOutput)
 
         For Each Library In Expedition
             If (Not IO.Directory.Exists(Library.Config.LibraryDirectory)) Then

@@ -192,7 +192,7 @@ Public Class ExpeditionCell
                     ' whatever its PinType is.
                     If Pin.Padstack.Hole IsNot Nothing Then
                         THPins += 1
-                    ElseIf Pin.Padstack.PinType = XCAMPinType.Virtual Then
+                    ElseIf Pin.Padstack.PinType = XCAMPinType.Fiducial Then
                         VirtualPins += 1
                     Else
                         SMTPins += 1
@@ -788,7 +788,7 @@ Public Class ExpeditionCell
 
                         ' Only SMD and through-hole pins become cell pins and virtual pins become
                         ' fiducials. Other non-None types reach here but add nothing.
-                        If (xMPin.Padstack.PinType = XCAMPinType.Smd) Or (xMPin.Padstack.PinType = XCAMPinType.Tht) Then
+                        If (xMPin.Padstack.PinType = XCAMPinType.Electrical) Or (xMPin.Padstack.PinType = XCAMPinType.Electrical) Then
 
                             'Pins
                             MPin = New ExpeditionPin(Format, ReadUnits, StoreUnits, ExtractUnits)
@@ -796,7 +796,7 @@ Public Class ExpeditionCell
                             MPin.Import(xMPin, ePadstacks)
 
                             Add(MPin)
-                        ElseIf xMPin.Padstack.PinType = XCAMPinType.Virtual Then
+                        ElseIf xMPin.Padstack.PinType = XCAMPinType.Fiducial Then
                             MVirtualPin = New ExpeditionFiducial(Format, ReadUnits, StoreUnits, ExtractUnits)
                             MVirtualPin.Import(xMPin, ePadstacks)
                             Add(MVirtualPin)
@@ -991,7 +991,7 @@ Public Class ExpeditionCell
                             eAText.TextType = ExpeditionTextType.RefDes
 
                             eDisplayAttributes.TextLayer = MapXCAMTextLayer(xTextA.Layer)
-                        ElseIf (xText.Source = XCAMTextSource.PartNumber) Then
+                        ElseIf (xText.Source = XCAMTextSource.PartType) Then
                             eAText.Name = ""
                             eAText.TextType = ExpeditionTextType.PartNumber
 
@@ -1029,7 +1029,7 @@ Public Class ExpeditionCell
                             eMSP.Width = xCircleA.LineWidth
                             ' The centre Coord is built with Enterprise format and mil units
                             ' fixed, not with this cell's Format and units.
-                            eMSP.XY = New Coord(xCircleA.X, xCircleA.Y, PrilaRo.PCBFormat.Enterprise, PrilaRo.Units.E_MIL, PrilaRo.Units.E_MIL, PrilaRo.Units.E_MIL)
+                            eMSP.XY = New Coord(xCircleA.X, xCircleA.Y, PrilaRo.PCBFormat.Expedition, PrilaRo.Units.Mils, PrilaRo.Units.Mils, PrilaRo.Units.Mils)
                             ' The radius is half the diameter; for example, diameter 40 gives
                             ' radius 20.
                             eMSP.Radius = xCircle.Diameter / 2.0
@@ -1041,7 +1041,7 @@ Public Class ExpeditionCell
                             eMAO = New ExpeditionAssemblyOutline(Format, ReadUnits, StoreUnits, ExtractUnits)
                             eMAP = New ExpeditionCirclePath(Format, ReadUnits, StoreUnits, ExtractUnits)
                             eMAP.Width = xCircleA.LineWidth
-                            eMAP.XY = New Coord(xCircleA.X, xCircleA.Y, PrilaRo.PCBFormat.Enterprise, PrilaRo.Units.E_MIL, PrilaRo.Units.E_MIL, PrilaRo.Units.E_MIL)
+                            eMAP.XY = New Coord(xCircleA.X, xCircleA.Y, PrilaRo.PCBFormat.Expedition, PrilaRo.Units.Mils, PrilaRo.Units.Mils, PrilaRo.Units.Mils)
                             eMAP.Radius = xCircle.Diameter / 2.0
                             eMAP.StartAngle = xCircle.StartAngle
                             eMAP.SweepAngle = xCircle.SweepAngle
@@ -1325,7 +1325,7 @@ Public Class ExpeditionCell
     ''' <summary>
     ''' Every child object in this cell is created with the same Format and units passed here.
     ''' </summary>
-    Public Overloads Sub New(ByVal Format As PCBFormat, ByVal rUnits As Units, ByVal sUnits As Units, ByVal eUnits As Units)
+    Public Sub New(ByVal Format As PCBFormat, ByVal rUnits As Units, ByVal sUnits As Units, ByVal eUnits As Units)
         MyBase.New(Format, rUnits, sUnits, eUnits)
     End Sub
 

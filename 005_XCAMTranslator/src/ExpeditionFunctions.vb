@@ -2,9 +2,9 @@ Option Compare Text
 Option Explicit On
 Option Strict On
 
-Imports XCAMTranslator.PrilaRo
-Imports XCAMTranslator.XCAMDLL
-Imports Geometry.Geometry
+Imports PrilaRo
+Imports XCAMDLL
+Imports Geometry
 
 ''' <summary>
 ''' Shared helpers for writing the library files. The module uses Option Compare Text, so every
@@ -159,29 +159,43 @@ Public Module ExpeditionFunctions
 	End Sub
 
 	''' <summary>
+	''' Sets Extents to the box round the coordinates, in the layout of XCAM.ExpandExtents: X the
+	''' left edge, Y the top edge, Height running down from Y.
+	''' </summary>
+	Public Sub UpdateExtents(ByRef Extents As RectangleF, ByVal Coords As List(Of ExpeditionCoord))
+		Dim Left As Double = Coords(0).X, Right As Double = Coords(0).X
+		Dim Top As Double = Coords(0).Y, Bottom As Double = Coords(0).Y
+		For Each Coord As ExpeditionCoord In Coords
+			Left = Math.Min(Left, Coord.X) : Right = Math.Max(Right, Coord.X)
+			Top = Math.Max(Top, Coord.Y) : Bottom = Math.Min(Bottom, Coord.Y)
+		Next
+		Extents = New RectangleF(CSng(Left), CSng(Top), CSng(Right - Left), CSng(Top - Bottom))
+	End Sub
+
+	''' <summary>
 	''' Rounds to a number of decimals chosen by unit: five for inches and millimetres, two for all
 	''' others. Example: 1.2345678 becomes 1.23457 in inches but 1.23 in thou. Math.Round rounds
 	''' midpoints to even by default.
 	''' </summary>
-	Public Function RoundValue(ByVal Value As Double, ByVal tUnits As XCAMTranslator.PrilaRo.Units) As Double
+	Public Function RoundValue(ByVal Value As Double, ByVal tUnits As PrilaRo.Units) As Double
 
 		Dim Precision As Integer
 
 		Select Case tUnits
 
-			Case Units.THOU
+			Case Units.Mils
 				Precision = 2
 
 			Case Units.INCHES
 				Precision = 5
 
-			Case Units.UMETERS
+			Case Units.Microns
 				Precision = 2
 
 			Case Units.METERS
 				Precision = 2
 
-			Case Units.MILLIMETER
+			Case Units.Millimeters
 				Precision = 5
 
 			Case Else
@@ -231,18 +245,18 @@ Public Module ExpeditionFunctions
 		' Append units suffix
 		Select Case DocUnits
 			' Millimetres get no suffix, and neither does any unit not listed here.
-			Case Units.MILLIMETER
+			Case Units.Millimeters
 
 			Case Units.INCHES
 				HKPFilename &= "_in"
 
-			Case Units.UMETERS
+			Case Units.Microns
 				HKPFilename &= "_um"
 
 			Case Units.METERS
 				HKPFilename &= "_um"
 
-			Case Units.THOU
+			Case Units.Mils
 				HKPFilename &= "_th"
 		End Select
 
@@ -367,16 +381,16 @@ Public Module ExpeditionFunctions
 		File.Write(".UNITS ")
 
 		Select Case FileUnits
-			Case Units.MILLIMETER
+			Case Units.Millimeters
 				File.WriteLine("MM")
 
-			Case Units.UMETERS
+			Case Units.Microns
 				File.WriteLine("UM")
 
 			Case Units.INCHES
 				File.WriteLine("IN")
 
-			Case Units.THOU
+			Case Units.Mils
 				File.WriteLine("TH")
 
 			Case Else
@@ -395,7 +409,7 @@ Public Module ExpeditionFunctions
 	''' and the vertex itself is added next. Example: a clockwise arc of diameter 2.0 gives Radius
 	''' -1.0 on the start point.
 	''' </summary>
-	Public Sub GenerateVertexes(ByVal xVertexes As List(Of XCAMVertex), ByRef eVertexes As List(Of ExpeditionCoord), ByVal Format As XCAMTranslator.PrilaRo.PCBFormat, ByVal ReadUnits As XCAMTranslator.PrilaRo.Units, ByVal StoreUnits As XCAMTranslator.PrilaRo.Units, ByVal ExtractUnits As XCAMTranslator.PrilaRo.Units)
+	Public Sub GenerateVertexes(ByVal xVertexes As List(Of XCAMVertex), ByRef eVertexes As List(Of ExpeditionCoord), ByVal Format As PrilaRo.PCBFormat, ByVal ReadUnits As PrilaRo.Units, ByVal StoreUnits As PrilaRo.Units, ByVal ExtractUnits As PrilaRo.Units)
 
 		Dim SweepAngleDirection As Integer
 		Dim Vertex As XCAMVertex

@@ -1,7 +1,7 @@
 Option Explicit On
 Option Strict On
 
-Imports XCAMTranslator.PrilaRo
+Imports PrilaRo
 
 ''' <summary>
 ''' A drill hole for a padstack, holding its name, shape, tolerances and plating options, and
@@ -160,7 +160,7 @@ Public Class ExpeditionHole
 	''' </summary>
 	Public Sub Write(ByVal PadstackFile As IO.StreamWriter, ByRef Indent As Integer)
 
-		IndentAscii(PadstackFile, Indent)
+		ExpeditionFunctions.IndentAscii(PadstackFile, Indent)
 		PadstackFile.WriteLine(".HOLE """ & Name & """")
 		Indent += 1
 
@@ -169,18 +169,18 @@ Public Class ExpeditionHole
 		End If
 
 		' Pos/negative tolerance
-		IndentAscii(PadstackFile, Indent)
+		ExpeditionFunctions.IndentAscii(PadstackFile, Indent)
 		' Tolerances are formatted with two to six decimals but not rounded per unit.
 		PadstackFile.WriteLine("..POSITIVE_TOLERANCE " & PositiveTolerance.ToString("####0.00####"))
 
-		IndentAscii(PadstackFile, Indent)
+		ExpeditionFunctions.IndentAscii(PadstackFile, Indent)
 		PadstackFile.WriteLine("..NEGATIVE_TOLERANCE " & NegativeTolerance.ToString("####0.00####"))
 
 		' The options are rebuilt on every write, so they follow the current Plated, Drilled and
 		' UserGeneratedName values.
 		GenerateHoleOptions()
 		If Not _HoleOptions Is Nothing Then
-			IndentAscii(PadstackFile, Indent)
+			ExpeditionFunctions.IndentAscii(PadstackFile, Indent)
 			PadstackFile.WriteLine("..HOLE_OPTIONS " & _HoleOptions)
 		End If
 

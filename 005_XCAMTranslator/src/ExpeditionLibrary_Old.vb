@@ -1,6 +1,6 @@
 Option Compare Text
 Option Explicit On
-Imports XGTran
+Imports XCAMDLL
 Imports PrilaRo
 Imports IPC7x51PadstackName
 Imports PadsLayerNames
@@ -746,13 +746,13 @@ Public Class ExpeditionLibrary_Old : Inherits RSI
         hkp.Write(".UNITS ")
         ' thou maps to TH; any unrecognised unit is written as MM.
         Select Case b.docUnits
-            Case Units.imperial
+            Case Units.Inches
                 hkp.WriteLine("IN")
-            Case Units.thou
+            Case Units.Mils
                 hkp.WriteLine("TH")
             Case Units.microns
                 hkp.WriteLine("UM")
-            Case Units.mm
+            Case Units.Millimeters
                 hkp.WriteLine("MM")
             Case Else
                 hkp.WriteLine("MM")
@@ -1108,13 +1108,13 @@ ExitPoint:
             ' Units can change throughout an Expedition HKP file
             hkp.Write(".UNITS ")
             Select Case b.docUnits
-                Case Units.imperial
+                Case Units.Inches
                     hkp.WriteLine("IN")
-                Case Units.thou
+                Case Units.Mils
                     hkp.WriteLine("TH")
                 Case Units.microns
                     hkp.WriteLine("UM")
-                Case Units.mm
+                Case Units.Millimeters
                     hkp.WriteLine("MM")
                 Case Else
                     hkp.WriteLine("MM")

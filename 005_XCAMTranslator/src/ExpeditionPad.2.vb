@@ -306,7 +306,7 @@ Public Class ExpeditionPadCustom
         ' The shape's own extents are refreshed before they are merged into the pad's extents, so
         ' the merge does not use stale bounds.
         Shape.UpdateExtents()
-        ExpeditionFunctions.ExpandExtents(Extents, Shape.Extents)
+        XCAMDLL.XCAM.ExpandExtents(Extents, Shape.Extents)
     End Sub
 
     ''' <summary>

@@ -1,7 +1,7 @@
 Option Explicit On
 Option Strict On
 
-Imports XCAMTranslator.PrilaRo
+Imports PrilaRo
 
 ''' <summary>
 ''' Base class for hole shapes. Type must match the concrete class, because
@@ -67,11 +67,11 @@ Public Class ExpeditionHoleRound
 	''' </summary>
 	Public Overrides Sub Write(ByVal PadstackFile As IO.StreamWriter, ByRef Indent As Integer)
 
-		IndentAscii(PadstackFile, Indent)
+		ExpeditionFunctions.IndentAscii(PadstackFile, Indent)
 		PadstackFile.WriteLine("..ROUND")
 		Indent += 1
 
-		IndentAscii(PadstackFile, Indent)
+		ExpeditionFunctions.IndentAscii(PadstackFile, Indent)
 		' Example: a diameter of 0.8 is written as "0.80".
 		PadstackFile.WriteLine("...DIAMETER " & RoundValue(Diameter, StoreUnits).ToString("####0.00####"))
 
@@ -123,15 +123,15 @@ Public Class ExpeditionHoleSlot
 
 	Public Overrides Sub Write(ByVal PadstackFile As IO.StreamWriter, ByRef Indent As Integer)
 
-		IndentAscii(PadstackFile, Indent)
+		ExpeditionFunctions.IndentAscii(PadstackFile, Indent)
 		PadstackFile.WriteLine("..SLOT")
 		Indent += 1
 
-		IndentAscii(PadstackFile, Indent)
+		ExpeditionFunctions.IndentAscii(PadstackFile, Indent)
 		' Width and height are written as held, without RoundValue, with two to six decimals.
 		PadstackFile.WriteLine("...WIDTH " & Width.ToString("####0.00####"))
 
-		IndentAscii(PadstackFile, Indent)
+		ExpeditionFunctions.IndentAscii(PadstackFile, Indent)
 		PadstackFile.WriteLine("...HEIGHT " & Height.ToString("####0.00####"))
 
 		Indent -= 1

@@ -143,11 +143,11 @@ Public Class ExpeditionTechnology
     ''' level is unchanged after the call.
     ''' </summary>
     Public Sub Write(ByVal PadstackFile As StreamWriter, ByRef Indent As Int32)
-        IndentAscii(PadstackFile, Indent)
+        ExpeditionFunctions.IndentAscii(PadstackFile, Indent)
         PadstackFile.WriteLine("..TECHNOLOGY """ & Name & """")
         Indent = Indent + 1
 
-        IndentAscii(PadstackFile, Indent)
+        ExpeditionFunctions.IndentAscii(PadstackFile, Indent)
         If Options = ExpeditionTechnologyOptionsType.None Then
             PadstackFile.WriteLine("...TECHNOLOGY_OPTIONS NONE")
         End If
@@ -156,59 +156,59 @@ Public Class ExpeditionTechnology
         ' internal, thermal, clearance, bottom, then mask and paste. A pad is written by name
         ' only, so its definition must be written elsewhere under the same name.
         If TopPad IsNot Nothing Then
-            IndentAscii(PadstackFile, Indent)
+            ExpeditionFunctions.IndentAscii(PadstackFile, Indent)
             PadstackFile.WriteLine("...TOP_PAD """ & TopPad.Name & """")
         End If
 
         If InternalPad IsNot Nothing Then
-            IndentAscii(PadstackFile, Indent)
+            ExpeditionFunctions.IndentAscii(PadstackFile, Indent)
             PadstackFile.WriteLine("...INTERNAL_PAD """ & InternalPad.Name & """")
         End If
 
         If ThermalPad IsNot Nothing Then
-            IndentAscii(PadstackFile, Indent)
+            ExpeditionFunctions.IndentAscii(PadstackFile, Indent)
             PadstackFile.WriteLine("...THERMAL_PAD """ & ThermalPad.Name & """")
         End If
 
         If ClearancePad IsNot Nothing Then
-            IndentAscii(PadstackFile, Indent)
+            ExpeditionFunctions.IndentAscii(PadstackFile, Indent)
             PadstackFile.WriteLine("...CLEARANCE_PAD """ & ClearancePad.Name & """")
         End If
 
         If BottomPad IsNot Nothing Then
-            IndentAscii(PadstackFile, Indent)
+            ExpeditionFunctions.IndentAscii(PadstackFile, Indent)
             PadstackFile.WriteLine("...BOTTOM_PAD """ & BottomPad.Name & """")
         End If
 
         If TopSoldermaskPad IsNot Nothing Then
-            IndentAscii(PadstackFile, Indent)
+            ExpeditionFunctions.IndentAscii(PadstackFile, Indent)
             PadstackFile.WriteLine("...TOP_SOLDERMASK_PAD """ & TopSoldermaskPad.Name & """")
         End If
 
         If BottomSoldermaskPad IsNot Nothing Then
-            IndentAscii(PadstackFile, Indent)
+            ExpeditionFunctions.IndentAscii(PadstackFile, Indent)
             PadstackFile.WriteLine("...BOTTOM_SOLDERMASK_PAD """ & BottomSoldermaskPad.Name & """")
         End If
 
         If TopSolderpastePad IsNot Nothing Then
-            IndentAscii(PadstackFile, Indent)
+            ExpeditionFunctions.IndentAscii(PadstackFile, Indent)
             PadstackFile.WriteLine("...TOP_SOLDERPASTE_PAD """ & TopSolderpastePad.Name & """")
         End If
 
         If BottomSolderpastePad IsNot Nothing Then
-            IndentAscii(PadstackFile, Indent)
+            ExpeditionFunctions.IndentAscii(PadstackFile, Indent)
             PadstackFile.WriteLine("...BOTTOM_SOLDERPASTE_PAD """ & BottomSolderpastePad.Name & """")
         End If
 
         ' HoleOffset is read whenever Hole is set, so the two must be assigned together.
         If Hole IsNot Nothing Then
-            IndentAscii(PadstackFile, Indent)
+            ExpeditionFunctions.IndentAscii(PadstackFile, Indent)
             PadstackFile.WriteLine("...HOLE_NAME """ & Hole.Name & """")
             ' The offset is nested one level below the hole name, and the indent is stepped back
             ' right after it.
             Indent = Indent + 1
 
-            IndentAscii(PadstackFile, Indent)
+            ExpeditionFunctions.IndentAscii(PadstackFile, Indent)
             PadstackFile.WriteLine("....OFFSET (" & RoundValue(HoleOffset.X, StoreUnits) & ", " & RoundValue(HoleOffset.Y, StoreUnits) & ")")
             Indent = Indent - 1
         End If
@@ -499,7 +499,7 @@ Public Class ExpeditionPadstack
                         PadRectangleR.Width = Rectangle.Length
                         PadRectangleR.Radius = Rectangle.CornerLength
                         Pad.PadShape = PadRectangleR
-                    ElseIf (Rectangle.CornerStyle = XCAMCornerStyle.Various) AndAlso (Rectangle.CornerStyles IsNot Nothing) Then
+                    ElseIf (Rectangle.CornerStyle = XCAMCornerStyle.Mixed) AndAlso (Rectangle.CornerStyles IsNot Nothing) Then
                         Str = ""
                         For Each CS As XCAMCornerStyle In Rectangle.CornerStyles
                             Select Case CS
@@ -670,14 +670,14 @@ Public Class ExpeditionPadstack
         Me.Technology = Technology
     End Sub
     Public Sub Write(ByVal PadstackFile As StreamWriter, ByRef Indent As Int32)
-        IndentAscii(PadstackFile, Indent)
+        ExpeditionFunctions.IndentAscii(PadstackFile, Indent)
         PadstackFile.WriteLine(".PADSTACK """ & Name & """")
         Indent = Indent + 1
 
         ' A type of None omits the type line. Any type other than through-hole or fiducial is
         ' written as PIN_SMD.
         If Type <> ExpeditionPadstackType.None Then
-            IndentAscii(PadstackFile, Indent)
+            ExpeditionFunctions.IndentAscii(PadstackFile, Indent)
             PadstackFile.Write("..PADSTACK_TYPE ")
             If Type = ExpeditionPadstackType.ThroughHole Then
                 PadstackFile.WriteLine("PIN_THROUGH")

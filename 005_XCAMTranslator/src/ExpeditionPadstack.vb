@@ -1,7 +1,7 @@
 Option Explicit On
 Option Strict On
 
-Imports XCAMTranslator.PrilaRo
+Imports PrilaRo
 
 ''' <summary>
 ''' Round pad shape. Two round pads with equal diameters compare as equal.
@@ -43,11 +43,11 @@ Public Class ExpeditionPadRound
 
 	Public Overrides Sub Write(ByVal PadstackFile As IO.StreamWriter, ByRef Indent As Integer)
 
-		IndentAscii(PadstackFile, Indent)
+		ExpeditionFunctions.IndentAscii(PadstackFile, Indent)
 		PadstackFile.WriteLine("..ROUND")
 		Indent += 1
 
-		IndentAscii(PadstackFile, Indent)
+		ExpeditionFunctions.IndentAscii(PadstackFile, Indent)
 		' CStr gives the shortest form rather than fixed decimals, so 1.5 is written as "1.5"
 		' while the name shows "1.50".
 		PadstackFile.WriteLine("...DIAMETER " & CStr(RoundValue(Diameter, StoreUnits)))
@@ -127,11 +127,11 @@ Public Class ExpeditionPadSquare
 
 	Public Overrides Sub Write(ByVal PadstackFile As IO.StreamWriter, ByRef Indent As Integer)
 
-		IndentAscii(PadstackFile, Indent)
+		ExpeditionFunctions.IndentAscii(PadstackFile, Indent)
 		PadstackFile.WriteLine("..SQUARE")
 		Indent += 1
 
-		IndentAscii(PadstackFile, Indent)
+		ExpeditionFunctions.IndentAscii(PadstackFile, Indent)
 		' Written with CStr, like the round pad, so no trailing zeros appear.
 		PadstackFile.WriteLine("...WIDTH " & CStr(RoundValue(Width, StoreUnits)))
 
@@ -214,14 +214,14 @@ Public Class ExpeditionPadRectangle
 
 	Public Overrides Sub Write(ByVal PadstackFile As IO.StreamWriter, ByRef Indent As Integer)
 		
-		IndentAscii(PadstackFile, Indent)
+		ExpeditionFunctions.IndentAscii(PadstackFile, Indent)
 		PadstackFile.WriteLine("..RECTANGLE")
 		Indent += 1
 
-		IndentAscii(PadstackFile, Indent)
+		ExpeditionFunctions.IndentAscii(PadstackFile, Indent)
 		PadstackFile.WriteLine("...WIDTH " & CStr(RoundValue(Width, StoreUnits)))
 
-		IndentAscii(PadstackFile, Indent)
+		ExpeditionFunctions.IndentAscii(PadstackFile, Indent)
 		PadstackFile.WriteLine("...HEIGHT " & CStr(RoundValue(Height, StoreUnits)))
 
 		Indent -= 1
@@ -301,14 +301,14 @@ Public Class ExpeditionPadOblong
 
 	Public Overrides Sub Write(ByVal PadstackFile As IO.StreamWriter, ByRef Indent As Integer)
 
-		IndentAscii(PadstackFile, Indent)
+		ExpeditionFunctions.IndentAscii(PadstackFile, Indent)
 		PadstackFile.WriteLine("..OBLONG")
 		Indent += 1
 
-		IndentAscii(PadstackFile, Indent)
+		ExpeditionFunctions.IndentAscii(PadstackFile, Indent)
 		PadstackFile.WriteLine("...WIDTH " & CStr(RoundValue(Width, StoreUnits)))
 
-		IndentAscii(PadstackFile, Indent)
+		ExpeditionFunctions.IndentAscii(PadstackFile, Indent)
 		PadstackFile.WriteLine("...HEIGHT " & CStr(RoundValue(Height, StoreUnits)))
 
 		Indent -= 1
@@ -394,17 +394,17 @@ Public Class ExpeditionPadRoundedRectangle
 
 	Public Overrides Sub Write(ByVal PadstackFile As IO.StreamWriter, ByRef Indent As Integer)
 
-		IndentAscii(PadstackFile, Indent)
+		ExpeditionFunctions.IndentAscii(PadstackFile, Indent)
 		PadstackFile.WriteLine("..RADIUS_CORNER_RECTANGLE")
 		Indent += 1
 
-		IndentAscii(PadstackFile, Indent)
+		ExpeditionFunctions.IndentAscii(PadstackFile, Indent)
 		PadstackFile.WriteLine("...WIDTH " & CStr(RoundValue(Width, StoreUnits)))
 
-		IndentAscii(PadstackFile, Indent)
+		ExpeditionFunctions.IndentAscii(PadstackFile, Indent)
 		PadstackFile.WriteLine("...HEIGHT " & CStr(RoundValue(Height, StoreUnits)))
 
-		IndentAscii(PadstackFile, Indent)
+		ExpeditionFunctions.IndentAscii(PadstackFile, Indent)
 		PadstackFile.WriteLine("...RADIUS " & CStr(RoundValue(Radius, StoreUnits)))
 
 		Indent -= 1

@@ -83,26 +83,26 @@ Public Class ExpeditionPin
         End If
     End Sub
     Public Sub Write(ByVal CellFile As StreamWriter, ByRef Indent As Int32)
-        IndentAscii(CellFile, Indent)
+        ExpeditionFunctions.IndentAscii(CellFile, Indent)
         CellFile.WriteLine("..PIN """ & Name & """")
         Indent = Indent + 1
 
         If XY IsNot Nothing Then
-            IndentAscii(CellFile, Indent)
+            ExpeditionFunctions.IndentAscii(CellFile, Indent)
             ' The format always shows at least one decimal and at most five. For example, 12 is
             ' written as "12.0" and 0.123456 as "0.12346".
             CellFile.WriteLine("...XY (" & RoundValue(XY.X, StoreUnits).ToString("####0.0####") & ", " & RoundValue(XY.Y, StoreUnits).ToString("####0.0####") & ")")
         End If
 
         If Padstack IsNot Nothing Then
-            IndentAscii(CellFile, Indent)
+            ExpeditionFunctions.IndentAscii(CellFile, Indent)
             CellFile.WriteLine("...PADSTACK """ & Padstack.Name & """")
         End If
 
-        IndentAscii(CellFile, Indent)
+        ExpeditionFunctions.IndentAscii(CellFile, Indent)
         CellFile.WriteLine("...ROTATION " & Rotation)
 
-        IndentAscii(CellFile, Indent)
+        ExpeditionFunctions.IndentAscii(CellFile, Indent)
         CellFile.Write("...PIN_OPTIONS ")
         ' An option keyword is written only for None.
         Select Case PinOptions

@@ -32,7 +32,7 @@ Public Class LPWizard_Log_File
 
 
         Select Case InputFormat
-            Case PCBFormat.Pads_PCB
+            Case PCBFormat.Pads
                 Select Case OutputFormat
 
 
@@ -55,7 +55,7 @@ Public Class LPWizard_Log_File
            Case PCBFormat.XCAM
 
                 Select Case OutputFormat
-                    Case PCBFormat.Pads_PCB
+                    Case PCBFormat.Pads
                         strFormat = "PCB Matrix XCAM to Pads Translator V1.1" + vbCrLf
 
                     Case PCBFormat.Eagle
@@ -74,7 +74,7 @@ Public Class LPWizard_Log_File
                     Case PCBFormat.XCAM
                         strFormat = "PCB Matrix Orcad .MIN to XCAM Translator V1.1" + vbCrLf
 
-                    Case PCBFormat.Pads_PCB
+                    Case PCBFormat.Pads
                         strFormat = "PCB Matrix Orcad .MIN to Pads Translator V1.1" + vbCrLf
 
                     Case PCBFormat.Eagle

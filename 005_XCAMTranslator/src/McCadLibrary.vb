@@ -163,7 +163,7 @@ Public Class McCadTranslator
 
         If xXCAM IsNot Nothing Then
 
-            DisplayStatus_TS(PrilaRo.TranslationStatus.READING)
+            DisplayStatus_TS(PrilaRo.TranslationStatus.ReadingInput)
 
             If xXCAM.Libraries IsNot Nothing AndAlso eOutputConfig.LibraryGenerate Then
                 For Each eLibrary In xXCAM.Libraries
@@ -196,7 +196,7 @@ Public Class McCadTranslator
     Sub Translate_XCAM_To_McCad(ByVal xLibrary As XCAMDLL.XCAMLibrary, ByRef McCad As List(Of McCadLibrary), ByVal eOutputConfig As ConfigDLL.McCadOutputConfig)
 
         If xLibrary IsNot Nothing Then
-            DisplayStatus_TS(PrilaRo.TranslationStatus.READING)
+            DisplayStatus_TS(PrilaRo.TranslationStatus.ReadingInput)
 
             If eOutputConfig.LibraryGenerate Then
                 Dim mLibrary As New McCadLibrary(eOutputConfig)
@@ -214,7 +214,7 @@ Public Class McCadTranslator
     Sub Translate_McCad_To_File(ByVal McCad As List(Of McCadLibrary))
 
         If McCad IsNot Nothing Then
-            DisplayStatus_TS(PrilaRo.TranslationStatus.WRITING)
+            DisplayStatus_TS(PrilaRo.TranslationStatus.WritingOutput)
 
             For Each mLibrary In McCad
                 ' Creates the whole directory path if it is missing, before Write resolves output

@@ -2,7 +2,7 @@ Option Compare Text
 Option Explicit On
 Imports System.IO
 
-Imports PCBMatrixReaderWriter
+Imports XCAMTranslator
 
 Public Class OrcadLayoutLayer
   Public Property LayerNumber As Integer

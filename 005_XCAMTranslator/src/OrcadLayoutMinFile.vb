@@ -499,7 +499,7 @@ Public Class OrcadLayoutMinFile
             For Each Part As OrcadLayoutPart In Parts
                 Dim xLandPattern As XCAMLandPattern = Part.Export
 
-                If xLibrary Is Nothing Then xLibrary = New XCAMLibrary(PrilaRo.PCBFormat.OrCAD, Units.Mil, Units.Mil, Units.Mil)
+                If xLibrary Is Nothing Then xLibrary = New XCAMLibrary(PrilaRo.PCBFormat.OrCAD, Units.Mils, Units.Mils, Units.Mils)
                 xLibrary.Add(xLandPattern)
             Next
         End If

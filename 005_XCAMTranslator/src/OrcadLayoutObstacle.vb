@@ -180,9 +180,9 @@ Public Class OrcadLayoutObstacle
                     Layer = MapXCAMLayerToOrCADLayer(xLineArtwork.Layer)
                     Pin = PinNumber
 
-                    Dim xVertex As New OrcadLayoutVertex((xArtwork.X + Origin.X) * 1000000, (xArtwork.Y + Origin.Y) * 1000000, Direction.Forward)
+                    Dim xVertex As New OrcadLayoutVertex((xArtwork.X + Origin.X) * 1000000, (xArtwork.Y + Origin.Y) * 1000000, Direction.None)
                     Add(xVertex)
-                    xVertex = New OrcadLayoutVertex((xArtwork.X + Origin.X + xLine.EndPointX) * 1000000, (xArtwork.Y + Origin.Y + xLine.EndPointY) * 1000000, Direction.Forward)
+                    xVertex = New OrcadLayoutVertex((xArtwork.X + Origin.X + xLine.EndPointX) * 1000000, (xArtwork.Y + Origin.Y + xLine.EndPointY) * 1000000, Direction.None)
                     Add(xVertex)
 
                 Case XCAMArtworkType.Circle
@@ -214,9 +214,9 @@ Public Class OrcadLayoutObstacle
                     ' the center, and the same left point again marked counter-clockwise. Example:
                     ' center (1, 2), diameter 0.5 gives (750000, 2000000), (1000000, 2000000),
                     ' then (750000, 2000000) CCW.
-                    Dim xVertex As New OrcadLayoutVertex((xArtwork.X + Origin.X) * 1000000 - xCircle.Diameter / 2 * 1000000, (xArtwork.Y + Origin.Y) * 1000000, Direction.Forward)
+                    Dim xVertex As New OrcadLayoutVertex((xArtwork.X + Origin.X) * 1000000 - xCircle.Diameter / 2 * 1000000, (xArtwork.Y + Origin.Y) * 1000000, Direction.None)
                     Add(xVertex)
-                    xVertex = New OrcadLayoutVertex((xArtwork.X + Origin.X) * 1000000, (xArtwork.Y + Origin.Y) * 1000000, Direction.Forward)
+                    xVertex = New OrcadLayoutVertex((xArtwork.X + Origin.X) * 1000000, (xArtwork.Y + Origin.Y) * 1000000, Direction.None)
                     Add(xVertex)
                     xVertex = New OrcadLayoutVertex((xArtwork.X + Origin.X) * 1000000 - xCircle.Diameter / 2 * 1000000, (xArtwork.Y + Origin.Y) * 1000000, Direction.CounterClockWise)
                     Add(xVertex)
@@ -247,7 +247,7 @@ Public Class OrcadLayoutObstacle
                     End If
 
                     Dim VertexGenerator As New XCAMVertexGenerator
-                    VertexGenerator.Type = XCAMVertexType.Quadrant
+                    VertexGenerator.Type = XCAMVertexType.StartPoint_Center_Angle_EndPoint
 
                     ' Position, length and width are passed in drawing units, not scaled. When the
                     ' generator returns Nothing, no vertices are added.
@@ -284,7 +284,7 @@ Public Class OrcadLayoutObstacle
                     End If
 
                     Dim VertexGenerator As New XCAMVertexGenerator
-                    VertexGenerator.Type = XCAMVertexType.Quadrant
+                    VertexGenerator.Type = XCAMVertexType.StartPoint_Center_Angle_EndPoint
 
                     ' A square is passed to the same four-sided generator with Size as both length
                     ' and width.
@@ -301,7 +301,7 @@ Public Class OrcadLayoutObstacle
                     ' When the poly has no primitives, nothing is set at all. Width, layer, pin,
                     ' fill and vertices keep their current values.
                     If xPoly.Primitives Is Nothing = False Then
-                        Dim xVertex As New OrcadLayoutVertex((xArtwork.X + Origin.X) * 1000000, (xArtwork.Y + Origin.Y) * 1000000, Direction.Forward)
+                        Dim xVertex As New OrcadLayoutVertex((xArtwork.X + Origin.X) * 1000000, (xArtwork.Y + Origin.Y) * 1000000, Direction.None)
                         Add(xVertex)
                         Dim LastVertex As OrcadLayoutVertex = xVertex
                         FillType = OrcadLayoutFillType.NoFill
@@ -332,7 +332,7 @@ Public Class OrcadLayoutObstacle
                                     Dim xLine As XCAMLine = xPrimitive
                                     ' Each line end point is added to the previous vertex, so the
                                     ' segments chain from the artwork position.
-                                    xVertex = New OrcadLayoutVertex(LastVertex.X + (Origin.X + xLine.EndPointX) * 1000000, LastVertex.Y + (Origin.Y + xLine.EndPointY) * 1000000, Direction.Forward)
+                                    xVertex = New OrcadLayoutVertex(LastVertex.X + (Origin.X + xLine.EndPointX) * 1000000, LastVertex.Y + (Origin.Y + xLine.EndPointY) * 1000000, Direction.None)
                                     Add(xVertex)
 
                                 Case XCAMPrimitiveType.Circle
@@ -344,7 +344,7 @@ Public Class OrcadLayoutObstacle
                                     ' drawing units before scaling, so cos(90°) noise near 1E-16
                                     ' becomes 0. Example: previous vertex (1, 0), diameter 2,
                                     ' start 0, sweep 90 gives center (0, 0) and end (0, 1000000).
-                                    Dim Temp As New OrcadLayoutVertex(System.Math.Round(LastVertex.X / 1000000 - xCircle.Diameter / 2 * Cos(xCircle.StartAngle * PI / 180), 4) * 1000000, System.Math.Round(LastVertex.Y / 1000000 - xCircle.Diameter / 2 * Sin(xCircle.StartAngle * PI / 180), 4) * 1000000, Direction.Forward)
+                                    Dim Temp As New OrcadLayoutVertex(System.Math.Round(LastVertex.X / 1000000 - xCircle.Diameter / 2 * Cos(xCircle.StartAngle * PI / 180), 4) * 1000000, System.Math.Round(LastVertex.Y / 1000000 - xCircle.Diameter / 2 * Sin(xCircle.StartAngle * PI / 180), 4) * 1000000, Direction.None)
                                     Add(Temp)
                                     xVertex = New OrcadLayoutVertex(System.Math.Round(Temp.X / 1000000 + xCircle.Diameter / 2 * Cos((xCircle.StartAngle + xCircle.SweepAngle) * PI / 180), 4) * 1000000, System.Math.Round(Temp.Y / 1000000 + xCircle.Diameter / 2 * Sin((xCircle.StartAngle + xCircle.SweepAngle) * PI / 180), 4) * 1000000, Direction.CounterClockWise)
                                     ' A positive sweep is written counter-clockwise and a negative

@@ -144,30 +144,30 @@ Public Class OrcadLayoutPart
                     Me.Add(Obstacle)
                     ' A silkscreen obstacle gets an assembly twin right after it; Export
                     ' relies on that neighbour order to merge the two.
-                    If (Obstacle.Layer = OrcadLayer.SilkscreenTop) Then
+                    If (Obstacle.Layer = OrcadLayer.SSTop) Then
                         Dim Inverse As New OrcadLayoutObstacle(Obstacle)
-                        Inverse.Layer = OrcadLayer.AssemblyTop
+                        Inverse.Layer = OrcadLayer.AsyTop
                         Me.Add(Inverse)
                     End If
-                    If (Obstacle.Layer = OrcadLayer.SilkscreenBottom) Then
+                    If (Obstacle.Layer = OrcadLayer.SSBot) Then
                         Dim Inverse As New OrcadLayoutObstacle(Obstacle)
-                        Inverse.Layer = OrcadLayer.AssemblyBottom
+                        Inverse.Layer = OrcadLayer.AsyBot
                         Me.Add(Inverse)
                     End If
                     ' Placement keepouts become component outlines, and a Detail copy on
                     ' courtyardreal is added straight after, again as a neighbour that Export
                     ' pairs with the outline. The layer is changed before copying, so the copy
                     ' starts from the outline.
-                    If (Obstacle.Layer = OrcadLayer.placekeepout) And (Not (Obstacle.ObstacleType = OrcadLayoutObstacleType.Text)) Then
-                        Obstacle.Layer = OrcadLayer.ComponentOutline
+                    If (Obstacle.Layer = OrcadLayer.Courtyard) And (Not (Obstacle.ObstacleType = OrcadLayoutObstacleType.Text)) Then
+                        Obstacle.Layer = OrcadLayer.Top
                         'create a copy of this artwork with the courtyard layer on it
                         Dim CopyArtwork As New OrcadLayoutObstacle(Obstacle)
-                        CopyArtwork.Layer = OrcadLayer.courtyardreal
+                        CopyArtwork.Layer = OrcadLayer.Courtyard
                         CopyArtwork.ObstacleType = OrcadLayoutObstacleType.Detail
                         Me.Add(CopyArtwork)
                     End If
-                    If (Obstacle.Layer = OrcadLayer.ComponentValue) Then
-                        Obstacle.Layer = OrcadLayer.ComponentOutline
+                    If (Obstacle.Layer = OrcadLayer.AsyValTop) Then
+                        Obstacle.Layer = OrcadLayer.Top
                     End If
                 ElseIf (xArtwork.Type = XCAMArtworkType.Text) And (Not (oLayer = "KEEPOUT OPP SIDE")) And (Not (oLayer = "KEEPOUT ALL LAYERS")) And (Not (oLayer = "KEEPOUT TOP SIDE")) And (Not (oLayer = "KEEPOUT INNER LAYERS")) Then
                     ' Text-type artwork must be an XCAMTextArtwork instance; any other class
@@ -695,10 +695,10 @@ Public Class OrcadLayoutPart
     ''' </summary>
     Private Function DetermineLineLayer(ByVal Layer As Integer, ByVal Type As OrcadLayoutObstacleType) As String
         Dim TempString As String = Nothing
-        If (Layer = OrcadLayer.courtyardreal) Then
+        If (Layer = OrcadLayer.Courtyard) Then
             TempString = "COURTYARD"
         Else
-            If (Layer = OrcadLayer.ComponentOutline) And (Type = OrcadLayoutObstacleType.Text) Then
+            If (Layer = OrcadLayer.Top) And (Type = OrcadLayoutObstacleType.Text) Then
                 TempString = "KEEPOUT_ALL_LAYERS"
             Else
                 TempString = MapOrcadLayerToXCAMLayer(Layer)
@@ -712,7 +712,7 @@ Public Class OrcadLayoutPart
         Dim TempString As String = Nothing
         ' Text obstacles on the component outline go to KEEPOUT_ALL_LAYERS; every other layer
         ' is mapped as usual.
-        If (Layer = OrcadLayer.ComponentOutline) And (Type = OrcadLayoutObstacleType.Text) Then
+        If (Layer = OrcadLayer.Top) And (Type = OrcadLayoutObstacleType.Text) Then
             TempString = "KEEPOUT_ALL_LAYERS"
         Else
             TempString = MapOrcadLayerToXCAMLayer(Layer)
@@ -722,7 +722,7 @@ Public Class OrcadLayoutPart
 
     Private Function DetermineRectSquareLayer(ByVal Layer As Integer, ByVal Info As XCAMShapeInfo, ByVal Type As OrcadLayoutObstacleType) As String
         Dim TempString As String = Nothing
-        If (Layer = OrcadLayer.ComponentOutline) And (Type = OrcadLayoutObstacleType.Text) Then
+        If (Layer = OrcadLayer.Top) And (Type = OrcadLayoutObstacleType.Text) Then
             TempString = "KEEPOUT_ALL_LAYERS"
         Else
             TempString = MapOrcadLayerToXCAMLayer(Layer)
@@ -742,7 +742,7 @@ Public Class OrcadLayoutPart
                                ByVal LineWidth As Double)
         Dim xVertexGenerator As New XCAMVertexGenerator
         Dim ShapeInfo As XCAMShapeInfo
-        xVertexGenerator.Type = XCAMVertexType.LandPattern
+        xVertexGenerator.Type = XCAMVertexType.StartPoint_Center_Angle_EndPoint
         ShapeInfo = xVertexGenerator.DetermineShape(xVertexes)
         Select Case ShapeInfo.PrimitiveType
             Case XCAMPrimitiveType.Line
@@ -931,7 +931,7 @@ Public Class OrcadLayoutPart
     ''' tied to a pin finds the pin with FindPin.
     ''' </summary>
     Public Function Export() As XCAMLandPattern
-        Dim xLandPattern As New XCAMLandPattern(PrilaRo.PCBFormat.XML, Units.Metric, Units.Metric, Units.Metric)
+        Dim xLandPattern As New XCAMLandPattern(PrilaRo.PCBFormat.XCAM, Units.Metric, Units.Metric, Units.Metric)
         Dim oPad As OrcadLayoutPad = Nothing
         'step 1 - Export the Pins
         If Not (Me.Symbol Is Nothing) Then
@@ -985,25 +985,25 @@ Public Class OrcadLayoutPart
 
                         ' An outline followed by its courtyard copy is exported once, as the
                         ' copy on placekeepout.
-                        If (oObstacle1.Layer = OrcadLayer.ComponentOutline) And
+                        If (oObstacle1.Layer = OrcadLayer.Top) And
                            (oObstacle1.ObstacleType = OrcadLayoutObstacleType.CompOutline) And
-                           (oObstacle.Layer = OrcadLayer.courtyardreal) And
+                           (oObstacle.Layer = OrcadLayer.Courtyard) And
                            (oObstacle.ObstacleType = OrcadLayoutObstacleType.Detail) Then
-                            oObstacle.Layer = OrcadLayer.placekeepout
+                            oObstacle.Layer = OrcadLayer.Courtyard
                             Counter += 1
                             ExportObstacle(oObstacle, xLandPattern) 'bonus obstacle that also needs to export!
-                        ElseIf (oObstacle1.Layer = OrcadLayer.SilkscreenTop) And
+                        ElseIf (oObstacle1.Layer = OrcadLayer.SSTop) And
                                (oObstacle1.ObstacleType = OrcadLayoutObstacleType.Detail) And
-                               (oObstacle.Layer = OrcadLayer.AssemblyTop) And
+                               (oObstacle.Layer = OrcadLayer.AsyTop) And
                                (oObstacle.ObstacleType = OrcadLayoutObstacleType.Detail) Then
-                            oObstacle.Layer = OrcadLayer.SilkscreenTopReal
+                            oObstacle.Layer = OrcadLayer.SSTop
                             Counter += 1
                             ExportObstacle(oObstacle, xLandPattern) 'bonus obstacle that also needs to export!
-                        ElseIf (oObstacle1.Layer = OrcadLayer.SilkscreenBottom) And
+                        ElseIf (oObstacle1.Layer = OrcadLayer.SSBot) And
                                (oObstacle1.ObstacleType = OrcadLayoutObstacleType.Detail) And
-                               (oObstacle.Layer = OrcadLayer.AssemblyBottom) And
+                               (oObstacle.Layer = OrcadLayer.AsyBot) And
                                (oObstacle.ObstacleType = OrcadLayoutObstacleType.Detail) Then
-                            oObstacle.Layer = OrcadLayer.SilkscreenBottomReal
+                            oObstacle.Layer = OrcadLayer.SSBot
                             Counter += 1
                             ExportObstacle(oObstacle, xLandPattern) 'bonus obstacle that also needs to export!
                         Else

@@ -3,7 +3,7 @@ Imports System
 Imports System.Collections.Generic
 Imports System.Diagnostics
 Imports System.IO
-Imports PCBMatrix
+Imports XCAMTranslator
 Imports Geometry
 
 ''' <summary>

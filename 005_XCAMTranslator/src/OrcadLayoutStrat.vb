@@ -1,7 +1,7 @@
 Option Compare Text
 Imports System.IO
-Imports PCBMatrix
-Imports XCAM
+Imports XCAMTranslator
+Imports XCAMDLL
 Imports XCAMTranslator.OrCADFunctions
 
 ''' <summary>

@@ -1,7 +1,7 @@
 Option Compare Text
 Option Explicit On
 Imports System.IO
-Imports PCBMatrixReaderWriter
+Imports XCAMTranslator
 
 Public Class OrcadLayoutStratSection
   Public Property Strats As List(Of OrcadLayoutStrat)

@@ -99,7 +99,7 @@ Public Class OrcadLayoutSymbol
                             'First look for a thru pad
                             If Not xHole Is Nothing Then
                                 If Not xHole.Primitive Is Nothing Then
-                                    Dim Shape As XCAMShape = xHole.Primitive
+                                    Dim Shape As XCAMPrimitive = xHole.Primitive
                                     Select Case Shape.Type
                                         Case XCAMPrimitiveType.Circle
                                             Dim xCircle As XCAMCircle = CType(xHole.Primitive, XCAMCircle)

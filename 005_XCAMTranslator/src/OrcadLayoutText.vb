@@ -151,10 +151,10 @@ Public Class OrcadLayoutText
                 W = CInt(xTextArtwork.Width * 1000000)
                 H = CInt(xTextArtwork.Height * 1000000)
                 ' Get information from several sources for TextType
-                If xText.Source = XCAMTextSource.Component Then
+                If xText.Source = XCAMTextSource.RefDes Then
                     N1 = "&Comp"
                     TextType = OrcadLayoutTextType.RefDes
-                ElseIf xText.Source = XCAMTextSource.ComponentValue Then
+                ElseIf xText.Source = XCAMTextSource.PartType Then
                     TextType = OrcadLayoutTextType.CompValue
                     N1 = "&Value"
                     ' Value text is shifted left of the reference designator; Y keeps the default.
@@ -171,11 +171,11 @@ Public Class OrcadLayoutText
     Public Sub Export(ByVal xLandPattern As XCAMLandPattern)
         Dim xText As XCAMText = New XCAMText(xLandPattern.Format, xLandPattern.ReadUnits, xLandPattern.StoreUnits, xLandPattern.ExtractUnits)
         If N1 = "&Comp" Then
-            xText.Source = XCAMTextSource.Component
+            xText.Source = XCAMTextSource.RefDes
         ElseIf N1 = "&Value" Then
-            xText.Source = XCAMTextSource.ComponentValue
+            xText.Source = XCAMTextSource.PartType
         Else
-            xText.Source = XCAMTextSource.CompStrNode
+            xText.Source = XCAMTextSource.Value
         End If
         xLandPattern.Add(xText)
         Dim xTextArtwork As XCAMTextArtwork = New XCAMTextArtwork(xLandPattern.Format, xLandPattern.ReadUnits, xLandPattern.StoreUnits, xLandPattern.ExtractUnits)

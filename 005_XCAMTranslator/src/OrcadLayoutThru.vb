@@ -245,17 +245,17 @@ Public Class OrcadLayoutThru
         If Not xPad Is Nothing Then
             If Not xPad.Primitive Is Nothing Then
                 Select Case xPad.Primitive.Type
-                    Case XCAMDLL.XCAMPrimitiveType._CIRCLE
+                    Case XCAMDLL.XCAMPrimitiveType.Circle
                         xCircle = CType(xPad.Primitive, XCAMDLL.XCAMCircle)
                         RoundPad = New OrcadLayoutRoundPad
                         RoundPad.Radius = CInt(xCircle.Diameter / 2 * 1000000)
                         Pad = RoundPad
-                    Case XCAMDLL.XCAMPrimitiveType._RECTANGLE
+                    Case XCAMDLL.XCAMPrimitiveType.Rectangle
                         xRect = CType(xPad.Primitive, XCAMDLL.XCAMRectangle)
                         ' Only a rectangle chamfered on all four corners becomes an oblong.
                         ' AndAlso stops the CornerSwitch indexes being read when the array is
                         ' Nothing; when present, the array needs at least four entries.
-                        If (xRect.CornerStyle = XCAMDLL.XCAMCornerStyle.CHAMFERED And Not xRect.CornerSwitch Is Nothing) AndAlso _
+                        If (xRect.CornerStyle = XCAMDLL.XCAMCornerStyle.Chamfer And Not xRect.CornerSwitch Is Nothing) AndAlso _
                             (xRect.CornerSwitch(0) And xRect.CornerSwitch(1) And xRect.CornerSwitch(2) And _
                             xRect.CornerSwitch(3)) Then
                             OblongPad = New OrcadLayoutOblongPad
@@ -288,7 +288,7 @@ Public Class OrcadLayoutThru
                             End If
                             Pad = RectPad
                         End If
-                    Case XCAMDLL.XCAMPrimitiveType._SQUARE
+                    Case XCAMDLL.XCAMPrimitiveType.Square
                         xSquare = CType(xPad.Primitive, XCAMDLL.XCAMSquare)
                         SquarePad = New OrcadLayoutSquarePad
                         SquarePad.Size = CInt(xSquare.Size / 2 * 1000000)

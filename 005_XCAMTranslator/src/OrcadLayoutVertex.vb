@@ -46,10 +46,10 @@ Public Class OrcadLayoutVertex
     Public Sub Read(ByVal Parser As PCBMatrixParser, ByRef MyLine As String)
         If Parser.StartsWith(MyLine, "^\(CCW\)") Then
             Parser.Eat_String(MyLine, "^\(CCW\)")
-            Me.Direction = PrilaRo.Direction.CCW
+            Me.Direction = PrilaRo.Direction.Counterclockwise
         ElseIf Parser.StartsWith(MyLine, "^\(CW\)") Then
             Parser.Eat_String(MyLine, "^\(CW\)")
-            Me.Direction = PrilaRo.Direction.CW
+            Me.Direction = PrilaRo.Direction.Clockwise
         End If
         If Parser.StartsWith(MyLine, "^\(") Then
             Parser.Eat_String(MyLine, "^\(")
@@ -72,8 +72,8 @@ Public Class OrcadLayoutVertex
     Public Sub Write(ByVal ScriptStream As IO.StreamWriter, ByRef CurrentChar As Integer)
         Dim Line As String
         ' NotSpecified writes no prefix. Any value other than CW is written as CCW.
-        If Me.Direction <> PrilaRo.Direction.NotSpecified Then
-            If Me.Direction = PrilaRo.Direction.CW Then
+        If Me.Direction <> PrilaRo.Direction.None Then
+            If Me.Direction = PrilaRo.Direction.Clockwise Then
                 Line = "(CW)"
             Else
                 Line = "(CCW)"

@@ -2,7 +2,7 @@ Option Compare Text
 Option Explicit On
 Option Infer On
 Imports System.IO
-Imports PCBMatrixReaderWriter
+Imports XCAMTranslator
 
 Public Class OrcadLayoutPlaceStratPass
   Public Property PassNumber As Integer

@@ -19,7 +19,7 @@ Public Class OrcadTranslator
         Dim TotalParts As Integer
 
         If Orcad Is Nothing Then Exit Sub
-        DisplayStatus_TS(TranslationStatus.WritingParts)
+        DisplayStatus_TS(TranslationStatus.WritingOutput)
         UpdateProgress_TS(100, 0)
 
         For Each LayoutLibrary In Orcad
@@ -61,7 +61,7 @@ Public Class OrcadTranslator
         TotalParts = XCAMDLL.XCAMFunctions.TotalLandPatterns(xXCAM)
         i = 0
 
-        DisplayStatus_TS(TranslationStatus.ReadingParts)
+        DisplayStatus_TS(TranslationStatus.ReadingInput)
         UpdateProgress_TS(TotalParts, i)
 
         If Not xXCAM.Libraries Is Nothing Then
@@ -79,7 +79,7 @@ Public Class OrcadTranslator
 
         If Not xXCAM.LandPatterns Is Nothing Then
 
-            MultipleXCAMLibrary = New XCAMDLL.XCAMLibrary(PCBFormat.XCAM, Units.mm, Units.mm, Units.mm)
+            MultipleXCAMLibrary = New XCAMDLL.XCAMLibrary(PCBFormat.XCAM, Units.Millimeters, Units.Millimeters, Units.Millimeters)
 
             ' A single loose pattern gives the library its own name; two or more are grouped under
             ' a fixed name.
@@ -106,7 +106,7 @@ Public Class OrcadTranslator
 
     Public Sub Translate_Orcad_To_XCAM(ByVal oLibrary As OrCADLayoutLibrary, ByRef xLibrary As XCAMDLL.XCAMLibrary)
 
-        DisplayStatus_TS(TranslationStatus.ReadingParts)
+        DisplayStatus_TS(TranslationStatus.ReadingInput)
         UpdateProgress_TS(100, 0)
 
         xLibrary = oLibrary.Export
@@ -119,7 +119,7 @@ Public Class OrcadTranslator
     Public Sub Translate_File_To_Orcad(ByVal LibraryName As String, ByRef OrcadLibrary As OrCADLayoutLibrary, _
                                        ByVal iInputConfig As ConfigDLL.OrcadInputConfig)
 
-        DisplayStatus_TS(TranslationStatus.ReadingFile)
+        DisplayStatus_TS(TranslationStatus.ReadingInput)
         UpdateProgress_TS(100, 0)
 
         ' Replaces whatever library the caller passed in.

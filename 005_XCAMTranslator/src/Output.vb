@@ -1186,7 +1186,7 @@ Public Class CR5000Library
     Public Sub New(ByVal ConfigFormat As CR5000OutputConfig)
         ' Format is fixed to CR5000 and all three unit settings to inches. The header and both
         ' containers are created with these values.
-        MyBase.New(PCBFormat.CR5000, Units.Inch, Units.Inch, Units.Inch)
+        MyBase.New(PCBFormat.CR5000, Units.Inches, Units.Inches, Units.Inches)
 
         Config = ConfigFormat
 

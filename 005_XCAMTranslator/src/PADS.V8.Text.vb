@@ -2,7 +2,7 @@ Option Compare Text
 
 Imports System.IO
 Imports System.Text.RegularExpressions
-Imports Config
+Imports ConfigDLL
 
 Imports PrilaRo
 
@@ -503,7 +503,7 @@ Public Class PadsAsciiTextSection
         Dim ErrorCode As ErrorCodes = Nothing
         Try
             ' Set before any read so a failure is reported under the text-section code.
-            ErrorCode = ErrorCodes.Read_Txt
+            ErrorCode = ErrorCodes.TextReadError
             ' Skips the line the caller was positioned on before scanning items.
             MyLine = Parser.ReadLine()
             ' Ends at the next section header or at end of stream. On a header, MyLine is left

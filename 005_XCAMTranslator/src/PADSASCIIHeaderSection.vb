@@ -1057,7 +1057,7 @@ Public Class PadsAsciiHeaderSection
         Try
             ' Errors is set once and never changed. Any failure in this section, whatever its
             ' cause, is reported as InvalidToken.
-            Errors = ErrorCodes.InvalidToken
+            Errors = ErrorCodes.HeaderReadError
 
             Dim Selectable As Integer
             Dim Type As String = ""
@@ -1091,7 +1091,7 @@ Public Class PadsAsciiHeaderSection
                         Case 1
                             DesignUnits = Units.metric
                         Case 2
-                            DesignUnits = Units.inch
+                            DesignUnits = Units.Inches
 
 
                         Case Else
@@ -1611,9 +1611,9 @@ Public Class PadsAsciiHeaderSection
         Select Case Me.DesignUnits
             Case Units.mils : StreamWrite.Write("0")
             Case Units.metric : StreamWrite.Write("1")
-            Case Units.Mm : StreamWrite.Write("1")
-            Case Units.thou : StreamWrite.Write("2")
-            Case Units.inch : StreamWrite.Write("2")
+            Case Units.Millimeters : StreamWrite.Write("1")
+            Case Units.Mils : StreamWrite.Write("2")
+            Case Units.Inches : StreamWrite.Write("2")
         End Select
         ' Each case above writes exactly one character, so the column advances by one.
         BeforeSpace += 1

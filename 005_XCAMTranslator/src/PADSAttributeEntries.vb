@@ -6,7 +6,7 @@ Imports System
 Imports System.Collections.Generic
 Imports System.Windows.Forms
 Imports PrilaRo
-Imports XCAM
+Imports XCAMDLL
 
 
 ''' <summary>

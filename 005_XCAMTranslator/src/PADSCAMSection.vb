@@ -5,7 +5,7 @@ Option Explicit On
 Imports System
 Imports System.Windows.Forms
 Imports PrilaRo
-Imports XCAM
+Imports XCAMDLL
 
 
 ''' <summary>

@@ -526,10 +526,10 @@ Public Class PadsClusterBuildingPass
             While Not (MyLine.StartsWith("}"))
                 If MyLine.StartsWith("CLU_MAX_SIZE") Then
                     Parser.Parse_String(MyLine, Dummy_String, StringType.NoQuotes, OptionalType.NotOptionalProp)
-                    Parser.Parse_Integer(MyLine, ClusterMaxSize, OptionalType.NotOptionalInt)
+                    Parser.Parse_Integer(MyLine, ClusterMaxSize, OptionalType.NotOptionalProp)
                 ElseIf MyLine.StartsWith("CLU_MIN_NUM") Then
                     Parser.Parse_String(MyLine, Dummy_String, StringType.NoQuotes, OptionalType.NotOptionalProp)
-                    Parser.Parse_Integer(MyLine, ClusterMinNumber, OptionalType.NotOptionalInt)
+                    Parser.Parse_Integer(MyLine, ClusterMinNumber, OptionalType.NotOptionalProp)
                 ElseIf MyLine.StartsWith("CREATE_NEW_CLUSTERS") Then
                     Parser.Parse_String(MyLine, Dummy_String, StringType.NoQuotes, OptionalType.NotOptionalProp)
                     Parser.Parse_String(MyLine, Dummy_String, StringType.NoQuotes, OptionalType.NotOptionalProp)

@@ -688,7 +688,7 @@ Public Class PadsCAMDrillSymbol
         Parser.Parse_String(MyLine, Me.Name, StringType.NoQuotes, OptionalType.NotOptionalProp)
         ' The drill size is the only value in this file parsed with NotOptionalNoUnits; every
         ' other number uses NotOptionalProp.
-        Parser.Parse_Double(MyLine, Me.DrillSize, OptionalType.NotOptionalNoUnits)
+        Parser.Parse_Double(MyLine, Me.DrillSize, OptionalType.NotOptionalProp)
 
         Parser.Parse_String(MyLine, PlatedString, StringType.NoQuotes, OptionalType.NotOptionalProp)
         ' Option Compare Text makes these comparisons case-insensitive. Any other token leaves

@@ -333,9 +333,9 @@ Public Class PadsStackLine
         ' created on first use, so the caller receives the new list.
         Select Case Me.Shape
             Case PadsShapeType.Square
-                If Size > ConvertUnits(MaxLength, Units.Inchs, ExtractUnits) Or Size > ConvertUnits(MaxWidth, Units.Inchs, ExtractUnits) And Not ConvertStackLineLayerToPieceLayer(Layer) = 0 Then
+                If Size > ConvertUnits(MaxLength, Units.Inches, ExtractUnits) Or Size > ConvertUnits(MaxWidth, Units.Inches, ExtractUnits) And Not ConvertStackLineLayerToPieceLayer(Layer) = 0 Then
                     Dim Piece As New PadsPiece(Me.Format, Me.ReadUnits, Me.StoreUnits, Me.ExtractUnits)
-                    Piece.CreateRect(True, ConvertStackLineLayerToPieceLayer(Layer), ConvertUnits(0.01, Units.Inchs, ExtractUnits), X, Y, Size, Size, Rotation, CornerRadius, PinNumber)
+                    Piece.CreateRect(True, ConvertStackLineLayerToPieceLayer(Layer), ConvertUnits(0.01, Units.Inches, ExtractUnits), X, Y, Size, Size, Rotation, CornerRadius, PinNumber)
                     If Pieces Is Nothing Then
                         Pieces = New List(Of PadsPiece)
                     End If
@@ -349,9 +349,9 @@ Public Class PadsStackLine
                     End If
                 End If
             Case PadsShapeType.RectFinger
-                If FingerLength > ConvertUnits(MaxLength, Units.Inchs, ExtractUnits) Or Size > ConvertUnits(MaxWidth, Units.Inchs, ExtractUnits) And Not ConvertStackLineLayerToPieceLayer(Layer) = 0 Then
+                If FingerLength > ConvertUnits(MaxLength, Units.Inches, ExtractUnits) Or Size > ConvertUnits(MaxWidth, Units.Inches, ExtractUnits) And Not ConvertStackLineLayerToPieceLayer(Layer) = 0 Then
                     Dim Piece As New PadsPiece(Me.Format, Me.ReadUnits, Me.StoreUnits, Me.ExtractUnits)
-                    Piece.CreateRect(True, ConvertStackLineLayerToPieceLayer(Layer), ConvertUnits(0.01, Units.Inchs, ExtractUnits), X, Y, FingerLength, Size, Rotation, CornerRadius, PinNumber)
+                    Piece.CreateRect(True, ConvertStackLineLayerToPieceLayer(Layer), ConvertUnits(0.01, Units.Inches, ExtractUnits), X, Y, FingerLength, Size, Rotation, CornerRadius, PinNumber)
                     If Pieces Is Nothing Then
                         Pieces = New List(Of PadsPiece)
                     End If
@@ -384,7 +384,7 @@ Public Class PadsStackLine
             Case PadsShapeType.OvalFinger
                 If CornerRadius <> 0.0 Then
                     Dim Piece As New PadsPiece(Me.Format, Me.ReadUnits, Me.StoreUnits, Me.ExtractUnits)
-                    Piece.CreateRect(True, ConvertStackLineLayerToPieceLayer(Layer), ConvertUnits(0.1, Units.Inchs, ExtractUnits), X, Y, FingerLength, Size, Rotation, CornerRadius, PinNumber)
+                    Piece.CreateRect(True, ConvertStackLineLayerToPieceLayer(Layer), ConvertUnits(0.1, Units.Inches, ExtractUnits), X, Y, FingerLength, Size, Rotation, CornerRadius, PinNumber)
                     Size = Size - (CornerRadius * 2)
                     FingerLength = FingerLength - (CornerRadius * 2)
                     If Pieces Is Nothing Then
@@ -524,12 +524,12 @@ Public Class PadsStackLine
                 Shape = PadsShapeType.Square
 
                 'Ok so i hate to do if like this but man i need to make 7.5 have different behavior here then 9.5 as well as 96 and 2000 and 2005 having different behavior then the rest of the versions!!! damn it
-                If (Square.CornerStyle = XCAMCornerStyle.Scalloped Or Square.CornerStyle = XCAMCornerStyle.Rounded) And (Version = PadsVersion.v2005Xpedition Or Version = PadsVersion.v2007 Or Version = PadsVersion.v2008 Or Version = PadsVersion.v2011 Or Version = PadsVersion.v2102) Then
+                If (Square.CornerStyle = XCAMCornerStyle.Chamfer Or Square.CornerStyle = XCAMCornerStyle.Round) And (Version = PadsVersion.PowerPCB_V2005_0 Or Version = PadsVersion.PowerPCB_V2007_0 Or Version = PadsVersion.PowerPCB_V9_0 Or Version = PadsVersion.PowerPCB_V9_4 Or Version = PadsVersion.PowerPCB_V9_5) Then
 
                     ' The corner radius is taken only for rounded or scalloped squares, and only
                     ' in the listed versions. Otherwise it keeps its previous value.
                     CornerRadius = Square.CornerLength
-                    If Square.CornerStyle = XCAMCornerStyle.Scalloped Then
+                    If Square.CornerStyle = XCAMCornerStyle.Chamfer Then
                         ' A scalloped corner is stored as a negative radius.
                         CornerRadius = CornerRadius * -1
                     End If
@@ -546,17 +546,17 @@ Public Class PadsStackLine
                 ' A rounded corner of half the width makes both ends fully round, so the pad
                 ' becomes an oval finger; for example, width 0.06 with corner length 0.03. The
                 ' comparison is exact on doubles.
-                If Rect.CornerStyle = XCAMCornerStyle.Rounded And CornerRadius = Rect.Width / 2 Then
+                If Rect.CornerStyle = XCAMCornerStyle.Round And CornerRadius = Rect.Width / 2 Then
                     Shape = PadsShapeType.OvalFinger
-                ElseIf Rect.CornerStyle = XCAMCornerStyle.Individual AndAlso Not Rect.CornerStyles Is Nothing Then
+                ElseIf Rect.CornerStyle = XCAMCornerStyle.Mixed AndAlso Not Rect.CornerStyles Is Nothing Then
                     'Check if it is a D shaped pad
                     Dim CornerString As String = ""
                     ' Only square and rounded corners add a letter. Any other style adds nothing,
                     ' so the string can be shorter than four letters.
                     For Each S As XCAMCornerStyle In Rect.CornerStyles
-                        If S = XCAMCornerStyle.Square Then
+                        If S = XCAMCornerStyle.Straight Then
                             CornerString = CornerString + "S"
-                        ElseIf S = XCAMCornerStyle.Rounded Then
+                        ElseIf S = XCAMCornerStyle.Round Then
                             CornerString = CornerString + "R"
                         End If
                     Next
@@ -579,9 +579,9 @@ Public Class PadsStackLine
 
                 ' Assigned again after the shape test so that a scalloped corner gets a negative
                 ' radius. The oval check above used the unsigned length.
-                If Rect.CornerStyle = XCAMCornerStyle.Scalloped Or Rect.CornerStyle = XCAMCornerStyle.Rounded Then
+                If Rect.CornerStyle = XCAMCornerStyle.Chamfer Or Rect.CornerStyle = XCAMCornerStyle.Round Then
                     CornerRadius = Rect.CornerLength
-                    If Rect.CornerStyle = XCAMCornerStyle.Scalloped Then
+                    If Rect.CornerStyle = XCAMCornerStyle.Chamfer Then
                         CornerRadius = CornerRadius * -1
                     End If
                 End If
@@ -645,7 +645,7 @@ Public Class PadsStackLine
         End If
 
         'Plated
-        If Version = PadsVersion.v9_3 Or Version = PadsVersion.v2005Xpedition Or Version = PadsVersion.v2007 Or Version = PadsVersion.v2008 Or Version = PadsVersion.v2011 Or Version = PadsVersion.v2102 Then
+        If Version = PadsVersion.PowerPCB_V9_3 Or Version = PadsVersion.PowerPCB_V2005_0 Or Version = PadsVersion.PowerPCB_V2007_0 Or Version = PadsVersion.PowerPCB_V9_0 Or Version = PadsVersion.PowerPCB_V9_4 Or Version = PadsVersion.PowerPCB_V9_5 Then
             ' For these versions only the N tag is written and P is dropped; other versions write
             ' whatever tag is held. Comparing with Nothing treats Nothing and an empty string
             ' alike.
@@ -687,7 +687,7 @@ Public Class PadsStackLine
         Me.Shape = Me.ConvertShape(ParsedD)
 
         'Corner raidus for rectangular pads (V2005 & up)
-        If Version = PadsVersion.v2005Xpedition Or Version = PadsVersion.v2007 Or Version = PadsVersion.v2008 Or Version = PadsVersion.v2011 Then
+        If Version = PadsVersion.PowerPCB_V2005_0 Or Version = PadsVersion.PowerPCB_V2007_0 Or Version = PadsVersion.PowerPCB_V9_0 Or Version = PadsVersion.PowerPCB_V9_4 Then
             Parser.Parse_Integer(MyLine, CInt(Me.CornerRadius), OptionalType.NotOptionalProp)
         End If
 
@@ -798,7 +798,7 @@ Public Class PadsStackLine
         End Select
 
         'Square Rectangular pad radius
-        If Version = PadsVersion.v2005Xpedition Or Version = PadsVersion.v2007 Or Version = PadsVersion.v2008 Or Version = PadsVersion.v2011 Then
+        If Version = PadsVersion.PowerPCB_V2005_0 Or Version = PadsVersion.PowerPCB_V2007_0 Or Version = PadsVersion.PowerPCB_V9_0 Or Version = PadsVersion.PowerPCB_V9_4 Then
             Write += Me.CornerRadius.ToString
         End If
 
@@ -927,7 +927,7 @@ Public Class PadsStackLine
         ' A square's corner radius follows S for 2005 and later versions, including v2102.
         If Me.Shape = PadsShapeType.Square Then
             '2005 Pads and 2007 Pads
-            If Version = PadsVersion.v2005Xpedition Or Version = PadsVersion.v2007 Or Version = PadsVersion.v2008 Or Version = PadsVersion.v2011 Or Version = PadsVersion.v2102 Then
+            If Version = PadsVersion.PowerPCB_V2005_0 Or Version = PadsVersion.PowerPCB_V2007_0 Or Version = PadsVersion.PowerPCB_V9_0 Or Version = PadsVersion.PowerPCB_V9_4 Or Version = PadsVersion.PowerPCB_V9_5 Then
                 StreamWrite.Write(" " + CType(Me.CornerRadius, String))
 
             End If
@@ -950,7 +950,7 @@ Public Class PadsStackLine
             Me.Write_Drill(StreamWrite, Version)
         ElseIf Me.Shape = PadsShapeType.RectFinger Then
             'On 8.0 the corner radius aka shape belongs right after RF
-            If Version = PadsVersion.v9_3 Then
+            If Version = PadsVersion.PowerPCB_V9_3 Then
                 StreamWrite.Write(" " + CType(Me.CornerRadius, String))
             End If
 
@@ -970,7 +970,7 @@ Public Class PadsStackLine
             End If
 
             ' These versions put the corner radius after the finger fields, not right after RF.
-            If Version = PadsVersion.v2005Xpedition Or Version = PadsVersion.v2007 Or Version = PadsVersion.v2008 Or Version = PadsVersion.v2011 Or Version = PadsVersion.v2102 Then
+            If Version = PadsVersion.PowerPCB_V2005_0 Or Version = PadsVersion.PowerPCB_V2007_0 Or Version = PadsVersion.PowerPCB_V9_0 Or Version = PadsVersion.PowerPCB_V9_4 Or Version = PadsVersion.PowerPCB_V9_5 Then
                 StreamWrite.Write(" " + CType(Me.CornerRadius, String))
             End If
             Me.Write_Drill(StreamWrite, Version)

@@ -348,7 +348,7 @@ Public Class PadsAsciiPartSection
         Dim Part As PadsPart = Nothing
 
         Try
-            ExitCode = ErrorCodes.PadsPartSectionError
+            ExitCode = ErrorCodes.PartReadError
             MyLine = Parser.ReadLine
 
             ' The loop ends at end of stream or at a section header. On a header, MyLine is left
@@ -608,7 +608,7 @@ Public Class PadsAsciiConnectionSection
         Connection = Nothing
 
         Try
-            ExitCode = ErrorCodes.PadsConnectionSectionError
+            ExitCode = ErrorCodes.ConnectionReadError
             MyLine = Parser.ReadLine
 
             Do Until Complete = True Or Parser.EndOfStream

@@ -740,7 +740,7 @@ Public Class PadsLayers
       Case "MILS"
         Units = Units.Mils
       Case "DATA"
-        Units = Units.Data
+        Units = Units.Basic
       Case "PARENT"
         Units = Units.Parent
       Case Else
@@ -777,7 +777,7 @@ Public Class PadsLayers
         StreamWrite.WriteLine("INCHES")
       Case Units.Mils
         StreamWrite.WriteLine("MIL")
-      Case Units.Data
+      Case Units.Basic
         StreamWrite.WriteLine("DATA")
       Case Units.Parent
         StreamWrite.WriteLine("PARENT")

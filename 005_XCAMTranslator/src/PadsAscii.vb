@@ -384,14 +384,14 @@ Public Class PadsAscii
                 Label.FontFace = Nothing
                 ' Only these versions get a font face; for any other Version, FontFace stays
                 ' Nothing.
-                If Version = PrilaRo.PadsVersion.V_2005_0 Or
-                    Version = PrilaRo.PadsVersion.V_2005_2 Or
-                    Version = PrilaRo.PadsVersion.V_2007_0 Or
-                    Version = PrilaRo.PadsVersion.V_9_0 Or
-                    Version = PrilaRo.PadsVersion.V_9_1 Or
-                    Version = PrilaRo.PadsVersion.V_9_2 Or
-                    Version = PrilaRo.PadsVersion.V_9_3 Or
-                    Version = PrilaRo.PadsVersion.V_9_4 Then
+                If Version = PrilaRo.PadsVersion.PowerPCB_V2005_0 Or
+                    Version = PrilaRo.PadsVersion.PowerPCB_V2005_2 Or
+                    Version = PrilaRo.PadsVersion.PowerPCB_V2007_0 Or
+                    Version = PrilaRo.PadsVersion.PowerPCB_V9_0 Or
+                    Version = PrilaRo.PadsVersion.PowerPCB_V9_1 Or
+                    Version = PrilaRo.PadsVersion.PowerPCB_V9_2 Or
+                    Version = PrilaRo.PadsVersion.PowerPCB_V9_3 Or
+                    Version = PrilaRo.PadsVersion.PowerPCB_V9_4 Then
                     Label.FontFace = "Regular <Romansim Stroke Font>"
                 End If
                 Label.Text = "Ref.Des."
@@ -413,14 +413,14 @@ Public Class PadsAscii
                 Label.VertJust = PadsVertJust.Center
                 Label.RightReading = PadsRightReading.None
                 Label.FontFace = Nothing
-                If Version = PrilaRo.PadsVersion.V_2005_0 Or
-                    Version = PrilaRo.PadsVersion.V_2005_2 Or
-                    Version = PrilaRo.PadsVersion.V_2007_0 Or
-                    Version = PrilaRo.PadsVersion.V_9_0 Or
-                    Version = PrilaRo.PadsVersion.V_9_1 Or
-                    Version = PrilaRo.PadsVersion.V_9_2 Or
-                    Version = PrilaRo.PadsVersion.V_9_3 Or
-                    Version = PrilaRo.PadsVersion.V_9_4 Then
+                If Version = PrilaRo.PadsVersion.PowerPCB_V2005_0 Or
+                    Version = PrilaRo.PadsVersion.PowerPCB_V2005_2 Or
+                    Version = PrilaRo.PadsVersion.PowerPCB_V2007_0 Or
+                    Version = PrilaRo.PadsVersion.PowerPCB_V9_0 Or
+                    Version = PrilaRo.PadsVersion.PowerPCB_V9_1 Or
+                    Version = PrilaRo.PadsVersion.PowerPCB_V9_2 Or
+                    Version = PrilaRo.PadsVersion.PowerPCB_V9_3 Or
+                    Version = PrilaRo.PadsVersion.PowerPCB_V9_4 Then
                     Label.FontFace = "Regular <Romansim Stroke Font>"
                 End If
                 Label.Text = "Part Type"
@@ -442,14 +442,14 @@ Public Class PadsAscii
                 Label.VertJust = PadsVertJust.Center
                 Label.RightReading = PadsRightReading.Ortho
                 Label.FontFace = Nothing
-                If Version = PrilaRo.PadsVersion.V_2005_0 Or
-                    Version = PrilaRo.PadsVersion.V_2005_2 Or
-                    Version = PrilaRo.PadsVersion.V_2007_0 Or
-                    Version = PrilaRo.PadsVersion.V_9_0 Or
-                    Version = PrilaRo.PadsVersion.V_9_1 Or
-                    Version = PrilaRo.PadsVersion.V_9_2 Or
-                    Version = PrilaRo.PadsVersion.V_9_3 Or
-                    Version = PrilaRo.PadsVersion.V_9_4 Then
+                If Version = PrilaRo.PadsVersion.PowerPCB_V2005_0 Or
+                    Version = PrilaRo.PadsVersion.PowerPCB_V2005_2 Or
+                    Version = PrilaRo.PadsVersion.PowerPCB_V2007_0 Or
+                    Version = PrilaRo.PadsVersion.PowerPCB_V9_0 Or
+                    Version = PrilaRo.PadsVersion.PowerPCB_V9_1 Or
+                    Version = PrilaRo.PadsVersion.PowerPCB_V9_2 Or
+                    Version = PrilaRo.PadsVersion.PowerPCB_V9_3 Or
+                    Version = PrilaRo.PadsVersion.PowerPCB_V9_4 Then
                     Label.FontFace = "Regular <Romansim Stroke Font>"
                 End If
                 Label.Text = "Ref.Des."
@@ -488,9 +488,9 @@ Public Class PadsAscii
                             ' The suffix follows the attribute's store units: "mm" for MM and
                             ' "inch" for INCH. Any other units keep the value as stored, with
                             ' no suffix.
-                            If attr.StoreUnits = PrilaRo.Units.MM Then
+                            If attr.StoreUnits = PrilaRo.Units.Millimeters Then
                                 AttrVal.Value = PadsFunctions.FilterUnits(attr.Value) & "mm"
-                            ElseIf attr.StoreUnits = PrilaRo.Units.INCH Then
+                            ElseIf attr.StoreUnits = PrilaRo.Units.Inches Then
                                 AttrVal.Value = PadsFunctions.FilterUnits(attr.Value) & "inch"
                             Else
                                 AttrVal.Value = attr.Value
@@ -549,10 +549,10 @@ Public Class PadsAscii
     ''' </summary>
     Public Function Export() As XCAMDLL.XCAMBoard
         Dim TmpXCAMBoard As XCAMDLL.XCAMBoard
-        TmpXCAMBoard = New XCAMDLL.XCAMBoard(PrilaRo.PCBFormat.XICAMAscii,
-                                             PrilaRo.Units.MM,
-                                             PrilaRo.Units.MM,
-                                             PrilaRo.Units.MM)
+        TmpXCAMBoard = New XCAMDLL.XCAMBoard(PrilaRo.PCBFormat.XCAM,
+                                             PrilaRo.Units.Millimeters,
+                                             PrilaRo.Units.Millimeters,
+                                             PrilaRo.Units.Millimeters)
         ' Takes the file name without ".asc" from a path on drive C, so "C:\boards\demo.asc"
         ' gives "demo". The greedy first .* runs to the last backslash. The regex is
         ' case-sensitive regardless of Option Compare, and any other path leaves the board
@@ -590,9 +590,9 @@ Public Class PadsAscii
                 Dim pd_PartDecal As PadsPartDecal = PartDecalSection.Find(pt_PartType.DecalName)
                 Dim pp_LibraryPart As New PadsLibraryPart(pd_PartDecal.Version,
                                                          pt_PartType.Version,
-                                                         PrilaRo.Units.MM,
-                                                         PrilaRo.Units.MM,
-                                                         PrilaRo.Units.MM)
+                                                         PrilaRo.Units.Millimeters,
+                                                         PrilaRo.Units.Millimeters,
+                                                         PrilaRo.Units.Millimeters)
                 pp_LibraryPart.PartType = pt_PartType
                 pp_LibraryPart.PartDecal = pd_PartDecal
                 With pp_LibraryPart
@@ -655,7 +655,7 @@ Public Class PadsAscii
         Dim cc As CaptureCollection
         Dim c As Capture
         Dim ReturnVal As Boolean = False
-        Dim Err As PrilaRo.ErrorCodes = PrilaRo.ErrorCodes.READ_GENERAL_ERROR
+        Dim Err As PrilaRo.ErrorCodes = PrilaRo.ErrorCodes.GeneralError
 
         If Match.Success Then
             'A.  Extract the version information from the line...
@@ -665,18 +665,18 @@ Public Class PadsAscii
             c = cc(0)
             MyString2 = c.ToString
             Select Case MyString2
-                Case "V3.0" : Version = PrilaRo.PadsVersion.V_3_0
-                Case "V3.5" : Version = PrilaRo.PadsVersion.V_3_5
-                Case "V4.0" : Version = PrilaRo.PadsVersion.V_2004_0
-                Case "V5.0" : Version = PrilaRo.PadsVersion.V_2005_0
-                Case "V2004.0" : Version = PrilaRo.PadsVersion.V_2004_0
-                Case "V2005.0" : Version = PrilaRo.PadsVersion.V_2005_0
-                Case "V2005.2" : Version = PrilaRo.PadsVersion.V_2005_2
-                Case "V2007.0" : Version = PrilaRo.PadsVersion.V_2007_0
-                Case "V9.0", "V9.1" : Version = PrilaRo.PadsVersion.V_9_0
-                Case "V9.2" : Version = PrilaRo.PadsVersion.V_9_2
-                Case "V9.3" : Version = PrilaRo.PadsVersion.V_9_3
-                Case "V9.4" : Version = PrilaRo.PadsVersion.V_9_4
+                Case "V3.0" : Version = PrilaRo.PadsVersion.PowerPCB_V3_0
+                Case "V3.5" : Version = PrilaRo.PadsVersion.PowerPCB_V3_5
+                Case "V4.0" : Version = PrilaRo.PadsVersion.PowerPCB_V2004_0
+                Case "V5.0" : Version = PrilaRo.PadsVersion.PowerPCB_V2005_0
+                Case "V2004.0" : Version = PrilaRo.PadsVersion.PowerPCB_V2004_0
+                Case "V2005.0" : Version = PrilaRo.PadsVersion.PowerPCB_V2005_0
+                Case "V2005.2" : Version = PrilaRo.PadsVersion.PowerPCB_V2005_2
+                Case "V2007.0" : Version = PrilaRo.PadsVersion.PowerPCB_V2007_0
+                Case "V9.0", "V9.1" : Version = PrilaRo.PadsVersion.PowerPCB_V9_0
+                Case "V9.2" : Version = PrilaRo.PadsVersion.PowerPCB_V9_2
+                Case "V9.3" : Version = PrilaRo.PadsVersion.PowerPCB_V9_3
+                Case "V9.4" : Version = PrilaRo.PadsVersion.PowerPCB_V9_4
             End Select
             'B.  Extract the units used in the coordinates from the line...
             '--------------------------------------------------------------
@@ -689,8 +689,8 @@ Public Class PadsAscii
             ' anyway.
             Select Case MyString2
                 Case "BASIC" : Units = PrilaRo.Units.BASIC
-                Case "METRIC" : Units = PrilaRo.Units.MM
-                Case "MILS" : Units = PrilaRo.Units.MIL
+                Case "METRIC" : Units = PrilaRo.Units.Millimeters
+                Case "MILS" : Units = PrilaRo.Units.Mils
             End Select
 
             'C. Setting the Read/Store/Extract Units for Pads indicates
@@ -721,20 +721,20 @@ Public Class PadsAscii
         StreamWrite.Write("!PADS-POWERPCB-")
 
         Select Case Version
-            Case PrilaRo.PadsVersion.V_3_0 : StreamWrite.Write("V3.0")
-            Case PrilaRo.PadsVersion.V_3_5 : StreamWrite.Write("V3.5")
-            Case PrilaRo.PadsVersion.V_4_0 : StreamWrite.Write("V4.0")
-            Case PrilaRo.PadsVersion.V_5_0 : StreamWrite.Write("V5.0")
-            Case PrilaRo.PadsVersion.V_2004_0 : StreamWrite.Write("V2004.0")
-            Case PrilaRo.PadsVersion.V_2005_0 : StreamWrite.Write("V2005.0")
-            Case PrilaRo.PadsVersion.V_2005_2 : StreamWrite.Write("V2005.2")
-            Case PrilaRo.PadsVersion.V_2007_0 : StreamWrite.Write("V2007.0")
+            Case PrilaRo.PadsVersion.PowerPCB_V3_0 : StreamWrite.Write("V3.0")
+            Case PrilaRo.PadsVersion.PowerPCB_V3_5 : StreamWrite.Write("V3.5")
+            Case PrilaRo.PadsVersion.PowerPCB_V4_0 : StreamWrite.Write("V4.0")
+            Case PrilaRo.PadsVersion.PowerPCB_V5_0 : StreamWrite.Write("V5.0")
+            Case PrilaRo.PadsVersion.PowerPCB_V2004_0 : StreamWrite.Write("V2004.0")
+            Case PrilaRo.PadsVersion.PowerPCB_V2005_0 : StreamWrite.Write("V2005.0")
+            Case PrilaRo.PadsVersion.PowerPCB_V2005_2 : StreamWrite.Write("V2005.2")
+            Case PrilaRo.PadsVersion.PowerPCB_V2007_0 : StreamWrite.Write("V2007.0")
             ' V_9_1 has no header token of its own here; it is written as V9.0.
-            Case PrilaRo.PadsVersion.V_9_0,
-                 PrilaRo.PadsVersion.V_9_1 : StreamWrite.Write("V9.0")
-            Case PrilaRo.PadsVersion.V_9_2 : StreamWrite.Write("V9.2")
-            Case PrilaRo.PadsVersion.V_9_3 : StreamWrite.Write("V9.3")
-            Case PrilaRo.PadsVersion.V_9_4 : StreamWrite.Write("V9.4")
+            Case PrilaRo.PadsVersion.PowerPCB_V9_0,
+                 PrilaRo.PadsVersion.PowerPCB_V9_1 : StreamWrite.Write("V9.0")
+            Case PrilaRo.PadsVersion.PowerPCB_V9_2 : StreamWrite.Write("V9.2")
+            Case PrilaRo.PadsVersion.PowerPCB_V9_3 : StreamWrite.Write("V9.3")
+            Case PrilaRo.PadsVersion.PowerPCB_V9_4 : StreamWrite.Write("V9.4")
         End Select
 
         StreamWrite.Write("-")
@@ -743,9 +743,9 @@ Public Class PadsAscii
             Case PrilaRo.Units.BASIC : StreamWrite.Write("BASIC")
             ' NM and MM both produce METRIC; only the word is written here, and no values are
             ' converted.
-            Case PrilaRo.Units.NM : StreamWrite.Write("METRIC")
-            Case PrilaRo.Units.MM : StreamWrite.Write("METRIC")
-            Case PrilaRo.Units.MIL : StreamWrite.Write("MILS")
+            Case PrilaRo.Units.Nanometers : StreamWrite.Write("METRIC")
+            Case PrilaRo.Units.Millimeters : StreamWrite.Write("METRIC")
+            Case PrilaRo.Units.Mils : StreamWrite.Write("MILS")
         End Select
 
         StreamWrite.WriteLine("! DESIGN DATABASE ASCII FILE 1.0")
@@ -769,14 +769,14 @@ Public Class PadsAscii
         LineRead = True
 
         Try
-            ReadError = PrilaRo.ErrorCodes.OPEN_FILE
+            ReadError = PrilaRo.ErrorCodes.AsciiOpenError
 
             ' Tokens are split on runs of spaces or tabs, or at the end of the line.
             Dim SParser As New PCBParser(AsciiFilename, "([ \t]+|$)")
 
             ' ReadError isn't changed again after this point, so any failure past opening the
             ' file, in any section, is reported under READ_HEADER_LINE.
-            ReadError = PrilaRo.ErrorCodes.READ_HEADER_LINE
+            ReadError = PrilaRo.ErrorCodes.HeaderReadError
 
             If LineRead Then
                 Line = SParser.ReadLine()
@@ -889,7 +889,7 @@ Public Class PadsAscii
         Dim AsciiOutput As String = Path.Combine(Directory, Filename)
 
         Try
-            WriteError = PrilaRo.ErrorCodes.OPEN_FILE
+            WriteError = PrilaRo.ErrorCodes.AsciiOpenError
 
             Dim SWriter As New StreamWriter(AsciiOutput)
 
@@ -976,10 +976,10 @@ Public Class PadsAscii
     ''' Defaults to PowerPCB format with millimetres for reading, storing and extracting.
     ''' Reading a header line replaces the units with those from the file.
     ''' </summary>
-    Sub New(Optional ByVal Format As PrilaRo.PCBFormat = PrilaRo.PCBFormat.Pads_PowerPCB,
-            Optional ByVal rUnits As PrilaRo.Units = PrilaRo.Units.MM,
-            Optional ByVal sUnits As PrilaRo.Units = PrilaRo.Units.MM,
-            Optional ByVal eUnits As PrilaRo.Units = PrilaRo.Units.MM)
+    Sub New(Optional ByVal Format As PrilaRo.PCBFormat = PrilaRo.PCBFormat.Pads,
+            Optional ByVal rUnits As PrilaRo.Units = PrilaRo.Units.Millimeters,
+            Optional ByVal sUnits As PrilaRo.Units = PrilaRo.Units.Millimeters,
+            Optional ByVal eUnits As PrilaRo.Units = PrilaRo.Units.Millimeters)
         MyBase.New(Format, rUnits, sUnits, eUnits)
     End Sub
 End Class

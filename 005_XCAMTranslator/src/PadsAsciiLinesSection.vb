@@ -49,7 +49,7 @@ Public Class PadsAsciiLinesSection
         Dim Line As PadsLine = Nothing
         Try
             'Read data from file
-            ErrorCode = ErrorCodes.Padsline
+            ErrorCode = ErrorCodes.LinesReadError
             MyLine = Parser.ReadLine
             Do Until EndofSection Or Parser.EndOfStream
                 Parser.Eat_White_Space(MyLine)
@@ -340,7 +340,7 @@ Public Class PadsAsciiClusterSection
 
         Try
             'Read data from file
-            ErrorCode = ErrorCodes.Cluster
+            ErrorCode = ErrorCodes.ClusterReadError
             MyLine = Parser.ReadLine
             Do Until EndofSection Or Parser.EndOfStream
                 Parser.Eat_White_Space(MyLine)

@@ -154,7 +154,7 @@ Public Class PadsAsciiMiscSection
         Dim PlanePad As PadsPour = Nothing
 
         Try
-            ErrorCode = ErrorCodes.ePadsAsciiCAMSection
+            ErrorCode = ErrorCodes.MiscReadError
             MyLine = Parser.ReadLine
             ' Each child Read must leave MyLine on the next unprocessed line, because this loop
             ' does not advance after calling one.

@@ -513,7 +513,7 @@ Public Class PadsAsciiPourSection
         Read = False
 
         Try
-            Code = ErrorCodes.Read_Pour_Section
+            Code = ErrorCodes.PourReadError
             ' MyLine holds the section header on entry, so reading starts with the line after
             ' it.
             MyLine = Parser.ReadLine

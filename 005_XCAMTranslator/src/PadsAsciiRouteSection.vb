@@ -55,7 +55,7 @@ Public Class PadsAsciiRouteSection
 
         Try
             ' Any failure inside the loop is reported with this code and then rethrown.
-            Err = PrilaRo.ErrorCodes.IncompleteRouteData
+            Err = PrilaRo.ErrorCodes.RouteReadError
             MyLine = Parser.ReadLine
             While (EndReached = False) And (Parser.EndOfStream = False)
                 Parser.Eat_White_Space(MyLine)

@@ -187,7 +187,7 @@ Public Class PadsAsciiTestpointSection
         Dim Code As ErrorCodes
 
         Try
-            Code = ErrorCodes.Read_Testpoint_Section
+            Code = ErrorCodes.TestpointReadError
             MyLine = Parser.ReadLine
             While Not EndOfSection And Not Parser.EndOfStream
                 Parser.Eat_White_Space(MyLine)

@@ -1,9 +1,9 @@
 Option Compare Text
 
 Imports System.IO
-Imports Pcbmatrix.Lines
+Imports XCAMTranslator
 Imports PrilaRo
-Imports Config.Configuration
+Imports ConfigDLL
 
 ''' <summary>
 ''' Definition of a QUANTITY attribute: value, abbreviation, unit and optional bounds, plus the

@@ -1,8 +1,8 @@
 Option Compare Text
 
-Imports Xcam.ClassDrillSymbolDuplicates
+Imports XCAMDLL
 
-Imports XCAMTranslator.gPCBMatrix.gPMatrix
+Imports XCAMTranslator
 
 
 ''' <summary>

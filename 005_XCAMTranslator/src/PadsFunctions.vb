@@ -12,8 +12,26 @@ Imports PrilaRo
 ''' </summary>
 Module PadsFunctions
 
-    Private globalPADSVersion As PadsVersion = PadsVersion.PadsV3PCB_LMC
+    Private globalPADSVersion As PadsVersion = PadsVersion.PowerPCB_V9_0
     Private globalPADSAsciiOutputFileType As Boolean = True
+
+    ''' <summary>
+    ''' Pad stack line layers: -2 top, -1 the inner layers, 0 bottom (see MapStacklineLayer).
+    ''' </summary>
+    Public Enum PadLayer
+        Top = -2
+        InnerLayer = -1
+        Bottom = 0
+    End Enum
+
+    ''' <summary>
+    ''' Piece layers 0 to 2; codes above 2 are the numbered layers (see MapPieceLayer).
+    ''' </summary>
+    Public Enum PieceLayer
+        AllLayers = 0
+        ComponentSide = 1
+        SolderSide = 2
+    End Enum
 
     ''' <summary>
     ''' Returns the text before the first "mm" or "inch", matched case-insensitively. For example,
@@ -47,10 +65,10 @@ Module PadsFunctions
         End If
 
         Select Case Version
-            Case PadsVersion.Pads2007To2013, PadsVersion.Pads2003to2005, PadsVersion.Pads2001to2002, _
-                PadsVersion.Pads9xR3to2000, PadsVersion.Pads9xR1to2, PadsVersion.Pads95To97, _
-                PadsVersion.PadsV3PCB, PadsVersion.PadsV3PCB_LMC, PadsVersion.PadsGateway, _
-                PadsVersion.PadsViewer, PadsVersion.PCBFAB2000, PadsVersion.Allegro
+            Case PadsVersion.PowerPCB_V2007_0, PadsVersion.PowerPCB_V2004_0, PadsVersion.PowerPCB_V5_0, _
+                PadsVersion.PowerPCB_V9_4, PadsVersion.PowerPCB_V9_3, PadsVersion.PowerPCB_V9_2, _
+                PadsVersion.PowerPCB_V9_1, PadsVersion.PowerPCB_V9_0, PadsVersion.PowerPCB_V3_5, _
+                PadsVersion.PowerPCB_V4_0, PadsVersion.PowerPCB_V3_0, PadsVersion.PowerPCB_V2005_0
                 Return "REF-DES"
             Case Else
                 Return "Ref.Des."
@@ -69,10 +87,10 @@ Module PadsFunctions
         End If
 
         Select Case Version
-            Case PadsVersion.Pads2007To2013, PadsVersion.Pads2003to2005, PadsVersion.Pads2001to2002, _
-                PadsVersion.Pads9xR3to2000, PadsVersion.Pads9xR1to2, PadsVersion.Pads95To97, _
-                PadsVersion.PadsV3PCB, PadsVersion.PadsV3PCB_LMC, PadsVersion.PadsGateway, _
-                PadsVersion.PadsViewer, PadsVersion.PCBFAB2000, PadsVersion.Allegro
+            Case PadsVersion.PowerPCB_V2007_0, PadsVersion.PowerPCB_V2004_0, PadsVersion.PowerPCB_V5_0, _
+                PadsVersion.PowerPCB_V9_4, PadsVersion.PowerPCB_V9_3, PadsVersion.PowerPCB_V9_2, _
+                PadsVersion.PowerPCB_V9_1, PadsVersion.PowerPCB_V9_0, PadsVersion.PowerPCB_V3_5, _
+                PadsVersion.PowerPCB_V4_0, PadsVersion.PowerPCB_V3_0, PadsVersion.PowerPCB_V2005_0
                 Return "PART-TYPE"
             Case Else
                 Return "Part.Type."
@@ -242,11 +260,11 @@ Module PadsFunctions
     ''' </summary>
     Public Function ConvertStringToUnits(ByVal PadsUnits As String) As Units
 
-        ConvertStringToUnits = Units.mm
+        ConvertStringToUnits = Units.Millimeters
         If PadsUnits = "M" Then
-            ConvertStringToUnits = Units.mm
+            ConvertStringToUnits = Units.Millimeters
         ElseIf PadsUnits = "I" Then
-            ConvertStringToUnits = Units.inch
+            ConvertStringToUnits = Units.Inches
         End If
 
     End Function
@@ -257,9 +275,9 @@ Module PadsFunctions
     Public Function ConvertPadsUnitsToString(ByVal Units As Units) As String
 
         ConvertPadsUnitsToString = "M"
-        If Units = PrilaRo.Units.inch Then
+        If Units = PrilaRo.Units.Inches Then
             ConvertPadsUnitsToString = "I"
-        ElseIf Units = PrilaRo.Units.mil Then
+        ElseIf Units = PrilaRo.Units.Mils Then
             ConvertPadsUnitsToString = "INCH"
         End If
 
@@ -271,11 +289,11 @@ Module PadsFunctions
     ''' </summary>
     Public Function IsLibrary(ByVal Version As PadsVersion) As Boolean
 
-        If Version = PadsVersion.PadsLib2007To2013 Or Version = PadsVersion.PadsLib2003to2005 Or _
-            Version = PadsVersion.PadsLib2001to2002 Or Version = PadsVersion.PadsLib9xR3to2000 Or _
-            Version = PadsVersion.Pads9xR3toR4LMC Or Version = PadsVersion.PadsLib9xR1to2 Or _
-            Version = PadsVersion.PadsLib95To97 Or Version = PadsVersion.PadsLibV3PCB Or _
-            Version = PadsVersion.ProtelIntermediate Then
+        If Version = PadsVersion.PowerPCB_LibraryPartTypesV9 Or Version = PadsVersion.PowerPCB_LibraryV9 Or _
+            Version = PadsVersion.PowerPCB_LibraryPartDecalsV2007 Or Version = PadsVersion.PowerPCB_LibraryV2007 Or _
+            Version = PadsVersion.PowerPCB_LibraryPartTypesV2007 Or Version = PadsVersion.PowerPCB_LibraryPartDecalsV4 Or _
+            Version = PadsVersion.PowerPCB_LibraryPartTypesV4 Or Version = PadsVersion.PowerPCB_LibraryV4 Or _
+            Version = PadsVersion.PowerPCB_LibraryPartDecalsV9 Then
             Return True
         Else
             Return False
@@ -323,9 +341,9 @@ Module PadsFunctions
     Public Function IsPADSVersion9() As Boolean
 
         Select Case globalPADSVersion
-            Case PadsVersion.Pads9xR3to2000, PadsVersion.Pads9xR1to2, _
-                 PadsVersion.Pads95To97, PadsVersion.PadsV3PCB, _
-                 PadsVersion.PadsV3PCB_LMC
+            Case PadsVersion.PowerPCB_V9_4, PadsVersion.PowerPCB_V9_3, _
+                 PadsVersion.PowerPCB_V9_2, PadsVersion.PowerPCB_V9_1, _
+                 PadsVersion.PowerPCB_V9_0
                 Return True
             Case Else
                 Return False

@@ -233,7 +233,7 @@ Public Class PadsLibrary
         ' Otherwise a message box is shown and nothing is added.
         If PartDecal.Version = PartDecalVersion And PartType.Version = PartTypeVersion Then
             Dim NewPart As New PadsLibraryPart(PartDecalVersion, PartTypeVersion, _
-                                               Units.english, Units.english, Units.english)
+                                               Units.Mils, Units.Mils, Units.Mils)
             NewPart.Name = Name
             NewPart.PartDecal = PartDecal
             NewPart.PartType = PartType
@@ -314,8 +314,8 @@ Public Class PadsLibrary
         ' other value keeps those set by the constructor. Each new part below takes these
         ' versions, so they must be final before the loop.
         If Version = CType(0, PadsVersion) Then
-            Me.PartTypeVersion = PadsVersion.Dxp1_2007           ' *** Default
-            Me.PartDecalVersion = PadsVersion.Dxp2_2007          ' *** Default
+            Me.PartTypeVersion = PadsVersion.PowerPCB_LibraryPartTypesV4           ' *** Default
+            Me.PartDecalVersion = PadsVersion.PowerPCB_LibraryPartDecalsV4          ' *** Default
         End If
         '
         If Library IsNot Nothing Then
@@ -325,7 +325,7 @@ Public Class PadsLibrary
                 Dim LandPattern As XCAMDLL.XCAMLandPattern = Library.FindLandPattern(i)
                 Dim Part As PadsLibraryPart   '  *** Consolidate instances into Library
                 ' *** CR507
-                Part = New PadsLibraryPart(PartDecalVersion, PartTypeVersion, Units.english, Units.english, Units.english)
+                Part = New PadsLibraryPart(PartDecalVersion, PartTypeVersion, Units.Mils, Units.Mils, Units.Mils)
                 Part.Import(LandPattern, Version, ExportAscii, ExtendedLayers, AlphaLoc)
                 Me.Add(Part)
             Next i
@@ -337,7 +337,7 @@ Public Class PadsLibrary
     Public Function Export() As XCAMDLL.XCAMLibrary
         Dim Library As XCAMDLL.XCAMLibrary
         Dim ProgressCount As Integer = 1
-        Dim NewLibrary As XCAMDLL.XCAMLibrary = New XCAMDLL.XCAMLibrary(CType(3, PCBFormat), Units.english, Units.english, Units.english)
+        Dim NewLibrary As XCAMDLL.XCAMLibrary = New XCAMDLL.XCAMLibrary(CType(3, PCBFormat), Units.Mils, Units.Mils, Units.Mils)
 
         ' The new library keeps its own default name when this one has none.
         If Not Me.Name Is Nothing Then
@@ -405,7 +405,7 @@ Public Class PadsLibrary
                 ' reported through ProcessErrorCode. Of the headers BuildPartTypeHeaderString
                 ' writes, only this one is read back by this class.
                 If line.StartsWith("*PADS-LIBRARY-PART-TYPES-V4*") Then
-                    Me.PartTypeVersion = PadsVersion.Dxp1_2007
+                    Me.PartTypeVersion = PadsVersion.PowerPCB_LibraryPartTypesV4
                 Else
                     Throw New Exception()
                 End If
@@ -454,7 +454,7 @@ Public Class PadsLibrary
                         Dim part As PadsLibraryPart = FindPart(PadsPartType.Name)
                         If part Is Nothing Then
                             ' *** CR507
-                            part = New PadsLibraryPart(PartDecalVersion, PartTypeVersion, Units.english, Units.english, Units.english)
+                            part = New PadsLibraryPart(PartDecalVersion, PartTypeVersion, Units.Mils, Units.Mils, Units.Mils)
                             Me.Add(part)
                         End If
 
@@ -517,7 +517,7 @@ Public Class PadsLibrary
                 ' Only the V4 decal header is accepted. Other first lines throw and the load
                 ' returns False.
                 If line.StartsWith("*PADS-LIBRARY-PCB-DECALS-V4*") Then
-                    Me.PartDecalVersion = PadsVersion.Dxp2_2007
+                    Me.PartDecalVersion = PadsVersion.PowerPCB_LibraryPartDecalsV4
                 Else
                     Throw New Exception()
                 End If
@@ -557,7 +557,7 @@ Public Class PadsLibrary
                         Dim part As PadsLibraryPart = FindPart(PadsPartDecal.Name)
                         If part Is Nothing Then
                             ' *** CR507
-                            part = New PadsLibraryPart(PartDecalVersion, PartTypeVersion, Units.english, Units.english, Units.english)
+                            part = New PadsLibraryPart(PartDecalVersion, PartTypeVersion, Units.Mils, Units.Mils, Units.Mils)
                             Me.Add(part)
                         End If
 
@@ -625,7 +625,7 @@ Public Class PadsLibrary
             ' *** PadsPartDecal & PadsPartType   
             Successful = True
             Try
-                ErrorCode = ErrorCodes.NoError
+                ErrorCode = ErrorCodes.LoadError
 
                 ' *** Load PartTypes 
                 For Each Part In Parts
@@ -664,7 +664,7 @@ Public Class PadsLibrary
                 retStr = "*PADS-LIBRARY-PART-TYPES-V4*"
             Case CType(3, PadsVersion)
                 retStr = "*PADS-LIBRARY-PART-TYPES-V2007*"
-            Case PadsVersion.Pads_VX
+            Case PadsVersion.PowerPCB_LibraryV9
                 retStr = "*PADS-LIBRARY-PART-TYPES-V9*"
         End Select
         Return retStr
@@ -680,7 +680,7 @@ Public Class PadsLibrary
                 retStr = "*PADS-LIBRARY-PCB-DECALS-V4*"
             Case CType(3, PadsVersion)
                 retStr = "*PADS-LIBRARY-PCB-DECALS-V2007*"
-            Case PadsVersion.Pads_VX
+            Case PadsVersion.PowerPCB_LibraryV9
                 retStr = "*PADS-LIBRARY-PCB-DECALS-V9*"
         End Select
         Return retStr
@@ -819,8 +819,8 @@ Public Class PadsLibrary
                 For Each LibPart In Parts
                     ' Height and width are given in english units and converted to each part's
                     ' store units before the decal is written.
-                    Dim height As Double = ConvertUnits(25, Units.english, LibPart.StoreUnits)
-                    Dim width As Double = ConvertUnits(12, Units.english, LibPart.StoreUnits)
+                    Dim height As Double = ConvertUnits(25, Units.Mils, LibPart.StoreUnits)
+                    Dim width As Double = ConvertUnits(12, Units.Mils, LibPart.StoreUnits)
                     Dim PartDecal As PadsPartDecal = LibPart.PartDecal
                     PartDecal.Write(ioFile, height, width)
                     ioFile.WriteLine()
@@ -836,8 +836,8 @@ Public Class PadsLibrary
                 ioFile.Close()
             Else                                ' *** Database Individual Files
                 For Each LibPart In Parts
-                    Dim height As Double = ConvertUnits(25, Units.english, LibPart.StoreUnits)
-                    Dim width As Double = ConvertUnits(12, Units.english, LibPart.StoreUnits)
+                    Dim height As Double = ConvertUnits(25, Units.Mils, LibPart.StoreUnits)
+                    Dim width As Double = ConvertUnits(12, Units.Mils, LibPart.StoreUnits)
                     PartDecalFileName = CombineInDirectory(Directory, LibPart.Name + ".d")
                     ioFile = New StreamWriter(PartDecalFileName)
 
@@ -871,9 +871,9 @@ Public Class PadsLibrary
                    ByVal LoadParts As Boolean,
                    ByVal pVersion As PadsVersion,
                    Optional ByVal tFormat As PrilaRo.PCBFormat = PrilaRo.PCBFormat.pads, _
-                   Optional ByVal rUnits As PrilaRo.Units = PrilaRo.Units.english, _
-                   Optional ByVal sUnits As PrilaRo.Units = PrilaRo.Units.english, _
-                   Optional ByVal eUnits As PrilaRo.Units = PrilaRo.Units.english)
+                   Optional ByVal rUnits As PrilaRo.Units = PrilaRo.Units.Mils, _
+                   Optional ByVal sUnits As PrilaRo.Units = PrilaRo.Units.Mils, _
+                   Optional ByVal eUnits As PrilaRo.Units = PrilaRo.Units.Mils)
         MyBase.New(tFormat, rUnits, sUnits, eUnits)
         '  *** Ascii or Binary
         IsAscii = pIsAscii
@@ -890,10 +890,10 @@ Public Class PadsLibrary
                 Case CType(13, PadsVersion) To CType(17, PadsVersion)
                     PartTypeVersion = CType(7, PadsVersion)
                     PartDecalVersion = CType(8, PadsVersion)
-                    Version = PadsVersion.Pads_VX
+                    Version = PadsVersion.PowerPCB_LibraryV9
                 Case Else
-                    PartTypeVersion = PadsVersion.Dxp1_2007
-                    PartDecalVersion = PadsVersion.Dxp2_2007
+                    PartTypeVersion = PadsVersion.PowerPCB_LibraryPartTypesV4
+                    PartDecalVersion = PadsVersion.PowerPCB_LibraryPartDecalsV4
                     Version = CType(0, PadsVersion)
             End Select               ' *** Default
         Else
@@ -914,9 +914,9 @@ Public Class PadsLibrary
                    Optional ByVal tLandPatternName As String = Nothing,
                    Optional ByVal tDeviceName As String = Nothing,
                    Optional ByVal tFormat As PrilaRo.PCBFormat = PrilaRo.PCBFormat.pads, _
-                   Optional ByVal rUnits As PrilaRo.Units = PrilaRo.Units.english, _
-                   Optional ByVal sUnits As PrilaRo.Units = PrilaRo.Units.english, _
-                   Optional ByVal eUnits As PrilaRo.Units = PrilaRo.Units.english)
+                   Optional ByVal rUnits As PrilaRo.Units = PrilaRo.Units.Mils, _
+                   Optional ByVal sUnits As PrilaRo.Units = PrilaRo.Units.Mils, _
+                   Optional ByVal eUnits As PrilaRo.Units = PrilaRo.Units.Mils)
         MyBase.New(tFormat, rUnits, sUnits, eUnits)
 
         ' Same version mapping as the loading constructor, but nothing is read from disk. The
@@ -935,10 +935,10 @@ Public Class PadsLibrary
                 Case CType(13, PadsVersion) To CType(17, PadsVersion)
                     PartTypeVersion = CType(7, PadsVersion)
                     PartDecalVersion = CType(8, PadsVersion)
-                    Version = PadsVersion.Pads_VX
+                    Version = PadsVersion.PowerPCB_LibraryV9
                 Case Else
-                    PartTypeVersion = PadsVersion.Dxp1_2007
-                    PartDecalVersion = PadsVersion.Dxp2_2007
+                    PartTypeVersion = PadsVersion.PowerPCB_LibraryPartTypesV4
+                    PartDecalVersion = PadsVersion.PowerPCB_LibraryPartDecalsV4
                     Version = CType(0, PadsVersion)
             End Select              ' *** Default
         Else

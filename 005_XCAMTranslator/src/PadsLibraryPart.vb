@@ -38,9 +38,9 @@ Imports ConfigDLL
     Public Overloads Sub SetVersion(ByVal Version As PadsVersion)
         ' Only PADSV9_0 changes formats, setting the part type to binary and the decal to
         ' ASCII. Both PartType and PartDecal must be set for that call.
-        If Version = PadsVersion.PADSV9_0 Then
-            Me.PartType.SetFormat(PCBFormat.Binary)
-            Me.PartDecal.SetFormat(PCBFormat.Ascii)
+        If Version = PadsVersion.PowerPCB_LibraryV4 Then
+            Me.PartType.SetFormat(PCBFormat.Pads)
+            Me.PartDecal.SetFormat(PCBFormat.Pads)
         End If
     End Sub
     ''' <summary>
@@ -297,13 +297,13 @@ Imports ConfigDLL
                     Pin.tY = xPin.PinNumberY
                     ' Alpha names become pin numbers only with AlphaLoc PinNumber; otherwise
                     ' pins are numbered 1, 2, 3 in list order.
-                    If AlphaPin = True And AlphaLoc = AlphaLocType.PinNumber Then
+                    If AlphaPin = True And AlphaLoc = AlphaLocType.PartDecal Then
                         Pin.PinNum = xPin.Name
                     Else
                         Pin.PinNum = CStr(I2 + 1)
                     End If
                     ' A pin type outside these three leaves PadsPin's default type.
-                    If xPin.PinType = XCAMPinType.Normal Then
+                    If xPin.PinType = XCAMPinType.Electrical Then
                         Pin.Type = "ELECTRICAL"
                     ElseIf xPin.PinType = XCAMPinType.Mechanical Then
                         Pin.Type = "MECHANICAL"
@@ -325,7 +325,7 @@ Imports ConfigDLL
                     Me.PartDecal.Add(Pin)
                     ' With AlphaLoc SymbolPin, the names are stored on the part type in pin
                     ' order, which is where Get_AlphaPin reads them back on export.
-                    If AlphaPin = True And AlphaLoc = AlphaLocType.SymbolPin Then
+                    If AlphaPin = True And AlphaLoc = AlphaLocType.PartType Then
                         Me.PartType.Add(xPin.Name)
                     End If
 
@@ -352,9 +352,9 @@ Imports ConfigDLL
             Dim G As PadsAttribute = New PadsAttribute(Me.Format, Me.ReadUnits, Me.StoreUnits, Me.ExtractUnits)
             G.Name = "Geometry.Height"
             G.Value = CStr(xLandPattern.Height)
-            If Me.StoreUnits = Units.MM Then
+            If Me.StoreUnits = Units.Millimeters Then
                 G.Value = G.Value & "mm"
-            ElseIf Me.StoreUnits = Units.Inch Then
+            ElseIf Me.StoreUnits = Units.Inches Then
                 G.Value = G.Value & "inch"
             End If
             Me.PartType.Add(G)
@@ -634,7 +634,7 @@ Imports ConfigDLL
                     ElseIf Pin.Type = "FIDUCIAL" Then
                         xPin.PinType = XCAMPinType.Fiducial
                     Else
-                        xPin.PinType = XCAMPinType.Normal
+                        xPin.PinType = XCAMPinType.Electrical
                     End If
                     ' Pin names come from the part type's alpha list by position, otherwise
                     ' from 1-based numbers.
@@ -781,7 +781,7 @@ Imports ConfigDLL
                                         Dim Rectangle As XCAMRectangle = New XCAMRectangle(Stackline.Format, Stackline.ReadUnits, Stackline.StoreUnits, Stackline.ExtractUnits)
                                         Rectangle.Length = Stackline.FingerLength
                                         Rectangle.Width = Stackline.Size
-                                        Rectangle.CornerStyle(XCAMCornerStyle.Square)
+                                        Rectangle.CornerStyle(XCAMCornerStyle.Straight)
                                         xLandPattern.Add(Rectangle)
                                         xPad = New XCAMPad(Stackline.Format, Stackline.ReadUnits, Stackline.StoreUnits, Stackline.ExtractUnits)
                                         If Stackline.FingerOffset <> 0.0# Then
@@ -986,7 +986,7 @@ Imports ConfigDLL
                 For Each Text As PadsText In Me.PartDecal.Texts
                     ' Each text gets a new XCAMText without looking for an equal one.
                     Dim xText As New XCAMText(Me.PartDecal.Format, Me.PartDecal.ReadUnits, Me.PartDecal.StoreUnits, Me.PartDecal.ExtractUnits)
-                    xText.Source = XCAMTextSource.User_Text_Field
+                    xText.Source = XCAMTextSource.Value
                     xText.Value = Text.Text
                     xLandPattern.Add(xText)
 
@@ -1139,11 +1139,11 @@ Imports ConfigDLL
     ''' <summary>
     ''' The base format is binary regardless of the versions passed.
     ''' </summary>
-    Public Sub New(ByVal pPartDecalVersion As PadsVersion, ByVal pPartTypeVersion As PadsVersion, Optional ByVal rUnits As Units = Units.MM, Optional ByVal sUnits As Units = Units.MM, Optional ByVal eUnits As Units = Units.MM)
-        MyBase.New(PCBFormat.Binary, rUnits, sUnits, eUnits)
+    Public Sub New(ByVal pPartDecalVersion As PadsVersion, ByVal pPartTypeVersion As PadsVersion, Optional ByVal rUnits As Units = Units.Millimeters, Optional ByVal sUnits As Units = Units.Millimeters, Optional ByVal eUnits As Units = Units.Millimeters)
+        MyBase.New(PCBFormat.Pads, rUnits, sUnits, eUnits)
 
         If IsLibrary(Me.Version) Then
-            Me.Version = PadsVersion.PADSV9_0
+            Me.Version = PadsVersion.PowerPCB_LibraryV4
         End If
         PartDecalVersion = pPartDecalVersion
         PartTypeVersion = pPartTypeVersion
@@ -1154,8 +1154,8 @@ Imports ConfigDLL
     ''' binary mode Version is replaced by the mapped value: PADSV2005 gives 9_3, 2007 to 2011
     ''' give 9_6, and anything else gives 9_0.
     ''' </summary>
-    Public Sub New(ByVal pVersion As PadsVersion, ByVal pIsAscii As Boolean, Optional ByVal tUserLandPatternName As String = Nothing, Optional ByVal tUserDeviceName As String = Nothing, Optional ByVal rUnits As Units = Units.MM, Optional ByVal sUnits As Units = Units.MM, Optional ByVal eUnits As Units = Units.MM)
-        MyBase.New(PCBFormat.Binary, rUnits, sUnits, eUnits)
+    Public Sub New(ByVal pVersion As PadsVersion, ByVal pIsAscii As Boolean, Optional ByVal tUserLandPatternName As String = Nothing, Optional ByVal tUserDeviceName As String = Nothing, Optional ByVal rUnits As Units = Units.Millimeters, Optional ByVal sUnits As Units = Units.Millimeters, Optional ByVal eUnits As Units = Units.Millimeters)
+        MyBase.New(PCBFormat.Pads, rUnits, sUnits, eUnits)
 
         UserLandPatternName = tUserLandPatternName
         UserDeviceName = tUserDeviceName
@@ -1164,18 +1164,18 @@ Imports ConfigDLL
         If pIsAscii = False Then
 
             Select Case pVersion
-                Case PadsVersion.PADSV2005
-                    PartTypeVersion = PadsVersion.PADSV9_4
-                    PartDecalVersion = PadsVersion.PADSV9_5
-                    Version = PadsVersion.PADSV9_3
-                Case PadsVersion.PADSV2007, PadsVersion.PADSV2008, PadsVersion.PADSV2009, PadsVersion.PADSV2010, PadsVersion.PADSV2011
-                    PartTypeVersion = PadsVersion.PADSV9_7
-                    PartDecalVersion = PadsVersion.PADSV9_8
-                    Version = PadsVersion.PADSV9_6
+                Case PadsVersion.PowerPCB_V2007_0
+                    PartTypeVersion = PadsVersion.PowerPCB_LibraryPartTypesV2007
+                    PartDecalVersion = PadsVersion.PowerPCB_LibraryPartDecalsV2007
+                    Version = PadsVersion.PowerPCB_LibraryV2007
+                Case PadsVersion.PowerPCB_V9_0, PadsVersion.PowerPCB_V9_1, PadsVersion.PowerPCB_V9_2, PadsVersion.PowerPCB_V9_3, PadsVersion.PowerPCB_V9_4
+                    PartTypeVersion = PadsVersion.PowerPCB_LibraryPartTypesV9
+                    PartDecalVersion = PadsVersion.PowerPCB_LibraryPartDecalsV9
+                    Version = PadsVersion.PowerPCB_LibraryV9
                 Case Else
-                    PartTypeVersion = PadsVersion.PADSV9_1
-                    PartDecalVersion = PadsVersion.PADSV9_2
-                    Version = PadsVersion.PADSV9_0
+                    PartTypeVersion = PadsVersion.PowerPCB_LibraryPartTypesV4
+                    PartDecalVersion = PadsVersion.PowerPCB_LibraryPartDecalsV4
+                    Version = PadsVersion.PowerPCB_LibraryV4
 
             End Select
         End If

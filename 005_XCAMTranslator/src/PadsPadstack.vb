@@ -155,7 +155,7 @@ Public Class PadsPadstack
                 ' to PCB2009. For those versions a rounded line goes through the oversized-pad
                 ' path instead. Finger shapes pass their own orientation, and all other shapes
                 ' pass 0.
-                If Stackline.CornerRadius <> 0 And Not pVersion = PadsVersion.PCB2004 And Not pVersion = PadsVersion.PCB2005 And Not pVersion = PadsVersion.PCB2006 And Not pVersion = PadsVersion.PCB2007 And Not pVersion = PadsVersion.PCB2008 And Not pVersion = PadsVersion.PCB2009 Then
+                If Stackline.CornerRadius <> 0 And Not pVersion = PadsVersion.PowerPCB_V2004_0 And Not pVersion = PadsVersion.PowerPCB_V2005_0 And Not pVersion = PadsVersion.PowerPCB_V2005_2 And Not pVersion = PadsVersion.PowerPCB_V2007_0 And Not pVersion = PadsVersion.PowerPCB_V9_0 And Not pVersion = PadsVersion.PowerPCB_V9_1 Then
                     If Stackline.Shape = PadsShapeType.RectFinger Or Stackline.Shape = PadsShapeType.OvalFinger Then
                         Stackline.HandleRoundedPad(X, Y, PinNumber, Stackline.FingerOrientation, Pieces, MaxLength, MaxWidth)
                     Else

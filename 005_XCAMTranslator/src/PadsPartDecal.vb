@@ -432,8 +432,8 @@ Public Class PadsPartDecal
         Do While i < Padstack.StackLines.Count And CheckIfInvalid = False
             Stackline = Padstack.StackLines.Item(i)
             If Stackline.CornerRadius <> 0D And Stackline.CornerRadius <> Stackline.Size / 2D And _
-            pVersion <> PadsVersion.V300 And pVersion <> PadsVersion.V400 And pVersion <> PadsVersion.V401 And _
-            pVersion <> PadsVersion.V500 And pVersion <> PadsVersion.V500a And pVersion <> PadsVersion.V600 Then
+            pVersion <> PadsVersion.PowerPCB_V2005_0 And pVersion <> PadsVersion.PowerPCB_V2005_2 And pVersion <> PadsVersion.PowerPCB_V2007_0 And _
+            pVersion <> PadsVersion.PowerPCB_V9_0 And pVersion <> PadsVersion.PowerPCB_V9_1 And pVersion <> PadsVersion.PowerPCB_V9_2 Then
                 CheckIfInvalid = True
             Else
                 If Stackline.Shape = PadsShapeType.RectFinger Or Stackline.Shape = PadsShapeType.OvalFinger Then
@@ -503,25 +503,25 @@ Public Class PadsPartDecal
     ''' </summary>
     Private Function DeterminePieceType(ByVal Filled As Boolean, ByVal Closed As Boolean, ByVal Type As XCAMArtworkType, ByVal Layer As String) As PadsPieceType
         Dim CurrentType As PadsPieceType
-        If (Type = XCAMArtworkType.PolyArtwork Or Type = XCAMArtworkType.RectArtwork Or Type = XCAMArtworkType.SquareArtwork) And Layer.StartsWith("KEEPOUT") Then
+        If (Type = XCAMArtworkType.Poly Or Type = XCAMArtworkType.Rectangle Or Type = XCAMArtworkType.Square) And Layer.StartsWith("KEEPOUT") Then
             CurrentType = PadsPieceType.Kptcls
-        ElseIf Type = XCAMArtworkType.CircleArtwork And Layer.StartsWith("KEEPOUT") Then
+        ElseIf Type = XCAMArtworkType.Circle And Layer.StartsWith("KEEPOUT") Then
             CurrentType = PadsPieceType.Kptcir
-        ElseIf Type = XCAMArtworkType.CircleArtwork And Filled = True And Not Layer.StartsWith("KEEPOUT") Then
+        ElseIf Type = XCAMArtworkType.Circle And Filled = True And Not Layer.StartsWith("KEEPOUT") Then
             CurrentType = PadsPieceType.Copcir
-        ElseIf Type = XCAMArtworkType.CircleArtwork And Filled = False And Not Layer.StartsWith("KEEPOUT") Then
+        ElseIf Type = XCAMArtworkType.Circle And Filled = False And Not Layer.StartsWith("KEEPOUT") Then
             CurrentType = PadsPieceType.Circle
-        ElseIf (Type = XCAMArtworkType.RectArtwork Or Type = XCAMArtworkType.SquareArtwork Or Type = XCAMArtworkType.PolyArtwork) And Filled = True And Closed = True And Not Layer.StartsWith("KEEPOUT") Then
+        ElseIf (Type = XCAMArtworkType.Rectangle Or Type = XCAMArtworkType.Square Or Type = XCAMArtworkType.Poly) And Filled = True And Closed = True And Not Layer.StartsWith("KEEPOUT") Then
             CurrentType = PadsPieceType.Copcls
-        ElseIf (Type = XCAMArtworkType.RectArtwork Or Type = XCAMArtworkType.SquareArtwork Or Type = XCAMArtworkType.PolyArtwork) And Filled = False And Closed = True And Not Layer.StartsWith("KEEPOUT") Then
+        ElseIf (Type = XCAMArtworkType.Rectangle Or Type = XCAMArtworkType.Square Or Type = XCAMArtworkType.Poly) And Filled = False And Closed = True And Not Layer.StartsWith("KEEPOUT") Then
             CurrentType = PadsPieceType.Closed
-        ElseIf (Type = XCAMArtworkType.RectArtwork Or Type = XCAMArtworkType.SquareArtwork Or Type = XCAMArtworkType.PolyArtwork) And Filled = False And Closed = False And Not Layer.StartsWith("KEEPOUT") Then
+        ElseIf (Type = XCAMArtworkType.Rectangle Or Type = XCAMArtworkType.Square Or Type = XCAMArtworkType.Poly) And Filled = False And Closed = False And Not Layer.StartsWith("KEEPOUT") Then
             CurrentType = PadsPieceType.Open
-        ElseIf (Type = XCAMArtworkType.RectArtwork Or Type = XCAMArtworkType.SquareArtwork Or Type = XCAMArtworkType.PolyArtwork) And Filled = True And Closed = False And Not Layer.StartsWith("KEEPOUT") Then
+        ElseIf (Type = XCAMArtworkType.Rectangle Or Type = XCAMArtworkType.Square Or Type = XCAMArtworkType.Poly) And Filled = True And Closed = False And Not Layer.StartsWith("KEEPOUT") Then
             CurrentType = PadsPieceType.Copopn
-        ElseIf (Type = XCAMArtworkType.RectArtwork Or Type = XCAMArtworkType.SquareArtwork Or Type = XCAMArtworkType.PolyArtwork) And Filled = False And Closed = True And Not Layer.StartsWith("KEEPOUT") Then
+        ElseIf (Type = XCAMArtworkType.Rectangle Or Type = XCAMArtworkType.Square Or Type = XCAMArtworkType.Poly) And Filled = False And Closed = True And Not Layer.StartsWith("KEEPOUT") Then
             CurrentType = PadsPieceType.Kptcls
-        ElseIf Type = XCAMArtworkType.LineArtwork Then
+        ElseIf Type = XCAMArtworkType.Line Then
             CurrentType = PadsPieceType.Open
         End If
 
@@ -549,15 +549,15 @@ Public Class PadsPartDecal
         Label.RightReading = PadsRightReading.Ortho
         Label.FontFace = Nothing
         If ExportAscii = True Then
-            If Version = PadsVersion.V1050 Or Version = PadsVersion.V1060 Or Version = PadsVersion.V1070 _
-            Or Version = PadsVersion.V400 Or Version = PadsVersion.V401 Or Version = PadsVersion.V500 _
-            Or Version = PadsVersion.V500a Or Version = PadsVersion.V600 Then
+            If Version = PadsVersion.PowerPCB_V9_3 Or Version = PadsVersion.PowerPCB_V9_4 Or Version = PadsVersion.PowerPCB_V9_5 _
+            Or Version = PadsVersion.PowerPCB_V2005_2 Or Version = PadsVersion.PowerPCB_V2007_0 Or Version = PadsVersion.PowerPCB_V9_0 _
+            Or Version = PadsVersion.PowerPCB_V9_1 Or Version = PadsVersion.PowerPCB_V9_2 Then
                 Label.FontFace = "Regular <Romansim Stroke Font>"
             End If
         Else
-            If Version = PadsVersion.V1050 Or Version = PadsVersion.V1060 Or Version = PadsVersion.V1070 _
-            Or Version = PadsVersion.V400 Or Version = PadsVersion.V401 Or Version = PadsVersion.V500 _
-            Or Version = PadsVersion.V500a Or Version = PadsVersion.V600 Then
+            If Version = PadsVersion.PowerPCB_V9_3 Or Version = PadsVersion.PowerPCB_V9_4 Or Version = PadsVersion.PowerPCB_V9_5 _
+            Or Version = PadsVersion.PowerPCB_V2005_2 Or Version = PadsVersion.PowerPCB_V2007_0 Or Version = PadsVersion.PowerPCB_V9_0 _
+            Or Version = PadsVersion.PowerPCB_V9_1 Or Version = PadsVersion.PowerPCB_V9_2 Then
                 Label.FontFace = """Default Font"""
             End If
         End If
@@ -585,13 +585,13 @@ Public Class PadsPartDecal
             Dim x As Integer = 1
             Dim Line As XCAMLine
             Dim Arc As PadsArc
-            Dim PreviousType As XCAMPrimitiveType = XCAMPrimitiveType.LineArtwork
+            Dim PreviousType As XCAMPrimitiveType = XCAMPrimitiveType.Line
             Dim Primitive As XCAMPrimitive
             Dim CircArc As XCAMCircle
             Dim Center As XCAMPoint
             Dim Radius As Double
             For Each Primitive In Poly.Primitives
-                If Primitive.Type = XCAMPrimitiveType.LineArtwork Then
+                If Primitive.Type = XCAMPrimitiveType.Line Then
                     Line = Primitive
                     ' x is the 1-based position of the current primitive, so
                     ' Poly.Primitives(x) is the next one. A leading line needs the start point
@@ -607,7 +607,7 @@ Public Class PadsPartDecal
                         Segment.X = PointBuffer.X + Line.EndPointX
                         Segment.Y = PointBuffer.Y + Line.EndPointY
                         Piece.Add(Segment)
-                    ElseIf Poly.Primitives(x).Type = XCAMPrimitiveType.LineArtwork Then
+                    ElseIf Poly.Primitives(x).Type = XCAMPrimitiveType.Line Then
                         Segment = New PadsSegment(PartDecalFormat, ReadUnits, StoreUnits, ExtractUnits)
                         Segment.X = PointBuffer.X + Line.EndPointX
                         Segment.Y = PointBuffer.Y + Line.EndPointY
@@ -615,7 +615,7 @@ Public Class PadsPartDecal
                     End If
                     PointBuffer.X = PointBuffer.X + Line.EndPointX
                     PointBuffer.Y = PointBuffer.Y + Line.EndPointY
-                ElseIf Primitive.Type = XCAMPrimitiveType.CircleArtwork Then
+                ElseIf Primitive.Type = XCAMPrimitiveType.Circle Then
                     CircArc = Primitive
                     Arc = New PadsArc(PartDecalFormat, ReadUnits, StoreUnits, ExtractUnits)
                     Arc.X = PointBuffer.X
@@ -645,7 +645,7 @@ Public Class PadsPartDecal
                         Segment.X = PointBuffer.X
                         Segment.Y = PointBuffer.Y
                         Piece.Add(Segment)
-                    ElseIf Poly.Primitives(x).Type <> XCAMPrimitiveType.CircleArtwork Then
+                    ElseIf Poly.Primitives(x).Type <> XCAMPrimitiveType.Circle Then
                         Segment = New PadsSegment(PartDecalFormat, ReadUnits, StoreUnits, ExtractUnits)
                         Segment.X = PointBuffer.X
                         Segment.Y = PointBuffer.Y
@@ -711,13 +711,13 @@ Public Class PadsPartDecal
     ''' </summary>
     Private Sub ImportLowerLeftCorner(ByRef Piece As PadsPiece, ByVal xArtwork As XCAMArtwork, ByVal xPrimitive As XCAMPrimitive, ByVal Close As Boolean)
         Dim PadsSegment As PadsSegment
-        If xArtwork.Type = XCAMArtworkType.SquareArtwork Then
+        If xArtwork.Type = XCAMArtworkType.Square Then
             Dim SquareArtwork As XCAMSquareArtwork
             Dim XCAMPrimitive As XCAMSquare
             SquareArtwork = xArtwork
             XCAMPrimitive = xPrimitive
             If Not XCAMPrimitive.CornerSwitch Is Nothing Then
-                If XCAMPrimitive.CornerStyle = XCAMCornerStyle.CornedOutSquare Then
+                If XCAMPrimitive.CornerStyle = XCAMCornerStyle.Chamfer Then
                     If XCAMPrimitive.CornerSwitch(2) = True Then
                         PadsSegment = New PadsSegment(Format, ReadUnits, StoreUnits, ExtractUnits)
                         PadsSegment.X = SquareArtwork.X - (XCAMPrimitive.Size / 2)
@@ -742,13 +742,13 @@ Public Class PadsPartDecal
                     Piece.Add(PadsSegment)
                 End If
             End If
-        ElseIf xArtwork.Type = XCAMArtworkType.RectArtwork Then
+        ElseIf xArtwork.Type = XCAMArtworkType.Rectangle Then
             Dim RectArtwork As XCAMRectangleArtwork
             Dim XCAMPrimitive As XCAMRectangle
             RectArtwork = xArtwork
             XCAMPrimitive = xPrimitive
             If Not XCAMPrimitive.CornerSwitch Is Nothing Then
-                If XCAMPrimitive.CornerStyle = XCAMCornerStyle.CornedOutSquare Then
+                If XCAMPrimitive.CornerStyle = XCAMCornerStyle.Chamfer Then
                     If XCAMPrimitive.CornerSwitch(2) = True Then
                         PadsSegment = New PadsSegment(Format, ReadUnits, StoreUnits, ExtractUnits)
                         PadsSegment.X = RectArtwork.X - (XCAMPrimitive.Length / 2)
@@ -782,13 +782,13 @@ Public Class PadsPartDecal
     ''' </summary>
     Private Sub ImportLowerRightCorner(ByRef Piece As PadsPiece, ByVal xArtwork As XCAMArtwork, ByVal xPrimitive As XCAMPrimitive, ByVal Close As Boolean)
         Dim PadsSegment As PadsSegment
-        If xArtwork.Type = XCAMArtworkType.SquareArtwork Then
+        If xArtwork.Type = XCAMArtworkType.Square Then
             Dim SquareArtwork As XCAMSquareArtwork
             Dim XCAMPrimitive As XCAMSquare
             SquareArtwork = xArtwork
             XCAMPrimitive = xPrimitive
             If Not XCAMPrimitive.CornerSwitch Is Nothing Then
-                If XCAMPrimitive.CornerStyle = XCAMCornerStyle.CornedOutSquare Then
+                If XCAMPrimitive.CornerStyle = XCAMCornerStyle.Chamfer Then
                     If XCAMPrimitive.CornerSwitch(3) = True Then
                         PadsSegment = New PadsSegment(Format, ReadUnits, StoreUnits, ExtractUnits)
                         PadsSegment.X = SquareArtwork.X + (XCAMPrimitive.Size / 2) - XCAMPrimitive.CornerLength()
@@ -813,13 +813,13 @@ Public Class PadsPartDecal
                     Piece.Add(PadsSegment)
                 End If
             End If
-        ElseIf xArtwork.Type = XCAMArtworkType.RectArtwork Then
+        ElseIf xArtwork.Type = XCAMArtworkType.Rectangle Then
             Dim RectArtwork As XCAMRectangleArtwork
             Dim XCAMPrimitive As XCAMRectangle
             RectArtwork = xArtwork
             XCAMPrimitive = xPrimitive
             If Not XCAMPrimitive.CornerSwitch Is Nothing Then
-                If XCAMPrimitive.CornerStyle = XCAMCornerStyle.CornedOutSquare Then
+                If XCAMPrimitive.CornerStyle = XCAMCornerStyle.Chamfer Then
                     If XCAMPrimitive.CornerSwitch(3) = True Then
                         PadsSegment = New PadsSegment(Format, ReadUnits, StoreUnits, ExtractUnits)
                         PadsSegment.X = RectArtwork.X + (XCAMPrimitive.Length / 2) - XCAMPrimitive.CornerLength()
@@ -853,13 +853,13 @@ Public Class PadsPartDecal
     ''' </summary>
     Private Sub ImportUpperRightCorner(ByRef Piece As PadsPiece, ByVal xArtwork As XCAMArtwork, ByVal xPrimitive As XCAMPrimitive, ByVal Close As Boolean)
         Dim PadsSegment As PadsSegment
-        If xArtwork.Type = XCAMArtworkType.SquareArtwork Then
+        If xArtwork.Type = XCAMArtworkType.Square Then
             Dim SquareArtwork As XCAMSquareArtwork
             Dim XCAMPrimitive As XCAMSquare
             SquareArtwork = xArtwork
             XCAMPrimitive = xPrimitive
             If Not XCAMPrimitive.CornerSwitch Is Nothing Then
-                If XCAMPrimitive.CornerStyle = XCAMCornerStyle.CornedOutSquare Then
+                If XCAMPrimitive.CornerStyle = XCAMCornerStyle.Chamfer Then
                     If XCAMPrimitive.CornerSwitch(1) = True Then
                         PadsSegment = New PadsSegment(Format, ReadUnits, StoreUnits, ExtractUnits)
                         PadsSegment.X = SquareArtwork.X + (XCAMPrimitive.Size / 2)
@@ -884,13 +884,13 @@ Public Class PadsPartDecal
                     Piece.Add(PadsSegment)
                 End If
             End If
-        ElseIf xArtwork.Type = XCAMArtworkType.RectArtwork Then
+        ElseIf xArtwork.Type = XCAMArtworkType.Rectangle Then
             Dim RectArtwork As XCAMRectangleArtwork
             Dim XCAMPrimitive As XCAMRectangle
             RectArtwork = xArtwork
             XCAMPrimitive = xPrimitive
             If Not XCAMPrimitive.CornerSwitch Is Nothing Then
-                If XCAMPrimitive.CornerStyle = XCAMCornerStyle.CornedOutSquare Then
+                If XCAMPrimitive.CornerStyle = XCAMCornerStyle.Chamfer Then
                     If XCAMPrimitive.CornerSwitch(1) = True Then
                         PadsSegment = New PadsSegment(Format, ReadUnits, StoreUnits, ExtractUnits)
                         PadsSegment.X = RectArtwork.X + (XCAMPrimitive.Length / 2)
@@ -924,13 +924,13 @@ Public Class PadsPartDecal
     ''' </summary>
     Private Sub ImportUpperLeftCorner(ByRef Piece As PadsPiece, ByVal xArtwork As XCAMArtwork, ByVal xPrimitive As XCAMPrimitive, ByVal Close As Boolean)
         Dim PadsSegment As PadsSegment
-        If xArtwork.Type = XCAMArtworkType.SquareArtwork Then
+        If xArtwork.Type = XCAMArtworkType.Square Then
             Dim SquareArtwork As XCAMSquareArtwork
             Dim XCAMPrimitive As XCAMSquare
             SquareArtwork = xArtwork
             XCAMPrimitive = xPrimitive
             If Not XCAMPrimitive.CornerSwitch Is Nothing Then
-                If XCAMPrimitive.CornerStyle = XCAMCornerStyle.CornedOutSquare Then
+                If XCAMPrimitive.CornerStyle = XCAMCornerStyle.Chamfer Then
                     If XCAMPrimitive.CornerSwitch(0) = True Then
                         PadsSegment = New PadsSegment(Format, ReadUnits, StoreUnits, ExtractUnits)
                         PadsSegment.X = SquareArtwork.X - (XCAMPrimitive.Size / 2) + XCAMPrimitive.CornerLength()
@@ -955,13 +955,13 @@ Public Class PadsPartDecal
                     Piece.Add(PadsSegment)
                 End If
             End If
-        ElseIf xArtwork.Type = XCAMArtworkType.RectArtwork Then
+        ElseIf xArtwork.Type = XCAMArtworkType.Rectangle Then
             Dim RectArtwork As XCAMRectangleArtwork
             Dim xPrimitive2 As XCAMRectangle
             RectArtwork = xArtwork
             xPrimitive2 = xPrimitive
             If Not xPrimitive2.CornerSwitch Is Nothing Then
-                If xPrimitive2.CornerStyle = XCAMCornerStyle.CornedOutSquare Then
+                If xPrimitive2.CornerStyle = XCAMCornerStyle.Chamfer Then
                     If xPrimitive2.CornerSwitch(0) = True Then
                         PadsSegment = New PadsSegment(Format, ReadUnits, StoreUnits, ExtractUnits)
                         PadsSegment.X = RectArtwork.X - (xPrimitive2.Length / 2) + xPrimitive2.CornerLength()
@@ -1006,7 +1006,7 @@ Public Class PadsPartDecal
         Dim VxGen As New XCAMVertexGenerator
         Dim Vertex As XCAMVertex
         Dim Segment As PadsSegment
-        VxGen.Type = XCAMVertexType.PolygonArtwork
+        VxGen.Type = XCAMVertexType.AllPoints
         VertexBuffer = VxGen.GenerateVertexes_4SidedShape(New XCAMPoint(SquareArtwork.X, SquareArtwork.Y), SquareArtwork.Rotation, XCAMPrimitive.Size, XCAMPrimitive.Size, XCAMPrimitive.CornerStyle, XCAMPrimitive.CornerLength(), XCAMPrimitive.CornerSwitch)
         If Not VertexBuffer Is Nothing AndAlso VertexBuffer.Count > 1 Then
             Dim i As Integer = 0
@@ -1121,7 +1121,7 @@ Public Class PadsPartDecal
         TextPrimitive = TextArtwork.Primitive
         Dim Label As PadsLabel
         Label = Nothing
-        If TextPrimitive.Source = XCAMTextSource.Reference_Designator Then
+        If TextPrimitive.Source = XCAMTextSource.RefDes Then
             ' Under Option Compare Text this comparison ignores case.
             If TextArtwork.Layer = "SILKSCREEN TOP" Then
                 TextArtwork.Layer = "SILKSCREEN NAME"
@@ -1136,7 +1136,7 @@ Public Class PadsPartDecal
                 Label = Me.BuildPadsLabel(TextArtwork, "Ref.Des.", 42, Format, Version, ExportAscii, ExtendedLayers)
             End If
             Me.Add(Label)
-        ElseIf TextPrimitive.Source = XCAMTextSource.Part_Type Then
+        ElseIf TextPrimitive.Source = XCAMTextSource.PartType Then
             TextArtwork.Layer = "SILKSCREEN TYPE"
             Label = Me.BuildPadsLabel(TextArtwork, "Part.Type.", 43, Format, Version, ExportAscii, ExtendedLayers)
             Me.Add(Label)
@@ -1160,37 +1160,37 @@ Public Class PadsPartDecal
     Public Sub ImportArtwork(ByVal Artwork As XCAMArtwork, ByVal Version As PadsVersion, ByVal ExportAscii As Boolean, ByVal ExtendedLayers As Boolean, Optional ByVal PinNumber As Integer = -1)
         Dim Piece As PadsPiece = Nothing
         Select Case Artwork.Type
-            Case XCAMArtworkType.SquareArtwork
+            Case XCAMArtworkType.Square
                 If PinNumber <> -1 Then
                     Piece = Me.ImportSquareArtwork(Artwork, Artwork.Primitive, ExtendedLayers, PinNumber - 1)
                 Else : Piece = Me.ImportSquareArtwork(Artwork, Artwork.Primitive, ExtendedLayers, PinNumber)
                 End If
                 Me.Add(Piece)
-            Case XCAMArtworkType.RectArtwork
+            Case XCAMArtworkType.Rectangle
                 If PinNumber <> -1 Then
                     Piece = Me.ImportRectArtwork(Artwork, Artwork.Primitive, ExtendedLayers, PinNumber - 1)
                 Else : Piece = Me.ImportRectArtwork(Artwork, Artwork.Primitive, ExtendedLayers, PinNumber)
                 End If
                 Me.Add(Piece)
-            Case XCAMArtworkType.PolyArtwork
+            Case XCAMArtworkType.Poly
                 If PinNumber <> -1 Then
                     Piece = Me.ImportPolyArtwork(Artwork, Artwork.Primitive, Version, ExtendedLayers, PinNumber - 1)
                 Else : Piece = Me.ImportPolyArtwork(Artwork, Artwork.Primitive, Version, ExtendedLayers, PinNumber)
                 End If
                 Me.Add(Piece)
-            Case XCAMArtworkType.LineArtwork
+            Case XCAMArtworkType.Line
                 If PinNumber <> -1 Then
                     Piece = Me.ImportLineArtwork(Artwork, Artwork.Primitive, ExtendedLayers, PinNumber - 1)
                 Else : Piece = Me.ImportLineArtwork(Artwork, Artwork.Primitive, ExtendedLayers, PinNumber)
                 End If
                 Me.Add(Piece)
-            Case XCAMArtworkType.CircleArtwork
+            Case XCAMArtworkType.Circle
                 If PinNumber <> -1 Then
                     Piece = Me.ImportCircleArtwork(Artwork, Artwork.Primitive, ExtendedLayers, PinNumber - 1)
                 Else : Piece = Me.ImportCircleArtwork(Artwork, Artwork.Primitive, ExtendedLayers, PinNumber)
                 End If
                 Me.Add(Piece)
-            Case XCAMArtworkType.TextArtwork
+            Case XCAMArtworkType.Text
                 If PinNumber <> -1 Then
                     Me.ImportTextArtwork(Artwork, Artwork.Primitive, Version, ExportAscii, ExtendedLayers, PinNumber - 1)
                 Else : Me.ImportTextArtwork(Artwork, Artwork.Primitive, Version, ExportAscii, ExtendedLayers, PinNumber)
@@ -1203,15 +1203,15 @@ Public Class PadsPartDecal
                 Padstack = Find_Padstack(PinNumber)
                 Dim Hole As XCAMHole
                 Hole = Artwork
-                If Hole.Primitive.Type = XCAMPrimitiveType.CircleArtwork Then
+                If Hole.Primitive.Type = XCAMPrimitiveType.Circle Then
                     Dim PDHoleCircle As XCAMCircle
                     PDHoleCircle = Hole.Primitive
                     Padstack.DrillSize = PDHoleCircle.Diameter
-                ElseIf Hole.Primitive.Type = XCAMPrimitiveType.SquareArtwork Then
+                ElseIf Hole.Primitive.Type = XCAMPrimitiveType.Square Then
                     Dim PDHoleSquare As XCAMSquare
                     PDHoleSquare = Hole.Primitive
                     Padstack.DrillSize = PDHoleSquare.Size
-                ElseIf Hole.Primitive.Type = XCAMPrimitiveType.RectArtwork Then
+                ElseIf Hole.Primitive.Type = XCAMPrimitiveType.Rectangle Then
                     Dim PDHoleRect As XCAMRectangle
                     PDHoleRect = Hole.Primitive
                     ' For a rectangular hole, Width becomes the drill and Length becomes the
@@ -1559,7 +1559,7 @@ Public Class PadsPartDecal
             Case "M"
                 Me.Units = Units.Metric
             Case "I"
-                Me.Units = Units.Imperial
+                Me.Units = Units.Mils
             ' In Select Case, Nothing matches an empty string, so a missing tag gives
             ' Units.None. Option Compare Text also lets "m" and "i" match.
             Case Nothing
@@ -1610,7 +1610,7 @@ Public Class PadsPartDecal
         Select Case Me.Units
             Case Units.Metric
                 StreamWrite.Write("M")
-            Case Units.Imperial
+            Case Units.Mils
                 StreamWrite.Write("I")
         End Select
         StreamWrite.Write(" ")
@@ -1631,9 +1631,9 @@ Public Class PadsPartDecal
         StreamWrite.Write(Convert.ToString(Me.Num_Padstacks))
         If Me.ExtendedLayers = True Then
             StreamWrite.Write(" 1")
-        ElseIf Me.Version = PadsVersion.V300 Or Me.Version = PadsVersion.V401 Or _
-            Me.Version = PadsVersion.V401 Or Me.Version = PadsVersion.V500 Or _
-            Me.Version = PadsVersion.V500a Or Me.Version = PadsVersion.V600 Then
+        ElseIf Me.Version = PadsVersion.PowerPCB_V2005_0 Or Me.Version = PadsVersion.PowerPCB_V2007_0 Or _
+            Me.Version = PadsVersion.PowerPCB_V2007_0 Or Me.Version = PadsVersion.PowerPCB_V9_0 Or _
+            Me.Version = PadsVersion.PowerPCB_V9_1 Or Me.Version = PadsVersion.PowerPCB_V9_2 Then
             StreamWrite.Write(" 0")
         End If
         StreamWrite.WriteLine()
@@ -1650,7 +1650,7 @@ Public Class PadsPartDecal
             Case "M"
                 Me.Units = Units.Metric
             Case "I"
-                Me.Units = Units.Imperial
+                Me.Units = Units.Mils
             Case Nothing
                 Me.Units = Units.None
             Case Else
@@ -1672,7 +1672,7 @@ Public Class PadsPartDecal
         Select Case Me.Units
             Case Units.Metric
                 StreamWrite.Write("M")
-            Case Units.Imperial
+            Case Units.Mils
                 StreamWrite.Write("I")
         End Select
         StreamWrite.Write(" ")

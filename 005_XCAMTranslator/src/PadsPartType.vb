@@ -47,7 +47,7 @@ Public Class PadsPartType
             ' UNDEFINED_B means no units were set on the part itself, so the getter falls back to
             ' the inherited ReadUnits. Callers never see UNDEFINED_B unless ReadUnits is also
             ' undefined.
-            If ppt_Units <> PrilaRo.Units.UNDEFINED_B Then
+            If ppt_Units <> PrilaRo.Units.None Then
                 Units = ppt_Units
             Else
                 Units = ReadUnits
@@ -361,13 +361,13 @@ Public Class PadsPartType
         Parser.Parse_Tag(MyLine, Dummy, OptionalType.NotOptionalProp)
         Select Case Dummy
             Case "M"
-                Units = PrilaRo.Units.METRIC_U
+                Units = PrilaRo.Units.Metric
             Case "I"
-                Units = PrilaRo.Units.ENGLISH_U
+                Units = PrilaRo.Units.Mils
             ' In a VB string Select, Nothing also matches an empty tag, so a missing units letter
             ' leaves the units undefined.
             Case Nothing
-                Units = PrilaRo.Units.UNDEFINED_B
+                Units = PrilaRo.Units.None
             Case Else
                 Read = False
         End Select
@@ -377,14 +377,14 @@ Public Class PadsPartType
         If PadsFunctions.IsLibrary(Version) Then
             ' The attribute count exists only in library files. It precedes the gate, signal pin
             ' and alpha pin counts, matching Write.
-            Parser.Parse_Integer(MyLine, Num_Attributes, OptionalType.OptionalDefaultProp)
+            Parser.Parse_Integer(MyLine, Num_Attributes, OptionalType.OptionalProp)
         End If
-        Parser.Parse_Integer(MyLine, NumGates, OptionalType.OptionalDefaultProp)
-        Parser.Parse_Integer(MyLine, NumSignalPins, OptionalType.OptionalDefaultProp)
-        Parser.Parse_Integer(MyLine, NumAlphaPins, OptionalType.OptionalDefaultProp)
+        Parser.Parse_Integer(MyLine, NumGates, OptionalType.OptionalProp)
+        Parser.Parse_Integer(MyLine, NumSignalPins, OptionalType.OptionalProp)
+        Parser.Parse_Integer(MyLine, NumAlphaPins, OptionalType.OptionalProp)
 
         If PadsFunctions.IsLibrary(Version) Then ' Call GetLine doesn't appear to pick up all the blank lines
-            Parser.Parse_Integer(MyLine, Connector, OptionalType.OptionalDefaultProp)
+            Parser.Parse_Integer(MyLine, Connector, OptionalType.OptionalProp)
             ' Codes 0, 1, 4 and 5 are the only ones recognised: 1 and 5 mark a connector, and 4
             ' and 5 mark a part that is not ECO registered. Any other value leaves both flags as
             ' they were.
@@ -406,7 +406,7 @@ Public Class PadsPartType
 
             ' PinCount is always parsed here but is written back only for the versions not
             ' excluded in Write.
-            Parser.Parse_Integer(MyLine, PinCount, OptionalType.OptionalDefaultProp)
+            Parser.Parse_Integer(MyLine, PinCount, OptionalType.OptionalProp)
             MyLine = Parser.ReadLine
             ' Read Attributes
             For I = 1 To Num_Attributes
@@ -490,13 +490,13 @@ Public Class PadsPartType
             StreamWrite.Write(DecalName)
         End If
 
-        If Version <> PrilaRo.PadsVersion.PADS_V2005 And Version <> PrilaRo.PadsVersion.PADS_2005_PROTEL And Version <> PrilaRo.PadsVersion.PADS_2005_ACCEL And Version <> PrilaRo.PadsVersion.PADS_VX2_0 And Version <> PrilaRo.PadsVersion.PADS_VX_LIBRARY And Version <> PrilaRo.PadsVersion.PADSVX_2_1 Then
+        If Version <> PrilaRo.PadsVersion.PowerPCB_V9_0 And Version <> PrilaRo.PadsVersion.PowerPCB_V9_1 And Version <> PrilaRo.PadsVersion.PowerPCB_V9_2 And Version <> PrilaRo.PadsVersion.PowerPCB_V9_3 And Version <> PrilaRo.PadsVersion.PowerPCB_V9_4 And Version <> PrilaRo.PadsVersion.PowerPCB_V9_5 Then
             StreamWrite.Write(" ")
             ' Write Units
             Select Case Units
-                Case PrilaRo.Units.METRIC_U
+                Case PrilaRo.Units.Metric
                     StreamWrite.Write("M")
-                Case PrilaRo.Units.ENGLISH_U
+                Case PrilaRo.Units.Mils
                     StreamWrite.Write("I")
             End Select
         End If
@@ -537,7 +537,7 @@ Public Class PadsPartType
             End If
             ' Write Connector
 
-            If Version <> PrilaRo.PadsVersion.PADS_V9_5 And Version <> PrilaRo.PadsVersion.PADS_V2005 And Version <> PrilaRo.PadsVersion.PADS_9_5_PROTEL And Version <> PrilaRo.PadsVersion.PADS_2005_PROTEL And Version <> PrilaRo.PadsVersion.PADS_2005_ACCEL And Version <> PrilaRo.PadsVersion.PADS_VX2_0 And Version <> PrilaRo.PadsVersion.PADS_VX_LIBRARY And Version <> PrilaRo.PadsVersion.PADSVX_2_1 Then
+            If Version <> PrilaRo.PadsVersion.PowerPCB_V9_5_3 And Version <> PrilaRo.PadsVersion.PowerPCB_V9_0 And Version <> PrilaRo.PadsVersion.PowerPCB_VX_0 And Version <> PrilaRo.PadsVersion.PowerPCB_V9_1 And Version <> PrilaRo.PadsVersion.PowerPCB_V9_2 And Version <> PrilaRo.PadsVersion.PowerPCB_V9_3 And Version <> PrilaRo.PadsVersion.PowerPCB_V9_4 And Version <> PrilaRo.PadsVersion.PowerPCB_V9_5 Then
                 StreamWrite.Write(" ")
                 StreamWrite.Write(Convert.ToString(PinCount))
                 ' Write Pin Count

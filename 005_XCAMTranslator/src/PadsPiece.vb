@@ -421,8 +421,8 @@ Public Class PadsPiece
                 cornerFilletList.Add(True)
             Next
 
-            xVertexGen.Type = XCAMVertexType.Line
-            cornerStyle = XCAMCornerStyle.Fillet
+            xVertexGen.Type = XCAMVertexType.StartPoint_Center_Angle_EndPoint
+            cornerStyle = XCAMCornerStyle.Round
             xVertexes = xVertexGen.GenerateVertexes_4SidedShape(New XCAMPoint(X, Y), Rotation, Length, Width, cornerStyle, CornerRadius, cornerFilletList)
 
             ' This branch replaces the element list, while the square-corner branch below appends
@@ -554,7 +554,7 @@ Public Class PadsPiece
             End If
             ' The coordinate is always tagged ASCII and Imperial, whatever this piece's own format
             ' and units.
-            Return_Coord = New Coord(cntrX, cntrY, PCBFormat.Ascii, Units.Imperial, Units.Imperial, Units.Imperial)
+            Return_Coord = New Coord(cntrX, cntrY, PCBFormat.Pads, Units.Mils, Units.Mils, Units.Mils)
         Else
             Return xCoord
         End If
@@ -1243,7 +1243,7 @@ Public Class PadsPiece
         ' LineWidth reads back in ExtractUnits.
         StreamWrite.Write(Convert.ToString(LineWidth))
         ' Version 9.0 headers carry an extra 0 field after the line width.
-        If Version = PadsVersion.Ver9_0 Then
+        If Version = PadsVersion.PowerPCB_V9_0 Then
             StreamWrite.Write(" ")
             StreamWrite.Write("0")
         End If

@@ -105,8 +105,8 @@ Public Class PadsPin : Inherits PrilaRo.PCBAtom
         ' Only these versions carry a pin number field; for any other version PinNum keeps its
         ' earlier value.
         Select Case Version
-            Case PrilaRo.PadsVersion.V13, PrilaRo.PadsVersion.V15, PrilaRo.PadsVersion.V16, _
-                PrilaRo.PadsVersion.V17, PrilaRo.PadsVersion.V18, PrilaRo.PadsVersion.V21, PrilaRo.PadsVersion.V8, PrilaRo.PadsVersion.V9
+            Case PrilaRo.PadsVersion.PowerPCB_V9_0, PrilaRo.PadsVersion.PowerPCB_V9_2, PrilaRo.PadsVersion.PowerPCB_V9_3, _
+                PrilaRo.PadsVersion.PowerPCB_V9_4, PrilaRo.PadsVersion.PowerPCB_V2004_0, PrilaRo.PadsVersion.PowerPCB_V2007_0, PrilaRo.PadsVersion.PowerPCB_LibraryPartDecalsV9, PrilaRo.PadsVersion.PowerPCB_V3_0
                 Parser.Parse_String(MyLine, PinNum, StringType.Normal, OptionalType.NotOptionalProp)
         End Select
         ' Leaves the next line in MyLine for the caller, since MyLine is passed by reference.
@@ -127,10 +127,10 @@ Public Class PadsPin : Inherits PrilaRo.PCBAtom
         StreamWrite.Write(Convert.ToString(tX))
         StreamWrite.Write(" ")
         StreamWrite.Write(Convert.ToString(tY))
-        If Version = PrilaRo.PadsVersion.V8 Or Version = PrilaRo.PadsVersion.V9 Or _
-          Version = PrilaRo.PadsVersion.V13 Or Version = PrilaRo.PadsVersion.V15 Or _
-          Version = PrilaRo.PadsVersion.V16 Or Version = PrilaRo.PadsVersion.V17 Or _
-          Version = PrilaRo.PadsVersion.V18 Then
+        If Version = PrilaRo.PadsVersion.PowerPCB_LibraryPartDecalsV9 Or Version = PrilaRo.PadsVersion.PowerPCB_V3_0 Or _
+          Version = PrilaRo.PadsVersion.PowerPCB_V9_0 Or Version = PrilaRo.PadsVersion.PowerPCB_V9_2 Or _
+          Version = PrilaRo.PadsVersion.PowerPCB_V9_3 Or Version = PrilaRo.PadsVersion.PowerPCB_V9_4 Or _
+          Version = PrilaRo.PadsVersion.PowerPCB_V2004_0 Then
             StreamWrite.Write(" ")
             StreamWrite.Write(PinNum)
         End If

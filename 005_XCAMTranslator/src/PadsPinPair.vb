@@ -54,7 +54,7 @@ Public Class PadsPinPair
     Public Function CalculateLastCoordinateLayer(ByVal Version As PrilaRo.PadsVersion) As Integer
         CalculateLastCoordinateLayer = 0
         Select Case Version
-            Case PrilaRo.PadsVersion.PADS2005, PrilaRo.PadsVersion.PADS2006, PrilaRo.PadsVersion.PADS2007, PrilaRo.PadsVersion.PADS2008, PrilaRo.PadsVersion.PADS2009, PrilaRo.PadsVersion.PADSVX30, PrilaRo.PadsVersion.PADSVX31, PrilaRo.PadsVersion.PADSVX32, PrilaRo.PadsVersion.PADSVX40, PrilaRo.PadsVersion.PADSVX41, PrilaRo.PadsVersion.PADSVX42, PrilaRo.PadsVersion.PADSVX43, PrilaRo.PadsVersion.PADS2013
+            Case PrilaRo.PadsVersion.PowerPCB_V2005_0, PrilaRo.PadsVersion.PowerPCB_V2005_2, PrilaRo.PadsVersion.PowerPCB_V2007_0, PrilaRo.PadsVersion.PowerPCB_V9_0, PrilaRo.PadsVersion.PowerPCB_V9_1, PrilaRo.PadsVersion.PowerPCB_V9_2, PrilaRo.PadsVersion.PowerPCB_V9_3, PrilaRo.PadsVersion.PowerPCB_V9_4, PrilaRo.PadsVersion.PowerPCB_VX_0, PrilaRo.PadsVersion.PowerPCB_VX_1, PrilaRo.PadsVersion.PowerPCB_VX_2, PrilaRo.PadsVersion.PowerPCB_V9_5_3, PrilaRo.PadsVersion.PowerPCB_V9_5
                 CalculateLastCoordinateLayer = 65
         End Select
     End Function

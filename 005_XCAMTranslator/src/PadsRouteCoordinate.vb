@@ -416,7 +416,7 @@ Public Class PadsRouteCoordinate
         StreamWrite.Write(" " + Convert.ToString(Me.Flag))
         ' Arc direction is written only when it is set. Any direction other than Clockwise is
         ' written as CCW.
-        If (Me.ArcDir <> PrilaRo.Direction.NoDirection) Then
+        If (Me.ArcDir <> PrilaRo.Direction.None) Then
             If (Me.ArcDir = PrilaRo.Direction.Clockwise) Then
                 StreamWrite.Write(" CW")
             Else

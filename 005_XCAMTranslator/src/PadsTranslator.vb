@@ -23,7 +23,7 @@ Friend Class PadsTranslator
         strPCBFileName = Path.Combine(pInputConfig.LibraryDirectory, LibraryName & ".d")
         pPartData = New PartData(strPCBFileName, strPadsFileName, pInputConfig.LibraryDirectory)
 
-        DisplayStatus_TS(PrilaRo.TranslationStatus.Clear)
+        DisplayStatus_TS(PrilaRo.TranslationStatus.ReadingInput)
 
         intRet = CDbl(pPartData.Read())
 
@@ -33,7 +33,7 @@ Friend Class PadsTranslator
         ' The loop runs for every Read result except -1 and 99. Either of those ends it.
         While Not intRet = -1 And Not intRet = 99 Or intRet = 10
             Dim pPadsData As PadsLibraryPart = Nothing
-            pPadsData = New PadsLibraryPart()
+            pPadsData = New PadsLibraryPart(Version, False)
 
             pPadsData.Import(pPartData)
 

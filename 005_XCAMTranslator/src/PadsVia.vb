@@ -73,7 +73,7 @@ Public Class PadsAsciiViaSection
         Dim aVia As PadsVia = Nothing
 
         Try
-            ErrorCode = ErrorCodes.ReadVia
+            ErrorCode = ErrorCodes.ViaReadError
 
             ' Replaces the header line the caller passed in with the first line of the section
             ' body, so the header itself is never parsed here.
@@ -425,7 +425,7 @@ Public Class PadsAsciiJumperSection
         Dim aJumper As PadsJumper = Nothing
 
         Try
-            ErrorCode = ErrorCodes.ReadJumper
+            ErrorCode = ErrorCodes.JumperReadError
 
             ' Replaces the header line passed in with the first line of the section body.
             MyLine = Parser.ReadLine
@@ -588,7 +588,7 @@ Public Class PadsAsciiPartDecalSection
         Dim aPartDecal As PadsPartDecal = Nothing
 
         Try
-            ErrorCode = ErrorCodes.ReadPartDecal
+            ErrorCode = ErrorCodes.PartDecalReadError
 
             ' Replaces the header line passed in with the first line of the section body.
             MyLine = Parser.ReadLine
@@ -662,9 +662,9 @@ Public Class PadsAsciiPartDecalSection
         StreamWrite.WriteLine("*REMARK* LEVEL SIZE SHAPE IDIA DRILL [PLATED]")
         ' V6.3 and the V9.x versions get the pad remark with CORNERRADIUS and DRILL both optional.
         ' Every other version gets the form in which DRILL is required.
-        If Version = PadsVersion.PadsV6pt3 Or Version = PadsVersion.PadsV9pt0 Or _
-        Version = PadsVersion.PadsV9pt1 Or Version = PadsVersion.PadsV9pt2 Or _
-        Version = PadsVersion.PadsV9pt3 Or Version = PadsVersion.PadsV9pt5 Then
+        If Version = PadsVersion.PowerPCB_V2007_0 Or Version = PadsVersion.PowerPCB_V9_0 Or _
+        Version = PadsVersion.PowerPCB_V9_1 Or Version = PadsVersion.PowerPCB_V9_2 Or _
+        Version = PadsVersion.PowerPCB_V9_3 Or Version = PadsVersion.PowerPCB_V9_5 Then
             StreamWrite.WriteLine( _
               "*REMARK* LEVEL SIZE SHAPE FINORI FINLENGTH FINOFFSET [CORNERRADIUS] " & _
               "[DRILL [PLATED]]")
@@ -775,7 +775,7 @@ Public Class PadsAsciiPartTypeSection
         Dim aPartType As PadsPartType = Nothing
 
         Try
-            ErrorCode = ErrorCodes.ReadPartType
+            ErrorCode = ErrorCodes.PartTypeReadError
 
             ' Replaces the header line passed in with the first line of the section body.
             MyLine = Parser.ReadLine
@@ -836,11 +836,11 @@ Public Class PadsAsciiPartTypeSection
         Select Case Version
             ' V9.x and V10.7 get the remark without UNITS. V10, 2001 and any version not listed
             ' get the remark with UNITS after DECALNM.
-            Case PadsVersion.PadsV9pt0, PadsVersion.PadsV9pt1, PadsVersion.PadsV9pt2, _
-            PadsVersion.PadsV9pt3, PadsVersion.PadsV9pt5, PadsVersion.PadsV107
+            Case PadsVersion.PowerPCB_V9_0, PadsVersion.PowerPCB_V9_1, PadsVersion.PowerPCB_V9_2, _
+            PadsVersion.PowerPCB_V9_3, PadsVersion.PowerPCB_V9_5, PadsVersion.PowerPCB_V9_4
                 StreamWrite.WriteLine( _
                     "*REMARK* NAME DECALNM TYPE GATES SIGPINS PINNMS FLAGS ECO")
-            Case PadsVersion.PadsV10, PadsVersion.PadsV2001
+            Case PadsVersion.PowerPCB_VX_0, PadsVersion.PowerPCB_V5_0
                 StreamWrite.WriteLine( _
                   "*REMARK* NAME DECALNM UNITS TYPE GATES SIGPINS PINNMS FLAGS ECO")
             Case Else

@@ -233,7 +233,7 @@ Public Module PantheonFunctions
                 If Check_ValidLayer(nArtwork.Layer, Pantheon) Then
                     ' Create Vertexes
                     xVertextGen = New XCAMVertexGenerator()
-                    xVertextGen.Type = XCAMVertexType.Line
+                    xVertextGen.Type = XCAMVertexType.AllPoints
 
                     xVertexes = xVertextGen.GenerateVertexes_Line(New XCAMPoint(nArtwork.X, nArtwork.Y), _
                         New XCAMPoint(nLine.EndPointX, nLine.EndPointY), 0.0)
@@ -288,7 +288,7 @@ Public Module PantheonFunctions
                 If Check_ValidLayer(nArtwork.Layer, Pantheon) Then
                     ' Create Vertexes
                     xVertextGen = New XCAMVertexGenerator()
-                    xVertextGen.Type = XCAMVertexType.Line
+                    xVertextGen.Type = XCAMVertexType.AllPoints
 
                     xVertexes = xVertextGen.GenerateVertexes_Poly(New XCAMPoint(nArtwork.X, nArtwork.Y), _
                                                                     nArtwork.Rotation, _
@@ -377,7 +377,7 @@ Public Module PantheonFunctions
                     Else
                         ' Create Vertexes
                         xVertextGen = New XCAMVertexGenerator()
-                        xVertextGen.Type = XCAMVertexType.Line
+                        xVertextGen.Type = XCAMVertexType.AllPoints
 
 
                         ' Size is passed twice so the shared four-sided generator draws equal
@@ -471,7 +471,7 @@ Public Module PantheonFunctions
                     Else
                         ' Create Vertexes
                         xVertextGen = New XCAMVertexGenerator()
-                        xVertextGen.Type = XCAMVertexType.Line
+                        xVertextGen.Type = XCAMVertexType.AllPoints
 
 
                         xVertexes = xVertextGen.GenerateVertexes_4SidedShape( _
@@ -549,7 +549,7 @@ Public Module PantheonFunctions
                 Select Case nText.Source
                     Case XCAMTextSource.RefDes
                         tValue = "^$ref"
-                    Case XCAMTextSource.String
+                    Case XCAMTextSource.Value
                         tValue = nText.Value
                 End Select
 
@@ -585,13 +585,13 @@ Public Module PantheonFunctions
     Public Function ConvertUnitsToPantheonString(ByVal tUnits As Units) As String
         Dim str As String = Nothing
         Select Case tUnits
-            Case Units.mm
+            Case Units.Millimeters
                 str = "millimeters"
-            Case Units.inch
+            Case Units.Inches
                 str = "inches"
             Case Units.mils
                 str = "mils"
-            Case Units.cm
+            Case Units.Centimeters
                 str = "centimeters"
             Case Units.microns
                 str = "microns"

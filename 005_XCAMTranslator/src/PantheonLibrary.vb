@@ -175,7 +175,7 @@ Public Class PantheonLibrary
     End Sub
     Public Sub New(ByVal ConfigFormat As PantheonOutputConfig)
         ' Read, store and extract units all start as nanometres.
-        MyBase.New(PCBFormat.PANTHEON, Units.NM, Units.NM, Units.NM)
+        MyBase.New(PCBFormat.PANTHEON, Units.Nanometers, Units.Nanometers, Units.Nanometers)
         Config = ConfigFormat
     End Sub
 End Class
@@ -188,7 +188,7 @@ Public Class PantheonTranslator
     ''' </summary>
     Public Sub Translate_XCAM_To_Pantheon(ByVal xXCAM As XCAM, ByRef Pantheon As List(Of PantheonLibrary), ByVal panOutputConfig As PantheonOutputConfig)
         If Not xXCAM Is Nothing Then
-            MyBase.DisplayStatus_TS(TranslationStatus.EXTRACTING)
+            MyBase.DisplayStatus_TS(TranslationStatus.TranslatingData)
             Dim xLibrary As XCAMLibrary
             Dim LandPatternIndex As Integer
             If Not xXCAM.Libraries Is Nothing Then
@@ -197,9 +197,9 @@ Public Class PantheonTranslator
                         Dim xLandPattern As XCAMLandPattern = xLibrary.FindLandPattern(LandPatternIndex)
 
                         Dim PantheonLibrary As New PantheonLibrary(panOutputConfig)
-                        PantheonLibrary.ReadUnits = Units.NM
-                        PantheonLibrary.StoreUnits = Units.NM
-                        PantheonLibrary.ExtractUnits = Units.NM
+                        PantheonLibrary.ReadUnits = Units.Nanometers
+                        PantheonLibrary.StoreUnits = Units.Nanometers
+                        PantheonLibrary.ExtractUnits = Units.Nanometers
                         PantheonLibrary.LibraryName = xLandPattern.Name
 
                         PantheonLibrary.Import(xLandPattern)
@@ -217,9 +217,9 @@ Public Class PantheonTranslator
                 Dim xLandPattern As XCAMLandPattern
                 For Each xLandPattern In xXCAM.LandPatterns
                     Dim PantheonLibrary As New PantheonLibrary(panOutputConfig)
-                    PantheonLibrary.ReadUnits = Units.NM
-                    PantheonLibrary.StoreUnits = Units.NM
-                    PantheonLibrary.ExtractUnits = Units.NM
+                    PantheonLibrary.ReadUnits = Units.Nanometers
+                    PantheonLibrary.StoreUnits = Units.Nanometers
+                    PantheonLibrary.ExtractUnits = Units.Nanometers
                     PantheonLibrary.LibraryName = xLandPattern.Name
 
                     PantheonLibrary.Import(xLandPattern)
@@ -237,7 +237,7 @@ Public Class PantheonTranslator
     ''' </summary>
     Public Sub Translate_XCAM_To_Pantheon(ByVal xLibrary As XCAMLibrary, ByRef Pantheon As List(Of PantheonLibrary), ByVal panOutputConfig As PantheonOutputConfig)
         If Not xLibrary Is Nothing Then
-            MyBase.DisplayStatus_TS(TranslationStatus.EXTRACTING)
+            MyBase.DisplayStatus_TS(TranslationStatus.TranslatingData)
             Dim PantheonLibrary As New PantheonLibrary(panOutputConfig)
             PantheonLibrary.LibraryName = xLibrary.Name
             PantheonLibrary.Import(xLibrary)
@@ -249,7 +249,7 @@ Public Class PantheonTranslator
     End Sub
     Public Sub Translate_Pantheon_To_File(ByVal Pantheon As List(Of PantheonLibrary))
         If Not Pantheon Is Nothing Then
-            MyBase.DisplayStatus_TS(TranslationStatus.WRITING)
+            MyBase.DisplayStatus_TS(TranslationStatus.WritingOutput)
             Dim PantheonLibrary As PantheonLibrary
             For Each PantheonLibrary In Pantheon
                 ' Write only creates the comps and pins subfolders, so the library root has to

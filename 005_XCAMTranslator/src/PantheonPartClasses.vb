@@ -70,7 +70,7 @@ Public Class PantheonPart
         If xAssociatedCopper IsNot Nothing Then
             For Each xArtwork As XCAMArtwork In xAssociatedCopper
                 Select Case xArtwork.Type
-                    Case XCAMArtworkType.Rectangle_T
+                    Case XCAMArtworkType.Rectangle
                         Dim xRectangle As XCAMRectangleArtwork = DirectCast(xArtwork, XCAMRectangleArtwork)
                         If xRectangle.Layer = Layer Then
                             If Find_AssociatedCopper Is Nothing Then
@@ -78,7 +78,7 @@ Public Class PantheonPart
                             End If
                             Find_AssociatedCopper.Add(xArtwork)
                         End If
-                    Case XCAMArtworkType.Square_T
+                    Case XCAMArtworkType.Square
                         Dim xSquare As XCAMSquareArtwork = DirectCast(xArtwork, XCAMSquareArtwork)
                         If xSquare.Layer = Layer Then
                             If Find_AssociatedCopper Is Nothing Then
@@ -86,7 +86,7 @@ Public Class PantheonPart
                             End If
                             Find_AssociatedCopper.Add(xArtwork)
                         End If
-                    Case XCAMArtworkType.Circle_T
+                    Case XCAMArtworkType.Circle
                         Dim xCircle As XCAMCircleArtwork = DirectCast(xArtwork, XCAMCircleArtwork)
                         If xCircle.Layer = Layer Then
                             If Find_AssociatedCopper Is Nothing Then
@@ -94,7 +94,7 @@ Public Class PantheonPart
                             End If
                             Find_AssociatedCopper.Add(xArtwork)
                         End If
-                    Case XCAMArtworkType.Line_T
+                    Case XCAMArtworkType.Line
                         Dim xLine As XCAMLineArtwork = DirectCast(xArtwork, XCAMLineArtwork)
                         If xLine.Layer = Layer Then
                             If Find_AssociatedCopper Is Nothing Then
@@ -102,7 +102,7 @@ Public Class PantheonPart
                             End If
                             Find_AssociatedCopper.Add(xArtwork)
                         End If
-                    Case XCAMArtworkType.Poly_T
+                    Case XCAMArtworkType.Poly
                         Dim xPoly As XCAMPolyArtwork = DirectCast(xArtwork, XCAMPolyArtwork)
                         If xPoly.Layer = Layer Then
                             If Find_AssociatedCopper Is Nothing Then
@@ -124,27 +124,27 @@ Public Class PantheonPart
                 Dim Line As PantheonPartLine
                 For Each xArtwork As XCAMArtwork In xArtworks.Artworks
                     Select Case xArtwork.Type
-                        Case XCAMArtworkType.Circle_T
+                        Case XCAMArtworkType.Circle
                             Line = PantheonFunctions.ImportCircleArtwork(xArtwork, Pantheon)
                             If Line IsNot Nothing Then
                                 Me.Add(Line)
                             End If
-                        Case XCAMArtworkType.Line_T
+                        Case XCAMArtworkType.Line
                             Line = PantheonFunctions.ImportLineArtwork(xArtwork, Pantheon)
                             If Line IsNot Nothing Then
                                 Me.Add(Line)
                             End If
-                        Case XCAMArtworkType.Poly_T
+                        Case XCAMArtworkType.Poly
                             Line = PantheonFunctions.ImportPolyArtwork(xArtwork, Pantheon)
                             If Line IsNot Nothing Then
                                 Me.Add(Line)
                             End If
-                        Case XCAMArtworkType.Rectangle_T
+                        Case XCAMArtworkType.Rectangle
                             Line = PantheonFunctions.ImportRectangleArtwork(xArtwork, Pantheon)
                             If Line IsNot Nothing Then
                                 Me.Add(Line)
                             End If
-                        Case XCAMArtworkType.Square_T
+                        Case XCAMArtworkType.Square
                             Line = PantheonFunctions.ImportSquareArtwork(xArtwork, Pantheon)
                             If Line IsNot Nothing Then
                                 Me.Add(Line)
@@ -160,7 +160,7 @@ Public Class PantheonPart
                 Dim PLT As PantheonPartLineText
                 For Each xArtwork As XCAMArtwork In xArtworks.Artworks
                     Select Case xArtwork.Type
-                        Case XCAMArtworkType.Text_T
+                        Case XCAMArtworkType.Text
                             ' The cast assumes ImportTextArtwork returns a text line or Nothing
                             ' for text artwork.
                             PLT = DirectCast(PantheonFunctions.ImportTextArtwork(xArtwork, Pantheon), PantheonPartLineText)
@@ -187,7 +187,7 @@ Public Class PantheonPart
             ' scan at the first hole.
             Do Until i >= xAssociatedCopper.Count Or Done = True
                 Select Case xAssociatedCopper(i).Type
-                    Case XCAMArtworkType.Hole_T
+                    Case XCAMArtworkType.Hole
                         Find_FirstHole = DirectCast(xAssociatedCopper(i), XCAMHole)
                         Done = True
                 End Select
@@ -206,7 +206,7 @@ Public Class PantheonPart
 
             Do Until xAssociatedCopper Is Nothing OrElse i >= xAssociatedCopper.Count
                 Select Case xAssociatedCopper(i).Type
-                    Case XCAMArtworkType.Hole_T
+                    Case XCAMArtworkType.Hole
                         xAssociatedCopper.Remove(xAssociatedCopper(i))
                         If xAssociatedCopper.Count = 0 Then
                             xAssociatedCopper = Nothing
@@ -257,7 +257,7 @@ Public Class PantheonPart
             ' shape leaves ActualValue unset.
             If xHole.Primitive IsNot Nothing Then
                 Select Case xHole.Primitive.Type
-                    Case XCAMPrimitiveType.Circle_T
+                    Case XCAMPrimitiveType.Circle
                         Dim xCircle As XCAMCircle = DirectCast(xHole.Primitive, XCAMCircle)
                         Attribute.ActualValue = CStr(xCircle.Diameter)
                     Case Else
@@ -304,9 +304,9 @@ Public Class PantheonPart
                         'No Associated Artworks were found
                         If xPad.Primitive IsNot Nothing Then
                             Select Case xPad.Primitive.Type
-                                Case XCAMPrimitiveType.Rectangle_T
+                                Case XCAMPrimitiveType.Rectangle
                                     xRectangle = DirectCast(xPad.Primitive, XCAMRectangle)
-                                    If xRectangle.CornerStyle = XCAMCornerStyle.Cut Then
+                                    If xRectangle.CornerStyle = XCAMCornerStyle.Chamfer Then
                                         ' This is an exact floating-point equality. A cut length
                                         ' of exactly half the width is emitted as a stroked path.
                                         ' Example: Length 2.0 and Width 0.6 give vertices at -0.7
@@ -324,7 +324,7 @@ Public Class PantheonPart
                                             Me.Add(PLP)
                                         Else
                                             xVertexGen = New XCAMVertexGenerator
-                                            xVertexGen.Type = XCAMVertexType.ApproxArc
+                                            xVertexGen.Type = XCAMVertexType.AllPoints
                                             ' ApproxArc is set just before generation and decides
                                             ' how the generator builds the vertices.
                                             xVertex = xVertexGen.GenerateVertexes_4SidedShape(New XCAMPoint(xPad.X, xPad.Y), _
@@ -342,9 +342,9 @@ Public Class PantheonPart
                                         PLR.Width = xRectangle.Width
                                         Me.Add(PLR)
                                     End If
-                                Case XCAMPrimitiveType.Square_T
+                                Case XCAMPrimitiveType.Square
                                     xSquare = DirectCast(xPad.Primitive, XCAMSquare)
-                                    If xSquare.CornerStyle = XCAMCornerStyle.Cut Then
+                                    If xSquare.CornerStyle = XCAMCornerStyle.Chamfer Then
                                         If xSquare.CornerLength = xSquare.Size / 2 Then
                                             PLP = New PantheonPartLinePath(Me.Format, Me.ReadUnits, Me.StoreUnits, Me.ExtractUnits)
                                             PLP.Layer = PantheonFunctions.Map_XCAMLayer(xPad.Layer, Pantheon, ThruHole)
@@ -354,7 +354,7 @@ Public Class PantheonPart
                                             Me.Add(PLP)
                                         Else
                                             xVertexGen = New XCAMVertexGenerator
-                                            xVertexGen.Type = XCAMVertexType.ApproxArc
+                                            xVertexGen.Type = XCAMVertexType.AllPoints
                                             xVertex = xVertexGen.GenerateVertexes_4SidedShape(New XCAMPoint(xPad.X, xPad.Y), _
                                                 xPad.Rotation, xSquare.Size, xSquare.Size, xSquare.CornerStyle, xSquare.CornerLength, _
                                                 xSquare.CornerSwitch)
@@ -370,7 +370,7 @@ Public Class PantheonPart
                                         PLR.Width = xSquare.Size
                                         Me.Add(PLR)
                                     End If
-                                Case XCAMPrimitiveType.Circle_T
+                                Case XCAMPrimitiveType.Circle
                                     xCircle = DirectCast(xPad.Primitive, XCAMCircle)
                                     PLC = New PantheonPartLineCircle(Me.Format, Me.ReadUnits, Me.StoreUnits, Me.ExtractUnits)
                                     PLC.Layer = PantheonFunctions.Map_XCAMLayer(xPad.Layer, Pantheon, ThruHole)
@@ -384,11 +384,11 @@ Public Class PantheonPart
                         For Each xArtwork As XCAMArtwork In xAC
                             Dim Line As PantheonPartLine = Nothing
                             Select Case xArtwork.Type
-                                Case XCAMArtworkType.Poly_T
+                                Case XCAMArtworkType.Poly
                                     Line = PantheonFunctions.ImportPolyArtwork(xArtwork, Pantheon)
-                                Case XCAMArtworkType.Rectangle_T
+                                Case XCAMArtworkType.Rectangle
                                     Line = PantheonFunctions.ImportRectangleArtwork(xArtwork, Pantheon)
-                                Case XCAMArtworkType.Square_T
+                                Case XCAMArtworkType.Square
                                     Line = PantheonFunctions.ImportSquareArtwork(xArtwork, Pantheon)
                             End Select
                             If Line IsNot Nothing Then
@@ -410,11 +410,11 @@ Public Class PantheonPart
                     For Each xArtwork As XCAMArtwork In xAssociatedCopper
                         Dim Line As PantheonPartLine = Nothing
                         Select Case xArtwork.Type
-                            Case XCAMArtworkType.Poly_T
+                            Case XCAMArtworkType.Poly
                                 Line = PantheonFunctions.ImportPolyArtwork(xArtwork, Pantheon)
-                            Case XCAMArtworkType.Rectangle_T
+                            Case XCAMArtworkType.Rectangle
                                 Line = PantheonFunctions.ImportRectangleArtwork(xArtwork, Pantheon)
-                            Case XCAMArtworkType.Square_T
+                            Case XCAMArtworkType.Square
                                 Line = PantheonFunctions.ImportSquareArtwork(xArtwork, Pantheon)
                         End Select
                         If Line IsNot Nothing Then
@@ -481,9 +481,9 @@ Public Class PantheonPart
         Attribute.Name = "COMPONENT_HEIGHT"
         Attribute.Value = CStr(xLandPattern.Height)
         Select Case Me.PartUnits
-            Case Units.MilliMeters_U
+            Case Units.Millimeters
                 Attribute.Value &= "mm"
-            Case Units.Inches_U
+            Case Units.Inches
                 'do Nothing
         End Select
         Me.Add(Attribute)
@@ -606,11 +606,11 @@ Public Class PantheonPartObjects
                         If xLandPattern.Pins.Pins(i).Artworks IsNot Nothing Then
                             For Each xArtwork As XCAMArtwork In xLandPattern.Pins.Pins(i).Artworks
                                 Select Case xArtwork.Type
-                                    Case XCAMArtworkType.Poly_T, _
-                                         XCAMArtworkType.Rectangle_T, _
-                                         XCAMArtworkType.Square_T, _
-                                         XCAMArtworkType.Circle_T, _
-                                         XCAMArtworkType.Line_T
+                                    Case XCAMArtworkType.Poly, _
+                                         XCAMArtworkType.Rectangle, _
+                                         XCAMArtworkType.Square, _
+                                         XCAMArtworkType.Circle, _
+                                         XCAMArtworkType.Line
                                         If StripAssociatedCopper Is Nothing Then
                                             StripAssociatedCopper = New List(Of XCAMArtwork)
                                         End If

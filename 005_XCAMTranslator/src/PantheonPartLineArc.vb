@@ -73,7 +73,7 @@ Public Class PantheonPartLineArc
         If StartPoint Is Nothing Then Return
         If EndPoint Is Nothing Then Return
 
-        IndentAscii(PartFile, Indent)
+        PantheonFunctions.IndentAscii(PartFile, Indent)
         ' Layer is written inside quotes as given, so a Nothing layer writes an empty quoted
         ' name.
         PartFile.Write("arc(""" & Layer & """, " & LineWidth & ", @circular")

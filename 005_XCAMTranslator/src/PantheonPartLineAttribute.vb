@@ -55,7 +55,7 @@ Public Class PantheonPartLineAttribute
 
     Public Overrides Sub Write(ByVal PartFile As System.IO.StreamWriter, ByRef Indent As Integer)
 
-        IndentAscii(PartFile, Indent)
+        PantheonFunctions.IndentAscii(PartFile, Indent)
 
         PartFile.Write("attribute(""" & Name & """")
         PartFile.Write(", """)

@@ -50,7 +50,7 @@ Public Class PantheonPartLineCircle
         If Me.Center Is Nothing Or Me.Diameter = 0.0 Then Return
 
 
-        IndentAscii(PartFile, Indent)
+        PantheonFunctions.IndentAscii(PartFile, Indent)
         PartFile.Write("circle(""" & Layer & """")
         PartFile.Write(", " & Me.Center.X & ", " & Me.Center.Y)
 

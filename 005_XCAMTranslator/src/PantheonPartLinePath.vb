@@ -77,7 +77,7 @@ Public Class PantheonPartLinePath
         ' Path("layer", linewidth, @solid,@circular, x, y, x, y)
         '*******************************************************
 
-        IndentAscii(PartFile, Indent)
+        PantheonFunctions.IndentAscii(PartFile, Indent)
         PartFile.Write("path(""" & Me.Layer & """, " & Me.LineWidth & ", @solid, @circular")
 
 
@@ -91,7 +91,7 @@ Public Class PantheonPartLinePath
                 If n Mod 6 = 0 Then
                     PartFile.WriteLine()
                     Indent += 7
-                    IndentAscii(PartFile, Indent)
+                    PantheonFunctions.IndentAscii(PartFile, Indent)
                     ' Restores Indent because it is ByRef, so the caller's value is unchanged
                     ' after Write.
                     Indent -= 7

@@ -610,7 +610,7 @@ Cleanup:
     ''' Returns 1, or -33 when a label's flag field leaves a remainder. There is no error handler
     ''' here, so conversion or index errors go to the caller.
     ''' </summary>
-    Private Function readDecalLabels(ByRef b As doc, ByVal thisGeom As Integer, ByRef NumAttributes As Integer, ByRef NumLabels As Integer, ByVal PartDecal As PadsLibrary.PadsPartDecal) As Integer
+    Private Function readDecalLabels(ByRef b As doc, ByVal thisGeom As Integer, ByRef NumAttributes As Integer, ByRef NumLabels As Integer, ByVal PartDecal As PadsPartDecal) As Integer
 
         Dim alignment As Integer = 0
         Dim currentAttribute As Integer = NumAttributes

@@ -1,4 +1,4 @@
-Imports PCBMatrix
+Imports XCAMTranslator
 Imports Geometry
 Imports ReadsettingsNS
 Imports CompPinMapNS

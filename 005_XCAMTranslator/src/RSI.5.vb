@@ -3,12 +3,8 @@ Option Explicit On
 
 Imports System.Math
 Imports System.Diagnostics.Trace
-Imports XCAM.Utils
-Imports XCAM.FileUtils
-Imports XCAM.Lines
-Imports XCAM.Strings
+Imports XCAMDLL
 
-Imports XCAM.Pads
 
 Partial Public Class RSI
 
@@ -491,13 +487,13 @@ errorTrap:
         If pPartDecal.Units = PrilaRo.Units.Metric Then
             b.geometry(thisGeom).unit = "M"
             b.docUnits = PrilaRo.Units.Metric
-        ElseIf pPartDecal.Units = PrilaRo.Units.MetricKiCAD Then
+        ElseIf pPartDecal.Units = PrilaRo.Units.Mils Then
             b.geometry(thisGeom).unit = "I"
-            b.docUnits = PrilaRo.Units.MetricKiCAD
-        ElseIf pPartDecal.Units = PrilaRo.Units.MetricmmPads Then
-            b.docUnits = PrilaRo.Units.MetricmmPads
-        ElseIf pPartDecal.Units = PrilaRo.Units.MetricmmGerber Then
-            b.docUnits = PrilaRo.Units.MetricmmGerber
+            b.docUnits = PrilaRo.Units.Mils
+        ElseIf pPartDecal.Units = PrilaRo.Units.Millimeters Then
+            b.docUnits = PrilaRo.Units.Millimeters
+        ElseIf pPartDecal.Units = PrilaRo.Units.Millimeters Then
+            b.docUnits = PrilaRo.Units.Millimeters
         ElseIf pPartDecal.Units = PrilaRo.Units.Mils Then
             b.docUnits = PrilaRo.Units.Mils
         Else

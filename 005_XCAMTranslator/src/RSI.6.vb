@@ -1,6 +1,6 @@
 Imports System.IO
-Imports XCAM.XCADModeller
-Imports PCBMatrix
+Imports XCAMDLL
+Imports XCAMTranslator
 Partial Public Class RSI
     Protected Debug As Boolean = True
     Protected pluginVersion As String = "3.10"
@@ -264,7 +264,7 @@ Fail:
         Dim partUnits As String
         If pPartType.Units = PrilaRo.Units.Metric Then
             partUnits = "M"
-        ElseIf pPartType.Units = PrilaRo.Units.Imperial Then
+        ElseIf pPartType.Units = PrilaRo.Units.Mils Then
             partUnits = "I"
         End If
 

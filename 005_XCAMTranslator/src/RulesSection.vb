@@ -5,7 +5,7 @@ Imports System.Text.RegularExpressions
 Imports System.Collections.Generic
 Imports System.Xml.XPath
 Imports PrilaRo
-Imports XCAM_Classes
+Imports XCAMDLL
 Imports PadsUnits
 
 #Region "PadsRuleSet"
@@ -652,7 +652,7 @@ Public Class PadsRulesSection
             Case "MILS"
                 Units = Units.MILS
             Case "DATA"
-                Units = Units.DATA
+                Units = Units.Basic
             Case "PARENT"
                 Units = Units.PARENT
             Case Else
@@ -701,7 +701,7 @@ Public Class PadsRulesSection
             Case Units.METRIC : StreamWrite.WriteLine("METRIC")
             Case Units.INCHES : StreamWrite.WriteLine("INCHES")
             Case Units.MILS : StreamWrite.WriteLine("MIL")
-            Case Units.DATA : StreamWrite.WriteLine("DATA")
+            Case Units.Basic : StreamWrite.WriteLine("DATA")
             Case Units.PARENT : StreamWrite.WriteLine("PARENT")
         End Select
 

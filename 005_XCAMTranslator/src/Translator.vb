@@ -472,7 +472,7 @@ Public Class CADSTARLibrary
 
 #Region "Constructors/Destructors"
     Public Sub New(ByVal ConfigFormat As CADSTAROutputConfig)
-        MyBase.New(PCBFormat.CADSTAR, Units.MM, PrilaRo.Units.MM, Units.MM)
+        MyBase.New(PCBFormat.CADSTAR, Units.Millimeters, PrilaRo.Units.Millimeters, Units.Millimeters)
         ' Config must be set before GenerateDefaultInfo, because the Assignments it builds are
         ' given Config.
         Config = ConfigFormat
@@ -496,8 +496,8 @@ Public Class CADSTARTranslator
         If (Not xXCAM Is Nothing) Then
             ' Footprint and padstack data are converted to millimetres to match the MM units set
             ' on each library below.
-            xXCAM.ChangeUnits(UnitType.LibraryPadstack, Units.MM, RecursionType.All_Levels)
-            DisplayStatus_TS(TranslationStatus.Translating_InternalStructure)
+            xXCAM.ChangeUnits(UnitType.Extract, Units.Millimeters, RecursionType.Recurse)
+            DisplayStatus_TS(TranslationStatus.StructuringInput)
             If (Not xXCAM.Libraries Is Nothing) Then
                 For Each xLibrary As XCAMLibrary In xXCAM.Libraries
                     ' With LibraryGenerate set, each source library becomes one file, with its
@@ -505,9 +505,9 @@ Public Class CADSTARTranslator
                     ' footprint becomes its own file under the folder "root".
                     If cOutputConfig.LibraryGenerate Then
                         Dim cLibrary As New CADSTARLibrary(cOutputConfig)
-                        cLibrary.ReadUnits = Units.MM
-                        cLibrary.StoreUnits = Units.MM
-                        cLibrary.ExtractUnits = Units.MM
+                        cLibrary.ReadUnits = Units.Millimeters
+                        cLibrary.StoreUnits = Units.Millimeters
+                        cLibrary.ExtractUnits = Units.Millimeters
                         cLibrary.LibraryName = xLibrary.Name
                         cLibrary.Import(xLibrary)
                         ' CADSTAR is created on first use, so it stays Nothing when nothing is
@@ -520,9 +520,9 @@ Public Class CADSTARTranslator
                         For LandPatternNum As Integer = 0 To xLibrary.NumLandPatterns - 1
                             Dim xLandPattern As XCAMLandPattern = xLibrary.FindLandPattern(LandPatternNum)
                             Dim cLibrary As New CADSTARLibrary(cOutputConfig)
-                            cLibrary.ReadUnits = Units.MM
-                            cLibrary.StoreUnits = Units.MM
-                            cLibrary.ExtractUnits = Units.MM
+                            cLibrary.ReadUnits = Units.Millimeters
+                            cLibrary.StoreUnits = Units.Millimeters
+                            cLibrary.ExtractUnits = Units.Millimeters
                             cLibrary.LibraryName = xLandPattern.Name
                             cLibrary.Import(xLandPattern, "root")
                             If (CADSTAR Is Nothing) Then
@@ -538,9 +538,9 @@ Public Class CADSTARTranslator
             If Not xXCAM.LandPatterns Is Nothing Then
                 For Each LandPattern As XCAMLandPattern In xXCAM.LandPatterns
                     Dim Library As New CADSTARLibrary(cOutputConfig)
-                    Library.ReadUnits = Units.MM
-                    Library.StoreUnits = Units.MM
-                    Library.ExtractUnits = Units.MM
+                    Library.ReadUnits = Units.Millimeters
+                    Library.StoreUnits = Units.Millimeters
+                    Library.ExtractUnits = Units.Millimeters
                     Library.LibraryName = LandPattern.Name
                     Library.Import(LandPattern, "root")
                     If (CADSTAR Is Nothing) Then
@@ -557,7 +557,7 @@ Public Class CADSTARTranslator
     ''' </summary>
     Public Overloads Sub Translate_XCAM_To_CADSTAR(ByVal xLibrary As XCAMLibrary, ByRef CADSTAR As List(Of CADSTARLibrary), ByVal eOutputConfig As CADSTAROutputConfig)
         If (Not xLibrary Is Nothing) Then
-            DisplayStatus_TS(TranslationStatus.Translating_InternalStructure)
+            DisplayStatus_TS(TranslationStatus.StructuringInput)
             If eOutputConfig.LibraryGenerate Then
                 Dim cLibrary As New CADSTARLibrary(eOutputConfig)
                 cLibrary.LibraryName = xLibrary.Name
@@ -571,7 +571,7 @@ Public Class CADSTARTranslator
     End Sub
     Public Overloads Sub Translate_CADSTAR_To_File(ByVal CADSTAR As List(Of CADSTARLibrary))
         If Not CADSTAR Is Nothing Then
-            DisplayStatus_TS(TranslationStatus.Writing_ExternalFile)
+            DisplayStatus_TS(TranslationStatus.WritingOutput)
             For Each Library As CADSTARLibrary In CADSTAR
                 ' The output directory is created before each library is written, because Write
                 ' opens its files there without checking.

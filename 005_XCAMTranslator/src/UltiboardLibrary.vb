@@ -823,7 +823,7 @@ Public Sub Write(ByVal Filename As String)
 End Sub
 Public Sub New(ByVal ConfigFormat As ConfigDLL.UltiboardOutputConfig)
     ' All three unit arguments are inches.
-    MyBase.New(PrilaRo.PCBFormat.Ultiboard17, PrilaRo.Units.Inches, PrilaRo.Units.Inches, PrilaRo.Units.Inches)
+    MyBase.New(PrilaRo.PCBFormat.Ultiboard, PrilaRo.Units.Inches, PrilaRo.Units.Inches, PrilaRo.Units.Inches)
     Config = ConfigFormat
 End Sub
 End Class

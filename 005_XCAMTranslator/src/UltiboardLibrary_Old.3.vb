@@ -4,9 +4,9 @@ Imports System.IO
 Imports System.Xml.XPath
 Imports System.Drawing
 Imports LibraryData
-Imports PCBMatrix
+Imports XCAMTranslator
 
-Imports XCAM.Geometry
+Imports XCAMDLL
 Imports XCAM.Geometry.GeometryUtil
 
 Imports IPC7x51PadstackName

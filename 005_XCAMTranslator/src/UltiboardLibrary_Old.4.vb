@@ -2,8 +2,8 @@ Imports System.Math
 Imports Geometry
 Imports LP_Misc
 
-Imports XCAM.DFMSystem
-Imports PCBMatrix
+Imports XCAMDLL
+Imports XCAMTranslator
 
 Partial Public Class UltiboardLibrary_Old
     Inherits LineArrayLibrary

@@ -5,7 +5,7 @@ Imports System.Xml
 
 Imports System.Math
 
-Imports PCBMatrix
+Imports XCAMTranslator
 Imports LP_Misc
 Imports IPC7x51PadstackName
 Imports Geometry

@@ -1,5 +1,5 @@
 Imports VB = Microsoft.VisualBasic
-Imports Config
+Imports ConfigDLL
 
 
 Partial Public Class UltiboardLibrary_Old

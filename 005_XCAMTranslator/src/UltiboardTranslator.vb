@@ -11,7 +11,7 @@ Public Class UltiboardTranslator
     '--------------------------------------------------------------------------------------------------------
     Public Sub Translate_XCAM_To_Ultiboard(ByVal xXCAM As XCAM, ByRef Ultiboard As List(Of UltiboardLibrary), ByVal uOutputConfig As ConfigDLL.UltiboardOutputConfig)
         If xXCAM IsNot Nothing Then
-            DisplayStatus_TS(TranslationStatus.Translating)
+            DisplayStatus_TS(TranslationStatus.TranslatingData)
             If xXCAM.Libraries IsNot Nothing Then
                 For Each xLibrary As XCAMLibrary In xXCAM.Libraries
                     Translate_XCAM_To_Ultiboard(xLibrary, Ultiboard, uOutputConfig)
@@ -37,7 +37,7 @@ Public Class UltiboardTranslator
 
     Public Sub Translate_XCAM_To_Ultiboard(ByVal xLandPattern As XCAMLandPattern, ByRef Ultiboard As List(Of UltiboardLibrary), ByVal uOutputConfig As ConfigDLL.UltiboardOutputConfig)
         Dim uLandPattern As UltiboardLibrary
-        DisplayStatus_TS(TranslationStatus.Translating)
+        DisplayStatus_TS(TranslationStatus.TranslatingData)
 
         uLandPattern = New UltiboardLibrary(uOutputConfig)
         ' The land pattern name becomes the output file name, so two patterns with the same name
@@ -66,7 +66,7 @@ Public Class UltiboardTranslator
             CurrentWorkSpaceNumber = 0
             NumWorkSpaces = Ultiboard.Count
 
-            DisplayStatus_TS(TranslationStatus.Saving)
+            DisplayStatus_TS(TranslationStatus.WritingOutput)
             ' Reports step 0 before the first save. For three libraries, the calls are (3,0),
             ' (3,1), (3,2) and (3,3).
             UpdateProgress_TS(NumWorkSpaces, CurrentWorkSpaceNumber)

@@ -261,15 +261,15 @@ Public Class UniversalTranslator
                 UpdateLabelVisible_TS(OutputVersion, True)
                 UpdateLabelVisible_TS(Version, True)
             Case PCBFormat.Pulsonix
-                UpdateVersion_TS((PCBFunctions.ConvertPadsVersionToString(PadsVersion.V5_0)).ToUpper)
+                UpdateVersion_TS((PCBFunctions.ConvertPadsVersionToString(PadsVersion.PowerPCB_V5_0)).ToUpper)
                 UpdateLabelVisible_TS(OutputVersion, True)
                 UpdateLabelVisible_TS(Version, True)
             Case PCBFormat.Altium
-                UpdateVersion_TS((PCBFunctions.ConvertPadsVersionToString(PadsVersion.V5_0)).ToUpper)
+                UpdateVersion_TS((PCBFunctions.ConvertPadsVersionToString(PadsVersion.PowerPCB_V5_0)).ToUpper)
                 UpdateLabelVisible_TS(OutputVersion, True)
                 UpdateLabelVisible_TS(Version, True)
             Case PCBFormat.Protel
-                UpdateVersion_TS((PCBFunctions.ConvertPadsVersionToString(PadsVersion.V3_5)).ToUpper)
+                UpdateVersion_TS((PCBFunctions.ConvertPadsVersionToString(PadsVersion.PowerPCB_V3_5)).ToUpper)
                 UpdateLabelVisible_TS(OutputVersion, True)
                 UpdateLabelVisible_TS(Version, True)
             Case PCBFormat.PCad
@@ -302,49 +302,49 @@ Public Class UniversalTranslator
                 ' PADS versions not listed here, V2006 among them, get no version folder and write
                 ' straight into "PADS Layout".
                 Select Case PadsOutputConfig.Version
-                    Case PadsVersion.V3_0
+                    Case PadsVersion.PowerPCB_V3_0
                         If PadsOutputConfig.ExportAscii = False Then
                             OutputConfig.LibraryDirectory = IO.Path.Combine(OutputConfig.LibraryDirectory, "V3.0_P&D")
                         Else
                             OutputConfig.LibraryDirectory = IO.Path.Combine(OutputConfig.LibraryDirectory, "V3.0_ASCII")
                         End If
-                    Case PadsVersion.V3_5
+                    Case PadsVersion.PowerPCB_V3_5
                         If PadsOutputConfig.ExportAscii = False Then
                             OutputConfig.LibraryDirectory = IO.Path.Combine(OutputConfig.LibraryDirectory, "V3.5_P&D")
                         Else
                             OutputConfig.LibraryDirectory = IO.Path.Combine(OutputConfig.LibraryDirectory, "V3.5_ASCII")
                         End If
-                    Case PadsVersion.V4_0
+                    Case PadsVersion.PowerPCB_V4_0
                         If PadsOutputConfig.ExportAscii = False Then
                             OutputConfig.LibraryDirectory = IO.Path.Combine(OutputConfig.LibraryDirectory, "V4.0_P&D")
                         Else
                             OutputConfig.LibraryDirectory = IO.Path.Combine(OutputConfig.LibraryDirectory, "V4.0_ASCII")
                         End If
-                    Case PadsVersion.V5_0
+                    Case PadsVersion.PowerPCB_V5_0
                         If PadsOutputConfig.ExportAscii = False Then
                             OutputConfig.LibraryDirectory = IO.Path.Combine(OutputConfig.LibraryDirectory, "V5.0_P&D")
                         Else
                             OutputConfig.LibraryDirectory = IO.Path.Combine(OutputConfig.LibraryDirectory, "V5.0_ASCII")
                         End If
-                    Case PadsVersion.V2004
+                    Case PadsVersion.PowerPCB_V2004_0
                         If PadsOutputConfig.ExportAscii = False Then
                             OutputConfig.LibraryDirectory = IO.Path.Combine(OutputConfig.LibraryDirectory, "V2004_P&D")
                         Else
                             OutputConfig.LibraryDirectory = IO.Path.Combine(OutputConfig.LibraryDirectory, "V2004_ASCII")
                         End If
-                    Case PadsVersion.V2005
+                    Case PadsVersion.PowerPCB_V2005_0
                         If PadsOutputConfig.ExportAscii = False Then
                             OutputConfig.LibraryDirectory = IO.Path.Combine(OutputConfig.LibraryDirectory, "V2005_P&D")
                         Else
                             OutputConfig.LibraryDirectory = IO.Path.Combine(OutputConfig.LibraryDirectory, "V2005_ASCII")
                         End If
-                    Case PadsVersion.V2007
+                    Case PadsVersion.PowerPCB_V2007_0
                         If PadsOutputConfig.ExportAscii = False Then
                             OutputConfig.LibraryDirectory = IO.Path.Combine(OutputConfig.LibraryDirectory, "V2007_P&D")
                         Else
                             OutputConfig.LibraryDirectory = IO.Path.Combine(OutputConfig.LibraryDirectory, "V2007_ASCII")
                         End If
-                    Case PadsVersion.V9_0
+                    Case PadsVersion.PowerPCB_V9_0
                         If PadsOutputConfig.ExportAscii = False Then
                             OutputConfig.LibraryDirectory = IO.Path.Combine(OutputConfig.LibraryDirectory, "V9.0_P&D")
                         Else
@@ -367,11 +367,11 @@ Public Class UniversalTranslator
                 ' A P-CAD version outside these three leaves the files in the plain "P-CAD"
                 ' folder.
                 Select Case pcOutputConfig.Version
-                    Case PcadVersion.V2002
+                    Case PcadVersion.Pcad2002
                         OutputConfig.LibraryDirectory = IO.Path.Combine(OutputConfig.LibraryDirectory, "2002")
-                    Case PcadVersion.V2004
+                    Case PcadVersion.Pcad2004
                         OutputConfig.LibraryDirectory = IO.Path.Combine(OutputConfig.LibraryDirectory, "2004")
-                    Case PcadVersion.V2006
+                    Case PcadVersion.Pcad2006
                         OutputConfig.LibraryDirectory = IO.Path.Combine(OutputConfig.LibraryDirectory, "2006")
                 End Select
             Case PCBFormat.Pulsonix
@@ -422,7 +422,7 @@ Public Class UniversalTranslator
                             OutputConfig.LibraryDirectory = OutputConfig.LibraryDirectory + "_th"
                         Case Units.Microns
                             OutputConfig.LibraryDirectory = OutputConfig.LibraryDirectory + "_um"
-                        Case Units.ThousandthsMillioneth
+                        Case Units.Micrometers
                             OutputConfig.LibraryDirectory = OutputConfig.LibraryDirectory + "_um"
                         Case Units.Inches
                             OutputConfig.LibraryDirectory = OutputConfig.LibraryDirectory + "_in"
@@ -602,32 +602,32 @@ Public Class UniversalTranslator
         ' output expects "V2005". A version not listed leaves chosenVersion empty, which never
         ' equals the parsed text, so the import is refused.
         Select Case pOutputConfig.Version
-            Case PadsVersion.V3_0
+            Case PadsVersion.PowerPCB_V3_0
                 chosenVersion = "V3.0"
-            Case PadsVersion.V3_5
+            Case PadsVersion.PowerPCB_V3_5
                 chosenVersion = "V3.5"
-            Case PadsVersion.V4_0
+            Case PadsVersion.PowerPCB_V4_0
                 chosenVersion = "V4.0"
-            Case PadsVersion.V5_0
+            Case PadsVersion.PowerPCB_V5_0
                 chosenVersion = "V5.0"
-            Case PadsVersion.V2004
+            Case PadsVersion.PowerPCB_V2004_0
                 chosenVersion = "V5.0"
-            Case PadsVersion.V2005
+            Case PadsVersion.PowerPCB_V2005_0
                 ' From V2005 on, the parsed text is cut at its first ".", so "V2005.2" becomes
                 ' "V2005" and "V9.0" becomes "V9". A parsed version with no "." makes Remove
                 ' throw, which ends in Automation_Fail.
                 intCurrentVersion = retValue.IndexOf(".")
                 retValue = retValue.Remove(intCurrentVersion, retValue.Length - intCurrentVersion)
                 chosenVersion = "V2005"
-            Case PadsVersion.V2006
+            Case PadsVersion.PowerPCB_V2005_2
                 intCurrentVersion = retValue.IndexOf(".")
                 retValue = retValue.Remove(intCurrentVersion, retValue.Length - intCurrentVersion)
                 chosenVersion = "V2005"
-            Case PadsVersion.V2007
+            Case PadsVersion.PowerPCB_V2007_0
                 intCurrentVersion = retValue.IndexOf(".")
                 retValue = retValue.Remove(intCurrentVersion, retValue.Length - intCurrentVersion)
                 chosenVersion = "V2007"
-            Case PadsVersion.V9_0
+            Case PadsVersion.PowerPCB_V9_0
                 intCurrentVersion = retValue.IndexOf(".")
                 retValue = retValue.Remove(intCurrentVersion, retValue.Length - intCurrentVersion)
                 chosenVersion = "V9"
@@ -645,7 +645,7 @@ AddLib3:
         ' V2007 checks for .pt07 and .pd07 files; every other version, V9.0 included, checks for
         ' .pt4 and .pd4. This check only chooses between the two paths below. The import itself
         ' always reads LibraryName.p and LibraryName.d.
-        If pOutputConfig.Version = PadsVersion.V2007 Then
+        If pOutputConfig.Version = PadsVersion.PowerPCB_V2007_0 Then
 
             FileName = IO.Path.Combine(pOutputConfig.LibraryDirectory, LibraryName & ".pt07")
 
@@ -698,7 +698,7 @@ AddLib3:
 AddLib4:
         ProgressPos = 40
         On Error GoTo Add_Lib_Fail
-        If pOutputConfig.Version = PadsVersion.V2007 Then
+        If pOutputConfig.Version = PadsVersion.PowerPCB_V2007_0 Then
 
             FileName = IO.Path.Combine(pOutputConfig.LibraryDirectory, LibraryName & ".pd07")
 
@@ -833,7 +833,7 @@ Decals_not_imported:
         UpdateProgress_TS(100, 0)
 
         ' Update the status of extraction
-        UpdateStatus_TS(PCBFunctions.ConvertTranslationStatusToString(TranslationStatus.Extracting))
+        UpdateStatus_TS(PCBFunctions.ConvertTranslationStatusToString(TranslationStatus.ReadingInput))
 
         ' Read the XCAM file
         xXCAM.ProgressBar = ProgressBar
@@ -849,7 +849,7 @@ Decals_not_imported:
         SetPadsLayers(pOutputConfig)
 
         ' Update the status of translating
-        UpdateStatus_TS(PCBFunctions.ConvertTranslationStatusToString(TranslationStatus.Translating))
+        UpdateStatus_TS(PCBFunctions.ConvertTranslationStatusToString(TranslationStatus.TranslatingData))
 
         If xXCAM IsNot Nothing Then
             ' Process the Boards in the library
@@ -924,7 +924,7 @@ Decals_not_imported:
                 If Write = True Then
                     If pLibraries IsNot Nothing Then
                         ' Update the status of extraction
-                        UpdateStatus_TS(PCBFunctions.ConvertTranslationStatusToString(TranslationStatus.Writing))
+                        UpdateStatus_TS(PCBFunctions.ConvertTranslationStatusToString(TranslationStatus.WritingOutput))
                         ' For each library in the collection
                         For Each pLibrary As PadsLibrary In pLibraries
                             pLibrary.ProgressBar = ProgressBar
@@ -1017,7 +1017,7 @@ Decals_not_imported:
         pOutputConfig.DirectImport = False
         pOutputConfig.ExportAscii = False
         pOutputConfig.LibraryDirectory = pulOutputConfig.LibraryDirectory
-        pOutputConfig.Version = PadsVersion.V5_0
+        pOutputConfig.Version = PadsVersion.PowerPCB_V5_0
         pOutputConfig.usrLayerName3D = pulOutputConfig.usrLayerName3D
         pOutputConfig.usrLayerNameAssy = pulOutputConfig.usrLayerNameAssy
         pOutputConfig.usrLayerNameAssyB = pulOutputConfig.usrLayerNameAssyB
@@ -1055,7 +1055,7 @@ Decals_not_imported:
         pOutputConfig.DirectImport = False
         pOutputConfig.ExportAscii = aOutputConfig.ExportAscii
         pOutputConfig.LibraryDirectory = aOutputConfig.LibraryDirectory
-        pOutputConfig.Version = PadsVersion.V5_0
+        pOutputConfig.Version = PadsVersion.PowerPCB_V5_0
         pOutputConfig.usrLayerName3D = aOutputConfig.usrLayerName3D
         pOutputConfig.usrLayerNameAssy = aOutputConfig.usrLayerNameAssy
         pOutputConfig.usrLayerNameAssyB = aOutputConfig.usrLayerNameAssyB
@@ -1095,7 +1095,7 @@ Decals_not_imported:
         UpdateProgress_TS(100, 0)
 
         ' Update the status of extraction
-        UpdateStatus_TS(PCBFunctions.ConvertTranslationStatusToString(TranslationStatus.Extracting))
+        UpdateStatus_TS(PCBFunctions.ConvertTranslationStatusToString(TranslationStatus.ReadingInput))
 
         ' Read the XCAM file
         xXCAM.ProgressBar = ProgressBar
@@ -1108,7 +1108,7 @@ Decals_not_imported:
         SetPadsLayers(pOutputConfig)
 
         ' Update the status of translating
-        UpdateStatus_TS(PCBFunctions.ConvertTranslationStatusToString(TranslationStatus.Translating))
+        UpdateStatus_TS(PCBFunctions.ConvertTranslationStatusToString(TranslationStatus.TranslatingData))
 
         If xXCAM IsNot Nothing Then
             ' Process the Boards in the library
@@ -1224,7 +1224,7 @@ Decals_not_imported:
         pOutputConfig.DirectImport = False
         pOutputConfig.ExportAscii = True
         pOutputConfig.LibraryDirectory = aOutputConfig.LibraryDirectory
-        pOutputConfig.Version = PadsVersion.V5_0
+        pOutputConfig.Version = PadsVersion.PowerPCB_V5_0
         pOutputConfig.usrLayerName3D = aOutputConfig.usrLayerName3D
         pOutputConfig.usrLayerNameAssy = aOutputConfig.usrLayerNameAssy
         pOutputConfig.usrLayerNameAssyB = aOutputConfig.usrLayerNameAssyB
@@ -1260,7 +1260,7 @@ Decals_not_imported:
         pOutputConfig.DirectImport = False
         pOutputConfig.ExportAscii = True
         pOutputConfig.LibraryDirectory = proOutputConfig.LibraryDirectory
-        pOutputConfig.Version = PadsVersion.V3_5
+        pOutputConfig.Version = PadsVersion.PowerPCB_V3_5
         pOutputConfig.usrLayerName3D = proOutputConfig.usrLayerName3D
         pOutputConfig.usrLayerNameAssy = proOutputConfig.usrLayerNameAssy
         pOutputConfig.usrLayerNameAssyB = proOutputConfig.usrLayerNameAssyB
@@ -1309,7 +1309,7 @@ Decals_not_imported:
         UpdateProgress_TS(100, 0)
 
         ' Update the status of extraction
-        UpdateStatus_TS(PCBFunctions.ConvertTranslationStatusToString(TranslationStatus.Extracting))
+        UpdateStatus_TS(PCBFunctions.ConvertTranslationStatusToString(TranslationStatus.ReadingInput))
 
         xXCAM.ProgressBar = ProgressBar
 
@@ -1317,7 +1317,7 @@ Decals_not_imported:
         Dim NumParts As Long = xLibrary.NumLandPatterns
 
         ' Update the status of translating
-        UpdateStatus_TS(PCBFunctions.ConvertTranslationStatusToString(TranslationStatus.Translating))
+        UpdateStatus_TS(PCBFunctions.ConvertTranslationStatusToString(TranslationStatus.TranslatingData))
 
         If xLibrary IsNot Nothing Then
 
@@ -1373,7 +1373,7 @@ Decals_not_imported:
         UpdateProgress_TS(100, 0)
 
         ' Update the status of extraction
-        UpdateStatus_TS(PCBFunctions.ConvertTranslationStatusToString(TranslationStatus.Extracting))
+        UpdateStatus_TS(PCBFunctions.ConvertTranslationStatusToString(TranslationStatus.ReadingInput))
 
         ' Instantiate the PartData class
         Dim PartData As New PartData(DecalFile, PartFile, pInputConfig.LibraryDirectory)
@@ -1656,7 +1656,7 @@ Decals_not_imported:
 
                 ' Restarting here is what makes the bar drop back at each library boundary.
                 PartNumber = 0
-                UpdateStatus_TS(PCBFunctions.ConvertTranslationStatusToString(TranslationStatus.Writing))
+                UpdateStatus_TS(PCBFunctions.ConvertTranslationStatusToString(TranslationStatus.WritingOutput))
                 UpdateProgress_TS(NumParts, PartNumber)
 
                 If pLibrary.Parts IsNot Nothing Then
@@ -1709,7 +1709,7 @@ Decals_not_imported:
             Dim NumParts As Integer = pLibrary.Num_Parts
             Dim pPartCount2 As Integer = 0
             pPartCount2 = 0
-            UpdateStatus_TS(PCBFunctions.ConvertTranslationStatusToString(TranslationStatus.Writing))
+            UpdateStatus_TS(PCBFunctions.ConvertTranslationStatusToString(TranslationStatus.WritingOutput))
             UpdateProgress_TS(NumParts, pPartCount2)
             If pLibrary.Parts IsNot Nothing Then
                 For Each pPart As PadsLibraryPart In pLibrary.Parts
@@ -1743,7 +1743,7 @@ Decals_not_imported:
         Dim PadStructMax As Integer = 120
         ' Check to see if the output directory exists
         If IO.Directory.Exists(mOutputConfig.LibraryDirectory) = False Then IO.Directory.CreateDirectory(mOutputConfig.LibraryDirectory)
-        UpdateStatus_TS(PCBFunctions.ConvertTranslationStatusToString(TranslationStatus.Writing))
+        UpdateStatus_TS(PCBFunctions.ConvertTranslationStatusToString(TranslationStatus.WritingOutput))
         UpdateProgress_TS(100, 0)
         Dim nResult As Single = PartData.Read
         Dim NumParts As Integer = PartData.NumberOfParts
@@ -1873,7 +1873,7 @@ ByRef NumPartsWritten As Integer, ByVal NumParts As Long, ByVal PartCount As Int
             For Each pLibrary As PadsLibrary In Libraries
 
                 PartNumber = 0
-                UpdateStatus_TS(PCBFunctions.ConvertTranslationStatusToString(TranslationStatus.Writing))
+                UpdateStatus_TS(PCBFunctions.ConvertTranslationStatusToString(TranslationStatus.WritingOutput))
                 UpdateProgress_TS(NumParts, PartNumber)
 
                 If pLibrary.Parts IsNot Nothing Then
@@ -1919,7 +1919,7 @@ ByRef NumPartsWritten As Integer, ByVal NumParts As Long, ByVal PartCount As Int
             Dim NumParts As Integer = pLibrary.Num_Parts
             Dim PartNumber As Integer = 0
             PartNumber = 0
-            UpdateStatus_TS(PCBFunctions.ConvertTranslationStatusToString(TranslationStatus.Writing))
+            UpdateStatus_TS(PCBFunctions.ConvertTranslationStatusToString(TranslationStatus.WritingOutput))
             UpdateProgress_TS(NumParts, PartNumber)
             If pLibrary.Parts IsNot Nothing Then
                 For Each pPart As PadsLibraryPart In pLibrary.Parts
@@ -1953,7 +1953,7 @@ ByRef NumPartsWritten As Integer, ByVal NumParts As Long, ByVal PartCount As Int
         Dim CadstarMaxFileSize As Long = 300000
         ' Check to see if the output directory exists
         If IO.Directory.Exists(cOutputConfig.LibraryDirectory) = False Then IO.Directory.CreateDirectory(cOutputConfig.LibraryDirectory)
-        UpdateStatus_TS(PCBFunctions.ConvertTranslationStatusToString(TranslationStatus.Writing))
+        UpdateStatus_TS(PCBFunctions.ConvertTranslationStatusToString(TranslationStatus.WritingOutput))
         UpdateProgress_TS(100, 0)
         Dim nResult As Single = PartData.Read
         Dim NumParts As Integer = PartData.NumberOfParts
@@ -2032,7 +2032,7 @@ ByRef NumPartsWritten As Integer, ByVal NumParts As Long, ByVal PartCount As Int
                 ' Loose parts continue from the last library's count.
                 PartCount = 0
 
-                UpdateStatus_TS(PCBFunctions.ConvertTranslationStatusToString(TranslationStatus.Writing))
+                UpdateStatus_TS(PCBFunctions.ConvertTranslationStatusToString(TranslationStatus.WritingOutput))
                 UpdateProgress_TS(NumParts, PartCount)
 
                 If pLibrary.Parts IsNot Nothing Then
@@ -2077,7 +2077,7 @@ ByRef NumPartsWritten As Integer, ByVal NumParts As Long, ByVal PartCount As Int
             Dim NumParts As Integer = pLibrary.Num_Parts
             Dim PartCount As Integer = 0
             PartCount = 0
-            UpdateStatus_TS(PCBFunctions.ConvertTranslationStatusToString(TranslationStatus.Writing))
+            UpdateStatus_TS(PCBFunctions.ConvertTranslationStatusToString(TranslationStatus.WritingOutput))
             UpdateProgress_TS(NumParts, PartCount)
             If pLibrary.Parts IsNot Nothing Then
                 For Each pPart As PadsLibraryPart In pLibrary.Parts
@@ -2107,7 +2107,7 @@ ByRef NumPartsWritten As Integer, ByVal NumParts As Long, ByVal PartCount As Int
         Dim PcadMaxFileSize As Long = 300000
         ' Check to see if the output directory exists
         If IO.Directory.Exists(pcOutputConfig.LibraryDirectory) = False Then IO.Directory.CreateDirectory(pcOutputConfig.LibraryDirectory)
-        UpdateStatus_TS(PCBFunctions.ConvertTranslationStatusToString(TranslationStatus.Writing))
+        UpdateStatus_TS(PCBFunctions.ConvertTranslationStatusToString(TranslationStatus.WritingOutput))
         UpdateProgress_TS(100, 0)
         Dim nResult As Single = PartData.Read
         Dim NumParts As Integer = PartData.NumberOfParts
@@ -2215,7 +2215,7 @@ ByRef NumPartsWritten As Integer, ByVal NumParts As Long, ByVal PartCount As Int
 
                 PartNumber = 0
 
-                UpdateStatus_TS(PCBFunctions.ConvertTranslationStatusToString(TranslationStatus.Writing))
+                UpdateStatus_TS(PCBFunctions.ConvertTranslationStatusToString(TranslationStatus.WritingOutput))
                 UpdateProgress_TS(NumParts, PartNumber)
 
                 If pLibrary.Parts IsNot Nothing Then
@@ -2270,7 +2270,7 @@ ByRef NumPartsWritten As Integer, ByVal NumParts As Long, ByVal PartCount As Int
             PartNumber = 0
             ' Initialize the Cr5000 import file
             Dim CR5000Import As IO.StreamWriter = Nothing
-            UpdateStatus_TS(PCBFunctions.ConvertTranslationStatusToString(TranslationStatus.Writing))
+            UpdateStatus_TS(PCBFunctions.ConvertTranslationStatusToString(TranslationStatus.WritingOutput))
             UpdateProgress_TS(NumParts, PartNumber)
             If pLibrary.Parts IsNot Nothing Then
                 For Each pPart As PadsLibraryPart In pLibrary.Parts
@@ -2300,7 +2300,7 @@ ByRef NumPartsWritten As Integer, ByVal NumParts As Long, ByVal PartCount As Int
 
         ' Check to see if the output directory exists
         If IO.Directory.Exists(crOutputConfig.LibraryDirectory) = False Then IO.Directory.CreateDirectory(crOutputConfig.LibraryDirectory)
-        UpdateStatus_TS(PCBFunctions.ConvertTranslationStatusToString(TranslationStatus.Writing))
+        UpdateStatus_TS(PCBFunctions.ConvertTranslationStatusToString(TranslationStatus.WritingOutput))
         UpdateProgress_TS(100, 0)
         ' One batch file collects lines from every part. The StreamWriter constructor overwrites
         ' an existing file, and the writer must stay open until after the loop so that every
@@ -2414,7 +2414,7 @@ ByRef NumPartsWritten As Integer, ByVal NumParts As Long, ByVal PartCount As Int
             For Each pLibrary As PadsLibrary In Libraries
 
                 PartNumber = 0
-                UpdateStatus_TS(PCBFunctions.ConvertTranslationStatusToString(TranslationStatus.Writing))
+                UpdateStatus_TS(PCBFunctions.ConvertTranslationStatusToString(TranslationStatus.WritingOutput))
                 UpdateProgress_TS(NumParts, PartNumber)
 
                 If pLibrary.Parts IsNot Nothing Then
@@ -2463,7 +2463,7 @@ ByRef NumPartsWritten As Integer, ByVal NumParts As Long, ByVal PartCount As Int
             Dim NumParts As Integer = pLibrary.Num_Parts
             Dim PartNumber As Integer = 0
             PartNumber = 0
-            UpdateStatus_TS(PCBFunctions.ConvertTranslationStatusToString(TranslationStatus.Writing))
+            UpdateStatus_TS(PCBFunctions.ConvertTranslationStatusToString(TranslationStatus.WritingOutput))
             UpdateProgress_TS(NumParts, PartNumber)
             If pLibrary.Parts IsNot Nothing Then
 
@@ -2496,7 +2496,7 @@ ByRef NumPartsWritten As Integer, ByVal NumParts As Long, ByVal PartCount As Int
         Dim CadstarMaxFileSize As Long = 300000
         ' Check to see if the output directory exists
         If IO.Directory.Exists(panOutputConfig.LibraryDirectory) = False Then IO.Directory.CreateDirectory(panOutputConfig.LibraryDirectory)
-        UpdateStatus_TS(PCBFunctions.ConvertTranslationStatusToString(TranslationStatus.Writing))
+        UpdateStatus_TS(PCBFunctions.ConvertTranslationStatusToString(TranslationStatus.WritingOutput))
         UpdateProgress_TS(100, 0)
 
         Dim nResult As Single = PartData.Read
@@ -2576,7 +2576,7 @@ ByRef NumPartsWritten As Integer, ByVal NumParts As Long, ByVal PartCount As Int
             For Each pLibrary As PadsLibrary In Libraries
 
                 PartNumber = 0
-                UpdateStatus_TS(PCBFunctions.ConvertTranslationStatusToString(TranslationStatus.Writing))
+                UpdateStatus_TS(PCBFunctions.ConvertTranslationStatusToString(TranslationStatus.WritingOutput))
                 UpdateProgress_TS(NumParts, PartNumber)
 
                 If pLibrary.Parts IsNot Nothing Then
@@ -2625,7 +2625,7 @@ ByRef NumPartsWritten As Integer, ByVal NumParts As Long, ByVal PartCount As Int
             Dim NumParts As Integer = pLibrary.Num_Parts
             Dim PartNumber As Integer = 0
             PartNumber = 0
-            UpdateStatus_TS(PCBFunctions.ConvertTranslationStatusToString(TranslationStatus.Writing))
+            UpdateStatus_TS(PCBFunctions.ConvertTranslationStatusToString(TranslationStatus.WritingOutput))
             UpdateProgress_TS(NumParts, PartNumber)
             If pLibrary.Parts IsNot Nothing Then
 
@@ -2655,7 +2655,7 @@ ByRef NumPartsWritten As Integer, ByVal NumParts As Long, ByVal PartCount As Int
         Dim CadstarMaxFileSize As Long = 300000
         ' Check to see if the output directory exists
         If IO.Directory.Exists(uOutputConfig.LibraryDirectory) = False Then IO.Directory.CreateDirectory(uOutputConfig.LibraryDirectory)
-        UpdateStatus_TS(PCBFunctions.ConvertTranslationStatusToString(TranslationStatus.Writing))
+        UpdateStatus_TS(PCBFunctions.ConvertTranslationStatusToString(TranslationStatus.WritingOutput))
         UpdateProgress_TS(100, 0)
 
         Dim nResult As Single = PartData.Read
@@ -2753,14 +2753,14 @@ ByRef NumPartsWritten As Integer, ByVal NumParts As Long, ByVal PartCount As Int
 
         Allegro.ProgressBar = ProgressBar
         UpdateProgress_TS(100, 0)
-        UpdateStatus_TS(PCBFunctions.ConvertTranslationStatusToString(TranslationStatus.Activating))
+        UpdateStatus_TS(PCBFunctions.ConvertTranslationStatusToString(TranslationStatus.StructuringInput))
         Call SetAllegroConfigParameters(Allegro, aOutputConfig)
 
         Allegro.ReadDecal(allegroDoc, pLibrary)
 
         Allegro.ReadPart(allegroDoc, pLibrary)
 
-        UpdateStatus_TS(PCBFunctions.ConvertTranslationStatusToString(TranslationStatus.Writing))
+        UpdateStatus_TS(PCBFunctions.ConvertTranslationStatusToString(TranslationStatus.WritingOutput))
         UpdateProgress_TS(100, 0)
         Allegro.Write(allegroDoc, aOutputConfig.LibraryGenerate, aOutputConfig.UpperCase)
 
@@ -2778,7 +2778,7 @@ ByRef NumPartsWritten As Integer, ByVal NumParts As Long, ByVal PartCount As Int
         Dim Allegro As New AllegroLibrary_Old(aOutputConfig)
         Allegro.ProgressBar = ProgressBar
         UpdateProgress_TS(100, 0)
-        UpdateStatus_TS(PCBFunctions.ConvertTranslationStatusToString(TranslationStatus.Activating))
+        UpdateStatus_TS(PCBFunctions.ConvertTranslationStatusToString(TranslationStatus.StructuringInput))
         Call SetAllegroConfigParameters(Allegro, aOutputConfig)
 
         'Alter memory for the current part before setting with apparently random values
@@ -2792,7 +2792,7 @@ ByRef NumPartsWritten As Integer, ByVal NumParts As Long, ByVal PartCount As Int
         ReDim Preserve allegroDoc.deviceTypes(0)
         Allegro.ReadPart(allegroDoc, 0, pPart.PartType)
 
-        UpdateStatus_TS(PCBFunctions.ConvertTranslationStatusToString(TranslationStatus.Writing))
+        UpdateStatus_TS(PCBFunctions.ConvertTranslationStatusToString(TranslationStatus.WritingOutput))
         UpdateProgress_TS(100, 0)
         Allegro.Write(allegroDoc, aOutputConfig.LibraryGenerate, aOutputConfig.UpperCase)
 
@@ -2913,7 +2913,7 @@ ByRef NumPartsWritten As Integer, ByVal NumParts As Long, ByVal PartCount As Int
 
         BoardStation.ProgressBar = ProgressBar
         UpdateProgress_TS(100, 0)
-        UpdateStatus_TS(PCBFunctions.ConvertTranslationStatusToString(TranslationStatus.Activating))
+        UpdateStatus_TS(PCBFunctions.ConvertTranslationStatusToString(TranslationStatus.StructuringInput))
         Call SetBoardstationConfigParameters(BoardStation, bOutputConfig)
 
 
@@ -2923,7 +2923,7 @@ ByRef NumPartsWritten As Integer, ByVal NumParts As Long, ByVal PartCount As Int
         ' This overload has no count parameter, so it sets the field, using the number of decal
         ' geometries rather than parts.
         NumPartsTranslated = boardDoc.geometry.Length
-        UpdateStatus_TS(PCBFunctions.ConvertTranslationStatusToString(TranslationStatus.Writing))
+        UpdateStatus_TS(PCBFunctions.ConvertTranslationStatusToString(TranslationStatus.WritingOutput))
         UpdateProgress_TS(100, 0)
         BoardStation.Write(boardDoc)
 
@@ -2936,7 +2936,7 @@ ByRef NumPartsWritten As Integer, ByVal NumParts As Long, ByVal PartCount As Int
 
         BoardStation.ProgressBar = ProgressBar
         UpdateProgress_TS(100, 0)
-        UpdateStatus_TS(PCBFunctions.ConvertTranslationStatusToString(TranslationStatus.Activating))
+        UpdateStatus_TS(PCBFunctions.ConvertTranslationStatusToString(TranslationStatus.StructuringInput))
         Call SetBoardstationConfigParameters(BoardStation, bOutputConfig)
 
         'Alter memory for the current part before setting with apparently random values
@@ -2948,7 +2948,7 @@ ByRef NumPartsWritten As Integer, ByVal NumParts As Long, ByVal PartCount As Int
         ReDim Preserve boardDoc.deviceTypes(0)
         BoardStation.ReadPart(boardDoc, 0, pPart.PartType)
 
-        UpdateStatus_TS(PCBFunctions.ConvertTranslationStatusToString(TranslationStatus.Writing))
+        UpdateStatus_TS(PCBFunctions.ConvertTranslationStatusToString(TranslationStatus.WritingOutput))
         UpdateProgress_TS(100, 0)
         BoardStation.Write(boardDoc)
 
@@ -3090,14 +3090,14 @@ ByRef NumPartsWritten As Integer, ByVal NumParts As Long, ByVal PartCount As Int
 
         Expedition.ProgressBar = ProgressBar
         UpdateProgress_TS(100, 0)
-        UpdateStatus_TS(PCBFunctions.ConvertTranslationStatusToString(TranslationStatus.Activating))
+        UpdateStatus_TS(PCBFunctions.ConvertTranslationStatusToString(TranslationStatus.StructuringInput))
         Call SetExpeditionConfigParameters(Expedition, eOutputConfig)
 
         Expedition.ReadDecal(libDoc, pLibrary)
 
         Expedition.ReadPart(libDoc, pLibrary)
 
-        UpdateStatus_TS(PCBFunctions.ConvertTranslationStatusToString(TranslationStatus.Writing))
+        UpdateStatus_TS(PCBFunctions.ConvertTranslationStatusToString(TranslationStatus.WritingOutput))
         UpdateProgress_TS(100, 0)
         Expedition.Write(libDoc, pLibrary.Name)
 
@@ -3111,7 +3111,7 @@ ByRef NumPartsWritten As Integer, ByVal NumParts As Long, ByVal PartCount As Int
         Dim Expedition As New ExpeditionLibrary_Old(eOutputConfig)
         Expedition.ProgressBar = ProgressBar
         UpdateProgress_TS(100, 0)
-        UpdateStatus_TS(PCBFunctions.ConvertTranslationStatusToString(TranslationStatus.Activating))
+        UpdateStatus_TS(PCBFunctions.ConvertTranslationStatusToString(TranslationStatus.StructuringInput))
         Call SetExpeditionConfigParameters(Expedition, eOutputConfig)
 
         Expedition.DecalInit()
@@ -3124,7 +3124,7 @@ ByRef NumPartsWritten As Integer, ByVal NumParts As Long, ByVal PartCount As Int
         ReDim Preserve expDoc.deviceTypes(0)
         Expedition.ReadPart(expDoc, 0, pPart.PartType)
 
-        UpdateStatus_TS(PCBFunctions.ConvertTranslationStatusToString(TranslationStatus.Writing))
+        UpdateStatus_TS(PCBFunctions.ConvertTranslationStatusToString(TranslationStatus.WritingOutput))
         UpdateProgress_TS(100, 0)
         Expedition.Write(expDoc, LibraryName)
 
@@ -3508,7 +3508,7 @@ ByRef NumPartsWritten As Integer, ByVal NumParts As Long, ByVal PartCount As Int
                     pOutputConfig.LibraryDirectory = OutputConfig.LibraryDirectory
                     pOutputConfig.Version = PadsVersion.Unknown
                     pOutputConfig.OutputUnits = OutputConfig.OutputUnits
-                    Translate_XCAM_To_PadsLibrary(ConfigLibrary.Name, xLibrary, pLib, pOutputConfig.Version, False, False, AlphaLocType.Top)
+                    Translate_XCAM_To_PadsLibrary(ConfigLibrary.Name, xLibrary, pLib, pOutputConfig.Version, False, False, AlphaLocType.PartDecal)
                     pLibraries = New List(Of PadsLibrary)
                     pLibraries.Add(pLib)
                     Translate_PadsLibrary_To_Allegro(pLibraries, pParts, aOutputConfig, NumPartsTranslated)
@@ -3608,7 +3608,7 @@ ByRef NumPartsWritten As Integer, ByVal NumParts As Long, ByVal PartCount As Int
                 Translate_File_To_Orcad(ConfigLibrary.Name, oLibrary, InputConfig)
                 Translate_OrCAD_To_XCAM(oLibrary, xLibrary, NumPartsTranslated)
                 Translate_XCAM_To_PadsLibrary(ConfigLibrary.Name, xLibrary, pLibrary, pOutputConfig.Version, pOutputConfig.ExportAscii, _
-                pOutputConfig.ExtendedLayers, AlphaLocType.Bottom)
+                pOutputConfig.ExtendedLayers, AlphaLocType.PartType)
                 Translate_PadsLibrary_To_File(pLibrary, ConfigLibrary, pOutputConfig)
 
             Case PCBFormat.Eagle
@@ -3628,7 +3628,7 @@ ByRef NumPartsWritten As Integer, ByVal NumParts As Long, ByVal PartCount As Int
                 Dim pLibrary As PadsLibrary = Nothing
                 Translate_File_To_Orcad(ConfigLibrary.Name, oLibrary, oInputConfig)
                 Translate_OrCAD_To_XCAM(oLibrary, xLibrary, NumPartsTranslated)
-                Translate_XCAM_To_PadsLibrary(ConfigLibrary.Name, xLibrary, pLibrary, PadsVersion.Unknown, False, False, AlphaLocType.Bottom)
+                Translate_XCAM_To_PadsLibrary(ConfigLibrary.Name, xLibrary, pLibrary, PadsVersion.Unknown, False, False, AlphaLocType.PartType)
                 Translate_PadsLibrary_To_McCad(pLibrary, mOutputConfig, NumPartsTranslated)
 
             Case PCBFormat.Cadstar
@@ -3638,7 +3638,7 @@ ByRef NumPartsWritten As Integer, ByVal NumParts As Long, ByVal PartCount As Int
                 Dim pLibrary As PadsLibrary = Nothing
                 Translate_File_To_Orcad(ConfigLibrary.Name, oLibrary, oInputConfig)
                 Translate_OrCAD_To_XCAM(oLibrary, xLibrary, NumPartsTranslated)
-                Translate_XCAM_To_PadsLibrary(ConfigLibrary.Name, xLibrary, pLibrary, PadsVersion.Unknown, False, False, AlphaLocType.Bottom)
+                Translate_XCAM_To_PadsLibrary(ConfigLibrary.Name, xLibrary, pLibrary, PadsVersion.Unknown, False, False, AlphaLocType.PartType)
                 Translate_PadsLibrary_To_Cadstar(pLibrary, cOutputConfig, NumPartsTranslated)
 
             Case PCBFormat.PCad
@@ -3648,7 +3648,7 @@ ByRef NumPartsWritten As Integer, ByVal NumParts As Long, ByVal PartCount As Int
                 Dim pLibrary As PadsLibrary = Nothing
                 Translate_File_To_Orcad(ConfigLibrary.Name, oLibrary, oInputConfig)
                 Translate_OrCAD_To_XCAM(oLibrary, xLibrary, NumPartsTranslated)
-                Translate_XCAM_To_PadsLibrary(ConfigLibrary.Name, xLibrary, pLibrary, PadsVersion.Unknown, False, False, AlphaLocType.Bottom)
+                Translate_XCAM_To_PadsLibrary(ConfigLibrary.Name, xLibrary, pLibrary, PadsVersion.Unknown, False, False, AlphaLocType.PartType)
                 Translate_PadsLibrary_To_Pcad(pLibrary, pcOutputConfig, NumPartsTranslated)
 
             Case PCBFormat.CR5000
@@ -3658,7 +3658,7 @@ ByRef NumPartsWritten As Integer, ByVal NumParts As Long, ByVal PartCount As Int
                 Dim pLibrary As PadsLibrary = Nothing
                 Translate_File_To_Orcad(ConfigLibrary.Name, oLibrary, oInputConfig)
                 Translate_OrCAD_To_XCAM(oLibrary, xLibrary, NumPartsTranslated)
-                Translate_XCAM_To_PadsLibrary(ConfigLibrary.Name, xLibrary, pLibrary, PadsVersion.Unknown, False, False, AlphaLocType.Bottom)
+                Translate_XCAM_To_PadsLibrary(ConfigLibrary.Name, xLibrary, pLibrary, PadsVersion.Unknown, False, False, AlphaLocType.PartType)
                 Translate_PadsLibrary_To_CR5000(pLibrary, crOutputConfig, NumPartsTranslated)
 
             Case PCBFormat.Pantheon
@@ -3668,7 +3668,7 @@ ByRef NumPartsWritten As Integer, ByVal NumParts As Long, ByVal PartCount As Int
                 Dim pLibrary As PadsLibrary = Nothing
                 Translate_File_To_Orcad(ConfigLibrary.Name, oLibrary, oInputConfig)
                 Translate_OrCAD_To_XCAM(oLibrary, xLibrary, NumPartsTranslated)
-                Translate_XCAM_To_PadsLibrary(ConfigLibrary.Name, xLibrary, pLibrary, PadsVersion.Unknown, False, False, AlphaLocType.Bottom)
+                Translate_XCAM_To_PadsLibrary(ConfigLibrary.Name, xLibrary, pLibrary, PadsVersion.Unknown, False, False, AlphaLocType.PartType)
                 Translate_PadsLibrary_To_Pantheon(pLibrary, panOutputConfig, NumPartsTranslated)
 
             Case PCBFormat.Ultiboard
@@ -3678,7 +3678,7 @@ ByRef NumPartsWritten As Integer, ByVal NumParts As Long, ByVal PartCount As Int
                 Dim pLibrary As PadsLibrary = Nothing
                 Translate_File_To_Orcad(ConfigLibrary.Name, oLibrary, oInputConfig)
                 Translate_OrCAD_To_XCAM(oLibrary, xLibrary, NumPartsTranslated)
-                Translate_XCAM_To_PadsLibrary(ConfigLibrary.Name, xLibrary, pLibrary, PadsVersion.Unknown, False, False, AlphaLocType.Bottom)
+                Translate_XCAM_To_PadsLibrary(ConfigLibrary.Name, xLibrary, pLibrary, PadsVersion.Unknown, False, False, AlphaLocType.PartType)
                 Translate_PadsLibrary_To_Ultiboard(pLibrary, uOutputConfig, NumPartsTranslated)
 
             Case PCBFormat.Allegro
@@ -3688,7 +3688,7 @@ ByRef NumPartsWritten As Integer, ByVal NumParts As Long, ByVal PartCount As Int
                 Dim pLibrary As PadsLibrary = Nothing
                 Translate_File_To_Orcad(ConfigLibrary.Name, oLibrary, oInputConfig)
                 Translate_OrCAD_To_XCAM(oLibrary, xLibrary, NumPartsTranslated)
-                Translate_XCAM_To_PadsLibrary(ConfigLibrary.Name, xLibrary, pLibrary, PadsVersion.Unknown, False, False, AlphaLocType.Bottom)
+                Translate_XCAM_To_PadsLibrary(ConfigLibrary.Name, xLibrary, pLibrary, PadsVersion.Unknown, False, False, AlphaLocType.PartType)
                 Translate_PadsLibrary_To_Allegro(pLibrary, aOutputConfig, NumPartsTranslated)
 
             Case PCBFormat.BoardStation
@@ -3698,7 +3698,7 @@ ByRef NumPartsWritten As Integer, ByVal NumParts As Long, ByVal PartCount As Int
                 Dim pLibrary As PadsLibrary = Nothing
                 Translate_File_To_Orcad(ConfigLibrary.Name, oLibrary, oInputConfig)
                 Translate_OrCAD_To_XCAM(oLibrary, xLibrary, NumPartsTranslated)
-                Translate_XCAM_To_PadsLibrary(ConfigLibrary.Name, xLibrary, pLibrary, PadsVersion.Unknown, False, False, AlphaLocType.Bottom)
+                Translate_XCAM_To_PadsLibrary(ConfigLibrary.Name, xLibrary, pLibrary, PadsVersion.Unknown, False, False, AlphaLocType.PartType)
                 Translate_PadsLibrary_To_Boardstation(pLibrary, bOutputConfig, NumPartsTranslated)
 
             Case PCBFormat.Expedition
@@ -3708,7 +3708,7 @@ ByRef NumPartsWritten As Integer, ByVal NumParts As Long, ByVal PartCount As Int
                 Dim pLibrary As PadsLibrary = Nothing
                 Translate_File_To_Orcad(ConfigLibrary.Name, oLibrary, oInputConfig)
                 Translate_OrCAD_To_XCAM(oLibrary, xLibrary, NumPartsTranslated)
-                Translate_XCAM_To_PadsLibrary(ConfigLibrary.Name, xLibrary, pLibrary, PadsVersion.Unknown, False, False, AlphaLocType.Bottom)
+                Translate_XCAM_To_PadsLibrary(ConfigLibrary.Name, xLibrary, pLibrary, PadsVersion.Unknown, False, False, AlphaLocType.PartType)
                 Translate_PadsLibrary_To_Expedition(pLibrary, eOutputConfig, NumPartsTranslated)
 
         End Select
@@ -3731,7 +3731,7 @@ ByRef NumPartsWritten As Integer, ByVal NumParts As Long, ByVal PartCount As Int
                 Translate_Orcad_To_PCB(InputConfig, OutputConfig, ConfigLibrary)
         End Select
 
-        If MyBuilder = ConfigDLL.PCBMBuilder.Wizards Then
+        If MyBuilder = ConfigDLL.PCBMBuilder.LPWizard Then
             ' NumPartsTranslated here is whatever the chosen route last left in the field.
             MsgBox(NumPartsTranslated & My.Resources.PartSInLibrary & ConfigLibrary.Name & My.Resources.SavedToDirectory & vbCrLf & OutputConfig.LibraryDirectory, MsgBoxStyle.Information)
         End If

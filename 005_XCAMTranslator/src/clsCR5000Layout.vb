@@ -57,7 +57,7 @@ Public Class CR5000HeelprintLayout
 
                 If ValidLayer(xRectangleArtwork.Layer) Then
                     Dim VertexGenerator As New XCAMVertexGenerator
-                    VertexGenerator.Type = XCAMVertexType.Standard
+                    VertexGenerator.Type = XCAMVertexType.StartPoint_Center_Angle_EndPoint
 
                     ' The rectangle, with its rotation and corner style, becomes a vertex list, so
                     ' the layer receives an outline rather than a rectangle record.
@@ -78,7 +78,7 @@ Public Class CR5000HeelprintLayout
 
                 If ValidLayer(xSquareArtwork.Layer) Then
                     Dim VertexGenerator As New XCAMVertexGenerator
-                    VertexGenerator.Type = XCAMVertexType.Standard
+                    VertexGenerator.Type = XCAMVertexType.StartPoint_Center_Angle_EndPoint
 
                     ' A square is a four-sided shape with Size passed as both length and width.
                     Dim Vertexes As List(Of XCAMVertex) = VertexGenerator.GenerateVertexes_4SidedShape(New XCAMPoint(xSquareArtwork.X, xSquareArtwork.Y), xSquareArtwork.Rotation, xSquare.Size, xSquare.Size, xSquare.CornerStyle, xSquare.CornerLength, xSquare.CornerSwitch)
@@ -100,7 +100,7 @@ Public Class CR5000HeelprintLayout
                 ' unfilled with their own width, even on mask layers.
                 If ValidLayer(xLineArtwork.Layer) And xLineArtwork.Layer <> "COURTYARD" Then
                     Dim VertexGenerator As New XCAMVertexGenerator
-                    VertexGenerator.Type = XCAMVertexType.Standard
+                    VertexGenerator.Type = XCAMVertexType.StartPoint_Center_Angle_EndPoint
 
                     Dim Vertexes As List(Of XCAMVertex) = VertexGenerator.GenerateVertexes_Line(New XCAMPoint(xLineArtwork.X, xLineArtwork.Y), New XCAMPoint(xLine.EndPointX, xLine.EndPointY), xLineArtwork.Rotation)
 
@@ -115,7 +115,7 @@ Public Class CR5000HeelprintLayout
 
                 If ValidLayer(xPolyArtwork.Layer) Then
                     Dim VertexGenerator As New XCAMVertexGenerator
-                    VertexGenerator.Type = XCAMVertexType.Standard
+                    VertexGenerator.Type = XCAMVertexType.StartPoint_Center_Angle_EndPoint
 
                     ' The poly generator also takes LineWidth and Filled, so both shape the
                     ' vertices before the mask override further down.
@@ -189,7 +189,7 @@ Public Class CR5000HeelprintLayout
     ''' the closing bracket, so it returns with its entry value.
     ''' </summary>
     Public Sub Write(CR5000File As System.IO.StreamWriter, ByRef Indent As Integer)
-        IndentAscii(CR5000File, Indent)
+        CR5000Functions.IndentAscii(CR5000File, Indent)
         CR5000File.WriteLine("(layout")
 
         Indent += 2
@@ -202,7 +202,7 @@ Public Class CR5000HeelprintLayout
 
         Indent -= 2
 
-        IndentAscii(CR5000File, Indent)
+        CR5000Functions.IndentAscii(CR5000File, Indent)
         CR5000File.WriteLine(")")
     End Sub
 
@@ -265,7 +265,7 @@ Public Class CR5000Heelprint
     ''' A heelprint with no Layout is still written as an empty bracketed block.
     ''' </summary>
     Public Sub Write(CR5000File As System.IO.StreamWriter, ByRef Indent As Integer)
-        IndentAscii(CR5000File, Indent)
+        CR5000Functions.IndentAscii(CR5000File, Indent)
         CR5000File.WriteLine("(heelprint")
 
         Indent += 2
@@ -276,7 +276,7 @@ Public Class CR5000Heelprint
 
         Indent -= 2
 
-        IndentAscii(CR5000File, Indent)
+        CR5000Functions.IndentAscii(CR5000File, Indent)
         CR5000File.WriteLine(")")
     End Sub
 
@@ -333,26 +333,26 @@ Public Class CR5000ToeprintPinLayoutFPadstack
     ''' Point is optional, but an angle line is always written, even when Angle is 0.
     ''' </summary>
     Public Overrides Sub Write(CR5000File As System.IO.StreamWriter, ByRef Indent As Integer)
-        IndentAscii(CR5000File, Indent)
+        CR5000Functions.IndentAscii(CR5000File, Indent)
         CR5000File.WriteLine("(fpadstack")
 
         Indent += 2
 
         If Point IsNot Nothing Then Point.Write(CR5000File, Indent)
 
-        IndentAscii(CR5000File, Indent)
+        CR5000Functions.IndentAscii(CR5000File, Indent)
         CR5000File.WriteLine("(angle " & Angle & ")")
         ' In VB, comparing a String with Nothing treats Nothing as empty, so both a missing and an
         ' empty name omit the padstackGroup line.
         If PadstackName <> Nothing Then
-            IndentAscii(CR5000File, Indent)
+            CR5000Functions.IndentAscii(CR5000File, Indent)
             CR5000File.WriteLine("(padstackGroup default (padstack " & PadstackName & "))")
         End If
 
 
         Indent -= 2
 
-        IndentAscii(CR5000File, Indent)
+        CR5000Functions.IndentAscii(CR5000File, Indent)
         CR5000File.WriteLine(")")
     End Sub
 
@@ -400,7 +400,7 @@ Public Class CR5000ToeprintPin
     End Sub
 
     Public Sub Write(CR5000File As System.IO.StreamWriter, ByRef Indent As Integer)
-        IndentAscii(CR5000File, Indent)
+        CR5000Functions.IndentAscii(CR5000File, Indent)
         ' Name is appended as is; a Nothing Name writes the bare keyword.
         CR5000File.WriteLine("(pin " & Name)
 
@@ -412,7 +412,7 @@ Public Class CR5000ToeprintPin
 
         Indent -= 2
 
-        IndentAscii(CR5000File, Indent)
+        CR5000Functions.IndentAscii(CR5000File, Indent)
         CR5000File.WriteLine(")")
     End Sub
 

@@ -6,7 +6,7 @@ Imports System.IO.File
 Imports System.IO.Directory
 Imports Microsoft.VisualBasic
 Imports System.Math
-Imports XCAM
+Imports XCAMDLL
 
 Partial Public Class RSI
 

@@ -112,7 +112,7 @@ Partial Module Artwork
         r.size.H = Pxo
         iArtSize = GetTabStackArtSize()
         ReDim Preserve LandPatrn.TabStackArt(iArtSize)
-        LandPatrn.TabStackArt(iArtSize) = CreateTabChamfer(LayerNumber.TopMask, L, DimMod.Top, r, 0.01, SmaskS, fLoc, CornerRad, True)
+        LandPatrn.TabStackArt(iArtSize) = CreateTabChamfer(LayerNumber.SMT, L, DimMod.Top, r, 0.01, SmaskS, fLoc, CornerRad, True)
         LandPatrn.TabStackArt(iArtSize).iPin = iPin
 
         ' *** check if a tabstack is needed ***
@@ -197,7 +197,7 @@ Partial Module Artwork
                     For j = 1 To iXCount
                         iArtSize = GetTabStackArtSize()
                         ReDim Preserve LandPatrn.TabStackArt(iArtSize)
-                        LandPatrn.TabStackArt(iArtSize) = CreateRect(LayerNumber.TopPaste, L, "T", r, 0.01, "", True)
+                        LandPatrn.TabStackArt(iArtSize) = CreateRect(LayerNumber.PMT, L, "T", r, 0.01, "", True)
                         LandPatrn.TabStackArt(iArtSize).iPin = iPin
                         L.X = Round5(L.X + PstartXfab)
                         np = np + 1
@@ -222,7 +222,7 @@ Partial Module Artwork
                     For j = 1 To iYCount
                         iArtSize = GetTabStackArtSize()
                         ReDim Preserve LandPatrn.TabStackArt(iArtSize)
-                        LandPatrn.TabStackArt(iArtSize) = CreateRect(LayerNumber.TopPaste, L, "T", r, 0.1, "", True)
+                        LandPatrn.TabStackArt(iArtSize) = CreateRect(LayerNumber.PMT, L, "T", r, 0.1, "", True)
                         LandPatrn.TabStackArt(iArtSize).iPin = iPin
                         L.X = Round5(L.X + PstartYfab)
                         np = np + 1
@@ -256,7 +256,7 @@ Partial Module Artwork
             iArtSize = GetTabStackArtSize()
             ReDim Preserve LandPatrn.TabStackArt(iArtSize)
             ' The lone paste opening is passed a zero chamfer side and a zero corner radius.
-            LandPatrn.TabStackArt(iArtSize) = CreateTabChamfer(LayerNumber.TopPaste, L, DimMod.Top, r, 0.01, 0, fLoc, 0, True)
+            LandPatrn.TabStackArt(iArtSize) = CreateTabChamfer(LayerNumber.PMT, L, DimMod.Top, r, 0.01, 0, fLoc, 0, True)
             LandPatrn.TabStackArt(iArtSize).iPin = iPin
 
         End If
@@ -324,10 +324,10 @@ Partial Module Artwork
             LandPatrn.PadStacks(iStk).iArt.Add(CreateCircle(Shp, L, "T", c, 0, "", True))
             ' make creepage for pads in the top signal layer
             SolderMaskSwell = AddInnerLyrs(L, PTH, iStk)
-            Shp = LayerNumber.Inner1
+            Shp = LayerNumber.InrP
             LandPatrn.PadStacks(iStk).iArt.Add(CreateCircle(Shp, L, "T", c, 0, "", True))
 
-            Shp = LayerNumber.TopMask
+            Shp = LayerNumber.SMT
             ' PasteMaskSwell equals Stk, so only a mask diameter differing from the pad diameter
             ' adds m.
             PasteMaskSwell = Stk
@@ -348,16 +348,16 @@ Partial Module Artwork
             If PTH.MX > 0 Then
                 c.D = PTH.MX
                 LandPatrn.PadStacks(iStk).iArt.Add(CreateCircle(Shp, L, "T", c, 0, "", True))
-                Shp = LayerNumber.BottomMask
+                Shp = LayerNumber.SMB
                 LandPatrn.PadStacks(iStk).iArt.Add(CreateCircle(Shp, L, "T", c, 0, "", True))
             End If
 
             ' Assembly outlines need both a positive AsyLn and LandsOnAssembly set to 1.
             If ThisDoc.Draft.AsyLn > 0 And ThisDoc.Proc.Setting.LandsOnAssembly = 1 Then '(r/6=CHP1010)
-                Shp = LayerNumber.TopAssembly
+                Shp = LayerNumber.ADT
                 c.D = PTH.X
                 LandPatrn.PadStacks(iStk).iArt.Add(CreateCircle(Shp, L, "T", c, 0, "", True))
-                Shp = LayerNumber.BottomAssembly
+                Shp = LayerNumber.ADB
                 LandPatrn.PadStacks(iStk).iArt.Add(CreateCircle(Shp, L, "T", c, 0, "", True))
             End If
 
@@ -404,12 +404,12 @@ Partial Module Artwork
             ' drawn.
             LandPatrn.PadStacks(iStk).Sym = GetShapeSym(RestoreVal.Type)
             SolderMaskSwell = AddInnerLyrs(L, PTH, iStk)
-            Shp = LayerNumber.Inner1
+            Shp = LayerNumber.InrP
             RestoreVal = CreateRect(Shp, L, "T", r, PTH.CornerRad, "", True)
             RestoreVal.Type = str
             LandPatrn.PadStacks(iStk).iArt.Add(RestoreVal)
             LandPatrn.PadStacks(iStk).Sym = GetShapeSym(RestoreVal.Type)
-            Shp = LayerNumber.TopMask
+            Shp = LayerNumber.SMT
             If PTH.CornerRad > 0 Then
                 MaskName = Shape.RndRect.Name
                 PasteMaskSwell = Shape.RndRect.sym
@@ -439,13 +439,13 @@ Partial Module Artwork
                 RestoreVal = CreateRect(Shp, L, "T", r, PTH.CornerRad, "", True)
                 RestoreVal.Type = MaskName
                 LandPatrn.PadStacks(iStk).iArt.Add(RestoreVal)
-                Shp = LayerNumber.BottomMask
+                Shp = LayerNumber.SMB
                 RestoreVal = CreateRect(Shp, L, "T", r, PTH.CornerRad, "", True)
                 RestoreVal.Type = MaskName
                 LandPatrn.PadStacks(iStk).iArt.Add(RestoreVal)
             End If
             If ThisDoc.Draft.AsyLn > 0 And ThisDoc.Proc.Setting.LandsOnAssembly = 1 Then '(r/6=CHP1010)
-                Shp = LayerNumber.TopAssembly
+                Shp = LayerNumber.ADT
                 ' Assembly rectangles are always drawn with sharp corners, whatever the corner
                 ' radius.
                 If PTH.Y = PTH.X Then str = Shape.Sqr.Name Else str = Shape.Rect.Name
@@ -454,7 +454,7 @@ Partial Module Artwork
                 RestoreVal = CreateRect(Shp, L, "T", r, 0, "", True)
                 RestoreVal.Type = str
                 LandPatrn.PadStacks(iStk).iArt.Add(RestoreVal)
-                Shp = LayerNumber.BottomAssembly
+                Shp = LayerNumber.ADB
                 RestoreVal = CreateRect(Shp, L, "T", r, 0, "", True)
                 RestoreVal.Type = str
                 LandPatrn.PadStacks(iStk).iArt.Add(RestoreVal)
@@ -462,7 +462,7 @@ Partial Module Artwork
         End If
         LandPatrn.PadStacks(iStk).Hole.DX = PTH.Hole.DX
         LandPatrn.PadStacks(iStk).Hole.Plate = PTH.Plate
-        ' For an unplated hole wider than its pad, relief circles go to the Distance and Planes
+        ' For an unplated hole wider than its pad, relief circles go to the KT and KI keep-out
         ' layers in LandPatrn.Artworks. They use KOX when it is set, else APX.
         If PTH.Plate = False And PTH.X < PTH.Hole.DX Then
             'right now adding NPTH relief for pads smaller than the hole on the key-out layer.
@@ -470,10 +470,10 @@ Partial Module Artwork
             c.Sweep = 0 : c.StartAngle = 0
             iArtSize = GetArtworkSize()
             ReDim Preserve LandPatrn.Artworks(iArtSize)
-            LandPatrn.Artworks(iArtSize) = CreateCircle(LayerNumber.Distance, L, "T", c, 0, "K", True)
+            LandPatrn.Artworks(iArtSize) = CreateCircle(LayerNumber.KT, L, "T", c, 0, "K", True)
             iArtSize = GetArtworkSize()
             ReDim Preserve LandPatrn.Artworks(iArtSize)
-            LandPatrn.Artworks(iArtSize) = CreateCircle(LayerNumber.Planes, L, "T", c, 0, "K", True)
+            LandPatrn.Artworks(iArtSize) = CreateCircle(LayerNumber.KI, L, "T", c, 0, "K", True)
         End If
     End Sub
 

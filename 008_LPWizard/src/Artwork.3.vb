@@ -22,7 +22,7 @@ Partial Module Artwork
             dH As Double = TabRect.size.H + 2 * ThisDoc.Draft.SmaskT
         Dim RectW As Double = TabRect.size.W - ThisDoc.Draft.AsyLn,
             RectH As Double = TabRect.size.H - ThisDoc.Draft.AsyLn, d2, LnSym As String
-        iLayer = Lp.SignalLayer.Top
+        iLayer = LayerNumber.Top
         If PTH.CornerRad > 0 Then
             RectName = Shape.RndRect.Name
             RectSym = Shape.RndRect.sym
@@ -73,7 +73,7 @@ Partial Module Artwork
         ' to its pin.
         LandPatrn.TabStackArt(i).Rect.Loc.X = LandPatrn.Pins(iPin).Loc.X + LandPatrn.TabStackArt(i).Rect.Loc.X
         LandPatrn.TabStackArt(i).Rect.Loc.Y = LandPatrn.Pins(iPin).Loc.Y + LandPatrn.TabStackArt(i).Rect.Loc.Y
-        iLayer = Lp.SignalLayer.Bottom1
+        iLayer = LayerNumber.SMT
         If PTH.CornerRad > 0 Then
             tmpName = Shape.RndRect.Name
             tmpSym = Shape.RndRect.sym
@@ -133,7 +133,7 @@ Partial Module Artwork
         CircName = mm2c(PTH.X)
         LandPatrn.PadStacks(iStk).Name &= Shape.Circ.sym & CircName & Shape.Hole.sym & mm2c(PTH.Hole.DX)
 
-        iLayer = Lp.SignalLayer.Top
+        iLayer = LayerNumber.Top
         ' The top-layer square is the hole plus 0.508, rounded up to the XYrnd grid; a 1.0 hole
         ' gives 1.508 before rounding.
         Rect.size.W = RoundUp(PTH.Hole.DX + 0.508, ThisDoc.Proc.Setting.XYrnd)
@@ -143,11 +143,11 @@ Partial Module Artwork
         ' Adds the inner pad, which may carry a thermal, and returns its name suffix. The suffix
         ' is empty unless ThODX is set.
         d2 = AddInnerLyrs(Loc, PTH, iStk)
-        iLayer = Lp.SignalLayer.Inner1
+        iLayer = LayerNumber.InrP
         Circ.D = PTH.X
         LandPatrn.PadStacks(iStk).iArt.Add(CreateCircle(iLayer, Loc, "T", Circ, 0, "", True))
 
-        iLayer = Lp.SignalLayer.Bottom1
+        iLayer = LayerNumber.SMT
         ' Setting tmpSym to RectSym makes the symbol test false, so only a differing MX size adds
         ' an "m" suffix.
         tmpSym = RectSym
@@ -166,16 +166,16 @@ Partial Module Artwork
         If PTH.MX > 0 Then
             Circ.D = PTH.MX
             LandPatrn.PadStacks(iStk).iArt.Add(CreateCircle(iLayer, Loc, "T", Circ, 0, "", True))
-            iLayer = Lp.SignalLayer.Bottom
+            iLayer = LayerNumber.SMB
             LandPatrn.PadStacks(iStk).iArt.Add(CreateCircle(iLayer, Loc, "T", Circ, 0, "", True))
         End If
         ' Assembly circles need both a positive AsyLn and LandsOnAssembly set to 1. They use the
         ' top diameter X.
         If ThisDoc.Draft.AsyLn > 0 And ThisDoc.Proc.Setting.LandsOnAssembly = 1 Then
-            iLayer = Lp.SignalLayer.bAssyTop
+            iLayer = LayerNumber.ADT
             Circ.D = PTH.X
             LandPatrn.PadStacks(iStk).iArt.Add(CreateCircle(iLayer, Loc, "T", Circ, 0, "", True))
-            iLayer = Lp.SignalLayer.bAssyBot
+            iLayer = LayerNumber.ADB
             LandPatrn.PadStacks(iStk).iArt.Add(CreateCircle(iLayer, Loc, "T", Circ, 0, "", True))
         End If
 
@@ -208,7 +208,7 @@ Partial Module Artwork
         Dim Circ As Data.Structures.sCirc
         Dim iLayer As LayerNumber
         Dim strTh As String = ""
-        iLayer = CInt(SignalLayer.Inner1)
+        iLayer = CInt(LayerNumber.InrP)
         ' An IPX of zero falls back to the outer pad diameter X.
         If pth.IPX = 0 Then
             Circ.D = pth.X
@@ -379,7 +379,7 @@ Partial Module Artwork
         CreateObl = CreatePoly(iLyr, Origin, View, sgmts, W, 0, True, "", False)
     End Function
     Public Function CreateRect(iLyr As LayerNumber, Origin As Data.Structures.sLoc, View As String, Rect As Data.Structures.sRect,
-                        W As Double, ArtType As String, Fill As Boolean) As Data.Structures.sArt
+                        Optional W As Double = 0, Optional ArtType As String = "", Optional Fill As Boolean = False) As Data.Structures.sArt
         CreateRect = New Data.Structures.sArt
         ' Sizes are rounded before the square test, so sides that round to the same value become a
         ' square.

@@ -13,7 +13,7 @@ Partial Module Artwork
     ''' puts the chamfer at the (-X, +Y) corner, 1 mirrors it in Y, 2 in both axes and 3 in X. Any
     ''' other value draws it like 0. A nonzero Rad rounds the other corners.
     ''' </summary>
-    Public Function CreateTabChamfer(ByVal iLyr As LayerNumber, ByVal Origin As sLoc, ByVal View As String, ByVal Rect As sRect, ByVal W As Double, ByVal ChamferSide As Double, ByVal fLoc As Integer, ByVal Rad As Double, ByVal Fill As Boolean) As sArt
+    Public Function CreateTabChamfer(ByVal iLyr As LayerNumber, ByVal Origin As sLoc, ByVal View As String, ByVal Rect As sRect, ByVal W As Double, ByVal ChamferSide As Double, ByVal fLoc As Integer, ByVal Rad As Double, Optional ByVal Fill As Boolean = False) As sArt
 
         Dim Temp As sArt
         Dim S As sPlySgmnt()
@@ -290,7 +290,7 @@ Partial Module Artwork
             PIdx = GetCompArtSize()
 
             ReDim Preserve Globals.LandPatrn.Comp(PIdx)
-            Globals.LandPatrn.Comp(PIdx) = CreatePoly(LayerNumber.Fab_Top, Origin, DimMod.Top, S, 0, 0, True, "T", False)
+            Globals.LandPatrn.Comp(PIdx) = CreatePoly(LayerNumber.Comp, Origin, DimMod.Top, S, 0, 0, True, "T", False)
 
         Else
 
@@ -342,7 +342,7 @@ Partial Module Artwork
                 PIdx = GetCompArtSize()
 
                 ReDim Preserve Globals.LandPatrn.Comp(PIdx)
-                Globals.LandPatrn.Comp(PIdx) = CreatePoly(LayerNumber.Fab_Top, Origin, DimMod.Top, S, 0, 0, False, "T", False)
+                Globals.LandPatrn.Comp(PIdx) = CreatePoly(LayerNumber.Comp, Origin, DimMod.Top, S, 0, 0, False, "T", False)
 
                 ' Each corner gets an arc unless it holds the chamfer: fLoc 0 at (-X, +Y), 3 at
                 ' (+X, +Y), 1 at (-X, -Y) and 2 at (+X, -Y). With fLoc outside 0 to 3, all four
@@ -354,7 +354,7 @@ Partial Module Artwork
                     C.Sweep = 90
                     PIdx = GetCompArtSize()
                     ReDim Preserve Globals.LandPatrn.Comp(PIdx)
-                    Globals.LandPatrn.Comp(PIdx) = CreateCircle(LayerNumber.Fab_Top, Origin, DimMod.Top, C, 0, "T", False)
+                    Globals.LandPatrn.Comp(PIdx) = CreateCircle(LayerNumber.Comp, Origin, DimMod.Top, C, 0, "T", False)
                 End If
 
                 If fLoc <> 3 Then
@@ -364,7 +364,7 @@ Partial Module Artwork
                     C.Sweep = -90
                     PIdx = GetCompArtSize()
                     ReDim Preserve Globals.LandPatrn.Comp(PIdx)
-                    Globals.LandPatrn.Comp(PIdx) = CreateCircle(LayerNumber.Fab_Top, Origin, DimMod.Top, C, 0, "T", False)
+                    Globals.LandPatrn.Comp(PIdx) = CreateCircle(LayerNumber.Comp, Origin, DimMod.Top, C, 0, "T", False)
                 End If
 
                 If fLoc <> 1 Then
@@ -374,7 +374,7 @@ Partial Module Artwork
                     C.Sweep = -90
                     PIdx = GetCompArtSize()
                     ReDim Preserve Globals.LandPatrn.Comp(PIdx)
-                    Globals.LandPatrn.Comp(PIdx) = CreateCircle(LayerNumber.Fab_Top, Origin, DimMod.Top, C, 0, "T", False)
+                    Globals.LandPatrn.Comp(PIdx) = CreateCircle(LayerNumber.Comp, Origin, DimMod.Top, C, 0, "T", False)
                 End If
 
                 If fLoc <> 2 Then
@@ -384,7 +384,7 @@ Partial Module Artwork
                     C.Sweep = 90
                     PIdx = GetCompArtSize()
                     ReDim Preserve Globals.LandPatrn.Comp(PIdx)
-                    Globals.LandPatrn.Comp(PIdx) = CreateCircle(LayerNumber.Fab_Top, Origin, DimMod.Top, C, 0, "T", False)
+                    Globals.LandPatrn.Comp(PIdx) = CreateCircle(LayerNumber.Comp, Origin, DimMod.Top, C, 0, "T", False)
                 End If
 
                 ' Straight edges are drawn only on the two sides the open path does not cover.
@@ -397,7 +397,7 @@ Partial Module Artwork
                     L.Y = 0
                     PIdx = GetCompArtSize()
                     ReDim Preserve Globals.LandPatrn.Comp(PIdx)
-                    Globals.LandPatrn.Comp(PIdx) = CreateLine(LayerNumber.Fab_Top, Origin, DimMod.Top, L, 0, "T")
+                    Globals.LandPatrn.Comp(PIdx) = CreateLine(LayerNumber.Comp, Origin, DimMod.Top, L, 0, "T")
                 End If
 
                 If fLoc = 1 Or fLoc = 2 Then
@@ -407,7 +407,7 @@ Partial Module Artwork
                     L.Y = 0
                     PIdx = GetCompArtSize()
                     ReDim Preserve Globals.LandPatrn.Comp(PIdx)
-                    Globals.LandPatrn.Comp(PIdx) = CreateLine(LayerNumber.Fab_Top, Origin, DimMod.Top, L, 0, "T")
+                    Globals.LandPatrn.Comp(PIdx) = CreateLine(LayerNumber.Comp, Origin, DimMod.Top, L, 0, "T")
                 End If
 
                 If fLoc = 0 Or fLoc = 1 Then
@@ -417,7 +417,7 @@ Partial Module Artwork
                     L.Y = Rect.size.H - C.D
                     PIdx = GetCompArtSize()
                     ReDim Preserve Globals.LandPatrn.Comp(PIdx)
-                    Globals.LandPatrn.Comp(PIdx) = CreateLine(LayerNumber.Fab_Top, Origin, DimMod.Top, L, 0, "T")
+                    Globals.LandPatrn.Comp(PIdx) = CreateLine(LayerNumber.Comp, Origin, DimMod.Top, L, 0, "T")
                 End If
 
                 If fLoc = 2 Or fLoc = 3 Then
@@ -427,7 +427,7 @@ Partial Module Artwork
                     L.Y = Rect.size.H - C.D
                     PIdx = GetCompArtSize()
                     ReDim Preserve Globals.LandPatrn.Comp(PIdx)
-                    Globals.LandPatrn.Comp(PIdx) = CreateLine(LayerNumber.Fab_Top, Origin, DimMod.Top, L, 0, "T")
+                    Globals.LandPatrn.Comp(PIdx) = CreateLine(LayerNumber.Comp, Origin, DimMod.Top, L, 0, "T")
                 End If
 
             Else
@@ -441,14 +441,14 @@ Partial Module Artwork
                 C.Sweep = 90
                 PIdx = GetCompArtSize()
                 ReDim Preserve Globals.LandPatrn.Comp(PIdx)
-                Globals.LandPatrn.Comp(PIdx) = CreateCircle(LayerNumber.Fab_Top, Origin, DimMod.Top, C, 0, "T", False)
+                Globals.LandPatrn.Comp(PIdx) = CreateCircle(LayerNumber.Comp, Origin, DimMod.Top, C, 0, "T", False)
 
                 Origin.X = -Origin.X
                 C.StartAngle = 0
                 C.Sweep = -90
                 PIdx = GetCompArtSize()
                 ReDim Preserve Globals.LandPatrn.Comp(PIdx)
-                Globals.LandPatrn.Comp(PIdx) = CreateCircle(LayerNumber.Fab_Top, Origin, DimMod.Top, C, 0, "T", False)
+                Globals.LandPatrn.Comp(PIdx) = CreateCircle(LayerNumber.Comp, Origin, DimMod.Top, C, 0, "T", False)
 
                 ' Flipping both coordinates takes the arc centre from (+X, +Y) to (-X, -Y).
                 Origin.X = -Origin.X
@@ -457,14 +457,14 @@ Partial Module Artwork
                 C.Sweep = -90
                 PIdx = GetCompArtSize()
                 ReDim Preserve Globals.LandPatrn.Comp(PIdx)
-                Globals.LandPatrn.Comp(PIdx) = CreateCircle(LayerNumber.Fab_Top, Origin, DimMod.Top, C, 0, "T", False)
+                Globals.LandPatrn.Comp(PIdx) = CreateCircle(LayerNumber.Comp, Origin, DimMod.Top, C, 0, "T", False)
 
                 Origin.X = -Origin.X
                 C.StartAngle = 0
                 C.Sweep = 90
                 PIdx = GetCompArtSize()
                 ReDim Preserve Globals.LandPatrn.Comp(PIdx)
-                Globals.LandPatrn.Comp(PIdx) = CreateCircle(LayerNumber.Fab_Top, Origin, DimMod.Top, C, 0, "T", False)
+                Globals.LandPatrn.Comp(PIdx) = CreateCircle(LayerNumber.Comp, Origin, DimMod.Top, C, 0, "T", False)
 
                 Origin.X = -Rect.size.halfW
                 Origin.Y = -Rect.size.halfH + Rad
@@ -472,13 +472,13 @@ Partial Module Artwork
                 L.Y = Rect.size.H - C.D
                 PIdx = GetCompArtSize()
                 ReDim Preserve Globals.LandPatrn.Comp(PIdx)
-                Globals.LandPatrn.Comp(PIdx) = CreateLine(LayerNumber.Fab_Top, Origin, DimMod.Top, L, 0, "T")
+                Globals.LandPatrn.Comp(PIdx) = CreateLine(LayerNumber.Comp, Origin, DimMod.Top, L, 0, "T")
 
                 ' Moves the left edge to the right edge and reuses the same L.
                 Origin.X = -Origin.X
                 PIdx = GetCompArtSize()
                 ReDim Preserve Globals.LandPatrn.Comp(PIdx)
-                Globals.LandPatrn.Comp(PIdx) = CreateLine(LayerNumber.Fab_Top, Origin, DimMod.Top, L, 0, "T")
+                Globals.LandPatrn.Comp(PIdx) = CreateLine(LayerNumber.Comp, Origin, DimMod.Top, L, 0, "T")
 
                 Origin.X = -Rect.size.halfW + Rad
                 Origin.Y = Rect.size.halfH
@@ -486,13 +486,13 @@ Partial Module Artwork
                 L.Y = 0
                 PIdx = GetCompArtSize()
                 ReDim Preserve Globals.LandPatrn.Comp(PIdx)
-                Globals.LandPatrn.Comp(PIdx) = CreateLine(LayerNumber.Fab_Top, Origin, DimMod.Top, L, 0, "T")
+                Globals.LandPatrn.Comp(PIdx) = CreateLine(LayerNumber.Comp, Origin, DimMod.Top, L, 0, "T")
 
                 ' Moves the top edge to the bottom edge and reuses the same L.
                 Origin.Y = -Origin.Y
                 PIdx = GetCompArtSize()
                 ReDim Preserve Globals.LandPatrn.Comp(PIdx)
-                Globals.LandPatrn.Comp(PIdx) = CreateLine(LayerNumber.Fab_Top, Origin, DimMod.Top, L, 0, "T")
+                Globals.LandPatrn.Comp(PIdx) = CreateLine(LayerNumber.Comp, Origin, DimMod.Top, L, 0, "T")
 
             End If
 
@@ -504,7 +504,7 @@ Partial Module Artwork
     ''' Unlike the tab routines, this offsets from the passed Origin and treats it as the rectangle
     ''' centre. Rad is limited by half the height only.
     ''' </summary>
-    Public Function CreateRndRect(ByVal iLyr As LayerNumber, ByVal Origin As sLoc, ByVal View As String, ByVal Rect As sRect, ByVal W As Double, ByVal Rad As Double, ByVal Fill As Boolean) As sArt
+    Public Function CreateRndRect(ByVal iLyr As LayerNumber, ByVal Origin As sLoc, ByVal View As String, ByVal Rect As sRect, ByVal W As Double, ByVal Rad As Double, Optional ByVal Fill As Boolean = False) As sArt
 
         Dim S(7) As sPlySgmnt
 

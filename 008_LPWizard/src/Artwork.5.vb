@@ -15,7 +15,7 @@ Partial Module Artwork
     ''' a value type passed ByVal, so the caller's values are unchanged. Errors are reported rather
     ''' than rethrown, and a partly filled sArt is returned, as in the other Create functions.
     ''' </summary>
-    Public Function CreateLine(ByVal iLyr As LayerNumber, ByVal Origin As sLoc, ByVal View As String, ByVal Loc As sLoc, ByVal W As Double, ByVal ArtType As String) As sArt
+    Public Function CreateLine(ByVal iLyr As LayerNumber, ByVal Origin As sLoc, ByVal View As String, ByVal Loc As sLoc, Optional ByVal W As Double = 0, Optional ByVal ArtType As String = "") As sArt
         CreateLine = New sArt
         Origin.X = Rounding.Round5(Origin.X)
         Origin.Y = Rounding.Round5(Origin.Y)
@@ -41,7 +41,7 @@ Partial Module Artwork
     ''' Segment endpoints and arc diameters are rounded to 0.001, while Origin and W go through
     ''' Round5.
     ''' </summary>
-    Public Function CreatePoly(ByVal iLyr As LayerNumber, ByVal Origin As sLoc, ByVal View As String, ByVal Segments() As sPlySgmnt, ByVal W As Double, ByVal Rot As Double, ByVal Closed As Boolean, ByVal ArtType As String, ByVal Fill As Boolean) As sArt
+    Public Function CreatePoly(ByVal iLyr As LayerNumber, ByVal Origin As sLoc, ByVal View As String, ByVal Segments() As sPlySgmnt, Optional ByVal W As Double = 0, Optional ByVal Rot As Double = 0, Optional ByVal Closed As Boolean = False, Optional ByVal ArtType As String = "", Optional ByVal Fill As Boolean = False) As sArt
         CreatePoly = New sArt
         Origin.X = Rounding.Round5(Origin.X)
         Origin.Y = Rounding.Round5(Origin.Y)
@@ -101,7 +101,7 @@ Partial Module Artwork
         End Try
     End Function
 
-    Public Function CreateCircle(ByVal iLyr As LayerNumber, ByVal Origin As sLoc, ByVal View As String, ByVal Circ As sCirc, ByVal W As Double, ByVal ArtType As String, ByVal Fill As Boolean) As sArt
+    Public Function CreateCircle(ByVal iLyr As LayerNumber, ByVal Origin As sLoc, ByVal View As String, ByVal Circ As sCirc, Optional ByVal W As Double = 0, Optional ByVal ArtType As String = "", Optional ByVal Fill As Boolean = False) As sArt
         CreateCircle = New sArt
         Origin.X = Rounding.Round5(Origin.X)
         Origin.Y = Rounding.Round5(Origin.Y)
@@ -119,7 +119,7 @@ Partial Module Artwork
             CreateCircle.ArtType = ArtType
             CreateCircle.Filled = Fill
             CreateCircle.Type = Shape.Circ.Name
-            CreateCircle.eEntityRepresentationType = sArt.EntityRepresentationType_e.Default
+            CreateCircle.eEntityRepresentationType = sArt.EntityRepresentationType_e.WireFrame_e
             CreateCircle.Centroid = False
         Catch ex As Exception
             ReportExceptionCatched(ex)
@@ -134,7 +134,7 @@ Partial Module Artwork
     Public Function CreateRoundThermal(ByVal Origin As sLoc, ByVal PTH As sThruHole) As sArt
         CreateRoundThermal = New sArt
         Try
-            CreateRoundThermal.iLyr = LayerNumber.ThrmlRel
+            CreateRoundThermal.iLyr = LayerNumber.InrTh
             CreateRoundThermal.Origin.X = Origin.X
             CreateRoundThermal.Origin.Y = Origin.Y
             CreateRoundThermal.View = DimMod.Top
@@ -179,8 +179,8 @@ Partial Module Artwork
         ' Ln must come from one of these two layers. It is both the hatch spacing and the line
         ' width, and the step count below divides by it.
         Select Case ilyr
-            Case LayerNumber.Silk : Ln = ThisDoc.Draft.SilkLn
-            Case LayerNumber.Assembly : Ln = ThisDoc.Draft.AsyLn
+            Case LayerNumber.SST : Ln = ThisDoc.Draft.SilkLn
+            Case LayerNumber.ADT : Ln = ThisDoc.Draft.AsyLn
         End Select
 
         ' Example: size 1.0 with Ln 0.2 gives 5 lines. CInt rounds halves to even, so 2.5 steps
@@ -233,8 +233,8 @@ Partial Module Artwork
         Dim tP As sLoc
 
         Select Case ilyr
-            Case LayerNumber.Silk : Ln = ThisDoc.Draft.SilkLn
-            Case LayerNumber.Assembly : Ln = ThisDoc.Draft.AsyLn
+            Case LayerNumber.SST : Ln = ThisDoc.Draft.SilkLn
+            Case LayerNumber.ADT : Ln = ThisDoc.Draft.AsyLn
         End Select
 
         '// Create rectangle outline
@@ -348,7 +348,7 @@ Partial Module Artwork
     ''' That gives arc diameter LdCv 0.1, lead width LdWd 0.05 and lead length LdLn 0.3 before
     ''' Round5.
     ''' </summary>
-    Public Sub AddGullwing(ByVal Origin As sLoc, ByVal Rect As sRect, ByVal Rot As Integer, ByVal Mirror As Boolean, ByVal View As String)
+    Public Sub AddGullwing(ByVal Origin As sLoc, ByVal Rect As sRect, Optional ByVal Rot As Integer = 0, Optional ByVal Mirror As Boolean = False, Optional ByVal View As String = "F")
         Dim C As Double, Theta As Double, iTheta As Double
         Dim Pt0 As sLoc, PtSt As sLoc, arcData As sArcData
         Dim LdCv As Double, LVt As Double, LHz As Double, Ang As Double, H As Double
@@ -380,7 +380,7 @@ Partial Module Artwork
         iLdLn = LdLn
         ' Asin returns NaN when iLdLn exceeds C. NaN fails both tests below, so that case falls
         ' through to the non-protruding outline.
-        iTheta = Asin(iLdLn / C) * 180 / PI                          'Optimum Angle for gull wing
+        iTheta = Math.Asin(iLdLn / C) * 180 / PI                          'Optimum Angle for gull wing
         H = iTheta + Theta
         '   1) If Gull wing protrudes
         If H > 0 And H < 90 Then
@@ -500,7 +500,7 @@ Partial Module Artwork
             ReDim Preserve LandPatrn.Comp(iCompArtSize)
             ' The polygon has width 0, is closed and is not filled. Its last endpoint (0, Pitch)
             ' is not the origin, so CreatePoly adds a closing line.
-            LandPatrn.Comp(iCompArtSize) = CreatePoly(LayerNumber.CompPoly, Origin, View, PolSgmnt, 0.0, Rot, True, "", False)
+            LandPatrn.Comp(iCompArtSize) = CreatePoly(LayerNumber.Comp, Origin, View, PolSgmnt, 0.0, Rot, True, "", False)
             '   2) If Gullwing doesn't protrudes
         Else
             ' Keeps the lead start at least one Pitch inside the body width.
@@ -516,7 +516,7 @@ Partial Module Artwork
             C = Sqrt(LHz ^ 2 + LVt ^ 2)
             Theta = Calculations.ATan2(LHz, LVt)
             iLdLn = Pitch
-            iTheta = Asin(iLdLn / C) * 180 / PI                          'Optimum Angle for gull wing
+            iTheta = Math.Asin(iLdLn / C) * 180 / PI                          'Optimum Angle for gull wing
             H = iTheta + Theta
             ' When C does not exceed Pitch, the Asin argument is 1 or more, so H is set to 90
             ' instead of keeping a NaN or 90 plus Theta.
@@ -588,7 +588,7 @@ Partial Module Artwork
 
             iCompArtSize = GetCompArtSize()
             ReDim Preserve LandPatrn.Comp(iCompArtSize)
-            LandPatrn.Comp(iCompArtSize) = CreatePoly(LayerNumber.CompPoly, Origin, View, PolSgmnt, 0.0, Rot, True, "", False)
+            LandPatrn.Comp(iCompArtSize) = CreatePoly(LayerNumber.Comp, Origin, View, PolSgmnt, 0.0, Rot, True, "", False)
         End If
     End Sub
 
@@ -596,7 +596,7 @@ Partial Module Artwork
     ''' Draws one J-lead outline as a closed polygon on CompPoly with Pitch fixed at 0.2. The
     ''' straight runs reach down to Y = -H + T1/2.
     ''' </summary>
-    Public Sub AddJLead(ByVal Origin As sLoc, ByVal H As Double, ByVal Rot As Integer, ByVal Mirror As Boolean, ByVal View As String)
+    Public Sub AddJLead(ByVal Origin As sLoc, ByVal H As Double, Optional ByVal Rot As Integer = 0, Optional ByVal Mirror As Boolean = False, Optional ByVal View As String = "F")
         Dim A As Double, B As Double, C As Double, iLdLn As Double, LdWd As Double
         Dim T1 As Double, LdCv As Double, LdLn As Double, LdHt As Double
         Dim PolySgmnts() As sPlySgmnt, iCompSize As Integer
@@ -669,7 +669,7 @@ Partial Module Artwork
             End If
             iCompSize = GetCompArtSize()
             ReDim Preserve LandPatrn.Comp(iCompSize)
-            LandPatrn.Comp(iCompSize) = CreatePoly(LayerNumber.CompPoly, Origin, View, PolySgmnts, 0.0, Rot, True, "", False)
+            LandPatrn.Comp(iCompSize) = CreatePoly(LayerNumber.Comp, Origin, View, PolySgmnts, 0.0, Rot, True, "", False)
         Else
             ReDim PolySgmnts(4)
 
@@ -703,7 +703,7 @@ Partial Module Artwork
             End If
             iCompSize = GetCompArtSize()
             ReDim Preserve LandPatrn.Comp(iCompSize)
-            LandPatrn.Comp(iCompSize) = CreatePoly(LayerNumber.CompPoly, Origin, View, PolySgmnts, 0.0, Rot, True, "", False)
+            LandPatrn.Comp(iCompSize) = CreatePoly(LayerNumber.Comp, Origin, View, PolySgmnts, 0.0, Rot, True, "", False)
         End If
     End Sub
 

@@ -94,7 +94,7 @@ Partial Module Artwork
             End If
             i = GetCompArtSize()
             ReDim Preserve LandPatrn.Comp(i)
-            LandPatrn.Comp(i) = CreatePoly(LayerNumber.Pins, Origin, View, Art, 0.0, Rot, True, "", False)
+            LandPatrn.Comp(i) = CreatePoly(LayerNumber.Comp, Origin, View, Art, 0.0, Rot, True, "", False)
         Else
             ReDim Art(6)
 
@@ -136,7 +136,7 @@ Partial Module Artwork
             End If
             i = GetCompArtSize()
             ReDim Preserve LandPatrn.Comp(i)
-            LandPatrn.Comp(i) = CreatePoly(LayerNumber.Pins, Origin, View, Art, 0.0, Rot, True, "", False)
+            LandPatrn.Comp(i) = CreatePoly(LayerNumber.Comp, Origin, View, Art, 0.0, Rot, True, "", False)
         End If
     End Sub
 
@@ -214,7 +214,7 @@ Partial Module Artwork
             Origin.Y = Rect.size.halfH
             i = GetCompArtSize()
             ReDim Preserve LandPatrn.Comp(i)
-            LandPatrn.Comp(i) = CreateRect(LayerNumber.Pins, Origin, View, Rect, 0, "", False)
+            LandPatrn.Comp(i) = CreateRect(LayerNumber.Comp, Origin, View, Rect, 0, "", False)
 
         Else
             ' A width at or below -Width means a bend drawn the other way. The sign moves into
@@ -329,12 +329,12 @@ Partial Module Artwork
             If Fill Then
                 i = GetCompArtSize()
                 ReDim Preserve LandPatrn.Comp(i)
-                LandPatrn.Comp(i) = CreatePoly(LayerNumber.Pins, Origin, View, Art, 0, Rot, True, "", True)
+                LandPatrn.Comp(i) = CreatePoly(LayerNumber.Comp, Origin, View, Art, 0, Rot, True, "", True)
             End If
 
             i = GetCompArtSize()
             ReDim Preserve LandPatrn.Comp(i)
-            LandPatrn.Comp(i) = CreatePoly(LayerNumber.Pins, Origin, View, Art, 0, Rot, True, "", False)
+            LandPatrn.Comp(i) = CreatePoly(LayerNumber.Comp, Origin, View, Art, 0, Rot, True, "", False)
 
         End If
 
@@ -455,13 +455,13 @@ Partial Module Artwork
         If Fill Then
             i = GetCompArtSize()
             ReDim Preserve LandPatrn.Comp(i)
-            LandPatrn.Comp(i) = CreatePoly(LayerNumber.Pins, Origin, View, Art, 0, Rot, True, "", True)
+            LandPatrn.Comp(i) = CreatePoly(LayerNumber.Comp, Origin, View, Art, 0, Rot, True, "", True)
         End If
 
         'scale articraf by adding to incoming x,y & + or - based on mirror. Rotation will be based on library references, and not function.
         i = GetCompArtSize()
         ReDim Preserve LandPatrn.Comp(i)
-        LandPatrn.Comp(i) = CreatePoly(LayerNumber.Pins, Origin, View, Art, 0, Rot, True, "", False)
+        LandPatrn.Comp(i) = CreatePoly(LayerNumber.Comp, Origin, View, Art, 0, Rot, True, "", False)
 
         Return (ConvexDir)
 
@@ -521,7 +521,7 @@ Partial Module Artwork
 
         End If
 
-        LandPatrn.Comp(i) = CreatePoly(LayerNumber.Pins, Origin, view, Art, 0, Rot, False, "", False)
+        LandPatrn.Comp(i) = CreatePoly(LayerNumber.Comp, Origin, view, Art, 0, Rot, False, "", False)
 
     End Sub
 
@@ -562,7 +562,7 @@ Partial Module Artwork
                 LandPatrn.Fiducials(i).Art(0) = CreateRect(LayerNumber.Top, Origin, "T", Rect, 0, "", LandPatrn.Fiducials(i).Art(0).Filled)
                 LandPatrn.Fiducials(i).Art(0).Rot = UsrPref.Fiducial.Rot
                 s = Utilities.mm2c(Rect.size.W)
-                LandPatrn.Fiducials(i).Art(1) = CreateRect(LayerNumber.Paste, Origin, "T", Rect, 0, "", LandPatrn.Fiducials(i).Art(1).Filled)
+                LandPatrn.Fiducials(i).Art(1) = CreateRect(LayerNumber.PMT, Origin, "T", Rect, 0, "", LandPatrn.Fiducials(i).Art(1).Filled)
                 LandPatrn.Fiducials(i).Art(1).Rot = UsrPref.Fiducial.Rot
 
             Case Else
@@ -572,7 +572,7 @@ Partial Module Artwork
                 Cir.D = UsrPref.Fiducial.Land
                 LandPatrn.Fiducials(i).Art(0) = CreateCircle(LayerNumber.Top, Origin, "T", Cir, 0, "", LandPatrn.Fiducials(i).Art(0).Filled)
                 s = Utilities.mm2c(Cir.D)
-                LandPatrn.Fiducials(i).Art(1) = CreateCircle(LayerNumber.Paste, Origin, "T", Cir, 0, "", LandPatrn.Fiducials(i).Art(1).Filled)
+                LandPatrn.Fiducials(i).Art(1) = CreateCircle(LayerNumber.PMT, Origin, "T", Cir, 0, "", LandPatrn.Fiducials(i).Art(1).Filled)
 
         End Select
 
@@ -599,7 +599,7 @@ Partial Module Artwork
 
             ' Each layer passes on the Filled flag of the entry created before it, as returned by
             ' the create call.
-            .Fiducials(i).Art(2) = CreateCircle(LayerNumber.Mask, Origin, "T", Cir, 0, "", .Fiducials(i).Art(1).Filled)
+            .Fiducials(i).Art(2) = CreateCircle(LayerNumber.SMT, Origin, "T", Cir, 0, "", .Fiducials(i).Art(1).Filled)
 
 
             Cir.D = UsrPref.Fiducial.KpOut
@@ -612,7 +612,7 @@ Partial Module Artwork
 
             End If
 
-            .Fiducials(i).Art(3) = CreateCircle(LayerNumber.Keepout, Origin, "T", Cir, 0, "K", .Fiducials(i).Art(2).Filled)
+            .Fiducials(i).Art(3) = CreateCircle(LayerNumber.KT, Origin, "T", Cir, 0, "K", .Fiducials(i).Art(2).Filled)
 
             If UsrPref.Fiducial.Rot <> 0 Then
 

@@ -88,7 +88,7 @@ Partial Module Artwork
 		indx = GetArtworkSize()
 		ReDim Preserve LandPatrn.Artworks(indx)
 		LandPatrn.Artworks(indx) = CreateCircle(13, Loc2, "T", Circ, ThisDoc.Draft.CyLn, "", False)
-		LandPatrn.Artworks(indx).eEntityRepresentationType = Structures.sArt.EntityRepresentationType_e.ABSTRACT_MARKER
+		LandPatrn.Artworks(indx).eEntityRepresentationType = Structures.sArt.EntityRepresentationType_e.WireFrame_e
 		LandPatrn.Artworks(indx).Centroid = True
 
 		Loc2.X = 0.0#

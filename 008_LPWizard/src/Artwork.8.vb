@@ -402,7 +402,7 @@ Partial Module Artwork
                 NoArc = False
                 iArt = GetArtworkSize()
                 ReDim Preserve Globals.LandPatrn.Artworks(iArt)
-                Globals.LandPatrn.Artworks(iArt) = CreateCircle(LayerNumber.SilkTop, circ1.Loc, "T", Arc, Globals.ThisDoc.Draft.SilkLn, "", False)
+                Globals.LandPatrn.Artworks(iArt) = CreateCircle(LayerNumber.SST, circ1.Loc, "T", Arc, Globals.ThisDoc.Draft.SilkLn, "", False)
             End If
         Next
         ' True when no piece was long enough to add to the artwork.

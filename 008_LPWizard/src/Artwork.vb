@@ -165,7 +165,7 @@ Partial Module Artwork
                 LandPatrn.PadStacks(iStk).Name += DimStrm
                 Circ.D = OrgWidth
                 With LandPatrn.PadStacks(iStk)
-                    .iArt.Add(CreateCircle(ApplicLayer.LnCu, Loc, "T", _
+                    .iArt.Add(CreateCircle(LayerNumber.Top, Loc, "T", _
                           Circ, 0, "", True))
                 End With
 
@@ -184,7 +184,7 @@ Partial Module Artwork
                 ' Solder Mask Layer
                 Circ.D = SmkHeight
                 With LandPatrn.PadStacks(iStk)
-                    .iArt.Add(CreateCircle(ApplicLayer.LnTStop, Loc, "T", _
+                    .iArt.Add(CreateCircle(LayerNumber.SMT, Loc, "T", _
                          Circ, 0, "", True))
                 End With
 
@@ -200,7 +200,7 @@ Partial Module Artwork
                 ' Create Paste Mask Artwork
                 Circ.D = PmkHeight
                 With LandPatrn.PadStacks(iStk)
-                    .iArt.Add(CreateCircle(ApplicLayer.LnTPaste, Loc, "T", _
+                    .iArt.Add(CreateCircle(LayerNumber.PMT, Loc, "T", _
                           Circ, 0, "", True))
                 End With
 
@@ -209,7 +209,7 @@ Partial Module Artwork
                     ' The assembly circle uses the copper diameter, not a mask diameter.
                     Circ.D = OrgWidth
                     With LandPatrn.PadStacks(iStk)
-                        .iArt.Add(CreateCircle(ApplicLayer.LnAsyUp, Loc, "T", _
+                        .iArt.Add(CreateCircle(LayerNumber.ADT, Loc, "T", _
                           Circ, 0, "", True))
                     End With
                 End If
@@ -258,7 +258,7 @@ Partial Module Artwork
                 NameStr = GetNameFromSym(LandPatrn.PadStacks(iStk).Sym)
                 With LandPatrn.PadStacks(iStk)
                     'Bare copper is a rectangle or rounded rectangle
-                    Art = CreateRect(ApplicLayer.LnCu, Loc, "T", _
+                    Art = CreateRect(LayerNumber.Top, Loc, "T", _
                                PadRect, CrRad, "", True)
                     Art.Type = NameStr
                     .iArt.Add(Art)
@@ -268,7 +268,7 @@ Partial Module Artwork
                 ' Create ASsembly Artwork
                 If ThisDoc.Draft.AsyLn > 0 And ThisDoc.Proc.Setting.LandsOnAssembly = 1 Then
                     With LandPatrn.PadStacks(iStk)
-                        Art = CreateRect(ApplicLayer.LnAsyUp, Loc, "T", _
+                        Art = CreateRect(LayerNumber.ADT, Loc, "T", _
                                   PadRect, CrRad, "", True)
                         Art.Type = NameStr
                         .iArt.Add(Art)
@@ -388,7 +388,7 @@ Partial Module Artwork
                 End If
 
                 ' Create Solder Mask Artwork
-                Art = CreateRect(ApplicLayer.LnTStop, _
+                Art = CreateRect(LayerNumber.SMT, _
                               Loc, "T", PadRect, SmkCrRad, "", True)
                 ' Type is the solder mask's own shape name, which can differ from the copper's.
                 Art.Type = SmkNameStr
@@ -479,7 +479,7 @@ Partial Module Artwork
 
                 'Create the artwork
                 With LandPatrn.PadStacks(iStk)
-                    Art = CreateRect(ApplicLayer.LnTPaste, Loc, "T", _
+                    Art = CreateRect(LayerNumber.PMT, Loc, "T", _
                           PadRect, PmkCrRad, "", True)
                     Art.Type = PmkNameStr
                     .iArt.Add(Art)
@@ -546,7 +546,7 @@ Partial Module Artwork
 
         LandPatrn.PadStacks(iStk).Rot = Rot
 
-        PSLayer = ApplicLayer.LnCu
+        PSLayer = LayerNumber.Top
 
         'Set symbol key name and string based on solder mask corner rad
         If CornerRad > 0 Then
@@ -600,7 +600,7 @@ Partial Module Artwork
 
         ' *****************************************************************
         'Create Solder Mask Artwork
-        PSLayer = ApplicLayer.LnTStop
+        PSLayer = LayerNumber.SMT
 
         ' Solder mask opening padstack name. SAME AS BARE COPPER
         If CornerRad > 0 Then
@@ -643,7 +643,7 @@ Partial Module Artwork
 
         ' Tab stacks or tab finger does not have assembly artwork layer
         'Assembly artwork size
-        PSLayer = ApplicLayer.LnAsyUp
+        PSLayer = LayerNumber.ADT
 
         If ThisDoc.Proc.Setting.LandsOnAssembly > 0 And _
                 ThisDoc.Draft.AsyLn > 0 And Not CalcType = CompType.TOtl Then
@@ -682,7 +682,7 @@ Partial Module Artwork
 
         ' ******************************************************************
         'Create Paste Mask Artwork
-        PSLayer = ApplicLayer.LnTPaste
+        PSLayer = LayerNumber.PMT
 
         'Set paste mask opening area
         PmAmt = Quadratic(width, length, ThisDoc.Draft.PmaskT)

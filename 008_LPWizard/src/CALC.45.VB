@@ -119,7 +119,7 @@ Partial Public Class Calc
         TxtLPR1.Text = mm_n_2CurUnit_str(LandPatrn.Dimens.R1, ThisDoc.Unit)
         TxtLPR2.Text = mm_n_2CurUnit_str(LandPatrn.Dimens.R2, ThisDoc.Unit)
         TxtLPV1.Text = mm_n_2CurUnit_str(LandPatrn.Dimens.V1, ThisDoc.Unit)
-        If CalcType = CompType.Wire And ThisDoc.Comp.Misc.BodyStyle = BodyType.ZeroV2 Then
+        If CalcType = CompType.Wire And ThisDoc.Comp.Misc.BodyStyle = BodyStyle.Round Then
             TxtLPV2.Text = "N/A"
         Else
             TxtLPV2.Text = mm_n_2CurUnit_str(LandPatrn.Dimens.V2, ThisDoc.Unit)

@@ -274,7 +274,7 @@ Partial Public Class Calc
                 PRGSDLG = New Progress
 
                 doc = New XCAM
-                xlib = New XCAMLibrary(PCBFormat.LP_wizard, Units.Inches, Units.Inches, Units.Inches)
+                xlib = New XCAMLibrary(PCBFormat.XCAM, Units.Inches, Units.Inches, Units.Inches)
 
 
                 'Fix for 4-292
@@ -291,7 +291,7 @@ Partial Public Class Calc
                 For row = 0 To Me.DGVSearch.SelectedRows.Count - 1
 
                     BadBldErrCode = 50
-                    NewLP = New XCAMLandPattern(PCBFormat.LP_wizard, Units.Inches, Units.Inches, Units.Inches)
+                    NewLP = New XCAMLandPattern(PCBFormat.XCAM, Units.Inches, Units.Inches, Units.Inches)
 
                     rowIndex = DGVSearch.SelectedRows(row).Index
 
@@ -471,13 +471,13 @@ Partial Public Class Calc
                     doc.Add(xlib)
                     Select Case ThisDoc.Unit
                         Case iUnit.Micrometers
-                            doc.ChangeUnits(UnitType.LP_wizard, Units.Micrometers, RecursionType.Deep)
+                            doc.ChangeUnits(UnitType.Extract, Units.Micrometers, RecursionType.Recurse)
                         Case iUnit.Inches
-                            doc.ChangeUnits(UnitType.LP_wizard, CType(8, Units), RecursionType.Deep)
+                            doc.ChangeUnits(UnitType.Extract, CType(8, Units), RecursionType.Recurse)
                         Case iUnit.Mils
-                            doc.ChangeUnits(UnitType.LP_wizard, Units.Mils, RecursionType.Deep)
+                            doc.ChangeUnits(UnitType.Extract, Units.Mils, RecursionType.Recurse)
                         Case Else
-                            doc.ChangeUnits(UnitType.LP_wizard, Units.Inches, RecursionType.Deep)
+                            doc.ChangeUnits(UnitType.Extract, Units.Inches, RecursionType.Recurse)
                     End Select
                     doc.Write(PgmDir & "\XCAMSource.XML")
                     ' The report treats a False result from Translate as success.

@@ -288,7 +288,7 @@ Partial Public Class Calc
         ToolStripDropDownButtonMod.Enabled = True
         ClearToolstripButtons()
         ToolStripButtonSel.Checked = True
-        PctrBxViewer.WorkMode = mode.Selection
+        PctrBxViewer.WorkMode = Mode.SELECT
 
     End Sub
 
@@ -312,8 +312,8 @@ Partial Public Class Calc
     Private Sub ToolStripMIPin1_Click(ByVal sender As Object, ByVal e As EventArgs) Handles ToolStripMIPin1.Click
         Dim i As Integer
         For i = 1 To ThisDoc.Comp.Pins.SigPos
-            If LandPatrn.Pins.Item(i).IsSelected Then
-                ThisDoc.Comp.Pins.Pin1Loc = LandPatrn.Pins.Item(i).Map
+            If LandPatrn.Pins(i).IsSelected Then
+                ThisDoc.Comp.Pins.Pin1Loc = LandPatrn.Pins(i).Map
                 ResetPinToolOpt()
                 OrderPins()
                 Exit For
@@ -323,8 +323,8 @@ Partial Public Class Calc
     Private Sub ToolStripMISetPol_Click(ByVal sender As Object, ByVal e As EventArgs) Handles ToolStripMISetPol.Click
         Dim i As Integer
         For i = 1 To ThisDoc.Comp.Pins.SigPos
-            If LandPatrn.Pins.Item(i).IsSelected Then
-                ThisDoc.Comp.Pins.PinPol = LandPatrn.Pins.Item(i).Map
+            If LandPatrn.Pins(i).IsSelected Then
+                ThisDoc.Comp.Pins.PinPol = LandPatrn.Pins(i).Map
                 ResetPinToolOpt()
                 OrderPins()
                 Exit For
@@ -353,7 +353,7 @@ Partial Public Class Calc
     Private Sub HideOrDel()
         Dim iPin As Integer
         For iPin = 1 To ThisDoc.Comp.Pins.SigPos
-            If LandPatrn.Pins.Item(iPin).IsSelected Then
+            If LandPatrn.Pins(iPin).IsSelected Then
                 ' The pin is matched by its name "1", not by its index. It is skipped with a
                 ' message, and the other selected pins are still processed.
                 If CalcType = CompType.TH_TOCyl And LandPatrn.Pins(iPin).Name = "1" Then
@@ -362,7 +362,7 @@ Partial Public Class Calc
                 End If
                 ' Visibility is stored on the component pin reached through Map, while selection
                 ' is read from the land-pattern pin.
-                ThisDoc.Comp.Pins.Pin(LandPatrn.Pins.Item(iPin).Map).bShow = False
+                ThisDoc.Comp.Pins.Pin(LandPatrn.Pins(iPin).Map).bShow = False
             End If
         Next
         ' Order matters here: the show string is rebuilt from the bShow flags before pins are
@@ -384,7 +384,7 @@ Partial Public Class Calc
         Dim i As Integer
         Try
             For i = 1 To ThisDoc.Comp.Pins.SigPos
-                LandPatrn.Pins.Item(i).IsSelected = False
+                LandPatrn.Pins(i).IsSelected = False
             Next
             ResetPinToolOpt()
             DrawObjects()
@@ -402,11 +402,11 @@ Partial Public Class Calc
         Dim i As Integer
         ThisDoc.Comp.Pins.ShowType = 0
         For i = 1 To ThisDoc.Comp.Pins.SigPos
-            If LandPatrn.Pins.Item(i).IsSelected Then
-                ThisDoc.Comp.Pins.Pin(LandPatrn.Pins.Item(i).Map).bShow = True
+            If LandPatrn.Pins(i).IsSelected Then
+                ThisDoc.Comp.Pins.Pin(LandPatrn.Pins(i).Map).bShow = True
                 ' Selection is cleared on the component pin, while the test above reads the
                 ' land-pattern pin.
-                ThisDoc.Comp.Pins.Pin(LandPatrn.Pins.Item(i).Map).IsSelected = False
+                ThisDoc.Comp.Pins.Pin(LandPatrn.Pins(i).Map).IsSelected = False
             End If
         Next
         ResetPinToolOpt()
@@ -429,8 +429,8 @@ Partial Public Class Calc
         Dim i As Integer
         ThisDoc.Comp.Pins.ShowType = 0
         For i = 1 To ThisDoc.Comp.Pins.SigPos
-            ThisDoc.Comp.Pins.Pin(LandPatrn.Pins.Item(i).Map).bShow = True
-            ThisDoc.Comp.Pins.Pin(LandPatrn.Pins.Item(i).Map).IsSelected = False
+            ThisDoc.Comp.Pins.Pin(LandPatrn.Pins(i).Map).bShow = True
+            ThisDoc.Comp.Pins.Pin(LandPatrn.Pins(i).Map).IsSelected = False
         Next
         ResetPinToolOpt()
         CreateShowStr(ThisDoc.Comp.Pins)

@@ -281,7 +281,7 @@ Partial Public Class Calc
                     AsgnProc()
                     LoadStg()
 
-                    If ThisDoc.Technology = Technology.SMT Or ThisDoc.Technology = Technology.SMTandPTH Then
+                    If ThisDoc.Technology = Technology.SMD_PART Or ThisDoc.Technology = Technology.SMD_CONN Then
                         LoadSMEnv()
 
                         If CalcType <> CompType.BGA Then SetSMEnv()
@@ -322,7 +322,7 @@ Partial Public Class Calc
                 AsgnProc()
                 LoadStg()
 
-                If ThisDoc.Technology = Technology.SMT Then
+                If ThisDoc.Technology = Technology.SMD_PART Then
                     LoadSMEnv()
 
                     If CalcType <> CompType.BGA Then SetSMEnv()
@@ -349,7 +349,7 @@ Partial Public Class Calc
                     Calc1()
                     If NewCompAdded Then
                         ' Only a part loaded from the library marks the saved state invalid.
-                        PartSaved = UserChoice.Invalid
+                        PartSaved = False
                     End If
 
                     InitView()

@@ -15,7 +15,7 @@ Partial Public Class Calc
     Public Sub MakePinString()
         ' Pin order is always reset to counter-clockwise, and the toolbar image is set to match.
         ToolStripDropDownButtonOrd.Image = ToolStripMICCW.Image
-        ThisDoc.Comp.Pins.PinOrder = ePinOrd.CCW
+        ThisDoc.Comp.Pins.PinOrder = PinOrder.CCW
         If CalcType = CompType.LCC Or CalcType = CompType.PLC Then
             ' A/2 equals A/2 rounded away from zero only when A/2 has no fraction, so this branch
             ' is the even-A case.
@@ -34,7 +34,7 @@ Partial Public Class Calc
         End If
         ' Order, start location and show type are all set on Pins before CreateShowStr and
         ' CreateShowArray build from it.
-        ThisDoc.Comp.Pins.ShowType = eSeq_Type.A123
+        ThisDoc.Comp.Pins.ShowType = ShowType.Show
         CreateShowArray(ThisDoc.Comp.Pins, CreateShowStr(ThisDoc.Comp.Pins))
         ResetPinToolOpt()
     End Sub

@@ -42,7 +42,7 @@ Partial Public Class Calc
             On Error Resume Next
             ' Typing a minus tolerance seeds a symmetric plus, e.g. "-0.05" puts "0.05" in the
             ' plus box. The string reaches Math.Abs through implicit conversion to Double.
-            TxtBxT1tolP.Text = Math.Abs(TxtBxT1tolM.Text).ToString
+            TxtBxT1tolP.Text = Math.Abs(CDbl(TxtBxT1tolM.Text)).ToString
             Select Case CalcType
                 Case CompType.MLD, CompType.LCC, CompType.SON, CompType.SODFL
                     ' For these package types T2 follows T1. Only the T2 text boxes are written
@@ -70,8 +70,8 @@ Partial Public Class Calc
             InhibitInp = True
             ' Sign rule: minus is stored negative and plus positive whatever sign was typed, e.g.
             ' "0.1" in the minus box becomes "-0.1".
-            TxtBxT1tolM.Text = CStr(-Math.Abs(TxtBxT1tolM.Text))
-            TxtBxT1tolP.Text = CStr(Math.Abs(TxtBxT1tolP.Text))
+            TxtBxT1tolM.Text = CStr(-Math.Abs(CDbl(TxtBxT1tolM.Text)))
+            TxtBxT1tolP.Text = CStr(Math.Abs(CDbl(TxtBxT1tolP.Text)))
             ' The typed value is converted out of ThisDoc.Unit for storage. The box is then
             ' rewritten from the stored number so the text matches exactly what was kept.
             ThisDoc.Comp.Dimens.T1.minus = CurUnit_str_2_mm_n(TxtBxT1tolM.Text, ThisDoc.Unit)
@@ -186,7 +186,7 @@ Partial Public Class Calc
             InhibitInp = True
             On Error Resume Next
             ' In T2 only the plus box follows the minus box; nothing is mirrored back into T1.
-            TxtBxT2tolP.Text = Math.Abs(TxtBxT2tolM.Text).ToString
+            TxtBxT2tolP.Text = Math.Abs(CDbl(TxtBxT2tolM.Text)).ToString
             InhibitInp = False
         End If
         ComponentChanged()
@@ -196,8 +196,8 @@ Partial Public Class Calc
 
         If IsNumeric(TxtBxT2tolM.Text) Then
             InhibitInp = True
-            TxtBxT2tolM.Text = CStr(-Math.Abs(TxtBxT2tolM.Text))
-            TxtBxT2tolP.Text = CStr(Math.Abs(TxtBxT2tolP.Text))
+            TxtBxT2tolM.Text = CStr(-Math.Abs(CDbl(TxtBxT2tolM.Text)))
+            TxtBxT2tolP.Text = CStr(Math.Abs(CDbl(TxtBxT2tolP.Text)))
             ThisDoc.Comp.Dimens.T2.minus = CurUnit_str_2_mm_n(TxtBxT2tolM.Text, ThisDoc.Unit)
             ThisDoc.Comp.Dimens.T2.plus = CurUnit_str_2_mm_n(TxtBxT2tolP.Text, ThisDoc.Unit)
             TxtBxT2tolM.Text = mm_n_2CurUnit_str(ThisDoc.Comp.Dimens.T2.minus, ThisDoc.Unit)
@@ -277,7 +277,7 @@ Partial Public Class Calc
             InhibitInp = True
             ' Only the minus tolerance is handled for T3. Inp.tolp is not assigned, so Conv2MnMx
             ' uses whatever Inp.tolp was last set to, and only the min box is updated.
-            TxtBxT3tolM.Text = CStr(-Math.Abs(TxtBxT3tolM.Text))
+            TxtBxT3tolM.Text = CStr(-Math.Abs(CDbl(TxtBxT3tolM.Text)))
             ThisDoc.Comp.Dimens.T3.minus = CurUnit_str_2_mm_n(TxtBxT3tolM.Text, ThisDoc.Unit)
             TxtBxT3tolM.Text = mm_n_2CurUnit_str(ThisDoc.Comp.Dimens.T3.minus, ThisDoc.Unit)
             Inp.nom = TxtBxT3nom.Text
@@ -341,7 +341,7 @@ Partial Public Class Calc
         If IsNumeric(TxtBxW1tolM.Text) Then
             InhibitInp = True
             On Error Resume Next
-            TxtBxW1tolP.Text = Math.Abs(TxtBxW1tolM.Text).ToString
+            TxtBxW1tolP.Text = Math.Abs(CDbl(TxtBxW1tolM.Text)).ToString
             ' Seeding works as for the nominal: W2's tolerances are filled only while W2's minus
             ' box is empty.
             If CalcType = CompType.MLD And TxtBxW2TolM.Text = "" Then
@@ -360,8 +360,8 @@ Partial Public Class Calc
         If InhibitInp Then Exit Sub
         If IsNumeric(TxtBxW1tolM.Text) Then
             InhibitInp = True
-            TxtBxW1tolM.Text = CStr(-Math.Abs(TxtBxW1tolM.Text))
-            TxtBxW1tolP.Text = CStr(Math.Abs(TxtBxW1tolP.Text))
+            TxtBxW1tolM.Text = CStr(-Math.Abs(CDbl(TxtBxW1tolM.Text)))
+            TxtBxW1tolP.Text = CStr(Math.Abs(CDbl(TxtBxW1tolP.Text)))
             ThisDoc.Comp.Dimens.W1.minus = CurUnit_str_2_mm_n(TxtBxW1tolM.Text, ThisDoc.Unit)
             ThisDoc.Comp.Dimens.W1.plus = CurUnit_str_2_mm_n(TxtBxW1tolP.Text, ThisDoc.Unit)
             TxtBxW1tolM.Text = mm_n_2CurUnit_str(ThisDoc.Comp.Dimens.W1.minus, ThisDoc.Unit)
@@ -458,7 +458,7 @@ Partial Public Class Calc
         If IsNumeric(TxtBxW2TolM.Text) Then
             InhibitInp = True
             On Error Resume Next
-            TxtBxW2tolP.Text = Math.Abs(TxtBxW2TolM.Text).ToString
+            TxtBxW2tolP.Text = Math.Abs(CDbl(TxtBxW2TolM.Text)).ToString
             InhibitInp = False
         End If
         ComponentChanged()
@@ -468,8 +468,8 @@ Partial Public Class Calc
 
         If IsNumeric(TxtBxW2TolM.Text) Then
             InhibitInp = True
-            TxtBxW2TolM.Text = CStr(-Math.Abs(TxtBxW2TolM.Text))
-            TxtBxW2tolP.Text = CStr(Math.Abs(TxtBxW2tolP.Text))
+            TxtBxW2TolM.Text = CStr(-Math.Abs(CDbl(TxtBxW2TolM.Text)))
+            TxtBxW2tolP.Text = CStr(Math.Abs(CDbl(TxtBxW2tolP.Text)))
             ThisDoc.Comp.Dimens.W2.minus = CurUnit_str_2_mm_n(TxtBxW2TolM.Text, ThisDoc.Unit)
             ThisDoc.Comp.Dimens.W2.plus = CurUnit_str_2_mm_n(TxtBxW2tolP.Text, ThisDoc.Unit)
             TxtBxW2TolM.Text = mm_n_2CurUnit_str(ThisDoc.Comp.Dimens.W2.minus, ThisDoc.Unit)

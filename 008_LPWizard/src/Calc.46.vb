@@ -210,11 +210,11 @@ Partial Public Class Calc
         Case 1
           DGVStackData.Columns(i).ReadOnly = False
         Case 4, 5, 6, 7, 8, 9, 10
-          If ThisDoc.Technology = Technology.SMT Then
+          If ThisDoc.Technology = Technology.SMD_PART Then
             DGVStackData.Columns(i).Visible = False
           End If
         Case 12
-          If ThisDoc.Technology <> Technology.SMT Then
+          If ThisDoc.Technology <> Technology.SMD_PART Then
             DGVStackData.Columns(i).Visible = False
           End If
       End Select

@@ -14,7 +14,7 @@ Partial Public Class Calc
     ''' rejected entry leaves its earlier stored value in place.
     ''' </summary>
     Private Function CheckT() As Boolean
-        Dim ErrDescr As LP_Misc.Messages.sErrHndl
+        Dim ErrDescr As LP_Wizard.Messages.sErrHndl
         Dim RetBool As Boolean = False
         Dim array() As Integer
         Dim j As Integer
@@ -22,8 +22,8 @@ Partial Public Class Calc
         Try
             ' TC is a single nominal value, checked only for being non-zero.
             If Check.TC Then
-                ErrDescr.Desc = LP_Misc.Messages.ChkNotZero(TxtBxTCnom.Text)
-                ErrDescr.focus = Focus.Min
+                ErrDescr.Desc = LP_Wizard.Messages.ChkNotZero(TxtBxTCnom.Text)
+                ErrDescr.focus = LP_Wizard.Messages.Focus.Min
                 If ErrDescr.Desc = "" Then
                     ThisDoc.Comp.Dimens.TC.nom = CurUnit_str_2_mm_n(TxtBxTCnom.Text, ThisDoc.Unit)
                     ' Accepting TC zeroes S1.nom, so S1 does not keep an earlier value alongside
@@ -39,20 +39,20 @@ Partial Public Class Calc
 
             If Check.T1 Then
                 If Check.NomTol Then
-                    ErrDescr = LP_Misc.Messages.ChkTol(TxtBxT1NomTol.Text, TxtBxT1tolM.Text, TxtBxT1tolP.Text, CType(0, LP_Misc.Messages.Ignor))
+                    ErrDescr = LP_Wizard.Messages.ChkTol(TxtBxT1NomTol.Text, TxtBxT1tolM.Text, TxtBxT1tolP.Text, CType(0, LP_Wizard.Messages.Ignor))
                     Select Case ErrDescr.focus
-                        Case Focus.Nom
+                        Case LP_Wizard.Messages.Focus.Nom
                             ErrorProvider1.SetError(TxtBxT1NomTol, ErrDescr.Desc)
                             GoTo skipT1
-                        Case Focus.Min
+                        Case LP_Wizard.Messages.Focus.Min
                             ErrorProvider1.SetError(TxtBxT1tolM, ErrDescr.Desc)
                             GoTo skipT1
-                        Case Focus.Max
+                        Case LP_Wizard.Messages.Focus.Max
                             ErrorProvider1.SetError(TxtBxT1tolP, ErrDescr.Desc)
                             GoTo skipT1
                     End Select
                 Else
-                    ErrDescr = LP_Misc.Messages.ChkMinMax(TxtBxT1min.Text, TxtBxT1max.Text)
+                    ErrDescr = LP_Wizard.Messages.ChkMinMax(TxtBxT1min.Text, TxtBxT1max.Text)
                     Select Case ErrDescr.focus
                         ' ChkMinMax reports the min box as focus 0 and the max box as 1. Any other
                         ' focus that comes with a message still fails the entry but marks no box.
@@ -82,20 +82,20 @@ skipT1:
 
             If Check.T2 Then
                 If Check.NomTol Then
-                    ErrDescr = LP_Misc.Messages.ChkTol(TxtBxT2nom.Text, TxtBxT2tolM.Text, TxtBxT2tolP.Text, CType(0, LP_Misc.Messages.Ignor))
+                    ErrDescr = LP_Wizard.Messages.ChkTol(TxtBxT2nom.Text, TxtBxT2tolM.Text, TxtBxT2tolP.Text, CType(0, LP_Wizard.Messages.Ignor))
                     Select Case ErrDescr.focus
-                        Case Focus.Nom
+                        Case LP_Wizard.Messages.Focus.Nom
                             ErrorProvider1.SetError(TxtBxT2nom, ErrDescr.Desc)
                             GoTo skipT2
-                        Case Focus.Min
+                        Case LP_Wizard.Messages.Focus.Min
                             ErrorProvider1.SetError(TxtBxT2tolM, ErrDescr.Desc)
                             GoTo skipT2
-                        Case Focus.Max
+                        Case LP_Wizard.Messages.Focus.Max
                             ErrorProvider1.SetError(TxtBxT2tolP, ErrDescr.Desc)
                             GoTo skipT2
                     End Select
                 Else
-                    ErrDescr = LP_Misc.Messages.ChkMinMax(TxtBxT2min.Text, TxtBxT2max.Text)
+                    ErrDescr = LP_Wizard.Messages.ChkMinMax(TxtBxT2min.Text, TxtBxT2max.Text)
                     Select Case ErrDescr.focus
                         Case 0
                             ErrorProvider1.SetError(TxtBxT2min, ErrDescr.Desc)
@@ -217,15 +217,15 @@ skipT2:
 
             If Check.T3 Then
                 If Check.NomTol Then
-                    ErrDescr = LP_Misc.Messages.ChkTol(TxtBxT3nom.Text, TxtBxT3tolM.Text, TxtBxT3tolP.Text, CType(0, LP_Misc.Messages.Ignor))
+                    ErrDescr = LP_Wizard.Messages.ChkTol(TxtBxT3nom.Text, TxtBxT3tolM.Text, TxtBxT3tolP.Text, CType(0, LP_Wizard.Messages.Ignor))
                     Select Case ErrDescr.focus
-                        Case Focus.Nom
+                        Case LP_Wizard.Messages.Focus.Nom
                             ErrorProvider1.SetError(TxtBxT3nom, ErrDescr.Desc)
                             GoTo skipT3
-                        Case Focus.Min
+                        Case LP_Wizard.Messages.Focus.Min
                             ErrorProvider1.SetError(TxtBxT3tolM, ErrDescr.Desc)
                             GoTo skipT3
-                        Case Focus.Max
+                        Case LP_Wizard.Messages.Focus.Max
                             ' For T3 a problem reported on the plus tolerance is dropped and the
                             ' entry is accepted. Only nominal and minus-tolerance problems reject
                             ' it.
@@ -236,7 +236,7 @@ skipT2:
                     ' In min/max mode only the minimum is checked, for being non-negative, and the
                     ' max text is converted as entered. Passing an empty message to SetError
                     ' clears any earlier mark on the box.
-                    ErrDescr.Desc = LP_Misc.Messages.ChkNotNeg(TxtBxT3min.Text)
+                    ErrDescr.Desc = LP_Wizard.Messages.ChkNotNeg(TxtBxT3min.Text)
                     ErrorProvider1.SetError(TxtBxT3min, ErrDescr.Desc)
                 End If
 skipT3:
@@ -258,25 +258,25 @@ skipT3:
     ''' unused W keeps its previous stored values.
     ''' </summary>
     Private Function CheckW() As Boolean
-        Dim ErrDescr As LP_Misc.Messages.sErrHndl
+        Dim ErrDescr As LP_Wizard.Messages.sErrHndl
         Dim RetBool As Boolean = False
         Try
             If Check.W1 Then
                 If Check.NomTol Then
-                    ErrDescr = LP_Misc.Messages.ChkTol(TxtBxW1nom.Text, TxtBxW1tolM.Text, TxtBxW1tolP.Text, CType(0, LP_Misc.Messages.Ignor))
+                    ErrDescr = LP_Wizard.Messages.ChkTol(TxtBxW1nom.Text, TxtBxW1tolM.Text, TxtBxW1tolP.Text, CType(0, LP_Wizard.Messages.Ignor))
                     Select Case ErrDescr.focus
-                        Case Focus.Nom
+                        Case LP_Wizard.Messages.Focus.Nom
                             ErrorProvider1.SetError(TxtBxW1nom, ErrDescr.Desc)
                             GoTo skipW1
-                        Case Focus.Min
+                        Case LP_Wizard.Messages.Focus.Min
                             ErrorProvider1.SetError(TxtBxW1tolM, ErrDescr.Desc)
                             GoTo skipW1
-                        Case Focus.Max
+                        Case LP_Wizard.Messages.Focus.Max
                             ErrorProvider1.SetError(TxtBxW1tolP, ErrDescr.Desc)
                             GoTo skipW1
                     End Select
                 Else
-                    ErrDescr = LP_Misc.Messages.ChkMinMax(TxtBxW1min.Text, TxtBxW1max.Text)
+                    ErrDescr = LP_Wizard.Messages.ChkMinMax(TxtBxW1min.Text, TxtBxW1max.Text)
                     Select Case ErrDescr.focus
                         Case 0
                             ErrorProvider1.SetError(TxtBxW1min, ErrDescr.Desc)
@@ -295,20 +295,20 @@ skipW1:
 
             If Check.W2 Then
                 If Check.NomTol Then
-                    ErrDescr = LP_Misc.Messages.ChkTol(TxtBxW2NomTol.Text, TxtBxW2TolM.Text, TxtBxW2tolP.Text, CType(0, LP_Misc.Messages.Ignor))
+                    ErrDescr = LP_Wizard.Messages.ChkTol(TxtBxW2NomTol.Text, TxtBxW2TolM.Text, TxtBxW2tolP.Text, CType(0, LP_Wizard.Messages.Ignor))
                     Select Case ErrDescr.focus
-                        Case Focus.Nom
+                        Case LP_Wizard.Messages.Focus.Nom
                             ErrorProvider1.SetError(TxtBxW2NomTol, ErrDescr.Desc)
                             GoTo skipW2
-                        Case Focus.Min
+                        Case LP_Wizard.Messages.Focus.Min
                             ErrorProvider1.SetError(TxtBxW2TolM, ErrDescr.Desc)
                             GoTo skipW2
-                        Case Focus.Max
+                        Case LP_Wizard.Messages.Focus.Max
                             ErrorProvider1.SetError(TxtBxW2tolP, ErrDescr.Desc)
                             GoTo skipW2
                     End Select
                 Else
-                    ErrDescr = LP_Misc.Messages.ChkMinMax(TxtBxW2min.Text, TxtBxW2max.Text)
+                    ErrDescr = LP_Wizard.Messages.ChkMinMax(TxtBxW2min.Text, TxtBxW2max.Text)
                     Select Case ErrDescr.focus
                         Case 0
                             ErrorProvider1.SetError(TxtBxW2min, ErrDescr.Desc)
@@ -334,24 +334,24 @@ skipW2:
     ''' D1 is always validated, with no Check flag gating it. Returns True when rejected.
     ''' </summary>
     Private Function CheckD1() As Boolean
-        Dim ErrDescr As LP_Misc.Messages.sErrHndl
+        Dim ErrDescr As LP_Wizard.Messages.sErrHndl
         Dim RetBool As Boolean = False
         Try
             If Check.NomTol Then
-                ErrDescr = LP_Misc.Messages.ChkTol(TxtBxD1NomTol.Text, TxtBxD1tolM.Text, TxtBxD1tolP.Text, CType(0, LP_Misc.Messages.Ignor))
+                ErrDescr = LP_Wizard.Messages.ChkTol(TxtBxD1NomTol.Text, TxtBxD1tolM.Text, TxtBxD1tolP.Text, CType(0, LP_Wizard.Messages.Ignor))
                 Select Case ErrDescr.focus
-                    Case Focus.Nom
+                    Case LP_Wizard.Messages.Focus.Nom
                         ErrorProvider1.SetError(TxtBxD1NomTol, ErrDescr.Desc)
                         GoTo skipD1
-                    Case Focus.Min
+                    Case LP_Wizard.Messages.Focus.Min
                         ErrorProvider1.SetError(TxtBxD1tolM, ErrDescr.Desc)
                         GoTo skipD1
-                    Case Focus.Max
+                    Case LP_Wizard.Messages.Focus.Max
                         ErrorProvider1.SetError(TxtBxD1tolP, ErrDescr.Desc)
                         GoTo skipD1
                 End Select
             Else
-                ErrDescr = LP_Misc.Messages.ChkMinMax(TxtBxD1min.Text, TxtBxD1max.Text)
+                ErrDescr = LP_Wizard.Messages.ChkMinMax(TxtBxD1min.Text, TxtBxD1max.Text)
                 Select Case ErrDescr.focus
                     Case 0
                         ErrorProvider1.SetError(TxtBxD1min, ErrDescr.Desc)
@@ -376,24 +376,24 @@ skipD1:
     ''' d2 is always validated, with no Check flag gating it. Returns True when rejected.
     ''' </summary>
     Private Function Checkd2() As Boolean
-        Dim ErrDescr As LP_Misc.Messages.sErrHndl
+        Dim ErrDescr As LP_Wizard.Messages.sErrHndl
         Dim RetBool As Boolean = False
         Try
             If Check.NomTol Then
-                ErrDescr = LP_Misc.Messages.ChkTol(TxtBxd2NomTol.Text, TxtBxd2tolM.Text, TxtBxd2tolP.Text, CType(0, LP_Misc.Messages.Ignor))
+                ErrDescr = LP_Wizard.Messages.ChkTol(TxtBxd2NomTol.Text, TxtBxd2tolM.Text, TxtBxd2tolP.Text, CType(0, LP_Wizard.Messages.Ignor))
                 Select Case ErrDescr.focus
-                    Case Focus.Nom
+                    Case LP_Wizard.Messages.Focus.Nom
                         ErrorProvider1.SetError(TxtBxd2NomTol, ErrDescr.Desc)
                         GoTo skipd2
-                    Case Focus.Min
+                    Case LP_Wizard.Messages.Focus.Min
                         ErrorProvider1.SetError(TxtBxd2tolM, ErrDescr.Desc)
                         GoTo skipd2
-                    Case Focus.Max
+                    Case LP_Wizard.Messages.Focus.Max
                         ErrorProvider1.SetError(TxtBxd2tolP, ErrDescr.Desc)
                         GoTo skipd2
                 End Select
             Else
-                ErrDescr = LP_Misc.Messages.ChkMinMax(TxtBxd2min.Text, TxtBxd2max.Text)
+                ErrDescr = LP_Wizard.Messages.ChkMinMax(TxtBxd2min.Text, TxtBxd2max.Text)
                 Select Case ErrDescr.focus
                     Case 0
                         ErrorProvider1.SetError(TxtBxd2min, ErrDescr.Desc)
@@ -420,32 +420,32 @@ skipd2:
     ''' non-zero minimum.
     ''' </summary>
     Private Function CheckM() As Boolean
-        Dim ErrDescr As LP_Misc.Messages.sErrHndl
+        Dim ErrDescr As LP_Wizard.Messages.sErrHndl
         Dim RetBool As Boolean = False
         Try
             If Check.NomTol Then
                 Select Case CalcType
                     Case CompType.TH_TO220
-                        ErrDescr = LP_Misc.Messages.ChkTol(TxtBxMNomTol.Text, TxtBxMtolM.Text, TxtBxMtolP.Text, CType(0, LP_Misc.Messages.Ignor))
+                        ErrDescr = LP_Wizard.Messages.ChkTol(TxtBxMNomTol.Text, TxtBxMtolM.Text, TxtBxMtolP.Text, CType(0, LP_Wizard.Messages.Ignor))
                         Select Case ErrDescr.focus
-                            Case Focus.Nom
+                            Case LP_Wizard.Messages.Focus.Nom
                                 ErrorProvider1.SetError(TxtBxMNomTol, ErrDescr.Desc)
                                 GoTo skipM
-                            Case Focus.Min
+                            Case LP_Wizard.Messages.Focus.Min
                                 ErrorProvider1.SetError(TxtBxMtolM, ErrDescr.Desc)
                                 GoTo skipM
-                            Case Focus.Max
+                            Case LP_Wizard.Messages.Focus.Max
                                 ErrorProvider1.SetError(TxtBxMtolP, ErrDescr.Desc)
                                 GoTo skipM
                         End Select
                     Case Else
-                        ErrDescr = LP_Misc.Messages.ChkTol(TxtBxMNomTol.Text, TxtBxMtolM.Text, TxtBxMtolP.Text, LP_Misc.Messages.Ignor.P)
+                        ErrDescr = LP_Wizard.Messages.ChkTol(TxtBxMNomTol.Text, TxtBxMtolM.Text, TxtBxMtolP.Text, LP_Wizard.Messages.Ignor.P)
                         Select Case ErrDescr.focus
-                            Case Focus.Nom
+                            Case LP_Wizard.Messages.Focus.Nom
                                 ErrorProvider1.SetError(TxtBxMNomTol, ErrDescr.Desc)
-                            Case Focus.Min
+                            Case LP_Wizard.Messages.Focus.Min
                                 ErrorProvider1.SetError(TxtBxMtolM, ErrDescr.Desc)
-                            Case Focus.Max
+                            Case LP_Wizard.Messages.Focus.Max
                                 ' As with T3, a plus-tolerance problem does not reject M for types
                                 ' other than TH_TO220.
                                 ErrDescr.Desc = ""
@@ -455,7 +455,7 @@ skipd2:
             Else
                 Select Case CalcType
                     Case CompType.TH_TO220
-                        ErrDescr = LP_Misc.Messages.ChkMinMax(TxtBxMmin.Text, TxtBxMmax.Text)
+                        ErrDescr = LP_Wizard.Messages.ChkMinMax(TxtBxMmin.Text, TxtBxMmax.Text)
                         Select Case ErrDescr.focus
                             Case 0
                                 ErrorProvider1.SetError(TxtBxMmin, ErrDescr.Desc)
@@ -465,7 +465,7 @@ skipd2:
                                 GoTo skipM
                         End Select
                     Case Else
-                        ErrDescr.Desc = LP_Misc.Messages.ChkNotZero(TxtBxMmin.Text)
+                        ErrDescr.Desc = LP_Wizard.Messages.ChkNotZero(TxtBxMmin.Text)
                         ErrorProvider1.SetError(TxtBxMmin, ErrDescr.Desc)
                 End Select
             End If
@@ -486,24 +486,24 @@ skipM:
     ''' ChkTol gets Ignor.M here, where most entries pass the enum's zero value.
     ''' </summary>
     Private Function Checkh2() As Boolean
-        Dim ErrDescr As LP_Misc.Messages.sErrHndl
+        Dim ErrDescr As LP_Wizard.Messages.sErrHndl
         Dim RetBool As Boolean = False
         Try
             If Check.NomTol Then
-                ErrDescr = LP_Misc.Messages.ChkTol(TxtBxh2NomTol.Text, TxtBxh2tolM.Text, TxtBxh2tolP.Text, LP_Misc.Messages.Ignor.M)
+                ErrDescr = LP_Wizard.Messages.ChkTol(TxtBxh2NomTol.Text, TxtBxh2tolM.Text, TxtBxh2tolP.Text, LP_Wizard.Messages.Ignor.M)
                 Select Case ErrDescr.focus
-                    Case Focus.Nom
+                    Case LP_Wizard.Messages.Focus.Nom
                         ErrorProvider1.SetError(TxtBxh2NomTol, ErrDescr.Desc)
                         GoTo skiph2
-                    Case Focus.Min
+                    Case LP_Wizard.Messages.Focus.Min
                         ErrorProvider1.SetError(TxtBxh2tolM, ErrDescr.Desc)
                         GoTo skiph2
-                    Case Focus.Max
+                    Case LP_Wizard.Messages.Focus.Max
                         ErrorProvider1.SetError(TxtBxh2tolP, ErrDescr.Desc)
                         GoTo skiph2
                 End Select
             Else
-                ErrDescr.Desc = LP_Misc.Messages.ChkNotZero(TxtBxh2max.Text)
+                ErrDescr.Desc = LP_Wizard.Messages.ChkNotZero(TxtBxh2max.Text)
                 ErrorProvider1.SetError(TxtBxh2max, ErrDescr.Desc)
             End If
 skiph2:
@@ -524,24 +524,24 @@ skiph2:
     ''' second CboBxCompA choice, A must also not exceed B. Returns True on any rejection.
     ''' </summary>
     Private Function CheckA() As Boolean
-        Dim ErrDescr As LP_Misc.Messages.sErrHndl
+        Dim ErrDescr As LP_Wizard.Messages.sErrHndl
         Dim RetBool As Boolean = False
         Try
             If Check.NomTol Then
-                ErrDescr = LP_Misc.Messages.ChkTol(TxtBxANomTol.Text, TxtBxAtolM.Text, TxtBxAtolP.Text, CType(0, LP_Misc.Messages.Ignor))
+                ErrDescr = LP_Wizard.Messages.ChkTol(TxtBxANomTol.Text, TxtBxAtolM.Text, TxtBxAtolP.Text, CType(0, LP_Wizard.Messages.Ignor))
                 Select Case ErrDescr.focus
-                    Case Focus.Nom
+                    Case LP_Wizard.Messages.Focus.Nom
                         ErrorProvider1.SetError(TxtBxANomTol, ErrDescr.Desc)
                         GoTo skipA
-                    Case Focus.Min
+                    Case LP_Wizard.Messages.Focus.Min
                         ErrorProvider1.SetError(TxtBxAtolM, ErrDescr.Desc)
                         GoTo skipA
-                    Case Focus.Max
+                    Case LP_Wizard.Messages.Focus.Max
                         ErrorProvider1.SetError(TxtBxAtolP, ErrDescr.Desc)
                         GoTo skipA
                 End Select
             Else
-                ErrDescr = LP_Misc.Messages.ChkMinMax(TxtBxAmin.Text, TxtBxAmax.Text)
+                ErrDescr = LP_Wizard.Messages.ChkMinMax(TxtBxAmin.Text, TxtBxAmax.Text)
                 Select Case ErrDescr.focus
                     Case 0
                         ErrorProvider1.SetError(TxtBxAmin, ErrDescr.Desc)
@@ -559,7 +559,7 @@ skipA:
             ' A2 must be non-zero when used. A rejected A range does not stop A2 from being
             ' checked and stored.
             If Check.A2nom Then
-                ErrDescr.Desc = LP_Misc.Messages.ChkNotZero(TxtBxA2nom.Text)
+                ErrDescr.Desc = LP_Wizard.Messages.ChkNotZero(TxtBxA2nom.Text)
                 If ErrDescr.Desc = "" Then
                     ThisDoc.Comp.Dimens.A2.nom = CurUnit_str_2_mm_n(TxtBxA2nom.Text, ThisDoc.Unit)
                 Else
@@ -573,13 +573,13 @@ skipA:
             ' ChkMinMax here is shown as "A must not exceed B". For example, Amin 1.2 with Bmin
             ' 1.0 flags TxtBxAmin.
             If CalcType = CompType.TestPt And CboBxCompA.SelectedIndex = 1 Then
-                ErrDescr = LP_Misc.Messages.ChkMinMax(TxtBxAmin.Text, TxtBxBmin.Text)
+                ErrDescr = LP_Wizard.Messages.ChkMinMax(TxtBxAmin.Text, TxtBxBmin.Text)
                 Dim sErr As String = "A must not exceed B"
                 If ErrDescr.Desc <> "" Then
                     ErrorProvider1.SetError(TxtBxAmin, sErr)
                     RetBool = True
                 End If
-                ErrDescr = LP_Misc.Messages.ChkMinMax(TxtBxAmax.Text, TxtBxBmax.Text)
+                ErrDescr = LP_Wizard.Messages.ChkMinMax(TxtBxAmax.Text, TxtBxBmax.Text)
                 If ErrDescr.Desc <> "" Then
                     ErrorProvider1.SetError(TxtBxAmax, sErr)
                     RetBool = True
@@ -596,24 +596,24 @@ skipA:
     ''' rejection.
     ''' </summary>
     Private Function CheckB() As Boolean
-        Dim ErrDescr As LP_Misc.Messages.sErrHndl
+        Dim ErrDescr As LP_Wizard.Messages.sErrHndl
         Dim RetBool As Boolean = False
         Try
             If Check.NomTol Then
-                ErrDescr = LP_Misc.Messages.ChkTol(TxtBxBNomTol.Text, TxtBxBtolM.Text, TxtBxBtolP.Text, CType(0, LP_Misc.Messages.Ignor))
+                ErrDescr = LP_Wizard.Messages.ChkTol(TxtBxBNomTol.Text, TxtBxBtolM.Text, TxtBxBtolP.Text, CType(0, LP_Wizard.Messages.Ignor))
                 Select Case ErrDescr.focus
-                    Case Focus.Nom
+                    Case LP_Wizard.Messages.Focus.Nom
                         ErrorProvider1.SetError(TxtBxBNomTol, ErrDescr.Desc)
                         GoTo skipB
-                    Case Focus.Min
+                    Case LP_Wizard.Messages.Focus.Min
                         ErrorProvider1.SetError(TxtBxBtolM, ErrDescr.Desc)
                         GoTo skipB
-                    Case Focus.Max
+                    Case LP_Wizard.Messages.Focus.Max
                         ErrorProvider1.SetError(TxtBxBtolP, ErrDescr.Desc)
                         GoTo skipB
                 End Select
             Else
-                ErrDescr = LP_Misc.Messages.ChkMinMax(TxtBxBmin.Text, TxtBxBmax.Text)
+                ErrDescr = LP_Wizard.Messages.ChkMinMax(TxtBxBmin.Text, TxtBxBmax.Text)
                 Select Case ErrDescr.focus
                     Case 0
                         ErrorProvider1.SetError(TxtBxBmin, ErrDescr.Desc)
@@ -631,7 +631,7 @@ skipB:
             ' B2 must be non-zero when used. A rejected B range does not stop B2 from being
             ' checked and stored.
             If Check.B2nom Then
-                ErrDescr.Desc = LP_Misc.Messages.ChkNotZero(TxtBxB2nom.Text)
+                ErrDescr.Desc = LP_Wizard.Messages.ChkNotZero(TxtBxB2nom.Text)
                 If ErrDescr.Desc = "" Then
                     ThisDoc.Comp.Dimens.B2.nom = CurUnit_str_2_mm_n(TxtBxB2nom.Text, ThisDoc.Unit)
                 Else
@@ -651,24 +651,24 @@ skipB:
     ''' for being non-zero.
     ''' </summary>
     Private Function CheckH1() As Boolean
-        Dim ErrDescr As LP_Misc.Messages.sErrHndl
+        Dim ErrDescr As LP_Wizard.Messages.sErrHndl
         Dim RetBool As Boolean = False
         Try
             If Check.NomTol Then
-                ErrDescr = LP_Misc.Messages.ChkTol(TxtBxHnom.Text, TxtBxHtolM.Text, TxtBxHtolP.Text, LP_Misc.Messages.Ignor.M)
+                ErrDescr = LP_Wizard.Messages.ChkTol(TxtBxHnom.Text, TxtBxHtolM.Text, TxtBxHtolP.Text, LP_Wizard.Messages.Ignor.M)
                 Select Case ErrDescr.focus
-                    Case Focus.Nom
+                    Case LP_Wizard.Messages.Focus.Nom
                         ErrorProvider1.SetError(TxtBxHnom, ErrDescr.Desc)
                         GoTo skipH1
-                    Case Focus.Min
+                    Case LP_Wizard.Messages.Focus.Min
                         ErrorProvider1.SetError(TxtBxHtolM, ErrDescr.Desc)
                         GoTo skipH1
-                    Case Focus.Max
+                    Case LP_Wizard.Messages.Focus.Max
                         ErrorProvider1.SetError(TxtBxHtolP, ErrDescr.Desc)
                         GoTo skipH1
                 End Select
             Else
-                ErrDescr.Desc = LP_Misc.Messages.ChkNotZero(TxtBxHmax.Text)
+                ErrDescr.Desc = LP_Wizard.Messages.ChkNotZero(TxtBxHmax.Text)
                 ErrorProvider1.SetError(TxtBxHmax, ErrDescr.Desc)
             End If
 skipH1:

@@ -171,8 +171,8 @@ Partial Public Class Calc
         Try
             ' The two surface-mount technologies take this branch; any other technology is handled
             ' with the Pth controls.
-            If ThisDoc.Technology = Technology.eSMD Or
-               ThisDoc.Technology = Technology.taper_ESMD Then
+            If ThisDoc.Technology = Technology.SMD_PART Or
+               ThisDoc.Technology = Technology.SMD_CONN Then
                 Select Case CalcType
                     ' Grid-array packages use their own set of controls; every other component
                     ' type falls to Case Else.
@@ -372,7 +372,7 @@ Partial Public Class Calc
                         ' iEnv must be set before the preference lookup below, which indexes by
                         ' it.
                         ThisDoc.Proc.iEnv = Env
-                        If Env = Environment.Custom Then
+                        If Env = SMEnvironment.User Then
                             If TxtBxSfx.Text <> "" Then
                                 ' A space is passed as the illegal character, so a suffix
                                 ' containing a blank is rejected.
@@ -486,7 +486,7 @@ Partial Public Class Calc
                 'Processing fabrication level based on GUI
                 iFL = CboBxPthFabLvl.SelectedIndex
                 ThisDoc.Proc.iFabLvl = iFL
-                If iFL = FabLevels.Custom Then
+                If iFL = PthFabLevel.User Then
                     ' Unlike the surface-mount suffix, an empty custom fabrication suffix leaves
                     ' fSufx unchanged.
                     If TxtBxPthSfx.Text <> "" Then
@@ -503,7 +503,7 @@ Partial Public Class Calc
                 End If
 
                 'Annular Ring
-                If Check.AnnRng AndAlso (iFL = FabLevels.Custom Or iFL = FabLevels.Advanced And TxtBxPthAnnRng.Text.Trim <> "") Then
+                If Check.AnnRng AndAlso (iFL = PthFabLevel.User Or iFL = PthFabLevel.Prop And TxtBxPthAnnRng.Text.Trim <> "") Then
                     s = ChkNotNeg(TxtBxPthAnnRng.Text)
                     ErrorProvider1.SetError(TxtBxPthAnnRng, s)
                     If s = "" Then
@@ -514,7 +514,7 @@ Partial Public Class Calc
                 End If
 
                 'Hole over lead
-                If Check.HoleOvrLd AndAlso (iFL = 3 Or iFL = FabLevels.Advanced And TxtBxPthHoleOvrLead.Text.Trim <> "") Then
+                If Check.HoleOvrLd AndAlso (iFL = 3 Or iFL = PthFabLevel.Prop And TxtBxPthHoleOvrLead.Text.Trim <> "") Then
                     s = ChkNotNeg(TxtBxPthHoleOvrLead.Text)
                     ErrorProvider1.SetError(TxtBxPthHoleOvrLead, s)
                     If s = "" Then
@@ -525,7 +525,7 @@ Partial Public Class Calc
                 End If
 
                 'Fab Allow
-                If Check.FabAllow AndAlso (iFL = FabLevels.Custom Or iFL = FabLevels.Advanced And TxtBxPthFabAllow.Text.Trim <> "") Then
+                If Check.FabAllow AndAlso (iFL = PthFabLevel.User Or iFL = PthFabLevel.Prop And TxtBxPthFabAllow.Text.Trim <> "") Then
                     s = ChkNotNeg(TxtBxPthFabAllow.Text)
                     ErrorProvider1.SetError(TxtBxPthFabAllow, s)
                     If s = "" Then
@@ -534,7 +534,7 @@ Partial Public Class Calc
                         bRet = True
                     End If
                 End If
-                If Check.IDOvrHole AndAlso (iFL = FabLevels.Custom Or iFL = FabLevels.Advanced And TxtBxPthThIdOvrHole.Text.Trim <> "") Then
+                If Check.IDOvrHole AndAlso (iFL = PthFabLevel.User Or iFL = PthFabLevel.Prop And TxtBxPthThIdOvrHole.Text.Trim <> "") Then
                     ' Pad ID Over Hole 
                     s = ChkNotNeg(TxtBxPthThIdOvrHole.Text)
                     ErrorProvider1.SetError(TxtBxPthThIdOvrHole, s)
@@ -544,7 +544,7 @@ Partial Public Class Calc
                         bRet = True
                     End If
                 End If
-                If Check.OdOvrId AndAlso (iFL = FabLevels.Custom Or iFL = FabLevels.Advanced And TxtBxPthThOdOvrId.Text.Trim <> "") Then
+                If Check.OdOvrId AndAlso (iFL = PthFabLevel.User Or iFL = PthFabLevel.Prop And TxtBxPthThOdOvrId.Text.Trim <> "") Then
                     ' Pad OD over ID,
                     s = ChkNotNeg(TxtBxPthThOdOvrId.Text)
                     ErrorProvider1.SetError(TxtBxPthThOdOvrId, s)
@@ -554,7 +554,7 @@ Partial Public Class Calc
                         bRet = True
                     End If
                 End If
-                If Check.SpokeW AndAlso (iFL = FabLevels.Custom Or iFL = FabLevels.Advanced And TxtBxPthSpkPct.Text.Trim <> "") Then
+                If Check.SpokeW AndAlso (iFL = PthFabLevel.User Or iFL = PthFabLevel.Prop And TxtBxPthSpkPct.Text.Trim <> "") Then
                     ' Spoke
 
                     s = ChkNotZero(TxtBxPthSpkPct.Text)
@@ -569,7 +569,7 @@ Partial Public Class Calc
                 End If
 
                 'Cy Excess
-                If Check.CY AndAlso (iFL = FabLevels.Custom Or iFL = FabLevels.Advanced And TxtBxPthCY.Text.Trim <> "") Then
+                If Check.CY AndAlso (iFL = PthFabLevel.User Or iFL = PthFabLevel.Prop And TxtBxPthCY.Text.Trim <> "") Then
                     s = ChkNotNeg(TxtBxPthCY.Text)
                     ErrorProvider1.SetError(TxtBxPthCY, s)
                     If s = "" Then

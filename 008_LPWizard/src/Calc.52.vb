@@ -33,9 +33,9 @@ Partial Public Class Calc
         DispOrder = New ArrayList
 
         If DispLyrs.Goals.IsTop Then
-            DispOrder.Add(LayerNumber.Goals)
+            DispOrder.Add(LayerNumber.Goal)
         ElseIf (DispLyrs.Goals.IsOn) Then
-            DispOrder.Insert(0, LayerNumber.Goals)
+            DispOrder.Insert(0, LayerNumber.Goal)
         End If
 
         If DispLyrs.Component.IsTop Then
@@ -45,100 +45,100 @@ Partial Public Class Calc
         End If
 
         If DispLyrs.KeepOutBottom.IsTop Then
-            DispOrder.Add(LayerNumber.KeepOutBottom)
+            DispOrder.Add(LayerNumber.KB)
         ElseIf (DispLyrs.KeepOutBottom.IsOn) Then
-            DispOrder.Insert(0, LayerNumber.KeepOutBottom)
+            DispOrder.Insert(0, LayerNumber.KB)
         End If
 
         If DispLyrs.KeepOutInner.IsTop Then
-            DispOrder.Add(LayerNumber.KeepOutInner)
+            DispOrder.Add(LayerNumber.KI)
         ElseIf (DispLyrs.KeepOutInner.IsOn) Then
-            DispOrder.Insert(0, LayerNumber.KeepOutInner)
+            DispOrder.Insert(0, LayerNumber.KI)
         End If
 
         If DispLyrs.KeepoutTop.IsTop Then
-            DispOrder.Add(LayerNumber.KeepOutTop)
+            DispOrder.Add(LayerNumber.KT)
         ElseIf (DispLyrs.KeepoutTop.IsOn) Then
-            DispOrder.Insert(0, LayerNumber.KeepOutTop)
+            DispOrder.Insert(0, LayerNumber.KT)
         End If
 
         If DispLyrs.BodyOutline3D.IsTop Then
-            DispOrder.Add(LayerNumber.Body3D)
+            DispOrder.Add(LayerNumber.Otl)
         ElseIf (DispLyrs.BodyOutline3D.IsOn) Then
-            DispOrder.Insert(0, LayerNumber.Body3D)
+            DispOrder.Insert(0, LayerNumber.Otl)
         End If
 
         If DispLyrs.CourtYard.IsTop Then
-            DispOrder.Add(LayerNumber.CourtYard)
+            DispOrder.Add(LayerNumber.CY)
         ElseIf (DispLyrs.CourtYard.IsOn) Then
-            DispOrder.Insert(0, LayerNumber.CourtYard)
+            DispOrder.Insert(0, LayerNumber.CY)
         End If
 
         If DispLyrs.AssemblyTop.IsTop Then
-            DispOrder.Add(LayerNumber.AssemblyTop)
+            DispOrder.Add(LayerNumber.ADT)
         ElseIf (DispLyrs.AssemblyTop.IsOn) Then
-            DispOrder.Insert(0, LayerNumber.AssemblyTop)
+            DispOrder.Insert(0, LayerNumber.ADT)
         End If
 
         If DispLyrs.AssemblyBottom.IsTop Then
-            DispOrder.Add(LayerNumber.AssemblyBot)
+            DispOrder.Add(LayerNumber.ADB)
         ElseIf (DispLyrs.AssemblyBottom.IsOn) Then
-            DispOrder.Insert(0, LayerNumber.AssemblyBot)
+            DispOrder.Insert(0, LayerNumber.ADB)
         End If
 
         If DispLyrs.SilkscreenTop.IsTop Then
-            DispOrder.Add(LayerNumber.SilkTop)
+            DispOrder.Add(LayerNumber.SST)
         ElseIf (DispLyrs.SilkscreenTop.IsOn) Then
-            DispOrder.Insert(0, LayerNumber.SilkTop)
+            DispOrder.Insert(0, LayerNumber.SST)
         End If
 
         If DispLyrs.PasteMaskTop.IsTop Then
-            DispOrder.Add(LayerNumber.PasteMaskTop)
+            DispOrder.Add(LayerNumber.PMT)
         ElseIf (DispLyrs.PasteMaskTop.IsOn) Then
-            DispOrder.Insert(0, LayerNumber.PasteMaskTop)
+            DispOrder.Insert(0, LayerNumber.PMT)
         End If
 
 
         If DispLyrs.SolderMaskBottom.IsTop Then
-            DispOrder.Add(LayerNumber.SolderMaskBot)
+            DispOrder.Add(LayerNumber.SMB)
         ElseIf (DispLyrs.SolderMaskBottom.IsOn) Then
-            DispOrder.Insert(0, LayerNumber.SolderMaskBot)
+            DispOrder.Insert(0, LayerNumber.SMB)
         End If
 
         If DispLyrs.SolderMaskTop.IsTop Then
-            DispOrder.Add(LayerNumber.SolderMaskTop)
+            DispOrder.Add(LayerNumber.SMT)
         ElseIf (DispLyrs.SolderMaskTop.IsOn) Then
-            DispOrder.Insert(0, LayerNumber.SolderMaskTop)
+            DispOrder.Insert(0, LayerNumber.SMT)
         End If
 
         If DispLyrs.LandBottom.IsTop Then
-            DispOrder.Add(LayerNumber.BottomPadStackLayer)
+            DispOrder.Add(LayerNumber.Bot)
         ElseIf (DispLyrs.LandBottom.IsOn) Then
-            DispOrder.Insert(0, LayerNumber.BottomPadStackLayer)
+            DispOrder.Insert(0, LayerNumber.Bot)
         End If
 
         If DispLyrs.InnerPlaneThermal.IsTop Then
-            DispOrder.Add(LayerNumber.InnerPlaneThermal)
+            DispOrder.Add(LayerNumber.InrTh)
         ElseIf (DispLyrs.InnerPlaneThermal.IsOn) Then
-            DispOrder.Insert(0, LayerNumber.InnerPlaneThermal)
+            DispOrder.Insert(0, LayerNumber.InrTh)
         End If
 
         If DispLyrs.InnerPlaneAntipad.IsTop Then
-            DispOrder.Add(LayerNumber.InnerPlaneAntipad)
+            DispOrder.Add(LayerNumber.InrAP)
         ElseIf (DispLyrs.InnerPlaneAntipad.IsOn) Then
-            DispOrder.Insert(0, LayerNumber.InnerPlaneAntipad)
+            DispOrder.Insert(0, LayerNumber.InrAP)
         End If
 
         If DispLyrs.LandInner.IsTop Then
-            DispOrder.Add(LayerNumber.InnerPadStackLayer)
+            DispOrder.Add(LayerNumber.InrP)
         ElseIf (DispLyrs.LandInner.IsOn) Then
-            DispOrder.Insert(0, LayerNumber.InnerPadStackLayer)
+            DispOrder.Insert(0, LayerNumber.InrP)
         End If
 
         If DispLyrs.LandTop.IsTop Then
-            DispOrder.Add(LayerNumber.TopPadStackLayer)
+            DispOrder.Add(LayerNumber.Top)
         ElseIf (DispLyrs.LandTop.IsOn) Then
-            DispOrder.Insert(0, LayerNumber.TopPadStackLayer)
+            DispOrder.Insert(0, LayerNumber.Top)
         End If
 
         ' DrawObjects uses the order of DispOrder, so moving an If block changes which layers

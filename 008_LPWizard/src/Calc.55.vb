@@ -135,7 +135,7 @@ NextArtRec:
 
         LineColor = New Color
         If Pin.IsSelected Then
-            LineColor = PctrBxViewer._layerColors(LayerNumber.SelectedItem)
+            LineColor = PctrBxViewer._layerColors(LayerNumber.HiLt)
         Else
             LineColor = PctrBxViewer._layerColors(iLyr)
         End If
@@ -155,7 +155,7 @@ NextArtRec:
         apad.EndCap = LineCap.Round
 
         Select Case iLyr
-            Case LayerNumber.CtrlPts
+            Case LayerNumber.InrTh
                 ' The pen width is the radial thickness of the ring between ODX and IDX.
                 apad.Width = (Art.Thrml.ODX - Art.Thrml.IDX) / 2
                 R = (Art.Thrml.ODX + Art.Thrml.IDX) / 2
@@ -184,22 +184,22 @@ NextArtRec:
                     R59OffSet += 90
                 Next I
 
-            Case LayerNumber.ThrmlShldsSide2
+            Case LayerNumber.InrAP
                 R = Art.Antipad
                 R501 = R / 2
 
                 If Art.Circ.Sweep > 0 Then
-                    Gr.DrawArc(apad, -R501, -R501, R, R, Art.Circ.StartAngle, Art.Circ.Sweep)
+                    Gr.DrawArc(apad, -R501, -R501, R, R, CSng(Art.Circ.StartAngle), CSng(Art.Circ.Sweep))
                 Else
                     Gr.FillEllipse(ColorBrush, -R501, -R501, R, R)
                 End If
 
-            Case LayerNumber.ClearOrAntiPad
+            Case LayerNumber.KA
                 R = Art.Circ.D
                 R501 = R / 2
 
                 If Art.Circ.Sweep > 0 Then
-                    Gr.DrawArc(apad, -R501, -R501, R, R, Art.Circ.StartAngle, Art.Circ.Sweep)
+                    Gr.DrawArc(apad, -R501, -R501, R, R, CSng(Art.Circ.StartAngle), CSng(Art.Circ.Sweep))
                 Else
                     Gr.FillEllipse(ColorBrush, -R501, -R501, R, R)
                 End If
@@ -211,7 +211,7 @@ NextArtRec:
                         R501 = R / 2
 
                         If Art.Circ.Sweep > 0 Then
-                            Gr.DrawArc(apad, -R501, -R501, R, R, Art.Circ.StartAngle, Art.Circ.Sweep)
+                            Gr.DrawArc(apad, -R501, -R501, R, R, CSng(Art.Circ.StartAngle), CSng(Art.Circ.Sweep))
                         Else
                             Gr.FillEllipse(ColorBrush, -R501, -R501, R, R)
                         End If
@@ -307,7 +307,7 @@ NextArtRec:
                 ' Halving every channel, alpha included, draws the hole darker and partly
                 ' transparent over the pad. Example: alpha 255 gives 127.5, which the implicit
                 ' Integer conversion rounds to 128.
-                LineColor = Color.FromArgb(PctrBxViewer._layerColors(LayerNumber.SelectedItem).A / 2, PctrBxViewer._layerColors(LayerNumber.SelectedItem).R / 2, PctrBxViewer._layerColors(LayerNumber.SelectedItem).G / 2, PctrBxViewer._layerColors(LayerNumber.SelectedItem).B / 2)
+                LineColor = Color.FromArgb(PctrBxViewer._layerColors(LayerNumber.HiLt).A / 2, PctrBxViewer._layerColors(LayerNumber.HiLt).R / 2, PctrBxViewer._layerColors(LayerNumber.HiLt).G / 2, PctrBxViewer._layerColors(LayerNumber.HiLt).B / 2)
             Else
                 LineColor = Color.FromArgb(PctrBxViewer._layerColors(iLyr).A / 2, PctrBxViewer._layerColors(iLyr).R / 2, PctrBxViewer._layerColors(iLyr).G / 2, PctrBxViewer._layerColors(iLyr).B / 2)
             End If
@@ -342,7 +342,7 @@ NextArtRec:
             Gr.RotateTransform(0)
             ' iLyr is reused to pick the pin-number colour, since the pad layer value is not
             ' needed after this.
-            iLyr = LayerNumber.PinNumber
+            iLyr = LayerNumber.PinNo
 
             LineColor = New Color
             LineColor = PctrBxViewer._layerColors(iLyr)
@@ -484,7 +484,7 @@ NextArtRec:
                 ArcOrigin.X = ArcData.EndPt.X
                 ArcOrigin.Y = -ArcData.EndPt.Y
             Else
-                GrPath.AddLine(ArcOrigin.X, -ArcOrigin.Y, Art.PolyLine.Segments(I).Line.Endpoint.X, -Art.PolyLine.Segments(I).Line.Endpoint.Y)
+                GrPath.AddLine(CSng(ArcOrigin.X), CSng(-ArcOrigin.Y), CSng(Art.PolyLine.Segments(I).Line.Endpoint.X), CSng(-Art.PolyLine.Segments(I).Line.Endpoint.Y))
                 ' Line endpoints are relative to the art origin, not to the previous segment.
                 ArcOrigin.X = Art.PolyLine.Segments(I).Line.Endpoint.X
                 ArcOrigin.Y = Art.PolyLine.Segments(I).Line.Endpoint.Y
@@ -535,9 +535,9 @@ NextArtRec:
 
         Q = Art.iLyr
         ' Keepout circles are skipped when their layer is switched off.
-        If Q = LayerNumber.Keepout And Not DispLyrs.KeepoutTop.IsOn Then Exit Sub
-        If Q = LayerNumber.Keepout2to14 And Not DispLyrs.KeepOutInner.IsOn Then Exit Sub
-        If Q = LayerNumber.Keepout15 And Not DispLyrs.KeepOutBottom.IsOn Then Exit Sub
+        If Q = LayerNumber.KT And Not DispLyrs.KeepoutTop.IsOn Then Exit Sub
+        If Q = LayerNumber.KI And Not DispLyrs.KeepOutInner.IsOn Then Exit Sub
+        If Q = LayerNumber.KB And Not DispLyrs.KeepOutBottom.IsOn Then Exit Sub
 
         LineColor = New Color
         Dim adPen As Pen

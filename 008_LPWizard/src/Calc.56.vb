@@ -535,7 +535,7 @@ Partial Public Class Calc
         str = str & "Bmax......................" & TxtBxBmax.Text & vbCrLf
         str = str & "Tmin......................" & TxtBxT1min.Text & vbCrLf
         str = str & "Tmax......................" & TxtBxT1max.Text & vbCrLf
-        If ThisDoc.Comp.Misc.MountStyle = CompMountStyle.Socket Then
+        If ThisDoc.Comp.Misc.MountStyle = MountStyle.RtAngle Then
             str = str & "Wmin......................" & TxtBxW1min.Text & vbCrLf
             str = str & "Wmax......................" & TxtBxW1max.Text & vbCrLf
         End If
@@ -547,7 +547,7 @@ Partial Public Class Calc
         ' 15 is the count of lines always appended. When the socket pair is added, the block
         ' instead starts two lines lower.
         ToH = 15 * LineHeight
-        If ThisDoc.Comp.Misc.MountStyle = CompMountStyle.Socket Then Y = Y + (2 * LineHeight)
+        If ThisDoc.Comp.Misc.MountStyle = MountStyle.RtAngle Then Y = Y + (2 * LineHeight)
         Y = Y + (2 * LineHeight)
         eGr.Graphics.DrawString(str, DimensFont, Brushes.Black, X, Y)
 

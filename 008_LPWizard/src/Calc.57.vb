@@ -285,7 +285,7 @@ Partial Public Class Calc
                             Str &= Family.Osc.LDesc
                     End Select
                 Case Else
-                    Str &= Components.GetDescByCompType(CalcType)
+                    Str &= Globals.Components.GetDescByCompType(CalcType)
             End Select
 
             Str &= vbCrLf

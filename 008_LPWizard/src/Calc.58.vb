@@ -11,7 +11,7 @@ Partial Public Class Calc
         Dim Goals As String, Label As String, HeelLabel As String, NoLines As Integer
         Dim o As Integer, i As Integer, lblToeOutside As Boolean, Heading As String
 
-        If ThisDoc.Technology = lp_tech.SMT Then
+        If ThisDoc.Technology = Technology.SMD_PART Then
             Heading = "Solder Joint Goals (Fig. " & FigNos(0, 1).ToString & ")"
             o = Lmargin
             ' Clears any transform left by an earlier figure, so the heading is drawn in page
@@ -30,7 +30,7 @@ Partial Public Class Calc
                     lblToeOutside = True
                 Case CompType.OSC
                     Select Case ThisDoc.Comp.Misc.BodyStyle
-                        Case OSCBody.HCC, OSCBody.HCC_R, OSCBody.Unleaded
+                        Case BodyStyle.CornerConcave, BodyStyle.SideFlat, BodyStyle.FourSideFlat
                             lblToeOutside = True
                         Case Else
                             lblToeOutside = False
@@ -266,7 +266,7 @@ Partial Public Class Calc
                 NoLines += 2 * LineHeight
             Case CompType.OSC
                 Select Case ThisDoc.Comp.Misc.BodyStyle
-                    Case OSCBody.HCC, OSCBody.HCC_R, OSCBody.Unleaded
+                    Case BodyStyle.CornerConcave, BodyStyle.SideFlat, BodyStyle.FourSideFlat
                         lbl = lbl & "L1nom......................" & mm_n_2CurUnit_str(ThisDoc.Comp.Dimens.L1.nom, ThisDoc.Unit) & vbCrLf
                         lbl = lbl & "L2nom......................" & mm_n_2CurUnit_str(ThisDoc.Comp.Dimens.L2.nom, ThisDoc.Unit)
                         NoLines += 2 * LineHeight

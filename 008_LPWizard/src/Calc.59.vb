@@ -371,14 +371,14 @@ NxtArt:
                 If LandPatrn.Pins(bx).bShow = False Then Continue For
                 ' ViewStk must be a valid PadStacks index for every shown pin.
                 For Each LyrArt In LandPatrn.PadStacks(ViewStk).iArt
-                    ' Top-layer art prints as silkscreen; metal-mask art prints a thermal relief
+                    ' Top-layer art prints as silkscreen; inner-pad art prints a thermal relief
                     ' only when WithThermal is set and the relief index is above zero.
                     If LyrArt.iLyr = LayerNumber.Top Then
-                        PrintPad(LandPatrn.Pins(bx), bx, LyrArt, ViewStk, ePrntArt.SilkScr)
-                    ElseIf LyrArt.iLyr = LayerNumber.MetalMask Then
+                        PrintPad(LandPatrn.Pins(bx), bx, LyrArt, ViewStk, LayerNumber.SST)
+                    ElseIf LyrArt.iLyr = LayerNumber.InrP Then
                         If WithThermal = True Then
                             If LyrArt.Thrml.IDX > 0 Then
-                                PrintPad(LandPatrn.Pins(bx), bx, LyrArt, ViewStk, ePrntArt.ThermRelif)
+                                PrintPad(LandPatrn.Pins(bx), bx, LyrArt, ViewStk, LayerNumber.InrTh)
                             End If
                         End If
 
@@ -396,13 +396,13 @@ NxtArt:
 
                 For Each LyrArt In LandPatrn.PadStacks(ViewStk).iArt
                     If LyrArt.iLyr = LayerNumber.Top Then
-                        PrintPad(LandPatrn.Mtg(bx), bx, LyrArt, ViewStk, ePrntArt.SilkScr)
+                        PrintPad(LandPatrn.Mtg(bx), bx, LyrArt, ViewStk, LayerNumber.SST)
 
-                    ElseIf LyrArt.iLyr = LayerNumber.MetalMask Then
+                    ElseIf LyrArt.iLyr = LayerNumber.InrP Then
 
                         If WithThermal = True Then
                             If LyrArt.Thrml.IDX > 0 Then
-                                PrintPad(LandPatrn.Mtg(bx), bx, LyrArt, ViewStk, ePrntArt.ThermRelif)
+                                PrintPad(LandPatrn.Mtg(bx), bx, LyrArt, ViewStk, LayerNumber.InrTh)
                             End If
                         End If
 
@@ -421,13 +421,13 @@ NxtArt:
 
                 For Each LyrArt In LandPatrn.PadStacks(ViewStk).iArt
                     If LyrArt.iLyr = LayerNumber.Top Then
-                        PrintPad(LandPatrn.Key(bx), bx, LyrArt, ViewStk, ePrntArt.SilkScr)
+                        PrintPad(LandPatrn.Key(bx), bx, LyrArt, ViewStk, LayerNumber.SST)
 
-                    ElseIf LyrArt.iLyr = LayerNumber.MetalMask Then
+                    ElseIf LyrArt.iLyr = LayerNumber.InrP Then
 
                         If WithThermal = True Then
                             If LyrArt.Thrml.IDX > 0 Then
-                                PrintPad(LandPatrn.Key(bx), bx, LyrArt, ViewStk, ePrntArt.ThermRelif)
+                                PrintPad(LandPatrn.Key(bx), bx, LyrArt, ViewStk, LayerNumber.InrTh)
                             End If
                         End If
                     End If
@@ -441,7 +441,7 @@ NxtArt:
                 For j = 0 To UBound(LandPatrn.Fiducials(bx).Art)
                     ' Fiducials print only their top and silkscreen art, and only circles and
                     ' squares.
-                    If LandPatrn.Fiducials(bx).Art(j).iLyr = LayerNumber.Top Or LandPatrn.Fiducials(bx).Art(j).iLyr = LayerNumber.SilkScreen Then
+                    If LandPatrn.Fiducials(bx).Art(j).iLyr = LayerNumber.Top Or LandPatrn.Fiducials(bx).Art(j).iLyr = LayerNumber.SST Then
 
                         Select Case LandPatrn.Fiducials(bx).Art(j).Type
                             Case Shape.Circ.Name

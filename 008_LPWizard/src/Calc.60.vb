@@ -124,7 +124,7 @@ Partial Public Class Calc
             ' A positive sweep prints only that arc of the antipad. Zero or a negative sweep fills
             ' the disc.
             If Art.Circ.Sweep > 0 Then
-                eGr.Graphics.DrawArc(ThePen, -R, -R, Dim1, Dim1, Art.Circ.StartAngle, Art.Circ.Sweep)
+                eGr.Graphics.DrawArc(ThePen, -R, -R, Dim1, Dim1, CSng(Art.Circ.StartAngle), CSng(Art.Circ.Sweep))
             Else
                 eGr.Graphics.FillEllipse(ThisBrush, -R, -R, Dim1, Dim1)
             End If
@@ -308,7 +308,7 @@ Partial Public Class Calc
                 Dim thebrush As New System.Drawing.SolidBrush(thecolor)
                 eGr.Graphics.FillEllipse(thebrush, -R, -R, Diam, Diam)
             ElseIf Not Art.Circ.Sweep = 0 Then
-                eGr.Graphics.DrawArc(ThePen, -R, -R, Diam, Diam, Art.Circ.StartAngle, Art.Circ.Sweep)
+                eGr.Graphics.DrawArc(ThePen, -R, -R, Diam, Diam, CSng(Art.Circ.StartAngle), CSng(Art.Circ.Sweep))
             Else
                 eGr.Graphics.DrawEllipse(ThePen, -R, -R, Diam, Diam)
             End If
@@ -494,7 +494,7 @@ Partial Public Class Calc
                 Else
                     ' Line endpoints are relative to the art origin, not to the previous point.
                     ' StPt holds the pen position Y-up and is negated for the path.
-                    ThisPoly.AddLine(StPt.X, -StPt.Y, .Line.Endpoint.X, -.Line.Endpoint.Y)
+                    ThisPoly.AddLine(CSng(StPt.X), CSng(-StPt.Y), CSng(.Line.Endpoint.X), CSng(-.Line.Endpoint.Y))
                     StPt.X = .Line.Endpoint.X
                     StPt.Y = .Line.Endpoint.Y
                 End If
@@ -504,7 +504,7 @@ Partial Public Class Calc
             ' The closing line back to (0,0) is skipped when the outline already ends there.
             If StPt.X = 0 And StPt.Y = 0 Then
             Else
-                ThisPoly.AddLine(StPt.X, -StPt.Y, 0, 0)
+                ThisPoly.AddLine(CSng(StPt.X), CSng(-StPt.Y), 0, 0)
             End If
         End If
 

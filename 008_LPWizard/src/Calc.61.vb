@@ -107,6 +107,13 @@ Partial Public Class Calc
         Dim Gl3 As Double
     End Structure
 
+    ''' <summary>
+    ''' Page indices of ComponentDataTabControl; 2 is CalculatorSettingsTab.
+    ''' </summary>
+    Private Enum TabName
+        Processing = 2
+    End Enum
+
 #End Region
 
 #Region " Variable Definitions "

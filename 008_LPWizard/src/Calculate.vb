@@ -623,4 +623,469 @@ Partial Public Class Calc
         InhibitInp = False
         InhibitRst = False
     End Sub
+
+    ''' <summary>
+    ''' First stage for the small-outline family (CFP, SO, SOD, SODFL, SOTFL, SOJ, SON and the
+    ''' SOTs), the counterpart of SetupPLC_QFP. It turns on the pin tools and, for SON, fills the
+    ''' lead-shape list. The input layout comes from the type's Comp routine in MdfyFrm.
+    ''' </summary>
+    Private Sub SetupSO()
+
+        ToolStripSeparator7.Visible = True
+        ToolStripButtonSel.Visible = True
+        ToolStripDropDownButtonMod.Visible = True
+        ToolStripMICancel.Visible = True
+        CntxtViewSep3.Visible = True
+        CntxtMISelectPins.Visible = True
+        CntxtViewSep4.Visible = True
+        CntxtMICancelSel.Visible = True
+
+        ' The two-pin diodes are polarized: they get Set Polarity, and PinsWasSelected never offers
+        ' them Delete or Hide. SOT143 can set its polarity pin as well as pin 1.
+        If CalcType = CompType.SOD Or CalcType = CompType.SODFL Or CalcType = CompType.SOT143 Then
+            ToolStripMISetPol.Visible = True
+            CntxtMISetPol.Visible = True
+        End If
+        If Not (CalcType = CompType.SOD Or CalcType = CompType.SODFL) Then
+            ToolStripMIPin1.Visible = True
+            ToolStripModSep1.Visible = True
+            ToolStripMIHide.Visible = True
+            ToolStripMIDel.Visible = True
+            ToolStripModSep2.Visible = True
+            ToolStripMIRestoreAll.Visible = True
+            ToolStripDropDownButtonOrd.Visible = True
+            CntxtMIPin1Sel.Visible = True
+            CntxtViewSep5.Visible = True
+            CntxtMIHideSel.Visible = True
+            CntxtMIDelSel.Visible = True
+            CntxtViewSep6.Visible = True
+            CntxtMIRestoreAll.Visible = True
+            CntxtViewSep7.Visible = True
+            CntxtMIPinOrder.Visible = True
+        End If
+
+        ' SON takes the same two lead-shape labels as QFN, cleared first so repeat calls do not
+        ' duplicate them.
+        If CalcType = CompType.SON Then
+            CboBxComp1.Items.Clear()
+            CboBxComp1.Items.AddRange(New Object() {
+                                      Shape.DRect.Label,
+                                      Shape.Rect.Label
+                                     })
+        End If
+    End Sub
+
+    ''' <summary>
+    ''' Lays out the CFP and SO inputs (Add2SrchSO order). Only SO may carry an exposed tab, and
+    ''' neither has pull-back, so those boxes are cleared as in SetupSOTComp.
+    ''' </summary>
+    Private Sub SetupSOComp()
+
+        TabIndx = PnlData.TabIndex
+        ChkBxPullBk.Checked = False
+        If CalcType <> CompType.SO Then ChkBxTab.Checked = False
+        AltInpMax = 1
+        pLoc.X = 0
+        pLoc.Y = 0
+
+        pLoc = ShowAltIn(pLoc)
+        pLoc = ShowHdr(pLoc)
+        If CalcType = CompType.SO Then pLoc = ShowTabChk(pLoc)
+        pLoc = ShowPitch(pLoc)
+        pLoc = ShowPins(pLoc)
+        pLoc = ShowTtlPins(pLoc)
+        If ChkBxTab.Checked = True Then pLoc = ShowXcludeTab(pLoc)
+        pLoc.X = PnlCompHdr.Location.X
+        PnlCompHdr.Height += 4
+        pLoc.Y = PnlCompHdr.Location.Y + PnlCompHdr.Height
+
+        Select Case AltInpIndx
+            Case 0
+                '  Alternate 1 - min/max inputs
+                PnlNomTol.Visible = False
+                pLoc = ShowMinMax(pLoc)
+                pLoc = ShowL(pLoc)
+                pLoc = ShowT(pLoc)
+                pLoc = ShowW(pLoc)
+                If ChkBxTab.Checked = True Then pLoc = ShowTabTW(pLoc)
+                pLoc = ShowA(pLoc)
+                pLoc = ShowB(pLoc)
+                pLoc = ShowH1(pLoc)
+                pLoc = ShowK(pLoc, False)
+
+            Case 1
+                '  Alternate 2 - Nominal +/- Tolerance inputs
+                PnlMinMax.Visible = False
+                pLoc = ShowNomTol(pLoc)
+                pLoc = ShowLnomtol(pLoc)
+                pLoc = ShowTnomtol(pLoc)
+                pLoc = ShowWnomtol(pLoc)
+                If ChkBxTab.Checked = True Then pLoc = ShowTabTWnomtol(pLoc)
+                pLoc = ShowAnomtol(pLoc)
+                pLoc = ShowBnomtol(pLoc)
+                pLoc = ShowH1nomtol(pLoc)
+                pLoc = ShowKnomtol(pLoc, False)
+                ShowNomNotSrchOpt(pLoc)
+        End Select
+
+        ' SetupSOStg ends by calling SetupSOOut.
+        SetupSOStg()
+
+        If PanelTop.Height = 0 Then TxtBxPitch.Select()
+
+    End Sub
+
+    ''' <summary>
+    ''' Lays out the PLCC inputs (Add2SrchPLC order): A by B pins and the A2/B2 nominals in the
+    ''' header, then the lead spans L1 and L2, W and the body. A J-lead part takes no T.
+    ''' </summary>
+    Private Sub SetupPLCComp()
+
+        TabIndx = PnlData.TabIndex
+        ChkBxPullBk.Checked = False
+        ChkBxTab.Checked = False
+        AltInpMax = 1
+        pLoc.X = 0
+        pLoc.Y = 0
+
+        pLoc = ShowAltIn(pLoc)
+        pLoc = ShowHdr(pLoc)
+        pLoc = ShowPitch(pLoc)
+        pLoc = ShowABPins(pLoc)
+        pLoc = ShowTtlPins(pLoc)
+        pLoc = ShowA2nom(pLoc)
+        pLoc = ShowB2nom(pLoc)
+        pLoc.X = PnlCompHdr.Location.X
+        pLoc.Y = PnlCompHdr.Location.Y + PnlCompHdr.Height
+
+        Select Case AltInpIndx
+            Case 0
+                '  Alternate 1 - min/max inputs
+                PnlNomTol.Visible = False
+                pLoc = ShowMinMax(pLoc)
+                pLoc = ShowL1(pLoc)
+                pLoc = ShowL2(pLoc)
+                pLoc = ShowW(pLoc)
+                pLoc = ShowA(pLoc)
+                pLoc = ShowB(pLoc)
+                pLoc = ShowH1(pLoc)
+
+            Case 1
+                '  Alternate 2 - Nominal +/- Tolerance inputs
+                PnlMinMax.Visible = False
+                pLoc = ShowNomTol(pLoc)
+                pLoc = ShowL1nomtol(pLoc)
+                pLoc = ShowL2nomtol(pLoc)
+                pLoc = ShowWnomtol(pLoc)
+                pLoc = ShowAnomtol(pLoc)
+                pLoc = ShowBnomtol(pLoc)
+                pLoc = ShowH1nomtol(pLoc)
+        End Select
+
+        SetupQStg()
+
+        If PanelTop.Height = 0 Then TxtBxPitch.Select()
+
+    End Sub
+
+    ''' <summary>
+    ''' Lays out the QFP and CQFP inputs (Add2SrchQFP order). QFP adds the fiducial and exposed-tab
+    ''' boxes; CQFP has neither, since CalculateQuad clears both for it.
+    ''' </summary>
+    Private Sub SetupQFPComp()
+
+        TabIndx = PnlData.TabIndex
+        ChkBxPullBk.Checked = False
+        If CalcType <> CompType.QFP Then ChkBxTab.Checked = False
+        AltInpMax = 1
+        pLoc.X = 0
+        pLoc.Y = 0
+
+        pLoc = ShowAltIn(pLoc)
+        pLoc = ShowHdr(pLoc)
+        If CalcType = CompType.QFP Then
+            pLoc = ShowFidChk(pLoc)
+            pLoc = ShowTabChk(pLoc)
+        End If
+        pLoc = ShowPitch(pLoc)
+        pLoc = ShowABPins(pLoc)
+        pLoc = ShowTtlPins(pLoc)
+        If ChkBxTab.Checked = True Then pLoc = ShowXcludeTab(pLoc)
+        pLoc.X = PnlCompHdr.Location.X
+        PnlCompHdr.Height += 4
+        pLoc.Y = PnlCompHdr.Location.Y + PnlCompHdr.Height
+
+        Select Case AltInpIndx
+            Case 0
+                '  Alternate 1 - min/max inputs
+                PnlNomTol.Visible = False
+                pLoc = ShowMinMax(pLoc)
+                pLoc = ShowL1(pLoc)
+                pLoc = ShowL2(pLoc)
+                pLoc = ShowT(pLoc)
+                pLoc = ShowW(pLoc)
+                If ChkBxTab.Checked = True Then pLoc = ShowTabTW(pLoc)
+                pLoc = ShowA(pLoc)
+                pLoc = ShowB(pLoc)
+                pLoc = ShowH1(pLoc)
+                pLoc = ShowK(pLoc, False)
+
+            Case 1
+                '  Alternate 2 - Nominal +/- Tolerance inputs
+                PnlMinMax.Visible = False
+                pLoc = ShowNomTol(pLoc)
+                pLoc = ShowL1nomtol(pLoc)
+                pLoc = ShowL2nomtol(pLoc)
+                pLoc = ShowTnomtol(pLoc)
+                pLoc = ShowWnomtol(pLoc)
+                If ChkBxTab.Checked = True Then pLoc = ShowTabTWnomtol(pLoc)
+                pLoc = ShowAnomtol(pLoc)
+                pLoc = ShowBnomtol(pLoc)
+                pLoc = ShowH1nomtol(pLoc)
+                pLoc = ShowKnomtol(pLoc, False)
+                ShowNomNotSrchOpt(pLoc)
+        End Select
+
+        SetupQStg()
+
+        If PanelTop.Height = 0 Then TxtBxPitch.Select()
+
+    End Sub
+
+    ''' <summary>
+    ''' Lays out the QFN inputs like SetupSONComp, with A by B pins. The V10.5 data always carries
+    ''' T1, W and T2; the exposed tab adds its size and the F and R offsets.
+    ''' </summary>
+    Private Sub SetupQFNComp()
+
+        TabIndx = PnlData.TabIndex
+        AltInpMax = 1
+        pLoc.X = 0
+        pLoc.Y = 0
+
+        pLoc = ShowAltIn(pLoc)
+        pLoc = ShowHdr(pLoc)
+        pLoc = ShowPBChk(pLoc)
+        pLoc = ShowTabChk(pLoc)
+        'Force down
+        pLoc.Y += 4
+        pLoc = ShowCbo1(pLoc, LeadName)
+        pLoc = ShowPitch(pLoc)
+        pLoc = ShowABPins(pLoc)
+        pLoc = ShowTtlPins(pLoc)
+        If ChkBxTab.Checked = True Then pLoc = ShowXcludeTab(pLoc)
+        If ChkBxPullBk.Checked = True Then pLoc = ShowPullBk(pLoc)
+        pLoc.X = PnlCompHdr.Location.X
+        PnlCompHdr.Height += 4
+        pLoc.Y = PnlCompHdr.Location.Y + PnlCompHdr.Height
+
+        Select Case AltInpIndx
+            Case 0
+                '  Alternate 1 - min/max inputs
+                PnlNomTol.Visible = False
+                pLoc = ShowMinMax(pLoc)
+                pLoc = ShowA(pLoc)
+                pLoc = ShowB(pLoc)
+                pLoc = ShowH1(pLoc)
+                pLoc = ShowT1(pLoc)
+                pLoc = ShowW(pLoc)
+                pLoc = ShowT2(pLoc, True)
+                If ChkBxTab.Checked = True Then
+                    pLoc = ShowTabTW(pLoc)
+                    pLoc = ShowF(pLoc)
+                    pLoc = ShowR(pLoc)
+                End If
+                pLoc = ShowMinMaxNotSrchOpt(pLoc)
+
+            Case 1
+                '  Alternate 2 - Nominal +/- Tolerance inputs
+                PnlMinMax.Visible = False
+                pLoc = ShowNomTol(pLoc)
+                pLoc = ShowAnomtol(pLoc)
+                pLoc = ShowBnomtol(pLoc)
+                pLoc = ShowH1nomtol(pLoc)
+                pLoc = ShowT1nomtol(pLoc)
+                pLoc = ShowWnomtol(pLoc)
+                pLoc = ShowT2nomtol(pLoc, True)
+                If ChkBxTab.Checked = True Then
+                    pLoc = ShowTabTWnomtol(pLoc)
+                    pLoc = ShowFnomtol(pLoc)
+                    pLoc = ShowRnomtol(pLoc)
+                End If
+                pLoc = ShowNomNotSrchOpt(pLoc)
+        End Select
+
+        SetupQStg()
+
+        If PanelTop.Height = 0 Then TxtBxPitch.Select()
+
+    End Sub
+
+    ''' <summary>
+    ''' LCC gets its whole layout here, as TOtl does in SetupTO: the pin tools, then the inputs in
+    ''' Add2SrchLCC order (L1 by L2 pin counts; no A, B or K), then the settings.
+    ''' </summary>
+    Private Sub SetupLCC()
+
+        ToolStripSeparator7.Visible = True
+        ToolStripButtonSel.Visible = True
+        ToolStripDropDownButtonMod.Visible = True
+        ToolStripMIPin1.Visible = True
+        ToolStripModSep1.Visible = True
+        ToolStripMIHide.Visible = True
+        ToolStripMIDel.Visible = True
+        ToolStripMICancel.Visible = True
+        ToolStripModSep2.Visible = True
+        ToolStripMIRestoreAll.Visible = True
+        ToolStripDropDownButtonOrd.Visible = True
+        CntxtViewSep3.Visible = True
+        CntxtMISelectPins.Visible = True
+        CntxtViewSep4.Visible = True
+        CntxtMIPin1Sel.Visible = True
+        CntxtViewSep5.Visible = True
+        CntxtMIHideSel.Visible = True
+        CntxtMIDelSel.Visible = True
+        CntxtMICancelSel.Visible = True
+        CntxtViewSep6.Visible = True
+        CntxtMIRestoreAll.Visible = True
+        CntxtViewSep7.Visible = True
+        CntxtMIPinOrder.Visible = True
+
+        TabIndx = PnlData.TabIndex
+        ChkBxPullBk.Checked = False
+        ChkBxTab.Checked = False
+        AltInpMax = 1
+        pLoc.X = 0
+        pLoc.Y = 0
+
+        pLoc = ShowAltIn(pLoc)
+        pLoc = ShowHdr(pLoc)
+        pLoc = ShowPitch(pLoc)
+        pLoc = ShowL1L2Pins(pLoc)
+        pLoc = ShowTtlPins(pLoc)
+        pLoc.X = PnlCompHdr.Location.X
+        pLoc.Y = PnlCompHdr.Location.Y + PnlCompHdr.Height
+
+        Select Case AltInpIndx
+            Case 0
+                '  Alternate 1 - min/max inputs
+                PnlNomTol.Visible = False
+                pLoc = ShowMinMax(pLoc)
+                pLoc = ShowL1(pLoc)
+                pLoc = ShowL2(pLoc)
+                pLoc = ShowT1(pLoc)
+                pLoc = ShowW1(pLoc)
+                pLoc = ShowT2(pLoc, False)
+                pLoc = ShowH1(pLoc)
+
+            Case 1
+                '  Alternate 2 - Nominal +/- Tolerance inputs
+                PnlMinMax.Visible = False
+                pLoc = ShowNomTol(pLoc)
+                pLoc = ShowL1nomtol(pLoc)
+                pLoc = ShowL2nomtol(pLoc)
+                pLoc = ShowT1nomtol(pLoc)
+                pLoc = ShowW1nomtol(pLoc)
+                pLoc = ShowT2nomtol(pLoc, False)
+                pLoc = ShowH1nomtol(pLoc)
+        End Select
+
+        SetupLCCStg()
+
+        If PanelTop.Height = 0 Then TxtBxPitch.Select()
+
+    End Sub
+
+    ''' <summary>
+    ''' LCC has no tab and no pull-back, so it takes the quad settings and outputs unchanged.
+    ''' </summary>
+    Private Sub SetupLCCStg()
+        SetupQStg()
+    End Sub
+
+    ''' <summary>
+    ''' Settings, goals, rules and outputs for the quad packages (CQFP, PLC, QFP, QFN and, through
+    ''' SetupLCCStg, LCC). Pull-back selects the Pphy goal and an exposed tab adds Gtmin and the tab
+    ''' land, as in SetupSOStg and SetupSOOut.
+    ''' </summary>
+    Private Sub SetupQStg()
+        '  Setup Tab Indexes
+        TabIndx = ChkBxStgHinName.TabIndex
+
+        HideSettings()
+        PnlRegSettings.Visible = True
+
+        pLoc.X = 0
+        pLoc.Y = 0
+
+        pLoc = ShowStg(pLoc)
+        pLoc = ShowFabTol(pLoc)
+        pLoc = ShowAsyTol(pLoc)
+        pLoc = ShowCrnd(pLoc)
+        pLoc = ShowXYrnd(pLoc)
+        pLoc = ShowSMaskX(pLoc)
+        pLoc = ShowSMaskY(pLoc)
+        pLoc = ShowPMaskCal(pLoc)
+        pLoc = ShowPadShp(pLoc)
+        pLoc = ShowTrmShp(pLoc)
+        pLoc = ShowCornerRad(pLoc)
+        pLoc = ShowLndOnAsy(pLoc)
+
+        pLoc.X = 0
+        pLoc.Y = GrpBxSettings.Location.Y + GrpBxSettings.Height + 6
+
+        pLoc = ShowEnviron(pLoc)
+        If ChkBxPullBk.Checked = True Then
+            pLoc = ShowPphy(pLoc)
+        Else
+            pLoc = ShowToHl(pLoc)
+            pLoc = ShowSide(pLoc)
+        End If
+        ShowGoalPic(pLoc)
+        Me.TabIndex = ChkBxStgHinName.TabIndex
+
+        pLoc = ShowHinName()
+        pLoc = ShowDrafting(pLoc)
+        ShowRules(pLoc)
+        pLoc = ShowGmin()
+        If ChkBxTab.Checked = True Then pLoc = ShowGtmin(pLoc)
+        pLoc = ShowSilk2Pad(pLoc)
+        pLoc = ShowWeb(pLoc)
+        ' CalculateQuad uses the trim-at-K rule only for the leaded quads without J leads.
+        If CalcType = CompType.QFP Or CalcType = CompType.CQFP Then pLoc = ShowTrm4Bdy(pLoc)
+
+        TxtTermType.Height = 30
+        ShowStatGoals()
+        If ChkBxPullBk.Checked = True Then
+            pLoc = ShowStatPphy()
+        Else
+            pLoc = ShowStatToHl()
+            pLoc = ShowStatSide(pLoc)
+        End If
+        ShowStatPic(pLoc)
+        pLoc = ShowStatSpace()
+        If ChkBxTab.Checked = True Then
+            pLoc = ShowStatGTab(pLoc)
+        Else
+            pLoc = ShowStatG(pLoc)
+        End If
+        pLoc = ShowStatGx(pLoc)
+        pLoc = ShowStatGy(pLoc)
+
+        ' Pads on all four sides: C1 and C2 across the two pairs of rows, one land size, and the
+        ' tab land when there is one.
+        pLoc = ShowLP(CalcType = CompType.QFN Or CalcType = CompType.QFP)
+        pLoc = ShowLPC1(pLoc)
+        pLoc = ShowLPX(pLoc)
+        pLoc = ShowLPY(pLoc)
+        pLoc = ShowLPC2(pLoc)
+        If ChkBxTab.Checked = True Then pLoc = ShowLPTab(pLoc)
+        pLoc = ShowLPR1(pLoc)
+        pLoc = ShowLPR2(pLoc)
+        pLoc = ShowLPV1(pLoc)
+        pLoc = ShowLPV2(pLoc)
+
+        ShowLPDataButton()
+
+    End Sub
 End Class

@@ -26,7 +26,7 @@ Partial Module Compact
         LandPatrn.plbComp &= Delim & mm2u(ThisDoc.Comp.Dimens.L1.max).ToString
         ' Radial bodies write D1 and every other body style writes T1. Both write two fields, so
         ' the record keeps the same length and the later fields keep their positions.
-        If ThisDoc.Comp.Misc.BodyStyle = BodyAxStyle.RADIAL Then
+        If ThisDoc.Comp.Misc.BodyStyle = BodyStyle.Round Then
             LandPatrn.plbComp &= Delim & mm2u(ThisDoc.Comp.Dimens.D1.min).ToString
             LandPatrn.plbComp &= Delim & mm2u(ThisDoc.Comp.Dimens.D1.max).ToString
         Else
@@ -129,8 +129,8 @@ Partial Module Compact
         ' The lead shape is written as a fixed code, not as the enum's name. Any shape other than
         ' CONV or JBEND becomes "2", which matches the Case Else branch below.
         Select Case ThisDoc.Comp.Misc.LeadShp
-            Case GullWing.CONV : LandPatrn.plbComp &= Delim & "0"
-            Case GullWing.JBEND : LandPatrn.plbComp &= Delim & "1"
+            Case LeadShp.Round : LandPatrn.plbComp &= Delim & "0"
+            Case LeadShp.Square : LandPatrn.plbComp &= Delim & "1"
             Case Else : LandPatrn.plbComp &= Delim & "2"
         End Select
         LandPatrn.plbComp &= Delim & ThisDoc.Comp.Pins.Pin1Loc.ToString
@@ -145,12 +145,12 @@ Partial Module Compact
         ' fields so that the area, body and height fields after them stay at the same positions
         ' for every lead shape.
         Select Case ThisDoc.Comp.Misc.LeadShp
-            Case GullWing.CONV
+            Case LeadShp.Round
                 LandPatrn.plbComp &= Delim & "0"
                 LandPatrn.plbComp &= Delim & "0"
                 LandPatrn.plbComp &= Delim & mm2u(ThisDoc.Comp.Dimens.d2.min).ToString
                 LandPatrn.plbComp &= Delim & mm2u(ThisDoc.Comp.Dimens.d2.max).ToString
-            Case GullWing.JBEND
+            Case LeadShp.Square
                 LandPatrn.plbComp &= Delim & "0"
                 LandPatrn.plbComp &= Delim & "0"
                 LandPatrn.plbComp &= Delim & mm2u(ThisDoc.Comp.Dimens.W1.min).ToString
@@ -199,7 +199,7 @@ Partial Module Compact
         LandPatrn.plbComp &= Delim & ThisDoc.Comp.Misc.BodyStyle.ToString
         ' For RECT the hardware size is passed through mm2u as a dimension. For other body styles
         ' it is written unconverted.
-        If ThisDoc.Comp.Misc.BodyStyle = BodyMtgStyle.RECT Then
+        If ThisDoc.Comp.Misc.BodyStyle = BodyStyle.UsrDef Then
             Dim holesize As Double = ThisDoc.Comp.Misc.HdwrSize
             LandPatrn.plbComp &= Delim & mm2u(holesize)
         Else

@@ -19,7 +19,7 @@ Partial Module Compact
         LandPatrn.plbComp &= Delim & mm2u(ThisDoc.Comp.Dimens.L1.max).ToString
         ' Both branches fill the same two positions: D1 for flat bodies, A otherwise. A reader
         ' must check the BodyStyle field written above to know which value it holds.
-        If ThisDoc.Comp.Misc.BodyStyle = eBodyStyle.Flat Then
+        If ThisDoc.Comp.Misc.BodyStyle = BodyStyle.Round Then
             LandPatrn.plbComp &= Delim & mm2u(ThisDoc.Comp.Dimens.D1.min).ToString
             LandPatrn.plbComp &= Delim & mm2u(ThisDoc.Comp.Dimens.D1.max).ToString
         Else
@@ -70,7 +70,7 @@ Partial Module Compact
         LandPatrn.plbComp &= Delim & ThisDoc.Comp.Misc.BodyStyle.ToString
         LandPatrn.plbComp &= Delim & ThisDoc.Comp.Misc.LeadShp.ToString
         Select Case ThisDoc.Comp.Misc.BodyStyle
-            Case eBodyStyle.Cyl
+            Case BodyStyle.Rect
                 LandPatrn.plbComp &= Delim & mm2u(ThisDoc.Comp.Dimens.A.min).ToString
                 LandPatrn.plbComp &= Delim & mm2u(ThisDoc.Comp.Dimens.A.max).ToString
                 LandPatrn.plbComp &= Delim & mm2u(ThisDoc.Comp.Dimens.B.min).ToString
@@ -83,7 +83,7 @@ Partial Module Compact
             ' whatever the body style.
             Case Else
                 Select Case ThisDoc.Comp.Misc.BodyStyle
-                    Case eBodyStyle.Flat
+                    Case BodyStyle.Round
                         LandPatrn.plbComp &= Delim & mm2u(ThisDoc.Comp.Dimens.D1.min).ToString
                         LandPatrn.plbComp &= Delim & mm2u(ThisDoc.Comp.Dimens.D1.max).ToString
                     Case Else

@@ -35,13 +35,13 @@ Partial Module Dat
                     Case XmlNodeType.Element
                         Select Case XmlReader.Name
                             Case DatId.TermGW62
-                                I = eCalcTermNum.GW62
+                                I = 0
                             Case DatId.TermGW63
-                                I = eCalcTermNum.GW63
+                                I = 1
                             Case DatId.TermOFRL62
-                                I = eCalcTermNum.OFRL62
+                                I = 2
                             Case DatId.TermOFRL63
-                                I = eCalcTermNum.OFRL63
+                                I = 3
                         End Select
                         ' Each MoveToNextAttribute call advances one attribute from the element,
                         ' so the loop count must equal AttributeCount. An element with no
@@ -178,21 +178,21 @@ Partial Module Dat
                                 Case DatId.LocFabLvl
                                     UsrPref.Calc.Axial.proc(I).iFabLvl = CInt(XmlReader.Value)
                                 Case DatId.AnnRng
-                                    ' Fabrication values always go to the Medium level, whatever
+                                    ' Fabrication values always go to the User level, whatever
                                     ' level LocFabLvl stores above.
-                                    UsrPref.Calc.Axial.proc(I).FabLvls(eFabricationLevel.Medium).AnnRng = CDbl(XmlReader.Value)
+                                    UsrPref.Calc.Axial.proc(I).FabLvls(PthFabLevel.User).AnnRng = CDbl(XmlReader.Value)
                                 Case DatId.HoleOvrLd
-                                    UsrPref.Calc.Axial.proc(I).FabLvls(eFabricationLevel.Medium).HoleOvrLead = CDbl(XmlReader.Value)
+                                    UsrPref.Calc.Axial.proc(I).FabLvls(PthFabLevel.User).HoleOvrLead = CDbl(XmlReader.Value)
                                 Case DatId.FabAllow
-                                    UsrPref.Calc.Axial.proc(I).FabLvls(eFabricationLevel.Medium).FabAllow = CDbl(XmlReader.Value)
+                                    UsrPref.Calc.Axial.proc(I).FabLvls(PthFabLevel.User).FabAllow = CDbl(XmlReader.Value)
                                 Case DatId.ThIDOvrHole
-                                    UsrPref.Calc.Axial.proc(I).FabLvls(eFabricationLevel.Medium).ThrmlIDOvrHole = CDbl(XmlReader.Value)
+                                    UsrPref.Calc.Axial.proc(I).FabLvls(PthFabLevel.User).ThrmlIDOvrHole = CDbl(XmlReader.Value)
                                 Case DatId.ThODOvrID
-                                    UsrPref.Calc.Axial.proc(I).FabLvls(eFabricationLevel.Medium).ThrmlODOvrID = CDbl(XmlReader.Value)
+                                    UsrPref.Calc.Axial.proc(I).FabLvls(PthFabLevel.User).ThrmlODOvrID = CDbl(XmlReader.Value)
                                 Case DatId.ThSpokePct
-                                    UsrPref.Calc.Axial.proc(I).FabLvls(eFabricationLevel.Medium).ThrmlSpokePct = CInt(XmlReader.Value)
+                                    UsrPref.Calc.Axial.proc(I).FabLvls(PthFabLevel.User).ThrmlSpokePct = CInt(XmlReader.Value)
                                 Case DatId.CYX
-                                    UsrPref.Calc.Axial.proc(I).FabLvls(eFabricationLevel.Medium).CYX = CDbl(XmlReader.Value)
+                                    UsrPref.Calc.Axial.proc(I).FabLvls(PthFabLevel.User).CYX = CDbl(XmlReader.Value)
                             End Select
                         Next
                     Case XmlNodeType.EndElement
@@ -213,7 +213,7 @@ Partial Module Dat
 #Region "DIP Parameters"
     ''' <summary>
     ''' Same contract as ReadSOT for the DIP section. All children write proc(0) and fabrication
-    ''' values go to the Medium level.
+    ''' values go to the User level.
     ''' </summary>
     Public Function ReadDip() As Boolean
         Dim Atr, I As Integer
@@ -261,19 +261,19 @@ Partial Module Dat
                                 Case DatId.LocFabLvl
                                     UsrPref.Calc.DIP.proc(I).iFabLvl = CInt(XmlReader.Value)
                                 Case DatId.AnnRng
-                                    UsrPref.Calc.DIP.proc(I).FabLvls(eFabricationLevel.Medium).AnnRng = CDbl(XmlReader.Value)
+                                    UsrPref.Calc.DIP.proc(I).FabLvls(PthFabLevel.User).AnnRng = CDbl(XmlReader.Value)
                                 Case DatId.HoleOvrLd
-                                    UsrPref.Calc.DIP.proc(I).FabLvls(eFabricationLevel.Medium).HoleOvrLead = CDbl(XmlReader.Value)
+                                    UsrPref.Calc.DIP.proc(I).FabLvls(PthFabLevel.User).HoleOvrLead = CDbl(XmlReader.Value)
                                 Case DatId.FabAllow
-                                    UsrPref.Calc.DIP.proc(I).FabLvls(eFabricationLevel.Medium).FabAllow = CDbl(XmlReader.Value)
+                                    UsrPref.Calc.DIP.proc(I).FabLvls(PthFabLevel.User).FabAllow = CDbl(XmlReader.Value)
                                 Case DatId.ThIDOvrHole
-                                    UsrPref.Calc.DIP.proc(I).FabLvls(eFabricationLevel.Medium).ThrmlIDOvrHole = CDbl(XmlReader.Value)
+                                    UsrPref.Calc.DIP.proc(I).FabLvls(PthFabLevel.User).ThrmlIDOvrHole = CDbl(XmlReader.Value)
                                 Case DatId.ThODOvrID
-                                    UsrPref.Calc.DIP.proc(I).FabLvls(eFabricationLevel.Medium).ThrmlODOvrID = CDbl(XmlReader.Value)
+                                    UsrPref.Calc.DIP.proc(I).FabLvls(PthFabLevel.User).ThrmlODOvrID = CDbl(XmlReader.Value)
                                 Case DatId.ThSpokePct
-                                    UsrPref.Calc.DIP.proc(I).FabLvls(eFabricationLevel.Medium).ThrmlSpokePct = CInt(XmlReader.Value)
+                                    UsrPref.Calc.DIP.proc(I).FabLvls(PthFabLevel.User).ThrmlSpokePct = CInt(XmlReader.Value)
                                 Case DatId.CYX
-                                    UsrPref.Calc.DIP.proc(I).FabLvls(eFabricationLevel.Medium).CYX = CDbl(XmlReader.Value)
+                                    UsrPref.Calc.DIP.proc(I).FabLvls(PthFabLevel.User).CYX = CDbl(XmlReader.Value)
                             End Select
                         Next
                     Case XmlNodeType.EndElement
@@ -341,19 +341,19 @@ Partial Module Dat
                                 Case DatId.LocFabLvl
                                     UsrPref.Calc.DIPS.proc(I).iFabLvl = CInt(XmlReader.Value)
                                 Case DatId.AnnRng
-                                    UsrPref.Calc.DIPS.proc(I).FabLvls(eFabricationLevel.Medium).AnnRng = CDbl(XmlReader.Value)
+                                    UsrPref.Calc.DIPS.proc(I).FabLvls(PthFabLevel.User).AnnRng = CDbl(XmlReader.Value)
                                 Case DatId.HoleOvrLd
-                                    UsrPref.Calc.DIPS.proc(I).FabLvls(eFabricationLevel.Medium).HoleOvrLead = CDbl(XmlReader.Value)
+                                    UsrPref.Calc.DIPS.proc(I).FabLvls(PthFabLevel.User).HoleOvrLead = CDbl(XmlReader.Value)
                                 Case DatId.FabAllow
-                                    UsrPref.Calc.DIPS.proc(I).FabLvls(eFabricationLevel.Medium).FabAllow = CDbl(XmlReader.Value)
+                                    UsrPref.Calc.DIPS.proc(I).FabLvls(PthFabLevel.User).FabAllow = CDbl(XmlReader.Value)
                                 Case DatId.ThIDOvrHole
-                                    UsrPref.Calc.DIPS.proc(I).FabLvls(eFabricationLevel.Medium).ThrmlIDOvrHole = CDbl(XmlReader.Value)
+                                    UsrPref.Calc.DIPS.proc(I).FabLvls(PthFabLevel.User).ThrmlIDOvrHole = CDbl(XmlReader.Value)
                                 Case DatId.ThODOvrID
-                                    UsrPref.Calc.DIPS.proc(I).FabLvls(eFabricationLevel.Medium).ThrmlODOvrID = CDbl(XmlReader.Value)
+                                    UsrPref.Calc.DIPS.proc(I).FabLvls(PthFabLevel.User).ThrmlODOvrID = CDbl(XmlReader.Value)
                                 Case DatId.ThSpokePct
-                                    UsrPref.Calc.DIPS.proc(I).FabLvls(eFabricationLevel.Medium).ThrmlSpokePct = CInt(XmlReader.Value)
+                                    UsrPref.Calc.DIPS.proc(I).FabLvls(PthFabLevel.User).ThrmlSpokePct = CInt(XmlReader.Value)
                                 Case DatId.CYX
-                                    UsrPref.Calc.DIPS.proc(I).FabLvls(eFabricationLevel.Medium).CYX = CDbl(XmlReader.Value)
+                                    UsrPref.Calc.DIPS.proc(I).FabLvls(PthFabLevel.User).CYX = CDbl(XmlReader.Value)
                             End Select
                         Next
                     Case XmlNodeType.EndElement

@@ -61,15 +61,15 @@ Partial Module Dat
 
                                     'Process tag
                                 Case DatId.LocFabLvl : .proc(Lvl).iFabLvl = CInt(XmlReader.Value)
-                                ' Fabrication values always land in the v30 entry, whatever level
+                                ' Fabrication values always land in the User entry, whatever level
                                 ' iFabLvl was just given.
-                                Case DatId.AnnRng : .proc(Lvl).FabLvls(eFabLvl.v30).AnnRng = CDbl(XmlReader.Value)
-                                Case DatId.HoleOvrLd : .proc(Lvl).FabLvls(eFabLvl.v30).HoleOvrLead = CDbl(XmlReader.Value)
-                                Case DatId.FabAllow : .proc(Lvl).FabLvls(eFabLvl.v30).FabAllow = CDbl(XmlReader.Value)
-                                Case DatId.ThIDOvrHole : .proc(Lvl).FabLvls(eFabLvl.v30).ThrmlIDOvrHole = CDbl(XmlReader.Value)
-                                Case DatId.ThODOvrID : .proc(Lvl).FabLvls(eFabLvl.v30).ThrmlODOvrID = CDbl(XmlReader.Value)
-                                Case DatId.ThSpokePct : .proc(Lvl).FabLvls(eFabLvl.v30).ThrmlSpokePct = CInt(XmlReader.Value)
-                                Case DatId.CYX : .proc(Lvl).FabLvls(eFabLvl.v30).CYX = CDbl(XmlReader.Value)
+                                Case DatId.AnnRng : .proc(Lvl).FabLvls(PthFabLevel.User).AnnRng = CDbl(XmlReader.Value)
+                                Case DatId.HoleOvrLd : .proc(Lvl).FabLvls(PthFabLevel.User).HoleOvrLead = CDbl(XmlReader.Value)
+                                Case DatId.FabAllow : .proc(Lvl).FabLvls(PthFabLevel.User).FabAllow = CDbl(XmlReader.Value)
+                                Case DatId.ThIDOvrHole : .proc(Lvl).FabLvls(PthFabLevel.User).ThrmlIDOvrHole = CDbl(XmlReader.Value)
+                                Case DatId.ThODOvrID : .proc(Lvl).FabLvls(PthFabLevel.User).ThrmlODOvrID = CDbl(XmlReader.Value)
+                                Case DatId.ThSpokePct : .proc(Lvl).FabLvls(PthFabLevel.User).ThrmlSpokePct = CInt(XmlReader.Value)
+                                Case DatId.CYX : .proc(Lvl).FabLvls(PthFabLevel.User).CYX = CDbl(XmlReader.Value)
                             End Select
                         Next
                     ElseIf nType = Xml.XmlNodeType.EndElement AndAlso XmlReader.Name = DatId.RDL Then
@@ -118,7 +118,7 @@ Partial Module Dat
                     nType = XmlReader.NodeType
                     If nType = Xml.XmlNodeType.Element Then
                         ' All values go into proc(0), and the fabrication values into
-                        ' FabLvls(eFabLvl.v30).
+                        ' FabLvls(PthFabLevel.User).
                         Lvl = 0
                         For AttCount = 0 To XmlReader.AttributeCount - 1
                             XmlReader.MoveToNextAttribute()
@@ -136,13 +136,13 @@ Partial Module Dat
 
                                     'Process tag
                                 Case DatId.LocFabLvl : .proc(Lvl).iFabLvl = CInt(XmlReader.Value)
-                                Case DatId.AnnRng : .proc(Lvl).FabLvls(eFabLvl.v30).AnnRng = CDbl(XmlReader.Value)
-                                Case DatId.HoleOvrLd : .proc(Lvl).FabLvls(eFabLvl.v30).HoleOvrLead = CDbl(XmlReader.Value)
-                                Case DatId.FabAllow : .proc(Lvl).FabLvls(eFabLvl.v30).FabAllow = CDbl(XmlReader.Value)
-                                Case DatId.ThIDOvrHole : .proc(Lvl).FabLvls(eFabLvl.v30).ThrmlIDOvrHole = CDbl(XmlReader.Value)
-                                Case DatId.ThODOvrID : .proc(Lvl).FabLvls(eFabLvl.v30).ThrmlODOvrID = CDbl(XmlReader.Value)
-                                Case DatId.ThSpokePct : .proc(Lvl).FabLvls(eFabLvl.v30).ThrmlSpokePct = CInt(XmlReader.Value)
-                                Case DatId.CYX : .proc(Lvl).FabLvls(eFabLvl.v30).CYX = CDbl(XmlReader.Value)
+                                Case DatId.AnnRng : .proc(Lvl).FabLvls(PthFabLevel.User).AnnRng = CDbl(XmlReader.Value)
+                                Case DatId.HoleOvrLd : .proc(Lvl).FabLvls(PthFabLevel.User).HoleOvrLead = CDbl(XmlReader.Value)
+                                Case DatId.FabAllow : .proc(Lvl).FabLvls(PthFabLevel.User).FabAllow = CDbl(XmlReader.Value)
+                                Case DatId.ThIDOvrHole : .proc(Lvl).FabLvls(PthFabLevel.User).ThrmlIDOvrHole = CDbl(XmlReader.Value)
+                                Case DatId.ThODOvrID : .proc(Lvl).FabLvls(PthFabLevel.User).ThrmlODOvrID = CDbl(XmlReader.Value)
+                                Case DatId.ThSpokePct : .proc(Lvl).FabLvls(PthFabLevel.User).ThrmlSpokePct = CInt(XmlReader.Value)
+                                Case DatId.CYX : .proc(Lvl).FabLvls(PthFabLevel.User).CYX = CDbl(XmlReader.Value)
 
                             End Select
                         Next
@@ -187,7 +187,7 @@ Partial Module Dat
                     nType = XmlReader.NodeType
                     If nType = Xml.XmlNodeType.Element Then
                         ' All values go into proc(0), and the fabrication values into
-                        ' FabLvls(eFabLvl.v30).
+                        ' FabLvls(PthFabLevel.User).
                         Lvl = 0
                         For AttCount = 0 To XmlReader.AttributeCount - 1
                             XmlReader.MoveToNextAttribute()
@@ -205,13 +205,13 @@ Partial Module Dat
 
                                     'Process tag
                                 Case DatId.LocFabLvl : .proc(Lvl).iFabLvl = CInt(XmlReader.Value)
-                                Case DatId.AnnRng : .proc(Lvl).FabLvls(eFabLvl.v30).AnnRng = CDbl(XmlReader.Value)
-                                Case DatId.HoleOvrLd : .proc(Lvl).FabLvls(eFabLvl.v30).HoleOvrLead = CDbl(XmlReader.Value)
-                                Case DatId.FabAllow : .proc(Lvl).FabLvls(eFabLvl.v30).FabAllow = CDbl(XmlReader.Value)
-                                Case DatId.ThIDOvrHole : .proc(Lvl).FabLvls(eFabLvl.v30).ThrmlIDOvrHole = CDbl(XmlReader.Value)
-                                Case DatId.ThODOvrID : .proc(Lvl).FabLvls(eFabLvl.v30).ThrmlODOvrID = CDbl(XmlReader.Value)
-                                Case DatId.ThSpokePct : .proc(Lvl).FabLvls(eFabLvl.v30).ThrmlSpokePct = CInt(XmlReader.Value)
-                                Case DatId.CYX : .proc(Lvl).FabLvls(eFabLvl.v30).CYX = CDbl(XmlReader.Value)
+                                Case DatId.AnnRng : .proc(Lvl).FabLvls(PthFabLevel.User).AnnRng = CDbl(XmlReader.Value)
+                                Case DatId.HoleOvrLd : .proc(Lvl).FabLvls(PthFabLevel.User).HoleOvrLead = CDbl(XmlReader.Value)
+                                Case DatId.FabAllow : .proc(Lvl).FabLvls(PthFabLevel.User).FabAllow = CDbl(XmlReader.Value)
+                                Case DatId.ThIDOvrHole : .proc(Lvl).FabLvls(PthFabLevel.User).ThrmlIDOvrHole = CDbl(XmlReader.Value)
+                                Case DatId.ThODOvrID : .proc(Lvl).FabLvls(PthFabLevel.User).ThrmlODOvrID = CDbl(XmlReader.Value)
+                                Case DatId.ThSpokePct : .proc(Lvl).FabLvls(PthFabLevel.User).ThrmlSpokePct = CInt(XmlReader.Value)
+                                Case DatId.CYX : .proc(Lvl).FabLvls(PthFabLevel.User).CYX = CDbl(XmlReader.Value)
 
                             End Select
                         Next
@@ -257,7 +257,7 @@ Partial Module Dat
                     nType = XmlReader.NodeType
                     If nType = Xml.XmlNodeType.Element Then
                         ' All values go into proc(0), and the fabrication values into
-                        ' FabLvls(eFabLvl.v30).
+                        ' FabLvls(PthFabLevel.User).
                         Lvl = 0
                         For AttCount = 0 To XmlReader.AttributeCount - 1
                             XmlReader.MoveToNextAttribute()
@@ -278,13 +278,13 @@ Partial Module Dat
 
                                     'Process tag
                                 Case DatId.LocFabLvl : .proc(Lvl).iFabLvl = CInt(XmlReader.Value)
-                                Case DatId.AnnRng : .proc(Lvl).FabLvls(eFabLvl.v30).AnnRng = CDbl(XmlReader.Value)
-                                Case DatId.HoleOvrLd : .proc(Lvl).FabLvls(eFabLvl.v30).HoleOvrLead = CDbl(XmlReader.Value)
-                                Case DatId.FabAllow : .proc(Lvl).FabLvls(eFabLvl.v30).FabAllow = CDbl(XmlReader.Value)
-                                Case DatId.ThIDOvrHole : .proc(Lvl).FabLvls(eFabLvl.v30).ThrmlIDOvrHole = CDbl(XmlReader.Value)
-                                Case DatId.ThODOvrID : .proc(Lvl).FabLvls(eFabLvl.v30).ThrmlODOvrID = CDbl(XmlReader.Value)
-                                Case DatId.ThSpokePct : .proc(Lvl).FabLvls(eFabLvl.v30).ThrmlSpokePct = CInt(XmlReader.Value)
-                                Case DatId.CYX : .proc(Lvl).FabLvls(eFabLvl.v30).CYX = CDbl(XmlReader.Value)
+                                Case DatId.AnnRng : .proc(Lvl).FabLvls(PthFabLevel.User).AnnRng = CDbl(XmlReader.Value)
+                                Case DatId.HoleOvrLd : .proc(Lvl).FabLvls(PthFabLevel.User).HoleOvrLead = CDbl(XmlReader.Value)
+                                Case DatId.FabAllow : .proc(Lvl).FabLvls(PthFabLevel.User).FabAllow = CDbl(XmlReader.Value)
+                                Case DatId.ThIDOvrHole : .proc(Lvl).FabLvls(PthFabLevel.User).ThrmlIDOvrHole = CDbl(XmlReader.Value)
+                                Case DatId.ThODOvrID : .proc(Lvl).FabLvls(PthFabLevel.User).ThrmlODOvrID = CDbl(XmlReader.Value)
+                                Case DatId.ThSpokePct : .proc(Lvl).FabLvls(PthFabLevel.User).ThrmlSpokePct = CInt(XmlReader.Value)
+                                Case DatId.CYX : .proc(Lvl).FabLvls(PthFabLevel.User).CYX = CDbl(XmlReader.Value)
 
                             End Select
                         Next

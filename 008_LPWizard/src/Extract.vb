@@ -1,4 +1,7 @@
 Partial Module Extract
+  ' ErrCode 0 is success; extractors set negative codes. The GA data string holds the fiducial flag as 1 or 0.
+  Public Enum CompErrs : NoError = 0 : End Enum
+  Public Enum Solder_Fillet_Type : TypeB = 1 : End Enum
   '***** Extract Dimensional information from the component data string
   Public Sub ExtractComp()
     Dim sList() As String
@@ -73,21 +76,21 @@ Partial Module Extract
           CompType.CHPArray, CompType.DFN, CompType.DIOSV, CompType.OSC, CompType.CAE, _
           CompType.CHP, CompType.MLD, CompType.MLF, CompType.QFN, CompType.CQFP, CompType.LCC, _
           CompType.PLC, CompType.QFP, CompType.CFP, CompType.LGA, CompType.TOtl, CompType.XTL
-            .Technology = Technologies.SMT
+            .Technology = Technology.SMD_PART
           Case CompType.DIP, CompType.DIPS, CompType.Radial, CompType.TH_OSC, CompType.TH_TO220, CompType.Axial, _
           CompType.PGA, CompType.SIP, CompType.TH_TOCyl, CompType.Wire, CompType.MTG, CompType.TestPt
-            .Technology = Technologies.THR
+            .Technology = Technology.PTH_PART
           Case CompType.DSUB, CompType.DIN, CompType.HDR, CompType.RJ, CompType.SHDR, CompType.USB, CompType.SMA, _
           CompType.GEN
-            .Technology = Technologies.CON
+            .Technology = Technology.PTH_CONN
           Case CompType.SMTConnector
-            .Technology = Technologies.SMTC
+            .Technology = Technology.SMD_CONN
           ' Every type handled in the first Select must also appear here. Otherwise this throws
           ' after extraction and ErrCode is not set to NoError.
           Case Else : Throw New ArgumentOutOfRangeException
         End Select
         ' Reached only when both Selects have matched the type.
-        .Comp.ErrCode = CompErrs.NoError
+        .Comp.ErrCode = CalcError.None
       End With
     Catch ex As Exception : ReportExceptionCatched(ex) : End Try
   End Sub
@@ -196,7 +199,7 @@ Partial Module Extract
     Dim i, compI As Integer, compD As Double, compS As String
     Try : With ThisDoc
         ' ShowType is set before parsing, ahead of the CreateShowArray call at field 2.
-        .Comp.Pins.ShowType = ShowTypes.Numbers
+        .Comp.Pins.ShowType = ShowType.Delete
         For i = 0 To upperLimit
           DoConvertions(LineItem(i), compS, compI, compD)
           Select Case i
@@ -248,7 +251,7 @@ Partial Module Extract
     VerifyCompDataQuantity(upperLimit, 16)
     Dim i, compI As Integer, compD As Double, compS As String
     Try : With ThisDoc
-        .Comp.Pins.ShowType = ShowTypes.Numbers
+        .Comp.Pins.ShowType = ShowType.Delete
         For i = 0 To upperLimit
           DoConvertions(LineItem(i), compS, compI, compD)
           Select Case i

@@ -46,6 +46,7 @@ Module Globals
     ''' </summary>
     Public Convmm2Mil As Double = 39.37007874015748
     Public Const Zero As Double = 0
+    Public Const TWO As Double = 2
 #End Region
 
 #Region " SiliconExpert "
@@ -174,6 +175,14 @@ Module Globals
     <Serializable()> Public Enum LeadShp : Round : Square : Oblong : Rect : DRect : End Enum
     <Serializable()> Public Enum HoleShape : Round : Slot : End Enum
     <Serializable()> Public Enum iUnit : Milimeters : Micrometers : Inches : Mils : End Enum
+    ''' <summary>
+    ''' Draft.SilkMap and Draft.AssyMap: index of the Max./Nom./Min. choice in CboBxSilkMap and CboBxAsyMap.
+    ''' </summary>
+    <Serializable()> Public Enum AsyMapTo : Max = 0 : Min = 2 : End Enum
+    ''' <summary>
+    ''' Comp.ErrCode: 0 means the calculation finished; any other value is a failure (callers test ErrCode = 0).
+    ''' </summary>
+    <Serializable()> Public Enum CalcError : None = 0 : NoData : ArrayDimension : End Enum
     ''' <summary>
     ''' Field positions in a component data line, as read by Extract (position 0 holds the type).
     ''' PLC, QFNV10 and PLCV10 are the legacy layouts, QFN the V10.5 one.

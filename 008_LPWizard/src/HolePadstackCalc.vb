@@ -1199,6 +1199,32 @@ Public Class HolePadstackCalc
     End Sub
 
 
+    ''' <summary>
+    ''' Square counterpart of DrawRndThermal: the ring is stroked along the ThermalW by ThermalH
+    ''' midline rectangle, ID to OD, and each side is broken in its middle where a spoke crosses.
+    ''' </summary>
+    Public Sub DrawSqThermal()
+        Dim X0 As Integer = OriginW - CInt(0.5 * ThermalW)
+        Dim X1 As Integer = OriginW + CInt(0.5 * ThermalW)
+        Dim Y0 As Integer = OriginH - CInt(0.5 * ThermalH)
+        Dim Y1 As Integer = OriginH + CInt(0.5 * ThermalH)
+        Dim Gap As Integer = CInt(0.5 * SpokeW)
+
+        Pn = New Pen(Color.DarkGray)
+        Pn.Width = CInt(0.5 * (AntiPadW - ThermalIDW)) 'thermalOD -thermalid
+        ' Top and bottom run past the corners by half the stroke, so the corners are filled.
+        Dim Ext As Integer = CInt(0.5 * Pn.Width)
+
+        Gr.DrawLine(Pn, X0 - Ext, Y0, OriginW - Gap, Y0)   'top
+        Gr.DrawLine(Pn, OriginW + Gap, Y0, X1 + Ext, Y0)
+        Gr.DrawLine(Pn, X0 - Ext, Y1, OriginW - Gap, Y1)   'bottom
+        Gr.DrawLine(Pn, OriginW + Gap, Y1, X1 + Ext, Y1)
+        Gr.DrawLine(Pn, X0, Y0, X0, OriginH - Gap)         'left
+        Gr.DrawLine(Pn, X0, OriginH + Gap, X0, Y1)
+        Gr.DrawLine(Pn, X1, Y0, X1, OriginH - Gap)         'right
+        Gr.DrawLine(Pn, X1, OriginH + Gap, X1, Y1)
+    End Sub
+
     Public Sub DrawRndAntipad()
         B = New SolidBrush(Color.DarkGray)
         Dim X As Single = OriginW - CInt(0.5 * AntiPadW)

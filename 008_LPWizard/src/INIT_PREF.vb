@@ -51,7 +51,7 @@ Partial Module Init
         versionnum = 0
         ' The enum value and the display Name must describe the same release, since they share
         ' this index.
-        DfltPref.Wzrd.CadTool.Allegro.AllegroVersions(versionnum) = AllegroVersion.ver_15_0
+        DfltPref.Wzrd.CadTool.Allegro.AllegroVersions(versionnum) = AllegroVersion.Allegro15_0
         DfltPref.Wzrd.CadTool.Allegro.Versions(versionnum).Name = "15.0"
         ' Every Allegro release listed enables all four units and both extra pad shapes, so none
         ' of them is filtered out by unit or shape.
@@ -63,7 +63,7 @@ Partial Module Init
         DfltPref.Wzrd.CadTool.Allegro.Versions(versionnum).CanDoShape.DRect = True
 
         versionnum = versionnum + 1
-        DfltPref.Wzrd.CadTool.Allegro.AllegroVersions(versionnum) = AllegroVersion.ver_15_1
+        DfltPref.Wzrd.CadTool.Allegro.AllegroVersions(versionnum) = AllegroVersion.Allegro15_1
         DfltPref.Wzrd.CadTool.Allegro.Versions(versionnum).Name = "15.1"
         DfltPref.Wzrd.CadTool.Allegro.Versions(versionnum).CanDoUnits.mm = True
         DfltPref.Wzrd.CadTool.Allegro.Versions(versionnum).CanDoUnits.mil = True
@@ -73,7 +73,7 @@ Partial Module Init
         DfltPref.Wzrd.CadTool.Allegro.Versions(versionnum).CanDoShape.DRect = True
 
         versionnum = versionnum + 1
-        DfltPref.Wzrd.CadTool.Allegro.AllegroVersions(versionnum) = AllegroVersion.ver_15_2
+        DfltPref.Wzrd.CadTool.Allegro.AllegroVersions(versionnum) = AllegroVersion.Allegro15_2
         DfltPref.Wzrd.CadTool.Allegro.Versions(versionnum).Name = "15.2"
         DfltPref.Wzrd.CadTool.Allegro.Versions(versionnum).CanDoUnits.mm = True
         DfltPref.Wzrd.CadTool.Allegro.Versions(versionnum).CanDoUnits.mil = True
@@ -83,7 +83,7 @@ Partial Module Init
         DfltPref.Wzrd.CadTool.Allegro.Versions(versionnum).CanDoShape.DRect = True
 
         versionnum = versionnum + 1
-        DfltPref.Wzrd.CadTool.Allegro.AllegroVersions(versionnum) = AllegroVersion.ver_15_5
+        DfltPref.Wzrd.CadTool.Allegro.AllegroVersions(versionnum) = AllegroVersion.Allegro15_5
         DfltPref.Wzrd.CadTool.Allegro.Versions(versionnum).Name = "15.5"
         DfltPref.Wzrd.CadTool.Allegro.Versions(versionnum).CanDoUnits.mm = True
         DfltPref.Wzrd.CadTool.Allegro.Versions(versionnum).CanDoUnits.mil = True
@@ -93,7 +93,7 @@ Partial Module Init
         DfltPref.Wzrd.CadTool.Allegro.Versions(versionnum).CanDoShape.DRect = True
 
         versionnum = versionnum + 1
-        DfltPref.Wzrd.CadTool.Allegro.AllegroVersions(versionnum) = AllegroVersion.ver_15_51
+        DfltPref.Wzrd.CadTool.Allegro.AllegroVersions(versionnum) = AllegroVersion.Allegro15_51
         DfltPref.Wzrd.CadTool.Allegro.Versions(versionnum).Name = "15.51"
         DfltPref.Wzrd.CadTool.Allegro.Versions(versionnum).CanDoUnits.mm = True
         DfltPref.Wzrd.CadTool.Allegro.Versions(versionnum).CanDoUnits.mil = True
@@ -103,7 +103,7 @@ Partial Module Init
         DfltPref.Wzrd.CadTool.Allegro.Versions(versionnum).CanDoShape.DRect = True
 
         versionnum = versionnum + 1
-        DfltPref.Wzrd.CadTool.Allegro.AllegroVersions(versionnum) = AllegroVersion.ver_15_7
+        DfltPref.Wzrd.CadTool.Allegro.AllegroVersions(versionnum) = AllegroVersion.Allegro15_7
         DfltPref.Wzrd.CadTool.Allegro.Versions(versionnum).Name = "15.7"
         DfltPref.Wzrd.CadTool.Allegro.Versions(versionnum).CanDoUnits.mm = True
         DfltPref.Wzrd.CadTool.Allegro.Versions(versionnum).CanDoUnits.mil = True
@@ -113,7 +113,7 @@ Partial Module Init
         DfltPref.Wzrd.CadTool.Allegro.Versions(versionnum).CanDoShape.DRect = True
 
         versionnum = versionnum + 1
-        DfltPref.Wzrd.CadTool.Allegro.AllegroVersions(versionnum) = AllegroVersion.ver_16_0
+        DfltPref.Wzrd.CadTool.Allegro.AllegroVersions(versionnum) = AllegroVersion.Allegro16_0
         DfltPref.Wzrd.CadTool.Allegro.Versions(versionnum).Name = "16.0"
         DfltPref.Wzrd.CadTool.Allegro.Versions(versionnum).CanDoUnits.mm = True
         DfltPref.Wzrd.CadTool.Allegro.Versions(versionnum).CanDoUnits.mil = True
@@ -123,7 +123,7 @@ Partial Module Init
         DfltPref.Wzrd.CadTool.Allegro.Versions(versionnum).CanDoShape.DRect = True
 
         versionnum = versionnum + 1
-        DfltPref.Wzrd.CadTool.Allegro.AllegroVersions(versionnum) = AllegroVersion.ver_16_01
+        DfltPref.Wzrd.CadTool.Allegro.AllegroVersions(versionnum) = AllegroVersion.Allegro16_01
         DfltPref.Wzrd.CadTool.Allegro.Versions(versionnum).Name = "16.01"
         DfltPref.Wzrd.CadTool.Allegro.Versions(versionnum).CanDoUnits.mm = True
         DfltPref.Wzrd.CadTool.Allegro.Versions(versionnum).CanDoUnits.mil = True
@@ -133,7 +133,7 @@ Partial Module Init
         DfltPref.Wzrd.CadTool.Allegro.Versions(versionnum).CanDoShape.DRect = True
 
         versionnum = versionnum + 1
-        DfltPref.Wzrd.CadTool.Allegro.AllegroVersions(versionnum) = AllegroVersion.ver_16_2
+        DfltPref.Wzrd.CadTool.Allegro.AllegroVersions(versionnum) = AllegroVersion.Allegro16_2
         DfltPref.Wzrd.CadTool.Allegro.Versions(versionnum).Name = "16.2"
         DfltPref.Wzrd.CadTool.Allegro.Versions(versionnum).CanDoUnits.mm = True
         DfltPref.Wzrd.CadTool.Allegro.Versions(versionnum).CanDoUnits.mil = True
@@ -143,7 +143,7 @@ Partial Module Init
         DfltPref.Wzrd.CadTool.Allegro.Versions(versionnum).CanDoShape.DRect = True
 
         versionnum = versionnum + 1
-        DfltPref.Wzrd.CadTool.Allegro.AllegroVersions(versionnum) = AllegroVersion.ver_16_3
+        DfltPref.Wzrd.CadTool.Allegro.AllegroVersions(versionnum) = AllegroVersion.Allegro16_3
         DfltPref.Wzrd.CadTool.Allegro.Versions(versionnum).Name = "16.3"
         DfltPref.Wzrd.CadTool.Allegro.Versions(versionnum).CanDoUnits.mm = True
         DfltPref.Wzrd.CadTool.Allegro.Versions(versionnum).CanDoUnits.mil = True
@@ -153,7 +153,7 @@ Partial Module Init
         DfltPref.Wzrd.CadTool.Allegro.Versions(versionnum).CanDoShape.DRect = True
 
         versionnum = versionnum + 1
-        DfltPref.Wzrd.CadTool.Allegro.AllegroVersions(versionnum) = AllegroVersion.ver_16_5
+        DfltPref.Wzrd.CadTool.Allegro.AllegroVersions(versionnum) = AllegroVersion.Allegro16_5
         DfltPref.Wzrd.CadTool.Allegro.Versions(versionnum).Name = "16.5"
         DfltPref.Wzrd.CadTool.Allegro.Versions(versionnum).CanDoUnits.mm = True
         DfltPref.Wzrd.CadTool.Allegro.Versions(versionnum).CanDoUnits.mil = True
@@ -277,7 +277,7 @@ Partial Module Init
 
         ' Releases are listed in ascending order, so the final block becomes the default Ver.
         versionnum = 0
-        DfltPref.Wzrd.CadTool.Orcad_PCB.AllegroVersions(versionnum) = AllegroVersion.ver_15_7
+        DfltPref.Wzrd.CadTool.Orcad_PCB.AllegroVersions(versionnum) = AllegroVersion.Allegro15_7
         DfltPref.Wzrd.CadTool.Orcad_PCB.Versions(versionnum).Name = "15.7"
         DfltPref.Wzrd.CadTool.Orcad_PCB.Versions(versionnum).CanDoUnits.mm = True
         DfltPref.Wzrd.CadTool.Orcad_PCB.Versions(versionnum).CanDoUnits.mil = True
@@ -287,7 +287,7 @@ Partial Module Init
         DfltPref.Wzrd.CadTool.Orcad_PCB.Versions(versionnum).CanDoShape.DRect = True
 
         versionnum = versionnum + 1
-        DfltPref.Wzrd.CadTool.Orcad_PCB.AllegroVersions(versionnum) = AllegroVersion.ver_16_01
+        DfltPref.Wzrd.CadTool.Orcad_PCB.AllegroVersions(versionnum) = AllegroVersion.Allegro16_01
         DfltPref.Wzrd.CadTool.Orcad_PCB.Versions(versionnum).Name = "16.01"
         DfltPref.Wzrd.CadTool.Orcad_PCB.Versions(versionnum).CanDoUnits.mm = True
         DfltPref.Wzrd.CadTool.Orcad_PCB.Versions(versionnum).CanDoUnits.mil = True
@@ -297,7 +297,7 @@ Partial Module Init
         DfltPref.Wzrd.CadTool.Orcad_PCB.Versions(versionnum).CanDoShape.DRect = True
 
         versionnum = versionnum + 1
-        DfltPref.Wzrd.CadTool.Orcad_PCB.AllegroVersions(versionnum) = AllegroVersion.ver_16_2
+        DfltPref.Wzrd.CadTool.Orcad_PCB.AllegroVersions(versionnum) = AllegroVersion.Allegro16_2
         DfltPref.Wzrd.CadTool.Orcad_PCB.Versions(versionnum).Name = "16.2"
         DfltPref.Wzrd.CadTool.Orcad_PCB.Versions(versionnum).CanDoUnits.mm = True
         DfltPref.Wzrd.CadTool.Orcad_PCB.Versions(versionnum).CanDoUnits.mil = True
@@ -307,7 +307,7 @@ Partial Module Init
         DfltPref.Wzrd.CadTool.Orcad_PCB.Versions(versionnum).CanDoShape.DRect = True
 
         versionnum = versionnum + 1
-        DfltPref.Wzrd.CadTool.Orcad_PCB.AllegroVersions(versionnum) = AllegroVersion.ver_16_3
+        DfltPref.Wzrd.CadTool.Orcad_PCB.AllegroVersions(versionnum) = AllegroVersion.Allegro16_3
         DfltPref.Wzrd.CadTool.Orcad_PCB.Versions(versionnum).Name = "16.3"
         DfltPref.Wzrd.CadTool.Orcad_PCB.Versions(versionnum).CanDoUnits.mm = True
         DfltPref.Wzrd.CadTool.Orcad_PCB.Versions(versionnum).CanDoUnits.mil = True
@@ -317,7 +317,7 @@ Partial Module Init
         DfltPref.Wzrd.CadTool.Orcad_PCB.Versions(versionnum).CanDoShape.DRect = True
 
         versionnum = versionnum + 1
-        DfltPref.Wzrd.CadTool.Orcad_PCB.AllegroVersions(versionnum) = AllegroVersion.ver_16_5
+        DfltPref.Wzrd.CadTool.Orcad_PCB.AllegroVersions(versionnum) = AllegroVersion.Allegro16_5
         DfltPref.Wzrd.CadTool.Orcad_PCB.Versions(versionnum).Name = "16.5"
         DfltPref.Wzrd.CadTool.Orcad_PCB.Versions(versionnum).CanDoUnits.mm = True
         DfltPref.Wzrd.CadTool.Orcad_PCB.Versions(versionnum).CanDoUnits.mil = True

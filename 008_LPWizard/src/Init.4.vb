@@ -172,13 +172,13 @@ Partial Module Init
             .Setting.XYrnd = 0.05
             .Setting.SolderMaskX = 0.0
             .Setting.SolderMaskY = 0.0
-            .Setting.PasteMaskMethod = CompGeneratorSetting.ePasteMaskMethod.CompLib
+            .Setting.PasteMaskMethod = 0
             .Setting.PasteMaskX = 0.0
             .Setting.PasteMaskY = 0.0
             .Setting.PasteMaskProcentage = 100
-            .Setting.PadShape = CompGeneratorSetting.ePadShape.Automatic
+            .Setting.PadShape = PadShape.NA
             .Setting.CornerRad = 0
-            .Setting.LandsOnAssembly = CompGeneratorSetting.eLandsOnAssembly.Automatic
+            .Setting.LandsOnAssembly = LndOnAsy.NA
             .iEnv = 1
             .Env = CHPADefaults.getDefaultEnvironments(i)
         End With
@@ -194,13 +194,13 @@ Partial Module Init
             .Setting.XYrnd = 0.05
             .Setting.SolderMaskX = 0.0
             .Setting.SolderMaskY = 0.0
-            .Setting.PasteMaskMethod = CompGeneratorSetting.ePasteMaskMethod.CompLib
+            .Setting.PasteMaskMethod = 0
             .Setting.PasteMaskX = 0.0
             .Setting.PasteMaskY = 0.0
             .Setting.PasteMaskProcentage = 100
-            .Setting.PadShape = CompGeneratorSetting.ePadShape.Automatic
+            .Setting.PadShape = PadShape.NA
             .Setting.CornerRad = 0
-            .Setting.LandsOnAssembly = CompGeneratorSetting.eLandsOnAssembly.Automatic
+            .Setting.LandsOnAssembly = LndOnAsy.NA
             .iEnv = 1
             .Env = CHPADefaults.getDefaultEnvironments(i)
         End With
@@ -226,13 +226,13 @@ Partial Module Init
             .Setting.XYrnd = 0.05
             .Setting.SolderMaskX = 0.0
             .Setting.SolderMaskY = 0.0
-            .Setting.PasteMaskMethod = CompGeneratorSetting.ePasteMaskMethod.CompLib
+            .Setting.PasteMaskMethod = 0
             .Setting.PasteMaskX = 0.0
             .Setting.PasteMaskY = 0.0
             .Setting.PasteMaskProcentage = 100
-            .Setting.PadShape = CompGeneratorSetting.ePadShape.Automatic
+            .Setting.PadShape = PadShape.NA
             .Setting.CornerRad = 0
-            .Setting.LandsOnAssembly = CompGeneratorSetting.eLandsOnAssembly.Automatic
+            .Setting.LandsOnAssembly = LndOnAsy.NA
             .iEnv = 1
             .Env = OSCDefaults.getDefaultEnvironments(i)
         End With
@@ -248,13 +248,13 @@ Partial Module Init
             .Setting.XYrnd = 0.05
             .Setting.SolderMaskX = 0.0
             .Setting.SolderMaskY = 0.0
-            .Setting.PasteMaskMethod = CompGeneratorSetting.ePasteMaskMethod.CompLib
+            .Setting.PasteMaskMethod = 0
             .Setting.PasteMaskX = 0.0
             .Setting.PasteMaskY = 0.0
             .Setting.PasteMaskProcentage = 100
-            .Setting.PadShape = CompGeneratorSetting.ePadShape.Automatic
+            .Setting.PadShape = PadShape.NA
             .Setting.CornerRad = 0
-            .Setting.LandsOnAssembly = CompGeneratorSetting.eLandsOnAssembly.Automatic
+            .Setting.LandsOnAssembly = LndOnAsy.NA
             .iEnv = 1
             .Env = OSCDefaults.getDefaultEnvironments(i)
         End With
@@ -270,7 +270,7 @@ Partial Module Init
             .Setting.XYrnd = 0.05
             .Setting.SolderMaskX = 0.0
             .Setting.SolderMaskY = 0.0
-            .Setting.PasteMaskMethod = CompGeneratorSetting.ePasteMaskMethod.CompLib
+            .Setting.PasteMaskMethod = 0
             .Setting.PasteMaskX = 0.0
             .Setting.PasteMaskY = 0.0
             .Setting.PasteMaskProcentage = 100
@@ -278,11 +278,11 @@ Partial Module Init
             ' turn LandsOnAssembly On. The other oscillator entries keep Automatic for pad shape
             ' and lands on assembly, and leave these two fields at the defaults the ReDim gave
             ' them.
-            .Setting.PadShape = CompGeneratorSetting.ePadShape.Square
-            .Setting.Pin1Shape = CompGeneratorSetting.ePadShape.Square
-            .Setting.AutoTrimShape = CompGeneratorSetting.ePadShape.Square
+            .Setting.PadShape = PadShape.Rect
+            .Setting.Pin1Shape = PadShape.Rect
+            .Setting.AutoTrimShape = PadShape.Rect
             .Setting.CornerRad = 0
-            .Setting.LandsOnAssembly = CompGeneratorSetting.eLandsOnAssembly.On
+            .Setting.LandsOnAssembly = LndOnAsy.filled
             .iEnv = 1
             .Env = OSCDefaults.getDefaultEnvironments(i)
         End With
@@ -298,15 +298,15 @@ Partial Module Init
             .Setting.XYrnd = 0.05
             .Setting.SolderMaskX = 0.0
             .Setting.SolderMaskY = 0.0
-            .Setting.PasteMaskMethod = CompGeneratorSetting.ePasteMaskMethod.CompLib
+            .Setting.PasteMaskMethod = 0
             .Setting.PasteMaskX = 0.0
             .Setting.PasteMaskY = 0.0
             .Setting.PasteMaskProcentage = 100
-            .Setting.PadShape = CompGeneratorSetting.ePadShape.Square
-            .Setting.Pin1Shape = CompGeneratorSetting.ePadShape.Square
-            .Setting.AutoTrimShape = CompGeneratorSetting.ePadShape.Square
+            .Setting.PadShape = PadShape.Rect
+            .Setting.Pin1Shape = PadShape.Rect
+            .Setting.AutoTrimShape = PadShape.Rect
             .Setting.CornerRad = 0
-            .Setting.LandsOnAssembly = CompGeneratorSetting.eLandsOnAssembly.On
+            .Setting.LandsOnAssembly = LndOnAsy.filled
             .iEnv = 1
             .Env = OSCDefaults.getDefaultEnvironments(i)
         End With
@@ -322,13 +322,13 @@ Partial Module Init
             .Setting.XYrnd = 0.05
             .Setting.SolderMaskX = 0.0
             .Setting.SolderMaskY = 0.0
-            .Setting.PasteMaskMethod = CompGeneratorSetting.ePasteMaskMethod.CompLib
+            .Setting.PasteMaskMethod = 0
             .Setting.PasteMaskX = 0.0
             .Setting.PasteMaskY = 0.0
             .Setting.PasteMaskProcentage = 100
-            .Setting.PadShape = CompGeneratorSetting.ePadShape.Automatic
+            .Setting.PadShape = PadShape.NA
             .Setting.CornerRad = 0
-            .Setting.LandsOnAssembly = CompGeneratorSetting.eLandsOnAssembly.Automatic
+            .Setting.LandsOnAssembly = LndOnAsy.NA
             .iEnv = 1
             .Env = OSCDefaults.getDefaultEnvironments(0)
         End With
@@ -358,13 +358,13 @@ Partial Module Init
             .Setting.XYrnd = 0.05
             .Setting.SolderMaskX = 0.0
             .Setting.SolderMaskY = 0.0
-            .Setting.PasteMaskMethod = CompGeneratorSetting.ePasteMaskMethod.CompLib
+            .Setting.PasteMaskMethod = 0
             .Setting.PasteMaskX = 0.0
             .Setting.PasteMaskY = 0.0
             .Setting.PasteMaskProcentage = 100
-            .Setting.PadShape = CompGeneratorSetting.ePadShape.Automatic
+            .Setting.PadShape = PadShape.NA
             .Setting.CornerRad = 0
-            .Setting.LandsOnAssembly = CompGeneratorSetting.eLandsOnAssembly.On
+            .Setting.LandsOnAssembly = LndOnAsy.filled
             .iEnv = 1
             .Env = TOtlDefaults.getDefaultEnvironments(i)
         End With
@@ -380,13 +380,13 @@ Partial Module Init
             .Setting.XYrnd = 0.05
             .Setting.SolderMaskX = 0.0
             .Setting.SolderMaskY = 0.0
-            .Setting.PasteMaskMethod = CompGeneratorSetting.ePasteMaskMethod.CompLib
+            .Setting.PasteMaskMethod = 0
             .Setting.PasteMaskX = 0.0
             .Setting.PasteMaskY = 0.0
             .Setting.PasteMaskProcentage = 100
-            .Setting.PadShape = CompGeneratorSetting.ePadShape.Automatic
+            .Setting.PadShape = PadShape.NA
             .Setting.CornerRad = 0
-            .Setting.LandsOnAssembly = CompGeneratorSetting.eLandsOnAssembly.On
+            .Setting.LandsOnAssembly = LndOnAsy.filled
             .iEnv = 1
             .Env = TOtlDefaults.getDefaultEnvironments(i)
         End With

@@ -33,18 +33,18 @@ Partial Module Init
         ' them.
         DfltPref.Calc.QFN.proc(I).Setting.SolderMaskX = 0
         DfltPref.Calc.QFN.proc(I).Setting.SolderMaskY = 0
-        DfltPref.Calc.QFN.proc(I).Setting.PasteMaskMethod = LPCore.SMC.PasteMaskOptions.OnConductor.None
+        DfltPref.Calc.QFN.proc(I).Setting.PasteMaskMethod = 0
         DfltPref.Calc.QFN.proc(I).Setting.PasteMaskX = 0
         DfltPref.Calc.QFN.proc(I).Setting.PasteMaskY = 0
         DfltPref.Calc.QFN.proc(I).Setting.PasteMaskProcentage = 100
-        DfltPref.Calc.QFN.proc(I).Setting.PadShape = PadStyleSMD.ROUND_SQUEARE
-        DfltPref.Calc.QFN.proc(I).Setting.Pin1Shape = PadStyleSMD.ROUND_SQUEARE
+        DfltPref.Calc.QFN.proc(I).Setting.PadShape = PadShape.RndRect
+        DfltPref.Calc.QFN.proc(I).Setting.Pin1Shape = PadShape.RndRect
         DfltPref.Calc.QFN.proc(I).Setting.AutoTrimShape = 2
         DfltPref.Calc.QFN.proc(I).Setting.CornerRad = 0
-        ' QFN variants use APCL.Core, whereas QFP, SO, SOFL and SMTConnector use APCL.All.
-        DfltPref.Calc.QFN.proc(I).Setting.LandsOnAssembly = APCL.Core
-        ' iEnv starts at Dat.Risk.Nominal for every variant set up in this module.
-        DfltPref.Calc.QFN.proc(I).iEnv = Dat.Risk.Nominal
+        ' QFN variants use LndOnAsy.none, whereas QFP, SO, SOFL and SMTConnector use LndOnAsy.filled.
+        DfltPref.Calc.QFN.proc(I).Setting.LandsOnAssembly = LndOnAsy.none
+        ' iEnv starts at SMEnvironment.Nom for every variant set up in this module.
+        DfltPref.Calc.QFN.proc(I).iEnv = SMEnvironment.Nom
         DfltPref.Calc.QFN.proc(I).Env = QFNDefaults.getDefaultEnvironments(I)
 
         I = I + 1
@@ -57,16 +57,16 @@ Partial Module Init
         DfltPref.Calc.QFN.proc(I).Setting.XYrnd = 0.05
         DfltPref.Calc.QFN.proc(I).Setting.SolderMaskX = 0
         DfltPref.Calc.QFN.proc(I).Setting.SolderMaskY = 0
-        DfltPref.Calc.QFN.proc(I).Setting.PasteMaskMethod = LPCore.SMC.PasteMaskOptions.OnConductor.None
+        DfltPref.Calc.QFN.proc(I).Setting.PasteMaskMethod = 0
         DfltPref.Calc.QFN.proc(I).Setting.PasteMaskX = 0
         DfltPref.Calc.QFN.proc(I).Setting.PasteMaskY = 0
         DfltPref.Calc.QFN.proc(I).Setting.PasteMaskProcentage = 100
-        DfltPref.Calc.QFN.proc(I).Setting.PadShape = PadStyleSMD.ROUND_SQUEARE
-        DfltPref.Calc.QFN.proc(I).Setting.Pin1Shape = PadStyleSMD.ROUND_SQUEARE
+        DfltPref.Calc.QFN.proc(I).Setting.PadShape = PadShape.RndRect
+        DfltPref.Calc.QFN.proc(I).Setting.Pin1Shape = PadShape.RndRect
         DfltPref.Calc.QFN.proc(I).Setting.AutoTrimShape = 2
         DfltPref.Calc.QFN.proc(I).Setting.CornerRad = 0
-        DfltPref.Calc.QFN.proc(I).Setting.LandsOnAssembly = APCL.Core
-        DfltPref.Calc.QFN.proc(I).iEnv = Dat.Risk.Nominal
+        DfltPref.Calc.QFN.proc(I).Setting.LandsOnAssembly = LndOnAsy.none
+        DfltPref.Calc.QFN.proc(I).iEnv = SMEnvironment.Nom
         DfltPref.Calc.QFN.proc(I).Env = QFNDefaults.getDefaultEnvironments(I)
 
         I = I + 1
@@ -81,16 +81,16 @@ Partial Module Init
         DfltPref.Calc.QFN.proc(I).Setting.XYrnd = 0.05
         DfltPref.Calc.QFN.proc(I).Setting.SolderMaskX = 0
         DfltPref.Calc.QFN.proc(I).Setting.SolderMaskY = 0
-        DfltPref.Calc.QFN.proc(I).Setting.PasteMaskMethod = LPCore.SMC.PasteMaskOptions.OnConductor.None
+        DfltPref.Calc.QFN.proc(I).Setting.PasteMaskMethod = 0
         DfltPref.Calc.QFN.proc(I).Setting.PasteMaskX = 0
         DfltPref.Calc.QFN.proc(I).Setting.PasteMaskY = 0
         DfltPref.Calc.QFN.proc(I).Setting.PasteMaskProcentage = 100
-        DfltPref.Calc.QFN.proc(I).Setting.PadShape = PadStyleSMD.RECTANGULAR
-        DfltPref.Calc.QFN.proc(I).Setting.Pin1Shape = PadStyleSMD.RECTANGULAR
-        DfltPref.Calc.QFN.proc(I).Setting.AutoTrimShape = PadStyleSMD.RECTANGULAR
+        DfltPref.Calc.QFN.proc(I).Setting.PadShape = PadShape.Rect
+        DfltPref.Calc.QFN.proc(I).Setting.Pin1Shape = PadShape.Rect
+        DfltPref.Calc.QFN.proc(I).Setting.AutoTrimShape = PadShape.Rect
         DfltPref.Calc.QFN.proc(I).Setting.CornerRad = 0
-        DfltPref.Calc.QFN.proc(I).Setting.LandsOnAssembly = APCL.Core
-        DfltPref.Calc.QFN.proc(I).iEnv = Dat.Risk.Nominal
+        DfltPref.Calc.QFN.proc(I).Setting.LandsOnAssembly = LndOnAsy.none
+        DfltPref.Calc.QFN.proc(I).iEnv = SMEnvironment.Nom
         DfltPref.Calc.QFN.proc(I).Env = QFNDefaults.getDefaultEnvironments(I)
 
         I = I + 1
@@ -103,16 +103,16 @@ Partial Module Init
         DfltPref.Calc.QFN.proc(I).Setting.XYrnd = 0.05
         DfltPref.Calc.QFN.proc(I).Setting.SolderMaskX = 0
         DfltPref.Calc.QFN.proc(I).Setting.SolderMaskY = 0
-        DfltPref.Calc.QFN.proc(I).Setting.PasteMaskMethod = LPCore.SMC.PasteMaskOptions.OnConductor.None
+        DfltPref.Calc.QFN.proc(I).Setting.PasteMaskMethod = 0
         DfltPref.Calc.QFN.proc(I).Setting.PasteMaskX = 0
         DfltPref.Calc.QFN.proc(I).Setting.PasteMaskY = 0
         DfltPref.Calc.QFN.proc(I).Setting.PasteMaskProcentage = 100
-        DfltPref.Calc.QFN.proc(I).Setting.PadShape = PadStyleSMD.RECTANGULAR
-        DfltPref.Calc.QFN.proc(I).Setting.Pin1Shape = PadStyleSMD.RECTANGULAR
-        DfltPref.Calc.QFN.proc(I).Setting.AutoTrimShape = PadStyleSMD.RECTANGULAR
+        DfltPref.Calc.QFN.proc(I).Setting.PadShape = PadShape.Rect
+        DfltPref.Calc.QFN.proc(I).Setting.Pin1Shape = PadShape.Rect
+        DfltPref.Calc.QFN.proc(I).Setting.AutoTrimShape = PadShape.Rect
         DfltPref.Calc.QFN.proc(I).Setting.CornerRad = 0
-        DfltPref.Calc.QFN.proc(I).Setting.LandsOnAssembly = APCL.Core
-        DfltPref.Calc.QFN.proc(I).iEnv = Dat.Risk.Nominal
+        DfltPref.Calc.QFN.proc(I).Setting.LandsOnAssembly = LndOnAsy.none
+        DfltPref.Calc.QFN.proc(I).iEnv = SMEnvironment.Nom
         DfltPref.Calc.QFN.proc(I).Env = QFNDefaults.getDefaultEnvironments(I)
     End Sub
 
@@ -141,16 +141,16 @@ Partial Module Init
         DfltPref.Calc.QFP.proc(I).Setting.XYrnd = 0.05
         DfltPref.Calc.QFP.proc(I).Setting.SolderMaskX = 0
         DfltPref.Calc.QFP.proc(I).Setting.SolderMaskY = 0
-        DfltPref.Calc.QFP.proc(I).Setting.PasteMaskMethod = LPCore.SMC.PasteMaskOptions.OnConductor.None
+        DfltPref.Calc.QFP.proc(I).Setting.PasteMaskMethod = 0
         DfltPref.Calc.QFP.proc(I).Setting.PasteMaskX = 0
         DfltPref.Calc.QFP.proc(I).Setting.PasteMaskY = 0
         DfltPref.Calc.QFP.proc(I).Setting.PasteMaskProcentage = 100
-        DfltPref.Calc.QFP.proc(I).Setting.PadShape = PadStyleSMD.ROUND
-        DfltPref.Calc.QFP.proc(I).Setting.Pin1Shape = PadStyleSMD.ROUND
+        DfltPref.Calc.QFP.proc(I).Setting.PadShape = PadShape.Round
+        DfltPref.Calc.QFP.proc(I).Setting.Pin1Shape = PadShape.Round
         DfltPref.Calc.QFP.proc(I).Setting.AutoTrimShape = 1
         DfltPref.Calc.QFP.proc(I).Setting.CornerRad = 0
-        DfltPref.Calc.QFP.proc(I).Setting.LandsOnAssembly = APCL.All
-        DfltPref.Calc.QFP.proc(I).iEnv = Dat.Risk.Nominal
+        DfltPref.Calc.QFP.proc(I).Setting.LandsOnAssembly = LndOnAsy.filled
+        DfltPref.Calc.QFP.proc(I).iEnv = SMEnvironment.Nom
         DfltPref.Calc.QFP.proc(I).Env = QFPDefaults.getDefaultEnvironments(I)
 
         I = 1
@@ -163,16 +163,16 @@ Partial Module Init
         DfltPref.Calc.QFP.proc(I).Setting.XYrnd = 0.05
         DfltPref.Calc.QFP.proc(I).Setting.SolderMaskX = 0
         DfltPref.Calc.QFP.proc(I).Setting.SolderMaskY = 0
-        DfltPref.Calc.QFP.proc(I).Setting.PasteMaskMethod = LPCore.SMC.PasteMaskOptions.OnConductor.None
+        DfltPref.Calc.QFP.proc(I).Setting.PasteMaskMethod = 0
         DfltPref.Calc.QFP.proc(I).Setting.PasteMaskX = 0
         DfltPref.Calc.QFP.proc(I).Setting.PasteMaskY = 0
         DfltPref.Calc.QFP.proc(I).Setting.PasteMaskProcentage = 100
-        DfltPref.Calc.QFP.proc(I).Setting.PadShape = PadStyleSMD.ROUND
-        DfltPref.Calc.QFP.proc(I).Setting.Pin1Shape = PadStyleSMD.ROUND
+        DfltPref.Calc.QFP.proc(I).Setting.PadShape = PadShape.Round
+        DfltPref.Calc.QFP.proc(I).Setting.Pin1Shape = PadShape.Round
         DfltPref.Calc.QFP.proc(I).Setting.AutoTrimShape = 1
         DfltPref.Calc.QFP.proc(I).Setting.CornerRad = 0
-        DfltPref.Calc.QFP.proc(I).Setting.LandsOnAssembly = APCL.All
-        DfltPref.Calc.QFP.proc(I).iEnv = Dat.Risk.Nominal
+        DfltPref.Calc.QFP.proc(I).Setting.LandsOnAssembly = LndOnAsy.filled
+        DfltPref.Calc.QFP.proc(I).iEnv = SMEnvironment.Nom
         DfltPref.Calc.QFP.proc(I).Env = QFPDefaults.getDefaultEnvironments(I)
 
         I = 2
@@ -186,16 +186,16 @@ Partial Module Init
         DfltPref.Calc.QFP.proc(I).Setting.XYrnd = 0.05
         DfltPref.Calc.QFP.proc(I).Setting.SolderMaskX = 0
         DfltPref.Calc.QFP.proc(I).Setting.SolderMaskY = 0
-        DfltPref.Calc.QFP.proc(I).Setting.PasteMaskMethod = LPCore.SMC.PasteMaskOptions.OnConductor.None
+        DfltPref.Calc.QFP.proc(I).Setting.PasteMaskMethod = 0
         DfltPref.Calc.QFP.proc(I).Setting.PasteMaskX = 0
         DfltPref.Calc.QFP.proc(I).Setting.PasteMaskY = 0
         DfltPref.Calc.QFP.proc(I).Setting.PasteMaskProcentage = 100
-        DfltPref.Calc.QFP.proc(I).Setting.PadShape = PadStyleSMD.ROUND
-        DfltPref.Calc.QFP.proc(I).Setting.Pin1Shape = PadStyleSMD.ROUND
+        DfltPref.Calc.QFP.proc(I).Setting.PadShape = PadShape.Round
+        DfltPref.Calc.QFP.proc(I).Setting.Pin1Shape = PadShape.Round
         DfltPref.Calc.QFP.proc(I).Setting.AutoTrimShape = 1
         DfltPref.Calc.QFP.proc(I).Setting.CornerRad = 0
-        DfltPref.Calc.QFP.proc(I).Setting.LandsOnAssembly = APCL.All
-        DfltPref.Calc.QFP.proc(I).iEnv = Dat.Risk.Nominal
+        DfltPref.Calc.QFP.proc(I).Setting.LandsOnAssembly = LndOnAsy.filled
+        DfltPref.Calc.QFP.proc(I).iEnv = SMEnvironment.Nom
         DfltPref.Calc.QFP.proc(I).Env = QFPDefaults.getDefaultEnvironments(I)
 
         I = 3
@@ -208,16 +208,16 @@ Partial Module Init
         DfltPref.Calc.QFP.proc(I).Setting.XYrnd = 0.05
         DfltPref.Calc.QFP.proc(I).Setting.SolderMaskX = 0
         DfltPref.Calc.QFP.proc(I).Setting.SolderMaskY = 0
-        DfltPref.Calc.QFP.proc(I).Setting.PasteMaskMethod = LPCore.SMC.PasteMaskOptions.OnConductor.None
+        DfltPref.Calc.QFP.proc(I).Setting.PasteMaskMethod = 0
         DfltPref.Calc.QFP.proc(I).Setting.PasteMaskX = 0
         DfltPref.Calc.QFP.proc(I).Setting.PasteMaskY = 0
         DfltPref.Calc.QFP.proc(I).Setting.PasteMaskProcentage = 100
-        DfltPref.Calc.QFP.proc(I).Setting.PadShape = PadStyleSMD.ROUND
-        DfltPref.Calc.QFP.proc(I).Setting.Pin1Shape = PadStyleSMD.ROUND
+        DfltPref.Calc.QFP.proc(I).Setting.PadShape = PadShape.Round
+        DfltPref.Calc.QFP.proc(I).Setting.Pin1Shape = PadShape.Round
         DfltPref.Calc.QFP.proc(I).Setting.AutoTrimShape = 1
         DfltPref.Calc.QFP.proc(I).Setting.CornerRad = 0
-        DfltPref.Calc.QFP.proc(I).Setting.LandsOnAssembly = APCL.All
-        DfltPref.Calc.QFP.proc(I).iEnv = Dat.Risk.Nominal
+        DfltPref.Calc.QFP.proc(I).Setting.LandsOnAssembly = LndOnAsy.filled
+        DfltPref.Calc.QFP.proc(I).iEnv = SMEnvironment.Nom
         DfltPref.Calc.QFP.proc(I).Env = QFPDefaults.getDefaultEnvironments(I)
     End Sub
 
@@ -249,7 +249,7 @@ Partial Module Init
         DfltPref.Calc.SOFL.proc(I).Setting.XYrnd = 0.01
         DfltPref.Calc.SOFL.proc(I).Setting.SolderMaskX = 0
         DfltPref.Calc.SOFL.proc(I).Setting.SolderMaskY = 0
-        DfltPref.Calc.SOFL.proc(I).Setting.PasteMaskMethod = LPCore.SMC.PasteMaskOptions.OnConductor.None
+        DfltPref.Calc.SOFL.proc(I).Setting.PasteMaskMethod = 0
         DfltPref.Calc.SOFL.proc(I).Setting.PasteMaskX = 0
         DfltPref.Calc.SOFL.proc(I).Setting.PasteMaskY = 0
         DfltPref.Calc.SOFL.proc(I).Setting.PasteMaskProcentage = 100
@@ -257,8 +257,8 @@ Partial Module Init
         ' not assigned here, so they keep whatever the freshly ReDim'd element holds.
         DfltPref.Calc.SOFL.proc(I).Setting.PadShape = -1
         DfltPref.Calc.SOFL.proc(I).Setting.CornerRad = 0
-        DfltPref.Calc.SOFL.proc(I).Setting.LandsOnAssembly = APCL.All
-        DfltPref.Calc.SOFL.proc(I).iEnv = Dat.Risk.Nominal
+        DfltPref.Calc.SOFL.proc(I).Setting.LandsOnAssembly = LndOnAsy.filled
+        DfltPref.Calc.SOFL.proc(I).iEnv = SMEnvironment.Nom
         DfltPref.Calc.SOFL.proc(I).Env = SOFLDefaults.getDefaultEnvironments(I)
     End Sub
 
@@ -292,18 +292,18 @@ Partial Module Init
         DfltPref.Calc.SMTConnector.proc(I).Setting.XYrnd = 0
         DfltPref.Calc.SMTConnector.proc(I).Setting.SolderMaskX = 0
         DfltPref.Calc.SMTConnector.proc(I).Setting.SolderMaskY = 0
-        DfltPref.Calc.SMTConnector.proc(I).Setting.PasteMaskMethod = LPCore.SMC.PasteMaskOptions.OnConductor.None
+        DfltPref.Calc.SMTConnector.proc(I).Setting.PasteMaskMethod = 0
         DfltPref.Calc.SMTConnector.proc(I).Setting.PasteMaskX = 0
         DfltPref.Calc.SMTConnector.proc(I).Setting.PasteMaskY = 0
         DfltPref.Calc.SMTConnector.proc(I).Setting.PasteMaskProcentage = 100
-        DfltPref.Calc.SMTConnector.proc(I).Setting.PadShape = PadStyleSMD.RECTANGULAR
-        DfltPref.Calc.SMTConnector.proc(I).Setting.Pin1Shape = PadStyleSMD.RECTANGULAR
+        DfltPref.Calc.SMTConnector.proc(I).Setting.PadShape = PadShape.Rect
+        DfltPref.Calc.SMTConnector.proc(I).Setting.Pin1Shape = PadShape.Rect
         ' AutoTrimShape is -1 for connectors, while QFP and SO use 1 and the round-square QFN
         ' variants use 2.
         DfltPref.Calc.SMTConnector.proc(I).Setting.AutoTrimShape = -1
         DfltPref.Calc.SMTConnector.proc(I).Setting.CornerRad = 0
-        DfltPref.Calc.SMTConnector.proc(I).Setting.LandsOnAssembly = APCL.All
-        DfltPref.Calc.SMTConnector.proc(I).iEnv = Dat.Risk.Nominal
+        DfltPref.Calc.SMTConnector.proc(I).Setting.LandsOnAssembly = LndOnAsy.filled
+        DfltPref.Calc.SMTConnector.proc(I).iEnv = SMEnvironment.Nom
         DfltPref.Calc.SMTConnector.proc(I).Env = SMCDefaults.getDefaultEnvironments(I)
     End Sub
 
@@ -335,16 +335,16 @@ Partial Module Init
         DfltPref.Calc.SO.proc(I).Setting.XYrnd = 0.05
         DfltPref.Calc.SO.proc(I).Setting.SolderMaskX = 0
         DfltPref.Calc.SO.proc(I).Setting.SolderMaskY = 0
-        DfltPref.Calc.SO.proc(I).Setting.PasteMaskMethod = LPCore.SMC.PasteMaskOptions.OnConductor.None
+        DfltPref.Calc.SO.proc(I).Setting.PasteMaskMethod = 0
         DfltPref.Calc.SO.proc(I).Setting.PasteMaskX = 0
         DfltPref.Calc.SO.proc(I).Setting.PasteMaskY = 0
         DfltPref.Calc.SO.proc(I).Setting.PasteMaskProcentage = 100
-        DfltPref.Calc.SO.proc(I).Setting.PadShape = PadStyleSMD.ROUND
-        DfltPref.Calc.SO.proc(I).Setting.Pin1Shape = PadStyleSMD.ROUND
+        DfltPref.Calc.SO.proc(I).Setting.PadShape = PadShape.Round
+        DfltPref.Calc.SO.proc(I).Setting.Pin1Shape = PadShape.Round
         DfltPref.Calc.SO.proc(I).Setting.AutoTrimShape = 1
         DfltPref.Calc.SO.proc(I).Setting.CornerRad = 0
-        DfltPref.Calc.SO.proc(I).Setting.LandsOnAssembly = APCL.All
-        DfltPref.Calc.SO.proc(I).iEnv = Dat.Risk.Nominal
+        DfltPref.Calc.SO.proc(I).Setting.LandsOnAssembly = LndOnAsy.filled
+        DfltPref.Calc.SO.proc(I).iEnv = SMEnvironment.Nom
         DfltPref.Calc.SO.proc(I).Env = SODefaults.getDefaultEnvironments(I)
 
         I = 1
@@ -357,16 +357,16 @@ Partial Module Init
         DfltPref.Calc.SO.proc(I).Setting.XYrnd = 0.05
         DfltPref.Calc.SO.proc(I).Setting.SolderMaskX = 0
         DfltPref.Calc.SO.proc(I).Setting.SolderMaskY = 0
-        DfltPref.Calc.SO.proc(I).Setting.PasteMaskMethod = LPCore.SMC.PasteMaskOptions.OnConductor.None
+        DfltPref.Calc.SO.proc(I).Setting.PasteMaskMethod = 0
         DfltPref.Calc.SO.proc(I).Setting.PasteMaskX = 0
         DfltPref.Calc.SO.proc(I).Setting.PasteMaskY = 0
         DfltPref.Calc.SO.proc(I).Setting.PasteMaskProcentage = 100
-        DfltPref.Calc.SO.proc(I).Setting.PadShape = PadStyleSMD.ROUND
-        DfltPref.Calc.SO.proc(I).Setting.Pin1Shape = PadStyleSMD.ROUND
+        DfltPref.Calc.SO.proc(I).Setting.PadShape = PadShape.Round
+        DfltPref.Calc.SO.proc(I).Setting.Pin1Shape = PadShape.Round
         DfltPref.Calc.SO.proc(I).Setting.AutoTrimShape = 1
         DfltPref.Calc.SO.proc(I).Setting.CornerRad = 0
-        DfltPref.Calc.SO.proc(I).Setting.LandsOnAssembly = APCL.All
-        DfltPref.Calc.SO.proc(I).iEnv = Dat.Risk.Nominal
+        DfltPref.Calc.SO.proc(I).Setting.LandsOnAssembly = LndOnAsy.filled
+        DfltPref.Calc.SO.proc(I).iEnv = SMEnvironment.Nom
         DfltPref.Calc.SO.proc(I).Env = SODefaults.getDefaultEnvironments(I)
 
         I = 2
@@ -379,16 +379,16 @@ Partial Module Init
         DfltPref.Calc.SO.proc(I).Setting.XYrnd = 0.05
         DfltPref.Calc.SO.proc(I).Setting.SolderMaskX = 0
         DfltPref.Calc.SO.proc(I).Setting.SolderMaskY = 0
-        DfltPref.Calc.SO.proc(I).Setting.PasteMaskMethod = LPCore.SMC.PasteMaskOptions.OnConductor.None
+        DfltPref.Calc.SO.proc(I).Setting.PasteMaskMethod = 0
         DfltPref.Calc.SO.proc(I).Setting.PasteMaskX = 0
         DfltPref.Calc.SO.proc(I).Setting.PasteMaskY = 0
         DfltPref.Calc.SO.proc(I).Setting.PasteMaskProcentage = 100
-        DfltPref.Calc.SO.proc(I).Setting.PadShape = PadStyleSMD.ROUND
-        DfltPref.Calc.SO.proc(I).Setting.Pin1Shape = PadStyleSMD.ROUND
+        DfltPref.Calc.SO.proc(I).Setting.PadShape = PadShape.Round
+        DfltPref.Calc.SO.proc(I).Setting.Pin1Shape = PadShape.Round
         DfltPref.Calc.SO.proc(I).Setting.AutoTrimShape = 1
         DfltPref.Calc.SO.proc(I).Setting.CornerRad = 0
-        DfltPref.Calc.SO.proc(I).Setting.LandsOnAssembly = APCL.All
-        DfltPref.Calc.SO.proc(I).iEnv = Dat.Risk.Nominal
+        DfltPref.Calc.SO.proc(I).Setting.LandsOnAssembly = LndOnAsy.filled
+        DfltPref.Calc.SO.proc(I).iEnv = SMEnvironment.Nom
         DfltPref.Calc.SO.proc(I).Env = SODefaults.getDefaultEnvironments(I)
 
         I = 3
@@ -401,16 +401,16 @@ Partial Module Init
         DfltPref.Calc.SO.proc(I).Setting.XYrnd = 0.05
         DfltPref.Calc.SO.proc(I).Setting.SolderMaskX = 0
         DfltPref.Calc.SO.proc(I).Setting.SolderMaskY = 0
-        DfltPref.Calc.SO.proc(I).Setting.PasteMaskMethod = LPCore.SMC.PasteMaskOptions.OnConductor.None
+        DfltPref.Calc.SO.proc(I).Setting.PasteMaskMethod = 0
         DfltPref.Calc.SO.proc(I).Setting.PasteMaskX = 0
         DfltPref.Calc.SO.proc(I).Setting.PasteMaskY = 0
         DfltPref.Calc.SO.proc(I).Setting.PasteMaskProcentage = 100
-        DfltPref.Calc.SO.proc(I).Setting.PadShape = PadStyleSMD.ROUND
-        DfltPref.Calc.SO.proc(I).Setting.Pin1Shape = PadStyleSMD.ROUND
+        DfltPref.Calc.SO.proc(I).Setting.PadShape = PadShape.Round
+        DfltPref.Calc.SO.proc(I).Setting.Pin1Shape = PadShape.Round
         DfltPref.Calc.SO.proc(I).Setting.AutoTrimShape = 1
         DfltPref.Calc.SO.proc(I).Setting.CornerRad = 0
-        DfltPref.Calc.SO.proc(I).Setting.LandsOnAssembly = APCL.All
-        DfltPref.Calc.SO.proc(I).iEnv = Dat.Risk.Nominal
+        DfltPref.Calc.SO.proc(I).Setting.LandsOnAssembly = LndOnAsy.filled
+        DfltPref.Calc.SO.proc(I).iEnv = SMEnvironment.Nom
         DfltPref.Calc.SO.proc(I).Env = SODefaults.getDefaultEnvironments(I)
     End Sub
 

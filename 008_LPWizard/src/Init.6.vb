@@ -23,7 +23,7 @@ Partial Module Init
             Dim p As Integer = 0
             .proc(p).Descryption = LeadType.GW
 
-            .proc(p).Term = LPCore.Dat.DatId.TermGW63
+            .proc(p).Term = Dat.DatId.TermGW63
 
             ' Each entry repeats the full settings list. A shared default such as
             ' FabricationTolerance has to be changed in every block, not once.
@@ -55,7 +55,7 @@ Partial Module Init
             p = 1
             .proc(p).Descryption = LeadType.MGW
 
-            .proc(p).Term = LPCore.Dat.DatId.TermOFRL63
+            .proc(p).Term = Dat.DatId.TermOFRL63
 
             With .proc(p)
                 .Setting.IsDefault = True
@@ -94,7 +94,7 @@ Partial Module Init
             Dim p As Integer = 0
             .proc(p).Descryption = LeadType.J
 
-            .proc(p).Term = LPCore.Dat.DatId.TermJ
+            .proc(p).Term = Dat.DatId.TermJ
 
             With .proc(p)
                 .Setting.IsDefault = True
@@ -137,7 +137,7 @@ Partial Module Init
             Dim p As Integer = 0
             .proc(p).Descryption = LeadType._FNd
 
-            .proc(p).Term = LPCore.Dat.DatId.TermFNEd
+            .proc(p).Term = Dat.DatId.TermFNEd
 
             With .proc(p)
                 .Setting.IsDefault = True
@@ -168,7 +168,7 @@ Partial Module Init
             p += 1
             .proc(p).Descryption = LeadType._FNdpb
 
-            .proc(p).Term = LPCore.Dat.DatId.TermFNPBd
+            .proc(p).Term = Dat.DatId.TermFNPBd
 
             With .proc(p)
                 .Setting.IsDefault = True
@@ -195,7 +195,7 @@ Partial Module Init
             p += 1
             .proc(p).Descryption = LeadType._FNr
 
-            .proc(p).Term = LPCore.Dat.DatId.TermFNEr
+            .proc(p).Term = Dat.DatId.TermFNEr
 
             With .proc(p)
                 .Setting.IsDefault = True
@@ -222,7 +222,7 @@ Partial Module Init
             p += 1
             .proc(p).Descryption = LeadType._FNrpb
 
-            .proc(p).Term = LPCore.Dat.DatId.TermFNPBr
+            .proc(p).Term = Dat.DatId.TermFNPBr
 
             With .proc(p)
                 .Setting.IsDefault = True
@@ -265,7 +265,7 @@ Partial Module Init
             Dim p As Integer = 0
             .proc(p).Descryption = LeadType.GW62
 
-            .proc(p).Term = LPCore.Dat.DatId.TermGW62
+            .proc(p).Term = Dat.DatId.TermGW62
 
             With .proc(p)
                 .Setting.IsDefault = True
@@ -292,7 +292,7 @@ Partial Module Init
             p = 1
             .proc(p).Descryption = LeadType.GW63
 
-            .proc(p).Term = LPCore.Dat.DatId.TermGW63
+            .proc(p).Term = Dat.DatId.TermGW63
 
             With .proc(p)
                 .Setting.IsDefault = True
@@ -319,7 +319,7 @@ Partial Module Init
             p = 2
             .proc(p).Descryption = LeadType.MGW62
 
-            .proc(p).Term = LPCore.Dat.DatId.TermOFRL62
+            .proc(p).Term = Dat.DatId.TermOFRL62
 
             With .proc(p)
                 .Setting.IsDefault = True
@@ -346,7 +346,7 @@ Partial Module Init
             p = 3
             .proc(p).Descryption = LeadType.MGW63
 
-            .proc(p).Term = LPCore.Dat.DatId.TermOFRL63
+            .proc(p).Term = Dat.DatId.TermOFRL63
 
             With .proc(p)
                 .Setting.IsDefault = True
@@ -407,7 +407,7 @@ Partial Module Init
 
             .proc(p).Descryption = LeadType.PTH
 
-            .proc(p).Term = LPCore.Dat.DatId.TermPTH
+            .proc(p).Term = Dat.DatId.TermPTH
 
             ' Only these Setting fields are given values here. FabricationTolerance, AsyTol and
             ' the paste mask fields are left as the new array element starts out.

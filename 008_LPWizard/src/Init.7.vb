@@ -24,11 +24,11 @@ Partial Module Init
         DfltPref.Calc.DIP.proc(i).Setting.XYrnd = 0.05
         DfltPref.Calc.DIP.proc(i).Setting.SolderMaskX = 0
         DfltPref.Calc.DIP.proc(i).Setting.Origin = -1
-        DfltPref.Calc.DIP.proc(i).Setting.PadShape = ePadShape.Oblong
-        DfltPref.Calc.DIP.proc(i).Setting.Pin1Shape = ePin1Shape.Square
+        DfltPref.Calc.DIP.proc(i).Setting.PadShape = PadShape.Oblong
+        DfltPref.Calc.DIP.proc(i).Setting.Pin1Shape = PadShape.Rect
         DfltPref.Calc.DIP.proc(i).Setting.CornerRad = 0
         DfltPref.Calc.DIP.proc(i).Setting.CYX = 1
-        DfltPref.Calc.DIP.proc(i).Setting.LandsOnAssembly = LandsOnAssembly.TOP_AND_BOTTOM
+        DfltPref.Calc.DIP.proc(i).Setting.LandsOnAssembly = LndOnAsy.filled
 
         ' iFabLvl has to agree with the ReDim below: FabLvls(3) gives indexes 0 to 3, which is
         ' four levels. A fifth block added without raising the ReDim throws
@@ -101,11 +101,11 @@ Partial Module Init
         DfltPref.Calc.DIPS.proc(i).Setting.XYrnd = 0.05
         DfltPref.Calc.DIPS.proc(i).Setting.SolderMaskX = 0
         DfltPref.Calc.DIPS.proc(i).Setting.Origin = -1
-        DfltPref.Calc.DIPS.proc(i).Setting.PadShape = ePadShape.Oblong
-        DfltPref.Calc.DIPS.proc(i).Setting.Pin1Shape = ePin1Shape.Square
+        DfltPref.Calc.DIPS.proc(i).Setting.PadShape = PadShape.Oblong
+        DfltPref.Calc.DIPS.proc(i).Setting.Pin1Shape = PadShape.Rect
         DfltPref.Calc.DIPS.proc(i).Setting.CornerRad = 0
         DfltPref.Calc.DIPS.proc(i).Setting.CYX = 1
-        DfltPref.Calc.DIPS.proc(i).Setting.LandsOnAssembly = LandsOnAssembly.TOP_AND_BOTTOM
+        DfltPref.Calc.DIPS.proc(i).Setting.LandsOnAssembly = LndOnAsy.filled
 
         DfltPref.Calc.DIPS.proc(i).iFabLvl = 4
         ReDim DfltPref.Calc.DIPS.proc(i).FabLvls(3)
@@ -169,8 +169,8 @@ Partial Module Init
         DfltPref.Calc.MTG.proc(i).Setting.XYrnd = 0.1
         DfltPref.Calc.MTG.proc(i).Setting.SolderMaskX = 0
         DfltPref.Calc.MTG.proc(i).Setting.Origin = -1
-        DfltPref.Calc.MTG.proc(i).Setting.PadShape = ePadShape.Round
-        DfltPref.Calc.MTG.proc(i).Setting.LandsOnAssembly = LandsOnAssembly.TOP_AND_BOTTOM
+        DfltPref.Calc.MTG.proc(i).Setting.PadShape = PadShape.Round
+        DfltPref.Calc.MTG.proc(i).Setting.LandsOnAssembly = LndOnAsy.filled
 
         DfltPref.Calc.MTG.proc(i).iFabLvl = 4
         ReDim DfltPref.Calc.MTG.proc(i).FabLvls(3)
@@ -234,11 +234,11 @@ Partial Module Init
         DfltPref.Calc.ThOSC.proc(i).Setting.XYrnd = 0.05
         DfltPref.Calc.ThOSC.proc(i).Setting.SolderMaskX = 0
         DfltPref.Calc.ThOSC.proc(i).Setting.Origin = -1
-        DfltPref.Calc.ThOSC.proc(i).Setting.PadShape = ePadShape.Oblong
-        DfltPref.Calc.ThOSC.proc(i).Setting.Pin1Shape = ePin1Shape.Square
+        DfltPref.Calc.ThOSC.proc(i).Setting.PadShape = PadShape.Oblong
+        DfltPref.Calc.ThOSC.proc(i).Setting.Pin1Shape = PadShape.Rect
         DfltPref.Calc.ThOSC.proc(i).Setting.CornerRad = 0
         DfltPref.Calc.ThOSC.proc(i).Setting.CYX = 1
-        DfltPref.Calc.ThOSC.proc(i).Setting.LandsOnAssembly = LandsOnAssembly.TOP_AND_BOTTOM
+        DfltPref.Calc.ThOSC.proc(i).Setting.LandsOnAssembly = LndOnAsy.filled
 
         DfltPref.Calc.ThOSC.proc(i).iFabLvl = 4
         ' Four levels, indexes 0 to 3, to match iFabLvl = 4.
@@ -304,11 +304,11 @@ Partial Module Init
         DfltPref.Calc.PGA.proc(i).Setting.XYrnd = 0.05
         DfltPref.Calc.PGA.proc(i).Setting.SolderMaskX = 0
         DfltPref.Calc.PGA.proc(i).Setting.Origin = -1
-        DfltPref.Calc.PGA.proc(i).Setting.PadShape = ePadShape.Oblong
-        DfltPref.Calc.PGA.proc(i).Setting.Pin1Shape = ePin1Shape.Square
+        DfltPref.Calc.PGA.proc(i).Setting.PadShape = PadShape.Oblong
+        DfltPref.Calc.PGA.proc(i).Setting.Pin1Shape = PadShape.Rect
         DfltPref.Calc.PGA.proc(i).Setting.CornerRad = 0
         DfltPref.Calc.PGA.proc(i).Setting.CYX = 1
-        DfltPref.Calc.PGA.proc(i).Setting.LandsOnAssembly = LandsOnAssembly.TOP_AND_BOTTOM
+        DfltPref.Calc.PGA.proc(i).Setting.LandsOnAssembly = LndOnAsy.filled
 
 
         DfltPref.Calc.PGA.proc(i).iFabLvl = 4
@@ -373,11 +373,11 @@ Partial Module Init
         DfltPref.Calc.Radial.proc(i).Setting.XYrnd = 0.05
         DfltPref.Calc.Radial.proc(i).Setting.SolderMaskX = 0
         DfltPref.Calc.Radial.proc(i).Setting.Origin = -1
-        DfltPref.Calc.Radial.proc(i).Setting.PadShape = ePadShape.Oblong
-        DfltPref.Calc.Radial.proc(i).Setting.Pin1Shape = ePin1Shape.Square
+        DfltPref.Calc.Radial.proc(i).Setting.PadShape = PadShape.Oblong
+        DfltPref.Calc.Radial.proc(i).Setting.Pin1Shape = PadShape.Rect
         DfltPref.Calc.Radial.proc(i).Setting.CornerRad = 0
         DfltPref.Calc.Radial.proc(i).Setting.CYX = 1
-        DfltPref.Calc.Radial.proc(i).Setting.LandsOnAssembly = LandsOnAssembly.TOP_AND_BOTTOM
+        DfltPref.Calc.Radial.proc(i).Setting.LandsOnAssembly = LndOnAsy.filled
 
 
         DfltPref.Calc.Radial.proc(i).iFabLvl = 4

@@ -26,12 +26,12 @@ Partial Module Init
         DfltPref.Calc.SIP.proc(x).Setting.IsDefault = True
         DfltPref.Calc.SIP.proc(x).Setting.XYrnd = 0.05
         DfltPref.Calc.SIP.proc(x).Setting.SolderMaskX = 0.0#
-        DfltPref.Calc.SIP.proc(x).Setting.Origin = Origin._1st
-        DfltPref.Calc.SIP.proc(x).Setting.PadShape = PadShape.Rnd
-        DfltPref.Calc.SIP.proc(x).Setting.Pin1Shape = PadShape.Square
+        DfltPref.Calc.SIP.proc(x).Setting.Origin = Origin.Centroid
+        DfltPref.Calc.SIP.proc(x).Setting.PadShape = PadShape.Round
+        DfltPref.Calc.SIP.proc(x).Setting.Pin1Shape = PadShape.Rect
         DfltPref.Calc.SIP.proc(x).Setting.CornerRad = 0.0#
         DfltPref.Calc.SIP.proc(x).Setting.CYX = 1.0#
-        DfltPref.Calc.SIP.proc(x).Setting.LandsOnAssembly = LandsOnAssembly.D
+        DfltPref.Calc.SIP.proc(x).Setting.LandsOnAssembly = LndOnAsy.filled
         ' iFabLvl and the FabLvls bound must stay in step. With iFabLvl = 4 the ReDim gives an
         ' upper bound of 4 - 1 = 3, so the indices are 0 to 3. Adding a fifth block below without
         ' raising iFabLvl throws IndexOutOfRangeException.
@@ -99,10 +99,10 @@ Partial Module Init
         DfltPref.Calc.TestPt.proc(x).Setting.IsDefault = True
         DfltPref.Calc.TestPt.proc(x).Setting.XYrnd = 0.05
         DfltPref.Calc.TestPt.proc(x).Setting.SolderMaskX = 0.0#
-        DfltPref.Calc.TestPt.proc(x).Setting.Origin = Origin._1st
-        DfltPref.Calc.TestPt.proc(x).Setting.PadShape = PadShape.Rnd
+        DfltPref.Calc.TestPt.proc(x).Setting.Origin = Origin.Centroid
+        DfltPref.Calc.TestPt.proc(x).Setting.PadShape = PadShape.Round
         DfltPref.Calc.TestPt.proc(x).Setting.CornerRad = 0.0#
-        DfltPref.Calc.TestPt.proc(x).Setting.LandsOnAssembly = LandsOnAssembly.D
+        DfltPref.Calc.TestPt.proc(x).Setting.LandsOnAssembly = LndOnAsy.filled
         DfltPref.Calc.TestPt.proc(x).iFabLvl = 4
         ' Bound is iFabLvl - 1 = 3; the four blocks below fill indices 0 to 3 in order.
         ReDim DfltPref.Calc.TestPt.proc(x).FabLvls(DfltPref.Calc.TestPt.proc(x).iFabLvl - 1)
@@ -164,12 +164,12 @@ Partial Module Init
         DfltPref.Calc.Th_TO220.proc(x).Setting.XYrnd = 0.05
         DfltPref.Calc.Th_TO220.proc(x).Setting.SolderMaskX = 0.0#
         ' Origin is _2nd here and for the connector; SIP, test point and wire use _1st.
-        DfltPref.Calc.Th_TO220.proc(x).Setting.Origin = Origin._2nd
-        DfltPref.Calc.Th_TO220.proc(x).Setting.PadShape = PadShape.Rnd
-        DfltPref.Calc.Th_TO220.proc(x).Setting.Pin1Shape = PadShape.Square
+        DfltPref.Calc.Th_TO220.proc(x).Setting.Origin = Origin.Pin1
+        DfltPref.Calc.Th_TO220.proc(x).Setting.PadShape = PadShape.Round
+        DfltPref.Calc.Th_TO220.proc(x).Setting.Pin1Shape = PadShape.Rect
         DfltPref.Calc.Th_TO220.proc(x).Setting.CornerRad = 0.0#
         DfltPref.Calc.Th_TO220.proc(x).Setting.CYX = 1.0#
-        DfltPref.Calc.Th_TO220.proc(x).Setting.LandsOnAssembly = LandsOnAssembly.D
+        DfltPref.Calc.Th_TO220.proc(x).Setting.LandsOnAssembly = LndOnAsy.filled
         DfltPref.Calc.Th_TO220.proc(x).iFabLvl = 4
         ' Bound is iFabLvl - 1 = 3; keep it matched to the number of blocks below.
         ReDim DfltPref.Calc.Th_TO220.proc(x).FabLvls(DfltPref.Calc.Th_TO220.proc(x).iFabLvl - 1)
@@ -232,11 +232,11 @@ Partial Module Init
         DfltPref.Calc.Th_TOCyl.proc(x).Setting.XYrnd = 0.05
         DfltPref.Calc.Th_TOCyl.proc(x).Setting.SolderMaskX = 0.0#
         DfltPref.Calc.Th_TOCyl.proc(x).Setting.Origin = 0
-        DfltPref.Calc.Th_TOCyl.proc(x).Setting.PadShape = PadShape.Rnd
-        DfltPref.Calc.Th_TOCyl.proc(x).Setting.Pin1Shape = PadShape.Square
+        DfltPref.Calc.Th_TOCyl.proc(x).Setting.PadShape = PadShape.Round
+        DfltPref.Calc.Th_TOCyl.proc(x).Setting.Pin1Shape = PadShape.Rect
         DfltPref.Calc.Th_TOCyl.proc(x).Setting.CornerRad = 0.0#
         DfltPref.Calc.Th_TOCyl.proc(x).Setting.CYX = 1.0#
-        DfltPref.Calc.Th_TOCyl.proc(x).Setting.LandsOnAssembly = LandsOnAssembly.D
+        DfltPref.Calc.Th_TOCyl.proc(x).Setting.LandsOnAssembly = LndOnAsy.filled
         DfltPref.Calc.Th_TOCyl.proc(x).iFabLvl = 4
         ' Bound is iFabLvl - 1 = 3; keep it matched to the number of blocks below.
         ReDim DfltPref.Calc.Th_TOCyl.proc(x).FabLvls(DfltPref.Calc.Th_TOCyl.proc(x).iFabLvl - 1)
@@ -299,11 +299,11 @@ Partial Module Init
         DfltPref.Calc.Wire.proc(x).Setting.IsDefault = True
         DfltPref.Calc.Wire.proc(x).Setting.XYrnd = 0.05
         DfltPref.Calc.Wire.proc(x).Setting.SolderMaskX = 0.0#
-        DfltPref.Calc.Wire.proc(x).Setting.Origin = Origin._1st
-        DfltPref.Calc.Wire.proc(x).Setting.PadShape = PadShape.Rnd
+        DfltPref.Calc.Wire.proc(x).Setting.Origin = Origin.Centroid
+        DfltPref.Calc.Wire.proc(x).Setting.PadShape = PadShape.Round
         DfltPref.Calc.Wire.proc(x).Setting.CornerRad = 0.0#
-        DfltPref.Calc.Wire.proc(x).Setting.PadShape = PadShape.Rnd
-        DfltPref.Calc.Wire.proc(x).Setting.LandsOnAssembly = LandsOnAssembly.D
+        DfltPref.Calc.Wire.proc(x).Setting.PadShape = PadShape.Round
+        DfltPref.Calc.Wire.proc(x).Setting.LandsOnAssembly = LndOnAsy.filled
         DfltPref.Calc.Wire.proc(x).iFabLvl = 4
         ' Bound is iFabLvl - 1 = 3; keep it matched to the number of blocks below.
         ReDim DfltPref.Calc.Wire.proc(x).FabLvls(DfltPref.Calc.Wire.proc(x).iFabLvl - 1)
@@ -368,12 +368,12 @@ Partial Module Init
         DfltPref.Calc.PTHConnector.proc(x).Setting.SolderMaskX = 0.0#
         ' Only the connector block also sets SolderMaskY.
         DfltPref.Calc.PTHConnector.proc(x).Setting.SolderMaskY = 0.0#
-        DfltPref.Calc.PTHConnector.proc(x).Setting.Origin = Origin._2nd
-        DfltPref.Calc.PTHConnector.proc(x).Setting.PadShape = PadShape.Rnd
-        DfltPref.Calc.PTHConnector.proc(x).Setting.Pin1Shape = PadShape.Square
+        DfltPref.Calc.PTHConnector.proc(x).Setting.Origin = Origin.Pin1
+        DfltPref.Calc.PTHConnector.proc(x).Setting.PadShape = PadShape.Round
+        DfltPref.Calc.PTHConnector.proc(x).Setting.Pin1Shape = PadShape.Rect
         DfltPref.Calc.PTHConnector.proc(x).Setting.CornerRad = 0.0#
         DfltPref.Calc.PTHConnector.proc(x).Setting.CYX = 1.0#
-        DfltPref.Calc.PTHConnector.proc(x).Setting.LandsOnAssembly = LandsOnAssembly.D
+        DfltPref.Calc.PTHConnector.proc(x).Setting.LandsOnAssembly = LndOnAsy.filled
         DfltPref.Calc.PTHConnector.proc(x).iFabLvl = 4
         ' Bound is iFabLvl - 1 = 3; keep it matched to the number of blocks below.
         ReDim DfltPref.Calc.PTHConnector.proc(x).FabLvls(DfltPref.Calc.PTHConnector.proc(x).iFabLvl - 1)

@@ -69,7 +69,7 @@ Partial Module Init
             ' ReDim without Preserve starts each entry at its default value. Any flag not set in a
             ' block stays False.
             .Versions(i).Name = "5.0"
-            .PadsVersions(i) = padsversion.V5
+            .PadsVersions(i) = padsversion.PowerPCB_V5_0
             .Versions(i).CanDoUnits.mm = True
             .Versions(i).CanDoUnits.mil = True
             .Versions(i).CanDoUnits.inch = False
@@ -81,7 +81,7 @@ Partial Module Init
             i = i + 1
 
             .Versions(i).Name = "2004.0"
-            .PadsVersions(i) = padsversion.V2004_0
+            .PadsVersions(i) = padsversion.PowerPCB_V2004_0
             .Versions(i).CanDoUnits.mm = True
             .Versions(i).CanDoUnits.mil = True
             .Versions(i).CanDoUnits.inch = False
@@ -91,7 +91,7 @@ Partial Module Init
             i = i + 1
 
             .Versions(i).Name = "2005.0"
-            .PadsVersions(i) = padsversion.V2005_0
+            .PadsVersions(i) = padsversion.PowerPCB_V2005_0
             .Versions(i).CanDoUnits.mm = True
             .Versions(i).CanDoUnits.mil = True
             .Versions(i).CanDoUnits.inch = False
@@ -101,7 +101,7 @@ Partial Module Init
             i = i + 1
 
             .Versions(i).Name = "2005.2"
-            .PadsVersions(i) = padsversion.V2005_2
+            .PadsVersions(i) = padsversion.PowerPCB_V2005_2
             .Versions(i).CanDoUnits.mm = True
             .Versions(i).CanDoUnits.mil = True
             .Versions(i).CanDoUnits.inch = False
@@ -111,7 +111,7 @@ Partial Module Init
             i = i + 1
 
             .Versions(i).Name = "2007.0"
-            .PadsVersions(i) = padsversion.V2007_0
+            .PadsVersions(i) = padsversion.PowerPCB_V2007_0
             .Versions(i).CanDoUnits.mm = True
             .Versions(i).CanDoUnits.mil = True
             .Versions(i).CanDoUnits.inch = False
@@ -122,7 +122,7 @@ Partial Module Init
 
             ' From 9.0 on, both RndRect and DRect pad shapes are allowed.
             .Versions(i).Name = "9.0"
-            .PadsVersions(i) = padsversion.V9
+            .PadsVersions(i) = padsversion.PowerPCB_V9_0
             .Versions(i).CanDoUnits.mm = True
             .Versions(i).CanDoUnits.mil = True
             .Versions(i).CanDoUnits.inch = False
@@ -133,7 +133,7 @@ Partial Module Init
 
 
             .Versions(i).Name = "9.1"
-            .PadsVersions(i) = padsversion.V9_1
+            .PadsVersions(i) = padsversion.PowerPCB_V9_1
             .Versions(i).CanDoUnits.mm = True
             .Versions(i).CanDoUnits.mil = True
             .Versions(i).CanDoUnits.inch = False
@@ -144,7 +144,7 @@ Partial Module Init
 
 
             .Versions(i).Name = "9.2"
-            .PadsVersions(i) = padsversion.V9_2
+            .PadsVersions(i) = padsversion.PowerPCB_V9_2
             .Versions(i).CanDoUnits.mm = True
             .Versions(i).CanDoUnits.mil = True
             .Versions(i).CanDoUnits.inch = False
@@ -155,7 +155,7 @@ Partial Module Init
 
 
             .Versions(i).Name = "9.3"
-            .PadsVersions(i) = padsversion.V9_3
+            .PadsVersions(i) = padsversion.PowerPCB_V9_3
             .Versions(i).CanDoUnits.mm = True
             .Versions(i).CanDoUnits.mil = True
             .Versions(i).CanDoUnits.inch = False
@@ -168,7 +168,7 @@ Partial Module Init
             ' extra increment would make that line read .Versions(10) and throw
             ' IndexOutOfRangeException.
             .Versions(i).Name = "9.4"
-            .PadsVersions(i) = padsversion.V9_4
+            .PadsVersions(i) = padsversion.PowerPCB_V9_4
             .Versions(i).CanDoUnits.mm = True
             .Versions(i).CanDoUnits.mil = True
             .Versions(i).CanDoUnits.inch = False
@@ -176,7 +176,7 @@ Partial Module Init
             .Versions(i).CanDoShape.RndRect = True
             .Versions(i).CanDoShape.DRect = True
 
-            .AlphaLoc = Enums.AlphaLocation.Outside
+            .AlphaLoc = ConfigDLL.AlphaLocType.PartType
             ' The default version is the last entry, "9.4". A newer version only becomes the
             ' default if it is added as the final block.
             .Ver = .Versions(i).Name
@@ -223,7 +223,7 @@ Partial Module Init
             i = 0
 
             .Versions(i).Name = "5.0"
-            .PadsVersions(i) = padsversion.V5
+            .PadsVersions(i) = padsversion.PowerPCB_V5_0
             .Versions(i).CanDoUnits.mm = True
             .Versions(i).CanDoUnits.mil = True
             .Versions(i).CanDoUnits.inch = False
@@ -233,7 +233,7 @@ Partial Module Init
             i = i + 1
 
             .Versions(i).Name = "2004.0"
-            .PadsVersions(i) = padsversion.V2004_0
+            .PadsVersions(i) = padsversion.PowerPCB_V2004_0
             .Versions(i).CanDoUnits.mm = True
             .Versions(i).CanDoUnits.mil = True
             .Versions(i).CanDoUnits.inch = False
@@ -243,7 +243,7 @@ Partial Module Init
             i = i + 1
 
             .Versions(i).Name = "2005.0"
-            .PadsVersions(i) = padsversion.V2005_0
+            .PadsVersions(i) = padsversion.PowerPCB_V2005_0
             .Versions(i).CanDoUnits.mm = True
             .Versions(i).CanDoUnits.mil = True
             .Versions(i).CanDoUnits.inch = False
@@ -253,7 +253,7 @@ Partial Module Init
             i = i + 1
 
             .Versions(i).Name = "2005.2"
-            .PadsVersions(i) = padsversion.V2005_2
+            .PadsVersions(i) = padsversion.PowerPCB_V2005_2
             .Versions(i).CanDoUnits.mm = True
             .Versions(i).CanDoUnits.mil = True
             .Versions(i).CanDoUnits.inch = False
@@ -263,7 +263,7 @@ Partial Module Init
             i = i + 1
 
             .Versions(i).Name = "2007.0"
-            .PadsVersions(i) = padsversion.V2007_0
+            .PadsVersions(i) = padsversion.PowerPCB_V2007_0
             .Versions(i).CanDoUnits.mm = True
             .Versions(i).CanDoUnits.mil = True
             .Versions(i).CanDoUnits.inch = False
@@ -273,7 +273,7 @@ Partial Module Init
             i = i + 1
 
             .Versions(i).Name = "9.0"
-            .PadsVersions(i) = padsversion.V9
+            .PadsVersions(i) = padsversion.PowerPCB_V9_0
             .Versions(i).CanDoUnits.mm = True
             .Versions(i).CanDoUnits.mil = True
             .Versions(i).CanDoUnits.inch = False
@@ -284,7 +284,7 @@ Partial Module Init
 
 
             .Versions(i).Name = "9.1"
-            .PadsVersions(i) = padsversion.V9_1
+            .PadsVersions(i) = padsversion.PowerPCB_V9_1
             .Versions(i).CanDoUnits.mm = True
             .Versions(i).CanDoUnits.mil = True
             .Versions(i).CanDoUnits.inch = False
@@ -295,7 +295,7 @@ Partial Module Init
 
 
             .Versions(i).Name = "9.2"
-            .PadsVersions(i) = padsversion.V9_2
+            .PadsVersions(i) = padsversion.PowerPCB_V9_2
             .Versions(i).CanDoUnits.mm = True
             .Versions(i).CanDoUnits.mil = True
             .Versions(i).CanDoUnits.inch = False
@@ -306,7 +306,7 @@ Partial Module Init
 
 
             .Versions(i).Name = "9.3"
-            .PadsVersions(i) = padsversion.V9_3
+            .PadsVersions(i) = padsversion.PowerPCB_V9_3
             .Versions(i).CanDoUnits.mm = True
             .Versions(i).CanDoUnits.mil = True
             .Versions(i).CanDoUnits.inch = False
@@ -316,7 +316,7 @@ Partial Module Init
             i = i + 1
 
             .Versions(i).Name = "9.4"
-            .PadsVersions(i) = padsversion.V9_4
+            .PadsVersions(i) = padsversion.PowerPCB_V9_4
             .Versions(i).CanDoUnits.mm = True
             .Versions(i).CanDoUnits.mil = True
             .Versions(i).CanDoUnits.inch = False
@@ -324,7 +324,7 @@ Partial Module Init
             .Versions(i).CanDoShape.RndRect = True
             .Versions(i).CanDoShape.DRect = True
 
-            .AlphaLoc = Enums.AlphaLocation.Outside
+            .AlphaLoc = ConfigDLL.AlphaLocType.PartType
             ' i is 9 here, so Ver is "9.4".
             .Ver = .Versions(i).Name
 

@@ -411,9 +411,9 @@ Partial Module Init
         ' LCC and PLC are the only families here that also set Pin1Shape and AutoTrimShape.
         ' Everywhere else those two fields keep whatever the newly ReDim'd element holds. All
         ' three shapes are kept equal, square here and round in PLC.
-        DfltPref.Calc.LCC.proc(c).Setting.PadShape = PadShapeList.Square
-        DfltPref.Calc.LCC.proc(c).Setting.Pin1Shape = PadShapeList.Square
-        DfltPref.Calc.LCC.proc(c).Setting.AutoTrimShape = PadShapeList.Square
+        DfltPref.Calc.LCC.proc(c).Setting.PadShape = PadShape.Rect
+        DfltPref.Calc.LCC.proc(c).Setting.Pin1Shape = PadShape.Rect
+        DfltPref.Calc.LCC.proc(c).Setting.AutoTrimShape = PadShape.Rect
         DfltPref.Calc.LCC.proc(c).Setting.CornerRad = 0
         ' LandsOnAssembly varies by family: -1 for every family above, 0 here and 1 in PLC.
         ' Copying a block from another family needs this value checked.
@@ -455,9 +455,9 @@ Partial Module Init
         DfltPref.Calc.PLC.proc(c).Setting.PasteMaskProcentage = 100
         ' Round rather than LCC's square. Pin1Shape and AutoTrimShape follow the same shape, as in
         ' LCC.
-        DfltPref.Calc.PLC.proc(c).Setting.PadShape = PadShapeList.Round
-        DfltPref.Calc.PLC.proc(c).Setting.Pin1Shape = PadShapeList.Round
-        DfltPref.Calc.PLC.proc(c).Setting.AutoTrimShape = PadShapeList.Round
+        DfltPref.Calc.PLC.proc(c).Setting.PadShape = PadShape.Round
+        DfltPref.Calc.PLC.proc(c).Setting.Pin1Shape = PadShape.Round
+        DfltPref.Calc.PLC.proc(c).Setting.AutoTrimShape = PadShape.Round
         DfltPref.Calc.PLC.proc(c).Setting.CornerRad = 0
         ' 1 here against 0 for LCC and -1 for the other families.
         DfltPref.Calc.PLC.proc(c).Setting.LandsOnAssembly = 1

@@ -458,7 +458,7 @@ Partial Public Class LibMgr
             MultiPtOpt.OnePartSelectedInMultiPartWizard = False
         End If
         MultiPtOpt.PartInSingleMode = False
-        Save2PlbFname = UsrPref.Wzrd.plbName
+        WizIO.Save2PlbFname = UsrPref.Wzrd.plbName
         'test for needing to read the XCAM source file
         If CompIdx = -1 Or BldIdx = -1 Then
             MultiPtOpt.CanDoPlb = False 'disables single part operations from the library or navigational map

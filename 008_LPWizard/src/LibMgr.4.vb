@@ -31,7 +31,7 @@ Partial Public Class LibMgr
             xXCAM = New XCAM()
 
             ' Create new library
-            xLibrary = New XCAMLibrary(PCBFormat.Pads2000, Units.MM, Units.MM, Units.MM)
+            xLibrary = New XCAMLibrary(PCBFormat.Pads, Units.Millimeters, Units.Millimeters, Units.Millimeters)
 
             LandPatrn = New sLandPat
 
@@ -115,7 +115,7 @@ Partial Public Class LibMgr
                         If ThisDoc.Comp.ErrCode = 0 Then
                             ' Allocate XCAM Land pattern
                             WizOutErrCode = 60
-                            xComp = New XCAMLandPattern(PCBFormat.Pads2000, Units.MM, Units.MM, Units.MM)
+                            xComp = New XCAMLandPattern(PCBFormat.Pads, Units.Millimeters, Units.Millimeters, Units.Millimeters)
 
                             ' Get the build info and staging the build directories.
                             If MultiPtOpt.KeepStg Then
@@ -438,13 +438,13 @@ Partial Public Class LibMgr
                 'Use plb file units in Translation
                 Select Case UsrPref.Glbl.Unit.CurrentUnit
                     Case iUnit.Micrometers
-                        xXCAM.ChangeUnits(UnitType.All, Units.Micrometers)
+                        xXCAM.ChangeUnits(UnitType.Extract, Units.Micrometers, RecursionType.Recurse)
                     Case iUnit.Inches
-                        xXCAM.ChangeUnits(UnitType.All, Units.Inches)
+                        xXCAM.ChangeUnits(UnitType.Extract, Units.Inches, RecursionType.Recurse)
                     Case iUnit.Mils
-                        xXCAM.ChangeUnits(UnitType.All, Units.Mils)
+                        xXCAM.ChangeUnits(UnitType.Extract, Units.Mils, RecursionType.Recurse)
                     Case Else
-                        xXCAM.ChangeUnits(UnitType.All, Units.MM)
+                        xXCAM.ChangeUnits(UnitType.Extract, Units.Millimeters, RecursionType.Recurse)
                 End Select
                 ' Save the XCAM library as a .xml file
                 XFName = Path.Combine(PgmDir, "XCAMSource.xml")

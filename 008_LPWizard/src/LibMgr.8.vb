@@ -608,6 +608,8 @@ Partial Public Class LibMgr
             Return Find
         End Function
     End Structure ' sFindRepl
+    ' Index into Glbl.Attribs of the on-line link attribute (Init sets Attribs(7) to OnLineLink).
+    Private Enum ATTRIB_INDICES : onLineLink = 7 : End Enum
     Partial Public Class SelectedRowsSorter
         Implements IComparer
     End Class

@@ -57,6 +57,22 @@ Partial Public Class LibMgr
         Dim newOrder() As Integer
     End Structure
 
+    ''' <summary>
+    ''' Values of sUndo.action, as Undo reads them: 1 appended rows, 2 deleted rows, 3 pasted
+    ''' cells, 4 header text, 5 added column, 6 hidden column, 7 column order, 8 whole table.
+    ''' </summary>
+    Private Enum sActions
+        none = -1
+        delRow = 1
+        addRow = 2
+        editCell = 3
+        editHdr = 4
+        addCol = 5
+        rmCol = 6
+        reorderCol = 7
+        reorderList = 8
+    End Enum
+
     Private Structure sUndo
         Dim action As Integer
         Dim desc As String

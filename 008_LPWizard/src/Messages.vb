@@ -9,12 +9,22 @@ Module Messages
     Enum Ignor
         M = -1 'Ignore Minus. Do not use strMin or strMax
         P = 1 'Ignore Plus. Do not use strMin or strMax
+        None = 0 'Ignore neither
     End Enum
 
     Structure sErrHndl
         Dim Desc As String
         Dim focus As Integer
     End Structure
+
+    ''' <summary>
+    ''' Values of sErrHndl.focus as ChkTol sets them: the nominal, minus or plus field that failed.
+    ''' </summary>
+    Enum Focus
+        Nom = 0
+        Min = 1
+        Max = 2
+    End Enum
 
     ''' <summary>
     ''' Min may be zero but not negative. Max must be above zero and not below min, so equal values

@@ -53,10 +53,10 @@ Module ModuleAxialCalc
         Dim ThRefA As LPCore.Data.Structures.sLoc
 
         ' Initialize values
-        ThisDoc.Comp.Misc.LeadShp = LeadShape.Rnd
-        ThisDoc.Proc.Setting.HoleShape = HoleShapes.Rnd
+        ThisDoc.Comp.Misc.LeadShp = LeadShp.Round
+        ThisDoc.Proc.Setting.HoleShape = HoleShape.Round
         ThisDoc.Comp.Misc.Plate = True
-        ThisDoc.Comp.Misc.Fit = CompFit.Nom
+        ThisDoc.Comp.Misc.Fit = Fit.Norm
         LandPatrn = New LPCore.Data.Structures.sLandPat
 
         ClearWarnings()
@@ -68,22 +68,22 @@ Module ModuleAxialCalc
                 ThisDoc.Comp.LogicFamily = Family.Logic.Cap
                 ThisDoc.Comp.Family = Family.CapNP.Desc
                 ThisDoc.Comp.Misc.Polarized = False
-                ThisDoc.Comp.Pins.PinPol = PolZed.nc
+                ThisDoc.Comp.Pins.PinPol = PolOrient.None
             Case Family.CapP.AxID
                 ThisDoc.Comp.LogicFamily = Family.Logic.Cap
                 ThisDoc.Comp.Family = Family.CapP.Desc
                 ThisDoc.Comp.Misc.Polarized = True
-                ThisDoc.Comp.Pins.PinPol = PolZed.nc
+                ThisDoc.Comp.Pins.PinPol = PolOrient.None
             Case Family.Dio.AxID
                 ThisDoc.Comp.LogicFamily = Family.Logic.Dio
                 ThisDoc.Comp.Family = Family.Dio.Desc
                 ThisDoc.Comp.Misc.Polarized = True
-                If ThisDoc.Comp.Pins.PinPol = PolZed.nc Then ThisDoc.Comp.Pins.PinPol = PolZed.pNA
+                If ThisDoc.Comp.Pins.PinPol = PolOrient.None Then ThisDoc.Comp.Pins.PinPol = PolOrient.Left
             Case Family.Fuse.AxID
                 ThisDoc.Comp.LogicFamily = Family.Logic.Fuse
                 ThisDoc.Comp.Family = Family.Fuse.Desc
                 ThisDoc.Comp.Misc.Polarized = False
-                ThisDoc.Comp.Pins.PinPol = PolZed.nc
+                ThisDoc.Comp.Pins.PinPol = PolOrient.None
             Case Family.Ind.AxID
                 ThisDoc.Comp.LogicFamily = Family.Logic.Ind
                 ThisDoc.Comp.Family = Family.Ind.Desc
@@ -96,7 +96,7 @@ Module ModuleAxialCalc
                 ThisDoc.Comp.Pins.PinPol = 0
         End Select
 
-        ThisDoc.Comp.Pins.Pin1Loc = Location.Center
+        ThisDoc.Comp.Pins.Pin1Loc = 1
 
         ' The nominal and half values must exist before the body, bend and pitch steps below.
         ThisDoc.Comp.Dimens.L1.nom = CalcNom(ThisDoc.Comp.Dimens.L1.min, ThisDoc.Comp.Dimens.L1.max)
@@ -109,7 +109,7 @@ Module ModuleAxialCalc
 
         ' A cylinder has one diameter, so its height and width are copied from D1. Later code
         ' reads H1.max and T1 for both body styles.
-        If ThisDoc.Comp.Misc.BodyStyle = BodyStyle.Cyln Then
+        If ThisDoc.Comp.Misc.BodyStyle = BodyStyle.Round Then
             ThisDoc.Comp.Dimens.H1.max = ThisDoc.Comp.Dimens.D1.max
             ThisDoc.Comp.Dimens.T1.max = ThisDoc.Comp.Dimens.D1.max
             ThisDoc.Comp.Dimens.T1.min = ThisDoc.Comp.Dimens.D1.min
@@ -125,7 +125,7 @@ Module ModuleAxialCalc
         ThRefA.X = ThisDoc.Comp.Dimens.d2.max
         ThRefA.Y = 0
 
-        If ThisDoc.Proc.iFabLvl = Fablvl.Layout Then
+        If ThisDoc.Proc.iFabLvl = PthFabLevel.Prop Then
             CalcPthScale(ThisFablvl, ThRefA)
         Else
             ThisFablvl = ThisDoc.Proc.iFabLvl
@@ -138,9 +138,9 @@ Module ModuleAxialCalc
             BodyDia = ThisDoc.Comp.Dimens.d2.nom * 2
 
             Select Case ThisDoc.Proc.iFabLvl
-                Case Fablvl.Most
+                Case PthFabLevel.Most
                     MinDftDia = ThisDoc.Comp.Dimens.d2.nom * 4.5
-                Case Fablvl.Least
+                Case PthFabLevel.Least
                     MinDftDia = ThisDoc.Comp.Dimens.d2.nom * 3.5
                 Case Else
                     MinDftDia = ThisDoc.Comp.Dimens.d2.nom * 4
@@ -149,9 +149,9 @@ Module ModuleAxialCalc
             BodyDia = ThisDoc.Comp.Dimens.d2.nom * 1.5
 
             Select Case ThisDoc.Proc.iFabLvl
-                Case Fablvl.Most
+                Case PthFabLevel.Most
                     MinDftDia = ThisDoc.Comp.Dimens.d2.nom * 4
-                Case Fablvl.Least
+                Case PthFabLevel.Least
                     MinDftDia = ThisDoc.Comp.Dimens.d2.nom * 3
                 Case Else
                     MinDftDia = ThisDoc.Comp.Dimens.d2.nom * 3.5
@@ -160,9 +160,9 @@ Module ModuleAxialCalc
             BodyDia = ThisDoc.Comp.Dimens.d2.nom
 
             Select Case ThisDoc.Proc.iFabLvl
-                Case Fablvl.Most
+                Case PthFabLevel.Most
                     MinDftDia = ThisDoc.Comp.Dimens.d2.nom * 3.5
-                Case Fablvl.Least
+                Case PthFabLevel.Least
                     MinDftDia = ThisDoc.Comp.Dimens.d2.nom * 2.5
                 Case Else
                     MinDftDia = ThisDoc.Comp.Dimens.d2.nom * 3
@@ -183,7 +183,7 @@ Module ModuleAxialCalc
         If ThisDoc.Comp.Dimens.M.min = 0 Then
             ThisDoc.Proc.FabLvl.BndRad = BodyDia
 
-        ElseIf ThisDoc.Comp.Misc.MountStyle = MountSyle.Flatwise Then
+        ElseIf ThisDoc.Comp.Misc.MountStyle = MountStyle.Horiz Then
             ' Try not to exceed MinDftDia on the lead
             n = (ThisDoc.Comp.Dimens.M.min - ThisDoc.Comp.Dimens.L1.max - ThisDoc.Comp.Dimens.d2.nom) / 2
 
@@ -219,7 +219,7 @@ Module ModuleAxialCalc
             ' A quarter of the body diameter (height for a prism) beyond the lead acts as a floor
             ' on the bend. Example: D1 2.5 and d2 0.6 give 0.475, which leaves a bend of 0.6
             ' unchanged.
-            If ThisDoc.Comp.Misc.BodyStyle = BodyStyle.Cyln Then n = (ThisDoc.Comp.Dimens.D1.nom - ThisDoc.Comp.Dimens.d2.nom) / 4 _
+            If ThisDoc.Comp.Misc.BodyStyle = BodyStyle.Round Then n = (ThisDoc.Comp.Dimens.D1.nom - ThisDoc.Comp.Dimens.d2.nom) / 4 _
             Else n = (ThisDoc.Comp.Dimens.H1.max - ThisDoc.Comp.Dimens.d2.nom) / 4
 
             If ThisDoc.Proc.FabLvl.BndRad < n Then ThisDoc.Proc.FabLvl.BndRad = n
@@ -232,7 +232,7 @@ Module ModuleAxialCalc
 
         ' For flatwise parts, a seated height h2.max larger than the body becomes H, and the
         ' difference becomes standoff.
-        If ThisDoc.Comp.Misc.MountStyle = MountSyle.Flatwise Then
+        If ThisDoc.Comp.Misc.MountStyle = MountStyle.Horiz Then
             If ThisDoc.Comp.Dimens.h2.max > 0 Then
                 If ThisDoc.Comp.Dimens.h2.max > ThisDoc.Comp.Dimens.H1.max Then
                     LandPatrn.Dimens.H = ThisDoc.Comp.Dimens.h2.max
@@ -353,15 +353,15 @@ Module ModuleAxialCalc
 
             ' The fab-level floor for the gap is 0.4, 0.3 or 0.2 mm for most, nominal and least,
             ' and never below the rule minimum. A user level uses minG alone.
-            If ThisFablvl = Fablvl.User Then
+            If ThisFablvl = PthFabLevel.User Then
                 n = ThisDoc.Rule.minG
 
             Else
                 Select Case ThisFablvl
-                    Case Fablvl.Most
+                    Case PthFabLevel.Most
                         n = 0.4 'mm
 
-                    Case Fablvl.Least
+                    Case PthFabLevel.Least
                         n = 0.2 'mm
 
                     Case Else
@@ -399,13 +399,13 @@ Module ModuleAxialCalc
             LandPatrn.Warn.MtdHeightMin = True
         End If
 
-        If ThisDoc.Comp.Misc.MountStyle = MountSyle.Standup Then
+        If ThisDoc.Comp.Misc.MountStyle = MountStyle.Vert Then
             If LandPatrn.Dimens.H > 15 Then LandPatrn.Warn.MtdHeightMax = True
         End If
 
         ' V1, the courtyard length, is the outer pad span plus the courtyard excess at both ends
         ' for flatwise parts.
-        If ThisDoc.Comp.Misc.MountStyle = MountSyle.Flatwise Then
+        If ThisDoc.Comp.Misc.MountStyle = MountStyle.Horiz Then
 
             ValueToRound = LandPatrn.Dimens.Z1max + 2 * ThisDoc.Proc.FabLvl.CYX
 
@@ -488,7 +488,7 @@ Module ModuleAxialCalc
 
         UpdateAxLayout()
 
-        ThisDoc.Comp.ErrCode = ErrorCodes.OK
+        ThisDoc.Comp.ErrCode = CalcError.None
 
     End Sub
 
@@ -516,16 +516,16 @@ Module ModuleAxialCalc
         ' module's LandPatrn, so this must run after C1 is final.
         GenerateLandPatternName = CurrentDoc.Comp.LandPrefix
 
-        If CurrentDoc.Comp.Misc.BodyStyle = BodyStyle.Prizm Then GenerateLandPatternName &= "R" _
+        If CurrentDoc.Comp.Misc.BodyStyle = BodyStyle.Rect Then GenerateLandPatternName &= "R" _
         Else GenerateLandPatternName &= "D"
 
-        If CurrentDoc.Comp.Misc.MountStyle = MountSyle.Standup Then GenerateLandPatternName &= "V"
+        If CurrentDoc.Comp.Misc.MountStyle = MountStyle.Vert Then GenerateLandPatternName &= "V"
 
         GenerateLandPatternName &= mm2c(LandPatrn.Dimens.C1)
         GenerateLandPatternName &= "W" & mm2c(CurrentDoc.Comp.Dimens.d2.nom)
         GenerateLandPatternName &= "L" & mm2c(CurrentDoc.Comp.Dimens.L1.nom)
 
-        If CurrentDoc.Comp.Misc.BodyStyle = BodyStyle.Cyln Then
+        If CurrentDoc.Comp.Misc.BodyStyle = BodyStyle.Round Then
             GenerateLandPatternName &= "D" & mm2c(CurrentDoc.Comp.Dimens.D1.nom)
         Else
             GenerateLandPatternName &= "T" & mm2c(CurrentDoc.Comp.Dimens.T1.nom)
@@ -557,16 +557,16 @@ Module ModuleAxialCalc
             ' existing text is kept.
             ThisDoc.plb.desc = ThisDoc.Comp.Family & ",Axial"
 
-            If ThisDoc.Comp.Misc.BodyStyle = BodyStyle.Prizm Then _
+            If ThisDoc.Comp.Misc.BodyStyle = BodyStyle.Rect Then _
                 ThisDoc.plb.desc &= ",Rect. Body"
-            If ThisDoc.Comp.Misc.MountStyle = MountSyle.Standup Then _
+            If ThisDoc.Comp.Misc.MountStyle = MountStyle.Vert Then _
                 ThisDoc.plb.desc &= ",Vertical Mount"
             ThisDoc.plb.desc &= ";"
             ThisDoc.plb.desc &= mm2UnitDesc(LandPatrn.Dimens.C1) & " C X "
             ThisDoc.plb.desc &= mm2UnitDesc(ThisDoc.Comp.Dimens.d2.nom) & " W "
             ThisDoc.plb.desc &= mm2UnitDesc(ThisDoc.Comp.Dimens.L1.nom) & " L X "
 
-            If ThisDoc.Comp.Misc.BodyStyle = BodyStyle.Cyln Then
+            If ThisDoc.Comp.Misc.BodyStyle = BodyStyle.Round Then
                 ThisDoc.plb.desc &= mm2UnitDesc(ThisDoc.Comp.Dimens.D1.nom) & " Dia"
             Else
                 ' Rectangular body
@@ -622,7 +622,7 @@ Module ModuleAxialCalc
         ' The flag is cleared first and set by either stack, so it reflects only this layout.
         LandPatrn.Warn.HasRndRect = False
 
-        If ThisDoc.Proc.Setting.PadShape = PadShapes.Circ Then
+        If ThisDoc.Proc.Setting.PadShape = PadShape.Round Then
             LandPatrn.PadStacks(iPns).Sym = Shape.Circ.sym
 
         ElseIf padsz > 0 Then
@@ -633,7 +633,7 @@ Module ModuleAxialCalc
             LandPatrn.PadStacks(iPns).Sym = Shape.Sqr.sym
 
         End If
-        CreateTHPadstack(iPns, padstk, Layer.Top)
+        CreateTHPadstack(iPns, padstk, LayerNumber.Top)
 
         ReDim LandPatrn.LandRef.Stacks(iPns)
 
@@ -653,7 +653,7 @@ Module ModuleAxialCalc
 
             LandPatrn.PadStacks.Add(New LPCore.Data.Structures.sPadstack())
 
-            If ThisDoc.Proc.Setting.Pin1Shape = PadShapes.Circ Then
+            If ThisDoc.Proc.Setting.Pin1Shape = PadShape.Round Then
                 LandPatrn.PadStacks(iPns).Sym = Shape.Circ.sym
 
             ElseIf padsz > 0 Then
@@ -664,7 +664,7 @@ Module ModuleAxialCalc
                 LandPatrn.PadStacks(iPns).Sym = Shape.Sqr.sym
 
             End If
-            CreateTHPadstack(iPns, padstk, Layer.Top)
+            CreateTHPadstack(iPns, padstk, LayerNumber.Top)
 
             LandPatrn.Pins(iPns).iStk = iPns
 
@@ -740,7 +740,7 @@ Module ModuleAxialCalc
         ' Top Dimensions
         AddLandDimens()
 
-        ThisDoc.Comp.ErrCode = ErrorCodes.OK
+        ThisDoc.Comp.ErrCode = CalcError.None
 
     End Sub
 
@@ -774,7 +774,7 @@ Module ModuleAxialCalc
 
         ' With a rectangular pin 1, X is dimensioned on pin 1's outer edge, at -(C1 + X1) / 2;
         ' otherwise it is dimensioned on pin 1's centre line.
-        If ThisDoc.Proc.Setting.Pin1Shape = PadShapes.Rect Then DimPtHalfC1 = -LandPatrn.Dimens.Z1max / 2 _
+        If ThisDoc.Proc.Setting.Pin1Shape = PadShape.Rect Then DimPtHalfC1 = -LandPatrn.Dimens.Z1max / 2 _
         Else DimPtHalfC1 = -LandPatrn.Dimens.C1 / 2
         DimPtHalfX1 = -LandPatrn.Dimens.X1 / 2
 
@@ -823,7 +823,7 @@ Module ModuleAxialCalc
         ' A flatwise part with a body wider than the pads gets a 12-segment outline. It is V2 wide
         ' over the body and only pad width plus excess over the pads, out to the V1 ends. The
         ' endpoints are offsets from pnt, the top-left corner of the body section.
-        If ThisDoc.Comp.Misc.MountStyle = MountSyle.Flatwise And ThisDoc.Comp.Dimens.T1.nom > LandPatrn.Dimens.X1 Then
+        If ThisDoc.Comp.Misc.MountStyle = MountStyle.Horiz And ThisDoc.Comp.Dimens.T1.nom > LandPatrn.Dimens.X1 Then
 
             ReDim LinePts(11)
 
@@ -883,7 +883,7 @@ Module ModuleAxialCalc
             iArt = GetArtworkSize()
             ReDim Preserve LandPatrn.Artworks(iArt)
 
-            LandPatrn.Artworks(iArt) = CreatePoly(Layer.CPRP, _
+            LandPatrn.Artworks(iArt) = CreatePoly(LayerNumber.CY, _
                                                   pnt, _
                                                   DimMod.Top, _
                                                   LinePts, _
@@ -906,7 +906,7 @@ Module ModuleAxialCalc
 
             DimPtTxt.X = (LandPatrn.Dimens.V1 + ThisDoc.Draft.CyLn) / 2
 
-        ElseIf ThisDoc.Comp.Misc.MountStyle = MountSyle.Standup And ThisDoc.Comp.Dimens.T1.nom > LandPatrn.Dimens.X1 Then
+        ElseIf ThisDoc.Comp.Misc.MountStyle = MountStyle.Vert And ThisDoc.Comp.Dimens.T1.nom > LandPatrn.Dimens.X1 Then
             ' Rotated outline
 
             pnt.X = -(LandPatrn.Dimens.halfC1 + LandPatrn.Dimens.halfX1 + ThisDoc.Proc.FabLvl.CYX)
@@ -951,7 +951,7 @@ Module ModuleAxialCalc
             iArt = GetArtworkSize()
             ReDim Preserve LandPatrn.Artworks(iArt)
 
-            LandPatrn.Artworks(iArt) = CreatePoly(Layer.CPRP, _
+            LandPatrn.Artworks(iArt) = CreatePoly(LayerNumber.CY, _
                                                   pnt, _
                                                   "T", _
                                                   LinePts, _
@@ -979,7 +979,7 @@ Module ModuleAxialCalc
             iArt = GetArtworkSize()
             ReDim Preserve LandPatrn.Artworks(iArt)
 
-            LandPatrn.Artworks(iArt) = CreateRect(Layer.CPRP, _
+            LandPatrn.Artworks(iArt) = CreateRect(LayerNumber.CY, _
                                                   pnt, _
                                                   "T", _
                                                   ArtRef, _
@@ -1004,7 +1004,7 @@ Module ModuleAxialCalc
 
         'V1
         ReDim Preserve LandPatrn.DimPts(iDimPt)
-        LandPatrn.DimPts(iDimPt).iLyr = Layer.CPRP
+        LandPatrn.DimPts(iDimPt).iLyr = LayerNumber.CY
         LandPatrn.DimPts(iDimPt).View = DimMod.Top
         LandPatrn.DimPts(iDimPt).PtA.X = DimPtBeg.X
         LandPatrn.DimPts(iDimPt).PtA.Y = DimPtBeg.Y
@@ -1020,7 +1020,7 @@ Module ModuleAxialCalc
         'V2
         iDimPt = GetDimArtSize()
         ReDim Preserve LandPatrn.DimPts(iDimPt)
-        LandPatrn.DimPts(iDimPt).iLyr = Layer.CPRP
+        LandPatrn.DimPts(iDimPt).iLyr = LayerNumber.CY
         LandPatrn.DimPts(iDimPt).View = DimMod.Top
 
         LandPatrn.DimPts(iDimPt).PtA.X = DimPt2Beg.X
@@ -1057,7 +1057,7 @@ Module ModuleAxialCalc
         Dim DimPtTxt As LPCore.Data.Structures.sLoc
         Dim iDimPt As Integer
 
-        If ThisDoc.Comp.Misc.MountStyle = MountSyle.Flatwise Then
+        If ThisDoc.Comp.Misc.MountStyle = MountStyle.Horiz Then
 
             aPinCenter.X = 0
             aPinCenter.Y = 0
@@ -1068,7 +1068,7 @@ Module ModuleAxialCalc
             iArt = GetArtworkSize()
             ReDim Preserve LandPatrn.Artworks(iArt)
 
-            LandPatrn.Artworks(iArt) = CreateRect(Layer.ThreeDOtl, _
+            LandPatrn.Artworks(iArt) = CreateRect(LayerNumber.Otl, _
                                                   aPinCenter, _
                                                   DimMod.Top, _
                                                   ArtRef, _
@@ -1076,7 +1076,7 @@ Module ModuleAxialCalc
                                                   "", False)
 
             DimLabelW = "Lmax"
-            If ThisDoc.Comp.Misc.BodyStyle = BodyStyle.Prizm _
+            If ThisDoc.Comp.Misc.BodyStyle = BodyStyle.Rect _
             Then DimLabelH = "Tmax" _
             Else DimLabelH = "Dmax"
 
@@ -1094,7 +1094,7 @@ Module ModuleAxialCalc
             aPinCenter.X = LandPatrn.Dimens.halfC1
             aPinCenter.Y = 0
 
-            If ThisDoc.Comp.Misc.BodyStyle = BodyStyle.Prizm Then
+            If ThisDoc.Comp.Misc.BodyStyle = BodyStyle.Rect Then
 
                 ArtRef.size.W = ThisDoc.Comp.Dimens.H1.max
                 ArtRef.size.H = ThisDoc.Comp.Dimens.T1.max
@@ -1102,7 +1102,7 @@ Module ModuleAxialCalc
                 iArt = GetArtworkSize()
                 ReDim Preserve LandPatrn.Artworks(iArt)
 
-                LandPatrn.Artworks(iArt) = CreateRect(Layer.ThreeDOtl, _
+                LandPatrn.Artworks(iArt) = CreateRect(LayerNumber.Otl, _
                                                       aPinCenter, _
                                                       DimMod.Top, _
                                                       ArtRef, _
@@ -1127,7 +1127,7 @@ Module ModuleAxialCalc
                 iArt = GetArtworkSize()
                 ReDim Preserve LandPatrn.Artworks(iArt)
 
-                LandPatrn.Artworks(iArt) = CreateCircle(Layer.ThreeDOtl, _
+                LandPatrn.Artworks(iArt) = CreateCircle(LayerNumber.Otl, _
                                                         aPinCenter, _
                                                         DimMod.Top, _
                                                         ArtRadius, _
@@ -1156,7 +1156,7 @@ Module ModuleAxialCalc
 
             iDimPt = GetDimArtSize()
             ReDim Preserve LandPatrn.DimPts(iDimPt)
-            LandPatrn.DimPts(iDimPt).iLyr = Layer.ThreeDOtl
+            LandPatrn.DimPts(iDimPt).iLyr = LayerNumber.Otl
             LandPatrn.DimPts(iDimPt).View = DimMod.Top
             LandPatrn.DimPts(iDimPt).PtA.X = DimPtBeg.X
             LandPatrn.DimPts(iDimPt).PtA.Y = DimPtBeg.Y
@@ -1173,7 +1173,7 @@ Module ModuleAxialCalc
 
         iDimPt = GetDimArtSize()
         ReDim Preserve LandPatrn.DimPts(iDimPt)
-        LandPatrn.DimPts(iDimPt).iLyr = Layer.ThreeDOtl
+        LandPatrn.DimPts(iDimPt).iLyr = LayerNumber.Otl
         LandPatrn.DimPts(iDimPt).View = DimMod.Top
 
         LandPatrn.DimPts(iDimPt).PtA.X = DimPt2Beg.X
@@ -1213,7 +1213,7 @@ Module ModuleAxialCalc
         Dim DimLabelW As String = ""
         Dim DimLabelLetter As String = ""
 
-        If ThisDoc.Comp.Misc.MountStyle = MountSyle.Flatwise Then
+        If ThisDoc.Comp.Misc.MountStyle = MountStyle.Horiz Then
 
             ' The size follows the AssyMap choice of maximum, minimum or nominal, with a matching
             ' label suffix.
@@ -1253,7 +1253,7 @@ Module ModuleAxialCalc
             ' the pad edge.
             ArtRef.size.W = ArtRadius.D
 
-            If ThisDoc.Proc.Setting.LandsOnAssembly = LandAsm.Thin Then
+            If ThisDoc.Proc.Setting.LandsOnAssembly = LndOnAsy.outline Then
 
                 For stakpin = 1 To 2
 
@@ -1267,15 +1267,15 @@ Module ModuleAxialCalc
                     iArt = GetArtworkSize()
                     ReDim Preserve LandPatrn.Artworks(iArt)
 
-                    If i = PadShapes.Rect Then
-                        LandPatrn.Artworks(iArt) = CreateRect(Layer.Assembly, _
+                    If i = PadShape.Rect Then
+                        LandPatrn.Artworks(iArt) = CreateRect(LayerNumber.ADT, _
                                                               aPinCenter, _
                                                               DimMod.Top, _
                                                               ArtRef, _
                                                               ThisDoc.Draft.AsyLn, _
                                                               "", False)
                     Else
-                        LandPatrn.Artworks(iArt) = CreateCircle(Layer.Assembly, _
+                        LandPatrn.Artworks(iArt) = CreateCircle(LayerNumber.ADT, _
                                                                 aPinCenter, _
                                                                 DimMod.Top, _
                                                                 ArtRadius, _
@@ -1286,16 +1286,16 @@ Module ModuleAxialCalc
                     iArt = GetArtworkSize()
                     ReDim Preserve LandPatrn.Artworks(iArt)
 
-                    If i = PadShapes.Rect Then
+                    If i = PadShape.Rect Then
                         ' Corners needed for silk2pad
-                        LandPatrn.Artworks(iArt) = CreateRect(Layer.CPTM, _
+                        LandPatrn.Artworks(iArt) = CreateRect(LayerNumber.ADB, _
                                                               aPinCenter, _
                                                               DimMod.Top, _
                                                               ArtRef, _
                                                               ThisDoc.Draft.AsyLn, _
                                                               "", False)
                     Else
-                        LandPatrn.Artworks(iArt) = CreateCircle(Layer.CPTM, _
+                        LandPatrn.Artworks(iArt) = CreateCircle(LayerNumber.ADB, _
                                                                 aPinCenter, _
                                                                 DimMod.Top, _
                                                                 ArtRadius, _
@@ -1316,7 +1316,7 @@ Module ModuleAxialCalc
             iArt = GetArtworkSize()
             ReDim Preserve LandPatrn.Artworks(iArt)
 
-            LandPatrn.Artworks(iArt) = CreateRect(Layer.Assembly, _
+            LandPatrn.Artworks(iArt) = CreateRect(LayerNumber.ADT, _
                                                   aPinCenter, _
                                                   DimMod.Top, _
                                                   ArtRef, _
@@ -1341,7 +1341,7 @@ Module ModuleAxialCalc
                 End If
 
                 Select Case ThisDoc.Comp.Pins.PinPol
-                    Case PolZed.pPos 'A,A
+                    Case PolOrient.Right 'A,A
                         aPinCenter.X = x
 
                         n = -ThisDoc.Draft.AsyLn
@@ -1367,7 +1367,7 @@ Module ModuleAxialCalc
                     iArt = GetArtworkSize()
                     ReDim Preserve LandPatrn.Artworks(iArt)
 
-                    LandPatrn.Artworks(iArt) = CreateLine(Layer.Assembly, _
+                    LandPatrn.Artworks(iArt) = CreateLine(LayerNumber.ADT, _
                                                           aPinCenter, _
                                                           DimMod.Top, _
                                                           aEndPnt, _
@@ -1415,7 +1415,7 @@ Module ModuleAxialCalc
                     ' Positive polarity mirrors the mark to the right end and draws the bar
                     ' leftwards.
                     Select Case ThisDoc.Comp.Pins.PinPol
-                        Case PolZed.pPos
+                        Case PolOrient.Right
                             aHorzPnt.X = -aHorzPnt.X
                             aVertPnt.X = -aVertPnt.X
                             x = -x
@@ -1432,7 +1432,7 @@ Module ModuleAxialCalc
                     iArt = GetArtworkSize()
                     ReDim Preserve LandPatrn.Artworks(iArt)
 
-                    LandPatrn.Artworks(iArt) = CreateLine(Layer.Assembly, _
+                    LandPatrn.Artworks(iArt) = CreateLine(LayerNumber.ADT, _
                                                           aPinCenter, _
                                                           DimMod.Top, _
                                                           aEndPnt, _
@@ -1449,7 +1449,7 @@ Module ModuleAxialCalc
                     iArt = GetArtworkSize()
                     ReDim Preserve LandPatrn.Artworks(iArt)
 
-                    LandPatrn.Artworks(iArt) = CreateLine(Layer.Assembly, _
+                    LandPatrn.Artworks(iArt) = CreateLine(LayerNumber.ADT, _
                                                           aPinCenter, _
                                                           DimMod.Top, _
                                                           aEndPnt, _
@@ -1471,7 +1471,7 @@ Module ModuleAxialCalc
             iArt = GetArtworkSize()
             ReDim Preserve LandPatrn.Artworks(iArt)
 
-            LandPatrn.Artworks(iArt) = CreateLine(Layer.Assembly, _
+            LandPatrn.Artworks(iArt) = CreateLine(LayerNumber.ADT, _
                                                   aPinCenter, _
                                                   DimMod.Top, _
                                                   aEndPnt, _
@@ -1487,7 +1487,7 @@ Module ModuleAxialCalc
             iArt = GetArtworkSize()
             ReDim Preserve LandPatrn.Artworks(iArt)
 
-            LandPatrn.Artworks(iArt) = CreateLine(Layer.Assembly, _
+            LandPatrn.Artworks(iArt) = CreateLine(LayerNumber.ADT, _
                                                   aPinCenter, _
                                                   DimMod.Top, _
                                                   aEndPnt, _
@@ -1505,7 +1505,7 @@ Module ModuleAxialCalc
             DimPt2End.Y = -DimPt2Beg.Y
             DimLabelW = "L"
 
-            If ThisDoc.Comp.Misc.BodyStyle = BodyStyle.Prizm _
+            If ThisDoc.Comp.Misc.BodyStyle = BodyStyle.Rect _
             Then DimLabelLetter = "T" _
             Else DimLabelLetter = "D"
 
@@ -1516,7 +1516,7 @@ Module ModuleAxialCalc
             ' The standup body is drawn centred over pin 2.
             aPinCenter.Y = 0
 
-            If ThisDoc.Comp.Misc.BodyStyle = BodyStyle.Cyln Then
+            If ThisDoc.Comp.Misc.BodyStyle = BodyStyle.Round Then
                 ' Cylindrical Body
 
                 Select Case ThisDoc.Draft.AssyMap
@@ -1545,7 +1545,7 @@ Module ModuleAxialCalc
                 iArt = GetArtworkSize()
                 ReDim Preserve LandPatrn.Artworks(iArt)
 
-                LandPatrn.Artworks(iArt) = CreateCircle(Layer.Assembly, _
+                LandPatrn.Artworks(iArt) = CreateCircle(LayerNumber.ADT, _
                                                         aPinCenter, _
                                                         DimMod.Top, _
                                                         ArtRadius, _
@@ -1580,7 +1580,7 @@ Module ModuleAxialCalc
                 iArt = GetArtworkSize()
                 ReDim Preserve LandPatrn.Artworks(iArt)
 
-                LandPatrn.Artworks(iArt) = CreateRect(Layer.Assembly, _
+                LandPatrn.Artworks(iArt) = CreateRect(LayerNumber.ADT, _
                                                       aPinCenter, _
                                                       DimMod.Top, _
                                                       ArtRef, _
@@ -1602,7 +1602,7 @@ Module ModuleAxialCalc
             ArtRef.size.H = ArtRadius.D
             ArtRef.size.W = ArtRadius.D
 
-            If ThisDoc.Proc.Setting.LandsOnAssembly = LandAsm.Thin Then
+            If ThisDoc.Proc.Setting.LandsOnAssembly = LndOnAsy.outline Then
                 ' Only one refers to the first pin
                 stakpin = 1
 
@@ -1614,15 +1614,15 @@ Module ModuleAxialCalc
                 iArt = GetArtworkSize()
                 ReDim Preserve LandPatrn.Artworks(iArt)
 
-                If i = PadShapes.Rect Then
-                    LandPatrn.Artworks(iArt) = CreateRect(Layer.Assembly, _
+                If i = PadShape.Rect Then
+                    LandPatrn.Artworks(iArt) = CreateRect(LayerNumber.ADT, _
                                                           aPinCenter, _
                                                           DimMod.Top, _
                                                           ArtRef, _
                                                           ThisDoc.Draft.AsyLn, _
                                                           "", False)
                 Else
-                    LandPatrn.Artworks(iArt) = CreateCircle(Layer.Assembly, _
+                    LandPatrn.Artworks(iArt) = CreateCircle(LayerNumber.ADT, _
                                                             aPinCenter, _
                                                             DimMod.Top, _
                                                             ArtRadius, _
@@ -1633,15 +1633,15 @@ Module ModuleAxialCalc
                 iArt = GetArtworkSize()
                 ReDim Preserve LandPatrn.Artworks(iArt)
 
-                If i = PadShapes.Rect Then
-                    LandPatrn.Artworks(iArt) = CreateRect(Layer.CPTM, _
+                If i = PadShape.Rect Then
+                    LandPatrn.Artworks(iArt) = CreateRect(LayerNumber.ADB, _
                                                           aPinCenter, _
                                                           DimMod.Top, _
                                                           ArtRef, _
                                                           ThisDoc.Draft.AsyLn, _
                                                           "", False)
                 Else
-                    LandPatrn.Artworks(iArt) = CreateCircle(Layer.CPTM, _
+                    LandPatrn.Artworks(iArt) = CreateCircle(LayerNumber.ADB, _
                                                             aPinCenter, _
                                                             DimMod.Top, _
                                                             ArtRadius, _
@@ -1656,15 +1656,15 @@ Module ModuleAxialCalc
                 iArt = GetArtworkSize()
                 ReDim Preserve LandPatrn.Artworks(iArt)
 
-                If ThisDoc.Proc.Setting.PadShape = PadShapes.Rect Then
-                    LandPatrn.Artworks(iArt) = CreateRect(Layer.CPTM, _
+                If ThisDoc.Proc.Setting.PadShape = PadShape.Rect Then
+                    LandPatrn.Artworks(iArt) = CreateRect(LayerNumber.ADB, _
                                                           aPinCenter, _
                                                           DimMod.Top, _
                                                           ArtRef, _
                                                           ThisDoc.Draft.AsyLn, _
                                                           "", False)
                 Else
-                    LandPatrn.Artworks(iArt) = CreateCircle(Layer.CPTM, _
+                    LandPatrn.Artworks(iArt) = CreateCircle(LayerNumber.ADB, _
                                                             aPinCenter, _
                                                             DimMod.Top, _
                                                             ArtRadius, _
@@ -1687,7 +1687,7 @@ Module ModuleAxialCalc
             iArt = GetArtworkSize()
             ReDim Preserve LandPatrn.Artworks(iArt)
 
-            LandPatrn.Artworks(iArt) = CreateLine(Layer.Assembly, _
+            LandPatrn.Artworks(iArt) = CreateLine(LayerNumber.ADT, _
                                                   aPinCenter, _
                                                   DimMod.Top, _
                                                   aEndPnt, _
@@ -1700,7 +1700,7 @@ Module ModuleAxialCalc
             DimPtEnd.X = LandPatrn.Dimens.halfC1 + AssyRef.size.halfW
             DimPtEnd.Y = DimPtBeg.Y
 
-            If ThisDoc.Comp.Misc.BodyStyle = BodyStyle.Prizm Then
+            If ThisDoc.Comp.Misc.BodyStyle = BodyStyle.Rect Then
 
                 DimLabelW = "Hmax"
 
@@ -1727,7 +1727,7 @@ Module ModuleAxialCalc
 
             iDimPt = GetDimArtSize()
             ReDim Preserve LandPatrn.DimPts(iDimPt)
-            LandPatrn.DimPts(iDimPt).iLyr = Layer.Assembly
+            LandPatrn.DimPts(iDimPt).iLyr = LayerNumber.ADT
             LandPatrn.DimPts(iDimPt).View = DimMod.Top
             LandPatrn.DimPts(iDimPt).PtA.X = DimPtBeg.X
             LandPatrn.DimPts(iDimPt).PtA.Y = DimPtBeg.Y
@@ -1745,7 +1745,7 @@ Module ModuleAxialCalc
 
         ReDim Preserve LandPatrn.DimPts(iDimPt)
 
-        LandPatrn.DimPts(iDimPt).iLyr = Layer.Assembly
+        LandPatrn.DimPts(iDimPt).iLyr = LayerNumber.ADT
         LandPatrn.DimPts(iDimPt).View = DimMod.Top
 
         LandPatrn.DimPts(iDimPt).PtA.X = DimPt2Beg.X
@@ -1756,8 +1756,8 @@ Module ModuleAxialCalc
 
         ' Standup text sits to the right of the courtyard for a prism, and at the body diameter
         ' for a cylinder.
-        If ThisDoc.Comp.Misc.MountStyle = MountSyle.Standup Then
-            If ThisDoc.Comp.Misc.BodyStyle = BodyStyle.Prizm _
+        If ThisDoc.Comp.Misc.MountStyle = MountStyle.Vert Then
+            If ThisDoc.Comp.Misc.BodyStyle = BodyStyle.Rect _
             Then LandPatrn.DimPts(iDimPt).Align = (aPinCenter.X + LandPatrn.Dimens.V1 + ThisDoc.Draft.CyLn) / 2 _
             Else LandPatrn.DimPts(iDimPt).Align = ThisDoc.Comp.Dimens.D1.nom
         Else
@@ -1781,7 +1781,7 @@ Module ModuleAxialCalc
         Dim ArtRef As LPCore.Data.Structures.sRect
         Dim GoalDim As String
 
-        If ThisDoc.Comp.Misc.MountStyle = MountSyle.Flatwise Then
+        If ThisDoc.Comp.Misc.MountStyle = MountStyle.Horiz Then
 
             aPinCenter.X = 0
             aPinCenter.Y = 0
@@ -1792,7 +1792,7 @@ Module ModuleAxialCalc
             GoalDim = Shape.Rect.sym
 
         Else
-            If ThisDoc.Comp.Misc.BodyStyle = BodyStyle.Cyln Then
+            If ThisDoc.Comp.Misc.BodyStyle = BodyStyle.Round Then
                 ArtRef.size.W = ThisDoc.Comp.Dimens.D1.nom
                 aPinCenter.X = LandPatrn.Pins(2).Loc.X
                 aPinCenter.Y = LandPatrn.Pins(2).Loc.Y
@@ -1835,7 +1835,7 @@ Module ModuleAxialCalc
         Dim iDimPt As Integer
         Dim i As Integer
 
-        If ThisDoc.Comp.Misc.MountStyle = MountSyle.Flatwise Then
+        If ThisDoc.Comp.Misc.MountStyle = MountStyle.Horiz Then
             aPinCenter.X = 0
             aPinCenter.Y = 0
             ArtRef.size.H = ThisDoc.Comp.Dimens.T1.nom
@@ -1844,7 +1844,7 @@ Module ModuleAxialCalc
             iArt = GetCompArtSize()
             ReDim Preserve LandPatrn.Comp(iArt)
 
-            LandPatrn.Comp(iArt) = CreateRect(Layer.RefCmpnts,
+            LandPatrn.Comp(iArt) = CreateRect(LayerNumber.Comp,
                                               aPinCenter,
                                               DimMod.Top,
                                               ArtRef,
@@ -1875,7 +1875,7 @@ Module ModuleAxialCalc
 
             iArt = GetCompArtSize()
             ReDim Preserve LandPatrn.Comp(iArt)
-            LandPatrn.Comp(iArt) = CreatePoly(Layer.RefCmpnts, aPinCenter, DimMod.Top, aPolygon, 0, 0, False, "", False)
+            LandPatrn.Comp(iArt) = CreatePoly(LayerNumber.Comp, aPinCenter, DimMod.Top, aPolygon, 0, 0, False, "", False)
 
             ' The right lead negates the X offsets and sweeps the half circle the other way.
             aPinCenter.X = -aPinCenter.X
@@ -1886,12 +1886,12 @@ Module ModuleAxialCalc
 
             iArt = GetCompArtSize()
             ReDim Preserve LandPatrn.Comp(iArt)
-            LandPatrn.Comp(iArt) = CreatePoly(Layer.RefCmpnts, aPinCenter, DimMod.Top, aPolygon, 0, 0, False, "", False)
+            LandPatrn.Comp(iArt) = CreatePoly(LayerNumber.Comp, aPinCenter, DimMod.Top, aPolygon, 0, 0, False, "", False)
 
             Exit Sub
         End If
 
-        If ThisDoc.Comp.Misc.BodyStyle = BodyStyle.Cyln Then
+        If ThisDoc.Comp.Misc.BodyStyle = BodyStyle.Round Then
             ArtRadius.D = ThisDoc.Comp.Dimens.D1.nom
             hypot = ThisDoc.Comp.Dimens.D1.nom / 2
             adj = ThisDoc.Comp.Dimens.d2.nom / 2
@@ -1908,7 +1908,7 @@ Module ModuleAxialCalc
             iArt = GetCompArtSize()
             ReDim Preserve LandPatrn.Comp(iArt)
 
-            LandPatrn.Comp(iArt) = CreateCircle(Layer.RefCmpnts,
+            LandPatrn.Comp(iArt) = CreateCircle(LayerNumber.Comp,
                                                 aPinCenter,
                                                 DimMod.Top,
                                                 ArtRadius,
@@ -1920,7 +1920,7 @@ Module ModuleAxialCalc
             iDimPt = GetDimArtSize()
 
             ReDim Preserve LandPatrn.DimPts(iDimPt)
-            LandPatrn.DimPts(iDimPt).iLyr = Layer.RefCmpnts
+            LandPatrn.DimPts(iDimPt).iLyr = LayerNumber.Comp
             LandPatrn.DimPts(iDimPt).View = DimMod.Top
             LandPatrn.DimPts(iDimPt).PtA.X = adj
             LandPatrn.DimPts(iDimPt).PtA.Y = -hypot
@@ -1967,7 +1967,7 @@ Module ModuleAxialCalc
             iArt = GetCompArtSize()
             ReDim Preserve LandPatrn.Comp(iArt)
 
-            LandPatrn.Comp(iArt) = CreatePoly(Layer.RefCmpnts,
+            LandPatrn.Comp(iArt) = CreatePoly(LayerNumber.Comp,
                                               aPinCenter,
                                               DimMod.Top,
                                               aPolygon, 0, 0, False, "", False)
@@ -1980,7 +1980,7 @@ Module ModuleAxialCalc
             adj = LandPatrn.Dimens.halfC1 + ThisDoc.Comp.Dimens.H1.half
             hypot = ThisDoc.Comp.Dimens.T1.half
 
-            LandPatrn.DimPts(iDimPt).iLyr = Layer.RefCmpnts
+            LandPatrn.DimPts(iDimPt).iLyr = LayerNumber.Comp
             LandPatrn.DimPts(iDimPt).View = DimMod.Top
             LandPatrn.DimPts(iDimPt).PtA.X = adj
             LandPatrn.DimPts(iDimPt).PtA.Y = -hypot
@@ -2000,7 +2000,7 @@ Module ModuleAxialCalc
             iDimPt = GetDimArtSize()
             ReDim Preserve LandPatrn.DimPts(iDimPt)
 
-            LandPatrn.DimPts(iDimPt).iLyr = Layer.RefCmpnts
+            LandPatrn.DimPts(iDimPt).iLyr = LayerNumber.Comp
             LandPatrn.DimPts(iDimPt).View = DimMod.Top
             LandPatrn.DimPts(iDimPt).PtA.X = adj
             LandPatrn.DimPts(iDimPt).PtA.Y = hypot
@@ -2047,7 +2047,7 @@ Module ModuleAxialCalc
         iArt = GetCompArtSize()
         ReDim Preserve LandPatrn.Comp(iArt)
 
-        LandPatrn.Comp(iArt) = CreatePoly(Layer.RefCmpnts,
+        LandPatrn.Comp(iArt) = CreatePoly(LayerNumber.Comp,
                                           aPinCenter,
                                           DimMod.Top,
                                           aPolygon,
@@ -2074,11 +2074,11 @@ Module ModuleAxialCalc
         Dim iDimPt As Integer
         Dim pnt As LPCore.Data.Structures.sLoc
 
-        If ThisDoc.Comp.Misc.MountStyle = MountSyle.Flatwise Then
+        If ThisDoc.Comp.Misc.MountStyle = MountStyle.Horiz Then
 
             br.size.W = ThisDoc.Comp.Dimens.L1.max
 
-            If ThisDoc.Comp.Misc.BodyStyle = BodyStyle.Cyln Then _
+            If ThisDoc.Comp.Misc.BodyStyle = BodyStyle.Round Then _
                 br.size.H = ThisDoc.Comp.Dimens.D1.nom _
             Else _
                 br.size.H = ThisDoc.Comp.Dimens.H1.max
@@ -2095,7 +2095,7 @@ Module ModuleAxialCalc
             iArt = GetCompArtSize()
             ReDim Preserve LandPatrn.Comp(iArt)
 
-            LandPatrn.Comp(iArt) = CreateRect(Layer.RefCmpnts, _
+            LandPatrn.Comp(iArt) = CreateRect(LayerNumber.Comp, _
                                   aPinCenter, _
                               DimMod.Front, br, 0, "", False)
 
@@ -2129,7 +2129,7 @@ Module ModuleAxialCalc
                 iArt = GetCompArtSize()
                 ReDim Preserve LandPatrn.Comp(iArt)
 
-                LandPatrn.Comp(iArt) = CreatePoly(Layer.RefCmpnts,
+                LandPatrn.Comp(iArt) = CreatePoly(LayerNumber.Comp,
                                                   aPinCenter,
                                                   DimMod.Front,
                                                   aPolygon,
@@ -2145,7 +2145,7 @@ Module ModuleAxialCalc
                 iArt = GetCompArtSize()
                 ReDim Preserve LandPatrn.Comp(iArt)
 
-                LandPatrn.Comp(iArt) = CreatePoly(Layer.RefCmpnts,
+                LandPatrn.Comp(iArt) = CreatePoly(LayerNumber.Comp,
                                                   aPinCenter,
                                                   DimMod.Front,
                                                   aPolygon,
@@ -2198,7 +2198,7 @@ Module ModuleAxialCalc
                 iArt = GetCompArtSize()
                 ReDim Preserve LandPatrn.Comp(iArt)
 
-                LandPatrn.Comp(iArt) = CreatePoly(Layer.RefCmpnts,
+                LandPatrn.Comp(iArt) = CreatePoly(LayerNumber.Comp,
                                                   aPinCenter,
                                                   DimMod.Front,
                                                   aPolygon,
@@ -2221,7 +2221,7 @@ Module ModuleAxialCalc
                 iArt = GetCompArtSize()
                 ReDim Preserve LandPatrn.Comp(iArt)
 
-                LandPatrn.Comp(iArt) = CreatePoly(Layer.RefCmpnts,
+                LandPatrn.Comp(iArt) = CreatePoly(LayerNumber.Comp,
                                                   aPinCenter,
                                                   DimMod.Front,
                                                   aPolygon,
@@ -2246,7 +2246,7 @@ Module ModuleAxialCalc
 
             ReDim Preserve LandPatrn.DimPts(iDimPt)
 
-            LandPatrn.DimPts(iDimPt).iLyr = Layer.RefCmpnts
+            LandPatrn.DimPts(iDimPt).iLyr = LayerNumber.Comp
             LandPatrn.DimPts(iDimPt).View = DimMod.Front
             LandPatrn.DimPts(iDimPt).PtA.X = -adj
             LandPatrn.DimPts(iDimPt).PtA.Y = -olFrift
@@ -2266,7 +2266,7 @@ Module ModuleAxialCalc
 
             iDimPt = GetDimArtSize()
             ReDim Preserve LandPatrn.DimPts(iDimPt)
-            LandPatrn.DimPts(iDimPt).iLyr = Layer.RefCmpnts
+            LandPatrn.DimPts(iDimPt).iLyr = LayerNumber.Comp
             LandPatrn.DimPts(iDimPt).View = DimMod.Front
             LandPatrn.DimPts(iDimPt).PtA.X = -hypot
             LandPatrn.DimPts(iDimPt).PtA.Y = -olFrift
@@ -2291,7 +2291,7 @@ Module ModuleAxialCalc
             iArt = GetCompArtSize()
             ReDim Preserve LandPatrn.Comp(iArt)
 
-            LandPatrn.Comp(iArt) = CreateRect(Layer.RefCmpnts,
+            LandPatrn.Comp(iArt) = CreateRect(LayerNumber.Comp,
                                               aPinCenter,
                                               DimMod.Front,
                                               br, 0, "", False)
@@ -2299,7 +2299,7 @@ Module ModuleAxialCalc
             ' Component body
             aPinCenter.Y = Standoff + LenThruBoard + ThisDoc.Comp.Dimens.L1.nom / 2
 
-            If ThisDoc.Comp.Misc.BodyStyle = BodyStyle.Cyln Then
+            If ThisDoc.Comp.Misc.BodyStyle = BodyStyle.Round Then
                 br.size.W = ThisDoc.Comp.Dimens.D1.nom
             Else
                 br.size.W = ThisDoc.Comp.Dimens.H1.max
@@ -2310,7 +2310,7 @@ Module ModuleAxialCalc
             iArt = GetCompArtSize()
             ReDim Preserve LandPatrn.Comp(iArt)
 
-            LandPatrn.Comp(iArt) = CreateRect(Layer.RefCmpnts,
+            LandPatrn.Comp(iArt) = CreateRect(LayerNumber.Comp,
                                               aPinCenter,
                                               DimMod.Front,
                                               br, 0, "", False)
@@ -2357,7 +2357,7 @@ Module ModuleAxialCalc
                 iArt = GetCompArtSize()
                 ReDim Preserve LandPatrn.Comp(iArt)
 
-                LandPatrn.Comp(iArt) = CreatePoly(Layer.RefCmpnts,
+                LandPatrn.Comp(iArt) = CreatePoly(LayerNumber.Comp,
                                                   aPinCenter,
                                                   DimMod.Front,
                                                   aPolygon,
@@ -2428,7 +2428,7 @@ Module ModuleAxialCalc
                 iArt = GetCompArtSize()
                 ReDim Preserve LandPatrn.Comp(iArt)
 
-                LandPatrn.Comp(iArt) = CreatePoly(Layer.RefCmpnts,
+                LandPatrn.Comp(iArt) = CreatePoly(LayerNumber.Comp,
                                                   aPinCenter,
                                                   DimMod.Front,
                                                   aPolygon,
@@ -2445,7 +2445,7 @@ Module ModuleAxialCalc
 
             iDimPt = GetDimArtSize()
             ReDim Preserve LandPatrn.DimPts(iDimPt)
-            LandPatrn.DimPts(iDimPt).iLyr = Layer.RefCmpnts
+            LandPatrn.DimPts(iDimPt).iLyr = LayerNumber.Comp
             LandPatrn.DimPts(iDimPt).View = DimMod.Front
             ' The dimension starts at the return lead, d2 / 2 or BndRad to the right of adj.
             If ThisDoc.Proc.FabLvl.BndRad = 0 _
@@ -2471,7 +2471,7 @@ Module ModuleAxialCalc
 
         iDimPt = GetDimArtSize()
         ReDim Preserve LandPatrn.DimPts(iDimPt)
-        LandPatrn.DimPts(iDimPt).iLyr = Layer.RefCmpnts
+        LandPatrn.DimPts(iDimPt).iLyr = LayerNumber.Comp
         LandPatrn.DimPts(iDimPt).View = DimMod.Front
         LandPatrn.DimPts(iDimPt).PtA.X = adj
         LandPatrn.DimPts(iDimPt).PtA.Y = -olFrift
@@ -2495,7 +2495,7 @@ Module ModuleAxialCalc
         iArt = GetCompArtSize()
         ReDim Preserve LandPatrn.Comp(iArt)
 
-        LandPatrn.Comp(iArt) = CreateLine(Layer.RefCmpnts,
+        LandPatrn.Comp(iArt) = CreateLine(LayerNumber.Comp,
                                           aPinCenter,
                                           DimMod.Front,
                                           pnt,
@@ -2519,9 +2519,9 @@ Module ModuleAxialCalc
         Dim aPolygon() As LPCore.Data.Structures.sPlySgmnt
         Dim iDimPt As Integer
 
-        If ThisDoc.Comp.Misc.MountStyle = MountSyle.Flatwise Then
+        If ThisDoc.Comp.Misc.MountStyle = MountStyle.Horiz Then
 
-            If ThisDoc.Comp.Misc.BodyStyle = BodyStyle.Cyln Then
+            If ThisDoc.Comp.Misc.BodyStyle = BodyStyle.Round Then
                 ArtRadius.D = ThisDoc.Comp.Dimens.D1.nom
                 hypot = ThisDoc.Comp.Dimens.D1.half
                 adj = ThisDoc.Comp.Dimens.d2.half
@@ -2537,7 +2537,7 @@ Module ModuleAxialCalc
                 iArt = GetCompArtSize()
                 ReDim Preserve LandPatrn.Comp(iArt)
 
-                LandPatrn.Comp(iArt) = CreateCircle(Layer.RefCmpnts,
+                LandPatrn.Comp(iArt) = CreateCircle(LayerNumber.Comp,
                                                     aPinCenter,
                                                     DimMod.Side,
                                                     ArtRadius,
@@ -2549,7 +2549,7 @@ Module ModuleAxialCalc
 
                 iDimPt = GetDimArtSize()
                 ReDim Preserve LandPatrn.DimPts(iDimPt)
-                LandPatrn.DimPts(iDimPt).iLyr = Layer.RefCmpnts
+                LandPatrn.DimPts(iDimPt).iLyr = LayerNumber.Comp
                 LandPatrn.DimPts(iDimPt).View = DimMod.Side
                 LandPatrn.DimPts(iDimPt).PtA.X = adj
                 LandPatrn.DimPts(iDimPt).PtA.Y = -hypot
@@ -2596,7 +2596,7 @@ Module ModuleAxialCalc
                 iArt = GetCompArtSize()
                 ReDim Preserve LandPatrn.Comp(iArt)
 
-                LandPatrn.Comp(iArt) = CreatePoly(Layer.RefCmpnts,
+                LandPatrn.Comp(iArt) = CreatePoly(LayerNumber.Comp,
                                                   aPinCenter,
                                                   DimMod.Side,
                                                   aPolygon,
@@ -2609,7 +2609,7 @@ Module ModuleAxialCalc
 
                 iDimPt = GetDimArtSize()
                 ReDim Preserve LandPatrn.DimPts(iDimPt)
-                LandPatrn.DimPts(iDimPt).iLyr = Layer.RefCmpnts
+                LandPatrn.DimPts(iDimPt).iLyr = LayerNumber.Comp
                 LandPatrn.DimPts(iDimPt).View = DimMod.Side
                 LandPatrn.DimPts(iDimPt).PtA.X = adj
                 LandPatrn.DimPts(iDimPt).PtA.Y = -hypot
@@ -2628,7 +2628,7 @@ Module ModuleAxialCalc
 
                 iDimPt = GetDimArtSize()
                 ReDim Preserve LandPatrn.DimPts(iDimPt)
-                LandPatrn.DimPts(iDimPt).iLyr = Layer.RefCmpnts
+                LandPatrn.DimPts(iDimPt).iLyr = LayerNumber.Comp
                 LandPatrn.DimPts(iDimPt).View = DimMod.Side
                 LandPatrn.DimPts(iDimPt).PtA.X = adj
                 LandPatrn.DimPts(iDimPt).PtA.Y = hypot
@@ -2645,7 +2645,7 @@ Module ModuleAxialCalc
             'Create Vertical Separations
             aPinCenter.X = 0
             aPinCenter.Y = -ThisDoc.Comp.Dimens.d2.half
-            If ThisDoc.Comp.Misc.BodyStyle = BodyStyle.Cyln Then _
+            If ThisDoc.Comp.Misc.BodyStyle = BodyStyle.Round Then _
             n = ThisDoc.Comp.Dimens.D1.nom _
             Else n = ThisDoc.Comp.Dimens.H1.max
 
@@ -2670,7 +2670,7 @@ Module ModuleAxialCalc
             iArt = GetCompArtSize()
             ReDim Preserve LandPatrn.Comp(iArt)
 
-            LandPatrn.Comp(iArt) = CreatePoly(Layer.RefCmpnts,
+            LandPatrn.Comp(iArt) = CreatePoly(LayerNumber.Comp,
                                               aPinCenter,
                                               DimMod.Side,
                                               aPolygon, 0, 0, True, "", False)
@@ -2680,7 +2680,7 @@ Module ModuleAxialCalc
             ' Create Standup Component rectangle
 
             ' Verify measurment of body thickness
-            If ThisDoc.Comp.Misc.BodyStyle = BodyStyle.Cyln Then _
+            If ThisDoc.Comp.Misc.BodyStyle = BodyStyle.Round Then _
             rectRef.size.H = (ThisDoc.Comp.Dimens.D1.nom - ThisDoc.Comp.Dimens.d2.nom) / 2 _
             Else rectRef.size.H = (ThisDoc.Comp.Dimens.T1.nom - ThisDoc.Comp.Dimens.d2.nom) / 2
 
@@ -2698,7 +2698,7 @@ Module ModuleAxialCalc
             iArt = GetCompArtSize()
             ReDim Preserve LandPatrn.Comp(iArt)
 
-            LandPatrn.Comp(iArt) = CreateRect(Layer.RefCmpnts,
+            LandPatrn.Comp(iArt) = CreateRect(LayerNumber.Comp,
                                               aPinCenter,
                                               DimMod.Side,
                                               rectRef, 0, "", False)
@@ -2708,7 +2708,7 @@ Module ModuleAxialCalc
             iArt = GetCompArtSize()
             ReDim Preserve LandPatrn.Comp(iArt)
 
-            LandPatrn.Comp(iArt) = CreateRect(Layer.RefCmpnts,
+            LandPatrn.Comp(iArt) = CreateRect(LayerNumber.Comp,
                                               aPinCenter,
                                               DimMod.Side,
                                               rectRef, 0, "", False)
@@ -2737,7 +2737,7 @@ Module ModuleAxialCalc
             iArt = GetCompArtSize()
             ReDim Preserve LandPatrn.Comp(iArt)
 
-            LandPatrn.Comp(iArt) = CreatePoly(Layer.RefCmpnts,
+            LandPatrn.Comp(iArt) = CreatePoly(LayerNumber.Comp,
                                               aPinCenter,
                                               DimMod.Side,
                                               aPolygon, 0, 0, True, "", False)
@@ -2750,7 +2750,7 @@ Module ModuleAxialCalc
             iDimPt = GetDimArtSize()
             ReDim Preserve LandPatrn.DimPts(iDimPt)
 
-            LandPatrn.DimPts(iDimPt).iLyr = Layer.RefCmpnts
+            LandPatrn.DimPts(iDimPt).iLyr = LayerNumber.Comp
             LandPatrn.DimPts(iDimPt).View = DimMod.Side
             LandPatrn.DimPts(iDimPt).PtA.X = adj
             LandPatrn.DimPts(iDimPt).PtA.Y = hypot
@@ -2769,7 +2769,7 @@ Module ModuleAxialCalc
 
         iDimPt = GetDimArtSize()
         ReDim Preserve LandPatrn.DimPts(iDimPt)
-        LandPatrn.DimPts(iDimPt).iLyr = Layer.RefCmpnts
+        LandPatrn.DimPts(iDimPt).iLyr = LayerNumber.Comp
         LandPatrn.DimPts(iDimPt).View = DimMod.Side
         LandPatrn.DimPts(iDimPt).PtA.X = adj
         LandPatrn.DimPts(iDimPt).PtA.Y = -hypot
@@ -2814,7 +2814,7 @@ Module ModuleAxialCalc
         Dim F1 As Double
         Dim F2 As Double
 
-        If ThisDoc.Comp.Misc.MountStyle = MountSyle.Flatwise Then
+        If ThisDoc.Comp.Misc.MountStyle = MountStyle.Horiz Then
 
             Select Case ThisDoc.Draft.SilkMap
                 Case AsyMapTo.Max
@@ -2869,7 +2869,7 @@ Module ModuleAxialCalc
             iArt = GetArtworkSize()
             ReDim Preserve LandPatrn.Artworks(iArt)
 
-            LandPatrn.Artworks(iArt) = CreateRect(Layer.Silk, _
+            LandPatrn.Artworks(iArt) = CreateRect(LayerNumber.SST, _
                                                   aPinCenter, _
                                                   DimMod.Top, _
                                                   ArtRef, _
@@ -2895,7 +2895,7 @@ Module ModuleAxialCalc
                 iArt = GetArtworkSize()
                 ReDim Preserve LandPatrn.Artworks(iArt)
 
-                LandPatrn.Artworks(iArt) = CreateLine(Layer.Silk, _
+                LandPatrn.Artworks(iArt) = CreateLine(LayerNumber.SST, _
                                                       aPinCenter, _
                                                       DimMod.Top, _
                                                       aEndPnt, _
@@ -2908,7 +2908,7 @@ Module ModuleAxialCalc
                 iArt = GetArtworkSize()
                 ReDim Preserve LandPatrn.Artworks(iArt)
 
-                LandPatrn.Artworks(iArt) = CreateLine(Layer.Silk, _
+                LandPatrn.Artworks(iArt) = CreateLine(LayerNumber.SST, _
                                                       aPinCenter, _
                                                       DimMod.Top, _
                                                       aEndPnt, _
@@ -2944,7 +2944,7 @@ Module ModuleAxialCalc
                 End If
 
                 Select Case ThisDoc.Comp.Pins.PinPol
-                    Case PolZed.pPos 'A,A
+                    Case PolOrient.Right 'A,A
                         aPinCenter.X = F2
 
                         n = -ThisDoc.Draft.AsyLn
@@ -2966,7 +2966,7 @@ Module ModuleAxialCalc
                     iArt = GetArtworkSize()
                     ReDim Preserve LandPatrn.Artworks(iArt)
 
-                    LandPatrn.Artworks(iArt) = CreateLine(Layer.Silk, _
+                    LandPatrn.Artworks(iArt) = CreateLine(LayerNumber.SST, _
                                                           aPinCenter, _
                                                           DimMod.Top, _
                                                           aEndPnt, _
@@ -3005,7 +3005,7 @@ Module ModuleAxialCalc
                     n = -ArtLen
 
                     Select Case ThisDoc.Comp.Pins.PinPol
-                        Case PolZed.pPos
+                        Case PolOrient.Right
                             aHorzPnt.X = -aHorzPnt.X
                             aVertPnt.X = -aVertPnt.X
                             ArtLen = -ArtLen
@@ -3020,7 +3020,7 @@ Module ModuleAxialCalc
 
                     iArt = GetArtworkSize()
                     ReDim Preserve LandPatrn.Artworks(iArt)
-                    LandPatrn.Artworks(iArt) = CreateLine(Layer.Silk, aPinCenter, DimMod.Top, aEndPnt, ThisDoc.Draft.SilkLn,
+                    LandPatrn.Artworks(iArt) = CreateLine(LayerNumber.SST, aPinCenter, DimMod.Top, aEndPnt, ThisDoc.Draft.SilkLn,
                                                           "")
 
                     ' Create Horizontal Line
@@ -3033,12 +3033,12 @@ Module ModuleAxialCalc
 
                     iArt = GetArtworkSize()
                     ReDim Preserve LandPatrn.Artworks(iArt)
-                    LandPatrn.Artworks(iArt) = CreateLine(Layer.Silk, aPinCenter, DimMod.Top, aEndPnt, ThisDoc.Draft.SilkLn,
+                    LandPatrn.Artworks(iArt) = CreateLine(LayerNumber.SST, aPinCenter, DimMod.Top, aEndPnt, ThisDoc.Draft.SilkLn,
                                                           "")
                 End If
             End If
 
-        ElseIf ThisDoc.Comp.Misc.MountStyle = MountSyle.Standup And ThisDoc.Comp.Misc.BodyStyle = BodyStyle.Cyln And _
+        ElseIf ThisDoc.Comp.Misc.MountStyle = MountStyle.Vert And ThisDoc.Comp.Misc.BodyStyle = BodyStyle.Round And _
             ThisDoc.Comp.Dimens.D1.nom > LandPatrn.Dimens.X1 Then
 
             Select Case ThisDoc.Draft.SilkMap
@@ -3060,7 +3060,7 @@ Module ModuleAxialCalc
 
             ' F2 is the pad's widest extent: X1 for round pads, and the diagonal X1 * sqrt(2)
             ' otherwise. Example: X1 1.6 gives about 2.26.
-            If ThisDoc.Proc.Setting.PadShape = PadShapes.Circ _
+            If ThisDoc.Proc.Setting.PadShape = PadShape.Round _
             Then F2 = LandPatrn.Dimens.X1 _
             Else F2 = Math.Sqrt(2 * (LandPatrn.Dimens.X1 ^ 2))
 
@@ -3104,7 +3104,7 @@ Module ModuleAxialCalc
             iArt = GetArtworkSize()
             ReDim Preserve LandPatrn.Artworks(iArt)
 
-            LandPatrn.Artworks(iArt) = CreateCircle(Layer.Silk, _
+            LandPatrn.Artworks(iArt) = CreateCircle(LayerNumber.SST, _
                                                     aPinCenter, _
                                                     DimMod.Top, _
                                                     ArtRadius, _
@@ -3126,7 +3126,7 @@ Module ModuleAxialCalc
                 iArt = GetArtworkSize()
                 ReDim Preserve LandPatrn.Artworks(iArt)
 
-                LandPatrn.Artworks(iArt) = CreateLine(Layer.Silk, _
+                LandPatrn.Artworks(iArt) = CreateLine(LayerNumber.SST, _
                                                       aPinCenter, _
                                                       DimMod.Top, _
                                                       aEndPnt, _
@@ -3143,8 +3143,8 @@ Module ModuleAxialCalc
             DimLabel1 = ""
             DimLabel2 = "R"
 
-        ElseIf ThisDoc.Comp.Misc.MountStyle = MountSyle.Standup And ThisDoc.Comp.Misc.BodyStyle = _
-                BodyStyle.Prizm And _
+        ElseIf ThisDoc.Comp.Misc.MountStyle = MountStyle.Vert And ThisDoc.Comp.Misc.BodyStyle = _
+                BodyStyle.Rect And _
             ThisDoc.Comp.Dimens.T1.nom > LandPatrn.Dimens.X1 Then
 
             ' R1 is horizontal
@@ -3249,7 +3249,7 @@ Module ModuleAxialCalc
                 iArt = GetArtworkSize()
                 ReDim Preserve LandPatrn.Artworks(iArt)
 
-                LandPatrn.Artworks(iArt) = CreatePoly(Layer.Silk, _
+                LandPatrn.Artworks(iArt) = CreatePoly(LayerNumber.SST, _
                                                       aPinCenter, _
                                                       DimMod.Top, _
                                                       LinePts, _
@@ -3267,7 +3267,7 @@ Module ModuleAxialCalc
                 iArt = GetArtworkSize()
                 ReDim Preserve LandPatrn.Artworks(iArt)
 
-                LandPatrn.Artworks(iArt) = CreateRect(Layer.Silk, _
+                LandPatrn.Artworks(iArt) = CreateRect(LayerNumber.SST, _
                                                       aPinCenter, _
                                                       DimMod.Top, _
                                                       ArtRef, _
@@ -3288,7 +3288,7 @@ Module ModuleAxialCalc
                 iArt = GetArtworkSize()
                 ReDim Preserve LandPatrn.Artworks(iArt)
 
-                LandPatrn.Artworks(iArt) = CreateLine(Layer.Silk, _
+                LandPatrn.Artworks(iArt) = CreateLine(LayerNumber.SST, _
                                                       aPinCenter, _
                                                       DimMod.Top, _
                                                       aEndPnt, _
@@ -3329,7 +3329,7 @@ Module ModuleAxialCalc
                 iArt = GetArtworkSize()
                 ReDim Preserve LandPatrn.Artworks(iArt)
 
-                LandPatrn.Artworks(iArt) = CreateLine(Layer.Silk, _
+                LandPatrn.Artworks(iArt) = CreateLine(LayerNumber.SST, _
                                                       aPinCenter, _
                                                       DimMod.Top, _
                                                       aEndPnt, _
@@ -3356,7 +3356,7 @@ Module ModuleAxialCalc
 
         ReDim Preserve LandPatrn.DimPts(iDimPt)
 
-        LandPatrn.DimPts(iDimPt).iLyr = Layer.Silk
+        LandPatrn.DimPts(iDimPt).iLyr = LayerNumber.SST
         LandPatrn.DimPts(iDimPt).View = DimMod.Top
 
         LandPatrn.DimPts(iDimPt).PtA.X = DimPtBeg.X
@@ -3378,7 +3378,7 @@ NoDim1:
 
         ReDim Preserve LandPatrn.DimPts(iDimPt)
 
-        LandPatrn.DimPts(iDimPt).iLyr = Layer.Silk
+        LandPatrn.DimPts(iDimPt).iLyr = LayerNumber.SST
         LandPatrn.DimPts(iDimPt).View = DimMod.Top
 
         LandPatrn.DimPts(iDimPt).PtA.X = DimPt2Beg.X
@@ -3387,7 +3387,7 @@ NoDim1:
         LandPatrn.DimPts(iDimPt).PtB.Y = DimPt2End.Y
 
 
-        If ThisDoc.Comp.Misc.MountStyle = MountSyle.Standup Then
+        If ThisDoc.Comp.Misc.MountStyle = MountStyle.Vert Then
             LandPatrn.DimPts(iDimPt).Align = LandPatrn.Dimens.halfC1 + ThisDoc.Proc.Setting.CYX + LandPatrn.Dimens.halfR1
         Else
             LandPatrn.DimPts(iDimPt).Align = (LandPatrn.Dimens.V1 + ThisDoc.Draft.CyLn) / 2

@@ -36,7 +36,7 @@ Partial Module ModuleCHPACalc
         With ThisDoc
 
             'Set assy dot diameter and line width...
-            If ThisDoc.Unit > eUnits.mm Then
+            If ThisDoc.Unit > 1 Then
                 W = 0.127
             Else
                 W = 0.125
@@ -113,7 +113,7 @@ Partial Module ModuleCHPACalc
             iLyr = GetArtworkSize()
             ' iLyr is the slot to fill. Preserve keeps the artwork already added.
             ReDim Preserve LandPatrn.Artworks(iLyr)
-            LandPatrn.Artworks(iLyr) = CreateCircle(eLayers.Silk_Top, Loc, "T", Circ, Circ.D, "", False)
+            LandPatrn.Artworks(iLyr) = CreateCircle(LayerNumber.SST, Loc, "T", Circ, Circ.D, "", False)
 
         End With
 
@@ -175,7 +175,7 @@ Partial Module ModuleCHPACalc
 
                     iLyr = GetArtworkSize()
                     ReDim Preserve LandPatrn.Artworks(iLyr)
-                    LandPatrn.Artworks(iLyr) = CreateRect(eLayers.Silk_Top, Loc, "T", SilkRect, .Draft.SilkLn, "", False)
+                    LandPatrn.Artworks(iLyr) = CreateRect(LayerNumber.SST, Loc, "T", SilkRect, .Draft.SilkLn, "", False)
 
                 Else
 
@@ -225,7 +225,7 @@ Partial Module ModuleCHPACalc
 
                             iLyr = GetArtworkSize()
                             ReDim Preserve LandPatrn.Artworks(iLyr)
-                            LandPatrn.Artworks(iLyr) = CreatePoly(eLayers.Silk_Top, Loc, "T", Ln, .Draft.SilkLn, 0.0#, False, "", False)
+                            LandPatrn.Artworks(iLyr) = CreatePoly(LayerNumber.SST, Loc, "T", Ln, .Draft.SilkLn, 0.0#, False, "", False)
 
                         Next : Call Add4SideSilkDims()
 
@@ -248,7 +248,7 @@ Partial Module ModuleCHPACalc
 
                     iLyr = GetDimArtSize()
                     ReDim Preserve LandPatrn.DimPts(iLyr)
-                    LandPatrn.DimPts(iLyr).iLyr = eLayers.Silk_Top
+                    LandPatrn.DimPts(iLyr).iLyr = LayerNumber.SST
                     LandPatrn.DimPts(iLyr).View = DimMod.Top
 
                     LandPatrn.DimPts(iLyr).PtA.X = -.R1 / 2.0#
@@ -269,7 +269,7 @@ Partial Module ModuleCHPACalc
 
                 iLyr = GetDimArtSize()
                 ReDim Preserve LandPatrn.DimPts(iLyr)
-                LandPatrn.DimPts(iLyr).iLyr = eLayers.Silk_Top
+                LandPatrn.DimPts(iLyr).iLyr = LayerNumber.SST
                 LandPatrn.DimPts(iLyr).View = "T"
 
                 LandPatrn.DimPts(iLyr).PtA.X = .R1 / 2.0#
@@ -301,7 +301,7 @@ Partial Module ModuleCHPACalc
         With ThisDoc
 
             'Set assy dot diameter and line width...
-            If ThisDoc.Unit > eUnits.mm Then
+            If ThisDoc.Unit > 1 Then
                 W = 0.127
             Else
                 W = 0.125
@@ -324,7 +324,7 @@ Partial Module ModuleCHPACalc
             Circ.D = 2.0# * W
             iLyr = GetArtworkSize()
             ReDim Preserve LandPatrn.Artworks(iLyr)
-            LandPatrn.Artworks(iLyr) = CreateCircle(eLayers.Silk_Top, Loc, "T", Circ, Circ.D, "", False)
+            LandPatrn.Artworks(iLyr) = CreateCircle(LayerNumber.SST, Loc, "T", Circ, Circ.D, "", False)
 
         End With
 

@@ -196,7 +196,7 @@ Partial Module ModuleCHPACalc ' Rev 6.1
                     CreateSMPadstack(ipad, LandPatrn.Dimens.Y1, LandPatrn.Dimens.X1, True, polrad, 90, False) ' Rev 3.1.16.11 ' Rev 5 ' Rev 7.1 ' Rev 8 ' Rev 10	' Rev 16.4
                 End If
 
-                LandPatrn.LandRef.Stacks = New sStack(ipad) {}      ' Rev 3.1.16.11
+                LandPatrn.LandRef.Stacks = New LPCore.Data.Structures.sStack(ipad) {}      ' Rev 3.1.16.11
                 LandPatrn.LandRef.Stacks(ipad).Pins = "dflt"
                 LandPatrn.LandRef.Stacks(ipad).Name = LandPatrn.PadStacks(ipad).Name
                 LandPatrn.LandRef.Stacks(ipad).Sym = LandPatrn.PadStacks(ipad).Sym
@@ -320,13 +320,13 @@ Partial Module ModuleCHPACalc ' Rev 6.1
 
         inx = GetArtworkSize()
         ReDim Preserve LandPatrn.Artworks(inx)
-        LandPatrn.Artworks(inx) = CreateRect(iLyr.o3DBody_t, PtxView, "T", RectSize, ThisDoc.Draft.BdyOtl, "", False)    ' Rev 14.0 ' Rev 14.1 ' Rev 17
+        LandPatrn.Artworks(inx) = CreateRect(LayerNumber.Otl, PtxView, "T", RectSize, ThisDoc.Draft.BdyOtl, "", False)    ' Rev 14.0 ' Rev 14.1 ' Rev 17
 
         ' Dimension to device size top
         inx = GetDimArtSize
 
         ReDim Preserve LandPatrn.DimPts(inx)
-        LandPatrn.DimPts(inx).iLyr = iLyr.o3DBody_t ' Rev 14.0 ' Rev 14.1
+        LandPatrn.DimPts(inx).iLyr = LayerNumber.Otl ' Rev 14.0 ' Rev 14.1
         LandPatrn.DimPts(inx).View = "T" ' Rev 5	' Rev 7 ' Rev 10
         ' This dimension runs along the bottom edge. For example, L1max = 2.0 and L2max = 1.0 give
         ' PtA (-1, -0.5) and PtB (1, -0.5).
@@ -345,7 +345,7 @@ Partial Module ModuleCHPACalc ' Rev 6.1
         inx = GetDimArtSize
 
         ReDim Preserve LandPatrn.DimPts(inx)
-        LandPatrn.DimPts(inx).iLyr = iLyr.o3DBody_t ' Rev 14.0 ' Rev 17
+        LandPatrn.DimPts(inx).iLyr = LayerNumber.Otl ' Rev 14.0 ' Rev 17
         LandPatrn.DimPts(inx).View = "T" ' Rev 5	' Rev 7 ' Rev 10
         ' This is a vertical dimension along the right edge, running from the bottom-right corner
         ' to the top-right corner.
@@ -402,13 +402,13 @@ Partial Module ModuleCHPACalc ' Rev 6.1
 
             inx = GetArtworkSize()
             ReDim Preserve LandPatrn.Artworks(inx)
-            LandPatrn.Artworks(inx) = CreateRect(iLyr.oAssembly, PtxView, "T", AssyRef, Globals.ThisDoc.Draft.AsyLn, "", False) ' Rev 10 ' Rev 12 ' Rev 14.0 ' Rev 14.1 ' Rev 17
+            LandPatrn.Artworks(inx) = CreateRect(LayerNumber.ADT, PtxView, "T", AssyRef, Globals.ThisDoc.Draft.AsyLn, "", False) ' Rev 10 ' Rev 12 ' Rev 14.0 ' Rev 14.1 ' Rev 17
 
             ' Dimension to device size top
             inx = GetDimArtSize
 
             ReDim Preserve LandPatrn.DimPts(inx)
-            LandPatrn.DimPts(inx).iLyr = iLyr.oAssembly ' Rev 14.0 ' Rev 14.1
+            LandPatrn.DimPts(inx).iLyr = LayerNumber.ADT ' Rev 14.0 ' Rev 14.1
             LandPatrn.DimPts(inx).View = "T" ' Rev 5 ' Rev 7 ' Rev 10
             ' The horizontal dimension spans the width along the bottom edge, so it carries the L1
             ' label held in Y1s. The vertical dimension below carries L2.
@@ -425,7 +425,7 @@ Partial Module ModuleCHPACalc ' Rev 6.1
             inx = GetDimArtSize
 
             ReDim Preserve LandPatrn.DimPts(inx)
-            LandPatrn.DimPts(inx).iLyr = iLyr.oAssembly ' Rev 14.0 ' Rev 14.1
+            LandPatrn.DimPts(inx).iLyr = LayerNumber.ADT ' Rev 14.0 ' Rev 14.1
             LandPatrn.DimPts(inx).View = "T" ' Rev 5 ' Rev 7 ' Rev 10
             LandPatrn.DimPts(inx).PtA.X = AssyRef.size.halfW ' Rev 12.2 ' Rev 12.2.5
             LandPatrn.DimPts(inx).PtA.Y = -AssyRef.size.halfH ' Rev 12.2 ' Rev 12.2.5
@@ -463,12 +463,12 @@ Partial Module ModuleCHPACalc ' Rev 6.1
                     PtxView.X = -lx
                     PtxView.Y = ly
                     PolRot = 0
-                    CreatePolTriangle(iLyr.oAssembly, PtxView, 0, toler) ' Rev 7.3 ' Rev 10 ' Rev 14.0	' Rev 14.2
+                    CreatePolTriangle(LayerNumber.ADT, PtxView, 0, toler) ' Rev 7.3 ' Rev 10 ' Rev 14.0	' Rev 14.2
                 Case 2
                     PtxView.X = -lx ' Rev 7.4 ' Rev 10
                     PtxView.Y = ly ' Rev 7.4 ' Rev 10
                     PolRot = 0
-                    CreatePolTriangle(iLyr.oAssembly, PtxView, 0, toler) ' Rev 7.3 ' Rev 10 ' Rev 14.0	' Rev 14.2
+                    CreatePolTriangle(LayerNumber.ADT, PtxView, 0, toler) ' Rev 7.3 ' Rev 10 ' Rev 14.0	' Rev 14.2
                 Case Else
                     ' Case expressions here are values read at run time, so the first CornerPins
                     ' entry equal to Pin1Loc wins. If none match, PtxView keeps the origin set
@@ -492,7 +492,7 @@ Partial Module ModuleCHPACalc ' Rev 6.1
                             PolRot = 90
                     End Select
             End Select
-            CreatePolTriangle(iLyr.oAssembly, PtxView, PolRot, toler) ' Rev 7.3 ' Rev 10 ' Rev 14.0	' Rev 14.2
+            CreatePolTriangle(LayerNumber.ADT, PtxView, PolRot, toler) ' Rev 7.3 ' Rev 10 ' Rev 14.0	' Rev 14.2
             If ThisDoc.Proc.Setting.LandsOnAssembly = 2 Then ' Rev 14.0
                 ' The full line width is subtracted because the stroke sits centred on the
                 ' rectangle edge. For example, Y1 = 0.5 and AsyLn = 0.1 give 0.4, so the drawn
@@ -514,9 +514,9 @@ Partial Module ModuleCHPACalc ' Rev 6.1
                         inx = GetArtworkSize()
                         ReDim Preserve LandPatrn.Artworks(inx)
                         If ipadst = 1 Then ' Rev 14.2
-                            LandPatrn.Artworks(inx) = CreateRect(iLyr.oAssembly, PtxView, DimMod.Top, RectSize, Globals.ThisDoc.Draft.AsyLn, "", False) ' Rev 10 ' Rev 14.0 ' Rev 14.1 ' Rev 17 ' Rev 14.2
+                            LandPatrn.Artworks(inx) = CreateRect(LayerNumber.ADT, PtxView, DimMod.Top, RectSize, Globals.ThisDoc.Draft.AsyLn, "", False) ' Rev 10 ' Rev 14.0 ' Rev 14.1 ' Rev 17 ' Rev 14.2
                         Else
-                            LandPatrn.Artworks(inx) = CreateObl(iLyr.oAssembly, PtxView, DimMod.Top, RectSize, Globals.ThisDoc.Draft.AsyLn, LandPatrn.Pins(ipin).Rot) ' Rev 10 ' Rev 14.0 ' Rev 14.1 ' Rev 14.2 ' Rev 17
+                            LandPatrn.Artworks(inx) = CreateObl(LayerNumber.ADT, PtxView, DimMod.Top, RectSize, Globals.ThisDoc.Draft.AsyLn, LandPatrn.Pins(ipin).Rot) ' Rev 10 ' Rev 14.0 ' Rev 14.1 ' Rev 14.2 ' Rev 17
                         End If
                     End If
                 Next

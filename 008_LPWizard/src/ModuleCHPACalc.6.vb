@@ -50,7 +50,7 @@ Partial Module ModuleCHPACalc
         ' slot, so each shape is appended rather than overwriting the body outline.
         ReDim Preserve LandPatrn.Comp(c)
         With LandPatrn.Comp(c)
-            .Art = CreateRect(LayerNumber.Comp, loc, DimMod.Front, r)
+            LandPatrn.Comp(c) = CreateRect(LayerNumber.Comp, loc, DimMod.Front, r)
         End With
 
 
@@ -79,11 +79,11 @@ Partial Module ModuleCHPACalc
             ' Styles 3 and 4 draw the same metal rect. Only the extra CreateRect arguments differ.
             If ThisDoc.Comp.Misc.BodyStyle = 3 Then  ' SIDE CASTELLA
                 With LandPatrn.Comp(c)
-                    .Art = CreateRect(LayerNumber.Comp, loc, DimMod.Front, r)
+                    LandPatrn.Comp(c) = CreateRect(LayerNumber.Comp, loc, DimMod.Front, r)
                 End With
             Else                                ' TOP-VIEW CASTELLA
                 With LandPatrn.Comp(c)
-                    .Art = CreateRect(LayerNumber.Comp, loc, DimMod.Front, r, 0.0, "", True)
+                    LandPatrn.Comp(c) = CreateRect(LayerNumber.Comp, loc, DimMod.Front, r, 0.0, "", True)
                 End With
             End If
 
@@ -105,7 +105,7 @@ Partial Module ModuleCHPACalc
                 c = GetCompArtSize()
                 ReDim Preserve LandPatrn.Comp(c)
                 With LandPatrn.Comp(c)
-                    .Art = CreateRect(LayerNumber.Comp, loc, DimMod.Front, r, 0.0, "", True)
+                    LandPatrn.Comp(c) = CreateRect(LayerNumber.Comp, loc, DimMod.Front, r, 0.0, "", True)
                 End With
 
             End If
@@ -133,7 +133,7 @@ Partial Module ModuleCHPACalc
             c = GetCompArtSize()
             ReDim Preserve LandPatrn.Comp(c)
             With LandPatrn.Comp(c)
-                .Art = CreateRect(LayerNumber.Comp, loc, DimMod.Front, r)
+                LandPatrn.Comp(c) = CreateRect(LayerNumber.Comp, loc, DimMod.Front, r)
             End With
 
 
@@ -143,7 +143,7 @@ Partial Module ModuleCHPACalc
             c = GetCompArtSize()
             ReDim Preserve LandPatrn.Comp(c)
             With LandPatrn.Comp(c)
-                .Art = CreateRect(LayerNumber.Comp, loc, DimMod.Front, r)
+                LandPatrn.Comp(c) = CreateRect(LayerNumber.Comp, loc, DimMod.Front, r)
             End With
 
         End If

@@ -37,7 +37,7 @@ Partial Module ModuleCHPACalc
         ' Each art helper returns the next index, and the array is grown to it before the element
         ' is written. Writing first would go out of range.
         ReDim Preserve LandPatrn.Comp(iArtElem)
-        LandPatrn.Comp(iArtElem) = CreateRect(LayerNumber.GoalComp, Loc, DimMod.Side, Sq, 0, "", False)
+        LandPatrn.Comp(iArtElem) = CreateRect(LayerNumber.Comp, Loc, DimMod.Side, Sq, 0, "", False)
 
         'add body markings
         If ThisDoc.Comp.Misc.BodyStyle = 3 Or ThisDoc.Comp.Misc.BodyStyle = 4 Then 'special case for body style 3-DFN
@@ -59,9 +59,9 @@ Partial Module ModuleCHPACalc
                     ' Styles 3 and 4 draw the same rectangle here and differ only in the last
                     ' CreateRect flag.
                     If ThisDoc.Comp.Misc.BodyStyle = 3 Then
-                        LandPatrn.Comp(iArtElem) = CreateRect(LayerNumber.GoalComp, Loc, DimMod.Side, Sq, 0, "", False)
+                        LandPatrn.Comp(iArtElem) = CreateRect(LayerNumber.Comp, Loc, DimMod.Side, Sq, 0, "", False)
                     Else
-                        LandPatrn.Comp(iArtElem) = CreateRect(LayerNumber.GoalComp, Loc, DimMod.Side, Sq, 0, "", True)
+                        LandPatrn.Comp(iArtElem) = CreateRect(LayerNumber.Comp, Loc, DimMod.Side, Sq, 0, "", True)
                     End If
                 End If
             Next ElemsIdx
@@ -78,7 +78,7 @@ Partial Module ModuleCHPACalc
                     If ThisDoc.Comp.Pins.Pin(ElemsIdx).bShow Then
                         iArtElem = GetCompArtSize()
                         ReDim Preserve LandPatrn.Comp(iArtElem)
-                        LandPatrn.Comp(iArtElem) = CreateRect(LayerNumber.GoalComp, Loc, DimMod.Side, Sq, 0, "", True)
+                        LandPatrn.Comp(iArtElem) = CreateRect(LayerNumber.Comp, Loc, DimMod.Side, Sq, 0, "", True)
                     End If
                 Next
             End If
@@ -135,7 +135,7 @@ Partial Module ModuleCHPACalc
             Loc.Y = ThisDoc.Comp.Pins.Pin(1).Loc.Y
             iArtElem = GetCompArtSize()
             ReDim Preserve LandPatrn.Comp(iArtElem)
-            LandPatrn.Comp(iArtElem) = CreateRect(LayerNumber.GoalComp, Loc, DimMod.Side, Sq, 0, "", True)
+            LandPatrn.Comp(iArtElem) = CreateRect(LayerNumber.Comp, Loc, DimMod.Side, Sq, 0, "", True)
 
             Sq.size.W = ThisDoc.Comp.Dimens.H1.max
             Sq.size.H = ThisDoc.Comp.Dimens.W2.nom
@@ -144,7 +144,7 @@ Partial Module ModuleCHPACalc
             Loc.Y = ThisDoc.Comp.Pins.Pin(ThisDoc.Comp.Pins.B).Loc.Y
             iArtElem = GetCompArtSize()
             ReDim Preserve LandPatrn.Comp(iArtElem)
-            LandPatrn.Comp(iArtElem) = CreateRect(LayerNumber.GoalComp, Loc, DimMod.Side, Sq, 0, "", True)
+            LandPatrn.Comp(iArtElem) = CreateRect(LayerNumber.Comp, Loc, DimMod.Side, Sq, 0, "", True)
 
             ' With four or more pins, the inner pins 2 to B - 1 are drawn and pitch is taken
             ' between pins 2 and 3. Otherwise iPin = 1 and pitch is taken between pins 1 and 2,
@@ -158,7 +158,7 @@ Partial Module ModuleCHPACalc
                     Loc.Y = ThisDoc.Comp.Pins.Pin(ElemsIdx).Loc.Y
                     iArtElem = GetCompArtSize()
                     ReDim Preserve LandPatrn.Comp(iArtElem)
-                    LandPatrn.Comp(iArtElem) = CreateRect(LayerNumber.GoalComp, Loc, DimMod.Side, Sq, 0, "", True)
+                    LandPatrn.Comp(iArtElem) = CreateRect(LayerNumber.Comp, Loc, DimMod.Side, Sq, 0, "", True)
                 Next ElemsIdx
 
                 'add W1 dim
@@ -232,7 +232,7 @@ Partial Module ModuleCHPACalc
                 If ThisDoc.Comp.Pins.Pin(iPin).bShow Then 'if bShow then add artwork
                     iArtElem = GetCompArtSize()
                     ReDim Preserve LandPatrn.Comp(iArtElem)
-                    LandPatrn.Comp(iArtElem) = CreateRect(LayerNumber.GoalComp, Loc, DimMod.Side, Sq, 0, "", False)
+                    LandPatrn.Comp(iArtElem) = CreateRect(LayerNumber.Comp, Loc, DimMod.Side, Sq, 0, "", False)
                 End If
             Next ElemsIdx
 
@@ -248,7 +248,7 @@ Partial Module ModuleCHPACalc
                 If ThisDoc.Comp.Pins.Pin(ElemsIdx).bShow Then 'if bShow then add artwork
                     iArtElem = GetCompArtSize()
                     ReDim Preserve LandPatrn.Comp(iArtElem)
-                    LandPatrn.Comp(iArtElem) = CreateRect(LayerNumber.GoalComp, Loc, DimMod.Side, Sq, 0, "", True)
+                    LandPatrn.Comp(iArtElem) = CreateRect(LayerNumber.Comp, Loc, DimMod.Side, Sq, 0, "", True)
                 End If
             Next ElemsIdx
 
@@ -300,9 +300,9 @@ Partial Module ModuleCHPACalc
                 iArtElem = GetCompArtSize()
                 ReDim Preserve LandPatrn.Comp(iArtElem)
                 If ThisDoc.Comp.Pins.Pin(ElemsIdx).bShow Then
-                    LandPatrn.Comp(iArtElem) = CreateRect(LayerNumber.GoalComp, Loc, DimMod.Side, Sq, 0, "", True)
+                    LandPatrn.Comp(iArtElem) = CreateRect(LayerNumber.Comp, Loc, DimMod.Side, Sq, 0, "", True)
                 ElseIf ElemsIdx = 1 Or ElemsIdx = 2 Then
-                    LandPatrn.Comp(iArtElem) = CreateRect(LayerNumber.GoalComp, Loc, DimMod.Side, Sq, 0, "H", False)
+                    LandPatrn.Comp(iArtElem) = CreateRect(LayerNumber.Comp, Loc, DimMod.Side, Sq, 0, "H", False)
                 End If
             Next ElemsIdx
 
@@ -352,7 +352,7 @@ Partial Module ModuleCHPACalc
         dim2 = ThisDoc.Comp.Dimens.L2.nom / 2
         iArtElem = GetDimArtSize()
         ReDim Preserve LandPatrn.DimPts(iArtElem)
-        LandPatrn.DimPts(iArtElem).iLyr = 21 'LayerNumber.GoalComp
+        LandPatrn.DimPts(iArtElem).iLyr = 21 'LayerNumber.Comp
         LandPatrn.DimPts(iArtElem).View = DimMod.Side
         LandPatrn.DimPts(iArtElem).PtA.X = DimVal
         LandPatrn.DimPts(iArtElem).PtA.Y = -dim2

@@ -298,7 +298,7 @@ Partial Module ModuleCHPACalc
         i = AddGoalArt()
         ReDim Preserve LandPatrn.Goals(i)
         LandPatrn.Goals(i) = CreateRect( _
-        BodyGoal, pt, DimMod.Top, rect, 0, "", False)
+        LayerNumber.Goal, pt, DimMod.Top, rect, 0, "", False)
 
         ' Set-up dimensions to be used to create polygonal shapes
         L = ThisDoc.Comp.Dimens.L1.nom / 2
@@ -364,10 +364,10 @@ Partial Module ModuleCHPACalc
 
                 If LandPatrn.Pins(k).Map = 1 Or LandPatrn.Pins(k).Map = j Then
                     LandPatrn.Goals(i) = CreatePoly( _
-                    BodyGoal, pt, DimMod.Top, capSide, 0, Angle, False, "", False)
+                    LayerNumber.Goal, pt, DimMod.Top, capSide, 0, Angle, False, "", False)
                 Else
                     LandPatrn.Goals(i) = CreatePoly( _
-                    BodyGoal, pt, DimMod.Top, bSide, 0, Angle, False, "", False)
+                    LayerNumber.Goal, pt, DimMod.Top, bSide, 0, Angle, False, "", False)
                 End If
             End If
         Next k
@@ -437,7 +437,7 @@ Partial Module ModuleCHPACalc
                 i = GetArtworkSize()
                 ReDim Preserve LandPatrn.Artworks(i)
                 LandPatrn.Artworks(i) = CreateRect( _
-                Silks, P, "T", SilkRect, ThisDoc.Draft.SilkLn, "", False)
+                LayerNumber.SST, P, "T", SilkRect, ThisDoc.Draft.SilkLn, "", False)
 
             ElseIf (NomHalfR1 > ThisDoc.Draft.SilkLn) Then
                 ' If enough height remains outside the pads, two open brackets are drawn at top
@@ -462,7 +462,7 @@ Partial Module ModuleCHPACalc
                 i = GetArtworkSize()
                 ReDim Preserve LandPatrn.Artworks(i)
                 LandPatrn.Artworks(i) = CreatePoly( _
-                Silks, P, "T", Segs, ThisDoc.Draft.SilkLn, 0, False, "", False)
+                LayerNumber.SST, P, "T", Segs, ThisDoc.Draft.SilkLn, 0, False, "", False)
                 ' Negating P.Y and every segment Y mirrors the same bracket below the X axis; both
                 ' must flip together.
                 P.Y = -P.Y
@@ -473,7 +473,7 @@ Partial Module ModuleCHPACalc
                 i = GetArtworkSize()
                 ReDim Preserve LandPatrn.Artworks(i)
                 LandPatrn.Artworks(i) = CreatePoly( _
-                Silks, P, "T", Segs, ThisDoc.Draft.SilkLn, 0, False, "", False)
+                LayerNumber.SST, P, "T", Segs, ThisDoc.Draft.SilkLn, 0, False, "", False)
 
                 If ((LandPatrn.Dimens.G1min > 3 * polsize) And _
                 (LandPatrn.Dimens.R2 > 4 * polsize)) Then
@@ -518,7 +518,7 @@ Partial Module ModuleCHPACalc
                     i = GetArtworkSize()
                     ReDim Preserve LandPatrn.Artworks(i)
                     LandPatrn.Artworks(i) = CreateRect( _
-                    Silks, P, "T", SilkRect, ThisDoc.Draft.SilkLn, "", False)
+                    LayerNumber.SST, P, "T", SilkRect, ThisDoc.Draft.SilkLn, "", False)
                 Else
                     ' This is the narrower fallback: a single centre line needs only two
                     ' clearances plus one line width.
@@ -537,7 +537,7 @@ Partial Module ModuleCHPACalc
                         i = GetArtworkSize()
                         ReDim Preserve LandPatrn.Artworks(i)
                         LandPatrn.Artworks(i) = CreateLine( _
-                        Silks, P, "T", Pts(0), ThisDoc.Draft.SilkLn, "")
+                        LayerNumber.SST, P, "T", Pts(0), ThisDoc.Draft.SilkLn, "")
                     Else
                         ' Eliminate the silk here
                         LandPatrn.Warn.SilkOtl = True
@@ -563,7 +563,7 @@ Partial Module ModuleCHPACalc
             If LandPatrn.Dimens.R1 > ThisDoc.Draft.SilkLn Then
                 i = GetDimArtSize()
                 ReDim Preserve LandPatrn.DimPts(i)
-                LandPatrn.DimPts(i).iLyr = Silks
+                LandPatrn.DimPts(i).iLyr = LayerNumber.SST
                 LandPatrn.DimPts(i).View = "T"
                 LandPatrn.DimPts(i).PtA.X = -LandPatrn.Dimens.R1 / 2
                 LandPatrn.DimPts(i).PtA.Y = -LandPatrn.Dimens.R2 / 2
@@ -582,7 +582,7 @@ Partial Module ModuleCHPACalc
         If LandPatrn.Dimens.R2 <> 0 Then
             i = GetDimArtSize()
             ReDim Preserve LandPatrn.DimPts(i)
-            LandPatrn.DimPts(i).iLyr = Silks
+            LandPatrn.DimPts(i).iLyr = LayerNumber.SST
             LandPatrn.DimPts(i).View = "T"
             LandPatrn.DimPts(i).PtA.X = LandPatrn.Dimens.R1 / 2
             LandPatrn.DimPts(i).PtA.Y = -LandPatrn.Dimens.R2 / 2

@@ -63,8 +63,8 @@ Module ModuleCalcWire
             Case CompType.MTG
                 ThisDoc.Comp.LandPrefix = ThisDoc.Calctype
                 ThisDoc.Comp.LogicFamily = ThisDoc.Calctype
-                ThisDoc.Comp.Misc.LeadShp = sLeadShp.Circ
-                ThisDoc.Proc.Setting.PadShape = sPadShp.Circ
+                ThisDoc.Comp.Misc.LeadShp = LeadShp.Round
+                ThisDoc.Proc.Setting.PadShape = PadShape.Round
                 ' A mounting hole takes its sizes as exact: min and max of A, D1 and d2 collapse
                 ' to nominal. B copies A because the part is round.
                 ThisDoc.Comp.Dimens.A.max = ThisDoc.Comp.Dimens.A.nom
@@ -91,11 +91,11 @@ Module ModuleCalcWire
 
                 ' Test points and wires force zero satellite vias, so the via code in CalcWire and
                 ' UpdateWirePins runs only for mounting holes.
-                ThisDoc.Comp.Misc.Fit = eFit.Tight
+                ThisDoc.Comp.Misc.Fit = Fit.Tight
                 ThisDoc.Comp.Misc.SatVia.No = 0
 
                 Select Case ThisDoc.Comp.Misc.BodyStyle
-                    Case eBodyStyle.Round
+                    Case BodyStyle.Round
                         ' For a round body, A and B take the range of the body diameter D1.
                         ThisDoc.Comp.Dimens.D1.nom = CalcNom(ThisDoc.Comp.Dimens.D1.min, ThisDoc.Comp.Dimens.D1.max)
                         ThisDoc.Comp.Dimens.D1.half = CalcHalf(ThisDoc.Comp.Dimens.D1.nom)
@@ -106,12 +106,12 @@ Module ModuleCalcWire
                         ThisDoc.Comp.Dimens.B.nom = ThisDoc.Comp.Dimens.A.nom
                         ThisDoc.Comp.Dimens.d2.nom = CalcNom(ThisDoc.Comp.Dimens.d2.min, ThisDoc.Comp.Dimens.d2.max)
                         LeadSize.X = ThisDoc.Comp.Dimens.d2.max
-                        If (ThisDoc.Comp.Misc.LeadShp = sLeadShp.Circ) Then
+                        If (ThisDoc.Comp.Misc.LeadShp = LeadShp.Round) Then
                             LeadSize.Y = 0
                         Else
                             LeadSize.Y = LeadSize.X
                         End If
-                    Case eBodyStyle.Rect
+                    Case BodyStyle.Rect
                         ThisDoc.Comp.Dimens.B.nom = CalcNom(ThisDoc.Comp.Dimens.B.min, ThisDoc.Comp.Dimens.B.max)
                         ThisDoc.Comp.Dimens.T1.nom = CalcNom(ThisDoc.Comp.Dimens.T1.min, ThisDoc.Comp.Dimens.T1.max)
                         ThisDoc.Comp.Dimens.W1.nom = CalcNom(ThisDoc.Comp.Dimens.W1.min, ThisDoc.Comp.Dimens.W1.max)
@@ -132,7 +132,7 @@ Module ModuleCalcWire
                         ThisDoc.Comp.Dimens.B.half = CalcHalf(ThisDoc.Comp.Dimens.B.nom)
                         ThisDoc.Comp.Dimens.d2.nom = CalcNom(ThisDoc.Comp.Dimens.d2.min, ThisDoc.Comp.Dimens.d2.max)
                         LeadSize.X = ThisDoc.Comp.Dimens.d2.max
-                        If (ThisDoc.Comp.Misc.LeadShp = sLeadShp.Circ) Then
+                        If (ThisDoc.Comp.Misc.LeadShp = LeadShp.Round) Then
                             LeadSize.Y = 0
                         Else
                             LeadSize.Y = LeadSize.X
@@ -145,17 +145,17 @@ Module ModuleCalcWire
                 ' is the nominal wire diameter.
                 ThisDoc.Comp.Dimens.d2.max = ThisDoc.Comp.Dimens.d2.nom
                 ThisDoc.Comp.Dimens.d2.min = ThisDoc.Comp.Dimens.d2.nom
-                ThisDoc.Comp.Misc.LeadShp = sLeadShp.Circ
+                ThisDoc.Comp.Misc.LeadShp = LeadShp.Round
                 ' Forcing a round body makes CreateAsyOtl use the circle form of its dimension for
                 ' wires.
-                ThisDoc.Comp.Misc.BodyStyle = eBodyStyle.Round
+                ThisDoc.Comp.Misc.BodyStyle = BodyStyle.Round
 
                 ' plated..puts vias on the lands
                 ThisDoc.Comp.Misc.Plate = True
 
                 ' A zero height keeps the height out of the wire's pattern name.
                 ThisDoc.Comp.Dimens.H1.max = 0
-                ThisDoc.Comp.Misc.Fit = eFit.Tight
+                ThisDoc.Comp.Misc.Fit = Fit.Tight
                 ThisDoc.Comp.Misc.SatVia.No = 0
 
                 LeadSize.X = ThisDoc.Comp.Dimens.d2.max
@@ -371,7 +371,7 @@ Module ModuleCalcWire
         ' Pins(1) and Pins(2).
         UpdateWireLayout()
 
-        ThisDoc.Comp.ErrCode = eErMsg.NoError
+        ThisDoc.Comp.ErrCode = CalcError.None
 
     End Sub
 
@@ -381,11 +381,11 @@ Module ModuleCalcWire
     ''' </summary>
     Public Function MtgLead(ByVal iType As Integer, ByVal strSize As String, ByVal iunit As Integer) As Double
         Select Case iType
-            Case mthd.Ansi
+            Case BodyStyle.ANSI
                 Return Inch_n_2_mm_n(ANSILead(strSize))
-            Case mthd.Metric
+            Case BodyStyle.Metric
                 Return MetricLead(strSize)
-            Case mthd.Unified
+            Case BodyStyle.UsrDef
                 If IsNumeric(strSize) Then
                     'all unified are usingf the hardware code...need convert to metric to calc thick
                     ' Convert from hardware back to the current unit of measure
@@ -453,15 +453,15 @@ Module ModuleCalcWire
                     End If
                 End If
 
-                If (CurrentDoc.Comp.Misc.MountStyle = eMountStyle.Pan) Then
+                If (CurrentDoc.Comp.Misc.MountStyle = MountStyle.ScrewHd) Then
                     tmpStr &= "pan head,"
-                ElseIf (CurrentDoc.Comp.Misc.MountStyle = eMountStyle.FWasher) Then
+                ElseIf (CurrentDoc.Comp.Misc.MountStyle = MountStyle.FlatWashr) Then
                     tmpStr &= "with flat washer,"
                 End If
 
-                If (CurrentDoc.Comp.Misc.Fit = eFit.Tight) Then
+                If (CurrentDoc.Comp.Misc.Fit = Fit.Tight) Then
                     tmpStr &= "tight fitting,"
-                ElseIf (CurrentDoc.Comp.Misc.Fit = eFit.Loose) Then
+                ElseIf (CurrentDoc.Comp.Misc.Fit = Fit.Loose) Then
                     tmpStr &= "loose fitting,"
                 End If
 
@@ -483,7 +483,7 @@ Module ModuleCalcWire
                 tmpStr = CurrentDoc.Comp.Family & "Test Point;"
 
                 Select Case CurrentDoc.Comp.Misc.BodyStyle
-                    Case eBodyStyle.Rect
+                    Case BodyStyle.Rect
                         tmpStr &= mm2UnitDesc(CurrentDoc.Comp.Dimens.W1.nom) & " W X "
                         tmpStr &= mm2UnitDesc(CurrentDoc.Comp.Dimens.T1.nom) & " T lead width,"
                         tmpStr &= "rectangular,"
@@ -492,10 +492,10 @@ Module ModuleCalcWire
                     Case Else
                         tmpStr &= mm2UnitDesc(CurrentDoc.Comp.Dimens.d2.nom) & " lead width,"
                         Select Case CurrentDoc.Comp.Misc.BodyStyle
-                            Case eBodyStyle.Round
+                            Case BodyStyle.Round
                                 tmpStr &= "round,"
                                 tmpStr &= mm2UnitDesc(CurrentDoc.Comp.Dimens.D1.nom) & " Dia X "
-                            Case eBodyStyle.Sqr
+                            Case BodyStyle.Square
                                 tmpStr &= "square,"
                                 tmpStr &= mm2UnitDesc(CurrentDoc.Comp.Dimens.A.nom) & " W X "
                         End Select
@@ -545,7 +545,7 @@ Module ModuleCalcWire
                 End If
             Case CompType.TestPt
                 Select Case CurrentDoc.Comp.Misc.BodyStyle
-                    Case eBodyStyle.Rect
+                    Case BodyStyle.Rect
                         tmpStr &= "R"
                         tmpStr &= "W" & mm2c(CurrentDoc.Comp.Dimens.W1.nom)
                         tmpStr &= "X" & mm2c(CurrentDoc.Comp.Dimens.T1.nom)
@@ -553,11 +553,11 @@ Module ModuleCalcWire
                         tmpStr &= "T" & mm2c(CurrentDoc.Comp.Dimens.A.nom)
                     Case Else
                         Select Case CurrentDoc.Comp.Misc.BodyStyle
-                            Case eBodyStyle.Round
+                            Case BodyStyle.Round
                                 tmpStr &= "C"
                                 tmpStr &= "W" & mm2c(CurrentDoc.Comp.Dimens.d2.nom)
                                 tmpStr &= "D" & mm2c(CurrentDoc.Comp.Dimens.D1.nom)
-                            Case eBodyStyle.Sqr
+                            Case BodyStyle.Square
                                 tmpStr &= "R"
                                 tmpStr &= "W" & mm2c(CurrentDoc.Comp.Dimens.d2.nom)
                                 tmpStr &= "L" & mm2c(CurrentDoc.Comp.Dimens.A.nom)
@@ -612,7 +612,7 @@ Module ModuleCalcWire
 
         ' The circle setting takes priority. Otherwise a positive corner radius selects a rounded
         ' rectangle and zero selects a square.
-        If ThisDoc.Proc.Setting.PadShape = sPadShp.Circ Then
+        If ThisDoc.Proc.Setting.PadShape = PadShape.Round Then
             LandPatrn.PadStacks(stkcnt).Sym = Shape.Circ.sym
         ElseIf ThisDoc.Proc.Setting.CornerRad > 0 Then
             LandPatrn.PadStacks(stkcnt).Sym = Shape.RndRect.sym
@@ -784,13 +784,13 @@ Module ModuleCalcWire
                 Case CompType.MTG
                     AddRoundCY()
                 Case CompType.TestPt
-                    If ThisDoc.Comp.Misc.BodyStyle = eBodyStyle.Round Then
+                    If ThisDoc.Comp.Misc.BodyStyle = BodyStyle.Round Then
                         AddRoundCY()
                     Else
                         AddRectCY(False)
                     End If
                 Case CompType.Wire
-                    If ThisDoc.Proc.Setting.PadShape = sPadShp.Circ Then
+                    If ThisDoc.Proc.Setting.PadShape = PadShape.Round Then
                         AddRoundCY()
                     Else
                         AddCY(False)
@@ -812,7 +812,7 @@ Module ModuleCalcWire
 
         AddLandDimens()
 
-        ThisDoc.Comp.ErrCode = eErMsg.NoError
+        ThisDoc.Comp.ErrCode = CalcError.None
 
     End Sub
 
@@ -914,7 +914,7 @@ Module ModuleCalcWire
 
         iCnt = GetCompArtSize()
         ReDim Preserve LandPatrn.Comp(iCnt)
-        If ThisDoc.Comp.Misc.LeadShp = sLeadShp.Circ Then
+        If ThisDoc.Comp.Misc.LeadShp = LeadShp.Round Then
             LandPatrn.Comp(iCnt) = CreateCircle(CType(21, LPCore.LayerNumber), comp1, DimMod.Top, compC, 0, CompName, False)
         Else
             LandPatrn.Comp(iCnt) = CreateRect(CType(21, LPCore.LayerNumber), comp1, DimMod.Top, comp1s, 0, CompName, False)
@@ -936,7 +936,7 @@ Module ModuleCalcWire
         LandPatrn.DimPts(iCnt).Value = "d"
 
         ' Goals follow the lead shape: a circle for round leads, a rectangle otherwise.
-        If ThisDoc.Comp.Misc.LeadShp = sLeadShp.Circ Then
+        If ThisDoc.Comp.Misc.LeadShp = LeadShp.Round Then
             CreateGoals(comp1, Shape.Circ.sym, comp1s.size, 0)
         Else
             CreateGoals(comp1, Shape.Rect.sym, comp1s.size, 0)
@@ -958,7 +958,7 @@ Module ModuleCalcWire
         comp1.X = 0
         comp1.Y = 0
 
-        If ThisDoc.Comp.Misc.BodyStyle = eBodyStyle.Rect Then
+        If ThisDoc.Comp.Misc.BodyStyle = BodyStyle.Rect Then
             comp1s.size.W = ThisDoc.Comp.Dimens.T1.nom
             comp1s.size.H = ThisDoc.Comp.Dimens.W1.nom
             comp1s.size.halfH = comp1s.size.H / 2
@@ -1028,7 +1028,7 @@ Module ModuleCalcWire
 
             iCnt = GetCompArtSize()
             ReDim Preserve LandPatrn.Comp(iCnt)
-            If ThisDoc.Comp.Misc.LeadShp = sLeadShp.Circ Then
+            If ThisDoc.Comp.Misc.LeadShp = LeadShp.Round Then
                 LandPatrn.Comp(iCnt) = CreateCircle(CType(21, LPCore.LayerNumber), comp1, DimMod.Top, compC, 0, "", False)
             Else
                 LandPatrn.Comp(iCnt) = CreateRect(CType(21, LPCore.LayerNumber), comp1, DimMod.Top, comp1s, 0, "", False)
@@ -1039,7 +1039,7 @@ Module ModuleCalcWire
             ReDim Preserve LandPatrn.DimPts(iCnt)
             LandPatrn.DimPts(iCnt).iLyr = 21
             LandPatrn.DimPts(iCnt).View = DimMod.Top
-            If ThisDoc.Comp.Misc.LeadShp = sLeadShp.Circ Then
+            If ThisDoc.Comp.Misc.LeadShp = LeadShp.Round Then
                 LandPatrn.DimPts(iCnt).PtA.X = 0
             Else
                 LandPatrn.DimPts(iCnt).PtA.X = -comp1s.size.halfW
@@ -1064,7 +1064,7 @@ Module ModuleCalcWire
 
         iCnt = GetCompArtSize()
         ReDim Preserve LandPatrn.Comp(iCnt)
-        If ThisDoc.Comp.Misc.BodyStyle = eBodyStyle.Round Then
+        If ThisDoc.Comp.Misc.BodyStyle = BodyStyle.Round Then
             LandPatrn.Comp(iCnt) = CreateCircle(CType(21, LPCore.LayerNumber), comp1, DimMod.Top, compC, 0, "", False)
         Else
             LandPatrn.Comp(iCnt) = CreateRect(CType(21, LPCore.LayerNumber), comp1, DimMod.Top, comp1s, 0, "", False)
@@ -1075,7 +1075,7 @@ Module ModuleCalcWire
         LandPatrn.DimPts(iCnt).iLyr = 21
         LandPatrn.DimPts(iCnt).View = DimMod.Top
         LandPatrn.DimPts(iCnt).PtA.X = -comp1s.size.halfW
-        If ThisDoc.Comp.Misc.BodyStyle = eBodyStyle.Round Then
+        If ThisDoc.Comp.Misc.BodyStyle = BodyStyle.Round Then
             LandPatrn.DimPts(iCnt).PtA.Y = 0
         Else
             LandPatrn.DimPts(iCnt).PtA.Y = -comp1s.size.halfH
@@ -1086,7 +1086,7 @@ Module ModuleCalcWire
         LandPatrn.DimPts(iCnt).Offset = DimMod.Up
         LandPatrn.DimPts(iCnt).Extend = DimMod.Rt
         LandPatrn.DimPts(iCnt).Orient = DimMod.H
-        If ThisDoc.Comp.Misc.BodyStyle = eBodyStyle.Round Then
+        If ThisDoc.Comp.Misc.BodyStyle = BodyStyle.Round Then
             LandPatrn.DimPts(iCnt).Value = "D"
         Else
             LandPatrn.DimPts(iCnt).Value = "A"
@@ -1121,7 +1121,7 @@ Module ModuleCalcWire
         LandPatrn.DimPts(iCnt).PtA.Y = 0
         ' For rectangular pads the line drops to the pad edge; round pads are measured through the
         ' centre.
-        If ThisDoc.Proc.Setting.PadShape = sPadShp.Rect Then
+        If ThisDoc.Proc.Setting.PadShape = PadShape.Rect Then
             LandPatrn.DimPts(iCnt).PtA.Y -= LandPatrn.Dimens.halfX1
         End If
         LandPatrn.DimPts(iCnt).PtB.X = LandPatrn.Dimens.halfX1
@@ -1153,7 +1153,7 @@ Module ModuleCalcWire
             Case CompType.MTG
                 compC.D = ThisDoc.Comp.Dimens.D1.max
             Case CompType.TestPt
-                If ThisDoc.Comp.Misc.BodyStyle = eBodyStyle.Round Then
+                If ThisDoc.Comp.Misc.BodyStyle = BodyStyle.Round Then
                     compC.D = ThisDoc.Comp.Dimens.A.max
 
                 Else
@@ -1234,11 +1234,11 @@ Module ModuleCalcWire
         Dim comp1s As sRect
 
         Select Case ThisDoc.Comp.Misc.LeadShp
-            Case sLeadShp.Circ
+            Case LeadShp.Round
                 comp1s.size.H = ThisDoc.Comp.Dimens.d2.nom
                 comp1s.size.W = comp1s.size.H
                 CreateGoals(comp1, Shape.Circ.sym, comp1s.size, 0)
-            Case sLeadShp.Rect
+            Case LeadShp.Square
                 comp1s.size.H = ThisDoc.Comp.Dimens.W1.nom
                 comp1s.size.W = comp1s.size.H
                 CreateGoals(comp1, Shape.Rect.sym, comp1s.size, 0)
@@ -1261,11 +1261,11 @@ Module ModuleCalcWire
         Dim dimStr, strName As String
 
         Select Case ThisDoc.Draft.AssyMap ' I don't think the draft record is the right place to put this.  It should probably be in the page layout record.
-            Case sPageMap.Max
+            Case AsyMapTo.Max
                 AssyRef.size.W = ThisDoc.Comp.Dimens.A.max
                 AssyRef.size.H = ThisDoc.Comp.Dimens.B.max
                 strName = My.Resources.String_max
-            Case sPageMap.min
+            Case AsyMapTo.Min
                 AssyRef.size.W = ThisDoc.Comp.Dimens.A.min
                 AssyRef.size.H = ThisDoc.Comp.Dimens.B.min
                 strName = My.Resources.String_min
@@ -1305,7 +1305,7 @@ Module ModuleCalcWire
 
                 Case CompType.TestPt
 
-                    If (ThisDoc.Comp.Misc.BodyStyle = eBodyStyle.Round) Then
+                    If (ThisDoc.Comp.Misc.BodyStyle = BodyStyle.Round) Then
                         AssyRefOutline.D = AssyRef.size.W
                         AssyRefOutline.R = AssyRefOutline.D / 2
                         LandPatrn.Artworks(iCnt) = CreateCircle(CType(11, LPCore.LayerNumber), comp1, DimMod.Top, AssyRefOutline, ThisDoc.Draft.AsyLn, "", False)
@@ -1332,7 +1332,7 @@ Module ModuleCalcWire
                     If ThisDoc.Proc.Setting.LandsOnAssembly = 2 Then
                         iCnt = GetArtworkSize()
                         ReDim Preserve LandPatrn.Artworks(iCnt)
-                        If ThisDoc.Proc.Setting.PadShape = sPadShp.Rect Then
+                        If ThisDoc.Proc.Setting.PadShape = PadShape.Rect Then
                             LandPatrn.Artworks(iCnt) = CreateRect(CType(11, LPCore.LayerNumber), comp1, DimMod.Top, AssyRefOutline1, ThisDoc.Draft.AsyLn, "", False)
                         Else
                             LandPatrn.Artworks(iCnt) = CreateCircle(CType(11, LPCore.LayerNumber), comp1, DimMod.Top, AssyRefOutline, ThisDoc.Draft.AsyLn, "", False)
@@ -1349,7 +1349,7 @@ Module ModuleCalcWire
 
             ' Wires have a round body, so they take this branch and are measured across the circle
             ' through the centre.
-            If ThisDoc.Calctype = CompType.MTG Or ThisDoc.Comp.Misc.BodyStyle = eBodyStyle.Round Then
+            If ThisDoc.Calctype = CompType.MTG Or ThisDoc.Comp.Misc.BodyStyle = BodyStyle.Round Then
                 LandPatrn.DimPts(iCnt).View = DimMod.Top
                 'In this case treat the assembly outline as the mounting hole
                 LandPatrn.DimPts(iCnt).PtA.X = -AssyRefOutline.R
@@ -1397,11 +1397,11 @@ Module ModuleCalcWire
         comp2.Y = 0
 
         'Add Silk Screen
-        If ThisDoc.Comp.Misc.BodyStyle = eBodyStyle.Round Then
+        If ThisDoc.Comp.Misc.BodyStyle = BodyStyle.Round Then
             Select Case ThisDoc.Draft.SilkMap ' Again, I don't think these options should be associated with the draft record.
-                Case sPageMap.Max
+                Case AsyMapTo.Max
                     SilkRef.size.W = ThisDoc.Comp.Dimens.D1.max
-                Case sPageMap.min
+                Case AsyMapTo.Min
                     SilkRef.size.W = ThisDoc.Comp.Dimens.D1.min
                 Case Else
                     SilkRef.size.W = ThisDoc.Comp.Dimens.D1.nom
@@ -1440,10 +1440,10 @@ Module ModuleCalcWire
             End If
         Else
             Select Case ThisDoc.Draft.SilkMap
-                Case sPageMap.Max
+                Case AsyMapTo.Max
                     SilkRef.size.W = ThisDoc.Comp.Dimens.A.max
                     SilkRef.size.H = ThisDoc.Comp.Dimens.B.max
-                Case sPageMap.min
+                Case AsyMapTo.Min
                     SilkRef.size.W = ThisDoc.Comp.Dimens.A.min
                     SilkRef.size.H = ThisDoc.Comp.Dimens.B.min
                 Case Else

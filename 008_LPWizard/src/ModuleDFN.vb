@@ -47,7 +47,7 @@ Module ModuleDFN
       ThisDoc.Proc.Goal.Inside = ThisDoc.Proc.Goal.Pphy
       ThisDoc.Proc.Goal.Side = ThisDoc.Proc.Goal.Pphy
 
-      ThisDoc.Comp.Pins.PinPol = PinPolarity.order
+      ThisDoc.Comp.Pins.PinPol = PolOrient.None
       ThisDoc.Comp.Dimens.T1.nom = CalcNom(ThisDoc.Comp.Dimens.T1.max, ThisDoc.Comp.Dimens.T1.min)
       ThisDoc.Comp.Dimens.T1.range = CalcRange(ThisDoc.Comp.Dimens.T1.max, ThisDoc.Comp.Dimens.T1.min)
       ThisDoc.Comp.Dimens.T1.half = CalcHalf(ThisDoc.Comp.Dimens.T1.nom)
@@ -730,11 +730,11 @@ Module ModuleDFN
       'Create the 3d body outline
       i = GetArtworkSize()
       ReDim Preserve LandPatrn.Artworks(i)
-      LandPatrn.Artworks(i) = CreateRect(Layer.BodyOutline, c, "T", s, ThisDoc.Draft.BdyOtl, "", False)
+      LandPatrn.Artworks(i) = CreateRect(LayerNumber.Otl, c, "T", s, ThisDoc.Draft.BdyOtl, "", False)
 
       i = GetDimArtSize()
       ReDim Preserve LandPatrn.DimPts(i)
-      LandPatrn.DimPts(i).iLyr = Layer.BodyOutline
+      LandPatrn.DimPts(i).iLyr = LayerNumber.Otl
       LandPatrn.DimPts(i).View = "T"
       LandPatrn.DimPts(i).PtA.X = -s.size.W / 2
       LandPatrn.DimPts(i).PtA.Y = -s.size.H / 2
@@ -748,7 +748,7 @@ Module ModuleDFN
 
       i = GetDimArtSize()
       ReDim Preserve LandPatrn.DimPts(i)
-      LandPatrn.DimPts(i).iLyr = Layer.BodyOutline
+      LandPatrn.DimPts(i).iLyr = LayerNumber.Otl
       LandPatrn.DimPts(i).View = "T"
       LandPatrn.DimPts(i).PtA.X = s.size.W / 2
       LandPatrn.DimPts(i).PtA.Y = -s.size.H / 2
@@ -778,7 +778,7 @@ Module ModuleDFN
       i = GetDimArtSize()
       ReDim Preserve LandPatrn.DimPts(i)
       With LandPatrn.DimPts(i)
-         .iLyr = Layer.LandDimens
+         .iLyr = LayerNumber.Top
          .View = DimMod.Top
          .PtA.X = xPos1
          .PtA.Y = yPos1 - LandPatrn.Dimens.halfX1
@@ -797,7 +797,7 @@ Module ModuleDFN
             i = GetDimArtSize()
             ReDim Preserve LandPatrn.DimPts(i)
             With LandPatrn.DimPts(i)
-               .iLyr = Layer.LandDimens
+               .iLyr = LayerNumber.Top
                .View = DimMod.Top
                .PtA.X = xPos1
                .PtA.Y = yPos1 - LandPatrn.Dimens.halfX2
@@ -817,7 +817,7 @@ Module ModuleDFN
       i = GetDimArtSize()
       ReDim Preserve LandPatrn.DimPts(i)
       With LandPatrn.DimPts(i)
-         .iLyr = Layer.LandDimens
+         .iLyr = LayerNumber.Top
          .View = DimMod.Top
          .PtA.X = xPos1 - LandPatrn.Dimens.halfY1
          .PtA.Y = yPos1
@@ -836,7 +836,7 @@ Module ModuleDFN
             i = GetDimArtSize()
             ReDim Preserve LandPatrn.DimPts(i)
             With LandPatrn.DimPts(i)
-               .iLyr = Layer.LandDimens
+               .iLyr = LayerNumber.Top
                .View = DimMod.Top
                .PtA.X = xPos1 - LandPatrn.Dimens.halfY2
                .PtA.Y = yPos1
@@ -855,7 +855,7 @@ Module ModuleDFN
          i = GetDimArtSize()
          ReDim Preserve LandPatrn.DimPts(i)
          With LandPatrn.DimPts(i)
-            .iLyr = Layer.LandDimens
+            .iLyr = LayerNumber.Top
             .View = DimMod.Top
             .PtA.X = -LandPatrn.Dimens.halfC1
             .PtA.Y = ThisDoc.Comp.Pins.Pin(1).Loc.Y + LandPatrn.Dimens.halfX1
@@ -873,7 +873,7 @@ Module ModuleDFN
          i = GetDimArtSize()
          ReDim Preserve LandPatrn.DimPts(i)
          With LandPatrn.DimPts(i)
-            .iLyr = Layer.LandDimens
+            .iLyr = LayerNumber.Top
             .View = DimMod.Top
             .PtA.X = -LandPatrn.Dimens.C1
             .PtA.Y = yPos1
@@ -890,7 +890,7 @@ Module ModuleDFN
          i = GetDimArtSize()
          ReDim Preserve LandPatrn.DimPts(i)
          With LandPatrn.DimPts(i)
-            .iLyr = Layer.LandDimens
+            .iLyr = LayerNumber.Top
             .View = DimMod.Top
             .PtA.X = 0
             .PtA.Y = 0
@@ -919,7 +919,7 @@ Module ModuleDFN
       With LandPatrn.Goals(i)
          .View = "T"
          .Type = Shape.Rect.Name
-         .iLyr = Layer.GoalOutside
+         .iLyr = LayerNumber.Goal
          .Rect.size.H = ThisDoc.Comp.Dimens.B.nom
          .Rect.size.W = ThisDoc.Comp.Dimens.A.nom
       End With
@@ -985,7 +985,7 @@ Module ModuleDFN
          sz2.X = 0 : sz2.Y = 0
          v1 = GetArtworkSize()
          ReDim Preserve LandPatrn.Artworks(v1)
-         LandPatrn.Artworks(v1) = CreateRect(Layer.AssyOutline, sz2, DimMod.Top, AssyRef, ThisDoc.Draft.AsyLn, "", False)
+         LandPatrn.Artworks(v1) = CreateRect(LayerNumber.ADT, sz2, DimMod.Top, AssyRef, ThisDoc.Draft.AsyLn, "", False)
 
          ' Two-pin parts hatch a band at the left end: 30 mil in inch or mil units, or 0.8
          ' otherwise, when A.nom exceeds 1.2; else a third of the outline width.
@@ -1008,7 +1008,7 @@ Module ModuleDFN
             For j = 0 To v1
                v1 = GetArtworkSize()
                ReDim Preserve LandPatrn.Artworks(v1)
-               LandPatrn.Artworks(v1) = CreateLine(Layer.AssyOutline, sz2, DimMod.Top, sz1, ThisDoc.Draft.AsyLn, "")
+               LandPatrn.Artworks(v1) = CreateLine(LayerNumber.ADT, sz2, DimMod.Top, sz1, ThisDoc.Draft.AsyLn, "")
 
                sz2.X = sz2.X + s
             Next
@@ -1038,23 +1038,23 @@ Module ModuleDFN
                   Select Case LandPatrn.Pins(1).Map
                      Case 3
                         sz2.X = -sz2.X : sz2.Y = -sz2.Y
-                        CreatePolTriangle(Layer.AssyOutline, sz2, 90, s2)
+                        CreatePolTriangle(LayerNumber.ADT, sz2, 90, s2)
                      Case 2
-                        CreatePolTriangle(Layer.AssyOutline, sz2, 270, s2)
+                        CreatePolTriangle(LayerNumber.ADT, sz2, 270, s2)
                      Case 1
                         sz2.Y = -sz2.Y
-                        CreatePolTriangle(Layer.AssyOutline, sz2, 0, s2)
+                        CreatePolTriangle(LayerNumber.ADT, sz2, 0, s2)
                   End Select
                Else
                   If ThisDoc.Comp.Pins.SigPos = 4 Then
                      If 1 = LandPatrn.Pins(1).Map Then
                         sz2.Y = -sz2.Y
-                        CreatePolTriangle(Layer.AssyOutline, sz2, 0, s2)
+                        CreatePolTriangle(LayerNumber.ADT, sz2, 0, s2)
                      Else
-                        CreatePolTriangle(Layer.AssyOutline, sz2, 270, s2)
+                        CreatePolTriangle(LayerNumber.ADT, sz2, 270, s2)
                      End If
                   Else
-                     CreatePolTriangle(Layer.AssyOutline, sz2, 270, s2)
+                     CreatePolTriangle(LayerNumber.ADT, sz2, 270, s2)
                   End If
                End If
             Else
@@ -1086,7 +1086,7 @@ Module ModuleDFN
                End If
                v1 = GetArtworkSize()
                ReDim Preserve LandPatrn.Artworks(v1)
-               LandPatrn.Artworks(v1) = CreateCircle(Layer.AssyOutline, sz2, DimMod.Top, Circ1, ThisDoc.Draft.AsyLn, "", False)
+               LandPatrn.Artworks(v1) = CreateCircle(LayerNumber.ADT, sz2, DimMod.Top, Circ1, ThisDoc.Draft.AsyLn, "", False)
 
             End If
 
@@ -1094,7 +1094,7 @@ Module ModuleDFN
 
          v1 = GetDimArtSize()
          ReDim Preserve LandPatrn.DimPts(v1)
-         LandPatrn.DimPts(v1).iLyr = Layer.AssyOutline
+         LandPatrn.DimPts(v1).iLyr = LayerNumber.ADT
          LandPatrn.DimPts(v1).View = DimMod.Top
          LandPatrn.DimPts(v1).PtA.X = -ThisDoc.Comp.Dimens.A.half
          LandPatrn.DimPts(v1).PtA.Y = -ThisDoc.Comp.Dimens.B.half - (ThisDoc.Draft.AsyLn / 2)
@@ -1108,7 +1108,7 @@ Module ModuleDFN
 
          v1 = GetDimArtSize()
          ReDim Preserve LandPatrn.DimPts(v1)
-         LandPatrn.DimPts(v1).iLyr = Layer.AssyOutline
+         LandPatrn.DimPts(v1).iLyr = LayerNumber.ADT
          LandPatrn.DimPts(v1).View = DimMod.Top
          LandPatrn.DimPts(v1).PtA.X = ThisDoc.Comp.Dimens.A.half + (ThisDoc.Draft.AsyLn / 2)
          LandPatrn.DimPts(v1).PtA.Y = -ThisDoc.Comp.Dimens.B.half
@@ -1201,7 +1201,7 @@ Module ModuleDFN
             dSilk.size.H = LandPatrn.Dimens.R2
             v2 = GetArtworkSize()
             ReDim Preserve LandPatrn.Artworks(v2)
-            LandPatrn.Artworks(v2) = CreateRect(Layer.SilkOutline, pt2, DimMod.Top, dSilk, ThisDoc.Draft.SilkLn, "", False)
+            LandPatrn.Artworks(v2) = CreateRect(LayerNumber.SST, pt2, DimMod.Top, dSilk, ThisDoc.Draft.SilkLn, "", False)
 
             LandPatrn.Dimens.halfR1 = LandPatrn.Dimens.R1 / 2
             LandPatrn.Dimens.halfR2 = LandPatrn.Dimens.R2 / 2
@@ -1228,7 +1228,7 @@ Module ModuleDFN
             End If
             v2 = GetArtworkSize()
             ReDim Preserve LandPatrn.Artworks(v2)
-            LandPatrn.Artworks(v2) = CreateCircle(Layer.SilkOutline, r1, DimMod.Top, Circ1, Circ1.D, "", False)
+            LandPatrn.Artworks(v2) = CreateCircle(LayerNumber.SST, r1, DimMod.Top, Circ1, Circ1.D, "", False)
 
          Else
             x2 = 0
@@ -1282,7 +1282,7 @@ Module ModuleDFN
                         Pol2(2).Line.Endpoint.X = 0 : Pol2(2).Line.Endpoint.Y = Pol2(1).Line.Endpoint.Y
                         v2 = GetArtworkSize()
                         ReDim Preserve LandPatrn.Artworks(v2)
-                        LandPatrn.Artworks(v2) = CreatePoly(Layer.SilkOutline, r2, DimMod.Top, Pol2, ThisDoc.Draft.SilkLn, 0, False, "", False)
+                        LandPatrn.Artworks(v2) = CreatePoly(LayerNumber.SST, r2, DimMod.Top, Pol2, ThisDoc.Draft.SilkLn, 0, False, "", False)
 
                         LandPatrn.Dimens.R1 = x2
                         LandPatrn.Dimens.R2 = y1
@@ -1311,7 +1311,7 @@ Module ModuleDFN
                         End If
                         v2 = GetArtworkSize()
                         ReDim Preserve LandPatrn.Artworks(v2)
-                        LandPatrn.Artworks(v2) = CreateCircle(Layer.SilkOutline, r1, DimMod.Top, Circ1, Circ1.D, "", False)
+                        LandPatrn.Artworks(v2) = CreateCircle(LayerNumber.SST, r1, DimMod.Top, Circ1, Circ1.D, "", False)
 
                      ElseIf y2 > 1.5 * ThisDoc.Draft.SilkLn Then
 
@@ -1322,12 +1322,12 @@ Module ModuleDFN
                         Pol2(1).Type = Shape.Line.Name : Pol2(1).Line.Endpoint.X = Pol2(0).Line.Endpoint.X : Pol2(1).Line.Endpoint.Y = -y2
                         v2 = GetArtworkSize()
                         ReDim Preserve LandPatrn.Artworks(v2)
-                        LandPatrn.Artworks(v2) = CreatePoly(Layer.SilkOutline, r2, DimMod.Top, Pol2, ThisDoc.Draft.SilkLn, 0, False, "", False)
+                        LandPatrn.Artworks(v2) = CreatePoly(LayerNumber.SST, r2, DimMod.Top, Pol2, ThisDoc.Draft.SilkLn, 0, False, "", False)
 
                         r2.Y = -r2.Y : Pol2(1).Line.Endpoint.Y = y2
                         v2 = GetArtworkSize()
                         ReDim Preserve LandPatrn.Artworks(v2)
-                        LandPatrn.Artworks(v2) = CreatePoly(Layer.SilkOutline, r2, DimMod.Top, Pol2, ThisDoc.Draft.SilkLn, 0, False, "", False)
+                        LandPatrn.Artworks(v2) = CreatePoly(LayerNumber.SST, r2, DimMod.Top, Pol2, ThisDoc.Draft.SilkLn, 0, False, "", False)
 
                         LandPatrn.Dimens.R1 = Math.Abs(x2) : LandPatrn.Dimens.R2 = y1
                         LandPatrn.Dimens.halfR2 = y1 / 2
@@ -1360,19 +1360,19 @@ Module ModuleDFN
                         End If
                         v2 = GetArtworkSize()
                         ReDim Preserve LandPatrn.Artworks(v2)
-                        LandPatrn.Artworks(v2) = CreateCircle(Layer.SilkOutline, r1, DimMod.Top, Circ1, Circ1.D, "", False)
+                        LandPatrn.Artworks(v2) = CreateCircle(LayerNumber.SST, r1, DimMod.Top, Circ1, Circ1.D, "", False)
 
                      Else
                         r1.X = x2 : r1.Y = 0
 
                         v2 = GetArtworkSize()
                         ReDim Preserve LandPatrn.Artworks(v2)
-                        LandPatrn.Artworks(v2) = CreateLine(Layer.SilkOutline, r2, DimMod.Top, r1, ThisDoc.Draft.SilkLn, "")
+                        LandPatrn.Artworks(v2) = CreateLine(LayerNumber.SST, r2, DimMod.Top, r1, ThisDoc.Draft.SilkLn, "")
 
                         r2.Y = -r2.Y
                         v2 = GetArtworkSize()
                         ReDim Preserve LandPatrn.Artworks(v2)
-                        LandPatrn.Artworks(v2) = CreateLine(Layer.SilkOutline, r2, DimMod.Top, r1, ThisDoc.Draft.SilkLn, "")
+                        LandPatrn.Artworks(v2) = CreateLine(LayerNumber.SST, r2, DimMod.Top, r1, ThisDoc.Draft.SilkLn, "")
 
                         LandPatrn.Dimens.R1 = x2 : LandPatrn.Dimens.R2 = y1 : LandPatrn.Dimens.halfR2 = y1 / 2
                         pt1.X = -ThisDoc.Comp.Dimens.A.half : pt1.Y = -LandPatrn.Dimens.halfR2 - RefZ
@@ -1395,7 +1395,7 @@ Module ModuleDFN
                         End If
                         v2 = GetArtworkSize()
                         ReDim Preserve LandPatrn.Artworks(v2)
-                        LandPatrn.Artworks(v2) = CreateCircle(Layer.SilkOutline, r1, DimMod.Top, Circ1, Circ1.D, "", False)
+                        LandPatrn.Artworks(v2) = CreateCircle(LayerNumber.SST, r1, DimMod.Top, Circ1, Circ1.D, "", False)
 
                      End If
                      silkDone = True
@@ -1428,7 +1428,7 @@ Module ModuleDFN
                   r2.Y = 0
                   v2 = GetArtworkSize()
                   ReDim Preserve LandPatrn.Artworks(v2)
-                  LandPatrn.Artworks(v2) = CreateRect(Layer.SilkOutline, r2, DimMod.Top, dSilk, ThisDoc.Draft.SilkLn, "", False)
+                  LandPatrn.Artworks(v2) = CreateRect(LayerNumber.SST, r2, DimMod.Top, dSilk, ThisDoc.Draft.SilkLn, "", False)
 
                   LandPatrn.Dimens.halfR1 = LandPatrn.Dimens.R1 / 2
                   LandPatrn.Dimens.halfR2 = LandPatrn.Dimens.R2 / 2
@@ -1456,7 +1456,7 @@ Module ModuleDFN
 
                      v2 = GetArtworkSize()
                      ReDim Preserve LandPatrn.Artworks(v2)
-                     LandPatrn.Artworks(v2) = CreateLine(Layer.SilkOutline, r2, DimMod.Top, r1, ThisDoc.Draft.SilkLn, "")
+                     LandPatrn.Artworks(v2) = CreateLine(LayerNumber.SST, r2, DimMod.Top, r1, ThisDoc.Draft.SilkLn, "")
 
                      LandPatrn.Dimens.halfR1 = LandPatrn.Dimens.R1 / 2
                      LandPatrn.Dimens.halfR2 = LandPatrn.Dimens.R2 / 2
@@ -1493,7 +1493,7 @@ Module ModuleDFN
                End If
                v2 = GetArtworkSize()
                ReDim Preserve LandPatrn.Artworks(v2)
-               LandPatrn.Artworks(v2) = CreateCircle(Layer.SilkOutline, r1, DimMod.Top, Circ1, Circ1.D, "", False)
+               LandPatrn.Artworks(v2) = CreateCircle(LayerNumber.SST, r1, DimMod.Top, Circ1, Circ1.D, "", False)
             End If
 
          End If
@@ -1501,7 +1501,7 @@ Module ModuleDFN
             If LandPatrn.Dimens.R1 <> 0 Then
                v2 = GetDimArtSize()
                ReDim Preserve LandPatrn.DimPts(v2)
-               LandPatrn.DimPts(v2).iLyr = Layer.SilkOutline
+               LandPatrn.DimPts(v2).iLyr = LayerNumber.SST
                LandPatrn.DimPts(v2).View = "T"
                LandPatrn.DimPts(v2).PtA.X = pt1.X : LandPatrn.DimPts(v2).PtA.Y = pt1.Y
                LandPatrn.DimPts(v2).PtB.X = pt2.X : LandPatrn.DimPts(v2).PtB.Y = pt2.Y
@@ -1515,7 +1515,7 @@ Module ModuleDFN
             If LandPatrn.Dimens.R2 <> 0 Then
                v2 = GetDimArtSize()
                ReDim Preserve LandPatrn.DimPts(v2)
-               LandPatrn.DimPts(v2).iLyr = Layer.SilkOutline
+               LandPatrn.DimPts(v2).iLyr = LayerNumber.SST
                LandPatrn.DimPts(v2).View = "T"
                LandPatrn.DimPts(v2).PtA.X = pt4.X : LandPatrn.DimPts(v2).PtA.Y = pt4.Y
                LandPatrn.DimPts(v2).PtB.X = pt5.X : LandPatrn.DimPts(v2).PtB.Y = pt5.Y
@@ -1549,7 +1549,7 @@ Module ModuleDFN
       Norm.size.W = ThisDoc.Comp.Dimens.A.nom
       i = GetCompArtSize()
       ReDim Preserve LandPatrn.Comp(i)
-      LandPatrn.Comp(i) = CreateRect(Layer.CompOutline, ncxyz, DimMod.Top, Norm, 0, "", False)
+      LandPatrn.Comp(i) = CreateRect(LayerNumber.Comp, ncxyz, DimMod.Top, Norm, 0, "", False)
       pods.size.H = ThisDoc.Comp.Dimens.W1.nom : pods.size.W = ThisDoc.Comp.Dimens.T1.nom
       pods.size.halfH = pods.size.H / 2 : pods.size.halfW = pods.size.W / 2
       Select Case ThisDoc.Comp.Pins.SigPos
@@ -1558,32 +1558,32 @@ Module ModuleDFN
             ncxyz.Y = 0
             i = GetCompArtSize()
             ReDim Preserve LandPatrn.Comp(i)
-            LandPatrn.Comp(i) = CreateRect(Layer.CompOutline, ncxyz, DimMod.Top, pods, 0, "H", False)
+            LandPatrn.Comp(i) = CreateRect(LayerNumber.Comp, ncxyz, DimMod.Top, pods, 0, "H", False)
             pods.size.H = ThisDoc.Comp.Dimens.W2.nom : pods.size.W = ThisDoc.Comp.Dimens.T2.nom
             pods.size.halfH = pods.size.H / 2 : pods.size.halfW = pods.size.W / 2
             ncxyz.X = ThisDoc.Comp.Dimens.L1.half - pods.size.halfW
             i = GetCompArtSize()
             ReDim Preserve LandPatrn.Comp(i)
-            LandPatrn.Comp(i) = CreateRect(Layer.CompOutline, ncxyz, DimMod.Top, pods, 0, "H", False)
+            LandPatrn.Comp(i) = CreateRect(LayerNumber.Comp, ncxyz, DimMod.Top, pods, 0, "H", False)
             yTrVw = -ThisDoc.Comp.Dimens.W1.half
          Case 3
             ncxyz.X = -ThisDoc.Comp.Dimens.L1.half + pods.size.halfW
             ncxyz.Y = -ThisDoc.Comp.Dimens.Pitch / 2
             i = GetCompArtSize()
             ReDim Preserve LandPatrn.Comp(i)
-            LandPatrn.Comp(i) = CreateRect(Layer.CompOutline, ncxyz, DimMod.Top, pods, 0, "H", False)
+            LandPatrn.Comp(i) = CreateRect(LayerNumber.Comp, ncxyz, DimMod.Top, pods, 0, "H", False)
             yTrVw = ncxyz.Y - ThisDoc.Comp.Dimens.W1.half
             ncxyz.Y = -ncxyz.Y
             i = GetCompArtSize()
             ReDim Preserve LandPatrn.Comp(i)
-            LandPatrn.Comp(i) = CreateRect(Layer.CompOutline, ncxyz, DimMod.Top, pods, 0, "H", False)
+            LandPatrn.Comp(i) = CreateRect(LayerNumber.Comp, ncxyz, DimMod.Top, pods, 0, "H", False)
             pods.size.H = ThisDoc.Comp.Dimens.W2.nom : pods.size.W = ThisDoc.Comp.Dimens.T2.nom
             pods.size.halfH = pods.size.H / 2 : pods.size.halfW = pods.size.W / 2
             ncxyz.X = ThisDoc.Comp.Dimens.L1.half - pods.size.halfW
             ncxyz.Y = 0
             i = GetCompArtSize()
             ReDim Preserve LandPatrn.Comp(i)
-            LandPatrn.Comp(i) = CreateRect(Layer.CompOutline, ncxyz, DimMod.Top, pods, 0, "H", False)
+            LandPatrn.Comp(i) = CreateRect(LayerNumber.Comp, ncxyz, DimMod.Top, pods, 0, "H", False)
          Case Else
             ncxyz.Y = (ThisDoc.Comp.Pins.B - 1) * ThisDoc.Comp.Dimens.Pitch / 2
             ' i is the loop counter, so the artwork index uses i1.
@@ -1591,20 +1591,20 @@ Module ModuleDFN
                ncxyz.X = -ThisDoc.Comp.Dimens.L1.half + pods.size.halfW
                Dim i1 As Integer = GetCompArtSize()
                ReDim Preserve LandPatrn.Comp(i1)
-               LandPatrn.Comp(i1) = CreateRect(Layer.CompOutline, ncxyz, DimMod.Top, pods, 0, "H", False)
+               LandPatrn.Comp(i1) = CreateRect(LayerNumber.Comp, ncxyz, DimMod.Top, pods, 0, "H", False)
 
                yTrVw = ncxyz.Y - ThisDoc.Comp.Dimens.W1.half
                ncxyz.X = ThisDoc.Comp.Dimens.L1.half - pods.size.halfW
                i1 = GetCompArtSize()
                ReDim Preserve LandPatrn.Comp(i1)
-               LandPatrn.Comp(i1) = CreateRect(Layer.CompOutline, ncxyz, DimMod.Top, pods, 0, "H", False)
+               LandPatrn.Comp(i1) = CreateRect(LayerNumber.Comp, ncxyz, DimMod.Top, pods, 0, "H", False)
 
                ncxyz.Y = ncxyz.Y - ThisDoc.Comp.Dimens.Pitch
             Next
       End Select
       i = GetDimArtSize()
       ReDim Preserve LandPatrn.DimPts(i)
-      LandPatrn.DimPts(i).iLyr = Layer.CompOutline
+      LandPatrn.DimPts(i).iLyr = LayerNumber.Comp
       LandPatrn.DimPts(i).View = DimMod.Top
       LandPatrn.DimPts(i).PtA.X = -ThisDoc.Comp.Dimens.L1.half
       LandPatrn.DimPts(i).PtA.Y = yTrVw
@@ -1621,7 +1621,7 @@ Module ModuleDFN
          yTrVw = -ThisDoc.Comp.Dimens.W2.half
          i = GetDimArtSize()
          ReDim Preserve LandPatrn.DimPts(i)
-         LandPatrn.DimPts(i).iLyr = Layer.CompOutline
+         LandPatrn.DimPts(i).iLyr = LayerNumber.Comp
          LandPatrn.DimPts(i).View = DimMod.Top
          LandPatrn.DimPts(i).PtA.X = ThisDoc.Comp.Dimens.L1.half - ThisDoc.Comp.Dimens.T2.nom
          LandPatrn.DimPts(i).PtA.Y = yTrVw
@@ -1635,7 +1635,7 @@ Module ModuleDFN
          x = 0
          i = GetDimArtSize()
          ReDim Preserve LandPatrn.DimPts(i)
-         LandPatrn.DimPts(i).iLyr = Layer.CompOutline
+         LandPatrn.DimPts(i).iLyr = LayerNumber.Comp
          LandPatrn.DimPts(i).View = DimMod.Top
          LandPatrn.DimPts(i).PtA.X = ThisDoc.Comp.Dimens.L1.half
          LandPatrn.DimPts(i).PtA.Y = -ThisDoc.Comp.Dimens.W2.half
@@ -1670,7 +1670,7 @@ Module ModuleDFN
       ncxyz.X = 0 : ncxyz.Y = bdyH + Norm.size.halfH
       i = GetCompArtSize()
       ReDim Preserve LandPatrn.Comp(i)
-      LandPatrn.Comp(i) = CreateRect(Layer.CompOutline, ncxyz, DimMod.Front, Norm, 0, "", False)
+      LandPatrn.Comp(i) = CreateRect(LayerNumber.Comp, ncxyz, DimMod.Front, Norm, 0, "", False)
 
       Norm.size.H = bdyH
       Norm.size.W = ThisDoc.Comp.Dimens.T1.nom
@@ -1680,7 +1680,7 @@ Module ModuleDFN
       ncxyz.Y = Norm.size.halfH
       i = GetCompArtSize()
       ReDim Preserve LandPatrn.Comp(i)
-      LandPatrn.Comp(i) = CreateRect(Layer.CompOutline, ncxyz, DimMod.Front, Norm, 0, "", True)
+      LandPatrn.Comp(i) = CreateRect(LayerNumber.Comp, ncxyz, DimMod.Front, Norm, 0, "", True)
 
       Norm.size.W = ThisDoc.Comp.Dimens.T2.nom
       Norm.size.halfH = Norm.size.H / 2
@@ -1688,11 +1688,11 @@ Module ModuleDFN
       ncxyz.X = ThisDoc.Comp.Dimens.L1.half - Norm.size.halfW
       i = GetCompArtSize()
       ReDim Preserve LandPatrn.Comp(i)
-      LandPatrn.Comp(i) = CreateRect(Layer.CompOutline, ncxyz, DimMod.Front, Norm, 0, "", True)
+      LandPatrn.Comp(i) = CreateRect(LayerNumber.Comp, ncxyz, DimMod.Front, Norm, 0, "", True)
 
       i = GetDimArtSize()
       ReDim Preserve LandPatrn.DimPts(i)
-      LandPatrn.DimPts(i).iLyr = Layer.CompOutline
+      LandPatrn.DimPts(i).iLyr = LayerNumber.Comp
       LandPatrn.DimPts(i).View = "F"
       LandPatrn.DimPts(i).PtA.X = -ThisDoc.Comp.Dimens.A.half
       LandPatrn.DimPts(i).PtA.Y = -ThisDoc.Comp.Dimens.H1.max
@@ -1706,7 +1706,7 @@ Module ModuleDFN
 
       i = GetDimArtSize()
       ReDim Preserve LandPatrn.DimPts(i)
-      LandPatrn.DimPts(i).iLyr = Layer.CompOutline
+      LandPatrn.DimPts(i).iLyr = LayerNumber.Comp
       LandPatrn.DimPts(i).View = DimMod.Front
       LandPatrn.DimPts(i).PtA.X = -ThisDoc.Comp.Dimens.A.half
       LandPatrn.DimPts(i).PtA.Y = -ThisDoc.Comp.Dimens.H1.max
@@ -1721,7 +1721,7 @@ Module ModuleDFN
       Dim yTrVw As Double = 0
       i = GetDimArtSize()
       ReDim Preserve LandPatrn.DimPts(i)
-      LandPatrn.DimPts(i).iLyr = Layer.CompOutline
+      LandPatrn.DimPts(i).iLyr = LayerNumber.Comp
       LandPatrn.DimPts(i).View = DimMod.Front
       ' S spans the inner terminal edges and TC the terminal centres, both at Y zero.
       LandPatrn.DimPts(i).PtA.X = -ThisDoc.Comp.Dimens.L1.half + ThisDoc.Comp.Dimens.T1.nom
@@ -1736,7 +1736,7 @@ Module ModuleDFN
 
       i = GetDimArtSize()
       ReDim Preserve LandPatrn.DimPts(i)
-      LandPatrn.DimPts(i).iLyr = Layer.CompOutline
+      LandPatrn.DimPts(i).iLyr = LayerNumber.Comp
       LandPatrn.DimPts(i).View = DimMod.Front
       LandPatrn.DimPts(i).PtA.X = -ThisDoc.Comp.Dimens.L1.half + ThisDoc.Comp.Dimens.T1.half
       LandPatrn.DimPts(i).PtA.Y = yTrVw
@@ -1770,7 +1770,7 @@ Module ModuleDFN
       ncxyz.Y = 0
       i = GetCompArtSize()
       ReDim Preserve LandPatrn.Comp(i)
-      LandPatrn.Comp(i) = CreateRect(Layer.CompOutline, ncxyz, DimMod.Side, Norm, 0, "", False)
+      LandPatrn.Comp(i) = CreateRect(LayerNumber.Comp, ncxyz, DimMod.Side, Norm, 0, "", False)
 
       Norm.size.H = ThisDoc.Comp.Dimens.W1.nom : Norm.size.W = bdyH
       Norm.size.halfH = Norm.size.H / 2
@@ -1780,18 +1780,18 @@ Module ModuleDFN
             ncxyz.Y = 0 : yTrVw = ncxyz.Y
             i = GetCompArtSize()
             ReDim Preserve LandPatrn.Comp(i)
-            LandPatrn.Comp(i) = CreateRect(Layer.CompOutline, ncxyz, DimMod.Side, Norm, 0, "", True)
+            LandPatrn.Comp(i) = CreateRect(LayerNumber.Comp, ncxyz, DimMod.Side, Norm, 0, "", True)
 
          Case 3
             ncxyz.Y = -(ThisDoc.Comp.Dimens.Pitch / 2) : yTrVw = ncxyz.Y
             i = GetCompArtSize()
             ReDim Preserve LandPatrn.Comp(i)
-            LandPatrn.Comp(i) = CreateRect(Layer.CompOutline, ncxyz, DimMod.Side, Norm, 0, "", True)
+            LandPatrn.Comp(i) = CreateRect(LayerNumber.Comp, ncxyz, DimMod.Side, Norm, 0, "", True)
 
             ncxyz.Y = ncxyz.Y + ThisDoc.Comp.Dimens.Pitch
             i = GetCompArtSize()
             ReDim Preserve LandPatrn.Comp(i)
-            LandPatrn.Comp(i) = CreateRect(Layer.CompOutline, ncxyz, DimMod.Side, Norm, 0, "", True)
+            LandPatrn.Comp(i) = CreateRect(LayerNumber.Comp, ncxyz, DimMod.Side, Norm, 0, "", True)
 
          Case Else
             ' Terminals stack from -(B - 1) * pitch / 2 upward, one pitch apart.
@@ -1799,7 +1799,7 @@ Module ModuleDFN
             For i = 1 To ThisDoc.Comp.Pins.B
                Dim i1 As Integer = GetCompArtSize()
                ReDim Preserve LandPatrn.Comp(i1)
-               LandPatrn.Comp(i1) = CreateRect(Layer.CompOutline, ncxyz, DimMod.Side, Norm, 0, "", True)
+               LandPatrn.Comp(i1) = CreateRect(LayerNumber.Comp, ncxyz, DimMod.Side, Norm, 0, "", True)
 
                ncxyz.Y = ncxyz.Y + ThisDoc.Comp.Dimens.Pitch
             Next
@@ -1807,7 +1807,7 @@ Module ModuleDFN
 
       i = GetDimArtSize()
       ReDim Preserve LandPatrn.DimPts(i)
-      LandPatrn.DimPts(i).iLyr = Layer.CompOutline
+      LandPatrn.DimPts(i).iLyr = LayerNumber.Comp
       LandPatrn.DimPts(i).View = DimMod.Side
       LandPatrn.DimPts(i).PtA.X = ThisDoc.Comp.Dimens.H1.max
       LandPatrn.DimPts(i).PtA.Y = -ThisDoc.Comp.Dimens.B.half
@@ -1824,7 +1824,7 @@ Module ModuleDFN
          x = 0
          i = GetDimArtSize()
          ReDim Preserve LandPatrn.DimPts(i)
-         LandPatrn.DimPts(i).iLyr = Layer.CompOutline
+         LandPatrn.DimPts(i).iLyr = LayerNumber.Comp
          LandPatrn.DimPts(i).View = DimMod.Side
          LandPatrn.DimPts(i).PtA.X = x
          LandPatrn.DimPts(i).PtA.Y = -ThisDoc.Comp.Pins.Pin(1).Loc.Y
@@ -1840,7 +1840,7 @@ Module ModuleDFN
       x = 0
       i = GetDimArtSize()
       ReDim Preserve LandPatrn.DimPts(i)
-      LandPatrn.DimPts(i).iLyr = Layer.CompOutline
+      LandPatrn.DimPts(i).iLyr = LayerNumber.Comp
       LandPatrn.DimPts(i).View = DimMod.Side
       LandPatrn.DimPts(i).PtA.X = x
       LandPatrn.DimPts(i).PtA.Y = yTrVw - ThisDoc.Comp.Dimens.W1.half

@@ -37,13 +37,13 @@ Partial Module ModuleDualCalc
         ' each shape needs a fresh size call first.
         iCnt = GetCompArtSize()
         ReDim Preserve LandPatrn.Comp(iCnt)
-        LandPatrn.Comp(iCnt) = CreateRect(LayerNumber.CmpBody, LocStart, DimMod.Top, LeadTop)
+        LandPatrn.Comp(iCnt) = CreateRect(LayerNumber.Comp, LocStart, DimMod.Top, LeadTop)
 
         LeadTop.size.W = AatK
         LeadTop.size.H = BatK
         iCnt = GetCompArtSize()
         ReDim Preserve LandPatrn.Comp(iCnt)
-        LandPatrn.Comp(iCnt) = CreateRect(LayerNumber.CmpBody, LocStart, DimMod.Top, LeadTop)
+        LandPatrn.Comp(iCnt) = CreateRect(LayerNumber.Comp, LocStart, DimMod.Top, LeadTop)
 
         ' y and y2 track the largest pin Y met on the left and right rows, and the L dimension
         ' below is placed from them.
@@ -55,7 +55,7 @@ Partial Module ModuleDualCalc
             LeadTop.size.H = ThisDoc.Comp.Dimens.W1.nom
             LeadTop.size.halfH = CalcHalf(LeadTop.size.H)
 
-            If ThisDoc.Comp.Misc.LeadShp = LeadOut.Lead Then
+            If ThisDoc.Comp.Misc.LeadShp = LeadShp.Rect Then
 
                 ' This centres each pad on the T1 length inside L1. With L1 3.0 and T1 0.4 the pad
                 ' centres sit at plus and minus 1.3.
@@ -92,7 +92,7 @@ Partial Module ModuleDualCalc
 
                         iCnt = GetCompArtSize()
                         ReDim Preserve LandPatrn.Comp(iCnt)
-                        LandPatrn.Comp(iCnt) = CreateRect(LayerNumber.CmpBody, LocStart, DimMod.Top, LeadTop, , "H")
+                        LandPatrn.Comp(iCnt) = CreateRect(LayerNumber.Comp, LocStart, DimMod.Top, LeadTop, , "H")
 
                     End If
                 Next idx
@@ -193,9 +193,9 @@ Partial Module ModuleDualCalc
                         ReDim Preserve LandPatrn.Comp(iCnt)
 
                         If idx = 1 Then
-                            LandPatrn.Comp(iCnt) = CreatePoly(LayerNumber.CmpBody, LocStart, DimMod.Top, CmpLine2, , iOrient, False, "H")
+                            LandPatrn.Comp(iCnt) = CreatePoly(LayerNumber.Comp, LocStart, DimMod.Top, CmpLine2, , iOrient, False, "H")
                         Else
-                            LandPatrn.Comp(iCnt) = CreatePoly(LayerNumber.CmpBody, LocStart, DimMod.Top, CmpLine, , iOrient, False, "H")
+                            LandPatrn.Comp(iCnt) = CreatePoly(LayerNumber.Comp, LocStart, DimMod.Top, CmpLine, , iOrient, False, "H")
                         End If
 
                         ' The half circle is centred back on the pin Y and sweeps 180 degrees. The
@@ -213,7 +213,7 @@ Partial Module ModuleDualCalc
 
                         iCnt = GetCompArtSize()
                         ReDim Preserve LandPatrn.Comp(iCnt)
-                        LandPatrn.Comp(iCnt) = CreateCircle(LayerNumber.CmpBody, LocStart, DimMod.Top, CompShape)
+                        LandPatrn.Comp(iCnt) = CreateCircle(LayerNumber.Comp, LocStart, DimMod.Top, CompShape)
 
                     End If
                 Next idx
@@ -262,7 +262,7 @@ Partial Module ModuleDualCalc
 
                     iCnt = GetCompArtSize()
                     ReDim Preserve LandPatrn.Comp(iCnt)
-                    LandPatrn.Comp(iCnt) = CreateRect(LayerNumber.CmpBody, LocStart, DimMod.Top, LeadTop)
+                    LandPatrn.Comp(iCnt) = CreateRect(LayerNumber.Comp, LocStart, DimMod.Top, LeadTop)
 
                 End If
             Next idx
@@ -273,7 +273,7 @@ Partial Module ModuleDualCalc
 
             iCnt = GetDimArtSize()
             ReDim Preserve LandPatrn.DimPts(iCnt)
-            LandPatrn.DimPts(iCnt).iLyr = LayerNumber.CmpBody
+            LandPatrn.DimPts(iCnt).iLyr = LayerNumber.Comp
             LandPatrn.DimPts(iCnt).View = DimMod.Top
             LandPatrn.DimPts(iCnt).PtA.X = -lPinCenters
             ' Point A sits half of W1 beyond the largest left-row Y, negated. y 1.905 and W1 0.4
@@ -304,7 +304,7 @@ Partial Module ModuleDualCalc
 
             iCnt = GetDimArtSize()
             ReDim Preserve LandPatrn.DimPts(iCnt)
-            LandPatrn.DimPts(iCnt).iLyr = LayerNumber.CmpBody
+            LandPatrn.DimPts(iCnt).iLyr = LayerNumber.Comp
             LandPatrn.DimPts(iCnt).View = DimMod.Top
             LandPatrn.DimPts(iCnt).PtA.X = lPinCenters
             LandPatrn.DimPts(iCnt).PtA.Y = -L1side
@@ -421,7 +421,7 @@ Partial Module ModuleDualCalc
                         If ThisDoc.Comp.Dimens.TabR.nom > 0 Then
                             CreateHiddenTabChamfer(LocStart, LeadTop, 0, 1, ThisDoc.Comp.Dimens.TabR.nom)
                         Else
-                            LandPatrn.Comp(iCnt) = CreateRect(LayerNumber.CmpBody, LocStart, DimMod.Top, LeadTop, , "T")
+                            LandPatrn.Comp(iCnt) = CreateRect(LayerNumber.Comp, LocStart, DimMod.Top, LeadTop, , "T")
                         End If
                         '          1/--2
                         '          | D |
@@ -459,7 +459,7 @@ Partial Module ModuleDualCalc
                     tPoly(3).Line.Endpoint.X = tPoly(2).Line.Endpoint.X
                     tPoly(3).Line.Endpoint.Y = halfTabY
                 Else
-                    LandPatrn.Comp(iCnt) = CreateRect(LayerNumber.CmpBody, LocStart, DimMod.Top, LeadTop, , "T")
+                    LandPatrn.Comp(iCnt) = CreateRect(LayerNumber.Comp, LocStart, DimMod.Top, LeadTop, , "T")
                     tPoly(0).Line.Endpoint.X = -LandPatrn.Dimens.halfX2
                     tPoly(0).Line.Endpoint.Y = halfTabY
                     '          1---------------2
@@ -478,7 +478,7 @@ Partial Module ModuleDualCalc
 
             iCnt = GetDimArtSize()
             ReDim Preserve LandPatrn.DimPts(iCnt)
-            LandPatrn.DimPts(iCnt).iLyr = LayerNumber.CmpBody
+            LandPatrn.DimPts(iCnt).iLyr = LayerNumber.Comp
             LandPatrn.DimPts(iCnt).View = DimMod.Top
             LandPatrn.DimPts(iCnt).PtA.X = tPoly(2).Line.Endpoint.X
             LandPatrn.DimPts(iCnt).PtA.Y = tPoly(2).Line.Endpoint.Y
@@ -493,7 +493,7 @@ Partial Module ModuleDualCalc
 
             iCnt = GetDimArtSize()
             ReDim Preserve LandPatrn.DimPts(iCnt)
-            LandPatrn.DimPts(iCnt).iLyr = LayerNumber.CmpBody
+            LandPatrn.DimPts(iCnt).iLyr = LayerNumber.Comp
             LandPatrn.DimPts(iCnt).View = DimMod.Top
             LandPatrn.DimPts(iCnt).PtA.X = tPoly(0).Line.Endpoint.X
             LandPatrn.DimPts(iCnt).PtA.Y = tPoly(0).Line.Endpoint.Y
@@ -508,7 +508,7 @@ Partial Module ModuleDualCalc
             ' This note explains the Ft and Rt labels used with the tab.
             iCnt = GetCmntArtSize()
             ReDim Preserve LandPatrn.Cmnts(iCnt)
-            LandPatrn.Cmnts(iCnt).iLyr = LayerNumber.CmpBody
+            LandPatrn.Cmnts(iCnt).iLyr = LayerNumber.Comp
             LandPatrn.Cmnts(iCnt).View = DimMod.Top
             '       |       |
             '       l--m--l----m--l
@@ -531,7 +531,7 @@ Partial Module ModuleDualCalc
             'dimension the tab
             iCnt = GetDimArtSize()
             ReDim Preserve LandPatrn.DimPts(iCnt)
-            LandPatrn.DimPts(iCnt).iLyr = LayerNumber.CmpBody
+            LandPatrn.DimPts(iCnt).iLyr = LayerNumber.Comp
             LandPatrn.DimPts(iCnt).View = DimMod.Top
             LandPatrn.DimPts(iCnt).PtA.X = lPinCenters
             LandPatrn.DimPts(iCnt).PtA.Y = -L1side
@@ -545,7 +545,7 @@ Partial Module ModuleDualCalc
 
             iCnt = GetDimArtSize()
             ReDim Preserve LandPatrn.DimPts(iCnt)
-            LandPatrn.DimPts(iCnt).iLyr = LayerNumber.CmpBody
+            LandPatrn.DimPts(iCnt).iLyr = LayerNumber.Comp
             LandPatrn.DimPts(iCnt).View = DimMod.Top
             LandPatrn.DimPts(iCnt).PtA.X = -lPinCenters
             LandPatrn.DimPts(iCnt).PtA.Y = L1side
@@ -565,7 +565,7 @@ Partial Module ModuleDualCalc
 
             iCnt = GetCompArtSize()
             ReDim Preserve LandPatrn.Comp(iCnt)
-            LandPatrn.Comp(iCnt) = CreateRect(LayerNumber.CmpBody, LocStart, DimMod.Top, LeadTop, , "T")
+            LandPatrn.Comp(iCnt) = CreateRect(LayerNumber.Comp, LocStart, DimMod.Top, LeadTop, , "T")
 
         End If
 

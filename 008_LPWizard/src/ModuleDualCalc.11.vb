@@ -39,7 +39,7 @@ Partial Module ModuleDualCalc
         ' GetCompArtSize must return the current count. Preserve keeps earlier artwork, and the
         ' new upper bound i makes Comp(i) the added slot.
         ReDim Preserve LandPatrn.Comp(i)
-        LandPatrn.Comp(i) = Artwork.CreateRect(LayerNumber.PasteMask, RotLoc, DimMod.Front, RotSiz, 0.0#, "T", False)
+        LandPatrn.Comp(i) = Artwork.CreateRect(LayerNumber.Comp, RotLoc, DimMod.Front, RotSiz, 0.0#, "T", False)
 
         'Draw outline
         If ThisDoc.Calctype = CompType.SON Then
@@ -50,13 +50,13 @@ Partial Module ModuleDualCalc
             RotSiz.size.W = ThisDoc.Comp.Dimens.A.nom
             i = GetCompArtSize()
             ReDim Preserve LandPatrn.Comp(i)
-            LandPatrn.Comp(i) = Artwork.CreateRect(LayerNumber.PasteMask, RotLoc, DimMod.Front, RotSiz, 0.0#, "", False)
+            LandPatrn.Comp(i) = Artwork.CreateRect(LayerNumber.Comp, RotLoc, DimMod.Front, RotSiz, 0.0#, "", False)
             'Add dimension
             J = ThisDoc.Comp.Dimens.L1.nom / 2
             i = GetDimArtSize()
             ReDim Preserve LandPatrn.DimPts(i)
             With LandPatrn.DimPts(i)
-                .iLyr = LayerNumber.PasteMask
+                .iLyr = LayerNumber.Comp
                 .View = "F"
                 .PtA.X = J
                 .PtA.Y = 0
@@ -85,11 +85,11 @@ Partial Module ModuleDualCalc
             RotLoc.X = -J
             i = GetCompArtSize()
             ReDim Preserve LandPatrn.Comp(i)
-            LandPatrn.Comp(i) = Artwork.CreateRect(LayerNumber.PasteMask, RotLoc, DimMod.Front, RotSiz, 0.0#, "H", False)
+            LandPatrn.Comp(i) = Artwork.CreateRect(LayerNumber.Comp, RotLoc, DimMod.Front, RotSiz, 0.0#, "H", False)
             RotLoc.X = J
             i = GetCompArtSize()
             ReDim Preserve LandPatrn.Comp(i)
-            LandPatrn.Comp(i) = Artwork.CreateRect(LayerNumber.PasteMask, RotLoc, DimMod.Front, RotSiz, 0.0#, "H", False)
+            LandPatrn.Comp(i) = Artwork.CreateRect(LayerNumber.Comp, RotLoc, DimMod.Front, RotSiz, 0.0#, "H", False)
 
         Else   'All others
             If ThisDoc.Calctype = CompType.CFP Then
@@ -101,7 +101,7 @@ Partial Module ModuleDualCalc
                 RotSiz.size.W = ThisDoc.Comp.Dimens.A.nom
                 i = GetCompArtSize()
                 ReDim Preserve LandPatrn.Comp(i)
-                LandPatrn.Comp(i) = Artwork.CreateRect(LayerNumber.PasteMask, RotLoc, DimMod.Front, RotSiz, 0.0#, "", False)
+                LandPatrn.Comp(i) = Artwork.CreateRect(LayerNumber.Comp, RotLoc, DimMod.Front, RotSiz, 0.0#, "", False)
             Else
                 RotLoc.X = -AatK / 2 : RotLoc.Y = ThisDoc.Comp.Dimens.K.min
                 ' All seven segments are set to lines before their endpoints are filled.
@@ -126,7 +126,7 @@ Partial Module ModuleDualCalc
 
                 i = GetCompArtSize()
                 ReDim Preserve LandPatrn.Comp(i)
-                LandPatrn.Comp(i) = Artwork.CreatePoly(LayerNumber.PasteMask, RotLoc, DimMod.Front, polystring, 0, 0, True, "", False)
+                LandPatrn.Comp(i) = Artwork.CreatePoly(LayerNumber.Comp, RotLoc, DimMod.Front, polystring, 0, 0, True, "", False)
 
             End If
 
@@ -149,7 +149,7 @@ Partial Module ModuleDualCalc
                 i = GetDimArtSize()
                 ReDim Preserve LandPatrn.DimPts(i)
                 With LandPatrn.DimPts(i)
-                    .iLyr = LayerNumber.PasteMask
+                    .iLyr = LayerNumber.Comp
                     .View = DimMod.Front
                     .PtA.X = J
                     .PtA.Y = PtrT
@@ -181,7 +181,7 @@ Partial Module ModuleDualCalc
         i = GetDimArtSize()
         ReDim Preserve LandPatrn.DimPts(i)
         With LandPatrn.DimPts(i)
-            .iLyr = LayerNumber.PasteMask
+            .iLyr = LayerNumber.Comp
             .View = "F"
             .PtA.X = -J
             .PtA.Y = -PtrT - R_2
@@ -198,7 +198,7 @@ Partial Module ModuleDualCalc
         i = GetDimArtSize()
         ReDim Preserve LandPatrn.DimPts(i)
         With LandPatrn.DimPts(i)
-            .iLyr = LayerNumber.PasteMask
+            .iLyr = LayerNumber.Comp
             .View = DimMod.Front
             .PtA.X = -J
             ' Dimension Y values run opposite to the artwork: the A and H lines sit at -H1.max
@@ -230,7 +230,7 @@ Partial Module ModuleDualCalc
             i = GetDimArtSize()
             ReDim Preserve LandPatrn.DimPts(i)
             With LandPatrn.DimPts(i)
-                .iLyr = LayerNumber.PasteMask
+                .iLyr = LayerNumber.Comp
                 .View = DimMod.Front
                 .PtA.X = -ThisDoc.Comp.Dimens.A2.half
                 .PtA.Y = PtrT
@@ -253,7 +253,7 @@ Partial Module ModuleDualCalc
             i = GetDimArtSize()
             ReDim Preserve LandPatrn.DimPts(i)
             With LandPatrn.DimPts(i)
-                .iLyr = LayerNumber.PasteMask
+                .iLyr = LayerNumber.Comp
                 .View = DimMod.Front
                 .PtA.X = J
                 .PtA.Y = PtrT

@@ -95,7 +95,7 @@ Partial Module ModuleDualCalc
         ' Preserve keeps the artwork already stored, and the size is read again before every add
         ' instead of reusing an earlier value.
         ReDim Preserve LandPatrn.Comp(CmpntArtSize)
-        LandPatrn.Comp(CmpntArtSize) = Artwork.CreatePoly(LPCore.LayerNumber.Legend, Loc, DimMod.Side, Segment, 0, 0, False, "", False)
+        LandPatrn.Comp(CmpntArtSize) = Artwork.CreatePoly(LPCore.LayerNumber.Comp, Loc, DimMod.Side, Segment, 0, 0, False, "", False)
 
 
         '============================================
@@ -105,7 +105,7 @@ Partial Module ModuleDualCalc
 
         DimArtSize = Artwork.GetDimArtSize()
         ReDim Preserve LandPatrn.DimPts(DimArtSize)
-        LandPatrn.DimPts(DimArtSize).iLyr = LPCore.LayerNumber.Legend
+        LandPatrn.DimPts(DimArtSize).iLyr = LPCore.LayerNumber.Comp
         LandPatrn.DimPts(DimArtSize).View = DimMod.Side
         LandPatrn.DimPts(DimArtSize).PtA.X = Length
         ' The B dimension runs from -B.nom / 2 to B.nom / 2, the same span as the outline's middle
@@ -160,7 +160,7 @@ Partial Module ModuleDualCalc
 
         CmpntArtSize = Artwork.GetCompArtSize()
         ReDim Preserve LandPatrn.Comp(CmpntArtSize)
-        LandPatrn.Comp(CmpntArtSize) = Artwork.CreateRect(LPCore.LayerNumber.Legend, Loc, DimMod.Side, Rect, 0, "", False)
+        LandPatrn.Comp(CmpntArtSize) = Artwork.CreateRect(LPCore.LayerNumber.Comp, Loc, DimMod.Side, Rect, 0, "", False)
 
         'Pad 2
         Rect.size.H = ThisDoc.Comp.Dimens.W1.nom
@@ -168,7 +168,7 @@ Partial Module ModuleDualCalc
         Loc.Y = -Length + Rect.size.halfH
         CmpntArtSize = Artwork.GetCompArtSize()
         ReDim Preserve LandPatrn.Comp(CmpntArtSize)
-        LandPatrn.Comp(CmpntArtSize) = Artwork.CreateRect(LPCore.LayerNumber.Legend, Loc, DimMod.Side, Rect, 0, "", False)
+        LandPatrn.Comp(CmpntArtSize) = Artwork.CreateRect(LPCore.LayerNumber.Comp, Loc, DimMod.Side, Rect, 0, "", False)
 
         Loc.X = P1T
         Loc.Y = Length
@@ -178,7 +178,7 @@ Partial Module ModuleDualCalc
 
         CmpntArtSize = Artwork.GetCompArtSize()
         ReDim Preserve LandPatrn.Comp(CmpntArtSize)
-        LandPatrn.Comp(CmpntArtSize) = Artwork.CreateLine(LPCore.LayerNumber.Legend, Loc, DimMod.Side, RefPt, 0, "")
+        LandPatrn.Comp(CmpntArtSize) = Artwork.CreateLine(LPCore.LayerNumber.Comp, Loc, DimMod.Side, RefPt, 0, "")
 
         Loc.X = P1T
         Loc.Y = -Length
@@ -188,7 +188,7 @@ Partial Module ModuleDualCalc
 
         CmpntArtSize = Artwork.GetCompArtSize()
         ReDim Preserve LandPatrn.Comp(CmpntArtSize)
-        LandPatrn.Comp(CmpntArtSize) = Artwork.CreateLine(LPCore.LayerNumber.Legend, Loc, DimMod.Side, RefPt, 0, "")
+        LandPatrn.Comp(CmpntArtSize) = Artwork.CreateLine(LPCore.LayerNumber.Comp, Loc, DimMod.Side, RefPt, 0, "")
 
         Loc.X = (ThisDoc.Comp.Dimens.K.min)
         Loc.Y = (Length) - ThisDoc.Comp.Dimens.W2.nom
@@ -201,7 +201,7 @@ Partial Module ModuleDualCalc
 
         CmpntArtSize = Artwork.GetCompArtSize()
         ReDim Preserve LandPatrn.Comp(CmpntArtSize)
-        LandPatrn.Comp(CmpntArtSize) = Artwork.CreateLine(LPCore.LayerNumber.Legend, Loc, DimMod.Side, RefPt, 0, "")
+        LandPatrn.Comp(CmpntArtSize) = Artwork.CreateLine(LPCore.LayerNumber.Comp, Loc, DimMod.Side, RefPt, 0, "")
 
         '=============================================
         '         'Dimension w2
@@ -213,7 +213,7 @@ Partial Module ModuleDualCalc
 
         DimArtSize = Artwork.GetDimArtSize()
         ReDim Preserve LandPatrn.DimPts(DimArtSize)
-        LandPatrn.DimPts(DimArtSize).iLyr = LPCore.LayerNumber.Legend
+        LandPatrn.DimPts(DimArtSize).iLyr = LPCore.LayerNumber.Comp
         LandPatrn.DimPts(DimArtSize).View = DimMod.Side
         LandPatrn.DimPts(DimArtSize).PtA.X = x
         LandPatrn.DimPts(DimArtSize).PtA.Y = -Length
@@ -230,7 +230,7 @@ Partial Module ModuleDualCalc
         'Dim w1
         DimArtSize = Artwork.GetDimArtSize()
         ReDim Preserve LandPatrn.DimPts(DimArtSize)
-        LandPatrn.DimPts(DimArtSize).iLyr = LPCore.LayerNumber.Legend
+        LandPatrn.DimPts(DimArtSize).iLyr = LPCore.LayerNumber.Comp
         LandPatrn.DimPts(DimArtSize).View = DimMod.Side
         LandPatrn.DimPts(DimArtSize).PtA.X = x
         LandPatrn.DimPts(DimArtSize).PtA.Y = Length - ThisDoc.Comp.Dimens.W1.nom

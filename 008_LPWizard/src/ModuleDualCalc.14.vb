@@ -64,7 +64,7 @@ Partial Module ModuleDualCalc
 
                 idx = GetArtworkSize()
                 ReDim Preserve LandPatrn.Artworks(idx)
-                LandPatrn.Artworks(idx) = CreatePoly(LPCore.LayerNumber.SilkTop, loc, "T", points, _
+                LandPatrn.Artworks(idx) = CreatePoly(LPCore.LayerNumber.SST, loc, "T", points, _
                         ThisDoc.Draft.SilkLn, 0, False, "", False)
 
                 ' Each corner mark is mirrored in X, then in Y, then in X again, so one point set
@@ -73,7 +73,7 @@ Partial Module ModuleDualCalc
                 points(1).Line.Endpoint.X = -points(1).Line.Endpoint.X
                 idx = GetArtworkSize()
                 ReDim Preserve LandPatrn.Artworks(idx)
-                LandPatrn.Artworks(idx) = CreatePoly(LPCore.LayerNumber.SilkTop, loc, "T", points, _
+                LandPatrn.Artworks(idx) = CreatePoly(LPCore.LayerNumber.SST, loc, "T", points, _
                             ThisDoc.Draft.SilkLn, 0, False, "", False)
                 loc.X = -loc.X
                 loc.Y = -loc.Y
@@ -84,14 +84,14 @@ Partial Module ModuleDualCalc
 
                 idx = GetArtworkSize()
                 ReDim Preserve LandPatrn.Artworks(idx)
-                LandPatrn.Artworks(idx) = CreatePoly(LPCore.LayerNumber.SilkTop, loc, "T", points, _
+                LandPatrn.Artworks(idx) = CreatePoly(LPCore.LayerNumber.SST, loc, "T", points, _
                             ThisDoc.Draft.SilkLn, 0, False, "", False)
 
                 loc.X = -loc.X
                 points(1).Line.Endpoint.X = -points(1).Line.Endpoint.X
                 idx = GetArtworkSize()
                 ReDim Preserve LandPatrn.Artworks(idx)
-                LandPatrn.Artworks(idx) = CreatePoly(LPCore.LayerNumber.SilkTop, loc, "T", points, _
+                LandPatrn.Artworks(idx) = CreatePoly(LPCore.LayerNumber.SST, loc, "T", points, _
                             ThisDoc.Draft.SilkLn, 0, False, "", False)
             Else
                 ReDim points(2)
@@ -113,7 +113,7 @@ Partial Module ModuleDualCalc
 
                 idx = GetArtworkSize()
                 ReDim Preserve LandPatrn.Artworks(idx)
-                LandPatrn.Artworks(idx) = CreatePoly(LPCore.LayerNumber.SilkTop, loc, "T", points, _
+                LandPatrn.Artworks(idx) = CreatePoly(LPCore.LayerNumber.SST, loc, "T", points, _
                             ThisDoc.Draft.SilkLn, 0, False, "", False)
 
                 loc.Y = -loc.Y
@@ -123,7 +123,7 @@ Partial Module ModuleDualCalc
 
                 idx = GetArtworkSize()
                 ReDim Preserve LandPatrn.Artworks(idx)
-                LandPatrn.Artworks(idx) = CreatePoly(LPCore.LayerNumber.SilkTop, loc, "T", points, _
+                LandPatrn.Artworks(idx) = CreatePoly(LPCore.LayerNumber.SST, loc, "T", points, _
                             ThisDoc.Draft.SilkLn, 0, False, "", False)
             End If
             ' r now holds the marker size plus both clearances. Mode 0 needs zx and zy both
@@ -190,13 +190,13 @@ Partial Module ModuleDualCalc
                     locs(0).Y = LandPatrn.Dimens.R2
                     idx = GetArtworkSize()
                     ReDim Preserve LandPatrn.Artworks(idx)
-                    LandPatrn.Artworks(idx) = CreateLine(LPCore.LayerNumber.SilkTop, loc, "T", locs(0), _
+                    LandPatrn.Artworks(idx) = CreateLine(LPCore.LayerNumber.SST, loc, "T", locs(0), _
                             ThisDoc.Draft.SilkLn, "")
                     loc.X = xx
                     locs(0).X = 0
                     idx = GetArtworkSize()
                     ReDim Preserve LandPatrn.Artworks(idx)
-                    LandPatrn.Artworks(idx) = CreateLine(LPCore.LayerNumber.SilkTop, loc, "T", locs(0), _
+                    LandPatrn.Artworks(idx) = CreateLine(LPCore.LayerNumber.SST, loc, "T", locs(0), _
                             ThisDoc.Draft.SilkLn, "")
                     v = -1
                 Else
@@ -218,7 +218,7 @@ Partial Module ModuleDualCalc
                     points(2).Line.Endpoint.Y = LandPatrn.Dimens.R2
                     idx = GetArtworkSize()
                     ReDim Preserve LandPatrn.Artworks(idx)
-                    LandPatrn.Artworks(idx) = CreatePoly(LPCore.LayerNumber.SilkTop, loc, "T", points, _
+                    LandPatrn.Artworks(idx) = CreatePoly(LPCore.LayerNumber.SST, loc, "T", points, _
                             ThisDoc.Draft.SilkLn, 0, False, "", False)
                     loc.X = -loc.X
                     loc.Y = -loc.Y
@@ -230,7 +230,7 @@ Partial Module ModuleDualCalc
                     points(2).Line.Endpoint.Y = -LandPatrn.Dimens.R2
                     idx = GetArtworkSize()
                     ReDim Preserve LandPatrn.Artworks(idx)
-                    LandPatrn.Artworks(idx) = CreatePoly(LPCore.LayerNumber.SilkTop, loc, "T", points, _
+                    LandPatrn.Artworks(idx) = CreatePoly(LPCore.LayerNumber.SST, loc, "T", points, _
                             ThisDoc.Draft.SilkLn, 0, False, "", False)
                 End If
             ElseIf nottab Then
@@ -243,12 +243,12 @@ Partial Module ModuleDualCalc
                     locs(0).Y = 0
                     idx = GetArtworkSize()
                     ReDim Preserve LandPatrn.Artworks(idx)
-                    LandPatrn.Artworks(idx) = CreateLine(LPCore.LayerNumber.SilkTop, loc, "T", _
+                    LandPatrn.Artworks(idx) = CreateLine(LPCore.LayerNumber.SST, loc, "T", _
                         locs(0), ThisDoc.Draft.SilkLn, "")
                     loc.Y = -loc.Y
                     idx = GetArtworkSize()
                     ReDim Preserve LandPatrn.Artworks(idx)
-                    LandPatrn.Artworks(idx) = CreateLine(LPCore.LayerNumber.SilkTop, loc, "T", _
+                    LandPatrn.Artworks(idx) = CreateLine(LPCore.LayerNumber.SST, loc, "T", _
                         locs(0), ThisDoc.Draft.SilkLn, "")
                 Else
                     ReDim points(2)
@@ -269,7 +269,7 @@ Partial Module ModuleDualCalc
                     points(2).Line.Endpoint.Y = 0
                     idx = GetArtworkSize()
                     ReDim Preserve LandPatrn.Artworks(idx)
-                    LandPatrn.Artworks(idx) = CreatePoly(LPCore.LayerNumber.SilkTop, loc, "T", points, _
+                    LandPatrn.Artworks(idx) = CreatePoly(LPCore.LayerNumber.SST, loc, "T", points, _
                             ThisDoc.Draft.SilkLn, 0, False, "", False)
                     loc.X = -loc.X
                     loc.Y = -loc.Y
@@ -281,7 +281,7 @@ Partial Module ModuleDualCalc
                     points(2).Line.Endpoint.Y = 0
                     idx = GetArtworkSize()
                     ReDim Preserve LandPatrn.Artworks(idx)
-                    LandPatrn.Artworks(idx) = CreatePoly(LPCore.LayerNumber.SilkTop, loc, "T", points, _
+                    LandPatrn.Artworks(idx) = CreatePoly(LPCore.LayerNumber.SST, loc, "T", points, _
                             ThisDoc.Draft.SilkLn, 0, False, "", False)
                 End If
             Else
@@ -290,7 +290,7 @@ Partial Module ModuleDualCalc
                 rect.Size.H = LandPatrn.Dimens.R2
                 idx = GetArtworkSize()
                 ReDim Preserve LandPatrn.Artworks(idx)
-                LandPatrn.Artworks(idx) = CreateRect(LPCore.LayerNumber.SilkTop, loc, "T", rect, _
+                LandPatrn.Artworks(idx) = CreateRect(LPCore.LayerNumber.SST, loc, "T", rect, _
                             ThisDoc.Draft.SilkLn, "", False)
             End If
             ' No marker is added when there is no outline or both margins are under polsize. Mode
@@ -350,7 +350,7 @@ Partial Module ModuleDualCalc
             rect.Size.H = LandPatrn.Dimens.R2
             idx = GetArtworkSize()
             ReDim Preserve LandPatrn.Artworks(idx)
-            LandPatrn.Artworks(idx) = CreateRect(LPCore.LayerNumber.SilkTop, loc, "T", rect, _
+            LandPatrn.Artworks(idx) = CreateRect(LPCore.LayerNumber.SST, loc, "T", rect, _
                             ThisDoc.Draft.SilkLn, "", False)
 
         ElseIf ThisDoc.Calctype = CompType.SON And zx > ThisDoc.Draft.SilkLn Then
@@ -374,7 +374,7 @@ Partial Module ModuleDualCalc
 
             idx = GetArtworkSize()
             ReDim Preserve LandPatrn.Artworks(idx)
-            LandPatrn.Artworks(idx) = CreatePoly(LPCore.LayerNumber.SilkTop, loc, "T", points, _
+            LandPatrn.Artworks(idx) = CreatePoly(LPCore.LayerNumber.SST, loc, "T", points, _
                         ThisDoc.Draft.SilkLn, 0, False, "", False)
 
             loc.Y = -loc.Y
@@ -384,7 +384,7 @@ Partial Module ModuleDualCalc
 
             idx = GetArtworkSize()
             ReDim Preserve LandPatrn.Artworks(idx)
-            LandPatrn.Artworks(idx) = CreatePoly(LPCore.LayerNumber.SilkTop, loc, "T", points, _
+            LandPatrn.Artworks(idx) = CreatePoly(LPCore.LayerNumber.SST, loc, "T", points, _
                         ThisDoc.Draft.SilkLn, 0, False, "", False)
             If (LandPatrn.Dimens.G1min > 3 * polsize And LandPatrn.Dimens.R2 > 4 * polsize) Then
                 v = 0
@@ -411,7 +411,7 @@ Partial Module ModuleDualCalc
                     rect.Size.H = LandPatrn.Dimens.R2
                     idx = GetArtworkSize()
                     ReDim Preserve LandPatrn.Artworks(idx)
-                    LandPatrn.Artworks(idx) = CreateRect(LPCore.LayerNumber.SilkTop, loc, "T", rect, _
+                    LandPatrn.Artworks(idx) = CreateRect(LPCore.LayerNumber.SST, loc, "T", rect, _
                             ThisDoc.Draft.SilkLn, "", False)
                 End If
             Else
@@ -429,7 +429,7 @@ Partial Module ModuleDualCalc
                     locs(0).Y = LandPatrn.Dimens.R2
                     idx = GetArtworkSize()
                     ReDim Preserve LandPatrn.Artworks(idx)
-                    LandPatrn.Artworks(idx) = CreateLine(LPCore.LayerNumber.SilkTop, loc, "T", locs(0), _
+                    LandPatrn.Artworks(idx) = CreateLine(LPCore.LayerNumber.SST, loc, "T", locs(0), _
                         ThisDoc.Draft.SilkLn, "")
                 Else
                     ' The rows are too close even for one line, so the outline is dropped and

@@ -47,9 +47,9 @@ Partial Module ModuleDualCalc
             ' ReDim Preserve keeps the existing entries and makes index the upper bound, where the
             ' new circle is stored.
             ReDim Preserve LandPatrn.Artworks(index)
-            LandPatrn.Artworks(index) = Artwork.CreateCircle(LayerNumber.SilkT, ptPol, "T", pol, pol.D, "", False)
+            LandPatrn.Artworks(index) = Artwork.CreateCircle(LayerNumber.SST, ptPol, "T", pol, pol.D, "", False)
           Case 1
-            Artwork.CreatePolTriangle(LayerNumber.SilkT, ptPol, 0, polsize)
+            Artwork.CreatePolTriangle(LayerNumber.SST, ptPol, 0, polsize)
         End Select
       Case b
         ptPol.X = -xPos
@@ -61,9 +61,9 @@ Partial Module ModuleDualCalc
             pol.D = polsize / 2
             index = Artwork.GetArtworkSize()
             ReDim Preserve LandPatrn.Artworks(index)
-            LandPatrn.Artworks(index) = Artwork.CreateCircle(LayerNumber.SilkT, ptPol, "T", pol, pol.D, "", False)
+            LandPatrn.Artworks(index) = Artwork.CreateCircle(LayerNumber.SST, ptPol, "T", pol, pol.D, "", False)
           Case 1
-            Artwork.CreatePolTriangle(LayerNumber.SilkT, ptPol, 270, polsize)
+            Artwork.CreatePolTriangle(LayerNumber.SST, ptPol, 270, polsize)
         End Select
       Case b + 1
         ptPol.X = xPos
@@ -75,9 +75,9 @@ Partial Module ModuleDualCalc
             pol.D = polsize / 2
             index = Artwork.GetArtworkSize()
             ReDim Preserve LandPatrn.Artworks(index)
-            LandPatrn.Artworks(index) = Artwork.CreateCircle(LayerNumber.SilkT, ptPol, "T", pol, pol.D, "", False)
+            LandPatrn.Artworks(index) = Artwork.CreateCircle(LayerNumber.SST, ptPol, "T", pol, pol.D, "", False)
           Case 1
-            Artwork.CreatePolTriangle(LayerNumber.SilkT, ptPol, 180, polsize)
+            Artwork.CreatePolTriangle(LayerNumber.SST, ptPol, 180, polsize)
         End Select
       Case ThisDoc.Comp.Pins.SigPos
         ptPol.X = xPos
@@ -89,9 +89,9 @@ Partial Module ModuleDualCalc
             pol.D = polsize / 2
             index = Artwork.GetArtworkSize()
             ReDim Preserve LandPatrn.Artworks(index)
-            LandPatrn.Artworks(index) = Artwork.CreateCircle(LayerNumber.SilkT, ptPol, "T", pol, pol.D, "", False)
+            LandPatrn.Artworks(index) = Artwork.CreateCircle(LayerNumber.SST, ptPol, "T", pol, pol.D, "", False)
           Case 1
-            Artwork.CreatePolTriangle(LayerNumber.SilkT, ptPol, 90, polsize)
+            Artwork.CreatePolTriangle(LayerNumber.SST, ptPol, 90, polsize)
         End Select
     End Select
   End Sub
@@ -110,7 +110,7 @@ Partial Module ModuleDualCalc
       If LandPatrn.Dimens.R1 > ThisDoc.Draft.SilkLn Then
         index = Artwork.GetDimArtSize()
         ReDim Preserve LandPatrn.DimPts(index)
-        LandPatrn.DimPts(index).iLyr = LayerNumber.SilkT
+        LandPatrn.DimPts(index).iLyr = LayerNumber.SST
         LandPatrn.DimPts(index).View = "T"
         LandPatrn.DimPts(index).PtA.X = -LandPatrn.Dimens.R1 / 2
         LandPatrn.DimPts(index).PtA.Y = -LandPatrn.Dimens.R2 / 2
@@ -129,7 +129,7 @@ Partial Module ModuleDualCalc
     If LandPatrn.Dimens.R2 <> 0 Then
       index = Artwork.GetDimArtSize()
       ReDim Preserve LandPatrn.DimPts(index)
-      LandPatrn.DimPts(index).iLyr = LayerNumber.SilkT
+      LandPatrn.DimPts(index).iLyr = LayerNumber.SST
       LandPatrn.DimPts(index).View = "T"
       LandPatrn.DimPts(index).PtA.X = LandPatrn.Dimens.R1 / 2
       LandPatrn.DimPts(index).PtA.Y = -LandPatrn.Dimens.R2 / 2
@@ -266,7 +266,7 @@ Partial Module ModuleDualCalc
     dot.D = dia * 2
     index = Artwork.GetArtworkSize()
     ReDim Preserve LandPatrn.Artworks(index)
-    LandPatrn.Artworks(index) = Artwork.CreateCircle(LayerNumber.SilkT, ptDot, "T", dot, dot.D, "", False)
+    LandPatrn.Artworks(index) = Artwork.CreateCircle(LayerNumber.SST, ptDot, "T", dot, dot.D, "", False)
   End Sub
 
 
@@ -335,7 +335,7 @@ Partial Module ModuleDualCalc
     dot.D = dia * 2
     index = Artwork.GetArtworkSize()
     ReDim Preserve LandPatrn.Artworks(index)
-    LandPatrn.Artworks(index) = Artwork.CreateCircle(LayerNumber.SilkT, ptDot, "T", dot, dot.D, "", False)
+    LandPatrn.Artworks(index) = Artwork.CreateCircle(LayerNumber.SST, ptDot, "T", dot, dot.D, "", False)
   End Sub
 
 End Module

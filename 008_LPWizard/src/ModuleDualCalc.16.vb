@@ -87,7 +87,7 @@ Partial Module ModuleDualCalc
                     ptArray(2).Line.Endpoint.Y = 0
                     pinIdx = GetArtworkSize()
                     ReDim Preserve LandPatrn.Artworks(pinIdx)
-                    LandPatrn.Artworks(pinIdx) = CreatePoly(LayerNumber.Silk, pt1, "T", ptArray, ThisDoc.Draft.SilkLn, 0, False, "", False)
+                    LandPatrn.Artworks(pinIdx) = CreatePoly(LayerNumber.SST, pt1, "T", ptArray, ThisDoc.Draft.SilkLn, 0, False, "", False)
                     ' The second polyline is the first mirrored about the X axis. The last
                     ' endpoint's Y is 0, so it needs no sign change.
                     pt1.Y = -pt1.Y
@@ -95,7 +95,7 @@ Partial Module ModuleDualCalc
                     ptArray(1).Line.Endpoint.Y = -ptArray(1).Line.Endpoint.Y
                     pinIdx = GetArtworkSize()
                     ReDim Preserve LandPatrn.Artworks(pinIdx)
-                    LandPatrn.Artworks(pinIdx) = CreatePoly(LayerNumber.Silk, pt1, "T", ptArray, ThisDoc.Draft.SilkLn, 0, False, "", False)
+                    LandPatrn.Artworks(pinIdx) = CreatePoly(LayerNumber.SST, pt1, "T", ptArray, ThisDoc.Draft.SilkLn, 0, False, "", False)
                     wT = ThisDoc.Rule.Silk2Pad + ThisDoc.Draft.SilkLn
                     ' This is the X where a bar may start while staying Silk2Pad clear of the gap
                     ' edge. For example, G1min 1.0, Silk2Pad 0.2 and SilkLn 0.1 give 0.5 - 0.2 -
@@ -136,7 +136,7 @@ Partial Module ModuleDualCalc
                         For pinIdx = 1 To artIdx
                             artIdx = GetArtworkSize()
                             ReDim Preserve LandPatrn.Artworks(artIdx)
-                            LandPatrn.Artworks(artIdx) = CreateLine(LayerNumber.Silk, pt1, "T", pt2, ThisDoc.Draft.SilkLn, "")
+                            LandPatrn.Artworks(artIdx) = CreateLine(LayerNumber.SST, pt1, "T", pt2, ThisDoc.Draft.SilkLn, "")
                             pt1.X = pt1.X + vX
                         Next
                     End If
@@ -148,11 +148,11 @@ Partial Module ModuleDualCalc
                     SilkSgmnt(0).Y = 0
                     pinIdx = GetArtworkSize()
                     ReDim Preserve LandPatrn.Artworks(pinIdx)
-                    LandPatrn.Artworks(pinIdx) = CreateLine(LayerNumber.Silk, pt1, "T", SilkSgmnt(0), ThisDoc.Draft.SilkLn, "")
+                    LandPatrn.Artworks(pinIdx) = CreateLine(LayerNumber.SST, pt1, "T", SilkSgmnt(0), ThisDoc.Draft.SilkLn, "")
                     pt1.Y = -pt1.Y
                     pinIdx = GetArtworkSize()
                     ReDim Preserve LandPatrn.Artworks(pinIdx)
-                    LandPatrn.Artworks(pinIdx) = CreateLine(LayerNumber.Silk, pt1, "T", SilkSgmnt(0), ThisDoc.Draft.SilkLn, "")
+                    LandPatrn.Artworks(pinIdx) = CreateLine(LayerNumber.SST, pt1, "T", SilkSgmnt(0), ThisDoc.Draft.SilkLn, "")
 
 
                     tmpVal = UnitValue - 2 * ThisDoc.Draft.SilkLn
@@ -178,7 +178,7 @@ Partial Module ModuleDualCalc
                         For pinIdx = 1 To artIdx
                             artIdx = GetArtworkSize()
                             ReDim Preserve LandPatrn.Artworks(artIdx)
-                            LandPatrn.Artworks(artIdx) = CreateLine(LayerNumber.Silk, pt1, "T", pt2, ThisDoc.Draft.SilkLn, "")
+                            LandPatrn.Artworks(artIdx) = CreateLine(LayerNumber.SST, pt1, "T", pt2, ThisDoc.Draft.SilkLn, "")
                             pt1.X = pt1.X + vX
                         Next
                     End If
@@ -200,7 +200,7 @@ Partial Module ModuleDualCalc
 
                     pinIdx = GetArtworkSize()
                     ReDim Preserve LandPatrn.Artworks(pinIdx)
-                    LandPatrn.Artworks(pinIdx) = CreateRect(LayerNumber.Silk, pt1, "T", RectRef2, ThisDoc.Draft.SilkLn, "", False)
+                    LandPatrn.Artworks(pinIdx) = CreateRect(LayerNumber.SST, pt1, "T", RectRef2, ThisDoc.Draft.SilkLn, "", False)
                 Else
                     ' The gap is too narrow for a rectangle, so a single centre line is drawn and
                     ' R1 takes the line width.
@@ -213,7 +213,7 @@ Partial Module ModuleDualCalc
                     point(0).Y = vY
                     pinIdx = GetArtworkSize()
                     ReDim Preserve LandPatrn.Artworks(pinIdx)
-                    LandPatrn.Artworks(pinIdx) = CreateLine(LayerNumber.Silk, pt1, "T", point(0), ThisDoc.Draft.SilkLn, "")
+                    LandPatrn.Artworks(pinIdx) = CreateLine(LayerNumber.SST, pt1, "T", point(0), ThisDoc.Draft.SilkLn, "")
                 End If
             Else
                 wT = 2 * ThisDoc.Rule.Silk2Pad + 2 * ThisDoc.Draft.SilkLn
@@ -230,14 +230,14 @@ Partial Module ModuleDualCalc
                     point(0).Y = vY
                     pinIdx = GetArtworkSize()
                     ReDim Preserve LandPatrn.Artworks(pinIdx)
-                    LandPatrn.Artworks(pinIdx) = CreateLine(LayerNumber.Silk, pt1, "T", point(0), ThisDoc.Draft.SilkLn, "")
+                    LandPatrn.Artworks(pinIdx) = CreateLine(LayerNumber.SST, pt1, "T", point(0), ThisDoc.Draft.SilkLn, "")
                     pt1.X = -vX
                     pt1.Y = -vY
                     point(0).X = +vX
                     point(0).Y = -vY
                     pinIdx = GetArtworkSize()
                     ReDim Preserve LandPatrn.Artworks(pinIdx)
-                    LandPatrn.Artworks(pinIdx) = CreateLine(LayerNumber.Silk, pt1, "T", point(0), ThisDoc.Draft.SilkLn, "")
+                    LandPatrn.Artworks(pinIdx) = CreateLine(LayerNumber.SST, pt1, "T", point(0), ThisDoc.Draft.SilkLn, "")
 
                 Else
                     ' Nothing fits, so the warning is set and the outline size is zeroed.
@@ -340,10 +340,10 @@ Partial Module ModuleDualCalc
 
                                 artIdx = GetArtworkSize()
                                 ReDim Preserve LandPatrn.Artworks(artIdx)
-                                LandPatrn.Artworks(artIdx) = CreateCircle(LayerNumber.Assy, pt, "T", circ0, ThisDoc.Draft.AsyLn, "", False)
+                                LandPatrn.Artworks(artIdx) = CreateCircle(LayerNumber.ADT, pt, "T", circ0, ThisDoc.Draft.AsyLn, "", False)
 
                             Case 1  'triangle
-                                CreatePolTriangle(LayerNumber.Assy, pt, 0, polsize)
+                                CreatePolTriangle(LayerNumber.ADT, pt, 0, polsize)
                         End Select
                     Case intIdx
                         pt.X = -dim1
@@ -355,9 +355,9 @@ Partial Module ModuleDualCalc
                                 circ0.D = polsize
                                 artIdx = GetArtworkSize()
                                 ReDim Preserve LandPatrn.Artworks(artIdx)
-                                LandPatrn.Artworks(artIdx) = CreateCircle(LayerNumber.Assy, pt, "T", circ0, ThisDoc.Draft.AsyLn, "", False)
+                                LandPatrn.Artworks(artIdx) = CreateCircle(LayerNumber.ADT, pt, "T", circ0, ThisDoc.Draft.AsyLn, "", False)
                             Case 1  'triangle
-                                CreatePolTriangle(LayerNumber.Assy, pt, 270, polsize)
+                                CreatePolTriangle(LayerNumber.ADT, pt, 270, polsize)
                         End Select
 
                     Case intIdx + 1
@@ -370,9 +370,9 @@ Partial Module ModuleDualCalc
                                 circ0.D = polsize
                                 artIdx = GetArtworkSize()
                                 ReDim Preserve LandPatrn.Artworks(artIdx)
-                                LandPatrn.Artworks(artIdx) = CreateCircle(LayerNumber.Assy, pt, "T", circ0, ThisDoc.Draft.AsyLn, "", False)
+                                LandPatrn.Artworks(artIdx) = CreateCircle(LayerNumber.ADT, pt, "T", circ0, ThisDoc.Draft.AsyLn, "", False)
                             Case 1  'triangle
-                                CreatePolTriangle(LayerNumber.Assy, pt, 180, polsize)
+                                CreatePolTriangle(LayerNumber.ADT, pt, 180, polsize)
                         End Select
                     Case ThisDoc.Comp.Pins.SigPos
                         pt.X = dim1
@@ -385,10 +385,10 @@ Partial Module ModuleDualCalc
 
                                 artIdx = GetArtworkSize()
                                 ReDim Preserve LandPatrn.Artworks(artIdx)
-                                LandPatrn.Artworks(artIdx) = CreateCircle(LayerNumber.Assy, pt, "T", circ0, ThisDoc.Draft.AsyLn, "", False)
+                                LandPatrn.Artworks(artIdx) = CreateCircle(LayerNumber.ADT, pt, "T", circ0, ThisDoc.Draft.AsyLn, "", False)
 
                             Case 1  'triangle
-                                CreatePolTriangle(LayerNumber.Assy, pt, 90, polsize)
+                                CreatePolTriangle(LayerNumber.ADT, pt, 90, polsize)
 
                         End Select
                 End Select
@@ -438,13 +438,13 @@ Partial Module ModuleDualCalc
                             ReDim Preserve LandPatrn.Artworks(artIdx)
                             Select Case polGeom
                                 Case 1
-                                    LandPatrn.Artworks(artIdx) = CreateRect(LayerNumber.Assy, pt, DimMod.Top, asyOtl2, ThisDoc.Draft.AsyLn, "", False)
+                                    LandPatrn.Artworks(artIdx) = CreateRect(LayerNumber.ADT, pt, DimMod.Top, asyOtl2, ThisDoc.Draft.AsyLn, "", False)
                                 Case 2
-                                    LandPatrn.Artworks(artIdx) = CreateRndRect(LayerNumber.Assy, pt, DimMod.Top, asyOtl2, ThisDoc.Draft.AsyLn, ThisDoc.Proc.Setting.CornerRad, False)
+                                    LandPatrn.Artworks(artIdx) = CreateRndRect(LayerNumber.ADT, pt, DimMod.Top, asyOtl2, ThisDoc.Draft.AsyLn, ThisDoc.Proc.Setting.CornerRad, False)
                                 ' Any other shape value is drawn as an oblong turned by the pin's
                                 ' rotation.
                                 Case Else
-                                    LandPatrn.Artworks(artIdx) = CreateObl(LayerNumber.Assy, pt, DimMod.Top, asyOtl2, ThisDoc.Draft.AsyLn, LandPatrn.Pins(intIdx).Rot)
+                                    LandPatrn.Artworks(artIdx) = CreateObl(LayerNumber.ADT, pt, DimMod.Top, asyOtl2, ThisDoc.Draft.AsyLn, LandPatrn.Pins(intIdx).Rot)
                             End Select
                         End If
                     End If
@@ -457,7 +457,7 @@ Partial Module ModuleDualCalc
             RectRef2.size.H = AssyRef.size.H
             artIdx = GetArtworkSize()
             ReDim Preserve LandPatrn.Artworks(artIdx)
-            LandPatrn.Artworks(artIdx) = CreateRect(LayerNumber.Assy, pt, DimMod.Top, RectRef2, ThisDoc.Draft.AsyLn, "", False)
+            LandPatrn.Artworks(artIdx) = CreateRect(LayerNumber.ADT, pt, DimMod.Top, RectRef2, ThisDoc.Draft.AsyLn, "", False)
             ' Two dimensions are added: body width along the bottom edge and body height along the
             ' right edge, labelled A and B with the size basis.
             artIdx = GetDimArtSize()

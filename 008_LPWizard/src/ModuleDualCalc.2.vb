@@ -120,7 +120,7 @@ Partial Module ModuleDualCalc
                     Pin(2).Line.Endpoint.Y = RoundUp(ValueToRound, ThisDoc.Proc.Setting.XYrnd)
                     A = GetArtworkSize()
                     ReDim Preserve LandPatrn.Artworks(A)
-                    LandPatrn.Artworks(A) = CreatePoly(LayerNumber.TopSilk, CtrPt, "T", Pin, ThisDoc.Draft.SilkLn, 0, False, "", False)
+                    LandPatrn.Artworks(A) = CreatePoly(LayerNumber.SST, CtrPt, "T", Pin, ThisDoc.Draft.SilkLn, 0, False, "", False)
 
                     ' The top shape has already been added. Every Y value, including CtrPt.Y and
                     ' each endpoint, must be negated to mirror it about the X axis for the bottom
@@ -135,7 +135,7 @@ Partial Module ModuleDualCalc
                     'Bottom triangle
                     A = GetArtworkSize()
                     ReDim Preserve LandPatrn.Artworks(A)
-                    LandPatrn.Artworks(A) = CreatePoly(LayerNumber.TopSilk, CtrPt, "T", Pin, ThisDoc.Draft.SilkLn, 0, False, "", False)
+                    LandPatrn.Artworks(A) = CreatePoly(LayerNumber.SST, CtrPt, "T", Pin, ThisDoc.Draft.SilkLn, 0, False, "", False)
 
                     'Bottom rectangle
 
@@ -183,7 +183,7 @@ Partial Module ModuleDualCalc
                     Pin(1).Line.Endpoint.Y = Pin(0).Line.Endpoint.Y
                     A = GetArtworkSize()
                     ReDim Preserve LandPatrn.Artworks(A)
-                    LandPatrn.Artworks(A) = CreatePoly(LayerNumber.TopSilk, CtrPt, "T", Pin, ThisDoc.Draft.SilkLn, 0, False, "", False)
+                    LandPatrn.Artworks(A) = CreatePoly(LayerNumber.SST, CtrPt, "T", Pin, ThisDoc.Draft.SilkLn, 0, False, "", False)
 
                     CtrPt.Y = -CtrPt.Y
 
@@ -194,7 +194,7 @@ Partial Module ModuleDualCalc
                     'Bottom triangle
                     A = GetArtworkSize()
                     ReDim Preserve LandPatrn.Artworks(A)
-                    LandPatrn.Artworks(A) = CreatePoly(LayerNumber.TopSilk, CtrPt, "T", Pin, ThisDoc.Draft.SilkLn, 0, False, "", False)
+                    LandPatrn.Artworks(A) = CreatePoly(LayerNumber.SST, CtrPt, "T", Pin, ThisDoc.Draft.SilkLn, 0, False, "", False)
 
                     'Bottom rectangle
 
@@ -247,7 +247,7 @@ Partial Module ModuleDualCalc
                     Pin(1).Line.Endpoint.Y = Pin(0).Line.Endpoint.Y
                     A = GetArtworkSize()
                     ReDim Preserve LandPatrn.Artworks(A)
-                    LandPatrn.Artworks(A) = CreatePoly(LayerNumber.TopSilk, CtrPt, "T", Pin, ThisDoc.Draft.SilkLn, 0, False, "", False)
+                    LandPatrn.Artworks(A) = CreatePoly(LayerNumber.SST, CtrPt, "T", Pin, ThisDoc.Draft.SilkLn, 0, False, "", False)
 
                     CtrPt.Y = -CtrPt.Y
 
@@ -258,7 +258,7 @@ Partial Module ModuleDualCalc
                     'Bottom triangle
                     A = GetArtworkSize()
                     ReDim Preserve LandPatrn.Artworks(A)
-                    LandPatrn.Artworks(A) = CreatePoly(LayerNumber.TopSilk, CtrPt, "T", Pin, ThisDoc.Draft.SilkLn, 0, False, "", False)
+                    LandPatrn.Artworks(A) = CreatePoly(LayerNumber.SST, CtrPt, "T", Pin, ThisDoc.Draft.SilkLn, 0, False, "", False)
 
                     'Bottom rectangle
 
@@ -308,7 +308,7 @@ Partial Module ModuleDualCalc
                 Pin(1).Line.Endpoint.Y = Pin(0).Line.Endpoint.Y
                 A = GetArtworkSize()
                 ReDim Preserve LandPatrn.Artworks(A)
-                LandPatrn.Artworks(A) = CreatePoly(LayerNumber.TopSilk, CtrPt, "T", Pin, ThisDoc.Draft.SilkLn, 0, False, "", False)
+                LandPatrn.Artworks(A) = CreatePoly(LayerNumber.SST, CtrPt, "T", Pin, ThisDoc.Draft.SilkLn, 0, False, "", False)
 
                 CtrPt.Y = -CtrPt.Y
 
@@ -317,7 +317,7 @@ Partial Module ModuleDualCalc
                 Pin(1).Line.Endpoint.Y = -Pin(1).Line.Endpoint.Y
                 A = GetArtworkSize()
                 ReDim Preserve LandPatrn.Artworks(A)
-                LandPatrn.Artworks(A) = CreatePoly(LayerNumber.TopSilk, CtrPt, "T", Pin, ThisDoc.Draft.SilkLn, 0, False, "", False)
+                LandPatrn.Artworks(A) = CreatePoly(LayerNumber.SST, CtrPt, "T", Pin, ThisDoc.Draft.SilkLn, 0, False, "", False)
 
                 'Rectangle
 
@@ -365,7 +365,7 @@ Partial Module ModuleDualCalc
                 Pin(1).Line.Endpoint.Y = Pin(0).Line.Endpoint.Y
                 A = GetArtworkSize()
                 ReDim Preserve LandPatrn.Artworks(A)
-                LandPatrn.Artworks(A) = CreatePoly(LayerNumber.TopSilk, CtrPt, "T", Pin, ThisDoc.Draft.SilkLn, 0, False, "", False)
+                LandPatrn.Artworks(A) = CreatePoly(LayerNumber.SST, CtrPt, "T", Pin, ThisDoc.Draft.SilkLn, 0, False, "", False)
 
                 CtrPt.Y = -CtrPt.Y
 
@@ -374,7 +374,7 @@ Partial Module ModuleDualCalc
                 Pin(1).Line.Endpoint.Y = -Pin(1).Line.Endpoint.Y
                 A = GetArtworkSize()
                 ReDim Preserve LandPatrn.Artworks(A)
-                LandPatrn.Artworks(A) = CreatePoly(LayerNumber.TopSilk, CtrPt, "T", Pin, ThisDoc.Draft.SilkLn, 0, False, "", False)
+                LandPatrn.Artworks(A) = CreatePoly(LayerNumber.SST, CtrPt, "T", Pin, ThisDoc.Draft.SilkLn, 0, False, "", False)
 
                 'Rectangle
 
@@ -416,12 +416,12 @@ Partial Module ModuleDualCalc
                     Pt.Y = 0
                     A = GetArtworkSize()
                     ReDim Preserve LandPatrn.Artworks(A)
-                    LandPatrn.Artworks(A) = CreateLine(LayerNumber.TopSilk, CtrPt, "T", Pt, ThisDoc.Draft.SilkLn, "")
+                    LandPatrn.Artworks(A) = CreateLine(LayerNumber.SST, CtrPt, "T", Pt, ThisDoc.Draft.SilkLn, "")
 
                     CtrPt.Y = -CtrPt.Y
                     A = GetArtworkSize()
                     ReDim Preserve LandPatrn.Artworks(A)
-                    LandPatrn.Artworks(A) = CreateLine(LayerNumber.TopSilk, CtrPt, "T", Pt, ThisDoc.Draft.SilkLn, "")
+                    LandPatrn.Artworks(A) = CreateLine(LayerNumber.SST, CtrPt, "T", Pt, ThisDoc.Draft.SilkLn, "")
 
                     'Bottom left rectangle edge location
                     LwrLft.X = CtrPt.X
@@ -449,12 +449,12 @@ Partial Module ModuleDualCalc
                     Pt.Y = 0
                     A = GetArtworkSize()
                     ReDim Preserve LandPatrn.Artworks(A)
-                    LandPatrn.Artworks(A) = CreateLine(LayerNumber.TopSilk, CtrPt, "T", Pt, ThisDoc.Draft.SilkLn, "")
+                    LandPatrn.Artworks(A) = CreateLine(LayerNumber.SST, CtrPt, "T", Pt, ThisDoc.Draft.SilkLn, "")
 
                     CtrPt.Y = -CtrPt.Y
                     A = GetArtworkSize()
                     ReDim Preserve LandPatrn.Artworks(A)
-                    LandPatrn.Artworks(A) = CreateLine(LayerNumber.TopSilk, CtrPt, "T", Pt, ThisDoc.Draft.SilkLn, "")
+                    LandPatrn.Artworks(A) = CreateLine(LayerNumber.SST, CtrPt, "T", Pt, ThisDoc.Draft.SilkLn, "")
                 End If
             Else
                 ' Mirror of the branch above: the line starts at +A/2 and runs left, limited by
@@ -469,12 +469,12 @@ Partial Module ModuleDualCalc
                 Pt.Y = 0
                 A = GetArtworkSize()
                 ReDim Preserve LandPatrn.Artworks(A)
-                LandPatrn.Artworks(A) = CreateLine(LayerNumber.TopSilk, CtrPt, "T", Pt, ThisDoc.Draft.SilkLn, "")
+                LandPatrn.Artworks(A) = CreateLine(LayerNumber.SST, CtrPt, "T", Pt, ThisDoc.Draft.SilkLn, "")
 
                 CtrPt.Y = -CtrPt.Y
                 A = GetArtworkSize()
                 ReDim Preserve LandPatrn.Artworks(A)
-                LandPatrn.Artworks(A) = CreateLine(LayerNumber.TopSilk, CtrPt, "T", Pt, ThisDoc.Draft.SilkLn, "")
+                LandPatrn.Artworks(A) = CreateLine(LayerNumber.SST, CtrPt, "T", Pt, ThisDoc.Draft.SilkLn, "")
             End If
 
         Else
@@ -499,16 +499,16 @@ Partial Module ModuleDualCalc
                 Pt.Y = 0
                 A = GetArtworkSize()
                 ReDim Preserve LandPatrn.Artworks(A)
-                LandPatrn.Artworks(A) = CreateLine(LayerNumber.TopSilk, CtrPt, "T", Pt, ThisDoc.Draft.SilkLn, "")
+                LandPatrn.Artworks(A) = CreateLine(LayerNumber.SST, CtrPt, "T", Pt, ThisDoc.Draft.SilkLn, "")
 
                 CtrPt.Y = -CtrPt.Y
                 A = GetArtworkSize()
                 ReDim Preserve LandPatrn.Artworks(A)
-                LandPatrn.Artworks(A) = CreateLine(LayerNumber.TopSilk, CtrPt, "T", Pt, ThisDoc.Draft.SilkLn, "")
+                LandPatrn.Artworks(A) = CreateLine(LayerNumber.SST, CtrPt, "T", Pt, ThisDoc.Draft.SilkLn, "")
 
                 ' Bars are added only when the part declares a polarity.
-                If ThisDoc.Comp.Pins.PinPol <> PinPolarity.none Then
-                    If ThisDoc.Unit > Units.Inches Then
+                If ThisDoc.Comp.Pins.PinPol <> PolOrient.None Then
+                    If ThisDoc.Unit > 1 Then
                         ' Art is the polarity bar width in document units. Which constant applies
                         ' depends on the order of the Units enumeration values.
                         Art = 14 / 28
@@ -529,7 +529,7 @@ Partial Module ModuleDualCalc
                         CtrPt.X = X2slk - LandPatrn.Dimens.halfR1
 
                         'Set direction of polarity mark placement
-                        If ThisDoc.Comp.Pins.PinPol = PinPolarity.Right Then
+                        If ThisDoc.Comp.Pins.PinPol = PolOrient.Right Then
                             CtrPt.X = (CtrPt.X + LandPatrn.Dimens.R1)
                             vDir = -ThisDoc.Draft.SilkLn
                         Else
@@ -546,7 +546,7 @@ Partial Module ModuleDualCalc
                         For iCnt = 1 To vMrk
                             A = GetArtworkSize()
                             ReDim Preserve LandPatrn.Artworks(A)
-                            LandPatrn.Artworks(A) = CreateLine(LayerNumber.TopSilk, CtrPt, "T", Pt, ThisDoc.Draft.SilkLn, "")
+                            LandPatrn.Artworks(A) = CreateLine(LayerNumber.SST, CtrPt, "T", Pt, ThisDoc.Draft.SilkLn, "")
 
                             CtrPt.X = (CtrPt.X + vDir)
                         Next iCnt
@@ -568,7 +568,7 @@ Partial Module ModuleDualCalc
                     Pt.Y = LandPatrn.Dimens.R2
                     A = GetArtworkSize()
                     ReDim Preserve LandPatrn.Artworks(A)
-                    LandPatrn.Artworks(A) = CreateLine(LayerNumber.TopSilk, CtrPt, "T", Pt, ThisDoc.Draft.SilkLn, "")
+                    LandPatrn.Artworks(A) = CreateLine(LayerNumber.SST, CtrPt, "T", Pt, ThisDoc.Draft.SilkLn, "")
 
                 Else
                     ' Nothing fits between the pads. This flag makes the end of the routine skip
@@ -602,7 +602,7 @@ Partial Module ModuleDualCalc
             If LandPatrn.Dimens.R1 <> 0 Then
                 A = GetDimArtSize()
                 ReDim Preserve LandPatrn.DimPts(A)
-                LandPatrn.DimPts(A).iLyr = LayerNumber.TopSilk
+                LandPatrn.DimPts(A).iLyr = LayerNumber.SST
 
                 LandPatrn.DimPts(A).View = "T"
 
@@ -622,7 +622,7 @@ Partial Module ModuleDualCalc
             If LandPatrn.Dimens.R2 <> 0 Then
                 A = GetDimArtSize()
                 ReDim Preserve LandPatrn.DimPts(A)
-                LandPatrn.DimPts(A).iLyr = LayerNumber.TopSilk
+                LandPatrn.DimPts(A).iLyr = LayerNumber.SST
                 LandPatrn.DimPts(A).View = "T"
                 ' This also sits half a stroke outside the right end, so the vertical R2 dimension
                 ' clears the artwork.

@@ -191,7 +191,7 @@ Partial Module ModuleDualCalc
         ReDim Preserve LandPatrn.Comp(i)
         ' The nominal A by B body is drawn at the origin. The shade below uses AatK by BatK at the
         ' same centre.
-        LandPatrn.Comp(i) = CreateRect(Layers.Body, PtLoc, DimMod.Top, PtRect, 0, "")
+        LandPatrn.Comp(i) = CreateRect(LayerNumber.Comp, PtLoc, DimMod.Top, PtRect, 0, "")
 
         'Cavity shade
         PtRect.size.W = AatK
@@ -199,7 +199,7 @@ Partial Module ModuleDualCalc
 
         i = GetCompArtSize()
         ReDim Preserve LandPatrn.Comp(i)
-        LandPatrn.Comp(i) = CreateRect(Layers.Body, PtLoc, DimMod.Top, PtRect, 0, "")
+        LandPatrn.Comp(i) = CreateRect(LayerNumber.Comp, PtLoc, DimMod.Top, PtRect, 0, "")
 
         '#W2L1 Outline
 
@@ -233,7 +233,7 @@ Partial Module ModuleDualCalc
 
         i = GetCompArtSize()
         ReDim Preserve LandPatrn.Comp(i)
-        LandPatrn.Comp(i) = CreatePoly(Layers.Body, PtLoc, DimMod.Top, W2L1Polygon)
+        LandPatrn.Comp(i) = CreatePoly(LayerNumber.Comp, PtLoc, DimMod.Top, W2L1Polygon)
 
         ' The inward part is T1 minus the overhang, reusing PtRect.size.W from the outward
         ' polygon. With T1 = 0.8 and an overhang of 0.5 it runs 0.3 under the body.
@@ -247,7 +247,7 @@ Partial Module ModuleDualCalc
 
         i = GetCompArtSize()
         ReDim Preserve LandPatrn.Comp(i)
-        LandPatrn.Comp(i) = CreatePoly(Layers.Body, PtLoc, DimMod.Top, W2L1Polygon, 0, 0, , "H")
+        LandPatrn.Comp(i) = CreatePoly(LayerNumber.Comp, PtLoc, DimMod.Top, W2L1Polygon, 0, 0, , "H")
 
         'g2
         PtRect.size.H = ThisDoc.Comp.Dimens.W2.nom
@@ -270,7 +270,7 @@ Partial Module ModuleDualCalc
         W2L1Polygon(2).Line.Endpoint.Y = W2L1Polygon(1).Line.Endpoint.Y
         i = GetCompArtSize()
         ReDim Preserve LandPatrn.Comp(i)
-        LandPatrn.Comp(i) = CreatePoly(Layers.Body, PtLoc, DimMod.Top, W2L1Polygon)
+        LandPatrn.Comp(i) = CreatePoly(LayerNumber.Comp, PtLoc, DimMod.Top, W2L1Polygon)
 
         PtRect.size.W = ThisDoc.Comp.Dimens.T2.nom - PtRect.size.W
         W2L1Polygon(0).Line.Endpoint.X = -PtRect.size.W
@@ -282,7 +282,7 @@ Partial Module ModuleDualCalc
 
         i = GetCompArtSize()
         ReDim Preserve LandPatrn.Comp(i)
-        LandPatrn.Comp(i) = CreatePoly(Layers.Body, PtLoc, DimMod.Top, W2L1Polygon, 0, 0, , "H")
+        LandPatrn.Comp(i) = CreatePoly(LayerNumber.Comp, PtLoc, DimMod.Top, W2L1Polygon, 0, 0, , "H")
 
         'L
         Dim xLc As Double
@@ -291,7 +291,7 @@ Partial Module ModuleDualCalc
 
         i = GetDimArtSize()
         ReDim Preserve LandPatrn.DimPts(i)
-        LandPatrn.DimPts(i).iLyr = Layers.Body
+        LandPatrn.DimPts(i).iLyr = LayerNumber.Comp
         LandPatrn.DimPts(i).View = DimMod.Top
         LandPatrn.DimPts(i).PtA.X = -xLc
         LandPatrn.DimPts(i).PtA.Y = yWL1
@@ -306,7 +306,7 @@ Partial Module ModuleDualCalc
         'W2
         i = GetDimArtSize()
         ReDim Preserve LandPatrn.DimPts(i)
-        LandPatrn.DimPts(i).iLyr = Layers.Body
+        LandPatrn.DimPts(i).iLyr = LayerNumber.Comp
         LandPatrn.DimPts(i).View = DimMod.Top
         LandPatrn.DimPts(i).PtA.X = ThisDoc.Comp.Dimens.L1.half
         LandPatrn.DimPts(i).PtA.Y = -ThisDoc.Comp.Dimens.W2.half
@@ -368,7 +368,7 @@ Partial Module ModuleDualCalc
 
         i = GetCompArtSize()
         ReDim Preserve LandPatrn.Comp(i)
-        LandPatrn.Comp(i) = CreatePoly(Layers.Body, PtLoc, DimMod.Front, WPolygon, , , True)
+        LandPatrn.Comp(i) = CreatePoly(LayerNumber.Comp, PtLoc, DimMod.Front, WPolygon, , , True)
 
         'L1
         PtRect.size.H = H2_OFFSET
@@ -384,13 +384,13 @@ Partial Module ModuleDualCalc
 
         i = GetCompArtSize()
         ReDim Preserve LandPatrn.Comp(i)
-        LandPatrn.Comp(i) = CreateRect(Layers.Body, PtLoc, DimMod.Front, PtRect, 0, "")
+        LandPatrn.Comp(i) = CreateRect(LayerNumber.Comp, PtLoc, DimMod.Front, PtRect, 0, "")
 
         PtLoc.X = ThisDoc.Comp.Dimens.L1.half - PtRect.size.halfW
 
         i = GetCompArtSize()
         ReDim Preserve LandPatrn.Comp(i)
-        LandPatrn.Comp(i) = CreateRect(Layers.Body, PtLoc, DimMod.Front, PtRect, 0, "")
+        LandPatrn.Comp(i) = CreateRect(LayerNumber.Comp, PtLoc, DimMod.Front, PtRect, 0, "")
 
         'T1
         ReDim WPolygon(1)
@@ -409,7 +409,7 @@ Partial Module ModuleDualCalc
 
         i = GetCompArtSize()
         ReDim Preserve LandPatrn.Comp(i)
-        LandPatrn.Comp(i) = CreatePoly(Layers.Body, PtLoc, DimMod.Front, WPolygon, , , , "H")
+        LandPatrn.Comp(i) = CreatePoly(LayerNumber.Comp, PtLoc, DimMod.Front, WPolygon, , , , "H")
 
         'T2
         PtLoc.X = -PtLoc.X
@@ -421,7 +421,7 @@ Partial Module ModuleDualCalc
 
         i = GetCompArtSize()
         ReDim Preserve LandPatrn.Comp(i)
-        LandPatrn.Comp(i) = CreatePoly(Layers.Body, PtLoc, DimMod.Front, WPolygon, , , , "H")
+        LandPatrn.Comp(i) = CreatePoly(LayerNumber.Comp, PtLoc, DimMod.Front, WPolygon, , , , "H")
 
         'Comp.Dimens:
         'A
@@ -429,7 +429,7 @@ Partial Module ModuleDualCalc
 
         i = GetDimArtSize()
         ReDim Preserve LandPatrn.DimPts(i)
-        LandPatrn.DimPts(i).iLyr = Layers.Body
+        LandPatrn.DimPts(i).iLyr = LayerNumber.Comp
         LandPatrn.DimPts(i).View = "F"
         LandPatrn.DimPts(i).PtA.X = -xT
         LandPatrn.DimPts(i).PtA.Y = -H2_OFFSET
@@ -448,7 +448,7 @@ Partial Module ModuleDualCalc
 
         i = GetDimArtSize()
         ReDim Preserve LandPatrn.DimPts(i)
-        LandPatrn.DimPts(i).iLyr = Layers.Body
+        LandPatrn.DimPts(i).iLyr = LayerNumber.Comp
         LandPatrn.DimPts(i).View = DimMod.Front
         LandPatrn.DimPts(i).PtA.X = -xT
         LandPatrn.DimPts(i).PtA.Y = -yt
@@ -468,7 +468,7 @@ Partial Module ModuleDualCalc
 
         i = GetDimArtSize()
         ReDim Preserve LandPatrn.DimPts(i)
-        LandPatrn.DimPts(i).iLyr = Layers.Body
+        LandPatrn.DimPts(i).iLyr = LayerNumber.Comp
         LandPatrn.DimPts(i).View = DimMod.Front
         LandPatrn.DimPts(i).PtA.X = -xT
         LandPatrn.DimPts(i).PtA.Y = yt
@@ -485,7 +485,7 @@ Partial Module ModuleDualCalc
             LandPatrn.DimPts(i).Value = LandPatrn.DimPts(i).Value & "1"
             i = GetDimArtSize()
             ReDim Preserve LandPatrn.DimPts(i)
-            LandPatrn.DimPts(i).iLyr = Layers.Body
+            LandPatrn.DimPts(i).iLyr = LayerNumber.Comp
             LandPatrn.DimPts(i).View = DimMod.Front
             ' This spans from L1/2 - T2 to the right lead end at L1/2, mirroring T1 at the left.
             LandPatrn.DimPts(i).PtA.X = xT - ThisDoc.Comp.Dimens.T2.nom

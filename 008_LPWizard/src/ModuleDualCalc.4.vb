@@ -58,7 +58,7 @@ Partial Module ModuleDualCalc
         ReDim Preserve Globals.LandPatrn.Comp(stArtw)
         ' Every artwork and dimension entry is added the same way: grow the array to upper bound
         ' stArtw or stDim, then fill that slot.
-        Globals.LandPatrn.Comp(stArtw) = Artwork.CreatePoly(LPCore.LayerNumber.CompOutlines, Start, Globals.DimMod.Side, TabPly, 0, 0, True, "", False)
+        Globals.LandPatrn.Comp(stArtw) = Artwork.CreatePoly(LPCore.LayerNumber.Comp, Start, Globals.DimMod.Side, TabPly, 0, 0, True, "", False)
 
         Dim TabS As LPCore.Data.Structures.sRect      'Size of tab (H & W)
         'Add tab to outline
@@ -78,7 +78,7 @@ Partial Module ModuleDualCalc
             Start.Y = 0.0#
             stArtw = Artwork.GetCompArtSize()
             ReDim Preserve Globals.LandPatrn.Comp(stArtw)
-            Globals.LandPatrn.Comp(stArtw) = Artwork.CreateRect(LPCore.LayerNumber.CompOutlines, Start, Globals.DimMod.Side, TabS, 0, "", False)
+            Globals.LandPatrn.Comp(stArtw) = Artwork.CreateRect(LPCore.LayerNumber.Comp, Start, Globals.DimMod.Side, TabS, 0, "", False)
             'W1
             SpanB = 0.0#
 
@@ -87,7 +87,7 @@ Partial Module ModuleDualCalc
             ReDim Preserve Globals.LandPatrn.DimPts(stDim)
             With Globals.LandPatrn.DimPts(stDim)
 
-                .iLyr = LPCore.LayerNumber.CompOutlines
+                .iLyr = LPCore.LayerNumber.Comp
                 .View = Globals.DimMod.Side
                 .PtA.X = SpanB
                 .PtA.Y = -Globals.ThisDoc.Comp.Dimens.W1.half
@@ -114,7 +114,7 @@ Partial Module ModuleDualCalc
                         'To represent the lead, add a rect
                         stArtw = Artwork.GetCompArtSize()
                         ReDim Preserve Globals.LandPatrn.Comp(stArtw)
-                        Globals.LandPatrn.Comp(stArtw) = Artwork.CreateRect(LPCore.LayerNumber.CompOutlines, Start, Globals.DimMod.Side, TabS, 0, "", False)
+                        Globals.LandPatrn.Comp(stArtw) = Artwork.CreateRect(LPCore.LayerNumber.Comp, Start, Globals.DimMod.Side, TabS, 0, "", False)
                     Else
                         If Globals.LandPatrn.Pins(IP).Map = 1 Or Globals.LandPatrn.Pins(IP).Map = 2 Then
                             'Only pins 1 and 2 get a rectangle here, so the width of the pack is shown once
@@ -122,7 +122,7 @@ Partial Module ModuleDualCalc
 
                             stArtw = Artwork.GetCompArtSize()
                             ReDim Preserve Globals.LandPatrn.Comp(stArtw)
-                            Globals.LandPatrn.Comp(stArtw) = Artwork.CreateRect(LPCore.LayerNumber.CompOutlines, Start, Globals.DimMod.Side, TabS, 0, "H", False)
+                            Globals.LandPatrn.Comp(stArtw) = Artwork.CreateRect(LPCore.LayerNumber.Comp, Start, Globals.DimMod.Side, TabS, 0, "H", False)
                         End If
                     End If
                 End If
@@ -135,7 +135,7 @@ Partial Module ModuleDualCalc
                 stDim = Artwork.GetDimArtSize()
                 ReDim Preserve Globals.LandPatrn.DimPts(stDim)
                 With Globals.LandPatrn.DimPts(stDim)
-                    .iLyr = LPCore.LayerNumber.CompOutlines
+                    .iLyr = LPCore.LayerNumber.Comp
                     .View = Globals.DimMod.Side
                     .PtA.X = SpanB
                     .PtA.Y = -Globals.ThisDoc.Comp.Pins.Pin(1).Loc.Y
@@ -159,7 +159,7 @@ Partial Module ModuleDualCalc
             stDim = Artwork.GetDimArtSize()
             ReDim Preserve Globals.LandPatrn.DimPts(stDim)
             With Globals.LandPatrn.DimPts(stDim)
-                .iLyr = LPCore.LayerNumber.CompOutlines
+                .iLyr = LPCore.LayerNumber.Comp
                 .View = Globals.DimMod.Side
                 .PtA.X = SpanB
                 .PtA.Y = -Globals.ThisDoc.Comp.Pins.Pin(1).Loc.Y - DimH
@@ -178,7 +178,7 @@ Partial Module ModuleDualCalc
         stDim = Artwork.GetDimArtSize()
         ReDim Preserve Globals.LandPatrn.DimPts(stDim)
         With Globals.LandPatrn.DimPts(stDim)
-            .iLyr = LPCore.LayerNumber.CompOutlines
+            .iLyr = LPCore.LayerNumber.Comp
             .View = Globals.DimMod.Side
             ' The B line spans the whole body, -B.half to B.half. It is anchored at the tab edge
             ' and aligned with the H1.max side.

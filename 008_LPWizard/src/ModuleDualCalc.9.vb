@@ -27,12 +27,12 @@ Partial Module ModuleDualCalc
 
       dimpts = Artwork.GetArtworkSize
       ReDim Preserve LandPatrn.Artworks(dimpts)
-      LandPatrn.Artworks(dimpts) = Artwork.CreateRect(LayerNumber.SilkScreenTop, Loc, "T", r, ThisDoc.Draft.BdyOtl, "", False)
+      LandPatrn.Artworks(dimpts) = Artwork.CreateRect(LayerNumber.Otl, Loc, "T", r, ThisDoc.Draft.BdyOtl, "", False)
 
       'Setting the Overall Width Dimension text (Amax)
       dimpts = Artwork.GetDimArtSize
       ReDim Preserve LandPatrn.DimPts(dimpts)
-      LandPatrn.DimPts(dimpts).iLyr = LayerNumber.SilkScreenTop
+      LandPatrn.DimPts(dimpts).iLyr = LayerNumber.Otl
       LandPatrn.DimPts(dimpts).View = "T"
       ' Amax spans the bottom edge of the outline from corner to corner. Align is half of V2 plus
       ' the outline width, negated for this edge.
@@ -49,7 +49,7 @@ Partial Module ModuleDualCalc
       'Setting the Overall height Dimension text (Bmax)
       dimpts = Artwork.GetDimArtSize
       ReDim Preserve LandPatrn.DimPts(dimpts)
-      LandPatrn.DimPts(dimpts).iLyr = LayerNumber.SilkScreenTop
+      LandPatrn.DimPts(dimpts).iLyr = LayerNumber.Otl
       LandPatrn.DimPts(dimpts).View = "T"
       ' Bmax spans the right edge from bottom to top corner, aligned by half of V1 plus the
       ' outline width.
@@ -89,7 +89,7 @@ Partial Module ModuleDualCalc
       ReDim Preserve LandPatrn.Goals(goalpts)
       LandPatrn.Goals(goalpts).View = "T"
       LandPatrn.Goals(goalpts).Type = Shape.Rect.Name
-      LandPatrn.Goals(goalpts).iLyr = LayerNumber.PasteTop
+      LandPatrn.Goals(goalpts).iLyr = LayerNumber.Goal
       LandPatrn.Goals(goalpts).Rect.size.W = ThisDoc.Comp.Dimens.A.nom
       LandPatrn.Goals(goalpts).Rect.size.H = ThisDoc.Comp.Dimens.B.nom
 
@@ -136,7 +136,7 @@ Partial Module ModuleDualCalc
             End If
          Next
 
-      ElseIf ThisDoc.Comp.Misc.LeadShp = LeadStyle.Flat Then      '<=== lead style is 4 or flat
+      ElseIf ThisDoc.Comp.Misc.LeadShp = LeadShp.DRect Then      '<=== lead style is 4 or flat
 
          Dim R1 As sRect
          R1.size.H = ThisDoc.Comp.Dimens.W1.nom
@@ -244,9 +244,9 @@ Partial Module ModuleDualCalc
                ' Pin 1 uses r21, which is longer by Add when T2.max differs from T1.max; otherwise
                ' r21 copies r.
                If i = 1 Then
-                  LandPatrn.Goals(goalpts) = Artwork.CreatePoly(LayerNumber.PasteTop, Loc, DimMod.Top, r21, 0, Rot, True, "", False)
+                  LandPatrn.Goals(goalpts) = Artwork.CreatePoly(LayerNumber.Goal, Loc, DimMod.Top, r21, 0, Rot, True, "", False)
                Else
-                  LandPatrn.Goals(goalpts) = Artwork.CreatePoly(LayerNumber.PasteTop, Loc, DimMod.Top, r, 0, Rot, True, "", False)
+                  LandPatrn.Goals(goalpts) = Artwork.CreatePoly(LayerNumber.Goal, Loc, DimMod.Top, r, 0, Rot, True, "", False)
                End If
 
             End If
@@ -369,29 +369,29 @@ Partial Module ModuleDualCalc
             ' positions matched.
             Select Case ThisDoc.Comp.Pins.Pin1Loc
                Case 1 '
-                  LandPatrn.Goals(goalpts) = Artwork.CreateTabChamfer(LayerNumber.PasteTop, Loc, DimMod.Top, r, 0, SD, 0, ThisDoc.Comp.Dimens.TabR.nom, False)
+                  LandPatrn.Goals(goalpts) = Artwork.CreateTabChamfer(LayerNumber.Goal, Loc, DimMod.Top, r, 0, SD, 0, ThisDoc.Comp.Dimens.TabR.nom, False)
                Case PPStartingPin '( for ss dimensions used when the loc is characteristic)
-                  LandPatrn.Goals(goalpts) = Artwork.CreateTabChamfer(LayerNumber.PasteTop, Loc, DimMod.Top, r, 0, SD, 1, ThisDoc.Comp.Dimens.TabR.nom, False)
+                  LandPatrn.Goals(goalpts) = Artwork.CreateTabChamfer(LayerNumber.Goal, Loc, DimMod.Top, r, 0, SD, 1, ThisDoc.Comp.Dimens.TabR.nom, False)
 
                Case PPStartingPin + 1 '
-                  LandPatrn.Goals(goalpts) = Artwork.CreateTabChamfer(LayerNumber.PasteTop, Loc, DimMod.Top, r, 0, SD, 2, ThisDoc.Comp.Dimens.TabR.nom, False)
+                  LandPatrn.Goals(goalpts) = Artwork.CreateTabChamfer(LayerNumber.Goal, Loc, DimMod.Top, r, 0, SD, 2, ThisDoc.Comp.Dimens.TabR.nom, False)
                Case ThisDoc.Comp.Pins.SigPos
-                  LandPatrn.Goals(goalpts) = Artwork.CreateTabChamfer(LayerNumber.PasteTop, Loc, DimMod.Top, r, 0, SD, 3, ThisDoc.Comp.Dimens.TabR.nom, False)
+                  LandPatrn.Goals(goalpts) = Artwork.CreateTabChamfer(LayerNumber.Goal, Loc, DimMod.Top, r, 0, SD, 3, ThisDoc.Comp.Dimens.TabR.nom, False)
 
                Case Else     ' if this then not vertical or horizontal oriented  part
                   If ThisDoc.Comp.Dimens.TabR.nom > 0 Then
-                     LandPatrn.Goals(goalpts) = Artwork.CreateRndRect(LayerNumber.PasteTop, Loc, DimMod.Top, r, 0, ThisDoc.Comp.Dimens.TabR.nom, False)
+                     LandPatrn.Goals(goalpts) = Artwork.CreateRndRect(LayerNumber.Goal, Loc, DimMod.Top, r, 0, ThisDoc.Comp.Dimens.TabR.nom, False)
                   Else
-                     LandPatrn.Goals(goalpts) = Artwork.CreateRect(LayerNumber.PasteTop, Loc, DimMod.Top, r, 0, "", False)
+                     LandPatrn.Goals(goalpts) = Artwork.CreateRect(LayerNumber.Goal, Loc, DimMod.Top, r, 0, "", False)
                   End If
             End Select
 
          Else
 
             If ThisDoc.Comp.Dimens.TabR.nom > 0 Then
-               LandPatrn.Goals(goalpts) = Artwork.CreateRndRect(LayerNumber.PasteTop, Loc, DimMod.Top, r, 0, ThisDoc.Comp.Dimens.TabR.nom, False)
+               LandPatrn.Goals(goalpts) = Artwork.CreateRndRect(LayerNumber.Goal, Loc, DimMod.Top, r, 0, ThisDoc.Comp.Dimens.TabR.nom, False)
             Else
-               LandPatrn.Goals(goalpts) = Artwork.CreateRect(LayerNumber.PasteTop, Loc, DimMod.Top, r, 0, "", False)
+               LandPatrn.Goals(goalpts) = Artwork.CreateRect(LayerNumber.Goal, Loc, DimMod.Top, r, 0, "", False)
             End If
 
          End If

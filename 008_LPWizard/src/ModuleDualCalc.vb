@@ -62,9 +62,9 @@ Partial Module ModuleDualCalc
         ThisDoc.Comp.Dimens.B.half = CalcHalf(ThisDoc.Comp.Dimens.B.nom)
         FP = False
 
-        ThisDoc.Proc.Setting.PadShape = Utilities.Shapes.Rect
-        ThisDoc.Proc.Setting.Pin1Shape = Utilities.Shapes.Rect
-        ThisDoc.Proc.Setting.AutoTrimShape = Utilities.Shapes.Rect
+        ThisDoc.Proc.Setting.PadShape = PadShape.Rect
+        ThisDoc.Proc.Setting.Pin1Shape = PadShape.Rect
+        ThisDoc.Proc.Setting.AutoTrimShape = PadShape.Rect
         ' ErrCode marks how far the calculation has got. It goes back to 0 only after every step
         ' has finished.
         ThisDoc.Comp.ErrCode = 10

@@ -26,19 +26,18 @@ Partial Module ModuleHdrCalc
 
 		'set up library reference
 		Select Case ThisDoc.Draft.AssyMap
-			' The mapping is inverted: the Min map draws the maximum body and the Max map draws
-			' the minimum body. The label always names the dimension actually used.
-			Case MapNum.Min
+			' The label always names the dimension actually used.
+			Case AsyMapTo.Max
 				AssyRef.size.W = ThisDoc.Comp.Dimens.A.max
-				If ThisDoc.Comp.Misc.MountStyle = MntStyle.SMD Then
+				If ThisDoc.Comp.Misc.MountStyle = MountStyle.Vert Then
 					AssyRef.size.H = ThisDoc.Comp.Dimens.B.max
 				Else
 					AssyRef.size.H = ThisDoc.Comp.Dimens.T1.max
 				End If
 				label = My.Resources.String_max
-			Case MapNum.Max
+			Case AsyMapTo.Min
 				AssyRef.size.W = ThisDoc.Comp.Dimens.A.min
-				If ThisDoc.Comp.Misc.MountStyle = MntStyle.SMD Then
+				If ThisDoc.Comp.Misc.MountStyle = MountStyle.Vert Then
 					AssyRef.size.H = ThisDoc.Comp.Dimens.B.min
 				Else
 					AssyRef.size.H = ThisDoc.Comp.Dimens.T1.min
@@ -46,7 +45,7 @@ Partial Module ModuleHdrCalc
 				label = My.Resources.String_min
 			Case Else
 				AssyRef.size.W = ThisDoc.Comp.Dimens.A.nom
-				If ThisDoc.Comp.Misc.MountStyle = MntStyle.SMD Then
+				If ThisDoc.Comp.Misc.MountStyle = MountStyle.Vert Then
 					AssyRef.size.H = ThisDoc.Comp.Dimens.B.nom
 				Else
 					AssyRef.size.H = ThisDoc.Comp.Dimens.T1.nom
@@ -74,11 +73,11 @@ Partial Module ModuleHdrCalc
 			c = Artwork.GetArtworkSize()
 			' The new artwork goes in slot c, right after the array has been grown to end at c.
 			ReDim Preserve LandPatrn.Artworks(0 To c)
-			LandPatrn.Artworks(c) = Artwork.CreateRect(LayerNumber.MechPrimary, loc,
+			LandPatrn.Artworks(c) = Artwork.CreateRect(LayerNumber.ADT, loc,
 				DimMod.Top, size, ThisDoc.Draft.AsyLn, "", False)
 
 			'move to 1st pin position
-			If ThisDoc.Comp.Misc.MountStyle = MntStyle.THT Then
+			If ThisDoc.Comp.Misc.MountStyle = MountStyle.RtAngle Then
 				' Leads start at the lower body edge of the first column and step right by
 				' PitchCol. There is one lead per column, and each is H1.max long whatever size
 				' map is chosen.
@@ -90,7 +89,7 @@ Partial Module ModuleHdrCalc
 				For p = 1 To ThisDoc.Comp.Pins.Col
 					c = Artwork.GetArtworkSize()
 					ReDim Preserve LandPatrn.Artworks(0 To c)
-					LandPatrn.Artworks(c) = Artwork.CreateLine(LayerNumber.MechPrimary, loc,
+					LandPatrn.Artworks(c) = Artwork.CreateLine(LayerNumber.ADT, loc,
 						DimMod.Top, Pin, ThisDoc.Draft.AsyLn, "")
 					loc.X = loc.X + ThisDoc.Comp.Dimens.PitchCol
 				Next p
@@ -100,7 +99,7 @@ Partial Module ModuleHdrCalc
 			loc.Y = BodyOffset.Y
 			c = Artwork.GetDimArtSize()
 			ReDim Preserve LandPatrn.DimPts(0 To c)
-			LandPatrn.DimPts(c).iLyr = LayerNumber.MechPrimary
+			LandPatrn.DimPts(c).iLyr = LayerNumber.ADT
 			LandPatrn.DimPts(c).View = DimMod.Top
 			LandPatrn.DimPts(c).PtA.X = loc.X - size.size.halfW
 			' Dimension points use the negated Y of the body centre.
@@ -115,7 +114,7 @@ Partial Module ModuleHdrCalc
 			LandPatrn.DimPts(c).Value = "A" & label
 			c = Artwork.GetDimArtSize()
 			ReDim Preserve LandPatrn.DimPts(0 To c)
-			LandPatrn.DimPts(c).iLyr = LayerNumber.MechPrimary
+			LandPatrn.DimPts(c).iLyr = LayerNumber.ADT
 			LandPatrn.DimPts(c).View = DimMod.Top
 			LandPatrn.DimPts(c).PtA.X = loc.X + size.size.halfW
 			LandPatrn.DimPts(c).PtA.Y = -loc.Y - size.size.halfH
@@ -126,7 +125,7 @@ Partial Module ModuleHdrCalc
 			LandPatrn.DimPts(c).Offset = DimMod.Up
 			LandPatrn.DimPts(c).Extend = DimMod.DnRt
 			LandPatrn.DimPts(c).Orient = DimMod.V
-			If ThisDoc.Comp.Misc.MountStyle = MntStyle.SMD Then
+			If ThisDoc.Comp.Misc.MountStyle = MountStyle.Vert Then
 				LandPatrn.DimPts(c).Value = "B"
 			Else
 				' A through-hole body height is measured as T, so the label reads like "T"
@@ -152,19 +151,19 @@ Partial Module ModuleHdrCalc
 						ReDim Preserve LandPatrn.Artworks(0 To c)
 						'determine the pad shape
 						If p = 1 Then
-							If ThisDoc.Proc.Setting.Pin1Shape = PinShape.Round Then
-								LandPatrn.Artworks(c) = Artwork.CreateCircle(LayerNumber.MechPrimary, loc,
+							If ThisDoc.Proc.Setting.Pin1Shape = PadShape.Round Then
+								LandPatrn.Artworks(c) = Artwork.CreateCircle(LayerNumber.ADT, loc,
 									DimMod.Top, hole, ThisDoc.Draft.AsyLn, "", False)
 							Else
-								LandPatrn.Artworks(c) = Artwork.CreateRect(LayerNumber.MechPrimary, loc,
+								LandPatrn.Artworks(c) = Artwork.CreateRect(LayerNumber.ADT, loc,
 									DimMod.Top, size, ThisDoc.Draft.AsyLn, "", False)
 							End If
 						ElseIf p > 1 Then
-							If ThisDoc.Proc.Setting.PadShape = PadType.Round Then
-								LandPatrn.Artworks(c) = Artwork.CreateCircle(LayerNumber.MechPrimary, loc,
+							If ThisDoc.Proc.Setting.PadShape = PadShape.Round Then
+								LandPatrn.Artworks(c) = Artwork.CreateCircle(LayerNumber.ADT, loc,
 									DimMod.Top, hole, ThisDoc.Draft.AsyLn, "", False)
 							Else
-								LandPatrn.Artworks(c) = Artwork.CreateRect(LayerNumber.MechPrimary, loc,
+								LandPatrn.Artworks(c) = Artwork.CreateRect(LayerNumber.ADT, loc,
 									DimMod.Top, size, ThisDoc.Draft.AsyLn, "", False)
 							End If
 						End If
@@ -198,12 +197,12 @@ Partial Module ModuleHdrCalc
 
 		'silkscreen artwork
 		Dim SilkUnmt As Double = 2.0R * ThisDoc.Rule.Silk2Pad + ThisDoc.Draft.SilkLn
-		If ThisDoc.Comp.Misc.MountStyle = MntStyle.SMD Then
+		If ThisDoc.Comp.Misc.MountStyle = MountStyle.Vert Then
 			Select Case ThisDoc.Draft.SilkMap
-				Case MapNum.Min
+				Case AsyMapTo.Max
 					SilkRef.size.W = ThisDoc.Comp.Dimens.A.max
 					SilkRef.size.H = ThisDoc.Comp.Dimens.B.max
-				Case MapNum.Max
+				Case AsyMapTo.Min
 					SilkRef.size.W = ThisDoc.Comp.Dimens.A.min
 					SilkRef.size.H = ThisDoc.Comp.Dimens.B.min
 				Case Else
@@ -225,10 +224,10 @@ Partial Module ModuleHdrCalc
 			If margin > max Then LandPatrn.Dimens.R2 = Rounding.RoundUp(margin, ThisDoc.Draft.SilkRnd) Else LandPatrn.Dimens.R2 = max
 		Else
 			Select Case ThisDoc.Draft.SilkMap
-				Case MapNum.Min
+				Case AsyMapTo.Max
 					SilkRef.size.W = ThisDoc.Comp.Dimens.A.max
 					SilkRef.size.H = ThisDoc.Comp.Dimens.T1.max
-				Case MapNum.Max
+				Case AsyMapTo.Min
 					SilkRef.size.W = ThisDoc.Comp.Dimens.A.min
 					SilkRef.size.H = ThisDoc.Comp.Dimens.T1.min
 				Case Else
@@ -255,11 +254,11 @@ Partial Module ModuleHdrCalc
 			'draw silkscreen outline
 			c = Artwork.GetArtworkSize()
 			ReDim Preserve LandPatrn.Artworks(0 To c)
-			LandPatrn.Artworks(c) = Artwork.CreateRect(LayerNumber.SilkPrimary, loc,
+			LandPatrn.Artworks(c) = Artwork.CreateRect(LayerNumber.SST, loc,
 				DimMod.Top, size, ThisDoc.Draft.SilkLn, "", False)
 
 			'move to 1st pin position
-			If ThisDoc.Comp.Misc.MountStyle = MntStyle.THT Then
+			If ThisDoc.Comp.Misc.MountStyle = MountStyle.RtAngle Then
 				loc.X = loc.X - LandPatrn.Dimens.halfC1
 				loc.Y = loc.Y - LandPatrn.Dimens.halfR2
 				'draw leads
@@ -272,7 +271,7 @@ Partial Module ModuleHdrCalc
 				For p = 1 To ThisDoc.Comp.Pins.Col
 					c = Artwork.GetArtworkSize()
 					ReDim Preserve LandPatrn.Artworks(0 To c)
-					LandPatrn.Artworks(c) = Artwork.CreateLine(LayerNumber.SilkPrimary, loc,
+					LandPatrn.Artworks(c) = Artwork.CreateLine(LayerNumber.SST, loc,
 						DimMod.Top, Pin2Pad, ThisDoc.Draft.SilkLn, "")
 					loc.X = loc.X + ThisDoc.Comp.Dimens.PitchCol
 				Next p
@@ -282,7 +281,7 @@ Partial Module ModuleHdrCalc
 			loc.Y = BodyOffset.Y
 			c = Artwork.GetDimArtSize()
 			ReDim Preserve LandPatrn.DimPts(0 To c)
-			LandPatrn.DimPts(c).iLyr = LayerNumber.SilkPrimary
+			LandPatrn.DimPts(c).iLyr = LayerNumber.SST
 			LandPatrn.DimPts(c).View = DimMod.Top
 			LandPatrn.DimPts(c).PtA.X = loc.X - LandPatrn.Dimens.halfR1
 			LandPatrn.DimPts(c).PtA.Y = -loc.Y + LandPatrn.Dimens.halfR2
@@ -296,7 +295,7 @@ Partial Module ModuleHdrCalc
 			LandPatrn.DimPts(c).Value = "R1"
 			c = Artwork.GetDimArtSize()
 			ReDim Preserve LandPatrn.DimPts(0 To c)
-			LandPatrn.DimPts(c).iLyr = LayerNumber.SilkPrimary
+			LandPatrn.DimPts(c).iLyr = LayerNumber.SST
 			LandPatrn.DimPts(c).View = DimMod.Top
 			LandPatrn.DimPts(c).PtA.X = loc.X + LandPatrn.Dimens.halfR1
 			LandPatrn.DimPts(c).PtA.Y = -loc.Y - LandPatrn.Dimens.halfR2
@@ -312,7 +311,7 @@ Partial Module ModuleHdrCalc
 			' The pin-one dot is added only when SigPos is above 1. Its diameter is 2 × pad2Pad,
 			' and it is drawn with a line as wide as the dot.
 			If ThisDoc.Comp.Pins.SigPos > 1 Then
-				If ThisDoc.Unit > LenUnits.mm Then
+				If ThisDoc.Unit > 1 Then
 					pad2Pad = 0.127
 				Else
 					pad2Pad = 0.125
@@ -334,7 +333,7 @@ Partial Module ModuleHdrCalc
 				End If
 				c = Artwork.GetArtworkSize()
 				ReDim Preserve LandPatrn.Artworks(0 To c)
-				LandPatrn.Artworks(c) = Artwork.CreateCircle(LayerNumber.SilkPrimary, loc,
+				LandPatrn.Artworks(c) = Artwork.CreateCircle(LayerNumber.SST, loc,
 					DimMod.Top, hole, hole.D, "", False)
 
 			End If 'Comp.Pins.SigPos > 1
@@ -361,7 +360,7 @@ Partial Module ModuleHdrCalc
 		loc.X = 0.0R
 
 		'get the y offset
-		If ThisDoc.Comp.Misc.MountStyle = MntStyle.SMD Then
+		If ThisDoc.Comp.Misc.MountStyle = MountStyle.Vert Then
 			' Through-hole text is placed from V2 less CYX, while SMD text is placed from the silk
 			' outline. In both cases it is raised by half the text height plus Silk2Pad.
 			loc.Y = LandPatrn.OriginOffset.Y + LandPatrn.Dimens.R2 / 2.0R + ThisDoc.Draft.SilkTxt.H / 2.0R + ThisDoc.Rule.Silk2Pad
@@ -374,7 +373,7 @@ Partial Module ModuleHdrCalc
 		If ThisDoc.Draft.SilkTxt.H > 0.0R Then
 			i = Artwork.GetArtworkSize()
 			ReDim Preserve LandPatrn.Artworks(0 To i)
-			LandPatrn.Artworks(i) = Artwork.CreateText(LayerNumber.SilkPrimary, loc, "T",
+			LandPatrn.Artworks(i) = Artwork.CreateText(LayerNumber.SST, loc, "T",
 				ThisDoc.Draft.SilkTxt.H, s, 0, strRefDes)
 		End If
 

@@ -156,7 +156,7 @@ Partial Module ModuleHdrCalc
                 Y = LandPatrn.Dimens.halfC2
         End Select
 
-        If ThisDoc.Proc.Setting.Origin = INCH_SYS.CENTER_ORIGIN Then
+        If ThisDoc.Proc.Setting.Origin = Origin.Centroid Then
             LandPatrn.OriginOffset.X = 0
             LandPatrn.OriginOffset.Y = 0
         Else
@@ -429,7 +429,7 @@ exitpinassign:
                     Calculations.Copy2LP(ThisDoc.Comp.Pins.Pin(I), LandPatrn.Pins(I))
 
                     'set bshow flag accordings to type of pin
-                    If ThisDoc.Comp.Pins.ShowType = PIN_TYPE.NO_PATTERN Then
+                    If ThisDoc.Comp.Pins.ShowType = ShowType.Show Then
                         ' With no pattern every pin is shown, whatever its own flag.
                         LandPatrn.Pins(I).bShow = True
                     Else
@@ -446,12 +446,12 @@ exitpinassign:
                     LandPatrn.Pins(I).Name = ThisDoc.Comp.Pins.Pin(I).Name.ToString
                     Select Case ThisDoc.Comp.Pins.ShowType
                         'pin active flag has to be defined based on another pin for Din Spec B (LP03)
-                        Case PIN_TYPE.SILK_SCREEN
+                        Case ShowType.Delete
                             If LandPatrn.Pins(I).bShow Then
-                                LandPatrn.Pins(I).iShow = HOLE_TYPE.NON_PLATE
+                                LandPatrn.Pins(I).iShow = ShowType.Show
                                 ThisDoc.Comp.Pins.SigTtl = ThisDoc.Comp.Pins.SigTtl + 1
                             Else
-                                LandPatrn.Pins(I).iShow = HOLE_TYPE.PAD
+                                LandPatrn.Pins(I).iShow = ShowType.Delete
                                 ' A hidden pin loses its name and hole here. In the BOTH_PAD case
                                 ' below it keeps its name.
                                 LandPatrn.Pins(I).Name = Nothing
@@ -459,12 +459,12 @@ exitpinassign:
                                 LandPatrn.Pins(I).Hole.DY = 0
                                 LandPatrn.Pins(I).Hole.Plate = False
                             End If
-                        Case PIN_TYPE.BOTH_PAD
+                        Case ShowType.Hide
                             If LandPatrn.Pins(I).bShow Then
-                                LandPatrn.Pins(I).iShow = HOLE_TYPE.NON_PLATE
+                                LandPatrn.Pins(I).iShow = ShowType.Show
                                 ThisDoc.Comp.Pins.SigTtl = ThisDoc.Comp.Pins.SigTtl + 1
                             Else
-                                LandPatrn.Pins(I).iShow = HOLE_TYPE.NON_PLATE_BY_PAD
+                                LandPatrn.Pins(I).iShow = ShowType.Hide
                                 LandPatrn.Pins(I).Hole.DX = 0
                                 LandPatrn.Pins(I).Hole.DY = 0
                                 LandPatrn.Pins(I).Hole.Plate = False
@@ -596,7 +596,7 @@ exitpinassign:
                         GenerateLandPatternName = "RJ_"
                         ' RJ and USB read ThisDoc rather than CurrentDoc, so their names follow
                         ' the active document whichever doc is passed.
-                        If ThisDoc.Comp.Misc.MountStyle = MOUNTSTYLE.RIGHTANGLE Then
+                        If ThisDoc.Comp.Misc.MountStyle = MountStyle.RtAngle Then
                             GenerateLandPatternName &= "RA"
                         Else
                             GenerateLandPatternName &= "V"
@@ -606,7 +606,7 @@ exitpinassign:
             Case Globals.CompType.HDR, Globals.CompType.SHDR
                 '<lib prefix>+<mount style>+<pin count>+W+<pad spacing W>+P+<pad spacing P>[+_+<pad spacing P>]+_+<Row cnt>+X+<Col cnt>
                 GenerateLandPatternName = CurrentDoc.Comp.LandPrefix
-                If CurrentDoc.Comp.Misc.MountStyle = MOUNTSTYLE.VERTICAL Then
+                If CurrentDoc.Comp.Misc.MountStyle = MountStyle.Vert Then
                     GenerateLandPatternName &= "V"
                 Else
                     GenerateLandPatternName &= "RA"
@@ -626,7 +626,7 @@ exitpinassign:
                 ' The height term is T1.nom + H1.max for vertical mounts and SHDR, and B.nom again
                 ' otherwise.
                 If CurrentDoc.HinName Then
-                    If CurrentDoc.Comp.Misc.MountStyle = MOUNTSTYLE.VERTICAL Or Globals.CalcType = Globals.CompType.SHDR Then
+                    If CurrentDoc.Comp.Misc.MountStyle = MountStyle.Vert Or Globals.CalcType = Globals.CompType.SHDR Then
                         GenerateLandPatternName &= "X" & mm2c(CurrentDoc.Comp.Dimens.T1.nom + CurrentDoc.Comp.Dimens.H1.max)
                     Else
                         GenerateLandPatternName &= "X" & mm2c(CurrentDoc.Comp.Dimens.B.nom)
@@ -635,7 +635,7 @@ exitpinassign:
                 GenerateLandPatternName &= CurrentDoc.fSufx
             Case Globals.CompType.USB
                 GenerateLandPatternName = "USB"
-                If ThisDoc.Comp.Misc.BodyStyle = BODY_STYLE_TYPE.TYPEA Then
+                If ThisDoc.Comp.Misc.BodyStyle = 0 Then
                     GenerateLandPatternName &= "A"
                 Else
                     GenerateLandPatternName &= "B"

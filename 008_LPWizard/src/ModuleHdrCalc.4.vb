@@ -26,15 +26,15 @@ Partial Module ModuleHdrCalc
         Select Case CalcType
             Case CompType.DSUB
                 str = Components.GetDescByCompType(CalcType) & ","
-                If (CurrentDoc.Comp.Misc.MountStyle And MtgStl.hDen) > 0 Then str = str & " high density,"
+                If (CurrentDoc.Comp.Misc.MountStyle And 1) > 0 Then str = str & " high density,"
                 ' MountStyle is treated as bit flags here: no Ang bit means right angle.
-                If (CurrentDoc.Comp.Misc.MountStyle And MtgStl.Ang) = 0 Then
+                If (CurrentDoc.Comp.Misc.MountStyle And 2) = 0 Then
                     str = str & "right angle"
                 Else
                     str = str & "vertical"
                 End If
                 str = str & ","
-                If CurrentDoc.Comp.Pins.PinOrder = PinIds.Plug Then
+                If CurrentDoc.Comp.Pins.PinOrder = 8 Then
                     str = str & "plug"
                 Else
                     str = str & "recept."
@@ -54,7 +54,7 @@ Partial Module ModuleHdrCalc
                         str = Components.GetDescByCompType(CalcType)
                     Case CompType.RJ
                         str = Components.GetDescByCompType(CalcType) & ","
-                        If CurrentDoc.Comp.Misc.MountStyle = MtgStl.Std Then
+                        If CurrentDoc.Comp.Misc.MountStyle = MountStyle.RtAngle Then
                             str = str & "right angle"
                         Else
                             str = str & "vertical"
@@ -66,7 +66,7 @@ Partial Module ModuleHdrCalc
                         str = Components.GetDescByCompType(CalcType)
                 End Select
                 str = str & ","
-                If CurrentDoc.Comp.Misc.MountStyle = MtgStl.Vert Then
+                If CurrentDoc.Comp.Misc.MountStyle = MountStyle.Vert Then
                     str = str & "vertical"
                 Else
                     str = str & "right angle"
@@ -86,7 +86,7 @@ Partial Module ModuleHdrCalc
                 Else
                     str = Components.GetDescByCompType(CompType.SHDR) & ","
                 End If
-                If CurrentDoc.Comp.Misc.MountStyle = MtgStl.Vert Then str = str & "vertical," Else str = str & "right angle,"
+                If CurrentDoc.Comp.Misc.MountStyle = MountStyle.Vert Then str = str & "vertical," Else str = str & "right angle,"
                 ' Equal pitches, or only a row pitch, produce one pitch value. Only a column pitch
                 ' uses that value instead. Two different nonzero pitches produce "row pitch X
                 ' pitch".
@@ -123,7 +123,7 @@ Partial Module ModuleHdrCalc
                 If CurrentDoc.HinName Then
                     ' Vertical headers and all SHDR use T1 + H1.max as height; a right-angle HDR
                     ' uses B.
-                    If CurrentDoc.Comp.Misc.MountStyle = MtgStl.Vert Or CalcType = CompType.SHDR Then
+                    If CurrentDoc.Comp.Misc.MountStyle = MountStyle.Vert Or CalcType = CompType.SHDR Then
                         str = str & mm2UnitDesc(CurrentDoc.Comp.Dimens.T1.nom + CurrentDoc.Comp.Dimens.H1.max)
                     Else
                         str = str & mm2UnitDesc(CurrentDoc.Comp.Dimens.B.nom)
@@ -133,7 +133,7 @@ Partial Module ModuleHdrCalc
 
 
             Case CompType.USB
-                If CurrentDoc.Comp.Misc.BodyStyle = USB_Type.TypeA Then
+                If CurrentDoc.Comp.Misc.BodyStyle = 0 Then
                     str = CompType.USBA
                 Else
                     str = CompType.USBB
@@ -187,7 +187,7 @@ Partial Module ModuleHdrCalc
         THstack.Plate = ThisDoc.Comp.Misc.Plate
         ' A circular setting wins. Otherwise a nonzero corner radius gives a rounded rectangle,
         ' and zero gives a square.
-        If ThisDoc.Proc.Setting.PadShape = PadShapes.Cir Then
+        If ThisDoc.Proc.Setting.PadShape = PadShape.Round Then
             LandPatrn.PadStacks.Item(iStack).Sym = Shape.Circ.sym
         ElseIf roundR > 0 Then
             LandPatrn.PadStacks.Item(iStack).Sym = Shape.RndRect.sym
@@ -213,7 +213,7 @@ Partial Module ModuleHdrCalc
         If ThisDoc.Proc.Setting.Pin1Shape <> ThisDoc.Proc.Setting.PadShape Then 'there is a unique pin 1 padstack
             iStack += 1
             LandPatrn.PadStacks.Add(New sPadstack)
-            If ThisDoc.Proc.Setting.Pin1Shape = PadShapes.Cir Then
+            If ThisDoc.Proc.Setting.Pin1Shape = PadShape.Round Then
                 LandPatrn.PadStacks.Item(iStack).Sym = Shape.Circ.sym
             ElseIf roundR > 0 Then
                 LandPatrn.PadStacks.Item(iStack).Sym = Shape.RndRect.sym
@@ -303,7 +303,7 @@ Partial Module ModuleHdrCalc
 
             Select Case CalcType
                 Case CompType.DSUB
-                    If ThisDoc.Comp.Pins.Mpatrn = MPtrn.xyx Then
+                    If ThisDoc.Comp.Pins.Mpatrn = 1 Then
                         NumberOfHoles = 4
                         With LandPatrn
                             ' The suffix on the reference label records the hole count. With
@@ -318,9 +318,9 @@ Partial Module ModuleHdrCalc
                         End With
                     End If
                 Case Else
-                    If ThisDoc.Comp.Pins.Mpatrn = MPtrn.x Then
+                    If ThisDoc.Comp.Pins.Mpatrn = 0 Then
                         NumberOfHoles = 1
-                    ElseIf ThisDoc.Comp.Pins.Mpatrn = MPtrn.xyx_Optional Then
+                    ElseIf ThisDoc.Comp.Pins.Mpatrn = 5 Then
                         NumberOfHoles = 4
                         With LandPatrn
                             .LandRef.Stacks(iStack).Pins = .LandRef.Stacks(iStack).Pins & "-4"
@@ -538,7 +538,7 @@ Partial Module ModuleHdrCalc
 
     ''' <summary>
     ''' Only the diameter of artwork i is copied. Each call appends two circles at Origin, one on
-    ''' the keep-out layer and one on the component outline layer.
+    ''' the top keep-out layer and one on the inner keep-out layer, as CreateTHPadstack makes them.
     ''' </summary>
     Private Sub CopyKeepout(ByVal i As Integer, ByVal Origin As sLoc)
         Dim Circ As sCirc
@@ -548,10 +548,10 @@ Partial Module ModuleHdrCalc
         Dim newI As Integer = Artwork.GetArtworkSize()
 
         ReDim Preserve LandPatrn.Artworks(newI)
-        LandPatrn.Artworks(newI) = Artwork.CreateCircle(LayerNumber.Keepout, Origin, "T", Circ, 0, "K", True)
+        LandPatrn.Artworks(newI) = Artwork.CreateCircle(LayerNumber.KT, Origin, "T", Circ, 0, "K", True)
         newI = Artwork.GetArtworkSize()
         ReDim Preserve LandPatrn.Artworks(newI)
-        LandPatrn.Artworks(newI) = Artwork.CreateCircle(LayerNumber.CompOutline, Origin, "T", Circ, 0, "K", True)
+        LandPatrn.Artworks(newI) = Artwork.CreateCircle(LayerNumber.KI, Origin, "T", Circ, 0, "K", True)
 
     End Sub
 

@@ -129,7 +129,7 @@ Partial Module ModuleHdrCalc
             If ThisDoc.Draft.SilkTxt.H > 0 Then
                 i = GetArtworkSize()
                 ReDim Preserve LandPatrn.Artworks(i)
-                LandPatrn.Artworks(i) = CreateText(LayerNumber.SilkScreenTop, P1, "T", ThisDoc.Draft.SilkTxt.H, Sw, 0, strRefDes)
+                LandPatrn.Artworks(i) = CreateText(LayerNumber.SST, P1, "T", ThisDoc.Draft.SilkTxt.H, Sw, 0, strRefDes)
             End If
         End If
 
@@ -141,7 +141,7 @@ Partial Module ModuleHdrCalc
         LandPatrn.OriginOffset.Y = Round5(LandPatrn.OriginOffset.Y + CYOffset.Y)
 
         'indicate footprint is complete
-        ThisDoc.Comp.ErrCode = PkgCode.Complete
+        ThisDoc.Comp.ErrCode = CalcError.None
 
     End Sub
     ''' <summary>
@@ -173,7 +173,7 @@ Partial Module ModuleHdrCalc
                 P1.Y = O.Y + LandPatrn.Pins(i).Loc.Y
                 Idx = GetCompArtSize()
                 ReDim Preserve LandPatrn.Comp(Idx)
-                LandPatrn.Comp(Idx) = CreateCircle(LayerNumber.CompOutline, P1, "T", cCirc, 0, "", False)
+                LandPatrn.Comp(Idx) = CreateCircle(LayerNumber.Comp, P1, "T", cCirc, 0, "", False)
             End If
         Next i
 
@@ -185,7 +185,7 @@ Partial Module ModuleHdrCalc
                     P1.Y = O.Y + LandPatrn.Mtg(i).Loc.Y
                     Idx = GetCompArtSize()
                     ReDim Preserve LandPatrn.Comp(Idx)
-                    LandPatrn.Comp(Idx) = CreateCircle(LayerNumber.CompOutline, P1, "T", cCirc, 0, "", False)
+                    LandPatrn.Comp(Idx) = CreateCircle(LayerNumber.Comp, P1, "T", cCirc, 0, "", False)
                 End If
 
             Next i
@@ -204,7 +204,7 @@ Partial Module ModuleHdrCalc
                     P1.Y = O.Y + LandPatrn.Key(i).Loc.Y
                     Idx = GetCompArtSize()
                     ReDim Preserve LandPatrn.Comp(Idx)
-                    LandPatrn.Comp(Idx) = CreateCircle(LayerNumber.CompOutline, P1, "T", cCirc, 0, "", False)
+                    LandPatrn.Comp(Idx) = CreateCircle(LayerNumber.Comp, P1, "T", cCirc, 0, "", False)
                 End If
             Next i
         End If
@@ -262,7 +262,7 @@ Partial Module ModuleHdrCalc
 
                 Idx = GetCompArtSize()
                 ReDim Preserve LandPatrn.Comp(Idx)
-                LandPatrn.Comp(Idx) = CreatePoly(LayerNumber.CompOutline, O, "T", Poly, 0, 0, True, "", False)
+                LandPatrn.Comp(Idx) = CreatePoly(LayerNumber.Comp, O, "T", Poly, 0, 0, True, "", False)
             Else    'draw rectangular body outline
 
                 R1.size.W = ThisDoc.Comp.Dimens.A.nom
@@ -272,7 +272,7 @@ Partial Module ModuleHdrCalc
 
                 Idx = GetCompArtSize()
                 ReDim Preserve LandPatrn.Comp(Idx)
-                LandPatrn.Comp(Idx) = CreateRect(LayerNumber.CompOutline, O, "T", R1, 0, "", False)
+                LandPatrn.Comp(Idx) = CreateRect(LayerNumber.Comp, O, "T", R1, 0, "", False)
             End If
 
             ' A taper only exists for DSUB, so for SHDR the rectangle branch has always run and R1
@@ -282,7 +282,7 @@ Partial Module ModuleHdrCalc
                 R1.size.H = R1.size.H - 0.8
                 Idx = GetCompArtSize()
                 ReDim Preserve LandPatrn.Comp(Idx)
-                LandPatrn.Comp(Idx) = CreateRect(LayerNumber.CompOutline, O, "T", R1, 0, "", False)
+                LandPatrn.Comp(Idx) = CreateRect(LayerNumber.Comp, O, "T", R1, 0, "", False)
             End If
         Else
             R1.size.W = LandPatrn.Dimens.V1
@@ -290,7 +290,7 @@ Partial Module ModuleHdrCalc
 
             Idx = GetCompArtSize()
             ReDim Preserve LandPatrn.Comp(Idx)
-            LandPatrn.Comp(Idx) = CreateRect(LayerNumber.CompOutline, O, "T", R1, 0, "H", False)
+            LandPatrn.Comp(Idx) = CreateRect(LayerNumber.Comp, O, "T", R1, 0, "H", False)
         End If
 
     End Sub
@@ -365,7 +365,7 @@ Partial Module ModuleHdrCalc
             Poly(6).Circ.Sweep = cCirc.Sweep
 
             ' This outline is left open, unlike the tapered outline, which is closed.
-            LandPatrn.Comp(Idx) = CreatePoly(LayerNumber.CompOutline, O, "T", Poly, 0, 0, False, "", False)
+            LandPatrn.Comp(Idx) = CreatePoly(LayerNumber.Comp, O, "T", Poly, 0, 0, False, "", False)
 
         Else    'shell has a 2 degree taper
 
@@ -432,7 +432,7 @@ Partial Module ModuleHdrCalc
             Poly(7).Circ.StartAngle = 170
             Poly(7).Circ.Sweep = Poly(1).Circ.Sweep
 
-            LandPatrn.Comp(Idx) = CreatePoly(LayerNumber.CompOutline, O, "T", Poly, 0, 0, True, "", False)
+            LandPatrn.Comp(Idx) = CreatePoly(LayerNumber.Comp, O, "T", Poly, 0, 0, True, "", False)
 
             ' This block repeats the taper outline with the larger sizes. Keep both copies in step
             ' when editing either one.
@@ -497,7 +497,7 @@ Partial Module ModuleHdrCalc
 
                 Idx = GetCompArtSize()
                 ReDim Preserve LandPatrn.Comp(Idx)
-                LandPatrn.Comp(Idx) = CreatePoly(LayerNumber.CompOutline, O, "T", Poly, 0, 0, True, "", False)
+                LandPatrn.Comp(Idx) = CreatePoly(LayerNumber.Comp, O, "T", Poly, 0, 0, True, "", False)
             End If
         End If
 

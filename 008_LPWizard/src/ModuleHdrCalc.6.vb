@@ -69,7 +69,7 @@ Partial Module ModuleHdrCalc
             Seg(7).Circ.Sweep = 90
             iArt = GetArtworkSize()
             ReDim Preserve LandPatrn.Artworks(iArt)
-            LandPatrn.Artworks(iArt) = CreatePoly(LayerNumber.Assembly, p, "T", Seg, ThisDoc.Draft.AsyLn, 0, True)
+            LandPatrn.Artworks(iArt) = CreatePoly(LayerNumber.ADT, p, "T", Seg, ThisDoc.Draft.AsyLn, 0, True)
         Else 'if generic rectangular body then...
             Rect.size.W = ThisDoc.Comp.Dimens.A.nom
             Rect.size.halfW = Rect.size.W / 2
@@ -79,14 +79,14 @@ Partial Module ModuleHdrCalc
             p.Y = LandPatrn.OriginOffset.Y + BodyOffset.Y
             iArt = GetArtworkSize()
             ReDim Preserve LandPatrn.Artworks(iArt)
-            LandPatrn.Artworks(iArt) = CreateRect(LayerNumber.Assembly, p, DimMod.Top, Rect, ThisDoc.Draft.AsyLn)
+            LandPatrn.Artworks(iArt) = CreateRect(LayerNumber.ADT, p, DimMod.Top, Rect, ThisDoc.Draft.AsyLn)
         End If
 
         'now add the dimension to match generic A
         iArt = GetDimArtSize()
         ReDim Preserve LandPatrn.DimPts(iArt)
         With LandPatrn.DimPts(iArt)
-            .iLyr = LayerNumber.Assembly
+            .iLyr = LayerNumber.ADT
             .View = DimMod.Top
             ' Dimension points use the negated artwork Y and are set off from p by the half sizes
             ' held in Rect.
@@ -107,7 +107,7 @@ Partial Module ModuleHdrCalc
         iArt = GetDimArtSize()
         ReDim Preserve LandPatrn.DimPts(iArt)
         With LandPatrn.DimPts(iArt)
-            .iLyr = LayerNumber.Assembly
+            .iLyr = LayerNumber.ADT
             .View = DimMod.Top
             .PtA.X = p.X + Rect.size.halfW
             .PtA.Y = -p.Y - Rect.size.halfH
@@ -144,24 +144,24 @@ Partial Module ModuleHdrCalc
                         ' Pin 1 follows Pin1Shape, where 1 means square and anything else means
                         ' round.
                         If ThisDoc.Proc.Setting.Pin1Shape = 1 Then
-                            LandPatrn.Artworks(iArt) = CreateRect(LayerNumber.Assembly, p, DimMod.Top, Rect, ThisDoc.Draft.AsyLn)
+                            LandPatrn.Artworks(iArt) = CreateRect(LayerNumber.ADT, p, DimMod.Top, Rect, ThisDoc.Draft.AsyLn)
                         Else
-                            LandPatrn.Artworks(iArt) = CreateCircle(LayerNumber.Assembly, p, DimMod.Top, Circ, ThisDoc.Draft.AsyLn)
+                            LandPatrn.Artworks(iArt) = CreateCircle(LayerNumber.ADT, p, DimMod.Top, Circ, ThisDoc.Draft.AsyLn)
                         End If
                     Else
                         ' Names starting with M use the larger of MDX1 and MX1, and names starting
                         ' with K use KDX1. All other pins follow PadShape.
                         If LandPatrn.Pins(i).Name.StartsWith("M") Then
                             If LandPatrn.Dimens.MDX1 > LandPatrn.Dimens.MX1 Then Circ.D = LandPatrn.Dimens.MDX1 Else Circ.D = LandPatrn.Dimens.MX1
-                            LandPatrn.Artworks(iArt) = CreateCircle(LayerNumber.Assembly, p, DimMod.Top, Circ, ThisDoc.Draft.AsyLn)
+                            LandPatrn.Artworks(iArt) = CreateCircle(LayerNumber.ADT, p, DimMod.Top, Circ, ThisDoc.Draft.AsyLn)
                         ElseIf LandPatrn.Pins(i).Name.StartsWith("K") Then
                             Circ.D = LandPatrn.Dimens.KDX1
-                            LandPatrn.Artworks(iArt) = CreateCircle(LayerNumber.Assembly, p, DimMod.Top, Circ, ThisDoc.Draft.AsyLn)
+                            LandPatrn.Artworks(iArt) = CreateCircle(LayerNumber.ADT, p, DimMod.Top, Circ, ThisDoc.Draft.AsyLn)
                         Else
                             If ThisDoc.Proc.Setting.PadShape = 1 Then
-                                LandPatrn.Artworks(iArt) = CreateRect(LayerNumber.Assembly, p, DimMod.Top, Rect, ThisDoc.Draft.AsyLn)
+                                LandPatrn.Artworks(iArt) = CreateRect(LayerNumber.ADT, p, DimMod.Top, Rect, ThisDoc.Draft.AsyLn)
                             Else
-                                LandPatrn.Artworks(iArt) = CreateCircle(LayerNumber.Assembly, p, DimMod.Top, Circ, ThisDoc.Draft.AsyLn)
+                                LandPatrn.Artworks(iArt) = CreateCircle(LayerNumber.ADT, p, DimMod.Top, Circ, ThisDoc.Draft.AsyLn)
                             End If
                         End If
                     End If
@@ -184,7 +184,7 @@ Partial Module ModuleHdrCalc
                     p.Y = LandPatrn.Mtg(i).Loc.Y
                     cnt = GetArtworkSize()
                     ReDim Preserve LandPatrn.Artworks(cnt)
-                    LandPatrn.Artworks(cnt) = CreateCircle(LayerNumber.Assembly, p, DimMod.Top, Circ, ThisDoc.Draft.AsyLn)
+                    LandPatrn.Artworks(cnt) = CreateCircle(LayerNumber.ADT, p, DimMod.Top, Circ, ThisDoc.Draft.AsyLn)
                 Next
             End If
 
@@ -197,7 +197,7 @@ Partial Module ModuleHdrCalc
                 p.Y = LandPatrn.Key(i).Loc.Y
                 iArt = GetArtworkSize()
                 ReDim Preserve LandPatrn.Artworks(iArt)
-                LandPatrn.Artworks(iArt) = CreateCircle(LayerNumber.Assembly, p, DimMod.Top, Circ, ThisDoc.Draft.AsyLn)
+                LandPatrn.Artworks(iArt) = CreateCircle(LayerNumber.ADT, p, DimMod.Top, Circ, ThisDoc.Draft.AsyLn)
                 ' Key 2 is drawn only when Kd2 is positive as well as Kd1.
                 If ThisDoc.Comp.Dimens.Kd2.nom > 0 Then
                     Circ.D = LandPatrn.Dimens.KDX2
@@ -206,7 +206,7 @@ Partial Module ModuleHdrCalc
                     p.Y = LandPatrn.Key(i).Loc.Y
                     iArt = GetArtworkSize()
                     ReDim Preserve LandPatrn.Artworks(iArt)
-                    LandPatrn.Artworks(iArt) = CreateCircle(LayerNumber.Assembly, p, DimMod.Top, Circ, ThisDoc.Draft.AsyLn)
+                    LandPatrn.Artworks(iArt) = CreateCircle(LayerNumber.ADT, p, DimMod.Top, Circ, ThisDoc.Draft.AsyLn)
                 End If
             End If
         End If
@@ -224,7 +224,7 @@ Partial Module ModuleHdrCalc
             p.Y = LandPatrn.OriginOffset.Y + BodyOffset.Y
             iArt = GetArtworkSize()
             ReDim Preserve LandPatrn.Artworks(iArt)
-            LandPatrn.Artworks(iArt) = CreateRect(LayerNumber.Assembly, p, "T", Rect, ThisDoc.Draft.AsyLn)
+            LandPatrn.Artworks(iArt) = CreateRect(LayerNumber.ADT, p, "T", Rect, ThisDoc.Draft.AsyLn)
         End If
     End Sub
 
@@ -282,7 +282,7 @@ Partial Module ModuleHdrCalc
             Seg(6).Circ.D = GenericShell.D
             Seg(6).Circ.StartAngle = 180
             Seg(6).Circ.Sweep = GenericShell.Sweep
-            LandPatrn.Artworks(iArt) = CreatePoly(LayerNumber.Assembly, p, "T", Seg, ThisDoc.Draft.AsyLn, 0, True)
+            LandPatrn.Artworks(iArt) = CreatePoly(LayerNumber.ADT, p, "T", Seg, ThisDoc.Draft.AsyLn, 0, True)
         Else
             ' IPC-7351: J.1.2
             ' shell is angled 10 degrees
@@ -335,7 +335,7 @@ Partial Module ModuleHdrCalc
             Seg(7).Circ.D = GenericShell.D
             Seg(7).Circ.StartAngle = 170
             Seg(7).Circ.Sweep = Seg(1).Circ.Sweep
-            LandPatrn.Artworks(iArt) = CreatePoly(LayerNumber.Assembly, p, "T", Seg, ThisDoc.Draft.AsyLn, 0, True)
+            LandPatrn.Artworks(iArt) = CreatePoly(LayerNumber.ADT, p, "T", Seg, ThisDoc.Draft.AsyLn, 0, True)
         End If
     End Sub
 
@@ -414,7 +414,7 @@ Partial Module ModuleHdrCalc
         End If
         iArt = GetArtworkSize()
         ReDim Preserve LandPatrn.Artworks(iArt)
-        LandPatrn.Artworks(iArt) = CreateLine(LayerNumber.Assembly, p, DimMod.Top, vec, ThisDoc.Draft.AsyLn)
+        LandPatrn.Artworks(iArt) = CreateLine(LayerNumber.ADT, p, DimMod.Top, vec, ThisDoc.Draft.AsyLn)
 
         'add the top bar
         p.X = LandPatrn.Pins(1).Loc.X + Rect.size.halfW
@@ -423,7 +423,7 @@ Partial Module ModuleHdrCalc
         vec.X = -Rect.size.halfW
         iArt = GetArtworkSize()
         ReDim Preserve LandPatrn.Artworks(iArt)
-        LandPatrn.Artworks(iArt) = CreateLine(LayerNumber.Assembly, p, DimMod.Top, vec, ThisDoc.Draft.AsyLn)
+        LandPatrn.Artworks(iArt) = CreateLine(LayerNumber.ADT, p, DimMod.Top, vec, ThisDoc.Draft.AsyLn)
     End Sub
 
     ''' <summary>
@@ -486,14 +486,14 @@ Partial Module ModuleHdrCalc
         End If
         iArt = GetArtworkSize()
         ReDim Preserve LandPatrn.Artworks(iArt)
-        LandPatrn.Artworks(iArt) = CreateLine(LayerNumber.Assembly, p, DimMod.Top, vec, ThisDoc.Draft.AsyLn)
+        LandPatrn.Artworks(iArt) = CreateLine(LayerNumber.ADT, p, DimMod.Top, vec, ThisDoc.Draft.AsyLn)
 
         'add the top bar
         p.X = LandPatrn.Pins(1).Loc.X + Rect.size.halfW
         vec.X = -Rect.size.halfW
         iArt = GetArtworkSize()
         ReDim Preserve LandPatrn.Artworks(iArt)
-        LandPatrn.Artworks(iArt) = CreateLine(LayerNumber.Assembly, p, DimMod.Top, vec, ThisDoc.Draft.AsyLn)
+        LandPatrn.Artworks(iArt) = CreateLine(LayerNumber.ADT, p, DimMod.Top, vec, ThisDoc.Draft.AsyLn)
     End Sub
 
     ''' <summary>
@@ -543,7 +543,7 @@ Partial Module ModuleHdrCalc
         If nHeight > 0 Then
             i = GetArtworkSize()
             ReDim Preserve LandPatrn.Artworks(i)
-            LandPatrn.Artworks(i) = CreateText(LayerNumber.Assembly, p, "T", nHeight, nWidth, Rot, strRefDes)
+            LandPatrn.Artworks(i) = CreateText(LayerNumber.ADT, p, "T", nHeight, nWidth, Rot, strRefDes)
         End If
     End Sub
 #End Region

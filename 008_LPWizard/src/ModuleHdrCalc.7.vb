@@ -15,7 +15,7 @@ Partial Module ModuleHdrCalc
         Dim PtrA As Integer
         Dim R, y, DotLoc As Double
 
-        If ThisDoc.Unit > LPCore.Enums.eUnits.mm Then
+        If ThisDoc.Unit > 1 Then
             y = 0.127
         Else
             y = 0.125
@@ -53,7 +53,7 @@ Partial Module ModuleHdrCalc
         ' so the new slot exists and earlier artwork is kept.
         PtrA = Artwork.GetArtworkSize()
         ReDim Preserve LandPatrn.Artworks(PtrA)
-        LandPatrn.Artworks(PtrA) = Artwork.CreateCircle(LPCore.LayerNumber.PinMark, PinMrkLoc, Globals.DimMod.Top, PinMrk, PinMrk.D, "", False)
+        LandPatrn.Artworks(PtrA) = Artwork.CreateCircle(LPCore.LayerNumber.SST, PinMrkLoc, Globals.DimMod.Top, PinMrk, PinMrk.D, "", False)
 
     End Sub
     Private Sub AddGenericCY(ByVal XonCY As Boolean)
@@ -72,7 +72,7 @@ Partial Module ModuleHdrCalc
         CY.size.halfH = CY.size.H / 2
         PtrA = Artwork.GetArtworkSize()
         ReDim Preserve LandPatrn.Artworks(PtrA)
-        LandPatrn.Artworks(PtrA) = Artwork.CreateRect(LPCore.LayerNumber.CourtY, LocCY, "T", CY, ThisDoc.Draft.CyLn, "", False)
+        LandPatrn.Artworks(PtrA) = Artwork.CreateRect(LPCore.LayerNumber.CY, LocCY, "T", CY, ThisDoc.Draft.CyLn, "", False)
 
         PtrA = Artwork.GetDimArtSize
         ReDim Preserve LandPatrn.DimPts(PtrA)
@@ -129,7 +129,7 @@ Partial Module ModuleHdrCalc
         Loc.Y = LandPatrn.OriginOffset.Y + BodyOffset.Y
         g = Artwork.GetArtworkSize()
         ReDim Preserve LandPatrn.Artworks(g)
-        LandPatrn.Artworks(g) = Artwork.CreateRect(LPCore.LayerNumber.BodyOtl, Loc, "T", Bdy, ThisDoc.Draft.BdyOtl, "", False)
+        LandPatrn.Artworks(g) = Artwork.CreateRect(LPCore.LayerNumber.Otl, Loc, "T", Bdy, ThisDoc.Draft.BdyOtl, "", False)
 
         g = Artwork.GetDimArtSize
         ReDim Preserve LandPatrn.DimPts(g)
@@ -201,7 +201,7 @@ Partial Module ModuleHdrCalc
         AddHdrLandDimens()
 
         ' The error code is set to NoErr every time this sequence finishes.
-        ThisDoc.Comp.ErrCode = LPCore.Enums.ePartErrs.NoErr
+        ThisDoc.Comp.ErrCode = CalcError.None
 
     End Sub
     Private Sub AddHdrCompTop()
@@ -220,7 +220,7 @@ Partial Module ModuleHdrCalc
             Pin.size.H = ThisDoc.Comp.Dimens.B.nom
             g = Artwork.GetCompArtSize
             ReDim Preserve LandPatrn.Comp(g)
-            LandPatrn.Comp(g) = Artwork.CreateRect(LPCore.LayerNumber.PinOtl, PinLoc, Globals.DimMod.Top, Pin, 0.0#, "", False)
+            LandPatrn.Comp(g) = Artwork.CreateRect(LPCore.LayerNumber.Comp, PinLoc, Globals.DimMod.Top, Pin, 0.0#, "", False)
             Pin.size.halfW = Pin.size.W / 2
             Pin.size.halfH = Pin.size.H / 2
 
@@ -264,10 +264,10 @@ Partial Module ModuleHdrCalc
                     ReDim Preserve LandPatrn.Comp(g)
                     ' Circular leads are drawn as circles of diameter d2; any other lead shape is
                     ' drawn as a d2 square.
-                    If ThisDoc.Comp.Misc.LeadShp = LPCore.Enums.eShape.Circular Then
-                        LandPatrn.Comp(g) = Artwork.CreateCircle(LPCore.LayerNumber.PinOtl, PinLoc, Globals.DimMod.Top, Circle, 0.0#, "", False)
+                    If ThisDoc.Comp.Misc.LeadShp = LeadShp.Round Then
+                        LandPatrn.Comp(g) = Artwork.CreateCircle(LPCore.LayerNumber.Comp, PinLoc, Globals.DimMod.Top, Circle, 0.0#, "", False)
                     Else
-                        LandPatrn.Comp(g) = Artwork.CreateRect(LPCore.LayerNumber.PinOtl, PinLoc, Globals.DimMod.Top, Pin, 0.0#, "", False)
+                        LandPatrn.Comp(g) = Artwork.CreateRect(LPCore.LayerNumber.Comp, PinLoc, Globals.DimMod.Top, Pin, 0.0#, "", False)
                     End If
                 End If
             Next h
@@ -275,7 +275,7 @@ Partial Module ModuleHdrCalc
             Pin.size.H = ThisDoc.Comp.Dimens.T1.nom
             g = Artwork.GetCompArtSize
             ReDim Preserve LandPatrn.Comp(g)
-            LandPatrn.Comp(g) = Artwork.CreateRect(LPCore.LayerNumber.PinOtl, PinLoc, Globals.DimMod.Top, Pin, 0.0#, "", False)
+            LandPatrn.Comp(g) = Artwork.CreateRect(LPCore.LayerNumber.Comp, PinLoc, Globals.DimMod.Top, Pin, 0.0#, "", False)
             Pin.size.halfW = Pin.size.W / 2
             Pin.size.halfH = Pin.size.H / 2
 
@@ -308,7 +308,7 @@ Partial Module ModuleHdrCalc
                     ' TopViewPos(h).loc plus half the pin width. For example, loc 5.0, d2 0.64,
                     ' BodyOffset.Y 0 and T1/2 1.25 give H = 5.0 + 0.32 - 1.25 = 4.07.
                     Pin.size.H = TopViewPos(h).loc + Pin.size.halfW - (BodyOffset.Y + ThisDoc.Comp.Dimens.T1.half)
-                    If ThisDoc.Comp.Misc.LeadShp = LPCore.Enums.eShape.Circular Then
+                    If ThisDoc.Comp.Misc.LeadShp = LeadShp.Round Then
                         PinLoc.X = PinLoc.X - Pin.size.halfW
                         PinLoc.Y = BodyOffset.Y + ThisDoc.Comp.Dimens.T1.half
                         Path(0).Type = Globals.Shape.Line.Name
@@ -324,12 +324,12 @@ Partial Module ModuleHdrCalc
                         Path(2).Type = Globals.Shape.Line.Name
                         Path(2).Line.Endpoint.X = ThisDoc.Comp.Dimens.d2.nom
                         Path(2).Line.Endpoint.Y = 0.0#
-                        LandPatrn.Comp(g) = Artwork.CreatePoly(LPCore.LayerNumber.PinOtl, PinLoc, Globals.DimMod.Top, Path, 0.0#, 0.0#, False, "", False)
+                        LandPatrn.Comp(g) = Artwork.CreatePoly(LPCore.LayerNumber.Comp, PinLoc, Globals.DimMod.Top, Path, 0.0#, 0.0#, False, "", False)
                     Else
                         ' This centres the rectangle between the body edge and the far pin end, so
                         ' it covers the same span as the rounded outline.
                         PinLoc.Y = TopViewPos(h).loc + Pin.size.halfW - Pin.size.H / 2
-                        LandPatrn.Comp(g) = Artwork.CreateRect(LPCore.LayerNumber.PinOtl, PinLoc, Globals.DimMod.Top, Pin, 0.0#, "", False)
+                        LandPatrn.Comp(g) = Artwork.CreateRect(LPCore.LayerNumber.Comp, PinLoc, Globals.DimMod.Top, Pin, 0.0#, "", False)
                     End If
                 End If
                 ' x advances for every column, including hidden ones, so shown pins stay on the

@@ -49,11 +49,11 @@ Partial Module ModuleHdrCalc
             res = GetCompArtSize()
             ' res is the index the array is grown to, and the new shape is written at that index.
             ReDim Preserve LandPatrn.Comp(res)
-            LandPatrn.Comp(res) = CreateRect(LyrNum.FabDwg, CenterLoc, DimMod.Front, Rect, 0, "", False)
+            LandPatrn.Comp(res) = CreateRect(LayerNumber.Comp, CenterLoc, DimMod.Front, Rect, 0, "", False)
             REM Create Dimension Points for A
             res = GetDimArtSize()
             ReDim Preserve LandPatrn.DimPts(res)
-            LandPatrn.DimPts(res).iLyr = LyrNum.FabDwg
+            LandPatrn.DimPts(res).iLyr = LayerNumber.Comp
             LandPatrn.DimPts(res).View = DimMod.Front
             LandPatrn.DimPts(res).PtA.X = CenterLoc.X - Rect.size.halfW
             ' Dimension points use negated Y, while the centres passed to CreateRect use positive
@@ -70,7 +70,7 @@ Partial Module ModuleHdrCalc
             REM Create Dimension Points for B
             res = GetDimArtSize()
             ReDim Preserve LandPatrn.DimPts(res)
-            LandPatrn.DimPts(res).iLyr = LyrNum.FabDwg
+            LandPatrn.DimPts(res).iLyr = LayerNumber.Comp
             LandPatrn.DimPts(res).View = DimMod.Front
             LandPatrn.DimPts(res).PtA.X = CenterLoc.X + Rect.size.halfW
             LandPatrn.DimPts(res).PtA.Y = -CenterLoc.Y - Rect.size.halfH
@@ -119,7 +119,7 @@ Partial Module ModuleHdrCalc
                         CenterLoc.X = x
                         res = GetCompArtSize()
                         ReDim Preserve LandPatrn.Comp(res)
-                        LandPatrn.Comp(res) = CreateRect(LyrNum.FabDwg, CenterLoc, DimMod.Front, Rect, 0, "", False)
+                        LandPatrn.Comp(res) = CreateRect(LayerNumber.Comp, CenterLoc, DimMod.Front, Rect, 0, "", False)
                     End If
 
                     ' CenterLoc.Y and y must step down together, or the drawn square drifts from
@@ -137,11 +137,11 @@ Partial Module ModuleHdrCalc
             CenterLoc.Y = CenterLoc.Y + Rect.size.halfH
             res = GetCompArtSize()
             ReDim Preserve LandPatrn.Comp(res)
-            LandPatrn.Comp(res) = CreateRect(LyrNum.FabDwg, CenterLoc, DimMod.Front, Rect, 0, "", False)
+            LandPatrn.Comp(res) = CreateRect(LayerNumber.Comp, CenterLoc, DimMod.Front, Rect, 0, "", False)
             REM Create Dimension Points for T
             res = GetDimArtSize()
             ReDim Preserve LandPatrn.DimPts(res)
-            LandPatrn.DimPts(res).iLyr = LyrNum.FabDwg
+            LandPatrn.DimPts(res).iLyr = LayerNumber.Comp
             LandPatrn.DimPts(res).View = DimMod.Front
             LandPatrn.DimPts(res).PtA.X = CenterLoc.X + Rect.size.halfW
             LandPatrn.DimPts(res).PtA.Y = -CenterLoc.Y - Rect.size.halfH
@@ -176,7 +176,7 @@ Partial Module ModuleHdrCalc
             REM Create Dimension Points for H
             res = GetDimArtSize()
             ReDim Preserve LandPatrn.DimPts(res)
-            LandPatrn.DimPts(res).iLyr = LyrNum.FabDwg
+            LandPatrn.DimPts(res).iLyr = LayerNumber.Comp
             LandPatrn.DimPts(res).View = DimMod.Front
             LandPatrn.DimPts(res).PtA.X = BodyOffset.X - LandPatrn.Dimens.halfC1
             ' H spans from -(h2 + T1 + H1) to -(h2 + T1), which is the pin length above the body.
@@ -215,7 +215,7 @@ Partial Module ModuleHdrCalc
         REM Create Dimension Points for all other pins
         res = GetDimArtSize()
         ReDim Preserve LandPatrn.DimPts(res)
-        LandPatrn.DimPts(res).iLyr = LyrNum.FabDwg
+        LandPatrn.DimPts(res).iLyr = LayerNumber.Comp
         LandPatrn.DimPts(res).View = DimMod.Front
         LandPatrn.DimPts(res).PtA.X = BodyOffset.X - ThisDoc.Comp.Dimens.A.half
         LandPatrn.DimPts(res).PtA.Y = -Rect.size.H
@@ -233,7 +233,7 @@ Partial Module ModuleHdrCalc
             REM Create Dimension Points for pad pitch of pin 1
             res = GetDimArtSize()
             ReDim Preserve LandPatrn.DimPts(res)
-            LandPatrn.DimPts(res).iLyr = LyrNum.FabDwg
+            LandPatrn.DimPts(res).iLyr = LayerNumber.Comp
             LandPatrn.DimPts(res).View = DimMod.Front
             LandPatrn.DimPts(res).PtA.X = BodyOffset.X - LandPatrn.Dimens.halfC1
             LandPatrn.DimPts(res).PtA.Y = 0

@@ -28,7 +28,7 @@ Partial Module ModuleHdrCalc
         Dim NumCavities As Integer = ThisDoc.Comp.Pins.Row * 2
 
         'side view
-        If ThisDoc.Comp.Misc.MountStyle = eMountStyle.TH Then
+        If ThisDoc.Comp.Misc.MountStyle = MountStyle.RtAngle Then
 
             'draw body
             Rect.size.W = ThisDoc.Comp.Dimens.B.nom
@@ -41,7 +41,7 @@ Partial Module ModuleHdrCalc
             ' Every added item grows its array with ReDim Preserve to the index from the matching
             ' Get...ArtSize call.
             ReDim Preserve LandPatrn.Comp(ArtSize)
-            LandPatrn.Comp(ArtSize) = CreateRect(LyrNum.CompOtl, TmpLoc, DimMod.Side, Rect, 0, "", False)
+            LandPatrn.Comp(ArtSize) = CreateRect(LayerNumber.Comp, TmpLoc, DimMod.Side, Rect, 0, "", False)
 
             'draw pads
             Rect.size.W = ThisDoc.Comp.Dimens.d2.nom
@@ -67,7 +67,7 @@ Partial Module ModuleHdrCalc
 
             ArtSize = GetDimArtSize()
             ReDim Preserve LandPatrn.DimPts(ArtSize)
-            LandPatrn.DimPts(ArtSize).iLyr = LyrNum.CompOtl
+            LandPatrn.DimPts(ArtSize).iLyr = LayerNumber.Comp
             LandPatrn.DimPts(ArtSize).View = DimMod.Side
             LandPatrn.DimPts(ArtSize).PtA.X = ThisDoc.Comp.Dimens.h2.max + ThisDoc.Comp.Dimens.B.nom
             ' Dimension points use the negated Y of the drawing locations, as in every DimPts
@@ -127,7 +127,7 @@ Partial Module ModuleHdrCalc
                     'convert poly to artwork
                     ArtSize = GetCompArtSize()
                     ReDim Preserve LandPatrn.Comp(ArtSize)
-                    LandPatrn.Comp(ArtSize) = CreatePoly(LyrNum.CompOtl, TmpLoc, DimMod.Side, Poly, 0, 0, False, "", False)
+                    LandPatrn.Comp(ArtSize) = CreatePoly(LayerNumber.Comp, TmpLoc, DimMod.Side, Poly, 0, 0, False, "", False)
 
                     ReDim Poly(2)
                     Poly(0).Type = Globals.Shape.Line.Name
@@ -143,7 +143,7 @@ Partial Module ModuleHdrCalc
                     'convert poly to artwork
                     ArtSize = GetCompArtSize()
                     ReDim Preserve LandPatrn.Comp(ArtSize)
-                    LandPatrn.Comp(ArtSize) = CreatePoly(LyrNum.CompOtl, TmpLoc, DimMod.Side, Poly, 0, 0, False, "", False)
+                    LandPatrn.Comp(ArtSize) = CreatePoly(LayerNumber.Comp, TmpLoc, DimMod.Side, Poly, 0, 0, False, "", False)
                 End If
 
                 ' All four positions move by one row pitch per row, whether or not the row was
@@ -159,7 +159,7 @@ Partial Module ModuleHdrCalc
 
             ArtSize = GetDimArtSize()
             ReDim Preserve LandPatrn.DimPts(ArtSize)
-            LandPatrn.DimPts(ArtSize).iLyr = LyrNum.CompOtl
+            LandPatrn.DimPts(ArtSize).iLyr = LayerNumber.Comp
             LandPatrn.DimPts(ArtSize).View = DimMod.Side
             LandPatrn.DimPts(ArtSize).PtA.X = x
             LandPatrn.DimPts(ArtSize).PtA.Y = -BotRowY
@@ -182,7 +182,7 @@ Partial Module ModuleHdrCalc
             'draw outline around body
             ArtSize = GetCompArtSize()
             ReDim Preserve LandPatrn.Comp(ArtSize)
-            LandPatrn.Comp(ArtSize) = CreateRect(LyrNum.CompOtl, TmpLoc, DimMod.Side, Rect, 0, "", False)
+            LandPatrn.Comp(ArtSize) = CreateRect(LayerNumber.Comp, TmpLoc, DimMod.Side, Rect, 0, "", False)
 
             y = TopRowY
             Rect.size.H = ThisDoc.Comp.Dimens.d2.nom
@@ -259,7 +259,7 @@ Partial Module ModuleHdrCalc
                 x = 0
                 ArtSize = GetDimArtSize()
                 ReDim Preserve LandPatrn.DimPts(ArtSize)
-                LandPatrn.DimPts(ArtSize).iLyr = LyrNum.CompOtl
+                LandPatrn.DimPts(ArtSize).iLyr = LayerNumber.Comp
                 LandPatrn.DimPts(ArtSize).View = DimMod.Side
                 LandPatrn.DimPts(ArtSize).PtA.X = x
                 LandPatrn.DimPts(ArtSize).PtA.Y = -TopRowY
@@ -279,7 +279,7 @@ Partial Module ModuleHdrCalc
 
         ArtSize = GetDimArtSize()
         ReDim Preserve LandPatrn.DimPts(ArtSize)
-        LandPatrn.DimPts(ArtSize).iLyr = LyrNum.CompOtl
+        LandPatrn.DimPts(ArtSize).iLyr = LayerNumber.Comp
         LandPatrn.DimPts(ArtSize).View = DimMod.Side
         LandPatrn.DimPts(ArtSize).PtA.X = x
         LandPatrn.DimPts(ArtSize).PtA.Y = -TopRowY - ThisDoc.Comp.Dimens.d2.half
@@ -289,7 +289,7 @@ Partial Module ModuleHdrCalc
         LandPatrn.DimPts(ArtSize).Offset = DimMod.Lt
         ' SMT, and TH with a single row, move the d label one more step left by adding DimMod.Lt a
         ' second time.
-        If ThisDoc.Comp.Misc.MountStyle = eMountStyle.SMT Then
+        If ThisDoc.Comp.Misc.MountStyle = MountStyle.Vert Then
             LandPatrn.DimPts(ArtSize).Offset += DimMod.Lt
         Else
             If ThisDoc.Comp.Pins.Row = 1 Then
@@ -309,18 +309,18 @@ Partial Module ModuleHdrCalc
 
         ArtSize = GetDimArtSize()
         ReDim Preserve LandPatrn.DimPts(ArtSize)
-        LandPatrn.DimPts(ArtSize).iLyr = LyrNum.SilkTop
+        LandPatrn.DimPts(ArtSize).iLyr = LayerNumber.SST
         LandPatrn.DimPts(ArtSize).View = DimMod.Top
         LandPatrn.DimPts(ArtSize).PtA.X = LeftPosX - LandPatrn.Dimens.halfX1
         LandPatrn.DimPts(ArtSize).PtA.Y = -TopRowY
         ' The sign of TopRowY decides whether PadShape or Pin1Shape applies. Only a rectangular
         ' shape moves PtA down by half of X1 to the pad's edge.
         If TopRowY > 0 Then
-            If ThisDoc.Proc.Setting.PadShape = ePadShape.R Then
+            If ThisDoc.Proc.Setting.PadShape = PadShape.Rect Then
                 LandPatrn.DimPts(ArtSize).PtA.Y -= LandPatrn.Dimens.halfX1
             End If
         Else
-            If ThisDoc.Proc.Setting.Pin1Shape = ePadShape.R Then
+            If ThisDoc.Proc.Setting.Pin1Shape = PadShape.Rect Then
                 LandPatrn.DimPts(ArtSize).PtA.Y -= LandPatrn.Dimens.halfX1
             End If
         End If
@@ -349,7 +349,7 @@ Partial Module ModuleHdrCalc
         Rect.size.halfW = Rect.size.W / 2
         ' The height follows the side-view axes: B for SMT, T1 for TH. It uses max values for the
         ' outline, where the goal uses nom values.
-        If ThisDoc.Comp.Misc.MountStyle = eMountStyle.SMT Then
+        If ThisDoc.Comp.Misc.MountStyle = MountStyle.Vert Then
             Rect.size.H = ThisDoc.Comp.Dimens.B.max
         Else
             Rect.size.H = ThisDoc.Comp.Dimens.T1.max
@@ -358,11 +358,11 @@ Partial Module ModuleHdrCalc
 
         ArtSize = GetArtworkSize()
         ReDim Preserve LandPatrn.Artworks(ArtSize)
-        LandPatrn.Artworks(ArtSize) = CreateRect(LyrNum.RefDes, TmpLoc, "T", Rect, ThisDoc.Draft.BdyOtl, "", False)
+        LandPatrn.Artworks(ArtSize) = CreateRect(LayerNumber.Otl, TmpLoc, "T", Rect, ThisDoc.Draft.BdyOtl, "", False)
 
         ArtSize = GetDimArtSize()
         ReDim Preserve LandPatrn.DimPts(ArtSize)
-        LandPatrn.DimPts(ArtSize).iLyr = LyrNum.RefDes
+        LandPatrn.DimPts(ArtSize).iLyr = LayerNumber.Otl
         LandPatrn.DimPts(ArtSize).View = DimMod.Top
         LandPatrn.DimPts(ArtSize).PtA.X = TmpLoc.X - Rect.size.halfW
         LandPatrn.DimPts(ArtSize).PtA.Y = -TmpLoc.Y - Rect.size.halfH
@@ -376,7 +376,7 @@ Partial Module ModuleHdrCalc
 
         ArtSize = GetDimArtSize()
         ReDim Preserve LandPatrn.DimPts(ArtSize)
-        LandPatrn.DimPts(ArtSize).iLyr = LyrNum.RefDes
+        LandPatrn.DimPts(ArtSize).iLyr = LayerNumber.Otl
         LandPatrn.DimPts(ArtSize).View = DimMod.Top
         LandPatrn.DimPts(ArtSize).PtA.X = TmpLoc.X + Rect.size.halfW
         LandPatrn.DimPts(ArtSize).PtA.Y = -TmpLoc.Y - Rect.size.halfH
@@ -387,7 +387,7 @@ Partial Module ModuleHdrCalc
         LandPatrn.DimPts(ArtSize).Extend = DimMod.DnRt
         LandPatrn.DimPts(ArtSize).Orient = DimMod.V
         ' The label matches the height chosen above.
-        If ThisDoc.Comp.Misc.MountStyle = eMountStyle.SMT Then
+        If ThisDoc.Comp.Misc.MountStyle = MountStyle.Vert Then
             LandPatrn.DimPts(ArtSize).Value = "Bmax"
         Else
             LandPatrn.DimPts(ArtSize).Value = "Tmax"
@@ -405,9 +405,9 @@ Partial Module ModuleHdrCalc
         LandPatrn.Goals(CavIdx).Origin.Y = BodyOffset.Y
         LandPatrn.Goals(CavIdx).View = DimMod.Top
         LandPatrn.Goals(CavIdx).Type = Globals.Shape.Rect.Name
-        LandPatrn.Goals(CavIdx).iLyr = LyrNum.SldrMsk
+        LandPatrn.Goals(CavIdx).iLyr = LayerNumber.Goal
         LandPatrn.Goals(CavIdx).Rect.size.W = ThisDoc.Comp.Dimens.A.nom
-        If ThisDoc.Comp.Misc.MountStyle = eMountStyle.SMT Then
+        If ThisDoc.Comp.Misc.MountStyle = MountStyle.Vert Then
             LandPatrn.Goals(CavIdx).Rect.size.H = ThisDoc.Comp.Dimens.B.nom
         Else
             LandPatrn.Goals(CavIdx).Rect.size.H = ThisDoc.Comp.Dimens.T1.nom
@@ -425,7 +425,7 @@ Partial Module ModuleHdrCalc
             If LandPatrn.Pins(PinIdx).bShow Then
                 TmpLoc.X = LandPatrn.Pins(PinIdx).Loc.X
                 TmpLoc.Y = LandPatrn.Pins(PinIdx).Loc.Y
-                If ThisDoc.Comp.Misc.LeadShp = eLeadShape.Rnd Then
+                If ThisDoc.Comp.Misc.LeadShp = LeadShp.Round Then
                     CreateGoals(TmpLoc, Globals.Shape.Circ.sym, TmpRect.size, 0)
                 Else
                     CreateGoals(TmpLoc, Globals.Shape.Rect.sym, TmpRect.size, 0)

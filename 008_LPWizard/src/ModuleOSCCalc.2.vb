@@ -69,7 +69,7 @@ Partial Module ModuleOSCCalc
         i = Artwork.AddGoalArt()
         ' Goals is grown to index i with earlier entries kept, and i comes from AddGoalArt.
         ReDim Preserve LandPatrn.Goals(i)
-        LandPatrn.Goals(i) = Artwork.CreatePoly(LayerNumber.Assembly, p, DimMod.Top, s, 0, 0, True, "", False)
+        LandPatrn.Goals(i) = Artwork.CreatePoly(LayerNumber.ADT, p, DimMod.Top, s, 0, 0, True, "", False)
 
         ' These are the widths of the band between the body edge and S1 or S2. For example, L1 =
         ' 3.2 and S1 = 2.2 give xoff = 0.5.
@@ -94,7 +94,7 @@ Partial Module ModuleOSCCalc
         'Add line
         i = Artwork.AddGoalArt()
         ReDim Preserve LandPatrn.Goals(i)
-        LandPatrn.Goals(i) = Artwork.CreatePoly(LayerNumber.Assembly, p, DimMod.Top, s, 0, 0, False, "", False)
+        LandPatrn.Goals(i) = Artwork.CreatePoly(LayerNumber.ADT, p, DimMod.Top, s, 0, 0, False, "", False)
 
         ' This mirrors the previous marker about the X axis. Only p.Y and the Y endpoints change,
         ' and the X endpoints set above are reused, so this block must follow that one.
@@ -104,7 +104,7 @@ Partial Module ModuleOSCCalc
         'Add line
         i = Artwork.AddGoalArt()
         ReDim Preserve LandPatrn.Goals(i)
-        LandPatrn.Goals(i) = Artwork.CreatePoly(LayerNumber.Assembly, p, DimMod.Top, s, 0, 0, False, "", False)
+        LandPatrn.Goals(i) = Artwork.CreatePoly(LayerNumber.ADT, p, DimMod.Top, s, 0, 0, False, "", False)
 
         ' For the right-hand pair, p moves to x = S1/2 and xoff is positive, so the markers reach
         ' x = L1/2.
@@ -121,7 +121,7 @@ Partial Module ModuleOSCCalc
         'Add line
         i = Artwork.AddGoalArt()
         ReDim Preserve LandPatrn.Goals(i)
-        LandPatrn.Goals(i) = Artwork.CreatePoly(LayerNumber.Assembly, p, DimMod.Top, s, 0, 0, False, "", False)
+        LandPatrn.Goals(i) = Artwork.CreatePoly(LayerNumber.ADT, p, DimMod.Top, s, 0, 0, False, "", False)
 
         p.Y = ThisDoc.Comp.Dimens.L2.nom / 2
         s(0).Line.Endpoint.Y = -yoff
@@ -129,7 +129,7 @@ Partial Module ModuleOSCCalc
         'Add line
         i = Artwork.AddGoalArt()
         ReDim Preserve LandPatrn.Goals(i)
-        LandPatrn.Goals(i) = Artwork.CreatePoly(LayerNumber.Assembly, p, DimMod.Top, s, 0, 0, False, "", False)
+        LandPatrn.Goals(i) = Artwork.CreatePoly(LayerNumber.ADT, p, DimMod.Top, s, 0, 0, False, "", False)
     End Sub
 
     ''' <summary>
@@ -166,7 +166,7 @@ Partial Module ModuleOSCCalc
 
         i = Artwork.AddGoalArt()
         ReDim Preserve LandPatrn.Goals(i)
-        LandPatrn.Goals(i) = Artwork.CreatePoly(LayerNumber.Assembly, p, DimMod.Top, s, 0, 0, True, "", False)
+        LandPatrn.Goals(i) = Artwork.CreatePoly(LayerNumber.ADT, p, DimMod.Top, s, 0, 0, True, "", False)
 
         Dim xoff As Double = (ThisDoc.Comp.Dimens.L1.nom - ThisDoc.Comp.Dimens.S1.nom) / 2
         Dim yoff As Double = (ThisDoc.Comp.Dimens.L2.nom - ThisDoc.Comp.Dimens.S2.nom) / 2
@@ -185,7 +185,7 @@ Partial Module ModuleOSCCalc
         'Add line
         i = Artwork.AddGoalArt()
         ReDim Preserve LandPatrn.Goals(i)
-        LandPatrn.Goals(i) = Artwork.CreatePoly(LayerNumber.Assembly, p, DimMod.Top, s, 0, 0, False, "", False)
+        LandPatrn.Goals(i) = Artwork.CreatePoly(LayerNumber.ADT, p, DimMod.Top, s, 0, 0, False, "", False)
 
         p.Y = ThisDoc.Comp.Dimens.L2.nom / 2
         s(0).Line.Endpoint.Y = -yoff
@@ -194,7 +194,7 @@ Partial Module ModuleOSCCalc
         'Add line
         i = Artwork.AddGoalArt()
         ReDim Preserve LandPatrn.Goals(i)
-        LandPatrn.Goals(i) = Artwork.CreatePoly(LayerNumber.Assembly, p, DimMod.Top, s, 0, 0, False, "", False)
+        LandPatrn.Goals(i) = Artwork.CreatePoly(LayerNumber.ADT, p, DimMod.Top, s, 0, 0, False, "", False)
 
         p.X = ThisDoc.Comp.Dimens.S1.nom / 2
         p.Y = -ThisDoc.Comp.Dimens.L2.nom / 2
@@ -209,7 +209,7 @@ Partial Module ModuleOSCCalc
         'Add line
         i = Artwork.AddGoalArt()
         ReDim Preserve LandPatrn.Goals(i)
-        LandPatrn.Goals(i) = Artwork.CreatePoly(LayerNumber.Assembly, p, DimMod.Top, s, 0, 0, False, "", False)
+        LandPatrn.Goals(i) = Artwork.CreatePoly(LayerNumber.ADT, p, DimMod.Top, s, 0, 0, False, "", False)
 
         p.Y = ThisDoc.Comp.Dimens.L2.nom / 2
         s(0).Line.Endpoint.Y = -yoff
@@ -218,7 +218,7 @@ Partial Module ModuleOSCCalc
         'Add line
         i = Artwork.AddGoalArt()
         ReDim Preserve LandPatrn.Goals(i)
-        LandPatrn.Goals(i) = Artwork.CreatePoly(LayerNumber.Assembly, p, DimMod.Top, s, 0, 0, False, "", False)
+        LandPatrn.Goals(i) = Artwork.CreatePoly(LayerNumber.ADT, p, DimMod.Top, s, 0, 0, False, "", False)
     End Sub
 
 #End Region
@@ -259,7 +259,7 @@ Partial Module ModuleOSCCalc
         ' Comp is grown to the index from GetCompArtSize, keeping earlier entries.
         i = Artwork.GetCompArtSize()
         ReDim Preserve LandPatrn.Comp(i)
-        LandPatrn.Comp(i) = Artwork.CreatePoly(LayerNumber.Generic_Comp_Top, p, DimMod.Top, s, 0, 0, True, "", False)
+        LandPatrn.Comp(i) = Artwork.CreatePoly(LayerNumber.Comp, p, DimMod.Top, s, 0, 0, True, "", False)
 
         Dim xoff As Double = (ThisDoc.Comp.Dimens.L1.nom - ThisDoc.Comp.Dimens.S1.nom) / 2
         Dim yoff As Double = (ThisDoc.Comp.Dimens.L2.nom - ThisDoc.Comp.Dimens.S2.nom) / 2
@@ -278,7 +278,7 @@ Partial Module ModuleOSCCalc
         'Add line
         i = Artwork.GetCompArtSize()
         ReDim Preserve LandPatrn.Comp(i)
-        LandPatrn.Comp(i) = Artwork.CreatePoly(LayerNumber.Generic_Comp_Top, p, DimMod.Top, s, 0, 0, False, "H", False)
+        LandPatrn.Comp(i) = Artwork.CreatePoly(LayerNumber.Comp, p, DimMod.Top, s, 0, 0, False, "H", False)
 
         ' As in AddCFGoals, this mirror reuses the X endpoints set just above.
         p.Y = ThisDoc.Comp.Dimens.L2.nom / 2
@@ -288,7 +288,7 @@ Partial Module ModuleOSCCalc
         'Add line
         i = Artwork.GetCompArtSize()
         ReDim Preserve LandPatrn.Comp(i)
-        LandPatrn.Comp(i) = Artwork.CreatePoly(LayerNumber.Generic_Comp_Top, p, DimMod.Top, s, 0, 0, False, "H", False)
+        LandPatrn.Comp(i) = Artwork.CreatePoly(LayerNumber.Comp, p, DimMod.Top, s, 0, 0, False, "H", False)
 
         p.X = ThisDoc.Comp.Dimens.S1.nom / 2
         p.Y = -ThisDoc.Comp.Dimens.L2.nom / 2
@@ -303,7 +303,7 @@ Partial Module ModuleOSCCalc
         'Add line
         i = Artwork.GetCompArtSize()
         ReDim Preserve LandPatrn.Comp(i)
-        LandPatrn.Comp(i) = Artwork.CreatePoly(LayerNumber.Generic_Comp_Top, p, DimMod.Top, s, 0, 0, False, "H", False)
+        LandPatrn.Comp(i) = Artwork.CreatePoly(LayerNumber.Comp, p, DimMod.Top, s, 0, 0, False, "H", False)
 
         p.Y = ThisDoc.Comp.Dimens.L2.nom / 2
         s(0).Line.Endpoint.Y = -yoff
@@ -312,7 +312,7 @@ Partial Module ModuleOSCCalc
         'Add line
         i = Artwork.GetCompArtSize()
         ReDim Preserve LandPatrn.Comp(i)
-        LandPatrn.Comp(i) = Artwork.CreatePoly(LayerNumber.Generic_Comp_Top, p, DimMod.Top, s, 0, 0, False, "H", False)
+        LandPatrn.Comp(i) = Artwork.CreatePoly(LayerNumber.Comp, p, DimMod.Top, s, 0, 0, False, "H", False)
     End Sub
 
 #End Region

@@ -417,12 +417,12 @@ Partial Module ModuleOSCCalc
         LandPatrn.Dimens.Z1max = Rounding.RoundOff(Z1max, 0.01)
 
         ' maybe keep the round squares but we'd have to do all of the checks on everything
-        If ThisDoc.Proc.Setting.PadShape = PadShape.Square Then
+        If ThisDoc.Proc.Setting.PadShape = PadShape.Rect Then
             LandPatrn.Warn.Trim4Obl = Not (Calculations.CanPadBeO(LandPatrn.Dimens.X1, LandPatrn.Dimens.Y1))
             LandPatrn.Warn.PadShapeChanged = LandPatrn.Warn.Trim4Obl
             If LandPatrn.Warn.PadShapeChanged = True Then ThisDoc.Proc.Setting.PadShape = PadShape.Oblong
         End If
-        If ThisDoc.Proc.Setting.Pin1Shape = PadShape.Square Then
+        If ThisDoc.Proc.Setting.Pin1Shape = PadShape.Rect Then
             ' This second check overwrites Trim4Obl and PadShapeChanged from the first, using the
             ' same X1 and Y1.
             LandPatrn.Warn.Trim4Obl = Not (Calculations.CanPadBeO(LandPatrn.Dimens.X1, LandPatrn.Dimens.Y1))

@@ -70,7 +70,7 @@ Partial Module ModuleOSCCalc
 
         CompArtSize = Artwork.GetCompArtSize() 'component courtyard and outline
         ReDim Preserve LandPatrn.Comp(CompArtSize)
-        LandPatrn.Comp(CompArtSize) = Artwork.CreatePoly(LayerNumber.JL_COMP_SIDE, Ps, DimMod.Side, PL, 0, _
+        LandPatrn.Comp(CompArtSize) = Artwork.CreatePoly(LayerNumber.Comp, Ps, DimMod.Side, PL, 0, _
                                                     0, False, "", False)
 
         'draw JL_COMP_SIDE pad
@@ -85,7 +85,7 @@ Partial Module ModuleOSCCalc
 
             CompArtSize = Artwork.GetCompArtSize()
             ReDim Preserve LandPatrn.Comp(CompArtSize)
-            LandPatrn.Comp(CompArtSize) = Artwork.CreateRect(LayerNumber.JL_COMP_SIDE, Ps, DimMod.Side, sqDim, 0, _
+            LandPatrn.Comp(CompArtSize) = Artwork.CreateRect(LayerNumber.Comp, Ps, DimMod.Side, sqDim, 0, _
                                                        "", False)
 
             'draw vertical line
@@ -99,7 +99,7 @@ Partial Module ModuleOSCCalc
                 p.Y = -YDim
                 CompArtSize = Artwork.GetCompArtSize()
                 ReDim Preserve LandPatrn.Comp(CompArtSize)
-                LandPatrn.Comp(CompArtSize) = Artwork.CreateLine(LayerNumber.JL_COMP_SIDE, Ps, DimMod.Side, p, 0, "")
+                LandPatrn.Comp(CompArtSize) = Artwork.CreateLine(LayerNumber.Comp, Ps, DimMod.Side, p, 0, "")
             End If
         Next XCount
 
@@ -108,7 +108,7 @@ Partial Module ModuleOSCCalc
         CompArtSize = Artwork.GetDimArtSize()
         ReDim Preserve LandPatrn.DimPts(CompArtSize)
         'set up for pin 1 ONLY vertical B
-        LandPatrn.DimPts(CompArtSize).iLyr = LayerNumber.JL_COMP_SIDE
+        LandPatrn.DimPts(CompArtSize).iLyr = LayerNumber.Comp
         LandPatrn.DimPts(CompArtSize).View = DimMod.Side
         LandPatrn.DimPts(CompArtSize).PtA.X = XDim
         LandPatrn.DimPts(CompArtSize).PtA.Y = -YDim
@@ -124,7 +124,7 @@ Partial Module ModuleOSCCalc
             XDim = 0
             CompArtSize = Artwork.GetDimArtSize()
             ReDim Preserve LandPatrn.DimPts(CompArtSize)
-            LandPatrn.DimPts(CompArtSize).iLyr = LayerNumber.JL_COMP_SIDE
+            LandPatrn.DimPts(CompArtSize).iLyr = LayerNumber.Comp
             LandPatrn.DimPts(CompArtSize).View = DimMod.Side
             LandPatrn.DimPts(CompArtSize).PtA.X = XDim
             LandPatrn.DimPts(CompArtSize).PtA.Y = -ThisDoc.Comp.Pins.Pin(1).Loc.Y
@@ -142,7 +142,7 @@ Partial Module ModuleOSCCalc
         YDim = ThisDoc.Comp.Dimens.W1.nom / 2
         CompArtSize = Artwork.GetDimArtSize()
         ReDim Preserve LandPatrn.DimPts(CompArtSize)
-        LandPatrn.DimPts(CompArtSize).iLyr = LayerNumber.JL_COMP_SIDE
+        LandPatrn.DimPts(CompArtSize).iLyr = LayerNumber.Comp
         LandPatrn.DimPts(CompArtSize).View = DimMod.Side
         LandPatrn.DimPts(CompArtSize).PtA.X = XDim
         LandPatrn.DimPts(CompArtSize).PtA.Y = -ThisDoc.Comp.Pins.Pin(1).Loc.Y - YDim
@@ -171,7 +171,7 @@ Partial Module ModuleOSCCalc
         sqDim.size.H = ThisDoc.Comp.Dimens.B.max
         CompArtSize = Artwork.GetArtworkSize()
         ReDim Preserve LandPatrn.Artworks(CompArtSize)
-        LandPatrn.Artworks(CompArtSize) = Artwork.CreateRect(LayerNumber.BODY_OUTLINE, p, "T", sqDim, ThisDoc.Draft.BdyOtl, _
+        LandPatrn.Artworks(CompArtSize) = Artwork.CreateRect(LayerNumber.Otl, p, "T", sqDim, ThisDoc.Draft.BdyOtl, _
                                                        "", False)
 
         'dimension looks like this
@@ -189,7 +189,7 @@ Partial Module ModuleOSCCalc
         ' ReDim Preserve keeps the earlier dimension entries. The slot just added is filled field
         ' by field below.
         ReDim Preserve LandPatrn.DimPts(CompArtSize) 'proceed to fill it
-        LandPatrn.DimPts(CompArtSize).iLyr = LayerNumber.BODY_OUTLINE
+        LandPatrn.DimPts(CompArtSize).iLyr = LayerNumber.Otl
         LandPatrn.DimPts(CompArtSize).View = "T"
         LandPatrn.DimPts(CompArtSize).PtA.X = -(0.5 * sqDim.size.W)
         LandPatrn.DimPts(CompArtSize).PtA.Y = -(0.5 * sqDim.size.H)
@@ -212,7 +212,7 @@ Partial Module ModuleOSCCalc
         '   B dimension
         CompArtSize = Artwork.GetDimArtSize()
         ReDim Preserve LandPatrn.DimPts(CompArtSize)
-        LandPatrn.DimPts(CompArtSize).iLyr = LayerNumber.BODY_OUTLINE
+        LandPatrn.DimPts(CompArtSize).iLyr = LayerNumber.Otl
         LandPatrn.DimPts(CompArtSize).View = "T"
         LandPatrn.DimPts(CompArtSize).PtA.X = 0.5 * (sqDim.size.W)
         LandPatrn.DimPts(CompArtSize).PtA.Y = -0.5 * (sqDim.size.H)
@@ -252,7 +252,7 @@ Partial Module ModuleOSCCalc
         L = ThisDoc.Comp.Pins.Pin(Pg).Loc.Y - LandPatrn.Dimens.halfX1
         CompArtSize = Artwork.GetDimArtSize()
         ReDim Preserve LandPatrn.DimPts(CompArtSize)
-        LandPatrn.DimPts(CompArtSize).iLyr = LayerNumber.ASSY_LYR
+        LandPatrn.DimPts(CompArtSize).iLyr = LayerNumber.ADT
         LandPatrn.DimPts(CompArtSize).View = DimMod.Top
         ' The C span runs from pin 1's X to its mirror, so it measures 2 * W.
         LandPatrn.DimPts(CompArtSize).PtA.X = W
@@ -274,7 +274,7 @@ Partial Module ModuleOSCCalc
         W = ThisDoc.Comp.Pins.Pin(1).Loc.X - LandPatrn.Dimens.halfY1
         CompArtSize = Artwork.GetDimArtSize()
         ReDim Preserve LandPatrn.DimPts(CompArtSize)
-        LandPatrn.DimPts(CompArtSize).iLyr = LayerNumber.ASSY_LYR
+        LandPatrn.DimPts(CompArtSize).iLyr = LayerNumber.ADT
         LandPatrn.DimPts(CompArtSize).View = DimMod.Top
         LandPatrn.DimPts(CompArtSize).PtA.X = W
         LandPatrn.DimPts(CompArtSize).PtA.Y = L
@@ -291,7 +291,7 @@ Partial Module ModuleOSCCalc
         W = ThisDoc.Comp.Pins.Pin(1).Loc.X - LandPatrn.Dimens.halfY1
         CompArtSize = Artwork.GetDimArtSize()
         ReDim Preserve LandPatrn.DimPts(CompArtSize)
-        LandPatrn.DimPts(CompArtSize).iLyr = LayerNumber.ASSY_LYR
+        LandPatrn.DimPts(CompArtSize).iLyr = LayerNumber.ADT
         LandPatrn.DimPts(CompArtSize).View = DimMod.Top
         LandPatrn.DimPts(CompArtSize).PtA.X = W
         LandPatrn.DimPts(CompArtSize).PtA.Y = L

@@ -88,7 +88,7 @@ Partial Module ModuleOSCCalc
 
                 ArtSize = GetArtworkSize()
                 ReDim Preserve LandPatrn.Artworks(ArtSize)
-                LandPatrn.Artworks(ArtSize) = CreateRect(LayerNumber.Silk_Top, BodyLoc(0), "T",
+                LandPatrn.Artworks(ArtSize) = CreateRect(LayerNumber.SST, BodyLoc(0), "T",
                                                          silkOutline, ThisDoc.Draft.SilkLn, "", False)
             Else
                 ' Stubs need StubLt above one line width; otherwise no vertical body edge is
@@ -118,7 +118,7 @@ Partial Module ModuleOSCCalc
 
                     ArtSize = GetArtworkSize()
                     ReDim Preserve LandPatrn.Artworks(ArtSize)
-                    LandPatrn.Artworks(ArtSize) = CreatePoly(LayerNumber.Silk_Top, BodyLoc(0), "T",
+                    LandPatrn.Artworks(ArtSize) = CreatePoly(LayerNumber.SST, BodyLoc(0), "T",
                                                              BodyPts, ThisDoc.Draft.SilkLn, 0, False, "", False)
 
                     'Bottom Half
@@ -131,7 +131,7 @@ Partial Module ModuleOSCCalc
 
                     ArtSize = GetArtworkSize()
                     ReDim Preserve LandPatrn.Artworks(ArtSize)
-                    LandPatrn.Artworks(ArtSize) = CreatePoly(LayerNumber.Silk_Top, BodyLoc(0), "T",
+                    LandPatrn.Artworks(ArtSize) = CreatePoly(LayerNumber.SST, BodyLoc(0), "T",
                                                              BodyPts, ThisDoc.Draft.SilkLn, 0, False, "", False)
 
                     '------------------------------------------------------------------------------------------
@@ -169,14 +169,14 @@ Partial Module ModuleOSCCalc
                             BodyLoc(0).Y = -LineLn
                             ArtSize = GetArtworkSize()
                             ReDim Preserve LandPatrn.Artworks(ArtSize)
-                            LandPatrn.Artworks(ArtSize) = CreateLine(LayerNumber.Silk_Top, TextPt, "T",
+                            LandPatrn.Artworks(ArtSize) = CreateLine(LayerNumber.SST, TextPt, "T",
                                                                      BodyLoc(0), ThisDoc.Draft.SilkLn, "")
 
                             TextPt.X = -TextPt.X
                             'Right Side Vertical Line
                             ArtSize = GetArtworkSize()
                             ReDim Preserve LandPatrn.Artworks(ArtSize)
-                            LandPatrn.Artworks(ArtSize) = CreateLine(LayerNumber.Silk_Top, TextPt, "T",
+                            LandPatrn.Artworks(ArtSize) = CreateLine(LayerNumber.SST, TextPt, "T",
                                                                     BodyLoc(0), ThisDoc.Draft.SilkLn, "")
 
                             TextPt.Y = TextPt.Y - ThisDoc.Comp.Dimens.Pitch
@@ -217,14 +217,14 @@ Partial Module ModuleOSCCalc
                             BodyLoc(0).Y = -StubLt
                             ArtSize = GetArtworkSize()
                             ReDim Preserve LandPatrn.Artworks(ArtSize)
-                            LandPatrn.Artworks(ArtSize) = CreateLine(LayerNumber.Silk_Top, TextPt, "T",
+                            LandPatrn.Artworks(ArtSize) = CreateLine(LayerNumber.SST, TextPt, "T",
                                                                      BodyLoc(0), ThisDoc.Draft.SilkLn, "")
 
                             'Right Side Vertical Line
                             TextPt.X = LandPatrn.Dimens.halfR1
                             ArtSize = GetArtworkSize()
                             ReDim Preserve LandPatrn.Artworks(ArtSize)
-                            LandPatrn.Artworks(ArtSize) = CreateLine(LayerNumber.Silk_Top, TextPt, "T",
+                            LandPatrn.Artworks(ArtSize) = CreateLine(LayerNumber.SST, TextPt, "T",
                                                                      BodyLoc(0), ThisDoc.Draft.SilkLn, "")
 
                             'Reset Y for next pin
@@ -259,13 +259,13 @@ Partial Module ModuleOSCCalc
 
                         ArtSize = GetArtworkSize()
                         ReDim Preserve LandPatrn.Artworks(ArtSize)
-                        LandPatrn.Artworks(ArtSize) = CreateLine(LayerNumber.Silk_Top, BodyLoc(0), "T",
+                        LandPatrn.Artworks(ArtSize) = CreateLine(LayerNumber.SST, BodyLoc(0), "T",
                                                                  BodyPts(0).Line.Endpoint, ThisDoc.Draft.SilkLn, "")
 
                         BodyLoc(0).Y = -LandPatrn.Dimens.halfR2
                         ArtSize = GetArtworkSize()
                         ReDim Preserve LandPatrn.Artworks(ArtSize)
-                        LandPatrn.Artworks(ArtSize) = CreateLine(LayerNumber.Silk_Top, BodyLoc(0), "T",
+                        LandPatrn.Artworks(ArtSize) = CreateLine(LayerNumber.SST, BodyLoc(0), "T",
                                                                  BodyPts(0).Line.Endpoint, ThisDoc.Draft.SilkLn, "")
                     Else
                         ' AddVal still holds the rounded value from the pin 1 marker step. The
@@ -288,12 +288,12 @@ Partial Module ModuleOSCCalc
                             BodyPts(0).Line.Endpoint.Y = 0
                             ArtSize = GetArtworkSize()
                             ReDim Preserve LandPatrn.Artworks(ArtSize)
-                            LandPatrn.Artworks(ArtSize) = CreateLine(LayerNumber.Silk_Top, BodyLoc(0), "T",
+                            LandPatrn.Artworks(ArtSize) = CreateLine(LayerNumber.SST, BodyLoc(0), "T",
                                                                      BodyPts(0).Line.Endpoint, ThisDoc.Draft.SilkLn, "")
                             BodyLoc(0).Y = -LandPatrn.Dimens.halfR2
                             ArtSize = GetArtworkSize()
                             ReDim Preserve LandPatrn.Artworks(ArtSize)
-                            LandPatrn.Artworks(ArtSize) = CreateLine(LayerNumber.Silk_Top, BodyLoc(0), "T",
+                            LandPatrn.Artworks(ArtSize) = CreateLine(LayerNumber.SST, BodyLoc(0), "T",
                                                                      BodyPts(0).Line.Endpoint, ThisDoc.Draft.SilkLn, "")
                         End If
 
@@ -334,7 +334,7 @@ Partial Module ModuleOSCCalc
             If LandPatrn.Dimens.R1 > ThisDoc.Draft.SilkLn Then
                 DimSize = GetDimArtSize()
                 ReDim Preserve LandPatrn.DimPts(DimSize)
-                LandPatrn.DimPts(DimSize).iLyr = LayerNumber.Silk_Top
+                LandPatrn.DimPts(DimSize).iLyr = LayerNumber.SST
                 LandPatrn.DimPts(DimSize).View = "T"
                 LandPatrn.DimPts(DimSize).PtA.X = -LandPatrn.Dimens.R1 / 2
                 LandPatrn.DimPts(DimSize).PtA.Y = -LandPatrn.Dimens.R2 / 2
@@ -351,7 +351,7 @@ Partial Module ModuleOSCCalc
 
             DimSize = GetDimArtSize()
             ReDim Preserve LandPatrn.DimPts(DimSize)
-            LandPatrn.DimPts(DimSize).iLyr = LayerNumber.Silk_Top
+            LandPatrn.DimPts(DimSize).iLyr = LayerNumber.SST
             LandPatrn.DimPts(DimSize).View = "T"
             LandPatrn.DimPts(DimSize).PtA.X = LandPatrn.Dimens.R1 / 2
             LandPatrn.DimPts(DimSize).PtA.Y = -LandPatrn.Dimens.R2 / 2
@@ -388,7 +388,7 @@ Partial Module ModuleOSCCalc
 
 
         ' Unit values above Milimeters take 1.27; all others take 1.
-        If ThisDoc.Unit > Units.Milimeters Then
+        If ThisDoc.Unit > 1 Then
             'Minimum size Polygon for Inspection
             PolLt = 1.27
         Else
@@ -584,14 +584,14 @@ Partial Module ModuleOSCCalc
                 If PolSize.D > 0 Then
                     ArtSize = GetArtworkSize()
                     ReDim Preserve LandPatrn.Artworks(ArtSize)
-                    LandPatrn.Artworks(ArtSize) = CreateCircle(LayerNumber.Silk_Top, PolLoc, "T", PolSize, PolSize.D, "", False)
+                    LandPatrn.Artworks(ArtSize) = CreateCircle(LayerNumber.SST, PolLoc, "T", PolSize, PolSize.D, "", False)
 
                 End If
 
             Case Else
 
                 If PolLt > 0 Then
-                    CreatePolTriangle(LayerNumber.Silk_Top, PolLoc, PolRot, PolLt)
+                    CreatePolTriangle(LayerNumber.SST, PolLoc, PolRot, PolLt)
                 End If
 
         End Select

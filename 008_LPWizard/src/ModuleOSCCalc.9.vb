@@ -55,12 +55,12 @@ Partial Module ModuleOSCCalc
             N = GetArtworkSize()
             ' Preserve keeps the artwork already added; a plain ReDim would clear it.
             ReDim Preserve LandPatrn.Artworks(N)
-            LandPatrn.Artworks(N) = CreateRect(LayerNumber.Assy, Loc, sView.Top, AssyRef, ThisDoc.Draft.AsyLn,,)
+            LandPatrn.Artworks(N) = CreateRect(LayerNumber.ADT, Loc, DimMod.Top, AssyRef, ThisDoc.Draft.AsyLn,,)
             'Add assembly dimensions
             N = GetDimArtSize()
             ReDim Preserve LandPatrn.DimPts(N)
-            LandPatrn.DimPts(N).iLyr = LayerNumber.Assy
-            LandPatrn.DimPts(N).View = sView.Top
+            LandPatrn.DimPts(N).iLyr = LayerNumber.ADT
+            LandPatrn.DimPts(N).View = DimMod.Top
             'Measured in X first
             LandPatrn.DimPts(N).PtA.X = -AssyRef.size.W / 2
             LandPatrn.DimPts(N).PtA.Y = -AssyRef.size.H / 2
@@ -79,8 +79,8 @@ Partial Module ModuleOSCCalc
             End If
             N = GetDimArtSize()
             ReDim Preserve LandPatrn.DimPts(N)
-            LandPatrn.DimPts(N).iLyr = LayerNumber.Assy
-            LandPatrn.DimPts(N).View = sView.Top
+            LandPatrn.DimPts(N).iLyr = LayerNumber.ADT
+            LandPatrn.DimPts(N).View = DimMod.Top
             'Now Measured in Y
             LandPatrn.DimPts(N).PtA.X = AssyRef.size.W / 2
             LandPatrn.DimPts(N).PtA.Y = -AssyRef.size.H / 2
@@ -233,9 +233,9 @@ Partial Module ModuleOSCCalc
                         CCirc.D = TBar
                         N = GetArtworkSize()
                         ReDim Preserve LandPatrn.Artworks(N)
-                        LandPatrn.Artworks(N) = CreateCircle(LayerNumber.Assy, Loc, sView.Top, CCirc, ThisDoc.Draft.AsyLn,,)
+                        LandPatrn.Artworks(N) = CreateCircle(LayerNumber.ADT, Loc, DimMod.Top, CCirc, ThisDoc.Draft.AsyLn,,)
                     Case 1
-                        If TBar > 0 Then CreatePolTriangle(LayerNumber.Assy, Loc, Ang, TBar)
+                        If TBar > 0 Then CreatePolTriangle(LayerNumber.ADT, Loc, Ang, TBar)
                 End Select
             End If
 
@@ -259,10 +259,10 @@ Partial Module ModuleOSCCalc
                         ReDim Preserve LandPatrn.Artworks(N)
                         ' Any shape value other than 1 draws an obround.
                         If iPinPad = 1 Then     'Rectangle
-                            LandPatrn.Artworks(N) = CreateRect(LayerNumber.Assy, Loc, _
+                            LandPatrn.Artworks(N) = CreateRect(LayerNumber.ADT, Loc, _
                             DimMod.Top, Ref, ThisDoc.Draft.AsyLn,,)
                         Else                    'Obround
-                            LandPatrn.Artworks(N) = CreateObl(LayerNumber.Assy, Loc, _
+                            LandPatrn.Artworks(N) = CreateObl(LayerNumber.ADT, Loc, _
                             DimMod.Top, Ref, ThisDoc.Draft.AsyLn, LandPatrn.Pins(a).Rot)
                         End If
                     End If
@@ -344,7 +344,7 @@ Partial Module ModuleOSCCalc
         N = GetArtworkSize()
         ReDim Preserve LandPatrn.Artworks(N)
         ' Line width equals the diameter, so the circle is drawn as a solid dot.
-        LandPatrn.Artworks(N) = CreateCircle(LayerNumber.Silk, Loc, sView.Top, CCirc, CCirc.D,,)
+        LandPatrn.Artworks(N) = CreateCircle(LayerNumber.SST, Loc, DimMod.Top, CCirc, CCirc.D,,)
 
     End Sub
 #End Region

@@ -83,7 +83,7 @@ Partial Module ModuleOSCCalc
                 i = GetArtworkSize()
                 ReDim Preserve LandPatrn.Artworks(i)
                 With LandPatrn.Artworks(i)
-                    .Drawn = CreateLine(Silk, LinePt, "T", EndPt, ThisDoc.Draft.SilkLn, "")
+                    LandPatrn.Artworks(i) = CreateLine(LayerNumber.SST, LinePt, "T", EndPt, ThisDoc.Draft.SilkLn, "")
                 End With
 
                 ' Only Y is mirrored; the same start X and EndPt give the matching line on the
@@ -94,7 +94,7 @@ Partial Module ModuleOSCCalc
                 i = GetArtworkSize()
                 ReDim Preserve LandPatrn.Artworks(i)
                 With LandPatrn.Artworks(i)
-                    .Drawn = CreateLine(Silk, LinePt, "T", EndPt, ThisDoc.Draft.SilkLn, "")
+                    LandPatrn.Artworks(i) = CreateLine(LayerNumber.SST, LinePt, "T", EndPt, ThisDoc.Draft.SilkLn, "")
                 End With
 
                 Found = True
@@ -120,7 +120,7 @@ Partial Module ModuleOSCCalc
                 i = GetArtworkSize()
                 ReDim Preserve LandPatrn.Artworks(i)
                 With LandPatrn.Artworks(i)
-                    .Drawn = CreateLine(Silk, LinePt, "T", EndPt, ThisDoc.Draft.SilkLn, "")
+                    LandPatrn.Artworks(i) = CreateLine(LayerNumber.SST, LinePt, "T", EndPt, ThisDoc.Draft.SilkLn, "")
                 End With
 
                 ' Mirror to the other side by flipping X only.
@@ -130,7 +130,7 @@ Partial Module ModuleOSCCalc
                 i = GetArtworkSize()
                 ReDim Preserve LandPatrn.Artworks(i)
                 With LandPatrn.Artworks(i)
-                    .Drawn = CreateLine(Silk, LinePt, "T", EndPt, ThisDoc.Draft.SilkLn, "")
+                    LandPatrn.Artworks(i) = CreateLine(LayerNumber.SST, LinePt, "T", EndPt, ThisDoc.Draft.SilkLn, "")
                 End With
 
                 Found = True
@@ -221,7 +221,7 @@ Partial Module ModuleOSCCalc
         i = GetCompArtSize()
         ReDim Preserve LandPatrn.Comp(i)
         With LandPatrn.Comp(i)
-            .Drawn = CreatePoly(Comp, CompLoc, DimMod.Top, CompPoly, 0, 0, True, "", False)
+            LandPatrn.Comp(i) = CreatePoly(Comp, CompLoc, DimMod.Top, CompPoly, 0, 0, True, "", False)
         End With
 
         ' ox reaches from the S1 line out to the body end at L1/2. Example: L1 3.2 and S1 2.0 give
@@ -251,7 +251,7 @@ Partial Module ModuleOSCCalc
         i = GetCompArtSize()
         ReDim Preserve LandPatrn.Comp(i)
         With LandPatrn.Comp(i)
-            .Drawn = CreatePoly(Comp, CompLoc, DimMod.Top, CompPoly, 0, 0, False, "H", False)
+            LandPatrn.Comp(i) = CreatePoly(Comp, CompLoc, DimMod.Top, CompPoly, 0, 0, False, "H", False)
         End With
 
         ' Same segments with Y flipped give the top edge of this end.
@@ -262,7 +262,7 @@ Partial Module ModuleOSCCalc
         i = GetCompArtSize()
         ReDim Preserve LandPatrn.Comp(i)
         With LandPatrn.Comp(i)
-            .Drawn = CreatePoly(Comp, CompLoc, DimMod.Top, CompPoly, 0, 0, False, "H", False)
+            LandPatrn.Comp(i) = CreatePoly(Comp, CompLoc, DimMod.Top, CompPoly, 0, 0, False, "H", False)
         End With
 
         ' Right end: the start moves to +S1/2 and the side runs outward with +ox.
@@ -284,7 +284,7 @@ Partial Module ModuleOSCCalc
         i = GetCompArtSize()
         ReDim Preserve LandPatrn.Comp(i)
         With LandPatrn.Comp(i)
-            .Drawn = CreatePoly(Comp, CompLoc, DimMod.Top, CompPoly, 0, 0, False, "H", False)
+            LandPatrn.Comp(i) = CreatePoly(Comp, CompLoc, DimMod.Top, CompPoly, 0, 0, False, "H", False)
         End With
 
         CompLoc.Y = ThisDoc.Comp.Dimens.L2.nom / 2
@@ -294,7 +294,7 @@ Partial Module ModuleOSCCalc
         i = GetCompArtSize()
         ReDim Preserve LandPatrn.Comp(i)
         With LandPatrn.Comp(i)
-            .Drawn = CreatePoly(Comp, CompLoc, DimMod.Top, CompPoly, 0, 0, False, "H", False)
+            LandPatrn.Comp(i) = CreatePoly(Comp, CompLoc, DimMod.Top, CompPoly, 0, 0, False, "H", False)
         End With
 
     End Sub
@@ -324,7 +324,7 @@ Partial Module ModuleOSCCalc
         ReDim Preserve LandPatrn.Comp(i)
         With LandPatrn.Comp(i)
             ' Located at half the height, so the rectangle spans 0 to H1.max on Y.
-            .Drawn = CreateRect(Comp, StartLoc, DimMod.Front, Size2D, 0, "", False)
+            LandPatrn.Comp(i) = CreateRect(Comp, StartLoc, DimMod.Front, Size2D, 0, "", False)
         End With
 
         ' Fixed 0.3 inset of the vertical lines from each body end, not scaled with the part.
@@ -338,7 +338,7 @@ Partial Module ModuleOSCCalc
         i = GetCompArtSize()
         ReDim Preserve LandPatrn.Comp(i)
         With LandPatrn.Comp(i)
-            .Drawn = CreateLine(Comp, StartLoc, DimMod.Front, EndLoc, 0, "")
+            LandPatrn.Comp(i) = CreateLine(Comp, StartLoc, DimMod.Front, EndLoc, 0, "")
         End With
 
         ' Mirror the line to the other end; EndPt is reused unchanged.
@@ -347,7 +347,7 @@ Partial Module ModuleOSCCalc
         i = GetCompArtSize()
         ReDim Preserve LandPatrn.Comp(i)
         With LandPatrn.Comp(i)
-            .Drawn = CreateLine(Comp, StartLoc, DimMod.Front, EndLoc, 0, "")
+            LandPatrn.Comp(i) = CreateLine(Comp, StartLoc, DimMod.Front, EndLoc, 0, "")
         End With
 
         Dim CompPoly() As sPlySgmnt
@@ -373,7 +373,7 @@ Partial Module ModuleOSCCalc
         i = GetCompArtSize()
         ReDim Preserve LandPatrn.Comp(i)
         With LandPatrn.Comp(i)
-            .Drawn = CreatePoly(Comp, StartLoc, DimMod.Front, CompPoly, 0, 0, False, "H", False)
+            LandPatrn.Comp(i) = CreatePoly(Comp, StartLoc, DimMod.Front, CompPoly, 0, 0, False, "H", False)
         End With
 
         ' The start X and the outward run are both flipped to draw the left end.
@@ -384,7 +384,7 @@ Partial Module ModuleOSCCalc
         i = GetCompArtSize()
         ReDim Preserve LandPatrn.Comp(i)
         With LandPatrn.Comp(i)
-            .Drawn = CreatePoly(Comp, StartLoc, DimMod.Front, CompPoly, 0, 0, False, "H", False)
+            LandPatrn.Comp(i) = CreatePoly(Comp, StartLoc, DimMod.Front, CompPoly, 0, 0, False, "H", False)
         End With
 
         'comp size dimensions
@@ -467,7 +467,7 @@ Partial Module ModuleOSCCalc
         i = GetCompArtSize()
         ReDim Preserve LandPatrn.Comp(i)
         With LandPatrn.Comp(i)
-            .Drawn = CreateRect(Comp, EndLoc, DimMod.Side, Size2D, 0, "", False)
+            LandPatrn.Comp(i) = CreateRect(Comp, EndLoc, DimMod.Side, Size2D, 0, "", False)
         End With
 
         EndLoc.X = 0
@@ -479,7 +479,7 @@ Partial Module ModuleOSCCalc
         i = GetCompArtSize()
         ReDim Preserve LandPatrn.Comp(i)
         With LandPatrn.Comp(i)
-            .Drawn = CreateLine(Comp, EndLoc, DimMod.Side, StartLoc, 0, "")
+            LandPatrn.Comp(i) = CreateLine(Comp, EndLoc, DimMod.Side, StartLoc, 0, "")
         End With
 
         ' Mirror the line to the other end along Y.
@@ -488,7 +488,7 @@ Partial Module ModuleOSCCalc
         i = GetCompArtSize()
         ReDim Preserve LandPatrn.Comp(i)
         With LandPatrn.Comp(i)
-            .Drawn = CreateLine(Comp, EndLoc, DimMod.Side, StartLoc, 0, "")
+            LandPatrn.Comp(i) = CreateLine(Comp, EndLoc, DimMod.Side, StartLoc, 0, "")
         End With
 
         Dim CompPoly() As sPlySgmnt
@@ -511,7 +511,7 @@ Partial Module ModuleOSCCalc
         i = GetCompArtSize()
         ReDim Preserve LandPatrn.Comp(i)
         With LandPatrn.Comp(i)
-            .Drawn = CreatePoly(Comp, EndLoc, DimMod.Side, CompPoly, 0, 0, False, "H", False)
+            LandPatrn.Comp(i) = CreatePoly(Comp, EndLoc, DimMod.Side, CompPoly, 0, 0, False, "H", False)
         End With
 
         ' Both the start Y and the run along Y are flipped to draw the other end.
@@ -522,7 +522,7 @@ Partial Module ModuleOSCCalc
         i = GetCompArtSize()
         ReDim Preserve LandPatrn.Comp(i)
         With LandPatrn.Comp(i)
-            .Drawn = CreatePoly(Comp, EndLoc, DimMod.Side, CompPoly, 0, 0, False, "H", False)
+            LandPatrn.Comp(i) = CreatePoly(Comp, EndLoc, DimMod.Side, CompPoly, 0, 0, False, "H", False)
         End With
 
         Dim Off As Double = 0

@@ -12,7 +12,7 @@ Partial Module ModuleOSCCalc
         '   test that one of the dimens is non-zero? Test of L1.nom is made in the Gomet Wizard.
         ThisDoc.Comp.ErrCode = CalcError.NoData
 
-        If ThisDoc.Comp.Misc.BodyStyle = BodyStyle.CF Then
+        If ThisDoc.Comp.Misc.BodyStyle = BodyStyle.FourSideFlat Then
             ThisDoc.Comp.LandPrefix = CompType.OSC & "CF"
         Else
             ThisDoc.Comp.LandPrefix = CompType.OSC & "CC"
@@ -27,7 +27,7 @@ Partial Module ModuleOSCCalc
         ThisDoc.Comp.Misc.Polarized = True
 
         If ThisDoc.Comp.Pins.Pin1Loc = 0 Then
-            ThisDoc.Comp.Pins.Pin1Loc = Pin1Loc.LR
+            ThisDoc.Comp.Pins.Pin1Loc = 1
         End If
         If ThisDoc.Comp.Pins.PinOrder = 0 Then
             ThisDoc.Comp.Pins.PinOrder = PinOrder.CCW
@@ -263,7 +263,7 @@ Partial Module ModuleOSCCalc
             PinL = Utilities.mm2c(ThisDoc.Comp.Dimens.L1.nom)
             PinW = Utilities.mm2c(ThisDoc.Comp.Dimens.L2.nom)
 
-            If ThisDoc.Comp.Misc.BodyStyle = BodyStyle.CF Then
+            If ThisDoc.Comp.Misc.BodyStyle = BodyStyle.FourSideFlat Then
                 ThisDoc.plb.desc = Family.Osc.CFDesc & ";"
             Else
                 ThisDoc.plb.desc = Family.Osc.CCDesc & ";"
@@ -383,7 +383,7 @@ Partial Module ModuleOSCCalc
             Artwork.AddSilkText(SilkRef.size.W, SilkRef.size.H)
         End If
 
-        If ThisDoc.Comp.Misc.BodyStyle = BodyStyle.CF Then
+        If ThisDoc.Comp.Misc.BodyStyle = BodyStyle.FourSideFlat Then
             AddCFGoals()
             AddCFCompTop()
         Else
@@ -415,7 +415,7 @@ Partial Module ModuleOSCCalc
 
         DimArtIndx = Artwork.GetDimArtSize()
         ReDim Preserve LandPatrn.DimPts(DimArtIndx)
-        LandPatrn.DimPts(DimArtIndx).iLyr = LayerIndex.Top
+        LandPatrn.DimPts(DimArtIndx).iLyr = LayerNumber.Top
         LandPatrn.DimPts(DimArtIndx).View = DimMod.Top
         LandPatrn.DimPts(DimArtIndx).PtA.X = DimPtX
         LandPatrn.DimPts(DimArtIndx).PtA.Y = -DimPtY
@@ -434,7 +434,7 @@ Partial Module ModuleOSCCalc
         DimPtX = ThisDoc.Comp.Pins.Pin(1).Loc.X - LandPatrn.Dimens.halfY1
         DimArtIndx = Artwork.GetDimArtSize()
         ReDim Preserve LandPatrn.DimPts(DimArtIndx)
-        LandPatrn.DimPts(DimArtIndx).iLyr = LayerIndex.Top
+        LandPatrn.DimPts(DimArtIndx).iLyr = LayerNumber.Top
         LandPatrn.DimPts(DimArtIndx).View = DimMod.Top
         LandPatrn.DimPts(DimArtIndx).PtA.X = DimPtX
         LandPatrn.DimPts(DimArtIndx).PtA.Y = DimPtY
@@ -452,7 +452,7 @@ Partial Module ModuleOSCCalc
         DimPtX = ThisDoc.Comp.Pins.Pin(1).Loc.X - LandPatrn.Dimens.halfY1
         DimArtIndx = Artwork.GetDimArtSize()
         ReDim Preserve LandPatrn.DimPts(DimArtIndx)
-        LandPatrn.DimPts(DimArtIndx).iLyr = LayerIndex.Top
+        LandPatrn.DimPts(DimArtIndx).iLyr = LayerNumber.Top
         LandPatrn.DimPts(DimArtIndx).View = DimMod.Top
         LandPatrn.DimPts(DimArtIndx).PtA.X = DimPtX
         LandPatrn.DimPts(DimArtIndx).PtA.Y = DimPtY
@@ -468,7 +468,7 @@ Partial Module ModuleOSCCalc
         DimPtX = (LandPatrn.Dimens.C1 + LandPatrn.Dimens.Y1) / 2
         DimArtIndx = Artwork.GetDimArtSize()
         ReDim Preserve LandPatrn.DimPts(DimArtIndx)
-        LandPatrn.DimPts(DimArtIndx).iLyr = LayerIndex.Top
+        LandPatrn.DimPts(DimArtIndx).iLyr = LayerNumber.Top
         LandPatrn.DimPts(DimArtIndx).View = DimMod.Top
         LandPatrn.DimPts(DimArtIndx).PtA.X = DimPtX
         LandPatrn.DimPts(DimArtIndx).PtA.Y = -ThisDoc.Comp.Pins.Pin(1).Loc.Y

@@ -18,9 +18,9 @@ Module ModulePGACalc
             .Comp.LandPrefix = .Calctype
             .Comp.LogicFamily = .Calctype
             .Comp.Misc.Plate = True
-            .Comp.Misc.Fit = DentlFit.LeastMin
+            .Comp.Misc.Fit = Fit.Norm
             .Proc.Setting.HoleShape = HoleShape.Round
-            .Comp.Pins.PinPol = PinPolarity.Linear
+            .Comp.Pins.PinPol = PolOrient.None
             LandPatrn = New LPCore.Data.Structures.sLandPat ' Reset all elements of LandPatrn 
             ClearWarnings()
             '
@@ -47,8 +47,8 @@ Module ModulePGACalc
             ' views, and h2.max adds to VE. Both overwrite any entered values.
             .Comp.Dimens.K.min = .Comp.Dimens.d2.nom
             .Comp.Dimens.h2.max = 2.0
-            .Comp.Pins.PinOrder = NumOrder.LrDn
-            .Comp.Pins.Pin1Loc = PinLoc.TopLt
+            .Comp.Pins.PinOrder = 1
+            .Comp.Pins.Pin1Loc = 1
             Dim ThisLoc As LPCore.Data.Structures.sLoc
             ' The maximum pin diameter is the size the plated-through-hole land calculation works
             ' from.
@@ -56,7 +56,7 @@ Module ModulePGACalc
             .Comp.Misc.LeadShp = 0
             ThisLoc.Y = 0.0
             ' Leaded foot-print need the following line 
-            If .Proc.iFabLvl = FabLvl.Least Then
+            If .Proc.iFabLvl = PthFabLevel.Prop Then
                 CalcPthScale(ThisFablvl, ThisLoc)
             Else
                 ThisFablvl = .Proc.iFabLvl
@@ -114,10 +114,10 @@ Module ModulePGACalc
             LandPatrn.Dimens.R1 = 0.0
             LandPatrn.Dimens.R2 = 0.0
             Select Case .Draft.SilkMap
-                Case Mapping.iMax
+                Case AsyMapTo.Max
                     SilkRef.size.W = .Comp.Dimens.A.max
                     SilkRef.size.H = .Comp.Dimens.B.max
-                Case Mapping.iMin
+                Case AsyMapTo.Min
                     SilkRef.size.W = .Comp.Dimens.A.min
                     SilkRef.size.H = .Comp.Dimens.B.min
                 Case Else
@@ -327,7 +327,7 @@ Module ModulePGACalc
         ' "H250".
         If CurrentDoc.HinName Then _
             Descrpn = Descrpn & "H" & RoundOff(100 * (CurrentDoc.Comp.Dimens.H1.max), 1.0).ToString("0")
-        If CurrentDoc.Comp.Pins.AlphaNum = NumStyle.Alpha Then Descrpn = Descrpn & "R"
+        If CurrentDoc.Comp.Pins.AlphaNum = PinNumber.Alpha Then Descrpn = Descrpn & "R"
         Descrpn = Descrpn & CurrentDoc.fSufx
         Return Descrpn
     End Function
@@ -515,7 +515,7 @@ Module ModulePGACalc
         x = -LandPatrn.Dimens.halfC1
         cl = Artwork.GetDimArtSize()
         ReDim Preserve LandPatrn.DimPts(cl)
-        LandPatrn.DimPts(cl).iLyr = LayerNumber.DimLayer
+        LandPatrn.DimPts(cl).iLyr = LayerNumber.Top
         LandPatrn.DimPts(cl).View = "T"
         LandPatrn.DimPts(cl).PtA.X = x - LandPatrn.Dimens.halfX1
         LandPatrn.DimPts(cl).PtA.Y = y
@@ -541,13 +541,13 @@ Module ModulePGACalc
             ref3.size.H = ThisDoc.Comp.Dimens.B.nom
             cl = Artwork.GetArtworkSize()
             ReDim Preserve LandPatrn.Artworks(cl)
-            LandPatrn.Artworks(cl) = Artwork.CreateRect(LayerNumber.Body, ref1, "T", ref3, ThisDoc.Draft.BdyOtl, "", False)
+            LandPatrn.Artworks(cl) = Artwork.CreateRect(LayerNumber.Otl, ref1, "T", ref3, ThisDoc.Draft.BdyOtl, "", False)
             '
             '    Add Body Outlie Length Dimensions to DimPts Lyr 14
             '
             cl = Artwork.GetDimArtSize()
             ReDim Preserve LandPatrn.DimPts(cl)
-            LandPatrn.DimPts(cl).iLyr = LayerNumber.Body
+            LandPatrn.DimPts(cl).iLyr = LayerNumber.Otl
             LandPatrn.DimPts(cl).View = "T"
             LandPatrn.DimPts(cl).PtA.X = -ref3.size.W / 2
             LandPatrn.DimPts(cl).PtA.Y = -ref3.size.H / 2
@@ -560,7 +560,7 @@ Module ModulePGACalc
             LandPatrn.DimPts(cl).Value = "Amax"
             cl = Artwork.GetDimArtSize()
             ReDim Preserve LandPatrn.DimPts(cl)
-            LandPatrn.DimPts(cl).iLyr = LayerNumber.Body
+            LandPatrn.DimPts(cl).iLyr = LayerNumber.Otl
             LandPatrn.DimPts(cl).View = "T"
             LandPatrn.DimPts(cl).PtA.X = ref3.size.W / 2
             LandPatrn.DimPts(cl).PtA.Y = -ref3.size.H / 2
@@ -885,7 +885,7 @@ Module ModulePGACalc
         ref3.size.H = ref2.Y
         cl = Artwork.GetArtworkSize()
         ReDim Preserve LandPatrn.Artworks(cl)
-        LandPatrn.Artworks(cl) = Artwork.CreateRect(LayerNumber.Silkscreen, ref1, "T", ref3, ThisDoc.Draft.SilkLn, "", False)
+        LandPatrn.Artworks(cl) = Artwork.CreateRect(LayerNumber.SST, ref1, "T", ref3, ThisDoc.Draft.SilkLn, "", False)
         ' Redefine Srd to test if silk need adjust to not interfer with Pin 1 
         Rrad = Math.Sqrt(LandPatrn.Dimens.C1 ^ 2 + LandPatrn.Dimens.C2 ^ 2)
         tmp = Math.Sqrt(LandPatrn.Dimens.R1 ^ 2 + LandPatrn.Dimens.R2 ^ 2)
@@ -905,7 +905,7 @@ Module ModulePGACalc
         'create polarity Triangle on silk AT Top Left
         ref1.X = -LandPatrn.Dimens.R1 / 2
         ref1.Y = LandPatrn.Dimens.R2 / 2
-        Call Artwork.CreatePolTriangle(LayerNumber.Silkscreen, ref1, 0, polsize)
+        Call Artwork.CreatePolTriangle(LayerNumber.SST, ref1, 0, polsize)
 PostSilk:
         Call AddSilkDims()
         Call AddPostAssyDot()
@@ -924,7 +924,7 @@ PostSilk:
             If LandPatrn.Dimens.R1 > ThisDoc.Draft.SilkLn Then
                 cl = Artwork.GetDimArtSize()
                 ReDim Preserve LandPatrn.DimPts(cl)
-                LandPatrn.DimPts(cl).iLyr = LayerNumber.Silkscreen
+                LandPatrn.DimPts(cl).iLyr = LayerNumber.SST
                 LandPatrn.DimPts(cl).View = "T"
                 LandPatrn.DimPts(cl).PtA.X = -LandPatrn.Dimens.R1 / 2
                 LandPatrn.DimPts(cl).PtA.Y = -LandPatrn.Dimens.R2 / 2
@@ -940,7 +940,7 @@ PostSilk:
         If LandPatrn.Dimens.R2 <> 0.0 Then
             cl = Artwork.GetDimArtSize()
             ReDim Preserve LandPatrn.DimPts(cl)
-            LandPatrn.DimPts(cl).iLyr = LayerNumber.Silkscreen
+            LandPatrn.DimPts(cl).iLyr = LayerNumber.SST
             LandPatrn.DimPts(cl).View = "T"
             LandPatrn.DimPts(cl).PtA.X = LandPatrn.Dimens.R1 / 2
             LandPatrn.DimPts(cl).PtA.Y = -LandPatrn.Dimens.R2 / 2
@@ -985,7 +985,7 @@ PostSilk:
             .Y = RoundOff(ValueToRound, ThisDoc.Proc.Setting.XYrnd)
             Dim cl As Integer = Artwork.GetArtworkSize()
             ReDim Preserve LandPatrn.Artworks(cl)
-            LandPatrn.Artworks(cl) = Artwork.CreateCircle(LayerNumber.Silkscreen, CenterLoc, "T", CenterD, CenterD.D, "", False)
+            LandPatrn.Artworks(cl) = Artwork.CreateCircle(LayerNumber.SST, CenterLoc, "T", CenterD, CenterD.D, "", False)
         End With
         '
     End Sub
@@ -1002,13 +1002,13 @@ PostSilk:
         Dim M As String
 
         Select Case ThisDoc.Draft.AssyMap
-            Case Mapping.iMax
+            Case AsyMapTo.Max
                 AssyRef.size.W = ThisDoc.Comp.Dimens.A.max
                 AssyRef.size.H = ThisDoc.Comp.Dimens.B.max
                 ' M comes from the resource matching the chosen mapping and is appended to the A
                 ' and B dimension labels.
                 M = My.Resources.Resources.String_max
-            Case Mapping.iMin
+            Case AsyMapTo.Min
                 AssyRef.size.W = ThisDoc.Comp.Dimens.A.min
                 AssyRef.size.H = ThisDoc.Comp.Dimens.B.min
                 M = My.Resources.Resources.String_min
@@ -1029,11 +1029,11 @@ PostSilk:
                 .Y = 0
                 cl = Artwork.GetArtworkSize()
                 ReDim Preserve LandPatrn.Artworks(cl)
-                LandPatrn.Artworks(cl) = Artwork.CreateRect(LayerNumber.Assy, MntxtLoc, "T", _
+                LandPatrn.Artworks(cl) = Artwork.CreateRect(LayerNumber.ADT, MntxtLoc, "T", _
                 AssyRef, ThisDoc.Draft.AsyLn, "", False)
                 cl = Artwork.GetDimArtSize()
                 ReDim Preserve LandPatrn.DimPts(cl)
-                LandPatrn.DimPts(cl).iLyr = LayerNumber.Assy
+                LandPatrn.DimPts(cl).iLyr = LayerNumber.ADT
                 LandPatrn.DimPts(cl).View = "T"
                 LandPatrn.DimPts(cl).PtA.X = -AssyRef.size.halfW
                 LandPatrn.DimPts(cl).PtA.Y = -AssyRef.size.halfH
@@ -1049,7 +1049,7 @@ PostSilk:
                 '___________________________________________________________
                 cl = Artwork.GetDimArtSize()
                 ReDim Preserve LandPatrn.DimPts(cl)
-                LandPatrn.DimPts(cl).iLyr = LayerNumber.Assy
+                LandPatrn.DimPts(cl).iLyr = LayerNumber.ADT
                 LandPatrn.DimPts(cl).View = "T"
                 LandPatrn.DimPts(cl).PtA.X = AssyRef.size.halfW
                 LandPatrn.DimPts(cl).PtA.Y = -AssyRef.size.halfH
@@ -1074,7 +1074,7 @@ PostSilk:
                 ' The marker goes at the top-left outline corner, matching pin 1 at the top left.
                 .X = -AhfsdW
                 .Y = AhfsdL
-                Call Artwork.CreatePolTriangle(LayerNumber.Assy, MntxtLoc, 0.0, AminSd)
+                Call Artwork.CreatePolTriangle(LayerNumber.ADT, MntxtLoc, 0.0, AminSd)
 
             End With
 

@@ -42,7 +42,7 @@ Partial Module ModuleQuadCalc
             ' rectangle is stored in that slot.
             i = Artwork.GetArtworkSize()
             ReDim Preserve LandPatrn.Artworks(i)
-            LandPatrn.Artworks(i) = Artwork.CreateRect(LayerNumber.Silkscreen, Pt, "T", Sz, ThisDoc.Draft.SilkLn, "", False)
+            LandPatrn.Artworks(i) = Artwork.CreateRect(LayerNumber.SST, Pt, "T", Sz, ThisDoc.Draft.SilkLn, "", False)
 
         Else
             Dim SilkWidth, SilkLength As Double
@@ -204,7 +204,7 @@ Partial Module ModuleQuadCalc
                     End Select
                     i = Artwork.GetArtworkSize()
                     ReDim Preserve LandPatrn.Artworks(i)
-                    LandPatrn.Artworks(i) = Artwork.CreatePoly(LayerNumber.Silkscreen, SilkPos, "T", Lines, ThisDoc.Draft.SilkLn, 0.0, False, "", False)
+                    LandPatrn.Artworks(i) = Artwork.CreatePoly(LayerNumber.SST, SilkPos, "T", Lines, ThisDoc.Draft.SilkLn, 0.0, False, "", False)
 
                 Next
 
@@ -230,7 +230,7 @@ Partial Module ModuleQuadCalc
                 Case True
                     i = Artwork.GetDimArtSize()
                     ReDim Preserve LandPatrn.DimPts(i)
-                    LandPatrn.DimPts(i).iLyr = LayerNumber.Silkscreen
+                    LandPatrn.DimPts(i).iLyr = LayerNumber.SST
                     LandPatrn.DimPts(i).View = "T"
                     LandPatrn.DimPts(i).PtA.X = -LandPatrn.Dimens.R1 / 2.0
                     LandPatrn.DimPts(i).PtA.Y = -LandPatrn.Dimens.R2 / 2.0
@@ -250,7 +250,7 @@ Partial Module ModuleQuadCalc
         If LandPatrn.Dimens.R2 <> 0.0 Then
             i = Artwork.GetDimArtSize()
             ReDim Preserve LandPatrn.DimPts(i)
-            LandPatrn.DimPts(i).iLyr = LayerNumber.Silkscreen
+            LandPatrn.DimPts(i).iLyr = LayerNumber.SST
             LandPatrn.DimPts(i).View = "T"
             LandPatrn.DimPts(i).PtA.X = LandPatrn.Dimens.R1 / 2.0
             LandPatrn.DimPts(i).PtA.Y = -LandPatrn.Dimens.R2 / 2.0
@@ -305,9 +305,9 @@ Partial Module ModuleQuadCalc
                     T2.Y = T2.Y - SilkO
                     i = Artwork.GetArtworkSize()
                     ReDim Preserve LandPatrn.Artworks(i)
-                    LandPatrn.Artworks(i) = Artwork.CreateCircle(LayerNumber.Silkscreen, T2, "T", T1, T1.D, "", False)
+                    LandPatrn.Artworks(i) = Artwork.CreateCircle(LayerNumber.SST, T2, "T", T1, T1.D, "", False)
                 Case 1
-                    Artwork.CreatePolTriangle(LayerNumber.Silkscreen, T2, 0, Side)
+                    Artwork.CreatePolTriangle(LayerNumber.SST, T2, 0, Side)
             End Select
         ElseIf ThisDoc.Comp.Pins.Pin1Loc = CornerPinsLB Or ThisDoc.Comp.Pins.Pin1Loc = CornerPinsBL Then
             'Left-Bottom
@@ -319,9 +319,9 @@ Partial Module ModuleQuadCalc
                     T2.Y = T2.Y + SilkO
                     i = Artwork.GetArtworkSize()
                     ReDim Preserve LandPatrn.Artworks(i)
-                    LandPatrn.Artworks(i) = Artwork.CreateCircle(LayerNumber.Silkscreen, T2, "T", T1, T1.D, "", False)
+                    LandPatrn.Artworks(i) = Artwork.CreateCircle(LayerNumber.SST, T2, "T", T1, T1.D, "", False)
                 Case 1
-                    Artwork.CreatePolTriangle(LayerNumber.Silkscreen, T2, 270, Side)
+                    Artwork.CreatePolTriangle(LayerNumber.SST, T2, 270, Side)
             End Select
 
         ElseIf ThisDoc.Comp.Pins.Pin1Loc = CornerPinsBR Or ThisDoc.Comp.Pins.Pin1Loc = CornerPinsRB Then
@@ -334,9 +334,9 @@ Partial Module ModuleQuadCalc
                     T2.Y = T2.Y + SilkO
                     i = Artwork.GetArtworkSize()
                     ReDim Preserve LandPatrn.Artworks(i)
-                    LandPatrn.Artworks(i) = Artwork.CreateCircle(LayerNumber.Silkscreen, T2, "T", T1, T1.D, "", False)
+                    LandPatrn.Artworks(i) = Artwork.CreateCircle(LayerNumber.SST, T2, "T", T1, T1.D, "", False)
                 Case 1
-                    Artwork.CreatePolTriangle(LayerNumber.Silkscreen, T2, 180, Side)
+                    Artwork.CreatePolTriangle(LayerNumber.SST, T2, 180, Side)
             End Select
         ElseIf ThisDoc.Comp.Pins.Pin1Loc = CornerPinsRT Or ThisDoc.Comp.Pins.Pin1Loc = CornerPinsTR Then
             'Right-Top
@@ -350,9 +350,9 @@ Partial Module ModuleQuadCalc
                     ReDim Preserve LandPatrn.Artworks(i)
                     i = Artwork.GetArtworkSize()
                     ReDim Preserve LandPatrn.Artworks(i)
-                    LandPatrn.Artworks(i) = Artwork.CreateCircle(LayerNumber.Silkscreen, T2, "T", T1, T1.D, "", False)
+                    LandPatrn.Artworks(i) = Artwork.CreateCircle(LayerNumber.SST, T2, "T", T1, T1.D, "", False)
                 Case 1
-                    Artwork.CreatePolTriangle(LayerNumber.Silkscreen, T2, 90, Side)
+                    Artwork.CreatePolTriangle(LayerNumber.SST, T2, 90, Side)
             End Select
         ElseIf ThisDoc.Comp.Pins.Pin1Loc > CornerPinsLT And ThisDoc.Comp.Pins.Pin1Loc < CornerPinsLB Then
             'Left
@@ -360,28 +360,28 @@ Partial Module ModuleQuadCalc
             T2.Y = 0.0
             i = Artwork.GetArtworkSize()
             ReDim Preserve LandPatrn.Artworks(i)
-            LandPatrn.Artworks(i) = Artwork.CreateCircle(LayerNumber.Silkscreen, T2, "T", T1, T1.D, "", False)
+            LandPatrn.Artworks(i) = Artwork.CreateCircle(LayerNumber.SST, T2, "T", T1, T1.D, "", False)
         ElseIf ThisDoc.Comp.Pins.Pin1Loc > CornerPinsBL And ThisDoc.Comp.Pins.Pin1Loc < CornerPinsBR Then
             'Bottom
             T2.X = 0.0
             T2.Y = -halfY + SilkO
             i = Artwork.GetArtworkSize()
             ReDim Preserve LandPatrn.Artworks(i)
-            LandPatrn.Artworks(i) = Artwork.CreateCircle(LayerNumber.Silkscreen, T2, "T", T1, T1.D, "", False)
+            LandPatrn.Artworks(i) = Artwork.CreateCircle(LayerNumber.SST, T2, "T", T1, T1.D, "", False)
         ElseIf ThisDoc.Comp.Pins.Pin1Loc > CornerPinsRB And ThisDoc.Comp.Pins.Pin1Loc < CornerPinsRT Then
             'Right
             T2.X = halfX - SilkO
             T2.Y = 0.0
             i = Artwork.GetArtworkSize()
             ReDim Preserve LandPatrn.Artworks(i)
-            LandPatrn.Artworks(i) = Artwork.CreateCircle(LayerNumber.Silkscreen, T2, "T", T1, T1.D, "", False)
+            LandPatrn.Artworks(i) = Artwork.CreateCircle(LayerNumber.SST, T2, "T", T1, T1.D, "", False)
         ElseIf ThisDoc.Comp.Pins.Pin1Loc > CornerPinsTR And ThisDoc.Comp.Pins.Pin1Loc < CornerPinsTL Then
             'Top
             T2.X = 0.0
             T2.Y = halfY - SilkO
             i = Artwork.GetArtworkSize()
             ReDim Preserve LandPatrn.Artworks(i)
-            LandPatrn.Artworks(i) = Artwork.CreateCircle(LayerNumber.Silkscreen, T2, "T", T1, T1.D, "", False)
+            LandPatrn.Artworks(i) = Artwork.CreateCircle(LayerNumber.SST, T2, "T", T1, T1.D, "", False)
         End If
     End Sub
 End Module

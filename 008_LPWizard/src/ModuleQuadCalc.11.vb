@@ -226,7 +226,7 @@ Partial Module ModuleQuadCalc
         idx = GetArtworkSize()
         ReDim Preserve LandPatrn.Artworks(idx)
 
-        LandPatrn.Artworks(idx) = CreateCircle(LayerNumber.Silkscreen_Top_Overlay, Pnt1, "T", Circles, Circles.D, "", False)
+        LandPatrn.Artworks(idx) = CreateCircle(LayerNumber.SST, Pnt1, "T", Circles, Circles.D, "", False)
 
     End Sub
 #End Region
@@ -359,7 +359,7 @@ Partial Module ModuleQuadCalc
         ' The array must grow before the assignment below, or idx would be out of range.
         ReDim Preserve LandPatrn.Artworks(idx)
 
-        LandPatrn.Artworks(idx) = CreateCircle(LayerNumber.Silkscreen_Top_Overlay, Pnt1, "T", Circles, Circles.D, "", False)
+        LandPatrn.Artworks(idx) = CreateCircle(LayerNumber.SST, Pnt1, "T", Circles, Circles.D, "", False)
 
     End Sub
 

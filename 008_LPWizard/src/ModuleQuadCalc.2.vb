@@ -39,7 +39,7 @@ Partial Module ModuleQuadCalc
         ' wins over the pin 1 setting.
         LP.cornerRad = LandPatrn.Dimens.halfX1
 
-        If ThisDoc.Proc.Setting.Pin1Shape = PadStyleConstants.Custom Then
+        If ThisDoc.Proc.Setting.Pin1Shape = PadShape.Rect Then
             For Index = 0 To UBound(CornerPins)
                 If ThisDoc.Comp.Pins.Pin1Loc = CornerPins(Index) Then
                     LP.cornerRad = ThisDoc.Proc.Setting.CornerRad
@@ -48,9 +48,9 @@ Partial Module ModuleQuadCalc
             Next
         End If
 
-        If ThisDoc.Proc.Setting.PadShape = PadStyleConstants.Custom Then
+        If ThisDoc.Proc.Setting.PadShape = PadShape.Rect Then
             LP.cornerRad = ThisDoc.Proc.Setting.CornerRad
-        ElseIf ThisDoc.Proc.Setting.PadShape = TrimStyleConstants.Rect Then
+        ElseIf ThisDoc.Proc.Setting.PadShape = PadShape.Rect Then
             LP.cornerRad = 0
         End If
 
@@ -58,13 +58,13 @@ Partial Module ModuleQuadCalc
 
         ' With automatic pad shapes, switch to custom trimmed shapes and recalculate
         ' the corner when the pads can't be oblong.
-		If (ThisDoc.Proc.Setting.PadShape = PadStyleConstants.Auto Or ThisDoc.Proc.Setting.Pin1Shape = PadStyleConstants.Auto) Then
+		If (ThisDoc.Proc.Setting.PadShape = PadShape.Oblong Or ThisDoc.Proc.Setting.Pin1Shape = PadShape.Oblong) Then
 			' This rewrites the document's shape settings to Custom, and the change persists.
 			' Later runs will no longer see Auto, and the Auto tests below are false after it.
 			LandPatrn.Warn.Trim4Obl = Not CanPadBeO(LP.x, LP.Best.y)
 			If LandPatrn.Warn.Trim4Obl Then
-				ThisDoc.Proc.Setting.PadShape = PadStyleConstants.Custom
-				ThisDoc.Proc.Setting.Pin1Shape = PadStyleConstants.Custom
+				ThisDoc.Proc.Setting.PadShape = PadShape.Rect
+				ThisDoc.Proc.Setting.Pin1Shape = PadShape.Rect
 				LP.cornerRad = ThisDoc.Proc.Setting.CornerRad
 				LP.CalcCorner()
 			End If
@@ -292,7 +292,7 @@ Partial Module ModuleQuadCalc
         LandPatrn.Warn.HasRndRect = False
         ' When an automatic shape was changed, the symbol follows the trim shape instead of the
         ' pad-shape setting.
-        If LandPatrn.Warn.PadShapeChanged And ThisDoc.Proc.Setting.PadShape = PadStyleConstants.Auto Then
+        If LandPatrn.Warn.PadShapeChanged And ThisDoc.Proc.Setting.PadShape = PadShape.Oblong Then
             DfltSym = GetSymFromShape(ThisDoc.Proc.Setting.AutoTrimShape)
         Else
             DfltSym = GetSymFromShape(ThisDoc.Proc.Setting.PadShape)
@@ -310,7 +310,7 @@ Partial Module ModuleQuadCalc
         End If
 
         ThisDoc.Comp.ErrCode = 330
-        If (LandPatrn.Warn.PadShapeChanged And ThisDoc.Proc.Setting.Pin1Shape = PadStyleConstants.Auto) Then
+        If (LandPatrn.Warn.PadShapeChanged And ThisDoc.Proc.Setting.Pin1Shape = PadShape.Oblong) Then
             Pin1Sym = GetSymFromShape(ThisDoc.Proc.Setting.AutoTrimShape)
         Else
             Pin1Sym = GetSymFromShape(ThisDoc.Proc.Setting.Pin1Shape)

@@ -300,10 +300,10 @@ Partial Module ModuleQuadCalc
         ' SilkRef must be sized before the silkscreen outline and text are added. Max takes the
         ' largest body size, Min the smallest, and any other setting the nominal size.
         Select Case Globals.ThisDoc.Draft.SilkMap
-            Case CondMaterialMod.Max
+            Case AsyMapTo.Max
                 SilkRef.size.W = Globals.ThisDoc.Comp.Dimens.A.max
                 SilkRef.size.H = Globals.ThisDoc.Comp.Dimens.B.max
-            Case CondMaterialMod.Min
+            Case AsyMapTo.Min
                 SilkRef.size.W = Globals.ThisDoc.Comp.Dimens.A.min
                 SilkRef.size.H = Globals.ThisDoc.Comp.Dimens.B.min
             Case Else

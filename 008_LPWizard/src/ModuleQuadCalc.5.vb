@@ -30,7 +30,7 @@ Partial Module ModuleQuadCalc
         ' ReDim Preserve to the returned index makes it the last slot while keeping earlier items;
         ' every append below repeats this pair in this order.
         ReDim Preserve LandPatrn.Comp(I)
-        LandPatrn.Comp(I) = CreateRect(LayerNumber.Assy, ArtPt, DimMod.Top, R, 0, "", False)
+        LandPatrn.Comp(I) = CreateRect(LayerNumber.Comp, ArtPt, DimMod.Top, R, 0, "", False)
 
         'Outline for QFP
         If ThisDoc.Calctype = CompType.QFP Or ThisDoc.Calctype = CompType.PLC Then
@@ -39,7 +39,7 @@ Partial Module ModuleQuadCalc
             R.size.W = AatK : R.size.H = BatK
             I = GetCompArtSize()
             ReDim Preserve LandPatrn.Comp(I)
-            LandPatrn.Comp(I) = CreateRect(LayerNumber.Assy, ArtPt, DimMod.Top, R, 0, "", False)
+            LandPatrn.Comp(I) = CreateRect(LayerNumber.Comp, ArtPt, DimMod.Top, R, 0, "", False)
         End If
 
         X = LandPatrn.Dimens.halfC1
@@ -100,7 +100,7 @@ Partial Module ModuleQuadCalc
 
                         I = GetCompArtSize()
                         ReDim Preserve LandPatrn.Comp(I)
-                        LandPatrn.Comp(I) = CreateRect(LayerNumber.Assy, ArtPt, DimMod.Top, R, 0, "H", False)
+                        LandPatrn.Comp(I) = CreateRect(LayerNumber.Comp, ArtPt, DimMod.Top, R, 0, "H", False)
                         LandPatrn.Comp(I).Rot = Deg
 
                     End If
@@ -175,7 +175,7 @@ Partial Module ModuleQuadCalc
 
                         I = GetCompArtSize()
                         ReDim Preserve LandPatrn.Comp(I)
-                        LandPatrn.Comp(I) = CreatePoly(LayerNumber.Assy, ArtPt, DimMod.Top, Dtl, 0, Deg, False, "H", False)
+                        LandPatrn.Comp(I) = CreatePoly(LayerNumber.Comp, ArtPt, DimMod.Top, Dtl, 0, Deg, False, "H", False)
 
                         ' These tests repeat the side tests above and must stay identical to them,
                         ' or a lead's half circle is placed and oriented for a different side than
@@ -200,7 +200,7 @@ Partial Module ModuleQuadCalc
 
                         I = GetCompArtSize()
                         ReDim Preserve LandPatrn.Comp(I)
-                        LandPatrn.Comp(I) = CreateCircle(LayerNumber.Assy, ArtPt, DimMod.Top, Cir, 0, "", False)
+                        LandPatrn.Comp(I) = CreateCircle(LayerNumber.Comp, ArtPt, DimMod.Top, Cir, 0, "", False)
 
                     End If
                 Next J
@@ -241,7 +241,7 @@ Partial Module ModuleQuadCalc
 
                     I = GetCompArtSize()
                     ReDim Preserve LandPatrn.Comp(I)
-                    LandPatrn.Comp(I) = CreateRect(LayerNumber.Assy, ArtPt, DimMod.Top, R, 0, "", False)
+                    LandPatrn.Comp(I) = CreateRect(LayerNumber.Comp, ArtPt, DimMod.Top, R, 0, "", False)
                     ' Leads take the land-pattern pin's rotation rather than a fixed angle per
                     ' side.
                     LandPatrn.Comp(I).Rot = LandPatrn.Pins(J).Rot
@@ -258,7 +258,7 @@ Partial Module ModuleQuadCalc
             ' pushed half a lead width further.
             I = GetDimArtSize()
             ReDim Preserve LandPatrn.DimPts(I)
-            LandPatrn.DimPts(I).iLyr = LayerNumber.Assy
+            LandPatrn.DimPts(I).iLyr = LayerNumber.Comp
             LandPatrn.DimPts(I).View = DimMod.Top
             LandPatrn.DimPts(I).PtA.X = -X
             LandPatrn.DimPts(I).PtA.Y = -CmpHf1 - Y
@@ -275,7 +275,7 @@ Partial Module ModuleQuadCalc
 
             I = GetDimArtSize()
             ReDim Preserve LandPatrn.DimPts(I)
-            LandPatrn.DimPts(I).iLyr = LayerNumber.Assy
+            LandPatrn.DimPts(I).iLyr = LayerNumber.Comp
             LandPatrn.DimPts(I).View = DimMod.Top
             ' Mirrors L1: each X is the top or bottom side's highest lead X plus half a lead
             ' width.
@@ -366,7 +366,7 @@ Partial Module ModuleQuadCalc
                     If ThisDoc.Comp.Dimens.TabR.nom > 0 Then
                         CreateHiddenTabChamfer(ArtPt, R, 0, 1, ThisDoc.Comp.Dimens.TabR.nom)
                     Else
-                        LandPatrn.Comp(I) = CreateRect(LayerNumber.Assy, ArtPt, DimMod.Top, R, 0, "T", False)
+                        LandPatrn.Comp(I) = CreateRect(LayerNumber.Comp, ArtPt, DimMod.Top, R, 0, "T", False)
                     End If
                     PtTL.X = -LandPatrn.Dimens.halfX2
                     PtTL.Y = LandPatrn.Dimens.halfY2
@@ -394,7 +394,7 @@ Partial Module ModuleQuadCalc
                     PtBR.X = PtBL.X
                     PtBR.Y = LandPatrn.Dimens.halfY2
                 Else
-                    LandPatrn.Comp(I) = CreateRect(LayerNumber.Assy, ArtPt, DimMod.Top, R, 0, "T", False)
+                    LandPatrn.Comp(I) = CreateRect(LayerNumber.Comp, ArtPt, DimMod.Top, R, 0, "T", False)
                     PtTL.X = -LandPatrn.Dimens.halfX2
                     PtTL.Y = LandPatrn.Dimens.halfY2
                     PtTR.X = LandPatrn.Dimens.halfX2
@@ -410,7 +410,7 @@ Partial Module ModuleQuadCalc
             ' Tt is a vertical dimension; PtBL and PtBR share X and are its lower and upper ends.
             I = GetDimArtSize()
             ReDim Preserve LandPatrn.DimPts(I)
-            LandPatrn.DimPts(I).iLyr = LayerNumber.Assy
+            LandPatrn.DimPts(I).iLyr = LayerNumber.Comp
             LandPatrn.DimPts(I).View = DimMod.Top
             LandPatrn.DimPts(I).PtA.X = PtBL.X
             LandPatrn.DimPts(I).PtA.Y = PtBL.Y
@@ -425,7 +425,7 @@ Partial Module ModuleQuadCalc
 
             I = GetDimArtSize()
             ReDim Preserve LandPatrn.DimPts(I)
-            LandPatrn.DimPts(I).iLyr = LayerNumber.Assy
+            LandPatrn.DimPts(I).iLyr = LayerNumber.Comp
             LandPatrn.DimPts(I).View = DimMod.Top
             LandPatrn.DimPts(I).PtA.X = PtTL.X
             LandPatrn.DimPts(I).PtA.Y = PtTL.Y
@@ -440,7 +440,7 @@ Partial Module ModuleQuadCalc
             ' The legend is added for every QFN, whether or not the tab has a chamfer or radius.
             I = GetCmntArtSize()
             ReDim Preserve LandPatrn.Cmnts(I)
-            LandPatrn.Cmnts(I).iLyr = LayerNumber.Assy
+            LandPatrn.Cmnts(I).iLyr = LayerNumber.Comp
             LandPatrn.Cmnts(I).View = DimMod.Top
             LandPatrn.Cmnts(I).Origin.X = -((LandPatrn.Dimens.V1 + ThisDoc.Draft.CyLn) / 2)
             LandPatrn.Cmnts(I).Origin.Y = -(LandPatrn.Dimens.V2 + ThisDoc.Draft.CyLn) / 2
@@ -460,12 +460,12 @@ Partial Module ModuleQuadCalc
 
             I = GetCompArtSize()
             ReDim Preserve LandPatrn.Comp(I)
-            LandPatrn.Comp(I) = CreateRect(LayerNumber.Assy, ArtPt, DimMod.Top, R, 0, "T", False)
+            LandPatrn.Comp(I) = CreateRect(LayerNumber.Comp, ArtPt, DimMod.Top, R, 0, "T", False)
 
             X = LandPatrn.Dimens.X2 / 2 : Y = LandPatrn.Dimens.Y2 / 2
             I = GetDimArtSize()
             ReDim Preserve LandPatrn.DimPts(I)
-            LandPatrn.DimPts(I).iLyr = LayerNumber.Assy
+            LandPatrn.DimPts(I).iLyr = LayerNumber.Comp
             LandPatrn.DimPts(I).View = DimMod.Top
             LandPatrn.DimPts(I).PtA.X = X
             LandPatrn.DimPts(I).PtA.Y = -Y
@@ -479,7 +479,7 @@ Partial Module ModuleQuadCalc
 
             I = GetDimArtSize()
             ReDim Preserve LandPatrn.DimPts(I)
-            LandPatrn.DimPts(I).iLyr = LayerNumber.Assy
+            LandPatrn.DimPts(I).iLyr = LayerNumber.Comp
             LandPatrn.DimPts(I).View = DimMod.Top
             LandPatrn.DimPts(I).PtA.X = -X
             LandPatrn.DimPts(I).PtA.Y = Y

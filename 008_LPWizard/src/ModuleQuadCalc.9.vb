@@ -26,7 +26,7 @@ Partial Module ModuleQuadCalc
         ' Each append reads the current size again and grows the array to that index, so shapes
         ' stay in drawing order.
         ReDim Preserve LandPatrn.Comp(NumArts)
-        LandPatrn.Comp(NumArts) = CreateRect(iLyr.Comp, Posn, DimMod.Side, Rect, 0, "")
+        LandPatrn.Comp(NumArts) = CreateRect(LayerNumber.Comp, Posn, DimMod.Side, Rect, 0, "")
         Posn.Y = ThisDoc.Comp.Dimens.L2.nom / 2
         ' This line sits Radius inside the right edge of the body and starts at its top end.
         Posn.X = Rect.size.W - Radius
@@ -36,7 +36,7 @@ Partial Module ModuleQuadCalc
 
         NumArts = GetCompArtSize()
         ReDim Preserve LandPatrn.Comp(NumArts)
-        LandPatrn.Comp(NumArts) = CreateLine(iLyr.Comp, Posn, DimMod.Side, Line, 0, "")
+        LandPatrn.Comp(NumArts) = CreateLine(LayerNumber.Comp, Posn, DimMod.Side, Line, 0, "")
 
         ' Pin rectangles stop at that line and are centred on half their own width.
         Rect.size.W = ThisDoc.Comp.Dimens.H1.max - Radius
@@ -55,10 +55,10 @@ Partial Module ModuleQuadCalc
             NumArts = GetCompArtSize()
             ReDim Preserve LandPatrn.Comp(NumArts)
             If ThisDoc.Comp.Pins.Pin(Idx).bShow Then
-                LandPatrn.Comp(NumArts) = CreateRect(iLyr.Comp, Posn, DimMod.Side, Rect, 0, "")
+                LandPatrn.Comp(NumArts) = CreateRect(LayerNumber.Comp, Posn, DimMod.Side, Rect, 0, "")
             Else
                 ' Hidden pins still get their outline, tagged "H".
-                LandPatrn.Comp(NumArts) = CreateRect(iLyr.Comp, Posn, DimMod.Side, Rect, 0, "H")
+                LandPatrn.Comp(NumArts) = CreateRect(LayerNumber.Comp, Posn, DimMod.Side, Rect, 0, "H")
             End If
 
 
@@ -75,7 +75,7 @@ Partial Module ModuleQuadCalc
             If ThisDoc.Comp.Pins.Pin(Idx).bShow Then
                 NumArts = GetCompArtSize()
                 ReDim Preserve LandPatrn.Comp(NumArts)
-                LandPatrn.Comp(NumArts) = CreateRect(iLyr.Comp, Posn, DimMod.Side, Rect, 0, "", True)
+                LandPatrn.Comp(NumArts) = CreateRect(LayerNumber.Comp, Posn, DimMod.Side, Rect, 0, "", True)
             End If
         Next
 
@@ -91,20 +91,20 @@ Partial Module ModuleQuadCalc
 
         NumArts = GetCompArtSize()
         ReDim Preserve LandPatrn.Comp(NumArts)
-        LandPatrn.Comp(NumArts) = CreateRect(iLyr.Comp, Posn, DimMod.Side, Rect, 0, "H")
+        LandPatrn.Comp(NumArts) = CreateRect(LayerNumber.Comp, Posn, DimMod.Side, Rect, 0, "H")
 
 
         Posn.Y = Jndex
         NumArts = GetCompArtSize()
         ReDim Preserve LandPatrn.Comp(NumArts)
-        LandPatrn.Comp(NumArts) = CreateRect(iLyr.Comp, Posn, DimMod.Side, Rect, 0, "H")
+        LandPatrn.Comp(NumArts) = CreateRect(LayerNumber.Comp, Posn, DimMod.Side, Rect, 0, "H")
 
         LeadLen = ThisDoc.Comp.Dimens.H1.max
         LeadSpan = ThisDoc.Comp.Dimens.B.nom / 2
 
         Idx = GetDimArtSize()
         ReDim Preserve LandPatrn.DimPts(Idx)
-        LandPatrn.DimPts(Idx).iLyr = iLyr.Comp
+        LandPatrn.DimPts(Idx).iLyr = LayerNumber.Comp
         LandPatrn.DimPts(Idx).View = DimMod.Side
         ' The L2 callout stands at X = H1.max and spans plus and minus B/2.
         LandPatrn.DimPts(Idx).PtA.X = LeadLen
@@ -123,7 +123,7 @@ Partial Module ModuleQuadCalc
             LeadLen = 0.0
             Idx = GetDimArtSize()
             ReDim Preserve LandPatrn.DimPts(Idx)
-            LandPatrn.DimPts(Idx).iLyr = iLyr.Comp
+            LandPatrn.DimPts(Idx).iLyr = LayerNumber.Comp
             LandPatrn.DimPts(Idx).View = DimMod.Side
             LandPatrn.DimPts(Idx).PtA.X = LeadLen
             LandPatrn.DimPts(Idx).PtA.Y = -ThisDoc.Comp.Pins.Pin(1).Loc.Y
@@ -143,7 +143,7 @@ Partial Module ModuleQuadCalc
 
         Idx = GetDimArtSize()
         ReDim Preserve LandPatrn.DimPts(Idx)
-        LandPatrn.DimPts(Idx).iLyr = iLyr.Comp
+        LandPatrn.DimPts(Idx).iLyr = LayerNumber.Comp
         LandPatrn.DimPts(Idx).View = DimMod.Side
         LandPatrn.DimPts(Idx).PtA.X = LeadLen
         ' The W callout is centred on PinOfst, the negated Y of the first pin.
@@ -249,14 +249,14 @@ Partial Module ModuleQuadCalc
                 NumArts = GetArtworkSize()
                 ReDim Preserve LandPatrn.Artworks(NumArts)
 
-                LandPatrn.Artworks(NumArts) = CreateLine(iLyr.Silk, Posn, "T", temparray(0), ThisDoc.Draft.SilkLn, "")
+                LandPatrn.Artworks(NumArts) = CreateLine(LayerNumber.SST, Posn, "T", temparray(0), ThisDoc.Draft.SilkLn, "")
 
                 Posn.X = LoX : Posn.Y = -HiY : temparray(0).X = Posn.X : temparray(0).Y = Posn.Y + LandPatrn.Dimens.R2
 
                 NumArts = GetArtworkSize()
                 ReDim Preserve LandPatrn.Artworks(NumArts)
 
-                LandPatrn.Artworks(NumArts) = CreateLine(iLyr.Silk, Posn, "T", temparray(0), ThisDoc.Draft.SilkLn, "")
+                LandPatrn.Artworks(NumArts) = CreateLine(LayerNumber.SST, Posn, "T", temparray(0), ThisDoc.Draft.SilkLn, "")
 
                 Idx = -1
             Else
@@ -273,7 +273,7 @@ Partial Module ModuleQuadCalc
 
                 NumArts = GetArtworkSize()
                 ReDim Preserve LandPatrn.Artworks(NumArts)
-                LandPatrn.Artworks(NumArts) = CreatePoly(iLyr.Silk, Posn, "T", Poly, ThisDoc.Draft.SilkLn)
+                LandPatrn.Artworks(NumArts) = CreatePoly(LayerNumber.SST, Posn, "T", Poly, ThisDoc.Draft.SilkLn)
 
                 Posn.X = -Posn.X : Posn.Y = -Posn.Y
                 Poly(0).Line.Endpoint.X = fAdjX : Poly(0).Line.Endpoint.Y = 0
@@ -283,7 +283,7 @@ Partial Module ModuleQuadCalc
 
                 NumArts = GetArtworkSize()
                 ReDim Preserve LandPatrn.Artworks(NumArts)
-                LandPatrn.Artworks(NumArts) = CreatePoly(iLyr.Silk, Posn, "T", Poly, ThisDoc.Draft.SilkLn)
+                LandPatrn.Artworks(NumArts) = CreatePoly(LayerNumber.SST, Posn, "T", Poly, ThisDoc.Draft.SilkLn)
 
             End If
         ElseIf bArtLft Then
@@ -296,7 +296,7 @@ Partial Module ModuleQuadCalc
                 NumArts = GetArtworkSize()
                 ReDim Preserve LandPatrn.Artworks(NumArts)
 
-                LandPatrn.Artworks(NumArts) = CreateLine(iLyr.Silk, Posn, "T", temparray(0), ThisDoc.Draft.SilkLn)
+                LandPatrn.Artworks(NumArts) = CreateLine(LayerNumber.SST, Posn, "T", temparray(0), ThisDoc.Draft.SilkLn)
 
                 ReDim temparray(0)
                 Posn.X = -LoX : Posn.Y = HiY : temparray(0).X = Posn.X + LandPatrn.Dimens.R1 : temparray(0).Y = Posn.Y
@@ -304,7 +304,7 @@ Partial Module ModuleQuadCalc
                 NumArts = GetArtworkSize()
                 ReDim Preserve LandPatrn.Artworks(NumArts)
 
-                LandPatrn.Artworks(NumArts) = CreateLine(iLyr.Silk, Posn, "T", temparray(0), ThisDoc.Draft.SilkLn)
+                LandPatrn.Artworks(NumArts) = CreateLine(LayerNumber.SST, Posn, "T", temparray(0), ThisDoc.Draft.SilkLn)
             Else
                 ReDim Poly(2)
                 Posn.X = -LoX : Posn.Y = -LowRec
@@ -316,7 +316,7 @@ Partial Module ModuleQuadCalc
                 Poly(2).Line.Endpoint.X = LandPatrn.Dimens.R1 : Poly(2).Line.Endpoint.Y = 0
                 NumArts = GetArtworkSize()
                 ReDim Preserve LandPatrn.Artworks(NumArts)
-                LandPatrn.Artworks(NumArts) = CreatePoly(iLyr.Silk, Posn, "T", Poly, ThisDoc.Draft.SilkLn)
+                LandPatrn.Artworks(NumArts) = CreatePoly(LayerNumber.SST, Posn, "T", Poly, ThisDoc.Draft.SilkLn)
 
                 Posn.X = -Posn.X : Posn.Y = -Posn.Y
                 Poly(0).Line.Endpoint.X = 0 : Poly(0).Line.Endpoint.Y = fAdjY
@@ -326,7 +326,7 @@ Partial Module ModuleQuadCalc
 
                 NumArts = GetArtworkSize()
                 ReDim Preserve LandPatrn.Artworks(NumArts)
-                LandPatrn.Artworks(NumArts) = CreatePoly(iLyr.Silk, Posn, "T", Poly, ThisDoc.Draft.SilkLn)
+                LandPatrn.Artworks(NumArts) = CreatePoly(LayerNumber.SST, Posn, "T", Poly, ThisDoc.Draft.SilkLn)
 
             End If
         Else
@@ -335,7 +335,7 @@ Partial Module ModuleQuadCalc
             Rect.size.H = LandPatrn.Dimens.R2
             NumArts = GetArtworkSize()
             ReDim Preserve LandPatrn.Artworks(NumArts)
-            LandPatrn.Artworks(NumArts) = CreateRect(iLyr.Silk, Posn, "T", Rect, ThisDoc.Draft.SilkLn)
+            LandPatrn.Artworks(NumArts) = CreateRect(LayerNumber.SST, Posn, "T", Rect, ThisDoc.Draft.SilkLn)
         End If
 
         If LandPatrn.Dimens.R1 <> 0 Then
@@ -393,7 +393,7 @@ Partial Module ModuleQuadCalc
             Rect.size.H = LandPatrn.Dimens.R2
             NumArts = GetArtworkSize()
             ReDim Preserve LandPatrn.Artworks(NumArts)
-            LandPatrn.Artworks(NumArts) = CreateRect(iLyr.Silk, Posn, "T", Rect, ThisDoc.Draft.SilkLn)
+            LandPatrn.Artworks(NumArts) = CreateRect(LayerNumber.SST, Posn, "T", Rect, ThisDoc.Draft.SilkLn)
         End If
 
         If ThisDoc.Unit = iUnit.Milimeters Or ThisDoc.Unit = iUnit.Micrometers Then

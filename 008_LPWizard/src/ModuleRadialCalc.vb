@@ -723,7 +723,7 @@ Module ModuleRadialCalc
                 nArt = GetArtworkSize()
 
                 ReDim Preserve LandPatrn.Artworks(nArt)
-                LandPatrn.Artworks(nArt) = CreateCircle(LayerNumber.AssyBdy, Loc, "T", CYCirc, ThisDoc.Draft.CyLn, "", False)
+                LandPatrn.Artworks(nArt) = CreateCircle(LayerNumber.CY, Loc, "T", CYCirc, ThisDoc.Draft.CyLn, "", False)
 
                 'Add diameter dimension
                 nArt = GetDimArtSize()
@@ -772,7 +772,7 @@ Module ModuleRadialCalc
             ReDim Preserve LandPatrn.Artworks(nArt)
             ' Loc is never assigned in this branch, so the circle is centred on the origin; a
             ' fresh structure holds all zeros.
-            LandPatrn.Artworks(nArt) = CreateCircle(LayerNumber.ZMax, Loc, DimMod.Top, CirZ, ThisDoc.Draft.BdyOtl, "", False)
+            LandPatrn.Artworks(nArt) = CreateCircle(LayerNumber.Otl, Loc, DimMod.Top, CirZ, ThisDoc.Draft.BdyOtl, "", False)
 
             'Add diameter dimension
             nArt = GetDimArtSize()
@@ -846,7 +846,7 @@ Module ModuleRadialCalc
                 ' Loc is the start of the path: on the -Y edge, one radius in from the +X end.
                 Loc.X = BdyRect.size.halfW - BodyCornerRad
                 Loc.Y = -(ThisDoc.Comp.Dimens.B.max / 2.0#)
-                LandPatrn.Artworks(nArt) = CreatePoly(LayerNumber.ZMax, Loc, DimMod.Top, Poly, ThisDoc.Draft.BdyOtl, 0.0#, True, "", False)
+                LandPatrn.Artworks(nArt) = CreatePoly(LayerNumber.Otl, Loc, DimMod.Top, Poly, ThisDoc.Draft.BdyOtl, 0.0#, True, "", False)
 
                 nArt = GetDimArtSize()
 
@@ -955,7 +955,7 @@ Module ModuleRadialCalc
 
             nArt = GetArtworkSize()
             ReDim Preserve LandPatrn.Artworks(nArt)
-            LandPatrn.Artworks(nArt) = CreateCircle(LayerNumber.NomBdy, Loc, DimMod.Top, Asy, ThisDoc.Draft.AsyLn, "", False)
+            LandPatrn.Artworks(nArt) = CreateCircle(LayerNumber.ADT, Loc, DimMod.Top, Asy, ThisDoc.Draft.AsyLn, "", False)
 
             nArt = GetDimArtSize()
             ReDim Preserve LandPatrn.DimPts(nArt)
@@ -984,7 +984,7 @@ Module ModuleRadialCalc
                 'No radius corners, just a square outline
                 Loc.X = 0.0#
                 Loc.Y = 0.0#
-                LandPatrn.Artworks(nArt) = CreateRect(LayerNumber.NomBdy, Loc, DimMod.Top, BodyRect, ThisDoc.Draft.AsyLn, "", False)
+                LandPatrn.Artworks(nArt) = CreateRect(LayerNumber.ADT, Loc, DimMod.Top, BodyRect, ThisDoc.Draft.AsyLn, "", False)
 
                 nArt = GetDimArtSize()
                 ReDim Preserve LandPatrn.DimPts(nArt)
@@ -1049,7 +1049,7 @@ Module ModuleRadialCalc
                 Loc.X = BodyRect.size.halfW - BodyCornerRad
                 Loc.Y = -AssyRef.size.halfH
 
-                LandPatrn.Artworks(nArt) = CreatePoly(LayerNumber.NomBdy, Loc, DimMod.Top, Poly, ThisDoc.Draft.AsyLn, 0.0#, True, "", False)
+                LandPatrn.Artworks(nArt) = CreatePoly(LayerNumber.ADT, Loc, DimMod.Top, Poly, ThisDoc.Draft.AsyLn, 0.0#, True, "", False)
 
                 nArt = GetDimArtSize()
                 'A Dimension Left
@@ -1097,7 +1097,7 @@ Module ModuleRadialCalc
             End If
             nArt = GetArtworkSize()
             ReDim Preserve LandPatrn.Artworks(nArt)
-            LandPatrn.Artworks(nArt) = CreateLine(LayerNumber.NomBdy, Loc, DimMod.Top, ptA, ThisDoc.Draft.AsyLn, "")
+            LandPatrn.Artworks(nArt) = CreateLine(LayerNumber.ADT, Loc, DimMod.Top, ptA, ThisDoc.Draft.AsyLn, "")
 
             'Add line for pin 2, from center of device
             Loc.X = -Loc.X
@@ -1108,7 +1108,7 @@ Module ModuleRadialCalc
             End If
             nArt = GetArtworkSize()
             ReDim Preserve LandPatrn.Artworks(nArt)
-            LandPatrn.Artworks(nArt) = CreateLine(LayerNumber.NomBdy, Loc, DimMod.Top, ptA, ThisDoc.Draft.AsyLn, "")
+            LandPatrn.Artworks(nArt) = CreateLine(LayerNumber.ADT, Loc, DimMod.Top, ptA, ThisDoc.Draft.AsyLn, "")
         End If
 
         'Draw a marker showing the polarity of the device
@@ -1508,7 +1508,7 @@ Module ModuleRadialCalc
                 End If
                 nArt = GetArtworkSize()
                 ReDim Preserve LandPatrn.Artworks(nArt)
-                LandPatrn.Artworks(nArt) = CreateLine(LayerNumber.NomBdy, Loc, DimMod.Top, ptA, ThisDoc.Draft.AsyLn, "")
+                LandPatrn.Artworks(nArt) = CreateLine(LayerNumber.ADT, Loc, DimMod.Top, ptA, ThisDoc.Draft.AsyLn, "")
 
                 'Vertical line of the plus sign
                 Loc.X = Round5(x)
@@ -1524,7 +1524,7 @@ Module ModuleRadialCalc
                 End If
                 nArt = GetArtworkSize()
                 ReDim Preserve LandPatrn.Artworks(nArt)
-                LandPatrn.Artworks(nArt) = CreateLine(LayerNumber.NomBdy, Loc, DimMod.Top, ptA, ThisDoc.Draft.AsyLn, "")
+                LandPatrn.Artworks(nArt) = CreateLine(LayerNumber.ADT, Loc, DimMod.Top, ptA, ThisDoc.Draft.AsyLn, "")
             End If
         End If
 
@@ -1552,17 +1552,17 @@ Module ModuleRadialCalc
                 nArt = GetArtworkSize()
                 ReDim Preserve LandPatrn.Artworks(nArt)
                 If PadShp = 1 Then
-                    LandPatrn.Artworks(nArt) = CreateRect(LayerNumber.NomBdy, Loc, DimMod.Top, BodyRect, ThisDoc.Draft.AsyLn, "", False)
+                    LandPatrn.Artworks(nArt) = CreateRect(LayerNumber.ADT, Loc, DimMod.Top, BodyRect, ThisDoc.Draft.AsyLn, "", False)
                 Else
-                    LandPatrn.Artworks(nArt) = CreateCircle(LayerNumber.NomBdy, Loc, DimMod.Top, Asy, ThisDoc.Draft.AsyLn, "", False)
+                    LandPatrn.Artworks(nArt) = CreateCircle(LayerNumber.ADT, Loc, DimMod.Top, Asy, ThisDoc.Draft.AsyLn, "", False)
                 End If
 
                 nArt = GetArtworkSize()
                 ReDim Preserve LandPatrn.Artworks(nArt)
                 If PadShp = 1 Then
-                    LandPatrn.Artworks(nArt) = CreateRect(LayerNumber.MaxBdy, Loc, DimMod.Top, BodyRect, ThisDoc.Draft.AsyLn, "", False)
+                    LandPatrn.Artworks(nArt) = CreateRect(LayerNumber.ADT, Loc, DimMod.Top, BodyRect, ThisDoc.Draft.AsyLn, "", False)
                 Else
-                    LandPatrn.Artworks(nArt) = CreateCircle(LayerNumber.MaxBdy, Loc, DimMod.Top, Asy, ThisDoc.Draft.AsyLn, "", False)
+                    LandPatrn.Artworks(nArt) = CreateCircle(LayerNumber.ADT, Loc, DimMod.Top, Asy, ThisDoc.Draft.AsyLn, "", False)
                 End If
             Next
         End If
@@ -1597,7 +1597,7 @@ Exit_CreateRadAsyOtl:
             Loc.X = 0.0#
             Loc.Y = 0.0#
 
-            LandPatrn.Goals(nArt) = CreateCircle(LayerNumber.ZRef, Loc, DimMod.Top, SolBdy, 0.0#, "", False)
+            LandPatrn.Goals(nArt) = CreateCircle(LayerNumber.Goal, Loc, DimMod.Top, SolBdy, 0.0#, "", False)
         Else
             SolRect.size.H = ThisDoc.Comp.Dimens.B.nom
             SolRect.size.halfH = SolRect.size.H / 2.0#
@@ -1608,7 +1608,7 @@ Exit_CreateRadAsyOtl:
                 'No radius corners, just a square outline
                 Loc.X = 0.0#
                 Loc.Y = 0.0#
-                LandPatrn.Goals(nArt) = CreateRect(LayerNumber.ZRef, Loc, DimMod.Top, SolRect, 0.0#, "", False)
+                LandPatrn.Goals(nArt) = CreateRect(LayerNumber.Goal, Loc, DimMod.Top, SolRect, 0.0#, "", False)
             Else
                 'Draw the outline with rounded corners
                 Loc.X = SolRect.size.halfW - BodyCornerRad
@@ -1644,7 +1644,7 @@ Exit_CreateRadAsyOtl:
                 Poly(7).Line.Endpoint.X = 0.0#
                 Poly(7).Line.Endpoint.Y = 0.0#
 
-                LandPatrn.Goals(nArt) = CreatePoly(LayerNumber.ZRef, Loc, DimMod.Top, Poly, 0.0#, 0.0#, True, "", False)
+                LandPatrn.Goals(nArt) = CreatePoly(LayerNumber.Goal, Loc, DimMod.Top, Poly, 0.0#, 0.0#, True, "", False)
             End If
         End If
 
@@ -1690,7 +1690,7 @@ Exit_CreateRadAsyOtl:
             CompCirc.D = ThisDoc.Comp.Dimens.D1.nom
             CompCirc.R = CompCirc.D / 2.0#
 
-            LandPatrn.Comp(CompArtSz) = CreateCircle(LayerNumber.CompBdy, Loc, DimMod.Top, CompCirc, 0.0#, "", False)
+            LandPatrn.Comp(CompArtSz) = CreateCircle(LayerNumber.Comp, Loc, DimMod.Top, CompCirc, 0.0#, "", False)
 
             'Handle body goes outside the pin width
             Dim Chord As Double = Sqrt(CompCirc.R ^ 2 - ThisDoc.Comp.Dimens.d2.half ^ 2)
@@ -1722,14 +1722,14 @@ Exit_CreateRadAsyOtl:
 
                 CompArtSz = GetCompArtSize()
                 ReDim Preserve LandPatrn.Comp(CompArtSz)
-                LandPatrn.Comp(CompArtSz) = CreatePoly(LayerNumber.CompBdy, Loc, DimMod.Top, Poly, 0, 0.0#, False, "", False)
+                LandPatrn.Comp(CompArtSz) = CreatePoly(LayerNumber.Comp, Loc, DimMod.Top, Poly, 0, 0.0#, False, "", False)
 
                 Loc.X = -Loc.X
                 Loc.Y = LandPatrn.Pins(1).Loc.Y - ThisDoc.Comp.Dimens.d2.half
                 CompArtSz = GetCompArtSize()
                 ReDim Preserve LandPatrn.Comp(CompArtSz)
                 ' The same path, rotated 180 degrees, serves pin 1.
-                LandPatrn.Comp(CompArtSz) = CreatePoly(LayerNumber.CompBdy, Loc, DimMod.Top, Poly, 0, 180.0#, False, "", False)
+                LandPatrn.Comp(CompArtSz) = CreatePoly(LayerNumber.Comp, Loc, DimMod.Top, Poly, 0, 180.0#, False, "", False)
             Else
                 'Check if device does not fit in the footprint
                 If LandPatrn.Dimens.C1 + ThisDoc.Comp.Dimens.d2.nom > ThisDoc.Comp.Dimens.A.nom Then
@@ -1747,7 +1747,7 @@ Exit_CreateRadAsyOtl:
                     Loc.Y = LandPatrn.Pins(2).Loc.Y
                     CompArtSz = GetCompArtSize()
                     ReDim Preserve LandPatrn.Comp(CompArtSz)
-                    LandPatrn.Comp(CompArtSz) = CreateCircle(LayerNumber.CompBdy, Loc, DimMod.Top, CompCirc, 0.0#, "", False)
+                    LandPatrn.Comp(CompArtSz) = CreateCircle(LayerNumber.Comp, Loc, DimMod.Top, CompCirc, 0.0#, "", False)
 
                     Loc.X = -Loc.X
                     Loc.Y = LandPatrn.Pins(1).Loc.Y
@@ -1755,7 +1755,7 @@ Exit_CreateRadAsyOtl:
                     CompCirc.StartAngle = 180.0# - CompCirc.Sweep / 2.0#
                     CompArtSz = GetCompArtSize()
                     ReDim Preserve LandPatrn.Comp(CompArtSz)
-                    LandPatrn.Comp(CompArtSz) = CreateCircle(LayerNumber.CompBdy, Loc, DimMod.Top, CompCirc, 0.0#, "", False)
+                    LandPatrn.Comp(CompArtSz) = CreateCircle(LayerNumber.Comp, Loc, DimMod.Top, CompCirc, 0.0#, "", False)
                 End If
             End If
         Else
@@ -1769,7 +1769,7 @@ Exit_CreateRadAsyOtl:
                 'No radius corners, just a square outline
                 Loc.X = 0.0#
                 Loc.Y = 0.0#
-                LandPatrn.Comp(CompArtSz) = CreateRect(LayerNumber.CompBdy, Loc, DimMod.Top, CompRect, 0.0#, "", False)
+                LandPatrn.Comp(CompArtSz) = CreateRect(LayerNumber.Comp, Loc, DimMod.Top, CompRect, 0.0#, "", False)
             Else
                 Loc.X = CompRect.size.halfW - BodyCornerRad
                 Loc.Y = -ThisDoc.Comp.Dimens.B.half
@@ -1805,7 +1805,7 @@ Exit_CreateRadAsyOtl:
                 Poly(7).Line.Endpoint.X = 0.0#
                 Poly(7).Line.Endpoint.Y = 0.0#
 
-                LandPatrn.Comp(CompArtSz) = CreatePoly(LayerNumber.CompBdy, Loc, DimMod.Top, Poly, 0.0#, 0.0#, True, "", False)
+                LandPatrn.Comp(CompArtSz) = CreatePoly(LayerNumber.Comp, Loc, DimMod.Top, Poly, 0.0#, 0.0#, True, "", False)
             End If
 
             If LandPatrn.Dimens.C1 > ThisDoc.Comp.Dimens.A.nom Then
@@ -1831,13 +1831,13 @@ Exit_CreateRadAsyOtl:
 
                 CompArtSz = GetCompArtSize()
                 ReDim Preserve LandPatrn.Comp(CompArtSz)
-                LandPatrn.Comp(CompArtSz) = CreatePoly(LayerNumber.CompBdy, Loc, DimMod.Top, Poly, 0, 0.0#, False, "", False)
+                LandPatrn.Comp(CompArtSz) = CreatePoly(LayerNumber.Comp, Loc, DimMod.Top, Poly, 0, 0.0#, False, "", False)
 
                 Loc.X = -Loc.X
                 Loc.Y = LandPatrn.Pins(1).Loc.Y - ThisDoc.Comp.Dimens.d2.half
                 CompArtSz = GetCompArtSize()
                 ReDim Preserve LandPatrn.Comp(CompArtSz)
-                LandPatrn.Comp(CompArtSz) = CreatePoly(LayerNumber.CompBdy, Loc, DimMod.Top, Poly, 0, 180.0#, False, "", False)
+                LandPatrn.Comp(CompArtSz) = CreatePoly(LayerNumber.Comp, Loc, DimMod.Top, Poly, 0, 180.0#, False, "", False)
             Else
                 'Check if device does not fit in the footprint
                 If LandPatrn.Dimens.C1 + ThisDoc.Comp.Dimens.d2.nom > ThisDoc.Comp.Dimens.A.nom Then
@@ -1856,14 +1856,14 @@ Exit_CreateRadAsyOtl:
                     Loc.Y = LandPatrn.Pins(2).Loc.Y
                     CompArtSz = GetCompArtSize()
                     ReDim Preserve LandPatrn.Comp(CompArtSz)
-                    LandPatrn.Comp(CompArtSz) = CreateCircle(LayerNumber.CompBdy, Loc, DimMod.Top, CompCirc, 0.0#, "", False)
+                    LandPatrn.Comp(CompArtSz) = CreateCircle(LayerNumber.Comp, Loc, DimMod.Top, CompCirc, 0.0#, "", False)
 
                     Loc.X = -Loc.X
                     Loc.Y = LandPatrn.Pins(1).Loc.Y
                     CompCirc.StartAngle = 180.0# - CompCirc.Sweep / 2.0#
                     CompArtSz = GetCompArtSize()
                     ReDim Preserve LandPatrn.Comp(CompArtSz)
-                    LandPatrn.Comp(CompArtSz) = CreateCircle(LayerNumber.CompBdy, Loc, DimMod.Top, CompCirc, 0.0#, "", False)
+                    LandPatrn.Comp(CompArtSz) = CreateCircle(LayerNumber.Comp, Loc, DimMod.Top, CompCirc, 0.0#, "", False)
                 End If
             End If
 
@@ -1905,7 +1905,7 @@ Exit_CreateRadAsyOtl:
             CompArtSz = GetCompArtSize()
             ReDim Preserve LandPatrn.Comp(CompArtSz)
 
-            LandPatrn.Comp(CompArtSz) = CreateRect(LayerNumber.CompBdy, Loc, DimMod.Front, CompRect, 0.0#, "", False)
+            LandPatrn.Comp(CompArtSz) = CreateRect(LayerNumber.Comp, Loc, DimMod.Front, CompRect, 0.0#, "", False)
 
             Loc.X = -x1
             Loc.Y = LenThruBoard + ThisDoc.Comp.Dimens.K.min + CompRect.size.H
@@ -1927,13 +1927,13 @@ Exit_CreateRadAsyOtl:
             CompArtSz = GetCompArtSize()
             ReDim Preserve LandPatrn.Comp(CompArtSz)
 
-            LandPatrn.Comp(CompArtSz) = CreatePoly(LayerNumber.CompBdy, Loc, DimMod.Front, Pol, 0, 0.0#, True, "", False)
+            LandPatrn.Comp(CompArtSz) = CreatePoly(LayerNumber.Comp, Loc, DimMod.Front, Pol, 0, 0.0#, True, "", False)
         Else
             If ThisDoc.Comp.Misc.BodyStyle = 1 Then
                 'Square body
                 Loc.X = 0.0#
                 Loc.Y = LenThruBoard + ThisDoc.Comp.Dimens.K.min + CompRect.size.halfH
-                LandPatrn.Comp(CompArtSz) = CreateRect(LayerNumber.CompBdy, Loc, DimMod.Front, CompRect, 0.0#, "", False)
+                LandPatrn.Comp(CompArtSz) = CreateRect(LayerNumber.Comp, Loc, DimMod.Front, CompRect, 0.0#, "", False)
             Else
                 ' The rounded outline starts one corner radius in from the +X edge, at the
                 ' standoff line.
@@ -1970,7 +1970,7 @@ Exit_CreateRadAsyOtl:
                 Pol(7).Line.Endpoint.X = 0.0#
                 Pol(7).Line.Endpoint.Y = 0.0#
 
-                LandPatrn.Comp(CompArtSz) = CreatePoly(LayerNumber.CompBdy, Loc, DimMod.Front, Pol, 0, 0.0#, True, "", False)
+                LandPatrn.Comp(CompArtSz) = CreatePoly(LayerNumber.Comp, Loc, DimMod.Front, Pol, 0, 0.0#, True, "", False)
             End If
         End If
 
@@ -2000,11 +2000,11 @@ Exit_CreateRadAsyOtl:
 
             CompArtSz = GetCompArtSize()
             ReDim Preserve LandPatrn.Comp(CompArtSz)
-            LandPatrn.Comp(CompArtSz) = CreateRect(LayerNumber.CompBdy, Loc, DimMod.Front, CompRect, 0.0#, "", False)
+            LandPatrn.Comp(CompArtSz) = CreateRect(LayerNumber.Comp, Loc, DimMod.Front, CompRect, 0.0#, "", False)
             Loc.X = -Loc.X
             CompArtSz = GetCompArtSize()
             ReDim Preserve LandPatrn.Comp(CompArtSz)
-            LandPatrn.Comp(CompArtSz) = CreateRect(LayerNumber.CompBdy, Loc, DimMod.Front, CompRect, 0.0#, "", False)
+            LandPatrn.Comp(CompArtSz) = CreateRect(LayerNumber.Comp, Loc, DimMod.Front, CompRect, 0.0#, "", False)
         End If
 
         If ThisDoc.Comp.Misc.BodyStyle <> 0 Then
@@ -2097,7 +2097,7 @@ Exit_CreateRadAsyOtl:
         ptA.Y = 0.0#
         CompArtSz = GetCompArtSize()
         ReDim Preserve LandPatrn.Comp(CompArtSz)
-        LandPatrn.Comp(CompArtSz) = CreateLine(LayerNumber.CompBdy, Loc, DimMod.Front, ptA, 0, "H")
+        LandPatrn.Comp(CompArtSz) = CreateLine(LayerNumber.Comp, Loc, DimMod.Front, ptA, 0, "H")
 
         ' L is the pitch, measured at the board's far side.
         CompArtSz = GetDimArtSize()
@@ -2146,7 +2146,7 @@ Exit_CreateRadAsyOtl:
 
             nArt = GetCompArtSize()
             ReDim Preserve LandPatrn.Comp(nArt)
-            LandPatrn.Comp(nArt) = CreateRect(LayerNumber.CompBdy, Loc, DimMod.Side, CompRect, 0.0#, "", False)
+            LandPatrn.Comp(nArt) = CreateRect(LayerNumber.Comp, Loc, DimMod.Side, CompRect, 0.0#, "", False)
 
             Dim Z As Double = ThisDoc.Comp.Dimens.D1.half * Cosin(30.0#)
             Loc.X = LenThruBoard + ThisDoc.Comp.Dimens.K.min + CompRect.size.W
@@ -2169,13 +2169,13 @@ Exit_CreateRadAsyOtl:
             nArt = GetCompArtSize()
             ReDim Preserve LandPatrn.Comp(nArt)
 
-            LandPatrn.Comp(nArt) = CreatePoly(LayerNumber.CompBdy, Loc, DimMod.Side, Poly, 0, 0.0#, True, "", False)
+            LandPatrn.Comp(nArt) = CreatePoly(LayerNumber.Comp, Loc, DimMod.Side, Poly, 0, 0.0#, True, "", False)
         Else
             If ThisDoc.Comp.Misc.BodyStyle = 1 Then
                 'Square radial body
                 Loc.X = LenThruBoard + ThisDoc.Comp.Dimens.K.min + CompRect.size.halfW
                 Loc.Y = 0.0#
-                LandPatrn.Comp(nArt) = CreateRect(LayerNumber.CompBdy, Loc, DimMod.Side, CompRect, 0.0#, "", False)
+                LandPatrn.Comp(nArt) = CreateRect(LayerNumber.Comp, Loc, DimMod.Side, CompRect, 0.0#, "", False)
             Else
                 ' The rounded side outline starts at the standoff line, one radius in from the -Y
                 ' edge, with its first arc beginning at 180 degrees.
@@ -2212,7 +2212,7 @@ Exit_CreateRadAsyOtl:
                 Poly(7).Type = Shape.Line.Name
                 Poly(7).Line.Endpoint.X = 0.0#
                 Poly(7).Line.Endpoint.Y = 0.0#
-                LandPatrn.Comp(nArt) = CreatePoly(LayerNumber.CompBdy, Loc, DimMod.Side, Poly, 0, 0.0#, True, "", False)
+                LandPatrn.Comp(nArt) = CreatePoly(LayerNumber.Comp, Loc, DimMod.Side, Poly, 0, 0.0#, True, "", False)
             End If
         End If
 
@@ -2225,7 +2225,7 @@ Exit_CreateRadAsyOtl:
         Loc.Y = ThisDoc.Comp.Pins.Pin(1).Loc.Y
         nArt = GetCompArtSize()
         ReDim Preserve LandPatrn.Comp(nArt)
-        LandPatrn.Comp(nArt) = CreateRect(LayerNumber.CompBdy, Loc, DimMod.Side, CompRect, 0.0#, "", False)
+        LandPatrn.Comp(nArt) = CreateRect(LayerNumber.Comp, Loc, DimMod.Side, CompRect, 0.0#, "", False)
 
         'Draw a lead showing the actual lead size to acknowlege the device does not fit in the footprint
         y = Abs(ThisDoc.Comp.Dimens.W1.nom)
@@ -2236,7 +2236,7 @@ Exit_CreateRadAsyOtl:
             Loc.Y = ThisDoc.Comp.Pins.Pin(2).Loc.Y
             nArt = GetCompArtSize()
             ReDim Preserve LandPatrn.Comp(nArt)
-            LandPatrn.Comp(nArt) = CreateRect(LayerNumber.CompBdy, Loc, DimMod.Side, CompRect, 0.0#, "", False)
+            LandPatrn.Comp(nArt) = CreateRect(LayerNumber.Comp, Loc, DimMod.Side, CompRect, 0.0#, "", False)
         ElseIf ThisDoc.Comp.Dimens.W1.nom <> 0.0# Then
             ReDim ArtLn(2)
             For LetNum = 0 To 2
@@ -2259,7 +2259,7 @@ Exit_CreateRadAsyOtl:
 
             nArt = GetCompArtSize()
             ReDim Preserve LandPatrn.Comp(nArt)
-            LandPatrn.Comp(nArt) = CreatePoly(LayerNumber.CompBdy, Loc, DimMod.Side, ArtLn, 0.0#, 0.0#, True, "", False)
+            LandPatrn.Comp(nArt) = CreatePoly(LayerNumber.Comp, Loc, DimMod.Side, ArtLn, 0.0#, 0.0#, True, "", False)
         End If
 
         ' Witness points for the D or B dimension: the body top, less one corner radius when
@@ -2465,7 +2465,7 @@ Exit_CreateRadAsyOtl:
 
             nArt = GetCompArtSize()
             ReDim Preserve LandPatrn.Comp(nArt)
-            LandPatrn.Comp(nArt) = CreatePoly(LayerNumber.CompBdy, Origin, DimMod.Front, CompPoly, 0, 0.0#, True, "", False)
+            LandPatrn.Comp(nArt) = CreatePoly(LayerNumber.Comp, Origin, DimMod.Front, CompPoly, 0, 0.0#, True, "", False)
         Else
             'No straight lead
             ReDim CompPoly(8)
@@ -2527,7 +2527,7 @@ Exit_CreateRadAsyOtl:
 
             nArt = GetCompArtSize()
             ReDim Preserve LandPatrn.Comp(nArt)
-            LandPatrn.Comp(nArt) = CreatePoly(LayerNumber.CompBdy, Origin, DimMod.Front, CompPoly, 0.0#, 0.0#, True, "", False)
+            LandPatrn.Comp(nArt) = CreatePoly(LayerNumber.Comp, Origin, DimMod.Front, CompPoly, 0.0#, 0.0#, True, "", False)
         End If
 
     End Sub
@@ -2683,7 +2683,7 @@ Exit_CreateRadAsyOtl:
 
                 nArt = GetArtworkSize()
                 ReDim Preserve LandPatrn.Artworks(nArt)
-                LandPatrn.Artworks(nArt) = CreateLine(LayerNumber.Silk, Loc4, DimMod.Top, ptA, ThisDoc.Draft.SilkLn, "")
+                LandPatrn.Artworks(nArt) = CreateLine(LayerNumber.SST, Loc4, DimMod.Top, ptA, ThisDoc.Draft.SilkLn, "")
 
                 'First segment, Right side of top view
                 Loc4.X = -LandPatrn.Dimens.halfR1
@@ -2696,7 +2696,7 @@ Exit_CreateRadAsyOtl:
                 End If
                 nArt = GetArtworkSize()
                 ReDim Preserve LandPatrn.Artworks(nArt)
-                LandPatrn.Artworks(nArt) = CreateLine(LayerNumber.Silk, Loc4, DimMod.Top, ptA, ThisDoc.Draft.SilkLn, "")
+                LandPatrn.Artworks(nArt) = CreateLine(LayerNumber.SST, Loc4, DimMod.Top, ptA, ThisDoc.Draft.SilkLn, "")
             End If
         End If
 
@@ -2934,7 +2934,7 @@ Exit_AddRadSilk:
             ptA.Y = 0.0#
             nArt = GetArtworkSize()
             ReDim Preserve LandPatrn.Artworks(nArt)
-            LandPatrn.Artworks(nArt) = CreateLine(LayerNumber.Silk, LineStart, "T", ptA, ThisDoc.Draft.SilkLn, "")
+            LandPatrn.Artworks(nArt) = CreateLine(LayerNumber.SST, LineStart, "T", ptA, ThisDoc.Draft.SilkLn, "")
 
             LineStart.X = PolRect(PolNo).Loc.X
             'Draw the plus sign unless the polarity mark is a line
@@ -2945,7 +2945,7 @@ Exit_AddRadSilk:
                 ptA.Y = PolRect(PolNo).size.H
                 nArt = GetArtworkSize()
                 ReDim Preserve LandPatrn.Artworks(nArt)
-                LandPatrn.Artworks(nArt) = CreateLine(LayerNumber.Silk, LineStart, "T", ptA, ThisDoc.Draft.SilkLn, "")
+                LandPatrn.Artworks(nArt) = CreateLine(LayerNumber.SST, LineStart, "T", ptA, ThisDoc.Draft.SilkLn, "")
             End If
         Else
             'No valid window for a polarity marker
@@ -3034,7 +3034,7 @@ Exit_AddRadSilk:
 
         ArtWrkSize = GetArtworkSize()
         ReDim Preserve LandPatrn.Artworks(ArtWrkSize)
-        LandPatrn.Artworks(ArtWrkSize) = CreateCircle(LayerNumber.Silk, DotLoc, "T", SilkDot, SilkDot.D, "", False)
+        LandPatrn.Artworks(ArtWrkSize) = CreateCircle(LayerNumber.SST, DotLoc, "T", SilkDot, SilkDot.D, "", False)
 
     End Sub
 

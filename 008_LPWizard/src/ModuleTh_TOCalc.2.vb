@@ -252,7 +252,7 @@ Partial Module ModuleTh_TOCalc
         ' The pad-to-pad check runs after all artwork, and ErrCode is then set to none whatever it
         ' finds.
         ChkPads2Pads()
-        ThisDoc.Comp.ErrCode = BuildErr.none
+        ThisDoc.Comp.ErrCode = CalcError.None
 
     End Sub
     ''' <summary>
@@ -397,7 +397,7 @@ Partial Module ModuleTh_TOCalc
 
         ArtSize = GetArtworkSize()
         ReDim Preserve LandPatrn.Artworks(ArtSize)
-        LandPatrn.Artworks(ArtSize) = CreateRect(LayerNumber.v3dotl, Loc, "T", Rect, ThisDoc.Draft.BdyOtl, "", False)
+        LandPatrn.Artworks(ArtSize) = CreateRect(LayerNumber.Otl, Loc, "T", Rect, ThisDoc.Draft.BdyOtl, "", False)
 
         ArtSize = GetDimArtSize()
         ReDim Preserve LandPatrn.DimPts(ArtSize)
@@ -453,7 +453,7 @@ Partial Module ModuleTh_TOCalc
         Rect.size.H = ThisDoc.Comp.Dimens.A.nom
         ArtSize = AddGoalArt()
         ReDim Preserve LandPatrn.Goals(ArtSize)
-        LandPatrn.Goals(ArtSize) = CreateRect(LayerNumber.goals, Dloc, DimMod.Top, Rect, 0, "", False)
+        LandPatrn.Goals(ArtSize) = CreateRect(LayerNumber.Goal, Dloc, DimMod.Top, Rect, 0, "", False)
 
         'body centerline
         Dloc.X = LandPatrn.Dimens.C1 +
@@ -463,7 +463,7 @@ Partial Module ModuleTh_TOCalc
         Rect.size.H = ThisDoc.Comp.Dimens.A.nom
         ArtSize = AddGoalArt()
         ReDim Preserve LandPatrn.Goals(ArtSize)
-        LandPatrn.Goals(ArtSize) = CreateRect(LayerNumber.goals, Dloc, DimMod.Top, Rect, 0, "", False)
+        LandPatrn.Goals(ArtSize) = CreateRect(LayerNumber.Goal, Dloc, DimMod.Top, Rect, 0, "", False)
 
         'signal pins
         For Idx = 1 To ThisDoc.Comp.Pins.SigPos
@@ -476,7 +476,7 @@ Partial Module ModuleTh_TOCalc
 
             ArtSize = AddGoalArt()
             ReDim Preserve LandPatrn.Goals(ArtSize)
-            LandPatrn.Goals(ArtSize) = CreateRect(LayerNumber.goals, Dloc, DimMod.Top, Rect, 0, "", False)
+            LandPatrn.Goals(ArtSize) = CreateRect(LayerNumber.Goal, Dloc, DimMod.Top, Rect, 0, "", False)
         Next Idx
 
     End Sub

@@ -71,7 +71,7 @@ Partial Module ModuleTh_TOCalc
 
         ' Sizes and halves are stored in AssyRef before this exit, so AssyRef is filled in even
         ' when the outline is not drawn because the assembly line width is zero or negative.
-        If ThisDoc.Draft.AsyLn <= dZERO Then Exit Sub
+        If ThisDoc.Draft.AsyLn <= Zero Then Exit Sub
         BodySize.X = LandPatrn.Dimens.C1
         ' The last element of Pins gives the row Y, so Pins must hold at least one element.
         BodySize.Y = LandPatrn.Pins(UBound(LandPatrn.Pins)).Loc.Y
@@ -83,7 +83,7 @@ Partial Module ModuleTh_TOCalc
         ' GetArtworkSize returns the next free index. ReDim Preserve grows the array to it without
         ' losing earlier artwork, so each new item needs a fresh call.
         ReDim Preserve LandPatrn.Artworks(ArtSize)
-        LandPatrn.Artworks(ArtSize) = CreateCircle(SILK2, BodySize, DimMod.Top, CircX, ThisDoc.Draft.AsyLn, "", False)
+        LandPatrn.Artworks(ArtSize) = CreateCircle(LayerNumber.ADT, BodySize, DimMod.Top, CircX, ThisDoc.Draft.AsyLn, "", False)
 
         ' From here on CtrX is an absolute X, the last pin's X plus M, rounded by Round5. Before
         ' this it held only the M size.
@@ -93,11 +93,11 @@ Partial Module ModuleTh_TOCalc
         ' a Y step of the full height give a vertical line where the tab meets the body.
         BodySize.X = CtrX - SaveX
         BodySize.Y = LandPatrn.Pins(UBound(LandPatrn.Pins)).Loc.Y - AssyRef.size.halfH
-        NewCtr.X = dZERO
+        NewCtr.X = Zero
         NewCtr.Y = AssyRef.size.H
         ArtSize = GetArtworkSize()
         ReDim Preserve LandPatrn.Artworks(ArtSize)
-        LandPatrn.Artworks(ArtSize) = CreateLine(SILK2, BodySize, DimMod.Top, NewCtr, ThisDoc.Draft.AsyLn, "")
+        LandPatrn.Artworks(ArtSize) = CreateLine(LayerNumber.ADT, BodySize, DimMod.Top, NewCtr, ThisDoc.Draft.AsyLn, "")
 
         ' SaveX is reused as the outline centre and AX as its left edge. For example, CtrX 20.0
         ' and W 11.3 give a centre of 14.35 and a left edge of 8.7.
@@ -109,7 +109,7 @@ Partial Module ModuleTh_TOCalc
         PadSize.size.H = AssyRef.size.H         ' for assembly outline use lead height perpendicular to the board
         ArtSize = GetArtworkSize()
         ReDim Preserve LandPatrn.Artworks(ArtSize)
-        LandPatrn.Artworks(ArtSize) = CreateRect(SILK2, BodySize, DimMod.Top, PadSize, ThisDoc.Draft.AsyLn, "", False)
+        LandPatrn.Artworks(ArtSize) = CreateRect(LayerNumber.ADT, BodySize, DimMod.Top, PadSize, ThisDoc.Draft.AsyLn, "", False)
         ' add outline to each pad (if any) to account for furcation
         If ThisDoc.Proc.Setting.LandsOnAssembly = 2 Then
             For iPin = 1 To ThisDoc.Comp.Pins.SigPos
@@ -126,24 +126,24 @@ Partial Module ModuleTh_TOCalc
                     ' draws a circle and any other value draws a square, both of size X1.
                     If iPin = 1 Then
                         If ThisDoc.Proc.Setting.Pin1Shape = 0 Then
-                            LandPatrn.Artworks(ArtSize) = CreateCircle(SILK2, BodySize, DimMod.Top, CircX, ThisDoc.Draft.AsyLn, "", False)
+                            LandPatrn.Artworks(ArtSize) = CreateCircle(LayerNumber.ADT, BodySize, DimMod.Top, CircX, ThisDoc.Draft.AsyLn, "", False)
                         Else
-                            LandPatrn.Artworks(ArtSize) = CreateRect(SILK2, BodySize, DimMod.Top, PadSize, ThisDoc.Draft.AsyLn, "", False)
+                            LandPatrn.Artworks(ArtSize) = CreateRect(LayerNumber.ADT, BodySize, DimMod.Top, PadSize, ThisDoc.Draft.AsyLn, "", False)
                         End If
                     Else
                         If ThisDoc.Proc.Setting.PadShape = 0 Then
-                            LandPatrn.Artworks(ArtSize) = CreateCircle(SILK2, BodySize, DimMod.Top, CircX, ThisDoc.Draft.AsyLn, "", False)
+                            LandPatrn.Artworks(ArtSize) = CreateCircle(LayerNumber.ADT, BodySize, DimMod.Top, CircX, ThisDoc.Draft.AsyLn, "", False)
                         Else
-                            LandPatrn.Artworks(ArtSize) = CreateRect(SILK2, BodySize, DimMod.Top, PadSize, ThisDoc.Draft.AsyLn, "", False)
+                            LandPatrn.Artworks(ArtSize) = CreateRect(LayerNumber.ADT, BodySize, DimMod.Top, PadSize, ThisDoc.Draft.AsyLn, "", False)
                         End If
                     End If
                     ' The step runs from the pad centre back to the outline's left edge AX. It is
                     ' negative when the pad lies right of AX.
                     NewCtr.X = Round5(AX - BodySize.X)
-                    NewCtr.Y = dZERO
+                    NewCtr.Y = Zero
                     ArtSize = GetArtworkSize()
                     ReDim Preserve LandPatrn.Artworks(ArtSize)
-                    LandPatrn.Artworks(ArtSize) = CreateLine(SILK2, BodySize, DimMod.Top, NewCtr, ThisDoc.Draft.AsyLn, "")
+                    LandPatrn.Artworks(ArtSize) = CreateLine(LayerNumber.ADT, BodySize, DimMod.Top, NewCtr, ThisDoc.Draft.AsyLn, "")
                 End If
             Next iPin
         End If
@@ -155,7 +155,7 @@ Partial Module ModuleTh_TOCalc
         PadSize.size.halfH = CalcHalf(PadSize.size.H)
         ArtSize = GetDimArtSize()
         ReDim Preserve LandPatrn.DimPts(ArtSize)
-        LandPatrn.DimPts(ArtSize).iLyr = SILK2
+        LandPatrn.DimPts(ArtSize).iLyr = LayerNumber.ADT
         LandPatrn.DimPts(ArtSize).View = DimMod.Top
         LandPatrn.DimPts(ArtSize).PtA.X = CtrX
         LandPatrn.DimPts(ArtSize).PtA.Y = -LandPatrn.OriginOffset.Y - PadSize.size.halfH
@@ -171,7 +171,7 @@ Partial Module ModuleTh_TOCalc
 
         ArtSize = GetDimArtSize()
         ReDim Preserve LandPatrn.DimPts(ArtSize)
-        LandPatrn.DimPts(ArtSize).iLyr = SILK2
+        LandPatrn.DimPts(ArtSize).iLyr = LayerNumber.ADT
         LandPatrn.DimPts(ArtSize).View = DimMod.Top
         LandPatrn.DimPts(ArtSize).PtA.X = SaveX - PadSize.size.halfW
         LandPatrn.DimPts(ArtSize).PtA.Y = -AssyRef.size.halfH -
@@ -214,7 +214,7 @@ Partial Module ModuleTh_TOCalc
         ' The silk reference X is L1 + M - TtlBodyLen2. A negative S1 moves it left by that
         ' amount.
         BodySize.X = Round5(ThisDoc.Comp.Dimens.L1.nom + ThisDoc.Comp.Dimens.M.nom - TtlBodyLen2)
-        If ThisDoc.Comp.Dimens.S1.nom < dZERO Then
+        If ThisDoc.Comp.Dimens.S1.nom < Zero Then
             BodySize.X = BodySize.X + ThisDoc.Comp.Dimens.S1.nom
         End If
         BodySize.Y = LandPatrn.OriginOffset.Y
@@ -230,7 +230,7 @@ Partial Module ModuleTh_TOCalc
 
         lArtIndex = GetDimArtSize()
         ReDim Preserve LandPatrn.DimPts(lArtIndex)
-        LandPatrn.DimPts(lArtIndex).iLyr = SILK
+        LandPatrn.DimPts(lArtIndex).iLyr = LayerNumber.SST
         LandPatrn.DimPts(lArtIndex).View = "T"
         LandPatrn.DimPts(lArtIndex).PtA.X = BodySize.X - PadSize.size.halfW
         LandPatrn.DimPts(lArtIndex).PtA.Y = -PadSize.size.halfH - LandPatrn.OriginOffset.Y
@@ -245,7 +245,7 @@ Partial Module ModuleTh_TOCalc
 
         lArtIndex = GetDimArtSize()
         ReDim Preserve LandPatrn.DimPts(lArtIndex)
-        LandPatrn.DimPts(lArtIndex).iLyr = SILK
+        LandPatrn.DimPts(lArtIndex).iLyr = LayerNumber.SST
         LandPatrn.DimPts(lArtIndex).View = "T"
         LandPatrn.DimPts(lArtIndex).PtA.X = BodySize.X + PadSize.size.halfW
         LandPatrn.DimPts(lArtIndex).PtA.Y = -PadSize.size.halfH - LandPatrn.OriginOffset.Y
@@ -299,7 +299,7 @@ Partial Module ModuleTh_TOCalc
         BodySize.Y = LandPatrn.OriginOffset.Y
 
         SilkHyt = ThisDoc.Draft.SilkTxt.H
-        SilkTxtAngle = dZERO
+        SilkTxtAngle = Zero
 
         ' Ratio is a percentage of the height. For example, height 1.0 and Ratio 10 give a width
         ' of 0.1.
@@ -308,10 +308,10 @@ Partial Module ModuleTh_TOCalc
 
         ' Text is added only for a positive height, although the width is worked out in every
         ' case.
-        If SilkHyt > dZERO Then
+        If SilkHyt > Zero Then
             ArtSize = GetArtworkSize()
             ReDim Preserve LandPatrn.Artworks(ArtSize)
-            LandPatrn.Artworks(ArtSize) = CreateText(SILK, BodySize, "T", SilkHyt, SilkWid, SilkTxtAngle, strRefDes)
+            LandPatrn.Artworks(ArtSize) = CreateText(LayerNumber.SST, BodySize, "T", SilkHyt, SilkWid, SilkTxtAngle, strRefDes)
         End If
 
     End Sub
@@ -346,7 +346,7 @@ Partial Module ModuleTh_TOCalc
 
         ArtSize = GetCompArtSize()
         ReDim Preserve LandPatrn.Comp(ArtSize)
-        LandPatrn.Comp(ArtSize) = CreateCircle(COMP_TOP, NewCtr, DimMod.Top, CircX, dZERO, "", False)
+        LandPatrn.Comp(ArtSize) = CreateCircle(LayerNumber.Comp, NewCtr, DimMod.Top, CircX, Zero, "", False)
 
         ' The centre is placed so the tab's right edge lies at C1 + M.
         NewCtr.X = LandPatrn.Dimens.C1 + ThisDoc.Comp.Dimens.M.nom - ThisDoc.Comp.Dimens.T2.half
@@ -355,7 +355,7 @@ Partial Module ModuleTh_TOCalc
 
         ArtSize = GetCompArtSize()
         ReDim Preserve LandPatrn.Comp(ArtSize)
-        LandPatrn.Comp(ArtSize) = CreateRect(COMP_TOP, NewCtr, DimMod.Top, PadSize, dZERO, "", False)
+        LandPatrn.Comp(ArtSize) = CreateRect(LayerNumber.Comp, NewCtr, DimMod.Top, PadSize, Zero, "", False)
 
         ' The body centre is placed so the body's right edge meets the tab's left edge.
         NewCtr.X = LandPatrn.Dimens.C1 + ThisDoc.Comp.Dimens.M.nom - ThisDoc.Comp.Dimens.T2.nom - ThisDoc.Comp.Dimens.B.half
@@ -365,7 +365,7 @@ Partial Module ModuleTh_TOCalc
 
         ArtSize = GetCompArtSize()
         ReDim Preserve LandPatrn.Comp(ArtSize)
-        LandPatrn.Comp(ArtSize) = CreateRect(COMP_TOP, NewCtr, DimMod.Top, PadSize, dZERO, "", False)
+        LandPatrn.Comp(ArtSize) = CreateRect(LayerNumber.Comp, NewCtr, DimMod.Top, PadSize, Zero, "", False)
 
         ' heatsink bottom rectangle
         PadSize.size.W = ThisDoc.Comp.Dimens.B.nom - (ThisDoc.Comp.Dimens.B.nom - BatK)
@@ -373,7 +373,7 @@ Partial Module ModuleTh_TOCalc
 
         ArtSize = GetCompArtSize()
         ReDim Preserve LandPatrn.Comp(ArtSize)
-        LandPatrn.Comp(ArtSize) = CreateRect(COMP_TOP, NewCtr, DimMod.Top, PadSize, dZERO, "", False)
+        LandPatrn.Comp(ArtSize) = CreateRect(LayerNumber.Comp, NewCtr, DimMod.Top, PadSize, Zero, "", False)
 
         For iPin = 1 To ThisDoc.Comp.Pins.SigPos
             If LandPatrn.Pins(iPin).bShow Then
@@ -386,7 +386,7 @@ Partial Module ModuleTh_TOCalc
 
                 ArtSize = GetCompArtSize()
                 ReDim Preserve LandPatrn.Comp(ArtSize)
-                LandPatrn.Comp(ArtSize) = CreateRect(COMP_TOP, NewCtr, DimMod.Top, PadSize, dZERO, "H", False)
+                LandPatrn.Comp(ArtSize) = CreateRect(LayerNumber.Comp, NewCtr, DimMod.Top, PadSize, Zero, "H", False)
             End If
         Next iPin
 
@@ -395,10 +395,10 @@ Partial Module ModuleTh_TOCalc
 
         ' A negative S1 moves the L dimension's start point left. Zero or positive S1 leaves it at
         ' 0.
-        If ThisDoc.Comp.Dimens.S1.nom < dZERO Then
+        If ThisDoc.Comp.Dimens.S1.nom < Zero Then
             TabDelta = ThisDoc.Comp.Dimens.S1.nom
         Else
-            TabDelta = dZERO
+            TabDelta = Zero
         End If
 
         For iPin = 1 To ThisDoc.Comp.Pins.SigPos
@@ -417,7 +417,7 @@ Partial Module ModuleTh_TOCalc
                 End If
                 ArtSize = GetCompArtSize()
                 ReDim Preserve LandPatrn.Comp(ArtSize)
-                LandPatrn.Comp(ArtSize) = CreateRect(COMP_TOP, NewCtr, DimMod.Top, PadSize, dZERO, "", False) ' extend lead patrn past body to body edge for e-test
+                LandPatrn.Comp(ArtSize) = CreateRect(LayerNumber.Comp, NewCtr, DimMod.Top, PadSize, Zero, "", False) ' extend lead patrn past body to body edge for e-test
             End If
         Next iPin
 
@@ -426,7 +426,7 @@ Partial Module ModuleTh_TOCalc
 
         ArtSize = GetDimArtSize()
         ReDim Preserve LandPatrn.DimPts(ArtSize)
-        LandPatrn.DimPts(ArtSize).iLyr = COMP_TOP
+        LandPatrn.DimPts(ArtSize).iLyr = LayerNumber.Comp
         LandPatrn.DimPts(ArtSize).View = DimMod.Top
         LandPatrn.DimPts(ArtSize).PtA.X = TabDelta
         ' L runs from TabDelta at the far lead edge to the hole centre C1 at the body's lower
@@ -442,7 +442,7 @@ Partial Module ModuleTh_TOCalc
 
         ArtSize = GetDimArtSize()
         ReDim Preserve LandPatrn.DimPts(ArtSize)
-        LandPatrn.DimPts(ArtSize).iLyr = COMP_TOP
+        LandPatrn.DimPts(ArtSize).iLyr = LayerNumber.Comp
         LandPatrn.DimPts(ArtSize).View = DimMod.Top
         LandPatrn.DimPts(ArtSize).PtA.X = LandPatrn.Dimens.C1            ' center at origin including origin offset
         LandPatrn.DimPts(ArtSize).PtA.Y = -LandPatrn.OriginOffset.Y - ThisDoc.Comp.Dimens.d2.half
@@ -457,7 +457,7 @@ Partial Module ModuleTh_TOCalc
 
         ArtSize = GetDimArtSize()
         ReDim Preserve LandPatrn.DimPts(ArtSize)
-        LandPatrn.DimPts(ArtSize).iLyr = COMP_TOP
+        LandPatrn.DimPts(ArtSize).iLyr = LayerNumber.Comp
         LandPatrn.DimPts(ArtSize).View = DimMod.Top
         LandPatrn.DimPts(ArtSize).PtA.X = LandPatrn.Dimens.C1        ' center at origin including origin offset
         LandPatrn.DimPts(ArtSize).PtA.Y = -ThisDoc.Comp.Dimens.d2.half - LandPatrn.OriginOffset.Y

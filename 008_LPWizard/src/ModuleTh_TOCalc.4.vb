@@ -23,7 +23,7 @@ Partial Module ModuleTh_TOCalc
     W.Y = (Rect.size.H / 2) + BoardTh
     iArt = GetCompArtSize()
     ReDim Preserve LandPatrn.Comp(iArt)
-    LandPatrn.Comp(iArt) = CreateRect(LPCore.LayerNumber.elFront, W, DimMod.Front, Rect, 0, "", False)
+    LandPatrn.Comp(iArt) = CreateRect(LPCore.LayerNumber.Comp, W, DimMod.Front, Rect, 0, "", False)
     ' There are two TabTh-tall lines, d2.nom apart, centred on C1. They outline the tab hole.
     W.X = LandPatrn.Dimens.C1 - ThisDoc.Comp.Dimens.d2.half
     W.Y = BoardTh
@@ -31,11 +31,11 @@ Partial Module ModuleTh_TOCalc
     PT2.Y = TabTh
     iArt = GetCompArtSize()
     ReDim Preserve LandPatrn.Comp(iArt)
-    LandPatrn.Comp(iArt) = CreateLine(LPCore.LayerNumber.elFront, W, DimMod.Front, PT2, 0, "H")
+    LandPatrn.Comp(iArt) = CreateLine(LPCore.LayerNumber.Comp, W, DimMod.Front, PT2, 0, "H")
     W.X = W.X + ThisDoc.Comp.Dimens.d2.nom
     iArt = GetCompArtSize()
     ReDim Preserve LandPatrn.Comp(iArt)
-    LandPatrn.Comp(iArt) = CreateLine(LPCore.LayerNumber.elFront, W, DimMod.Front, PT2, 0, "H")
+    LandPatrn.Comp(iArt) = CreateLine(LPCore.LayerNumber.Comp, W, DimMod.Front, PT2, 0, "H")
 
 
     ' Build the Body in the end view of the TO220 in horizontal orientation
@@ -63,7 +63,7 @@ Partial Module ModuleTh_TOCalc
     Poly(5).Line.Endpoint.Y = 0
     iArt = GetCompArtSize()
     ReDim Preserve LandPatrn.Comp(iArt)
-    LandPatrn.Comp(iArt) = CreatePoly(LPCore.LayerNumber.elFront, W, DimMod.Front, Poly, 0, 0, True, "", False)
+    LandPatrn.Comp(iArt) = CreatePoly(LPCore.LayerNumber.Comp, W, DimMod.Front, Poly, 0, 0, True, "", False)
 
     ' Build the Body of the leads in the end view of the TO220 in horizontal orientation
 
@@ -94,7 +94,7 @@ Partial Module ModuleTh_TOCalc
     ArtPt.Y = -ThisDoc.Comp.Dimens.H1.max - BoardTh
     iArt = GetDimArtSize()
     ReDim Preserve LandPatrn.DimPts(iArt)
-    LandPatrn.DimPts(iArt).iLyr = LPCore.LayerNumber.elFront
+    LandPatrn.DimPts(iArt).iLyr = LPCore.LayerNumber.Comp
     LandPatrn.DimPts(iArt).View = DimMod.Front
     LandPatrn.DimPts(iArt).PtA.X = TabLt - (ThisDoc.Comp.Dimens.B.nom - BatK) / 2
     LandPatrn.DimPts(iArt).PtA.Y = ArtPt.Y
@@ -109,7 +109,7 @@ Partial Module ModuleTh_TOCalc
     ArtPt.Y = (ThisDoc.Comp.Dimens.H1.max + ThisDoc.Comp.Dimens.K.min) / 2 + ThisDoc.Comp.Dimens.T1.half + BoardTh
     iArt = GetDimArtSize()
     ReDim Preserve LandPatrn.DimPts(iArt)
-    LandPatrn.DimPts(iArt).iLyr = LPCore.LayerNumber.elFront
+    LandPatrn.DimPts(iArt).iLyr = LPCore.LayerNumber.Comp
     LandPatrn.DimPts(iArt).View = DimMod.Front
     LandPatrn.DimPts(iArt).PtA.X = BodyLt
     ' This Y sits level with the top of the T1 band in the end-view body.
@@ -124,7 +124,7 @@ Partial Module ModuleTh_TOCalc
 
     iArt = GetDimArtSize()
     ReDim Preserve LandPatrn.DimPts(iArt)
-    LandPatrn.DimPts(iArt).iLyr = LPCore.LayerNumber.elFront
+    LandPatrn.DimPts(iArt).iLyr = LPCore.LayerNumber.Comp
     LandPatrn.DimPts(iArt).View = DimMod.Front
     LandPatrn.DimPts(iArt).PtA.X = TabLt
     LandPatrn.DimPts(iArt).PtA.Y = -BoardTh
@@ -146,7 +146,7 @@ Partial Module ModuleTh_TOCalc
 
     iArt = GetDimArtSize()
     ReDim Preserve LandPatrn.DimPts(iArt)
-    LandPatrn.DimPts(iArt).iLyr = LPCore.LayerNumber.elFront
+    LandPatrn.DimPts(iArt).iLyr = LPCore.LayerNumber.Comp
     LandPatrn.DimPts(iArt).View = DimMod.Front
     LandPatrn.DimPts(iArt).PtA.X = ArtPt.X
     LandPatrn.DimPts(iArt).PtA.Y = ArtPt.Y
@@ -161,7 +161,7 @@ Partial Module ModuleTh_TOCalc
     '   S standoff height, K - BoardTh
     iArt = GetDimArtSize()
     ReDim Preserve LandPatrn.DimPts(iArt)
-    LandPatrn.DimPts(iArt).iLyr = LPCore.LayerNumber.elFront
+    LandPatrn.DimPts(iArt).iLyr = LPCore.LayerNumber.Comp
     LandPatrn.DimPts(iArt).View = DimMod.Front
     LandPatrn.DimPts(iArt).PtA.X = ArtPt.X
     LandPatrn.DimPts(iArt).PtA.Y = ArtPt.Y
@@ -250,7 +250,7 @@ Partial Module ModuleTh_TOCalc
     Th = (ThisDoc.Comp.Dimens.H1.max + ThisDoc.Comp.Dimens.K.min) / 2 + BoardTh
     iArt = GetCompArtSize()
     ReDim Preserve LandPatrn.Comp(iArt)
-    LandPatrn.Comp(iArt) = CreatePoly(LPCore.LayerNumber.elFront, PinPt, DimMod.Side, Lines, 0, 0, False, "", False)
+    LandPatrn.Comp(iArt) = CreatePoly(LPCore.LayerNumber.Comp, PinPt, DimMod.Side, Lines, 0, 0, False, "", False)
 
     ' Draw the Leads Body
 
@@ -267,7 +267,7 @@ Partial Module ModuleTh_TOCalc
         PinPt.X = Rect.size.W / 2
         iArt = GetCompArtSize()
         ReDim Preserve LandPatrn.Comp(iArt)
-        LandPatrn.Comp(iArt) = CreateRect(LPCore.LayerNumber.elFront, PinPt, DimMod.Side, Rect, 0, "", False)
+        LandPatrn.Comp(iArt) = CreateRect(LPCore.LayerNumber.Comp, PinPt, DimMod.Side, Rect, 0, "", False)
         PinPt.X = ThisDoc.Comp.Dimens.T1.nom
         If bFirstPin Then
           bFirstPin = False
@@ -284,7 +284,7 @@ Partial Module ModuleTh_TOCalc
         PinPt.X = Rect.size.W / 2
         iArt = GetCompArtSize()
         ReDim Preserve LandPatrn.Comp(iArt)
-        LandPatrn.Comp(iArt) = CreateRect(LPCore.LayerNumber.elFront, PinPt, DimMod.Side, Rect, 0, "H", False)
+        LandPatrn.Comp(iArt) = CreateRect(LPCore.LayerNumber.Comp, PinPt, DimMod.Side, Rect, 0, "H", False)
         If bFirstPin Then
           bFirstPin = False
           dPin1Y = -PinPt.Y
@@ -297,14 +297,14 @@ Partial Module ModuleTh_TOCalc
         tmpPt.Y = ThisDoc.Comp.Dimens.W1.nom
         iArt = GetCompArtSize()
         ReDim Preserve LandPatrn.Comp(iArt)
-        LandPatrn.Comp(iArt) = CreateLine(LPCore.LayerNumber.elFront, PinPt, DimMod.Side, tmpPt, 0, "")
+        LandPatrn.Comp(iArt) = CreateLine(LPCore.LayerNumber.Comp, PinPt, DimMod.Side, tmpPt, 0, "")
       End If
       If iPin < ThisDoc.Comp.Pins.B Then
         PinPt.X = ThisDoc.Comp.Dimens.K.min + BoardTh
         tmpPt.Y = -Tmp
         iArt = GetCompArtSize()
         ReDim Preserve LandPatrn.Comp(iArt)
-        LandPatrn.Comp(iArt) = CreateLine(LPCore.LayerNumber.elFront, PinPt, DimMod.Side, tmpPt, 0, "")
+        LandPatrn.Comp(iArt) = CreateLine(LPCore.LayerNumber.Comp, PinPt, DimMod.Side, tmpPt, 0, "")
       End If
       If iPin < ThisDoc.Comp.Pins.SigPos Then
         PinPt.X = ThisDoc.Comp.Dimens.K.min + BoardTh
@@ -312,7 +312,7 @@ Partial Module ModuleTh_TOCalc
         tmpPt.Y = -Tmp
         iArt = GetCompArtSize()
         ReDim Preserve LandPatrn.Comp(iArt)
-        LandPatrn.Comp(iArt) = CreateLine(LPCore.LayerNumber.elFront, PinPt, DimMod.Side, tmpPt, 0, "")
+        LandPatrn.Comp(iArt) = CreateLine(LPCore.LayerNumber.Comp, PinPt, DimMod.Side, tmpPt, 0, "")
       End If
     Next
 
@@ -320,7 +320,7 @@ Partial Module ModuleTh_TOCalc
     ' A height
     iArt = GetDimArtSize()
     ReDim Preserve LandPatrn.DimPts(iArt)
-    LandPatrn.DimPts(iArt).iLyr = LPCore.LayerNumber.elFront
+    LandPatrn.DimPts(iArt).iLyr = LPCore.LayerNumber.Comp
     LandPatrn.DimPts(iArt).View = DimMod.Side
     LandPatrn.DimPts(iArt).PtA.X = Th
     LandPatrn.DimPts(iArt).PtA.Y = -ThisDoc.Comp.Dimens.A.half - LandPatrn.OriginOffset.Y
@@ -337,7 +337,7 @@ Partial Module ModuleTh_TOCalc
       Tmp = 0
       iArt = GetDimArtSize()
       ReDim Preserve LandPatrn.DimPts(iArt)
-      LandPatrn.DimPts(iArt).iLyr = LPCore.LayerNumber.elFront
+      LandPatrn.DimPts(iArt).iLyr = LPCore.LayerNumber.Comp
       LandPatrn.DimPts(iArt).View = DimMod.Side
       LandPatrn.DimPts(iArt).PtA.X = Tmp
       LandPatrn.DimPts(iArt).PtA.Y = -ThisDoc.Comp.Pins.Pin(1).Loc.Y
@@ -357,7 +357,7 @@ Partial Module ModuleTh_TOCalc
 
     iArt = GetDimArtSize()
     ReDim Preserve LandPatrn.DimPts(iArt)
-    LandPatrn.DimPts(iArt).iLyr = LPCore.LayerNumber.elFront
+    LandPatrn.DimPts(iArt).iLyr = LPCore.LayerNumber.Comp
     LandPatrn.DimPts(iArt).View = DimMod.Side
     LandPatrn.DimPts(iArt).PtA.X = Tmp
     LandPatrn.DimPts(iArt).PtA.Y = dPin1Y - Th

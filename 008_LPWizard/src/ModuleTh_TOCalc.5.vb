@@ -36,14 +36,14 @@ Partial Module ModuleTh_TOCalc
          NewArtSize = Artwork.GetArtworkSize
 
          ReDim Preserve .Artworks(NewArtSize)
-         .Artworks(NewArtSize) = Artwork.CreateRect(LPCore.LayerNumber.eBodyView, OtlLoc, "T", _
+         .Artworks(NewArtSize) = Artwork.CreateRect(LPCore.LayerNumber.Otl, OtlLoc, "T", _
           Box, Globals.ThisDoc.Draft.BdyOtl, "", False)
 
       'create H dimension
       NewArtSize = Artwork.GetDimArtSize
 
       ReDim Preserve .DimPts(NewArtSize)
-      .DimPts(NewArtSize).iLyr = LPCore.LayerNumber.eBodyView
+      .DimPts(NewArtSize).iLyr = LPCore.LayerNumber.Otl
       .DimPts(NewArtSize).View = "T"
       .DimPts(NewArtSize).PtA.X = OtlLoc.X - Box.size.halfW
       ' Dimension points use the opposite Y sign to artwork centres, hence the negated origin
@@ -63,7 +63,7 @@ Partial Module ModuleTh_TOCalc
       NewArtSize = Artwork.GetDimArtSize
 
       ReDim Preserve .DimPts(NewArtSize)
-      .DimPts(NewArtSize).iLyr = LPCore.LayerNumber.eBodyView
+      .DimPts(NewArtSize).iLyr = LPCore.LayerNumber.Otl
       .DimPts(NewArtSize).View = "T"
       .DimPts(NewArtSize).PtA.X = OtlLoc.X + Box.size.halfW
       .DimPts(NewArtSize).PtA.Y = -OtlLoc.Y - Box.size.halfH
@@ -99,11 +99,11 @@ Partial Module ModuleTh_TOCalc
       MaxBox.size.H = Globals.ThisDoc.Comp.Dimens.A.nom
 
       Select Case Globals.ThisDoc.Draft.AssyMap
-      Case LPCore.Data.LandPattern.Assembly.eMaximum
+      Case AsyMapTo.Max
          AssyRef.size.W = Globals.ThisDoc.Comp.Dimens.H1.max
          AssyRef.size.H = Globals.ThisDoc.Comp.Dimens.A.max
          strRef = My.Resources.Resources.String_max
-      Case LPCore.Data.LandPattern.Assembly.eMinimum
+      Case AsyMapTo.Min
          AssyRef.size.W = Globals.ThisDoc.Comp.Dimens.H1.max
          AssyRef.size.H = Globals.ThisDoc.Comp.Dimens.A.min
          strRef = My.Resources.Resources.String_min
@@ -127,7 +127,7 @@ Partial Module ModuleTh_TOCalc
       MaxBox.size.H = Globals.ThisDoc.Comp.Dimens.W1.nom
 
       ' Pin markers are drawn only when lands are set to cover pins.
-      If Globals.ThisDoc.Proc.Setting.LandsOnAssembly = LPCore.Data.PadLayers.CoversPins Then
+      If Globals.ThisDoc.Proc.Setting.LandsOnAssembly = LndOnAsy.outline Then
 
       ' Pins is read at indices 1 to SigPos, so it must hold at least SigPos + 1 entries.
       For i = 1 To Globals.ThisDoc.Comp.Pins.SigPos
@@ -150,19 +150,19 @@ Partial Module ModuleTh_TOCalc
 
          ' Pin 1 takes its shape from Pin1Shape and all other pins from PadShape.
          If i = 1 Then
-            If Globals.ThisDoc.Proc.Setting.Pin1Shape = LPCore.Data.PinNumPads.Radial Then
-               Globals.LandPatrn.Artworks(NewArtSize) = Artwork.CreateCircle(LPCore.LayerNumber.eSilkscreenTopMaxview, _
+            If Globals.ThisDoc.Proc.Setting.Pin1Shape = PadShape.Round Then
+               Globals.LandPatrn.Artworks(NewArtSize) = Artwork.CreateCircle(LPCore.LayerNumber.ADT, _
                 Cntr, DimMod.Top, Radius, Globals.ThisDoc.Draft.AsyLn, "", False)
             Else
-               Globals.LandPatrn.Artworks(NewArtSize) = Artwork.CreateRect(LPCore.LayerNumber.eSilkscreenTopMaxview, Cntr, _
+               Globals.LandPatrn.Artworks(NewArtSize) = Artwork.CreateRect(LPCore.LayerNumber.ADT, Cntr, _
                 DimMod.Top, MaxBox, Globals.ThisDoc.Draft.AsyLn, "", False)
             End If
          Else
-            If Globals.ThisDoc.Proc.Setting.PadShape = LPCore.Data.PinNumPads.Radial Then
-               Globals.LandPatrn.Artworks(NewArtSize) = Artwork.CreateCircle(LPCore.LayerNumber.eSilkscreenTopMaxview, _
+            If Globals.ThisDoc.Proc.Setting.PadShape = PadShape.Round Then
+               Globals.LandPatrn.Artworks(NewArtSize) = Artwork.CreateCircle(LPCore.LayerNumber.ADT, _
                 Cntr, DimMod.Top, Radius, Globals.ThisDoc.Draft.AsyLn, "", False)
             Else
-               Globals.LandPatrn.Artworks(NewArtSize) = Artwork.CreateRect(LPCore.LayerNumber.eSilkscreenTopMaxview, Cntr, _
+               Globals.LandPatrn.Artworks(NewArtSize) = Artwork.CreateRect(LPCore.LayerNumber.ADT, Cntr, _
                  DimMod.Top, MaxBox, Globals.ThisDoc.Draft.AsyLn, "", False)
             End If
          End If
@@ -180,7 +180,7 @@ Partial Module ModuleTh_TOCalc
 
             ReDim Preserve Globals.LandPatrn.Artworks(NewArtSize)
 
-            Globals.LandPatrn.Artworks(NewArtSize) = Artwork.CreateLine(LPCore.LayerNumber.eSilkscreenTopMaxview, Cntr, _
+            Globals.LandPatrn.Artworks(NewArtSize) = Artwork.CreateLine(LPCore.LayerNumber.ADT, Cntr, _
              DimMod.Top, Goal, Globals.ThisDoc.Draft.AsyLn, "")
 
          ElseIf Cntr.X > TabRt Then
@@ -194,7 +194,7 @@ Partial Module ModuleTh_TOCalc
 
             ReDim Preserve Globals.LandPatrn.Artworks(NewArtSize)
 
-            Globals.LandPatrn.Artworks(NewArtSize) = Artwork.CreateLine(LPCore.LayerNumber.eSilkscreenTopMaxview, Cntr, _
+            Globals.LandPatrn.Artworks(NewArtSize) = Artwork.CreateLine(LPCore.LayerNumber.ADT, Cntr, _
              DimMod.Top, Goal, Globals.ThisDoc.Draft.AsyLn, "")
          End If
          End If
@@ -216,7 +216,7 @@ Partial Module ModuleTh_TOCalc
       'create tDocument
       NewArtSize = Artwork.GetArtworkSize
       ReDim Preserve Globals.LandPatrn.Artworks(NewArtSize)
-      Globals.LandPatrn.Artworks(NewArtSize) = Artwork.CreateRect(LPCore.LayerNumber.eSilkscreenTopMaxview, Cntr, DimMod.Top, _
+      Globals.LandPatrn.Artworks(NewArtSize) = Artwork.CreateRect(LPCore.LayerNumber.ADT, Cntr, DimMod.Top, _
        MaxBox, Globals.ThisDoc.Draft.AsyLn, "", False)
 
 
@@ -233,7 +233,7 @@ Partial Module ModuleTh_TOCalc
 
       ReDim Preserve Globals.LandPatrn.Artworks(NewArtSize)
 
-      Globals.LandPatrn.Artworks(NewArtSize) = Artwork.CreateLine(LPCore.LayerNumber.eSilkscreenTopMaxview, Cntr, _
+      Globals.LandPatrn.Artworks(NewArtSize) = Artwork.CreateLine(LPCore.LayerNumber.ADT, Cntr, _
        DimMod.Top, Goal, Globals.ThisDoc.Draft.AsyLn, "")
 
          ' Centres the AatK span inside the A height; e.g. A nom 4.5, AatK 1.5 gives an offset of
@@ -244,7 +244,7 @@ Partial Module ModuleTh_TOCalc
          NewArtSize = Artwork.GetDimArtSize
 
          ReDim Preserve Globals.LandPatrn.DimPts(NewArtSize)
-         Globals.LandPatrn.DimPts(NewArtSize).iLyr = LPCore.LayerNumber.eSilkscreenTopMaxview
+         Globals.LandPatrn.DimPts(NewArtSize).iLyr = LPCore.LayerNumber.ADT
          Globals.LandPatrn.DimPts(NewArtSize).View = DimMod.Top
          Globals.LandPatrn.DimPts(NewArtSize).PtA.X = BodyLt
          ' Only this end is raised by AatKDimOffset, so the two ends of the H dimension sit at
@@ -264,7 +264,7 @@ Partial Module ModuleTh_TOCalc
       NewArtSize = Artwork.GetDimArtSize
 
       ReDim Preserve Globals.LandPatrn.DimPts(NewArtSize)
-      Globals.LandPatrn.DimPts(NewArtSize).iLyr = LPCore.LayerNumber.eSilkscreenTopMaxview
+      Globals.LandPatrn.DimPts(NewArtSize).iLyr = LPCore.LayerNumber.ADT
       Globals.LandPatrn.DimPts(NewArtSize).View = DimMod.Top
       Globals.LandPatrn.DimPts(NewArtSize).PtA.X = TabRt
       Globals.LandPatrn.DimPts(NewArtSize).PtA.Y = -Globals.LandPatrn.OriginOffset.Y - MaxBox.size.halfH
@@ -318,7 +318,7 @@ Partial Module ModuleTh_TOCalc
 
          ReDim Preserve Globals.LandPatrn.Artworks(NewArtSize)
 
-         Globals.LandPatrn.Artworks(NewArtSize) = Artwork.CreateText(LPCore.LayerNumber.eSilkscreenTopMaxview, _
+         Globals.LandPatrn.Artworks(NewArtSize) = Artwork.CreateText(LPCore.LayerNumber.ADT, _
             TxtBx, "T", TxtHgt, TxtWdth, 90, Globals.strRefDes)
 
       End If
@@ -360,7 +360,7 @@ Partial Module ModuleTh_TOCalc
 
          ReDim Preserve Globals.LandPatrn.Artworks(NewArtSize)
 
-         Globals.LandPatrn.Artworks(NewArtSize) = Artwork.CreateText(LPCore.LayerNumber.eSilkscreenTopMaxview, _
+         Globals.LandPatrn.Artworks(NewArtSize) = Artwork.CreateText(LPCore.LayerNumber.ADT, _
           TxtBx, "T", TxtHgt, TxtWdth, TxtSlope, Globals.strRefDes)
 
       End If
@@ -474,7 +474,7 @@ Partial Module ModuleTh_TOCalc
       ReDim Preserve Globals.LandPatrn.DimPts(NewArtSize)
       ' R1 and R2 go on the silkscreen layer, while the assembly dimensions go on the max-view
       ' layer.
-      Globals.LandPatrn.DimPts(NewArtSize).iLyr = LPCore.LayerNumber.eSilkscreen
+      Globals.LandPatrn.DimPts(NewArtSize).iLyr = LPCore.LayerNumber.SST
       Globals.LandPatrn.DimPts(NewArtSize).View = DimMod.Top
       Globals.LandPatrn.DimPts(NewArtSize).PtA.X = SilkPos.X
       Globals.LandPatrn.DimPts(NewArtSize).PtA.Y = -SilkPos.Y
@@ -491,7 +491,7 @@ Partial Module ModuleTh_TOCalc
       NewArtSize = Artwork.GetDimArtSize
 
       ReDim Preserve Globals.LandPatrn.DimPts(NewArtSize)
-      Globals.LandPatrn.DimPts(NewArtSize).iLyr = LPCore.LayerNumber.eSilkscreen
+      Globals.LandPatrn.DimPts(NewArtSize).iLyr = LPCore.LayerNumber.SST
       Globals.LandPatrn.DimPts(NewArtSize).View = DimMod.Top
       Globals.LandPatrn.DimPts(NewArtSize).PtA.X = SilkPos.X + Globals.LandPatrn.Dimens.R1
       Globals.LandPatrn.DimPts(NewArtSize).PtA.Y = -SilkPos.Y
@@ -528,7 +528,7 @@ Partial Module ModuleTh_TOCalc
 
          ReDim Preserve Globals.LandPatrn.Artworks(NewArtSize)
 
-         Globals.LandPatrn.Artworks(NewArtSize) = Artwork.CreateText(LPCore.LayerNumber.eSilkscreen, TxtBx, "T", _
+         Globals.LandPatrn.Artworks(NewArtSize) = Artwork.CreateText(LPCore.LayerNumber.SST, TxtBx, "T", _
           TxtHgt, TxtWdth, 0, Globals.strRefDes)
 
       End If
@@ -563,7 +563,7 @@ Partial Module ModuleTh_TOCalc
             NewArtSize = Artwork.AddGoalArt()
 
             ReDim Preserve Globals.LandPatrn.Goals(NewArtSize)
-            Globals.LandPatrn.Goals(NewArtSize) = Artwork.CreateRect(LPCore.LayerNumber.eBgpl, Cntr, DimMod.Top, PadBox, 0.0, _
+            Globals.LandPatrn.Goals(NewArtSize) = Artwork.CreateRect(LPCore.LayerNumber.Goal, Cntr, DimMod.Top, PadBox, 0.0, _
              "", False)
 
          End If
@@ -606,7 +606,7 @@ Partial Module ModuleTh_TOCalc
       NewArtSize = Artwork.AddGoalArt()
 
       ReDim Preserve Globals.LandPatrn.Goals(NewArtSize)
-      Globals.LandPatrn.Goals(NewArtSize) = Artwork.CreatePoly(LPCore.LayerNumber.eBgpl, Cntr, DimMod.Top, part, 0.0, 0.0, _
+      Globals.LandPatrn.Goals(NewArtSize) = Artwork.CreatePoly(LPCore.LayerNumber.Goal, Cntr, DimMod.Top, part, 0.0, 0.0, _
        True, "", False)
 
    End Sub

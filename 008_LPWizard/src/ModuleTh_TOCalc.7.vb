@@ -59,7 +59,7 @@ Partial Module ModuleTh_TOCalc
             pt.Y = L.size.halfH
             iArtSize = GetCompArtSize()
             ReDim Preserve LandPatrn.Comp(iArtSize)
-            LandPatrn.Comp(iArtSize) = CreateRect(Front, pt, DimMod.Front, L, 0, "", Fill)
+            LandPatrn.Comp(iArtSize) = CreateRect(LayerNumber.Comp, pt, DimMod.Front, L, 0, "", Fill)
         Else
             Br = BoardTh
             L.size.H = ThisDoc.Comp.Dimens.K.min
@@ -139,7 +139,7 @@ Partial Module ModuleTh_TOCalc
         pt.Y = LandPatrn.OriginOffset.Y
         iArtSize = GetCompArtSize()
         ReDim Preserve LandPatrn.Comp(iArtSize)
-        LandPatrn.Comp(iArtSize) = CreateRect(Front, pt, DimMod.Side, L, 0, "", False)
+        LandPatrn.Comp(iArtSize) = CreateRect(LayerNumber.Comp, pt, DimMod.Side, L, 0, "", False)
 
         Dim L1 As Double
         Dim L2 As sPlySgmnt()
@@ -153,7 +153,7 @@ Partial Module ModuleTh_TOCalc
         pt.X = BoardTh + ThisDoc.Comp.Dimens.K.min + L.size.halfW
         iArtSize = GetCompArtSize()
         ReDim Preserve LandPatrn.Comp(iArtSize)
-        LandPatrn.Comp(iArtSize) = CreateRect(Front, pt, DimMod.Side, L, 0, "", False)
+        LandPatrn.Comp(iArtSize) = CreateRect(LayerNumber.Comp, pt, DimMod.Side, L, 0, "", False)
         L2 = New sPlySgmnt(4) {}
 
         ' Plated Circle 
@@ -163,11 +163,11 @@ Partial Module ModuleTh_TOCalc
         L.size.H = ThisDoc.Comp.Dimens.A.nom
         iArtSize = GetCompArtSize()
         ReDim Preserve LandPatrn.Comp(iArtSize)
-        LandPatrn.Comp(iArtSize) = CreateRect(Front, pt, DimMod.Side, L, 0, "", False)
+        LandPatrn.Comp(iArtSize) = CreateRect(LayerNumber.Comp, pt, DimMod.Side, L, 0, "", False)
         G.D = ThisDoc.Comp.Dimens.T2.nom * 0.55
         iArtSize = GetCompArtSize()
         ReDim Preserve LandPatrn.Comp(iArtSize)
-        LandPatrn.Comp(iArtSize) = CreateCircle(Front, pt, DimMod.Side, G, 0, "", False)
+        LandPatrn.Comp(iArtSize) = CreateCircle(LayerNumber.Comp, pt, DimMod.Side, G, 0, "", False)
         ' Draw leads of the shown pins
         L.size.W = Round5(BoardTh + ThisDoc.Comp.Dimens.K.min)
         L.size.H = ThisDoc.Comp.Dimens.W1.nom
@@ -178,7 +178,7 @@ Partial Module ModuleTh_TOCalc
                 pt.X = L.size.W / 2
                 iArtSize = GetCompArtSize()
                 ReDim Preserve LandPatrn.Comp(iArtSize)
-                LandPatrn.Comp(iArtSize) = CreateRect(Front, pt, DimMod.Side, L, 0, "", False)
+                LandPatrn.Comp(iArtSize) = CreateRect(LayerNumber.Comp, pt, DimMod.Side, L, 0, "", False)
                 pt.X = ThisDoc.Comp.Dimens.T1.half
                 ' Only the first shown pin sets ptY, as the negated Y used for the W dimension. If
                 ' no pin is shown, ptY stays 0.
@@ -200,14 +200,14 @@ Partial Module ModuleTh_TOCalc
         C.Y = LandPatrn.Dimens.V2
         iArtSize = GetCompArtSize()
         ReDim Preserve LandPatrn.Comp(iArtSize)
-        LandPatrn.Comp(iArtSize) = CreateLine(Front, pt, DimMod.Side, C, 0, "H")
+        LandPatrn.Comp(iArtSize) = CreateLine(LayerNumber.Comp, pt, DimMod.Side, C, 0, "H")
 
         ' Dimension Lines
         If ThisDoc.Comp.Pins.SigPos >= 2 Then
             L1 = 0
             iArtSize = GetDimArtSize()
             ReDim Preserve LandPatrn.DimPts(iArtSize)
-            LandPatrn.DimPts(iArtSize).iLyr = Front
+            LandPatrn.DimPts(iArtSize).iLyr = LayerNumber.Comp
             LandPatrn.DimPts(iArtSize).View = DimMod.Side
             LandPatrn.DimPts(iArtSize).PtA.X = L1
             LandPatrn.DimPts(iArtSize).PtA.Y = -ThisDoc.Comp.Pins.Pin(1).Loc.Y
@@ -225,7 +225,7 @@ Partial Module ModuleTh_TOCalc
         ptX = ThisDoc.Comp.Dimens.W1.half
         iArtSize = GetDimArtSize()
         ReDim Preserve LandPatrn.DimPts(iArtSize)
-        LandPatrn.DimPts(iArtSize).iLyr = Front
+        LandPatrn.DimPts(iArtSize).iLyr = LayerNumber.Comp
         LandPatrn.DimPts(iArtSize).View = DimMod.Side
         LandPatrn.DimPts(iArtSize).PtA.X = L1
         LandPatrn.DimPts(iArtSize).PtA.Y = ptY - ptX
@@ -240,7 +240,7 @@ Partial Module ModuleTh_TOCalc
 
         iArtSize = GetDimArtSize()
         ReDim Preserve LandPatrn.DimPts(iArtSize)
-        LandPatrn.DimPts(iArtSize).iLyr = Front
+        LandPatrn.DimPts(iArtSize).iLyr = LayerNumber.Comp
         LandPatrn.DimPts(iArtSize).View = DimMod.Side
         ' The B and T2 dimensions share one baseline. T2 starts where B ends, so the two chain
         ' along the side view.
@@ -256,7 +256,7 @@ Partial Module ModuleTh_TOCalc
 
         iArtSize = GetDimArtSize()
         ReDim Preserve LandPatrn.DimPts(iArtSize)
-        LandPatrn.DimPts(iArtSize).iLyr = Front
+        LandPatrn.DimPts(iArtSize).iLyr = LayerNumber.Comp
         LandPatrn.DimPts(iArtSize).View = DimMod.Side
         LandPatrn.DimPts(iArtSize).PtA.X = Round5(BoardTh + ThisDoc.Comp.Dimens.K.min + ThisDoc.Comp.Dimens.B.nom)
         LandPatrn.DimPts(iArtSize).PtA.Y = ThisDoc.Comp.Dimens.A.half - LandPatrn.OriginOffset.Y
@@ -287,12 +287,12 @@ Partial Module ModuleTh_TOCalc
         ReDim Preserve LandPatrn.Artworks(iArtSize)
         ' The courtyard is V1 by V2, centred on the origin offset and drawn with the CyLn line
         ' width.
-        LandPatrn.Artworks(iArtSize) = CreateRect(Top, pt, "T", size, ThisDoc.Draft.CyLn, "", False)
+        LandPatrn.Artworks(iArtSize) = CreateRect(LayerNumber.CY, pt, "T", size, ThisDoc.Draft.CyLn, "", False)
 
         ' Add Courtyard Dimension
         iArtSize = GetDimArtSize()
         ReDim Preserve LandPatrn.DimPts(iArtSize)
-        LandPatrn.DimPts(iArtSize).iLyr = Top
+        LandPatrn.DimPts(iArtSize).iLyr = LayerNumber.CY
         LandPatrn.DimPts(iArtSize).View = DimMod.Top
         ' Dimension points use negated Y. V1 runs along one horizontal edge, and V2 along the
         ' right edge. Both are aligned half the BdyOtl width outside the courtyard.
@@ -307,7 +307,7 @@ Partial Module ModuleTh_TOCalc
         LandPatrn.DimPts(iArtSize).Value = "V1"
         iArtSize = GetDimArtSize()
         ReDim Preserve LandPatrn.DimPts(iArtSize)
-        LandPatrn.DimPts(iArtSize).iLyr = Top
+        LandPatrn.DimPts(iArtSize).iLyr = LayerNumber.CY
         LandPatrn.DimPts(iArtSize).View = DimMod.Top
         LandPatrn.DimPts(iArtSize).PtA.X = pt.X + size.size.halfW
         LandPatrn.DimPts(iArtSize).PtA.Y = -pt.Y - size.size.halfH
@@ -369,7 +369,7 @@ Partial Module ModuleTh_TOCalc
         End Select
         iArtSize = GetArtworkSize()
         ReDim Preserve LandPatrn.Artworks(iArtSize)
-        LandPatrn.Artworks(iArtSize) = CreateCircle(Bot, C, "T", G, G.D, "", False)
+        LandPatrn.Artworks(iArtSize) = CreateCircle(LayerNumber.ADT, C, "T", G, G.D, "", False)
     End Sub
 
 End Module

@@ -397,11 +397,11 @@ Module ModuleTh_TOCyl
 
         i = Artwork.GetArtworkSize()
         ReDim Preserve LandPatrn.Artworks(i)
-        LandPatrn.Artworks(i) = Artwork.CreateCircle(LPCore.LayerNumber.ThreeDOtlLyr, LandPatrn.OriginOffset, Globals.DimMod.Top, Circ1, ThisDoc.Draft.BdyOtl, "", False)
+        LandPatrn.Artworks(i) = Artwork.CreateCircle(LPCore.LayerNumber.Otl, LandPatrn.OriginOffset, Globals.DimMod.Top, Circ1, ThisDoc.Draft.BdyOtl, "", False)
 
         i = Artwork.GetDimArtSize()
         ReDim Preserve LandPatrn.DimPts(i)
-        LandPatrn.DimPts(i).iLyr = LPCore.LayerNumber.ThreeDOtlLyr : LandPatrn.DimPts(i).View = "T"
+        LandPatrn.DimPts(i).iLyr = LPCore.LayerNumber.Otl : LandPatrn.DimPts(i).View = "T"
         LandPatrn.DimPts(i).PtA.X = LandPatrn.OriginOffset.X - Circ1.R
         LandPatrn.DimPts(i).PtA.Y = LandPatrn.OriginOffset.Y
         LandPatrn.DimPts(i).PtB.X = LandPatrn.DimPts(i).PtA.X + Circ1.D
@@ -455,7 +455,7 @@ Module ModuleTh_TOCyl
             ReDim Preserve LandPatrn.Goals(Cnt)
             ' The poly is anchored at the unrotated-frame outer corner and turned by 360 - Rot.
             ' The same construction is used for the body outline in AddTOCylCompTop.
-            LandPatrn.Goals(Cnt) = Artwork.CreatePoly(LPCore.LayerNumber.PadMask, Corners(1), Globals.DimMod.Top, Lines1, 0.0, 360.0 - Rot, True, "", False)
+            LandPatrn.Goals(Cnt) = Artwork.CreatePoly(LPCore.LayerNumber.Goal, Corners(1), Globals.DimMod.Top, Lines1, 0.0, 360.0 - Rot, True, "", False)
         End If
     End Sub
 
@@ -493,14 +493,14 @@ Module ModuleTh_TOCyl
             Circ1.D = AssyRef.size.H
             i = Artwork.GetArtworkSize()
             ReDim Preserve LandPatrn.Artworks(i)
-            LandPatrn.Artworks(i) = Artwork.CreateCircle(LPCore.LayerNumber.AsyOtlLyr, LandPatrn.OriginOffset, Globals.DimMod.Top, Circ1, ThisDoc.Draft.AsyLn, "", False)
+            LandPatrn.Artworks(i) = Artwork.CreateCircle(LPCore.LayerNumber.ADT, LandPatrn.OriginOffset, Globals.DimMod.Top, Circ1, ThisDoc.Draft.AsyLn, "", False)
 
             Circ1.D = AssyRef.size.W
             'COMPLyr
             If Not ThisDoc.Comp.Misc.Polarized Then
                 i = Artwork.GetArtworkSize()
                 ReDim Preserve LandPatrn.Artworks(i)
-                LandPatrn.Artworks(i) = Artwork.CreateCircle(LPCore.LayerNumber.CompLyr, LandPatrn.OriginOffset, Globals.DimMod.Top, Circ1, ThisDoc.Draft.AsyLn, "", False)
+                LandPatrn.Artworks(i) = Artwork.CreateCircle(LPCore.LayerNumber.Comp, LandPatrn.OriginOffset, Globals.DimMod.Top, Circ1, ThisDoc.Draft.AsyLn, "", False)
             Else 'polarized
 
 
@@ -540,7 +540,7 @@ Module ModuleTh_TOCyl
                 'Left Line
                 i = Artwork.GetArtworkSize()
                 ReDim Preserve LandPatrn.Artworks(i)
-                LandPatrn.Artworks(i) = Artwork.CreateLine(LPCore.LayerNumber.AsyOtlLyr, Lines1(0), Globals.DimMod.Top, p, ThisDoc.Draft.AsyLn, "")
+                LandPatrn.Artworks(i) = Artwork.CreateLine(LPCore.LayerNumber.ADT, Lines1(0), Globals.DimMod.Top, p, ThisDoc.Draft.AsyLn, "")
 
                 p.X = Round5(Lines1(2).X - Lines1(1).X)
                 p.Y = Round5(Lines1(2).Y - Lines1(1).Y)
@@ -548,13 +548,13 @@ Module ModuleTh_TOCyl
                 'bottom line
                 i = Artwork.GetArtworkSize()
                 ReDim Preserve LandPatrn.Artworks(i)
-                LandPatrn.Artworks(i) = Artwork.CreateLine(LPCore.LayerNumber.AsyOtlLyr, Lines1(1), Globals.DimMod.Top, p, ThisDoc.Draft.AsyLn, "")
+                LandPatrn.Artworks(i) = Artwork.CreateLine(LPCore.LayerNumber.ADT, Lines1(1), Globals.DimMod.Top, p, ThisDoc.Draft.AsyLn, "")
 
                 p.X = Round5(Lines1(3).X - Lines1(2).X) : p.Y = Round5(Lines1(3).Y - Lines1(2).Y)
                 'right line
                 i = Artwork.GetArtworkSize()
                 ReDim Preserve LandPatrn.Artworks(i)
-                LandPatrn.Artworks(i) = Artwork.CreateLine(LPCore.LayerNumber.AsyOtlLyr, Lines1(2), Globals.DimMod.Top, p, ThisDoc.Draft.AsyLn, "")
+                LandPatrn.Artworks(i) = Artwork.CreateLine(LPCore.LayerNumber.ADT, Lines1(2), Globals.DimMod.Top, p, ThisDoc.Draft.AsyLn, "")
 
                 p.X = LandPatrn.OriginOffset.X : p.Y = LandPatrn.OriginOffset.Y
                 Circ1.D = AssyRef.size.W : d = Calculations.ASin(AssyRef.size.W, Tab.Y)
@@ -562,7 +562,7 @@ Module ModuleTh_TOCyl
                 'Circ section
                 i = Artwork.GetArtworkSize()
                 ReDim Preserve LandPatrn.Artworks(i)
-                LandPatrn.Artworks(i) = Artwork.CreateCircle(LPCore.LayerNumber.AsyOtlLyr, p, Globals.DimMod.Top, Circ1, ThisDoc.Draft.AsyLn, "", False)
+                LandPatrn.Artworks(i) = Artwork.CreateCircle(LPCore.LayerNumber.ADT, p, Globals.DimMod.Top, Circ1, ThisDoc.Draft.AsyLn, "", False)
 
             End If
             ' Mode 2 outlines every shown pad on the assembly layer. Pin 1 uses Pin1Shape only for
@@ -578,15 +578,15 @@ Module ModuleTh_TOCyl
 
                         If ((i = 1) And (ThisDoc.Comp.Misc.MountStyle = 0)) Then
                             If ThisDoc.Proc.Setting.Pin1Shape = 0 Then
-                                LandPatrn.Artworks(Cnt) = Artwork.CreateCircle(LPCore.LayerNumber.AsyOtlLyr, p, Globals.DimMod.Top, Circ1, ThisDoc.Draft.AsyLn, "", False)
+                                LandPatrn.Artworks(Cnt) = Artwork.CreateCircle(LPCore.LayerNumber.ADT, p, Globals.DimMod.Top, Circ1, ThisDoc.Draft.AsyLn, "", False)
                             Else
-                                LandPatrn.Artworks(Cnt) = Artwork.CreateRect(LPCore.LayerNumber.AsyOtlLyr, p, Globals.DimMod.Top, SigRect, ThisDoc.Draft.AsyLn, "", False)
+                                LandPatrn.Artworks(Cnt) = Artwork.CreateRect(LPCore.LayerNumber.ADT, p, Globals.DimMod.Top, SigRect, ThisDoc.Draft.AsyLn, "", False)
                             End If
                         ElseIf i > 1 Then
                             If ThisDoc.Proc.Setting.PadShape = 0 Then
-                                LandPatrn.Artworks(Cnt) = Artwork.CreateCircle(LPCore.LayerNumber.AsyOtlLyr, p, Globals.DimMod.Top, Circ1, ThisDoc.Draft.AsyLn, "", False)
+                                LandPatrn.Artworks(Cnt) = Artwork.CreateCircle(LPCore.LayerNumber.ADT, p, Globals.DimMod.Top, Circ1, ThisDoc.Draft.AsyLn, "", False)
                             Else
-                                LandPatrn.Artworks(Cnt) = Artwork.CreateRect(LPCore.LayerNumber.AsyOtlLyr, p, Globals.DimMod.Top, SigRect, ThisDoc.Draft.AsyLn, "", False)
+                                LandPatrn.Artworks(Cnt) = Artwork.CreateRect(LPCore.LayerNumber.ADT, p, Globals.DimMod.Top, SigRect, ThisDoc.Draft.AsyLn, "", False)
                             End If
                         End If
                     End If
@@ -594,7 +594,7 @@ Module ModuleTh_TOCyl
             End If
             i = Artwork.GetDimArtSize()
             ReDim Preserve LandPatrn.DimPts(i)
-            LandPatrn.DimPts(i).iLyr = LPCore.LayerNumber.AsyOtlLyr : LandPatrn.DimPts(i).View = Globals.DimMod.Top
+            LandPatrn.DimPts(i).iLyr = LPCore.LayerNumber.ADT : LandPatrn.DimPts(i).View = Globals.DimMod.Top
             LandPatrn.DimPts(i).PtA.X = LandPatrn.OriginOffset.X - AssyRef.size.halfW
             LandPatrn.DimPts(i).PtA.Y = LandPatrn.OriginOffset.Y
             LandPatrn.DimPts(i).PtB.X = LandPatrn.DimPts(i).PtA.X + AssyRef.size.W
@@ -618,7 +618,7 @@ Module ModuleTh_TOCyl
         If Not ThisDoc.Comp.Misc.Polarized Then
             i = Artwork.GetArtworkSize()
             ReDim Preserve LandPatrn.Artworks(i)
-            LandPatrn.Artworks(i) = Artwork.CreateCircle(LPCore.LayerNumber.TStampLyr, LandPatrn.OriginOffset, Globals.DimMod.Top, Circ1, ThisDoc.Draft.SilkLn, "", False)
+            LandPatrn.Artworks(i) = Artwork.CreateCircle(LPCore.LayerNumber.SST, LandPatrn.OriginOffset, Globals.DimMod.Top, Circ1, ThisDoc.Draft.SilkLn, "", False)
         Else 'polarized
 
 
@@ -653,7 +653,7 @@ Module ModuleTh_TOCyl
             'Left Line
             i = Artwork.GetArtworkSize()
             ReDim Preserve LandPatrn.Artworks(i)
-            LandPatrn.Artworks(i) = Artwork.CreateLine(LPCore.LayerNumber.TStampLyr, Lines1(0), Globals.DimMod.Top, p, ThisDoc.Draft.SilkLn, "")
+            LandPatrn.Artworks(i) = Artwork.CreateLine(LPCore.LayerNumber.SST, Lines1(0), Globals.DimMod.Top, p, ThisDoc.Draft.SilkLn, "")
 
             p.X = Round5(Lines1(2).X - Lines1(1).X)
             p.Y = Round5(Lines1(2).Y - Lines1(1).Y)
@@ -661,13 +661,13 @@ Module ModuleTh_TOCyl
             'bottom line
             i = Artwork.GetArtworkSize()
             ReDim Preserve LandPatrn.Artworks(i)
-            LandPatrn.Artworks(i) = Artwork.CreateLine(LPCore.LayerNumber.TStampLyr, Lines1(1), Globals.DimMod.Top, p, ThisDoc.Draft.SilkLn, "")
+            LandPatrn.Artworks(i) = Artwork.CreateLine(LPCore.LayerNumber.SST, Lines1(1), Globals.DimMod.Top, p, ThisDoc.Draft.SilkLn, "")
 
             p.X = Round5(Lines1(3).X - Lines1(2).X) : p.Y = Round5(Lines1(3).Y - Lines1(2).Y)
             'right line
             i = Artwork.GetArtworkSize()
             ReDim Preserve LandPatrn.Artworks(i)
-            LandPatrn.Artworks(i) = Artwork.CreateLine(LPCore.LayerNumber.TStampLyr, Lines1(2), Globals.DimMod.Top, p, ThisDoc.Draft.SilkLn, "")
+            LandPatrn.Artworks(i) = Artwork.CreateLine(LPCore.LayerNumber.SST, Lines1(2), Globals.DimMod.Top, p, ThisDoc.Draft.SilkLn, "")
 
             p.X = LandPatrn.OriginOffset.X : p.Y = LandPatrn.OriginOffset.Y
             d = Calculations.ASin(Circ1.D, Tab.Y)
@@ -675,13 +675,13 @@ Module ModuleTh_TOCyl
             'Circ section
             i = Artwork.GetArtworkSize()
             ReDim Preserve LandPatrn.Artworks(i)
-            LandPatrn.Artworks(i) = Artwork.CreateCircle(LPCore.LayerNumber.TStampLyr, p, Globals.DimMod.Top, Circ1, ThisDoc.Draft.SilkLn, "", False)
+            LandPatrn.Artworks(i) = Artwork.CreateCircle(LPCore.LayerNumber.SST, p, Globals.DimMod.Top, Circ1, ThisDoc.Draft.SilkLn, "", False)
 
         End If
         'TSTAMPLyr
         i = Artwork.GetDimArtSize()
         ReDim Preserve LandPatrn.DimPts(i)
-        LandPatrn.DimPts(i).iLyr = LPCore.LayerNumber.TStampLyr : LandPatrn.DimPts(i).View = Globals.DimMod.Top
+        LandPatrn.DimPts(i).iLyr = LPCore.LayerNumber.SST : LandPatrn.DimPts(i).View = Globals.DimMod.Top
         LandPatrn.DimPts(i).PtA.X = LandPatrn.OriginOffset.X - LandPatrn.Dimens.halfR1 : LandPatrn.DimPts(i).PtA.Y = LandPatrn.OriginOffset.Y
         LandPatrn.DimPts(i).PtB.X = LandPatrn.DimPts(i).PtA.X + LandPatrn.Dimens.R1 : LandPatrn.DimPts(i).PtB.Y = LandPatrn.DimPts(i).PtA.Y
         LandPatrn.DimPts(i).Align = LandPatrn.OriginOffset.Y + (LandPatrn.Dimens.V2 + ThisDoc.Draft.BdyOtl) / 2.0
@@ -696,7 +696,7 @@ Module ModuleTh_TOCyl
 
         Cnt = Artwork.GetCompArtSize()
         ReDim Preserve LandPatrn.Comp(Cnt)
-        LandPatrn.Comp(Cnt) = Artwork.CreateCircle(LPCore.LayerNumber.CompLyr, LandPatrn.OriginOffset, Globals.DimMod.Top, CY, 0.0, "", False)
+        LandPatrn.Comp(Cnt) = Artwork.CreateCircle(LPCore.LayerNumber.Comp, LandPatrn.OriginOffset, Globals.DimMod.Top, CY, 0.0, "", False)
 
         'Now draw body.
         Dim SLocP As LPCore.Data.Structures.sLoc
@@ -711,7 +711,7 @@ Module ModuleTh_TOCyl
             If LandPatrn.Pins(i).bShow Then
                 Cnt = Artwork.GetCompArtSize()
                 ReDim Preserve LandPatrn.Comp(Cnt)
-                LandPatrn.Comp(Cnt) = Artwork.CreateCircle(LPCore.LayerNumber.CompLyr, Pin1Loc, Globals.DimMod.Top, CY, 0.0, "", False)
+                LandPatrn.Comp(Cnt) = Artwork.CreateCircle(LPCore.LayerNumber.Comp, Pin1Loc, Globals.DimMod.Top, CY, 0.0, "", False)
             End If
         Next i
 
@@ -719,11 +719,11 @@ Module ModuleTh_TOCyl
         If Not ThisDoc.Comp.Misc.Polarized Then
             Cnt = Artwork.GetCompArtSize()
             ReDim Preserve LandPatrn.Comp(Cnt)
-            LandPatrn.Comp(Cnt) = Artwork.CreateCircle(LPCore.LayerNumber.CompLyr, LandPatrn.OriginOffset, Globals.DimMod.Top, CY, 0.0, "", False)
+            LandPatrn.Comp(Cnt) = Artwork.CreateCircle(LPCore.LayerNumber.Comp, LandPatrn.OriginOffset, Globals.DimMod.Top, CY, 0.0, "", False)
 
             Cnt = Artwork.GetDimArtSize()
             ReDim Preserve LandPatrn.DimPts(Cnt)
-            LandPatrn.DimPts(Cnt).iLyr = LPCore.LayerNumber.CompLyr : LandPatrn.DimPts(Cnt).View = Globals.DimMod.Top
+            LandPatrn.DimPts(Cnt).iLyr = LPCore.LayerNumber.Comp : LandPatrn.DimPts(Cnt).View = Globals.DimMod.Top
             ' Both points negate Y, so the pitch dimension runs from pin 1's lead edge to the
             ' centre in flipped Y.
             LandPatrn.DimPts(Cnt).PtA.X = ThisDoc.Comp.Pins.Pin(1).Loc.X
@@ -746,14 +746,14 @@ Module ModuleTh_TOCyl
 
             Cnt = Artwork.GetCompArtSize()
             ReDim Preserve LandPatrn.Comp(Cnt)
-            LandPatrn.Comp(Cnt) = Artwork.CreatePoly(LPCore.LayerNumber.CompLyr, Corners(1), Globals.DimMod.Top, Lines1, 0.0, 360.0 - Rot, True, "", False)
+            LandPatrn.Comp(Cnt) = Artwork.CreatePoly(LPCore.LayerNumber.Comp, Corners(1), Globals.DimMod.Top, Lines1, 0.0, 360.0 - Rot, True, "", False)
             ' Angle text sits just outside the courtyard: half of V1 plus half the courtyard line
             ' width.
             TextOffset = CSng((LandPatrn.Dimens.V1 + ThisDoc.Draft.CyLn) / 2.0)
 
             Cnt = Artwork.GetDimArtSize()
             ReDim Preserve LandPatrn.DimPts(Cnt)
-            LandPatrn.DimPts(Cnt).iLyr = LPCore.LayerNumber.CompLyr : LandPatrn.DimPts(Cnt).View = "T"
+            LandPatrn.DimPts(Cnt).iLyr = LPCore.LayerNumber.Comp : LandPatrn.DimPts(Cnt).View = "T"
             LandPatrn.DimPts(Cnt).Origin.X = CSng(LandPatrn.OriginOffset.X) : LandPatrn.DimPts(Cnt).Origin.Y = CSng(LandPatrn.OriginOffset.Y)
             ' The angle arc always has a positive sweep. A negative PolAngle starts at 180 +
             ' PolAngle, so -45 gives a start of 135 and a sweep of 45. A positive angle starts at
@@ -767,7 +767,7 @@ Module ModuleTh_TOCyl
                 LandPatrn.DimPts(Cnt).Offset = Globals.DimMod.Up : LandPatrn.DimPts(Cnt).Extend = Globals.DimMod.Rt : LandPatrn.DimPts(Cnt).Orient = Globals.DimMod.A : LandPatrn.DimPts(Cnt).ForceOut = False : LandPatrn.DimPts(Cnt).Value = "a"
                 Cnt = Artwork.GetDimArtSize()
                 ReDim Preserve LandPatrn.DimPts(Cnt)
-                LandPatrn.DimPts(Cnt).iLyr = LPCore.LayerNumber.CompLyr : LandPatrn.DimPts(Cnt).View = Globals.DimMod.Top
+                LandPatrn.DimPts(Cnt).iLyr = LPCore.LayerNumber.Comp : LandPatrn.DimPts(Cnt).View = Globals.DimMod.Top
 
                 LandPatrn.DimPts(Cnt).PtA.X = ThisDoc.Comp.Pins.Pin(1).Loc.X
                 LandPatrn.DimPts(Cnt).PtA.Y = -ThisDoc.Comp.Pins.Pin(1).Loc.Y - ThisDoc.Comp.Dimens.d2.half
@@ -786,7 +786,7 @@ Module ModuleTh_TOCyl
                 LandPatrn.DimPts(Cnt).Offset = Globals.DimMod.Up : LandPatrn.DimPts(Cnt).Extend = Globals.DimMod.Rt : LandPatrn.DimPts(Cnt).Orient = Globals.DimMod.A : LandPatrn.DimPts(Cnt).ForceOut = False : LandPatrn.DimPts(Cnt).Value = "a"
                 Cnt = Artwork.GetDimArtSize()
                 ReDim Preserve LandPatrn.DimPts(Cnt)
-                LandPatrn.DimPts(Cnt).iLyr = LPCore.LayerNumber.CompLyr : LandPatrn.DimPts(Cnt).View = Globals.DimMod.Top
+                LandPatrn.DimPts(Cnt).iLyr = LPCore.LayerNumber.Comp : LandPatrn.DimPts(Cnt).View = Globals.DimMod.Top
                 LandPatrn.DimPts(Cnt).PtA.X = ThisDoc.Comp.Pins.Pin(1).Loc.X
                 LandPatrn.DimPts(Cnt).PtA.Y = -ThisDoc.Comp.Pins.Pin(1).Loc.Y + ThisDoc.Comp.Dimens.d2.half
                 LandPatrn.DimPts(Cnt).PtB.X = LandPatrn.OriginOffset.X : LandPatrn.DimPts(Cnt).PtB.Y = -LandPatrn.OriginOffset.Y
@@ -824,7 +824,7 @@ Module ModuleTh_TOCyl
 
         Cnt = Artwork.GetCompArtSize()
         ReDim Preserve LandPatrn.Comp(Cnt)
-        LandPatrn.Comp(Cnt) = Artwork.CreatePoly(LPCore.LayerNumber.CompLyr, p, Globals.DimMod.Front, BtmLn1, 0.0, 0.0, False, "", False)
+        LandPatrn.Comp(Cnt) = Artwork.CreatePoly(LPCore.LayerNumber.Comp, p, Globals.DimMod.Front, BtmLn1, 0.0, 0.0, False, "", False)
 
         ' The flange is a Flange-thick rectangle at the nominal body width, sitting on the
         ' standoff.
@@ -834,7 +834,7 @@ Module ModuleTh_TOCyl
         p.X = LandPatrn.OriginOffset.X : p.Y = BoardTh + ThisDoc.Comp.Dimens.K.min + CompRect.size.halfH
         Cnt = Artwork.GetCompArtSize()
         ReDim Preserve LandPatrn.Comp(Cnt)
-        LandPatrn.Comp(Cnt) = Artwork.CreateRect(LPCore.LayerNumber.CompLyr, p, Globals.DimMod.Front, CompRect, 0.0, "", False)
+        LandPatrn.Comp(Cnt) = Artwork.CreateRect(LPCore.LayerNumber.Comp, p, Globals.DimMod.Front, CompRect, 0.0, "", False)
         If ThisDoc.Comp.Misc.Polarized Then
             CompRect.size.H = Flange : CompRect.size.halfH = Calculations.CalcHalf(CompRect.size.H)
             p.Y = BoardTh + ThisDoc.Comp.Dimens.K.min + CompRect.size.halfH
@@ -847,7 +847,7 @@ Module ModuleTh_TOCyl
                         p.X = SidesFL - CompRect.size.halfW
                         Cnt = Artwork.GetCompArtSize()
                         ReDim Preserve LandPatrn.Comp(Cnt)
-                        LandPatrn.Comp(Cnt) = Artwork.CreateRect(LPCore.LayerNumber.CompLyr, p, Globals.DimMod.Front, CompRect, 0.0, "", False)
+                        LandPatrn.Comp(Cnt) = Artwork.CreateRect(LPCore.LayerNumber.Comp, p, Globals.DimMod.Front, CompRect, 0.0, "", False)
                     End If
                 Case 1
                     'right wall
@@ -857,7 +857,7 @@ Module ModuleTh_TOCyl
                         p.X = SidesFR + CompRect.size.halfW
                         Cnt = Artwork.GetCompArtSize()
                         ReDim Preserve LandPatrn.Comp(Cnt)
-                        LandPatrn.Comp(Cnt) = Artwork.CreateRect(LPCore.LayerNumber.CompLyr, p, Globals.DimMod.Front, CompRect, 0.0, "", False)
+                        LandPatrn.Comp(Cnt) = Artwork.CreateRect(LPCore.LayerNumber.Comp, p, Globals.DimMod.Front, CompRect, 0.0, "", False)
                         ' OriginX starts at the body's right edge and moves out to a tab that
                         ' sticks out past it. The K dimension is measured from OriginX.
                         If Corners(2).X > OriginX Then OriginX = Corners(2).X
@@ -868,39 +868,39 @@ Module ModuleTh_TOCyl
                     p.X = Corners(2).X - CompRect.size.halfW
                     Cnt = Artwork.GetCompArtSize()
                     ReDim Preserve LandPatrn.Comp(Cnt)
-                    LandPatrn.Comp(Cnt) = Artwork.CreateRect(LPCore.LayerNumber.CompLyr, p, Globals.DimMod.Front, CompRect, 0.0, "", True)
+                    LandPatrn.Comp(Cnt) = Artwork.CreateRect(LPCore.LayerNumber.Comp, p, Globals.DimMod.Front, CompRect, 0.0, "", True)
                     'Make the rest of the segment
                     Cnt = Artwork.GetCompArtSize()
                     ReDim Preserve LandPatrn.Comp(Cnt)
-                    LandPatrn.Comp(Cnt) = Artwork.CreateRect(LPCore.LayerNumber.CompLyr, p, Globals.DimMod.Front, CompRect, 0.0, "", False)
+                    LandPatrn.Comp(Cnt) = Artwork.CreateRect(LPCore.LayerNumber.Comp, p, Globals.DimMod.Front, CompRect, 0.0, "", False)
                     CompRect.size.W = Round5(Corners(1).X - Corners(2).X) : If (CompRect.size.W > 0.0) AndAlso (Corners(2).X > OriginX) Then OriginX = Corners(1).X
                     CompRect.size.halfW = Calculations.CalcHalf(CompRect.size.W) : p.X = Corners(1).X - CompRect.size.halfW
                     Cnt = Artwork.GetCompArtSize()
                     ReDim Preserve LandPatrn.Comp(Cnt)
-                    LandPatrn.Comp(Cnt) = Artwork.CreateRect(LPCore.LayerNumber.CompLyr, p, Globals.DimMod.Front, CompRect, 0.0, "", True)
+                    LandPatrn.Comp(Cnt) = Artwork.CreateRect(LPCore.LayerNumber.Comp, p, Globals.DimMod.Front, CompRect, 0.0, "", True)
                     Cnt = Artwork.GetCompArtSize()
                     ReDim Preserve LandPatrn.Comp(Cnt)
-                    LandPatrn.Comp(Cnt) = Artwork.CreateRect(LPCore.LayerNumber.CompLyr, p, Globals.DimMod.Front, CompRect, 0.0, "", False)
+                    LandPatrn.Comp(Cnt) = Artwork.CreateRect(LPCore.LayerNumber.Comp, p, Globals.DimMod.Front, CompRect, 0.0, "", False)
                 Case 3
                     CompRect.size.W = Round5(Corners(0).X - Corners(1).X)
                     CompRect.size.halfW = Calculations.CalcHalf(CompRect.size.W)
                     p.X = Corners(0).X - CompRect.size.halfW
                     Cnt = Artwork.GetCompArtSize()
                     ReDim Preserve LandPatrn.Comp(Cnt)
-                    LandPatrn.Comp(Cnt) = Artwork.CreateRect(LPCore.LayerNumber.CompLyr, p, Globals.DimMod.Front, CompRect, 0.0, "", True)
+                    LandPatrn.Comp(Cnt) = Artwork.CreateRect(LPCore.LayerNumber.Comp, p, Globals.DimMod.Front, CompRect, 0.0, "", True)
                     Cnt = Artwork.GetCompArtSize()
                     ReDim Preserve LandPatrn.Comp(Cnt)
-                    LandPatrn.Comp(Cnt) = Artwork.CreateRect(LPCore.LayerNumber.CompLyr, p, Globals.DimMod.Front, CompRect, 0.0, "", False)
+                    LandPatrn.Comp(Cnt) = Artwork.CreateRect(LPCore.LayerNumber.Comp, p, Globals.DimMod.Front, CompRect, 0.0, "", False)
 
                     CompRect.size.W = Round5(Corners(1).X - Corners(2).X)
                     CompRect.size.halfW = Calculations.CalcHalf(CompRect.size.W)
                     p.X = Corners(1).X - CompRect.size.halfW
                     Cnt = Artwork.GetCompArtSize()
                     ReDim Preserve LandPatrn.Comp(Cnt)
-                    LandPatrn.Comp(Cnt) = Artwork.CreateRect(LPCore.LayerNumber.CompLyr, p, Globals.DimMod.Front, CompRect, 0.0, "", True)
+                    LandPatrn.Comp(Cnt) = Artwork.CreateRect(LPCore.LayerNumber.Comp, p, Globals.DimMod.Front, CompRect, 0.0, "", True)
                     Cnt = Artwork.GetCompArtSize()
                     ReDim Preserve LandPatrn.Comp(Cnt)
-                    LandPatrn.Comp(Cnt) = Artwork.CreateRect(LPCore.LayerNumber.CompLyr, p, Globals.DimMod.Front, CompRect, 0.0, "", False)
+                    LandPatrn.Comp(Cnt) = Artwork.CreateRect(LPCore.LayerNumber.Comp, p, Globals.DimMod.Front, CompRect, 0.0, "", False)
             End Select
         End If
 
@@ -910,7 +910,7 @@ Module ModuleTh_TOCyl
         SLocP.X = LandPatrn.Dimens.V1 : SLocP.Y = 0.0
         Cnt = Artwork.GetCompArtSize()
         ReDim Preserve LandPatrn.Comp(Cnt)
-        LandPatrn.Comp(Cnt) = Artwork.CreateLine(LPCore.LayerNumber.CompLyr, p, Globals.DimMod.Front, SLocP, 0.0, "H")
+        LandPatrn.Comp(Cnt) = Artwork.CreateLine(LPCore.LayerNumber.Comp, p, Globals.DimMod.Front, SLocP, 0.0, "H")
         ''''CREATE GROUND LEAD for top, if necessary
 
         GndPins = New ArrayList : For i = 1 To UBound(LandPatrn.Pins) : GndPins.Add(LandPatrn.Pins(i).Loc.Y) : Next i
@@ -925,10 +925,10 @@ Module ModuleTh_TOCyl
                         p.X = LandPatrn.Pins(j).Loc.X
                         Cnt = Artwork.GetCompArtSize()
                         ReDim Preserve LandPatrn.Comp(Cnt)
-                        LandPatrn.Comp(Cnt) = Artwork.CreateRect(LPCore.LayerNumber.CompLyr, p, Globals.DimMod.Front, CompRect, 0.0, "", True)
+                        LandPatrn.Comp(Cnt) = Artwork.CreateRect(LPCore.LayerNumber.Comp, p, Globals.DimMod.Front, CompRect, 0.0, "", True)
                         Cnt = Artwork.GetCompArtSize()
                         ReDim Preserve LandPatrn.Comp(Cnt)
-                        LandPatrn.Comp(Cnt) = Artwork.CreateRect(LPCore.LayerNumber.CompLyr, p, Globals.DimMod.Front, CompRect, 0.0, "", False)
+                        LandPatrn.Comp(Cnt) = Artwork.CreateRect(LPCore.LayerNumber.Comp, p, Globals.DimMod.Front, CompRect, 0.0, "", False)
                     End If
                 Next j
             End If
@@ -942,10 +942,10 @@ Module ModuleTh_TOCyl
                 p.X = LandPatrn.OriginOffset.X : p.Y = BoardTh + CompRect.size.halfH
                 Cnt = Artwork.GetCompArtSize()
                 ReDim Preserve LandPatrn.Comp(Cnt)
-                LandPatrn.Comp(Cnt) = Artwork.CreateRect(LPCore.LayerNumber.CompLyr, p, Globals.DimMod.Front, CompRect, 0.0, "", True)
+                LandPatrn.Comp(Cnt) = Artwork.CreateRect(LPCore.LayerNumber.Comp, p, Globals.DimMod.Front, CompRect, 0.0, "", True)
                 Cnt = Artwork.GetCompArtSize()
                 ReDim Preserve LandPatrn.Comp(Cnt)
-                LandPatrn.Comp(Cnt) = Artwork.CreateRect(LPCore.LayerNumber.CompLyr, p, Globals.DimMod.Front, CompRect, 0.0, "", False)
+                LandPatrn.Comp(Cnt) = Artwork.CreateRect(LPCore.LayerNumber.Comp, p, Globals.DimMod.Front, CompRect, 0.0, "", False)
             End If
         End If
 
@@ -958,10 +958,10 @@ Module ModuleTh_TOCyl
                         p.X = LandPatrn.Pins(j).Loc.X
                         Cnt = Artwork.GetCompArtSize()
                         ReDim Preserve LandPatrn.Comp(Cnt)
-                        LandPatrn.Comp(Cnt) = Artwork.CreateRect(LPCore.LayerNumber.CompLyr, p, Globals.DimMod.Front, CompRect, 0.0, "", True)
+                        LandPatrn.Comp(Cnt) = Artwork.CreateRect(LPCore.LayerNumber.Comp, p, Globals.DimMod.Front, CompRect, 0.0, "", True)
                         Cnt = Artwork.GetCompArtSize()
                         ReDim Preserve LandPatrn.Comp(Cnt)
-                        LandPatrn.Comp(Cnt) = Artwork.CreateRect(LPCore.LayerNumber.CompLyr, p, Globals.DimMod.Front, CompRect, 0.0, "", False)
+                        LandPatrn.Comp(Cnt) = Artwork.CreateRect(LPCore.LayerNumber.Comp, p, Globals.DimMod.Front, CompRect, 0.0, "", False)
                     End If
                 Next j
             End If
@@ -971,7 +971,7 @@ Module ModuleTh_TOCyl
         Y = -BoardTh - ThisDoc.Comp.Dimens.K.min - Flange
         Cnt = Artwork.GetDimArtSize()
         ReDim Preserve LandPatrn.DimPts(Cnt)
-        LandPatrn.DimPts(Cnt).iLyr = LPCore.LayerNumber.CompLyr : LandPatrn.DimPts(Cnt).View = Globals.DimMod.Front
+        LandPatrn.DimPts(Cnt).iLyr = LPCore.LayerNumber.Comp : LandPatrn.DimPts(Cnt).View = Globals.DimMod.Front
         LandPatrn.DimPts(Cnt).PtA.X = LandPatrn.OriginOffset.X - ThisDoc.Comp.Dimens.A.half : LandPatrn.DimPts(Cnt).PtA.Y = Y
         LandPatrn.DimPts(Cnt).PtB.X = LandPatrn.OriginOffset.X + ThisDoc.Comp.Dimens.A.half : LandPatrn.DimPts(Cnt).PtB.Y = Y
         LandPatrn.DimPts(Cnt).Align = -BoardTh - ThisDoc.Comp.Dimens.H1.max
@@ -982,7 +982,7 @@ Module ModuleTh_TOCyl
         TextOffset = LandPatrn.OriginOffset.X + (LandPatrn.Dimens.V1 + ThisDoc.Draft.CyLn) / 2.0
         Cnt = Artwork.GetDimArtSize()
         ReDim Preserve LandPatrn.DimPts(Cnt)
-        LandPatrn.DimPts(Cnt).iLyr = LPCore.LayerNumber.CompLyr : LandPatrn.DimPts(Cnt).View = Globals.DimMod.Front
+        LandPatrn.DimPts(Cnt).iLyr = LPCore.LayerNumber.Comp : LandPatrn.DimPts(Cnt).View = Globals.DimMod.Front
         LandPatrn.DimPts(Cnt).PtA.X = OriginX : LandPatrn.DimPts(Cnt).PtA.Y = -BoardTh - ThisDoc.Comp.Dimens.K.min
         LandPatrn.DimPts(Cnt).PtB.X = TextOffset : LandPatrn.DimPts(Cnt).PtB.Y = LandPatrn.DimPts(Cnt).PtA.Y + ThisDoc.Comp.Dimens.K.min
         LandPatrn.DimPts(Cnt).Align = TextOffset
@@ -990,7 +990,7 @@ Module ModuleTh_TOCyl
         TextOffset = LandPatrn.OriginOffset.X - (LandPatrn.Dimens.V1 + ThisDoc.Draft.CyLn) / 2.0
         Cnt = Artwork.GetDimArtSize()
         ReDim Preserve LandPatrn.DimPts(Cnt)
-        LandPatrn.DimPts(Cnt).iLyr = LPCore.LayerNumber.CompLyr : LandPatrn.DimPts(Cnt).View = Globals.DimMod.Front
+        LandPatrn.DimPts(Cnt).iLyr = LPCore.LayerNumber.Comp : LandPatrn.DimPts(Cnt).View = Globals.DimMod.Front
         ' H is measured from the start of the cap's straight top, one Flange in from the B edge.
         LandPatrn.DimPts(Cnt).PtA.X = LandPatrn.OriginOffset.X - ThisDoc.Comp.Dimens.B.half + Flange
         LandPatrn.DimPts(Cnt).PtA.Y = -BoardTh - ThisDoc.Comp.Dimens.H1.max
@@ -1023,7 +1023,7 @@ Module ModuleTh_TOCyl
 
         Cnt = Artwork.GetCompArtSize()
         ReDim Preserve LandPatrn.Comp(Cnt)
-        LandPatrn.Comp(Cnt) = Artwork.CreatePoly(LPCore.LayerNumber.CompLyr, p, Globals.DimMod.Side, BtmLn1, 0.0, 0.0, False, "", False)
+        LandPatrn.Comp(Cnt) = Artwork.CreatePoly(LPCore.LayerNumber.Comp, p, Globals.DimMod.Side, BtmLn1, 0.0, 0.0, False, "", False)
 
         CompRect.size.H = ThisDoc.Comp.Dimens.A.nom : CompRect.size.W = Flange
         CompRect.size.halfW = CompRect.size.W / 2.0 : CompRect.size.halfH = CompRect.size.H / 2.0
@@ -1031,7 +1031,7 @@ Module ModuleTh_TOCyl
         p.Y = LandPatrn.OriginOffset.Y : p.X = BoardTh + ThisDoc.Comp.Dimens.K.min + CompRect.size.halfW
         Cnt = Artwork.GetCompArtSize()
         ReDim Preserve LandPatrn.Comp(Cnt)
-        LandPatrn.Comp(Cnt) = Artwork.CreateRect(LPCore.LayerNumber.CompLyr, p, Globals.DimMod.Side, CompRect, 0.0, "", False)
+        LandPatrn.Comp(Cnt) = Artwork.CreateRect(LPCore.LayerNumber.Comp, p, Globals.DimMod.Side, CompRect, 0.0, "", False)
         ' This is the same tab treatment as the front view, using Y extents and the quadrant
         ' assignment that suits this view.
         If ThisDoc.Comp.Misc.Polarized Then
@@ -1045,7 +1045,7 @@ Module ModuleTh_TOCyl
                         p.Y = SidesST + CompRect.size.halfH
                         Cnt = Artwork.GetCompArtSize()
                         ReDim Preserve LandPatrn.Comp(Cnt)
-                        LandPatrn.Comp(Cnt) = Artwork.CreateRect(LPCore.LayerNumber.CompLyr, p, Globals.DimMod.Side, CompRect, 0.0, "", False)
+                        LandPatrn.Comp(Cnt) = Artwork.CreateRect(LPCore.LayerNumber.Comp, p, Globals.DimMod.Side, CompRect, 0.0, "", False)
                     End If
                 Case 2
                     'Left Wall
@@ -1054,39 +1054,39 @@ Module ModuleTh_TOCyl
                         p.Y = SidesSB - CompRect.size.halfH
                         Cnt = Artwork.GetCompArtSize()
                         ReDim Preserve LandPatrn.Comp(Cnt)
-                        LandPatrn.Comp(Cnt) = Artwork.CreateRect(LPCore.LayerNumber.CompLyr, p, Globals.DimMod.Side, CompRect, 0.0, "", False)
+                        LandPatrn.Comp(Cnt) = Artwork.CreateRect(LPCore.LayerNumber.Comp, p, Globals.DimMod.Side, CompRect, 0.0, "", False)
                     End If
                 Case 3
                     CompRect.size.H = Round5(Corners(3).Y - Corners(2).Y) : CompRect.size.halfH = Calculations.CalcHalf(CompRect.size.H) : p.Y = Corners(2).Y + CompRect.size.halfH
                     Cnt = Artwork.GetCompArtSize()
                     ReDim Preserve LandPatrn.Comp(Cnt)
-                    LandPatrn.Comp(Cnt) = Artwork.CreateRect(LPCore.LayerNumber.CompLyr, p, Globals.DimMod.Side, CompRect, 0.0, "", True)
+                    LandPatrn.Comp(Cnt) = Artwork.CreateRect(LPCore.LayerNumber.Comp, p, Globals.DimMod.Side, CompRect, 0.0, "", True)
                     'Make the rest of the segment
                     Cnt = Artwork.GetCompArtSize()
                     ReDim Preserve LandPatrn.Comp(Cnt)
-                    LandPatrn.Comp(Cnt) = Artwork.CreateRect(LPCore.LayerNumber.CompLyr, p, Globals.DimMod.Side, CompRect, 0.0, "", False)
+                    LandPatrn.Comp(Cnt) = Artwork.CreateRect(LPCore.LayerNumber.Comp, p, Globals.DimMod.Side, CompRect, 0.0, "", False)
                     CompRect.size.H = Round5(Corners(2).Y - Corners(1).Y) : CompRect.size.halfH = Calculations.CalcHalf(CompRect.size.H) : p.Y = Corners(1).Y + CompRect.size.halfH
                     Cnt = Artwork.GetCompArtSize()
                     ReDim Preserve LandPatrn.Comp(Cnt)
-                    LandPatrn.Comp(Cnt) = Artwork.CreateRect(LPCore.LayerNumber.CompLyr, p, Globals.DimMod.Side, CompRect, 0.0, "", True)
+                    LandPatrn.Comp(Cnt) = Artwork.CreateRect(LPCore.LayerNumber.Comp, p, Globals.DimMod.Side, CompRect, 0.0, "", True)
                     Cnt = Artwork.GetCompArtSize()
                     ReDim Preserve LandPatrn.Comp(Cnt)
-                    LandPatrn.Comp(Cnt) = Artwork.CreateRect(LPCore.LayerNumber.CompLyr, p, Globals.DimMod.Side, CompRect, 0.0, "", False)
+                    LandPatrn.Comp(Cnt) = Artwork.CreateRect(LPCore.LayerNumber.Comp, p, Globals.DimMod.Side, CompRect, 0.0, "", False)
                 Case 0
                     CompRect.size.H = Round5(Corners(1).Y - Corners(0).Y) : CompRect.size.halfH = Calculations.CalcHalf(CompRect.size.H) : p.Y = Corners(0).Y + CompRect.size.halfH
                     Cnt = Artwork.GetCompArtSize()
                     ReDim Preserve LandPatrn.Comp(Cnt)
-                    LandPatrn.Comp(Cnt) = Artwork.CreateRect(LPCore.LayerNumber.CompLyr, p, Globals.DimMod.Side, CompRect, 0.0, "", True)
+                    LandPatrn.Comp(Cnt) = Artwork.CreateRect(LPCore.LayerNumber.Comp, p, Globals.DimMod.Side, CompRect, 0.0, "", True)
                     Cnt = Artwork.GetCompArtSize()
                     ReDim Preserve LandPatrn.Comp(Cnt)
-                    LandPatrn.Comp(Cnt) = Artwork.CreateRect(LPCore.LayerNumber.CompLyr, p, Globals.DimMod.Side, CompRect, 0.0, "", False)
+                    LandPatrn.Comp(Cnt) = Artwork.CreateRect(LPCore.LayerNumber.Comp, p, Globals.DimMod.Side, CompRect, 0.0, "", False)
                     CompRect.size.H = Round5(Corners(2).Y - Corners(1).Y) : CompRect.size.halfH = Calculations.CalcHalf(CompRect.size.H) : p.Y = Corners(1).Y + CompRect.size.halfH
                     Cnt = Artwork.GetCompArtSize()
                     ReDim Preserve LandPatrn.Comp(Cnt)
-                    LandPatrn.Comp(Cnt) = Artwork.CreateRect(LPCore.LayerNumber.CompLyr, p, Globals.DimMod.Side, CompRect, 0.0, "", True)
+                    LandPatrn.Comp(Cnt) = Artwork.CreateRect(LPCore.LayerNumber.Comp, p, Globals.DimMod.Side, CompRect, 0.0, "", True)
                     Cnt = Artwork.GetCompArtSize()
                     ReDim Preserve LandPatrn.Comp(Cnt)
-                    LandPatrn.Comp(Cnt) = Artwork.CreateRect(LPCore.LayerNumber.CompLyr, p, Globals.DimMod.Side, CompRect, 0.0, "", False)
+                    LandPatrn.Comp(Cnt) = Artwork.CreateRect(LPCore.LayerNumber.Comp, p, Globals.DimMod.Side, CompRect, 0.0, "", False)
             End Select
         End If
 
@@ -1097,7 +1097,7 @@ Module ModuleTh_TOCyl
             SLocP.Y = LandPatrn.Dimens.V1 : SLocP.X = 0.0
             Cnt = Artwork.GetCompArtSize()
             ReDim Preserve LandPatrn.Comp(Cnt)
-            LandPatrn.Comp(Cnt) = Artwork.CreateLine(LPCore.LayerNumber.CompLyr, p, Globals.DimMod.Side, SLocP, 0.0, "H")
+            LandPatrn.Comp(Cnt) = Artwork.CreateLine(LPCore.LayerNumber.Comp, p, Globals.DimMod.Side, SLocP, 0.0, "H")
         End If
         ''''CREATE GROUND LEAD for top, if necessary
         GndPins = New ArrayList : For i = 1 To UBound(LandPatrn.Pins) : GndPins.Add(LandPatrn.Pins(i).Loc.X) : Next i
@@ -1110,10 +1110,10 @@ Module ModuleTh_TOCyl
                         p.Y = LandPatrn.Pins(j).Loc.Y
                         Cnt = Artwork.GetCompArtSize()
                         ReDim Preserve LandPatrn.Comp(Cnt)
-                        LandPatrn.Comp(Cnt) = Artwork.CreateRect(LPCore.LayerNumber.CompLyr, p, Globals.DimMod.Side, CompRect, 0.0, "", True)
+                        LandPatrn.Comp(Cnt) = Artwork.CreateRect(LPCore.LayerNumber.Comp, p, Globals.DimMod.Side, CompRect, 0.0, "", True)
                         Cnt = Artwork.GetCompArtSize()
                         ReDim Preserve LandPatrn.Comp(Cnt)
-                        LandPatrn.Comp(Cnt) = Artwork.CreateRect(LPCore.LayerNumber.CompLyr, p, Globals.DimMod.Side, CompRect, 0.0, "", False)
+                        LandPatrn.Comp(Cnt) = Artwork.CreateRect(LPCore.LayerNumber.Comp, p, Globals.DimMod.Side, CompRect, 0.0, "", False)
                     End If
                 Next j
             End If
@@ -1127,10 +1127,10 @@ Module ModuleTh_TOCyl
                 p.Y = LandPatrn.OriginOffset.Y : p.X = BoardTh + CompRect.size.halfW
                 Cnt = Artwork.GetCompArtSize()
                 ReDim Preserve LandPatrn.Comp(Cnt)
-                LandPatrn.Comp(Cnt) = Artwork.CreateRect(LPCore.LayerNumber.CompLyr, p, Globals.DimMod.Side, CompRect, 0.0, "", True)
+                LandPatrn.Comp(Cnt) = Artwork.CreateRect(LPCore.LayerNumber.Comp, p, Globals.DimMod.Side, CompRect, 0.0, "", True)
                 Cnt = Artwork.GetCompArtSize()
                 ReDim Preserve LandPatrn.Comp(Cnt)
-                LandPatrn.Comp(Cnt) = Artwork.CreateRect(LPCore.LayerNumber.CompLyr, p, Globals.DimMod.Side, CompRect, 0.0, "", False)
+                LandPatrn.Comp(Cnt) = Artwork.CreateRect(LPCore.LayerNumber.Comp, p, Globals.DimMod.Side, CompRect, 0.0, "", False)
             End If
         End If
 
@@ -1143,10 +1143,10 @@ Module ModuleTh_TOCyl
                         p.Y = LandPatrn.Pins(j).Loc.Y
                         Cnt = Artwork.GetCompArtSize()
                         ReDim Preserve LandPatrn.Comp(Cnt)
-                        LandPatrn.Comp(Cnt) = Artwork.CreateRect(LPCore.LayerNumber.CompLyr, p, Globals.DimMod.Side, CompRect, 0.0, "", True)
+                        LandPatrn.Comp(Cnt) = Artwork.CreateRect(LPCore.LayerNumber.Comp, p, Globals.DimMod.Side, CompRect, 0.0, "", True)
                         Cnt = Artwork.GetCompArtSize()
                         ReDim Preserve LandPatrn.Comp(Cnt)
-                        LandPatrn.Comp(Cnt) = Artwork.CreateRect(LPCore.LayerNumber.CompLyr, p, Globals.DimMod.Side, CompRect, 0.0, "", False)
+                        LandPatrn.Comp(Cnt) = Artwork.CreateRect(LPCore.LayerNumber.Comp, p, Globals.DimMod.Side, CompRect, 0.0, "", False)
                     End If
                 Next j
             End If
@@ -1154,7 +1154,7 @@ Module ModuleTh_TOCyl
 
         Cnt = Artwork.GetDimArtSize()
         ReDim Preserve LandPatrn.DimPts(Cnt)
-        LandPatrn.DimPts(Cnt).iLyr = LPCore.LayerNumber.CompLyr : LandPatrn.DimPts(Cnt).View = Globals.DimMod.Side
+        LandPatrn.DimPts(Cnt).iLyr = LPCore.LayerNumber.Comp : LandPatrn.DimPts(Cnt).View = Globals.DimMod.Side
         LandPatrn.DimPts(Cnt).PtA.X = 0 : LandPatrn.DimPts(Cnt).PtA.Y = -LandPatrn.OriginOffset.Y - ThisDoc.Comp.Dimens.d2.half
         LandPatrn.DimPts(Cnt).PtB.X = LandPatrn.DimPts(Cnt).PtA.X : LandPatrn.DimPts(Cnt).PtB.Y = LandPatrn.DimPts(Cnt).PtA.Y + ThisDoc.Comp.Dimens.d2.nom
         LandPatrn.DimPts(Cnt).Align = LandPatrn.DimPts(Cnt).PtA.X : LandPatrn.DimPts(Cnt).Offset = Globals.DimMod.Lt : LandPatrn.DimPts(Cnt).Extend = Globals.DimMod.UpLt : LandPatrn.DimPts(Cnt).ForceOut = True : LandPatrn.DimPts(Cnt).Orient = Globals.DimMod.V : LandPatrn.DimPts(Cnt).Value = "d"
@@ -1162,7 +1162,7 @@ Module ModuleTh_TOCyl
         OriginY = BoardTh + ThisDoc.Comp.Dimens.H1.max - Flange
         Cnt = Artwork.GetDimArtSize()
         ReDim Preserve LandPatrn.DimPts(Cnt)
-        LandPatrn.DimPts(Cnt).iLyr = LPCore.LayerNumber.CompLyr : LandPatrn.DimPts(Cnt).View = Globals.DimMod.Side
+        LandPatrn.DimPts(Cnt).iLyr = LPCore.LayerNumber.Comp : LandPatrn.DimPts(Cnt).View = Globals.DimMod.Side
         LandPatrn.DimPts(Cnt).PtA.X = OriginY : LandPatrn.DimPts(Cnt).PtA.Y = -LandPatrn.OriginOffset.Y - ThisDoc.Comp.Dimens.B.half
         LandPatrn.DimPts(Cnt).PtB.X = OriginY : LandPatrn.DimPts(Cnt).PtB.Y = LandPatrn.DimPts(Cnt).PtA.Y + ThisDoc.Comp.Dimens.B.nom
         LandPatrn.DimPts(Cnt).Align = BoardTh + ThisDoc.Comp.Dimens.H1.max : LandPatrn.DimPts(Cnt).Offset = Globals.DimMod.Rt : LandPatrn.DimPts(Cnt).Extend = Globals.DimMod.DnRt
@@ -1207,12 +1207,12 @@ Module ModuleTh_TOCyl
         i = Artwork.GetArtworkSize()
         ReDim Preserve LandPatrn.Artworks(i)
         Circ1.D = LandPatrn.Dimens.V1
-        LandPatrn.Artworks(i) = Artwork.CreateCircle(LPCore.LayerNumber.CYLyr, LandPatrn.OriginOffset, Globals.DimMod.Top, Circ1, ThisDoc.Draft.CyLn, "", False)
+        LandPatrn.Artworks(i) = Artwork.CreateCircle(LPCore.LayerNumber.CY, LandPatrn.OriginOffset, Globals.DimMod.Top, Circ1, ThisDoc.Draft.CyLn, "", False)
         LandPatrn.Artworks(i).eEntityRepresentationType = 1
 
         i = Artwork.GetDimArtSize()
         ReDim Preserve LandPatrn.DimPts(i)
-        LandPatrn.DimPts(i).iLyr = LPCore.LayerNumber.CYLyr : LandPatrn.DimPts(i).View = Globals.DimMod.Top
+        LandPatrn.DimPts(i).iLyr = LPCore.LayerNumber.CY : LandPatrn.DimPts(i).View = Globals.DimMod.Top
         LandPatrn.DimPts(i).PtA.X = LandPatrn.OriginOffset.X - TmpRect.size.halfW : LandPatrn.DimPts(i).PtA.Y = LandPatrn.OriginOffset.Y
         LandPatrn.DimPts(i).PtB.X = LandPatrn.DimPts(i).PtA.X + TmpRect.size.W : LandPatrn.DimPts(i).PtB.Y = LandPatrn.DimPts(i).PtA.Y
         LandPatrn.DimPts(i).Align = LandPatrn.OriginOffset.Y + (LandPatrn.Dimens.V2 + ThisDoc.Draft.CyLn) / 2.0

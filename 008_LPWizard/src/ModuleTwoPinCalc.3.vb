@@ -400,7 +400,7 @@ Partial Module ModuleTwoPinCalc
 
         iArt = GetArtworkSize()
         ReDim Preserve LandPatrn.Artworks(iArt)
-        LandPatrn.Artworks(iArt) = CreateRect(LPCore.LayerNumber.ComponentUpper, Off, "T", Art, ThisDoc.Draft.BdyOtl, "", False)
+        LandPatrn.Artworks(iArt) = CreateRect(LPCore.LayerNumber.Otl, Off, "T", Art, ThisDoc.Draft.BdyOtl, "", False)
 
         ' Label names follow each family's dimension letters: MLD uses L/B, XTL uses A/B, and all
         ' others use L/W.

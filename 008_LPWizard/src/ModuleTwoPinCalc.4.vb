@@ -36,13 +36,13 @@ Partial Module ModuleTwoPinCalc
         ' ReDim Preserve to upper bound A keeps the artwork already added and makes slot A the one
         ' written next.
         ReDim Preserve LandPatrn.Artworks(A)
-        LandPatrn.Artworks(A) = CreatePoly(LayerNumber.Info, Loc, DimMod.Top, Seg, ThisDoc.Draft.BdyOtl, 0, True,
+        LandPatrn.Artworks(A) = CreatePoly(LayerNumber.Otl, Loc, DimMod.Top, Seg, ThisDoc.Draft.BdyOtl, 0, True,
                                            "", False)
         ' The horizontal and the vertical marker both carry this one label.
         D = "ABmax"
         A = GetDimArtSize()
         ReDim Preserve LandPatrn.DimPts(A)
-        LandPatrn.DimPts(A).iLyr = LayerNumber.Info
+        LandPatrn.DimPts(A).iLyr = LayerNumber.Otl
         LandPatrn.DimPts(A).View = "T"
         LandPatrn.DimPts(A).PtA.X = -HalfH
         LandPatrn.DimPts(A).PtA.Y = -QuarterH
@@ -57,7 +57,7 @@ Partial Module ModuleTwoPinCalc
         LandPatrn.DimPts(A).Value = D
         A = GetDimArtSize()
         ReDim Preserve LandPatrn.DimPts(A)
-        LandPatrn.DimPts(A).iLyr = LayerNumber.Info
+        LandPatrn.DimPts(A).iLyr = LayerNumber.Otl
         LandPatrn.DimPts(A).View = "T"
         LandPatrn.DimPts(A).PtA.X = HalfH
         LandPatrn.DimPts(A).PtA.Y = -HalfH
@@ -194,21 +194,21 @@ Partial Module ModuleTwoPinCalc
         Part.size.W = ThisDoc.Comp.Dimens.L1.nom
         A = GetCompArtSize()
         ReDim Preserve LandPatrn.Comp(A)
-        LandPatrn.Comp(A) = CreateRect(LayerNumber.Pad, Loc, DimMod.Top, Part, 0, "", False)
+        LandPatrn.Comp(A) = CreateRect(LayerNumber.Comp, Loc, DimMod.Top, Part, 0, "", False)
         Loc.X = -(ThisDoc.Comp.Dimens.L1.half - ThisDoc.Comp.Dimens.T1.half)
         Loc.Y = 0
         Part.size.H = ThisDoc.Comp.Dimens.W1.nom
         Part.size.W = ThisDoc.Comp.Dimens.T1.nom
         A = GetCompArtSize()
         ReDim Preserve LandPatrn.Comp(A)
-        LandPatrn.Comp(A) = CreateRect(LayerNumber.Pad, Loc, DimMod.Top, Part, 0, "", False)
+        LandPatrn.Comp(A) = CreateRect(LayerNumber.Comp, Loc, DimMod.Top, Part, 0, "", False)
         Loc.X = ThisDoc.Comp.Dimens.L1.half - ThisDoc.Comp.Dimens.T2.half
         ' Part.size.H is still W1 from the left terminal; only the width changes for the right
         ' one.
         Part.size.W = ThisDoc.Comp.Dimens.T2.nom
         A = GetCompArtSize()
         ReDim Preserve LandPatrn.Comp(A)
-        LandPatrn.Comp(A) = CreateRect(LayerNumber.Pad, Loc, DimMod.Top, Part, 0, "", False)
+        LandPatrn.Comp(A) = CreateRect(LayerNumber.Comp, Loc, DimMod.Top, Part, 0, "", False)
         If ThisDoc.Comp.LandPrefix = Family.CapW.CHPID Then
             Part.size.W = 0.5
             Part.size.H = Part.size.W
@@ -217,7 +217,7 @@ Partial Module ModuleTwoPinCalc
             Loc.X = -(ThisDoc.Comp.Dimens.L1.nom / 2) - (Part.size.W / 2)
             A = GetCompArtSize()
             ReDim Preserve LandPatrn.Comp(A)
-            LandPatrn.Comp(A) = CreateRect(LayerNumber.Pad, Loc, DimMod.Top, Part, 0, "", False)
+            LandPatrn.Comp(A) = CreateRect(LayerNumber.Comp, Loc, DimMod.Top, Part, 0, "", False)
         End If
     End Sub
 
@@ -236,18 +236,18 @@ Partial Module ModuleTwoPinCalc
         Loc.Y = ThisDoc.Comp.Dimens.H1.max / 2
         A = GetCompArtSize()
         ReDim Preserve LandPatrn.Comp(A)
-        LandPatrn.Comp(A) = CreateRect(LayerNumber.Pad, Loc, DimMod.Front, Part, 0, "", False)
+        LandPatrn.Comp(A) = CreateRect(LayerNumber.Comp, Loc, DimMod.Front, Part, 0, "", False)
         Loc.X = -(ThisDoc.Comp.Dimens.L1.half - ThisDoc.Comp.Dimens.T1.half)
         Part.size.W = ThisDoc.Comp.Dimens.T1.nom
         Part.size.H = ThisDoc.Comp.Dimens.H1.max
         A = GetCompArtSize()
         ReDim Preserve LandPatrn.Comp(A)
-        LandPatrn.Comp(A) = CreateRect(LayerNumber.Pad, Loc, DimMod.Front, Part, 0, "", False)
+        LandPatrn.Comp(A) = CreateRect(LayerNumber.Comp, Loc, DimMod.Front, Part, 0, "", False)
         Loc.X = ThisDoc.Comp.Dimens.L1.half - ThisDoc.Comp.Dimens.T2.half
         Part.size.W = ThisDoc.Comp.Dimens.T2.nom
         A = GetCompArtSize()
         ReDim Preserve LandPatrn.Comp(A)
-        LandPatrn.Comp(A) = CreateRect(LayerNumber.Pad, Loc, DimMod.Front, Part, 0, "", False)
+        LandPatrn.Comp(A) = CreateRect(LayerNumber.Comp, Loc, DimMod.Front, Part, 0, "", False)
         ' Loc.Y still holds H1.max / 2, so the marker square is centred on the body's height.
         If ThisDoc.Comp.LandPrefix = Family.CapW.CHPID Then
             Part.size.W = 0.5
@@ -255,13 +255,13 @@ Partial Module ModuleTwoPinCalc
             Loc.X = -(ThisDoc.Comp.Dimens.L1.nom / 2) - (Part.size.W / 2)
             A = GetCompArtSize()
             ReDim Preserve LandPatrn.Comp(A)
-            LandPatrn.Comp(A) = CreateRect(LayerNumber.Pad, Loc, DimMod.Front, Part, 0, "", False)
+            LandPatrn.Comp(A) = CreateRect(LayerNumber.Comp, Loc, DimMod.Front, Part, 0, "", False)
         End If
         Dim PtX, PtY As Double
         PtY = 0
         A = GetDimArtSize()
         ReDim Preserve LandPatrn.DimPts(A)
-        LandPatrn.DimPts(A).iLyr = LayerNumber.Pad
+        LandPatrn.DimPts(A).iLyr = LayerNumber.Comp
         LandPatrn.DimPts(A).View = DimMod.Front
         LandPatrn.DimPts(A).PtA.X = -ThisDoc.Comp.Dimens.L1.half
         LandPatrn.DimPts(A).PtA.Y = PtY
@@ -278,7 +278,7 @@ Partial Module ModuleTwoPinCalc
             LandPatrn.DimPts(A).Value += "1"
             A = GetDimArtSize()
             ReDim Preserve LandPatrn.DimPts(A)
-            LandPatrn.DimPts(A).iLyr = LayerNumber.Pad
+            LandPatrn.DimPts(A).iLyr = LayerNumber.Comp
             LandPatrn.DimPts(A).View = DimMod.Front
             LandPatrn.DimPts(A).PtA.X = ThisDoc.Comp.Dimens.L1.half - ThisDoc.Comp.Dimens.T2.nom
             LandPatrn.DimPts(A).PtA.Y = PtY
@@ -294,7 +294,7 @@ Partial Module ModuleTwoPinCalc
         PtY = -ThisDoc.Comp.Dimens.H1.max
         A = GetDimArtSize()
         ReDim Preserve LandPatrn.DimPts(A)
-        LandPatrn.DimPts(A).iLyr = LayerNumber.Pad
+        LandPatrn.DimPts(A).iLyr = LayerNumber.Comp
         LandPatrn.DimPts(A).View = DimMod.Front
         LandPatrn.DimPts(A).PtA.X = -PtX
         LandPatrn.DimPts(A).PtA.Y = PtY
@@ -311,7 +311,7 @@ Partial Module ModuleTwoPinCalc
             PtY = ThisDoc.Comp.Dimens.H1.max
             A = GetDimArtSize()
             ReDim Preserve LandPatrn.DimPts(A)
-            LandPatrn.DimPts(A).iLyr = LayerNumber.Pad
+            LandPatrn.DimPts(A).iLyr = LayerNumber.Comp
             LandPatrn.DimPts(A).View = DimMod.Front
             LandPatrn.DimPts(A).PtA.X = PtX
             LandPatrn.DimPts(A).PtA.Y = -PtY
@@ -347,7 +347,7 @@ Partial Module ModuleTwoPinCalc
             Loc.X = C.D / 2
             A = GetCompArtSize()
             ReDim Preserve LandPatrn.Comp(A)
-            LandPatrn.Comp(A) = CreateCircle(LayerNumber.Pad, Loc, DimMod.Side, C, 0, "", False)
+            LandPatrn.Comp(A) = CreateCircle(LayerNumber.Comp, Loc, DimMod.Side, C, 0, "", False)
             OW = ThisDoc.Comp.Dimens.W1.nom
             OW2 = ThisDoc.Comp.Dimens.W1.nom / 2
             ' The marker x is 1.2 times the radius; W1 1.6 gives 0.96.
@@ -359,7 +359,7 @@ Partial Module ModuleTwoPinCalc
             Loc.X = Part.size.W / 2
             A = GetCompArtSize()
             ReDim Preserve LandPatrn.Comp(A)
-            LandPatrn.Comp(A) = CreateRect(LayerNumber.Pad, Loc, DimMod.Side, Part, 0, "", False)
+            LandPatrn.Comp(A) = CreateRect(LayerNumber.Comp, Loc, DimMod.Side, Part, 0, "", False)
             OW = ThisDoc.Comp.Dimens.H1.max
             OW2 = ThisDoc.Comp.Dimens.W1.nom / 2
             ' For the rectangle the marker sits at its far edge, x = H1.max.
@@ -368,7 +368,7 @@ Partial Module ModuleTwoPinCalc
         ' *** Side Dims ***
         A = GetDimArtSize()
         ReDim Preserve LandPatrn.DimPts(A)
-        LandPatrn.DimPts(A).iLyr = LayerNumber.Pad
+        LandPatrn.DimPts(A).iLyr = LayerNumber.Comp
         LandPatrn.DimPts(A).View = DimMod.Side
         LandPatrn.DimPts(A).PtA.X = PtX
         LandPatrn.DimPts(A).PtA.Y = -OW2
@@ -387,7 +387,7 @@ Partial Module ModuleTwoPinCalc
             Loc.Y = 0
             A = GetCompArtSize()
             ReDim Preserve LandPatrn.Comp(A)
-            LandPatrn.Comp(A) = CreateCircle(LayerNumber.Pad, Loc, DimMod.Side, C, 0, "", False)
+            LandPatrn.Comp(A) = CreateCircle(LayerNumber.Comp, Loc, DimMod.Side, C, 0, "", False)
         End If
     End Sub
 

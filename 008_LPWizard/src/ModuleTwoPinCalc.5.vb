@@ -37,7 +37,7 @@ Partial Module ModuleTwoPinCalc
 		iSize = GetCompArtSize
 		' ReDim Preserve keeps the shapes already added while the array grows to the new index.
 		ReDim Preserve LandPatrn.Comp(iSize)
-		LandPatrn.Comp(iSize) = CreatePoly(LyrNum.Comp, PtCntr, DimMod.Top, Poly, 0, 0, True, "", False)
+		LandPatrn.Comp(iSize) = CreatePoly(LayerNumber.Comp, PtCntr, DimMod.Top, Poly, 0, 0, True, "", False)
 		'Add the Artwork
 		PtCntr.X = 0
 		PtCntr.Y = 0
@@ -49,7 +49,7 @@ Partial Module ModuleTwoPinCalc
 		End If
 		iSize = GetCompArtSize
 		ReDim Preserve LandPatrn.Comp(iSize)
-		LandPatrn.Comp(iSize) = CreateCircle(LyrNum.Comp, PtCntr, DimMod.Top, CircExt, 0, "", False)
+		LandPatrn.Comp(iSize) = CreateCircle(LayerNumber.Comp, PtCntr, DimMod.Top, CircExt, 0, "", False)
 		
 		'Center Pad
 		Size.Size.W = (ThisDoc.Comp.Dimens.L1.nom - ThisDoc.Comp.Dimens.A.nom) / 2
@@ -59,11 +59,11 @@ Partial Module ModuleTwoPinCalc
 		PtCntr.Y = 0
 		iSize = GetCompArtSize
 		ReDim Preserve LandPatrn.Comp(iSize)
-		LandPatrn.Comp(iSize) = CreateRect(LyrNum.Comp, PtCntr, DimMod.Top, Size, 0, "", False)
+		LandPatrn.Comp(iSize) = CreateRect(LayerNumber.Comp, PtCntr, DimMod.Top, Size, 0, "", False)
 		PtCntr.X = D
 		iSize = GetCompArtSize
 		ReDim Preserve LandPatrn.Comp(iSize)
-		LandPatrn.Comp(iSize) = CreateRect(LyrNum.Comp, PtCntr, DimMod.Top, Size, 0, "", False)
+		LandPatrn.Comp(iSize) = CreateRect(LayerNumber.Comp, PtCntr, DimMod.Top, Size, 0, "", False)
 		
 		'Terminals
 		D = ThisDoc.Comp.Dimens.T1.nom - Size.Size.W
@@ -84,7 +84,7 @@ Partial Module ModuleTwoPinCalc
 		
 		iSize = GetCompArtSize
 		ReDim Preserve LandPatrn.Comp(iSize)
-		LandPatrn.Comp(iSize) = CreatePoly(LyrNum.Comp, PtCntr, DimMod.Top, Poly, 0, 0, True, "H", False)
+		LandPatrn.Comp(iSize) = CreatePoly(LayerNumber.Comp, PtCntr, DimMod.Top, Poly, 0, 0, True, "H", False)
 		
 		PtCntr.X = ThisDoc.Comp.Dimens.A.nom / 2
 		' The right terminal mirrors the left one by negating only the X endpoints. The Y
@@ -95,14 +95,14 @@ Partial Module ModuleTwoPinCalc
 		
 		iSize = GetCompArtSize
 		ReDim Preserve LandPatrn.Comp(iSize)
-		LandPatrn.Comp(iSize) = CreatePoly(LyrNum.Comp, PtCntr, DimMod.Top, Poly, 0, 0, True, "H", False)
+		LandPatrn.Comp(iSize) = CreatePoly(LayerNumber.Comp, PtCntr, DimMod.Top, Poly, 0, 0, True, "H", False)
 		
 		'Add the Dimension
 		D = ThisDoc.Comp.Dimens.L1.nom / 2
 		E = ThisDoc.Comp.Dimens.W1.nom / 2
 		iSize = GetDimArtSize
 		ReDim Preserve LandPatrn.DimPts(iSize)
-		LandPatrn.DimPts(iSize).iLyr = LyrNum.Comp
+		LandPatrn.DimPts(iSize).iLyr = LayerNumber.Comp
 		LandPatrn.DimPts(iSize).View = DimMod.Top
 		LandPatrn.DimPts(iSize).PtA.X = -D
 		LandPatrn.DimPts(iSize).PtA.Y = -E
@@ -118,7 +118,7 @@ Partial Module ModuleTwoPinCalc
 		D = D - ThisDoc.Comp.Dimens.T1.nom
 		iSize = GetDimArtSize
 		ReDim Preserve LandPatrn.DimPts(iSize)
-		LandPatrn.DimPts(iSize).iLyr = LyrNum.Comp
+		LandPatrn.DimPts(iSize).iLyr = LayerNumber.Comp
 		LandPatrn.DimPts(iSize).View = DimMod.Top
 		LandPatrn.DimPts(iSize).PtA.X = -D
 		LandPatrn.DimPts(iSize).PtA.Y = E
@@ -175,7 +175,7 @@ Partial Module ModuleTwoPinCalc
 
 		iSize = GetCompArtSize
 		ReDim Preserve LandPatrn.Comp(iSize)
-		LandPatrn.Comp(iSize) = CreatePoly(LyrNum.Comp, PtCntr, DimMod.Front, Poly, 0, 0, True, "", False)
+		LandPatrn.Comp(iSize) = CreatePoly(LayerNumber.Comp, PtCntr, DimMod.Front, Poly, 0, 0, True, "", False)
 		PtCntr.X = ThisDoc.Comp.Dimens.L1.nom / 2 - ThisDoc.Comp.Dimens.T1.nom
 		' The right terminal mirrors the left one through X only. The Y endpoints and b are kept.
 		Poly(0).Line.Endpoint.X = 0
@@ -184,7 +184,7 @@ Partial Module ModuleTwoPinCalc
 		Poly(3).Line.Endpoint.X = BAdj
 		iSize = GetCompArtSize
 		ReDim Preserve LandPatrn.Comp(iSize)
-		LandPatrn.Comp(iSize) = CreatePoly(LyrNum.Comp, PtCntr, DimMod.Front, Poly, 0, 0, True, "", False)
+		LandPatrn.Comp(iSize) = CreatePoly(LayerNumber.Comp, PtCntr, DimMod.Front, Poly, 0, 0, True, "", False)
 
 		'Silver Pad
 		BOpp = ThisDoc.Comp.Dimens.A.nom / 2
@@ -194,14 +194,14 @@ Partial Module ModuleTwoPinCalc
 		PtCntr.Y = FilletInList + (W / 2)
 		iSize = GetCompArtSize
 		ReDim Preserve LandPatrn.Comp(iSize)
-		LandPatrn.Comp(iSize) = CreateRect(LyrNum.Comp, PtCntr, DimMod.Front, Rect, 0, "", False)
+		LandPatrn.Comp(iSize) = CreateRect(LayerNumber.Comp, PtCntr, DimMod.Front, Rect, 0, "", False)
 
 		' A quarter-width strip on the left edge, centred at -A/2 + A/8.
 		Rect.Size.W = ThisDoc.Comp.Dimens.A.nom / 4
 		PtCntr.X = -BOpp + (Rect.Size.W / 2)
 		iSize = GetCompArtSize
 		ReDim Preserve LandPatrn.Comp(iSize)
-		LandPatrn.Comp(iSize) = CreateRect(LyrNum.Comp, PtCntr, DimMod.Front, Rect, 0, "", False)
+		LandPatrn.Comp(iSize) = CreateRect(LayerNumber.Comp, PtCntr, DimMod.Front, Rect, 0, "", False)
 
 		'Insulator
 		Rect.Size.H = Depth
@@ -212,13 +212,13 @@ Partial Module ModuleTwoPinCalc
 		PtCntr.Y = FilletInList + W + (Depth / 2)
 		iSize = GetCompArtSize
 		ReDim Preserve LandPatrn.Comp(iSize)
-		LandPatrn.Comp(iSize) = CreateRect(LyrNum.Comp, PtCntr, DimMod.Front, Rect, 0, "", False)
+		LandPatrn.Comp(iSize) = CreateRect(LayerNumber.Comp, PtCntr, DimMod.Front, Rect, 0, "", False)
 
 		BOpp = -ThisDoc.Comp.Dimens.L1.nom / 2
 		BAdj = ThisDoc.Comp.Dimens.H1.max
 		iSize = GetDimArtSize
 		ReDim Preserve LandPatrn.DimPts(iSize)
-		LandPatrn.DimPts(iSize).iLyr = LyrNum.Comp
+		LandPatrn.DimPts(iSize).iLyr = LayerNumber.Comp
 		LandPatrn.DimPts(iSize).View = DimMod.Front
 		' Starts at the insulator's left edge, which is (A - 0.4)/2 from the centre.
 		LandPatrn.DimPts(iSize).PtA.X = (-ThisDoc.Comp.Dimens.A.nom + 0.4) / 2
@@ -233,7 +233,7 @@ Partial Module ModuleTwoPinCalc
 
 		iSize = GetDimArtSize
 		ReDim Preserve LandPatrn.DimPts(iSize)
-		LandPatrn.DimPts(iSize).iLyr = LyrNum.Comp
+		LandPatrn.DimPts(iSize).iLyr = LayerNumber.Comp
 		LandPatrn.DimPts(iSize).View = DimMod.Front
 		LandPatrn.DimPts(iSize).PtA.X = -ThisDoc.Comp.Dimens.L1.nom / 2
 		LandPatrn.DimPts(iSize).PtA.Y = 0
@@ -250,7 +250,7 @@ Partial Module ModuleTwoPinCalc
 		BAdj = -FilletInList - W
 		iSize = GetDimArtSize
 		ReDim Preserve LandPatrn.DimPts(iSize)
-		LandPatrn.DimPts(iSize).iLyr = LyrNum.Comp
+		LandPatrn.DimPts(iSize).iLyr = LayerNumber.Comp
 		LandPatrn.DimPts(iSize).View = DimMod.Front
 		LandPatrn.DimPts(iSize).PtA.X = -BOpp
 		LandPatrn.DimPts(iSize).PtA.Y = BAdj
@@ -289,7 +289,7 @@ Partial Module ModuleTwoPinCalc
 		PtCntr.Y = 0
 		iSize = GetCompArtSize
 		ReDim Preserve LandPatrn.Comp(iSize)
-		LandPatrn.Comp(iSize) = CreateRect(LyrNum.Comp, PtCntr, DimMod.Side, Rect, 0, "", False)
+		LandPatrn.Comp(iSize) = CreateRect(LayerNumber.Comp, PtCntr, DimMod.Side, Rect, 0, "", False)
 
 		Rect.Size.W = FilletInList
 		Rect.Size.H = ThisDoc.Comp.Dimens.W1.nom
@@ -297,7 +297,7 @@ Partial Module ModuleTwoPinCalc
 		PtCntr.Y = 0
 		iSize = GetCompArtSize
 		ReDim Preserve LandPatrn.Comp(iSize)
-		LandPatrn.Comp(iSize) = CreateRect(LyrNum.Comp, PtCntr, DimMod.Side, Rect, 0, "", False)
+		LandPatrn.Comp(iSize) = CreateRect(LayerNumber.Comp, PtCntr, DimMod.Side, Rect, 0, "", False)
 		
 		Rect.Size.W = W
 		Rect.Size.H = ThisDoc.Comp.Dimens.A.nom
@@ -305,13 +305,13 @@ Partial Module ModuleTwoPinCalc
 		PtCntr.Y = 0
 		iSize = GetCompArtSize
 		ReDim Preserve LandPatrn.Comp(iSize)
-		LandPatrn.Comp(iSize) = CreateRect(LyrNum.Comp, PtCntr, DimMod.Side, Rect, 0, "", False)
+		LandPatrn.Comp(iSize) = CreateRect(LayerNumber.Comp, PtCntr, DimMod.Side, Rect, 0, "", False)
 		
 		' A half-height band drawn on the same centre as the full A band.
 		Rect.Size.H = ThisDoc.Comp.Dimens.A.nom / 2
 		iSize = GetCompArtSize
 		ReDim Preserve LandPatrn.Comp(iSize)
-		LandPatrn.Comp(iSize) = CreateRect(LyrNum.Comp, PtCntr, DimMod.Side, Rect, 0, "", False)
+		LandPatrn.Comp(iSize) = CreateRect(LayerNumber.Comp, PtCntr, DimMod.Side, Rect, 0, "", False)
 
 		Rect.Size.W = Depth
 		Rect.Size.H = ThisDoc.Comp.Dimens.A.nom - 0.4
@@ -319,14 +319,14 @@ Partial Module ModuleTwoPinCalc
 		PtCntr.X = FilletInList + W + (Depth / 2)
 		iSize = GetCompArtSize
 		ReDim Preserve LandPatrn.Comp(iSize)
-		LandPatrn.Comp(iSize) = CreateRect(LyrNum.Comp, PtCntr, DimMod.Side, Rect, 0, "", False)
+		LandPatrn.Comp(iSize) = CreateRect(LayerNumber.Comp, PtCntr, DimMod.Side, Rect, 0, "", False)
 
 		' B is measured at x = 1.8, the boundary between the silver band and the insulator.
 		BOpp = FilletInList + W
 		BAdj = ThisDoc.Comp.Dimens.B.nom / 2
 		iSize = GetDimArtSize
 		ReDim Preserve LandPatrn.DimPts(iSize)
-		LandPatrn.DimPts(iSize).iLyr = LyrNum.Comp
+		LandPatrn.DimPts(iSize).iLyr = LayerNumber.Comp
 		LandPatrn.DimPts(iSize).View = DimMod.Side
 		LandPatrn.DimPts(iSize).PtA.X = BOpp
 		LandPatrn.DimPts(iSize).PtA.Y = -BAdj
@@ -342,7 +342,7 @@ Partial Module ModuleTwoPinCalc
 		BAdj = ThisDoc.Comp.Dimens.W1.nom / 2
 		iSize = GetDimArtSize
 		ReDim Preserve LandPatrn.DimPts(iSize)
-		LandPatrn.DimPts(iSize).iLyr = LyrNum.Comp
+		LandPatrn.DimPts(iSize).iLyr = LayerNumber.Comp
 		LandPatrn.DimPts(iSize).View = DimMod.Side
 		LandPatrn.DimPts(iSize).PtA.X = BOpp
 		LandPatrn.DimPts(iSize).PtA.Y = -BAdj

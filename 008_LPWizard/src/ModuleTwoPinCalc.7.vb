@@ -25,7 +25,7 @@ Partial Module ModuleTwoPinCalc
         CompNumOut = Artwork.GetCompArtSize()
         ' CompNumOut is the new upper bound. Preserve keeps the shapes already added.
         ReDim Preserve LandPatrn.Comp(CompNumOut)
-        LandPatrn.Comp(CompNumOut) = Artwork.CreateRect(LayerNumber.CompBody, LocOut, DimMod.Top, SizeOut, 0, "", False)
+        LandPatrn.Comp(CompNumOut) = Artwork.CreateRect(LayerNumber.Comp, LocOut, DimMod.Top, SizeOut, 0, "", False)
 
         'Top pad
         SizeOut.size.W = Shwdr
@@ -37,7 +37,7 @@ Partial Module ModuleTwoPinCalc
         LocOut.Y = 0
         CompNumOut = Artwork.GetCompArtSize()
         ReDim Preserve LandPatrn.Comp(CompNumOut)
-        LandPatrn.Comp(CompNumOut) = Artwork.CreateRect(LayerNumber.CompBody, LocOut, DimMod.Top, SizeOut, 0, "", False)
+        LandPatrn.Comp(CompNumOut) = Artwork.CreateRect(LayerNumber.Comp, LocOut, DimMod.Top, SizeOut, 0, "", False)
 
         'Top pad
         SizeOut.size.H = ThisDoc.Comp.Dimens.W2.nom
@@ -46,7 +46,7 @@ Partial Module ModuleTwoPinCalc
         LocOut.X = DimVal
         CompNumOut = Artwork.GetCompArtSize()
         ReDim Preserve LandPatrn.Comp(CompNumOut)
-        LandPatrn.Comp(CompNumOut) = Artwork.CreateRect(LayerNumber.CompBody, LocOut, DimMod.Top, SizeOut, 0, "", False)
+        LandPatrn.Comp(CompNumOut) = Artwork.CreateRect(LayerNumber.Comp, LocOut, DimMod.Top, SizeOut, 0, "", False)
 
 
         'Shoulder overlap
@@ -70,7 +70,7 @@ Partial Module ModuleTwoPinCalc
         PolyPts(2).Line.Endpoint.Y = PolyPts(1).Line.Endpoint.Y
         CompNumOut = Artwork.GetCompArtSize()
         ReDim Preserve LandPatrn.Comp(CompNumOut)
-        LandPatrn.Comp(CompNumOut) = Artwork.CreatePoly(LayerNumber.CompBody, LocOut, DimMod.Top, PolyPts, 0, 0, True, "H", False)
+        LandPatrn.Comp(CompNumOut) = Artwork.CreatePoly(LayerNumber.Comp, LocOut, DimMod.Top, PolyPts, 0, 0, True, "H", False)
 
 
         'Shoulder overlap
@@ -85,7 +85,7 @@ Partial Module ModuleTwoPinCalc
         PolyPts(2).Line.Endpoint.Y = PolyPts(1).Line.Endpoint.Y
         CompNumOut = Artwork.GetCompArtSize()
         ReDim Preserve LandPatrn.Comp(CompNumOut)
-        LandPatrn.Comp(CompNumOut) = Artwork.CreatePoly(LayerNumber.CompBody, LocOut, DimMod.Top, PolyPts, 0, 0, True, "H", False)
+        LandPatrn.Comp(CompNumOut) = Artwork.CreatePoly(LayerNumber.Comp, LocOut, DimMod.Top, PolyPts, 0, 0, True, "H", False)
 
         'Overall body length
         CxBodyRt = ThisDoc.Comp.Dimens.L1.nom / 2
@@ -93,7 +93,7 @@ Partial Module ModuleTwoPinCalc
         CompNumOut = Artwork.GetDimArtSize()
         ReDim Preserve LandPatrn.DimPts(CompNumOut)
         With LandPatrn.DimPts(CompNumOut)
-            .iLyr = LayerNumber.CompBody
+            .iLyr = LayerNumber.Comp
             .View = DimMod.Top
             .PtA.X = -CxBodyRt
             .PtA.Y = -CyBodyTop
@@ -111,7 +111,7 @@ Partial Module ModuleTwoPinCalc
         CompNumOut = Artwork.GetDimArtSize()
         ReDim Preserve LandPatrn.DimPts(CompNumOut)
         With LandPatrn.DimPts(CompNumOut)
-            .iLyr = LayerNumber.CompBody
+            .iLyr = LayerNumber.Comp
             .View = DimMod.Top
             .PtA.X = CxBodyRt
             .PtA.Y = -CyBodyTop
@@ -156,7 +156,7 @@ Partial Module ModuleTwoPinCalc
         End With
         CompNumOut = Artwork.GetCompArtSize()
         ReDim Preserve LandPatrn.Comp(CompNumOut)
-        LandPatrn.Comp(CompNumOut) = Artwork.CreateRect(LayerNumber.CompBody, LocOut, DimMod.Front, SizeOut, 0, "", False)
+        LandPatrn.Comp(CompNumOut) = Artwork.CreateRect(LayerNumber.Comp, LocOut, DimMod.Front, SizeOut, 0, "", False)
 
 
         'Left pad
@@ -180,7 +180,7 @@ Partial Module ModuleTwoPinCalc
         PolyPts(4).Line.Endpoint.Y = PolyPts(3).Line.Endpoint.Y
         CompNumOut = Artwork.GetCompArtSize()
         ReDim Preserve LandPatrn.Comp(CompNumOut)
-        LandPatrn.Comp(CompNumOut) = Artwork.CreatePoly(LayerNumber.CompBody, LocOut, DimMod.Front, PolyPts, 0, 0, True, "", False)
+        LandPatrn.Comp(CompNumOut) = Artwork.CreatePoly(LayerNumber.Comp, LocOut, DimMod.Front, PolyPts, 0, 0, True, "", False)
 
 
         'Right pad
@@ -196,7 +196,7 @@ Partial Module ModuleTwoPinCalc
 
         CompNumOut = Artwork.GetCompArtSize()
         ReDim Preserve LandPatrn.Comp(CompNumOut)
-        LandPatrn.Comp(CompNumOut) = Artwork.CreatePoly(LayerNumber.CompBody, LocOut, DimMod.Front, PolyPts, 0, 0, True, "", False)
+        LandPatrn.Comp(CompNumOut) = Artwork.CreatePoly(LayerNumber.Comp, LocOut, DimMod.Front, PolyPts, 0, 0, True, "", False)
 
 
         'Overall body width
@@ -205,7 +205,7 @@ Partial Module ModuleTwoPinCalc
         CompNumOut = Artwork.GetDimArtSize()
         ReDim Preserve LandPatrn.DimPts(CompNumOut)
         With LandPatrn.DimPts(CompNumOut)
-            .iLyr = LayerNumber.CompBody
+            .iLyr = LayerNumber.Comp
             .View = DimMod.Front
             ' The 0.4 is twice Shwdr, so this point is the left edge of the body rectangle drawn
             ' above.
@@ -225,7 +225,7 @@ Partial Module ModuleTwoPinCalc
         CompNumOut = Artwork.GetDimArtSize()
         ReDim Preserve LandPatrn.DimPts(CompNumOut)
         With LandPatrn.DimPts(CompNumOut)
-            .iLyr = LayerNumber.CompBody
+            .iLyr = LayerNumber.Comp
             .View = DimMod.Front
             .PtA.X = -PtX
             .PtA.Y = 0
@@ -243,7 +243,7 @@ Partial Module ModuleTwoPinCalc
         PtY = 0
         ReDim Preserve LandPatrn.DimPts(CompNumOut)
         With LandPatrn.DimPts(CompNumOut)
-            .iLyr = LayerNumber.CompBody
+            .iLyr = LayerNumber.Comp
             .View = DimMod.Front
             ' PtX still holds L1/2 from the T1 dimension, so this line anchors T2 at the right end
             ' of the body.
@@ -287,7 +287,7 @@ Partial Module ModuleTwoPinCalc
         End With
         CompNumOut = Artwork.GetCompArtSize()
         ReDim Preserve LandPatrn.Comp(CompNumOut)
-        LandPatrn.Comp(CompNumOut) = Artwork.CreateRect(LayerNumber.CompBody, LocOut, DimMod.Side, SizeOut, 0, "", False)
+        LandPatrn.Comp(CompNumOut) = Artwork.CreateRect(LayerNumber.Comp, LocOut, DimMod.Side, SizeOut, 0, "", False)
 
         LocOut.X = Shwdr
         LocOut.Y = ThisDoc.Comp.Dimens.W1.nom / 2
@@ -312,14 +312,14 @@ Partial Module ModuleTwoPinCalc
         PolyPts(4).Line.Endpoint.Y = -ThisDoc.Comp.Dimens.W1.nom
         CompNumOut = Artwork.GetCompArtSize()
         ReDim Preserve LandPatrn.Comp(CompNumOut)
-        LandPatrn.Comp(CompNumOut) = Artwork.CreatePoly(LayerNumber.CompBody, LocOut, DimMod.Side, PolyPts, 0, 0, False, "", False)
+        LandPatrn.Comp(CompNumOut) = Artwork.CreatePoly(LayerNumber.Comp, LocOut, DimMod.Side, PolyPts, 0, 0, False, "", False)
 
 
         'Overall body height
         CompNumOut = Artwork.GetDimArtSize()
         ReDim Preserve LandPatrn.DimPts(CompNumOut)
         With LandPatrn.DimPts(CompNumOut)
-            .iLyr = LayerNumber.CompBody
+            .iLyr = LayerNumber.Comp
             .View = DimMod.Side
             .PtA.X = ThisDoc.Comp.Dimens.H1.max
             .PtA.Y = -ThisDoc.Comp.Dimens.B.half
@@ -337,7 +337,7 @@ Partial Module ModuleTwoPinCalc
         CompNumOut = Artwork.GetDimArtSize()
         ReDim Preserve LandPatrn.DimPts(CompNumOut)
         With LandPatrn.DimPts(CompNumOut)
-            .iLyr = LayerNumber.CompBody
+            .iLyr = LayerNumber.Comp
             .View = DimMod.Side
             .PtA.X = PtX
             .PtA.Y = -ThisDoc.Comp.Dimens.W1.half

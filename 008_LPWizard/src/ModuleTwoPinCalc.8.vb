@@ -123,7 +123,7 @@ Partial Module ModuleTwoPinCalc
                         ' array by one slot.
                         NextArt = GetArtworkSize()
                         ReDim Preserve LandPatrn.Artworks(0 To NextArt)
-                        LandPatrn.Artworks(NextArt) = CreatePoly(LayerNumber.SilkTop, SlkPt, "T", Pts, ThisDoc.Draft.SilkLn, 0, False, "", False)
+                        LandPatrn.Artworks(NextArt) = CreatePoly(LayerNumber.SST, SlkPt, "T", Pts, ThisDoc.Draft.SilkLn, 0, False, "", False)
 
                         ' Mirror step: once the top half is stored, the start point and every
                         ' point with a nonzero Y are negated in place to draw the bottom half. The
@@ -136,7 +136,7 @@ Partial Module ModuleTwoPinCalc
 
                         NextArt = GetArtworkSize()
                         ReDim Preserve LandPatrn.Artworks(0 To NextArt)
-                        LandPatrn.Artworks(NextArt) = CreatePoly(LayerNumber.SilkTop, SlkPt, "T", Pts, ThisDoc.Draft.SilkLn, 0, False, "", False)
+                        LandPatrn.Artworks(NextArt) = CreatePoly(LayerNumber.SST, SlkPt, "T", Pts, ThisDoc.Draft.SilkLn, 0, False, "", False)
                     Else
                         ' p is reused here as the vertical reach from SlkPt to the outline edge.
                         ' pA.Y is later set to -p, so it depends on which branch ran: a quarter of
@@ -157,7 +157,7 @@ Partial Module ModuleTwoPinCalc
 
                         NextArt = GetArtworkSize()
                         ReDim Preserve LandPatrn.Artworks(0 To NextArt)
-                        LandPatrn.Artworks(NextArt) = CreatePoly(LayerNumber.SilkTop, SlkPt, "T", Pts, ThisDoc.Draft.SilkLn, 0, False, "", False)
+                        LandPatrn.Artworks(NextArt) = CreatePoly(LayerNumber.SST, SlkPt, "T", Pts, ThisDoc.Draft.SilkLn, 0, False, "", False)
 
                         SlkPt.Y = -SlkPt.Y
                         Pts(0).Line.Endpoint.Y = -Pts(0).Line.Endpoint.Y
@@ -165,7 +165,7 @@ Partial Module ModuleTwoPinCalc
 
                         NextArt = GetArtworkSize()
                         ReDim Preserve LandPatrn.Artworks(0 To NextArt)
-                        LandPatrn.Artworks(NextArt) = CreatePoly(LayerNumber.SilkTop, SlkPt, "T", Pts, ThisDoc.Draft.SilkLn, 0, False, "", False)
+                        LandPatrn.Artworks(NextArt) = CreatePoly(LayerNumber.SST, SlkPt, "T", Pts, ThisDoc.Draft.SilkLn, 0, False, "", False)
                     End If
 
                     pA.X = -LandPatrn.Dimens.halfR1
@@ -254,7 +254,7 @@ Partial Module ModuleTwoPinCalc
 
                                 NextArt = GetArtworkSize()
                                 ReDim Preserve LandPatrn.Artworks(0 To NextArt)
-                                LandPatrn.Artworks(NextArt) = CreatePoly(LayerNumber.SilkTop, SlkPt, "T", Pts, ThisDoc.Draft.SilkLn, 0, False, "", False)
+                                LandPatrn.Artworks(NextArt) = CreatePoly(LayerNumber.SST, SlkPt, "T", Pts, ThisDoc.Draft.SilkLn, 0, False, "", False)
 
                                 SlkPt.Y = -SlkPt.Y
                                 Pts(0).Line.Endpoint.Y = -Pts(0).Line.Endpoint.Y
@@ -263,7 +263,7 @@ Partial Module ModuleTwoPinCalc
 
                                 NextArt = GetArtworkSize()
                                 ReDim Preserve LandPatrn.Artworks(0 To NextArt)
-                                LandPatrn.Artworks(NextArt) = CreatePoly(LayerNumber.SilkTop, SlkPt, "T", Pts, ThisDoc.Draft.SilkLn, 0, False, "", False)
+                                LandPatrn.Artworks(NextArt) = CreatePoly(LayerNumber.SST, SlkPt, "T", Pts, ThisDoc.Draft.SilkLn, 0, False, "", False)
 
                                 pA.X = SlkPt.X
                                 pA.Y = -LandPatrn.Dimens.halfR2
@@ -299,7 +299,7 @@ Partial Module ModuleTwoPinCalc
 
                                 NextArt = GetArtworkSize()
                                 ReDim Preserve LandPatrn.Artworks(0 To NextArt)
-                                LandPatrn.Artworks(NextArt) = CreatePoly(LayerNumber.SilkTop, SlkPt, "T", Pts, ThisDoc.Draft.SilkLn, 0, False, "", False)
+                                LandPatrn.Artworks(NextArt) = CreatePoly(LayerNumber.SST, SlkPt, "T", Pts, ThisDoc.Draft.SilkLn, 0, False, "", False)
 
                                 SlkPt.Y = -SlkPt.Y
                                 Pts(0).Line.Endpoint.Y = -Pts(0).Line.Endpoint.Y
@@ -307,7 +307,7 @@ Partial Module ModuleTwoPinCalc
 
                                 NextArt = GetArtworkSize()
                                 ReDim Preserve LandPatrn.Artworks(0 To NextArt)
-                                LandPatrn.Artworks(NextArt) = CreatePoly(LayerNumber.SilkTop, SlkPt, "T", Pts, ThisDoc.Draft.SilkLn, 0, False, "", False)
+                                LandPatrn.Artworks(NextArt) = CreatePoly(LayerNumber.SST, SlkPt, "T", Pts, ThisDoc.Draft.SilkLn, 0, False, "", False)
 
                                 pA.X = SlkPt.X
                                 pA.Y = -LandPatrn.Dimens.halfR2
@@ -348,7 +348,7 @@ Partial Module ModuleTwoPinCalc
 
                                 NextArt = GetArtworkSize()
                                 ReDim Preserve LandPatrn.Artworks(0 To NextArt)
-                                LandPatrn.Artworks(NextArt) = CreatePoly(LayerNumber.SilkTop, SlkPt, "T", Pts, ThisDoc.Draft.SilkLn, 0, False, "", False)
+                                LandPatrn.Artworks(NextArt) = CreatePoly(LayerNumber.SST, SlkPt, "T", Pts, ThisDoc.Draft.SilkLn, 0, False, "", False)
 
                                 SlkPt.Y = -SlkPt.Y
                                 Pts(0).Line.Endpoint.Y = -Pts(0).Line.Endpoint.Y
@@ -356,7 +356,7 @@ Partial Module ModuleTwoPinCalc
 
                                 NextArt = GetArtworkSize()
                                 ReDim Preserve LandPatrn.Artworks(0 To NextArt)
-                                LandPatrn.Artworks(NextArt) = CreatePoly(LayerNumber.SilkTop, SlkPt, "T", Pts, ThisDoc.Draft.SilkLn, 0, False, "", False)
+                                LandPatrn.Artworks(NextArt) = CreatePoly(LayerNumber.SST, SlkPt, "T", Pts, ThisDoc.Draft.SilkLn, 0, False, "", False)
 
                                 pA.X = SlkPt.X
                                 pA.Y = -LandPatrn.Dimens.halfR2
@@ -396,7 +396,7 @@ Partial Module ModuleTwoPinCalc
 
                             NextArt = GetArtworkSize()
                             ReDim Preserve LandPatrn.Artworks(0 To NextArt)
-                            LandPatrn.Artworks(NextArt) = CreatePoly(LayerNumber.SilkTop, SlkPt, "T", Pts, ThisDoc.Draft.SilkLn, 0, False, "", False)
+                            LandPatrn.Artworks(NextArt) = CreatePoly(LayerNumber.SST, SlkPt, "T", Pts, ThisDoc.Draft.SilkLn, 0, False, "", False)
 
                             SlkPt.Y = -SlkPt.Y
                             Pts(0).Line.Endpoint.Y = -Pts(0).Line.Endpoint.Y
@@ -404,7 +404,7 @@ Partial Module ModuleTwoPinCalc
 
                             NextArt = GetArtworkSize()
                             ReDim Preserve LandPatrn.Artworks(0 To NextArt)
-                            LandPatrn.Artworks(NextArt) = CreatePoly(LayerNumber.SilkTop, SlkPt, "T", Pts, ThisDoc.Draft.SilkLn, 0, False, "", False)
+                            LandPatrn.Artworks(NextArt) = CreatePoly(LayerNumber.SST, SlkPt, "T", Pts, ThisDoc.Draft.SilkLn, 0, False, "", False)
 
                             pA.X = SlkPt.X - LandPatrn.Dimens.R1
                             pA.Y = -LandPatrn.Dimens.halfR2
@@ -443,7 +443,7 @@ Partial Module ModuleTwoPinCalc
 
                             NextArt = GetArtworkSize()
                             ReDim Preserve LandPatrn.Artworks(0 To NextArt)
-                            LandPatrn.Artworks(NextArt) = CreatePoly(LayerNumber.SilkTop, SlkPt, "T", Pts, ThisDoc.Draft.SilkLn, 0, False, "", False)
+                            LandPatrn.Artworks(NextArt) = CreatePoly(LayerNumber.SST, SlkPt, "T", Pts, ThisDoc.Draft.SilkLn, 0, False, "", False)
 
                             SlkPt.Y = -SlkPt.Y
                             Pts(0).Line.Endpoint.Y = -Pts(0).Line.Endpoint.Y
@@ -451,7 +451,7 @@ Partial Module ModuleTwoPinCalc
 
                             NextArt = GetArtworkSize()
                             ReDim Preserve LandPatrn.Artworks(0 To NextArt)
-                            LandPatrn.Artworks(NextArt) = CreatePoly(LayerNumber.SilkTop, SlkPt, "T", Pts, ThisDoc.Draft.SilkLn, 0, False, "", False)
+                            LandPatrn.Artworks(NextArt) = CreatePoly(LayerNumber.SST, SlkPt, "T", Pts, ThisDoc.Draft.SilkLn, 0, False, "", False)
 
                             pA.X = SlkPt.X - LandPatrn.Dimens.R1
                             pA.Y = -LandPatrn.Dimens.halfR2
@@ -481,11 +481,11 @@ Partial Module ModuleTwoPinCalc
                                 LnPt.Y = 0
                                 NextArt = GetArtworkSize()
                                 ReDim Preserve LandPatrn.Artworks(0 To NextArt)
-                                LandPatrn.Artworks(NextArt) = CreateLine(LayerNumber.SilkTop, SlkPt, "T", LnPt, ThisDoc.Draft.SilkLn, "")
+                                LandPatrn.Artworks(NextArt) = CreateLine(LayerNumber.SST, SlkPt, "T", LnPt, ThisDoc.Draft.SilkLn, "")
                                 SlkPt.Y = -SlkPt.Y
                                 NextArt = GetArtworkSize()
                                 ReDim Preserve LandPatrn.Artworks(0 To NextArt)
-                                LandPatrn.Artworks(NextArt) = CreateLine(LayerNumber.SilkTop, SlkPt, "T", LnPt, ThisDoc.Draft.SilkLn, "")
+                                LandPatrn.Artworks(NextArt) = CreateLine(LayerNumber.SST, SlkPt, "T", LnPt, ThisDoc.Draft.SilkLn, "")
 
                                 pA.X = SlkPt.X
                                 pA.Y = -LandPatrn.Dimens.halfR2
@@ -511,11 +511,11 @@ Partial Module ModuleTwoPinCalc
                                 LnPt.Y = 0
                                 NextArt = GetArtworkSize()
                                 ReDim Preserve LandPatrn.Artworks(0 To NextArt)
-                                LandPatrn.Artworks(NextArt) = CreateLine(LayerNumber.SilkTop, SlkPt, "T", LnPt, ThisDoc.Draft.SilkLn, "")
+                                LandPatrn.Artworks(NextArt) = CreateLine(LayerNumber.SST, SlkPt, "T", LnPt, ThisDoc.Draft.SilkLn, "")
                                 SlkPt.Y = -SlkPt.Y
                                 NextArt = GetArtworkSize()
                                 ReDim Preserve LandPatrn.Artworks(0 To NextArt)
-                                LandPatrn.Artworks(NextArt) = CreateLine(LayerNumber.SilkTop, SlkPt, "T", LnPt, ThisDoc.Draft.SilkLn, "")
+                                LandPatrn.Artworks(NextArt) = CreateLine(LayerNumber.SST, SlkPt, "T", LnPt, ThisDoc.Draft.SilkLn, "")
                             End If
                         Else
                             ValueToRound = SilkRef.size.W / 2 + LandPatrn.Dimens.G2min / 2 - pW
@@ -529,11 +529,11 @@ Partial Module ModuleTwoPinCalc
                             LnPt.Y = 0
                             NextArt = GetArtworkSize()
                             ReDim Preserve LandPatrn.Artworks(0 To NextArt)
-                            LandPatrn.Artworks(NextArt) = CreateLine(LayerNumber.SilkTop, SlkPt, "T", LnPt, ThisDoc.Draft.SilkLn, "")
+                            LandPatrn.Artworks(NextArt) = CreateLine(LayerNumber.SST, SlkPt, "T", LnPt, ThisDoc.Draft.SilkLn, "")
                             SlkPt.Y = -SlkPt.Y
                             NextArt = GetArtworkSize()
                             ReDim Preserve LandPatrn.Artworks(0 To NextArt)
-                            LandPatrn.Artworks(NextArt) = CreateLine(LayerNumber.SilkTop, SlkPt, "T", LnPt, ThisDoc.Draft.SilkLn, "")
+                            LandPatrn.Artworks(NextArt) = CreateLine(LayerNumber.SST, SlkPt, "T", LnPt, ThisDoc.Draft.SilkLn, "")
                         End If
                     Else
                         ' With class 0 on both sides, lines go only in the gap between the pads.
@@ -557,12 +557,12 @@ Partial Module ModuleTwoPinCalc
 
                             NextArt = GetArtworkSize()
                             ReDim Preserve LandPatrn.Artworks(0 To NextArt)
-                            LandPatrn.Artworks(NextArt) = CreateLine(LayerNumber.SilkTop, SlkPt, "T", LnPt, ThisDoc.Draft.SilkLn, "")
+                            LandPatrn.Artworks(NextArt) = CreateLine(LayerNumber.SST, SlkPt, "T", LnPt, ThisDoc.Draft.SilkLn, "")
 
                             SlkPt.Y = -SlkPt.Y
                             NextArt = GetArtworkSize()
                             ReDim Preserve LandPatrn.Artworks(0 To NextArt)
-                            LandPatrn.Artworks(NextArt) = CreateLine(LayerNumber.SilkTop, SlkPt, "T", LnPt, ThisDoc.Draft.SilkLn, "")
+                            LandPatrn.Artworks(NextArt) = CreateLine(LayerNumber.SST, SlkPt, "T", LnPt, ThisDoc.Draft.SilkLn, "")
 
                             ' Polarity mark: a row of vertical strokes, each the full outline
                             ' height R2 and one line width apart. PinPol 2 starts at the right end
@@ -601,7 +601,7 @@ Partial Module ModuleTwoPinCalc
                                     For cdx = 1 To SilkPinsLeft
                                         NextArt = GetArtworkSize()
                                         ReDim Preserve LandPatrn.Artworks(0 To NextArt)
-                                        LandPatrn.Artworks(NextArt) = CreateLine(LayerNumber.SilkTop, SlkPt, "T", LnPt, ThisDoc.Draft.SilkLn, "")
+                                        LandPatrn.Artworks(NextArt) = CreateLine(LayerNumber.SST, SlkPt, "T", LnPt, ThisDoc.Draft.SilkLn, "")
                                         SlkPt.X = SlkPt.X + SgmtDdirX
                                     Next cdx
                                 End If
@@ -627,7 +627,7 @@ Partial Module ModuleTwoPinCalc
 
                                 NextArt = GetArtworkSize()
                                 ReDim Preserve LandPatrn.Artworks(0 To NextArt)
-                                LandPatrn.Artworks(NextArt) = CreateLine(LayerNumber.SilkTop, SlkPt, "T", LnPt, ThisDoc.Draft.SilkLn, "")
+                                LandPatrn.Artworks(NextArt) = CreateLine(LayerNumber.SST, SlkPt, "T", LnPt, ThisDoc.Draft.SilkLn, "")
                             Else
                                 LandPatrn.Warn.SilkOtl = True
                             End If
@@ -656,7 +656,7 @@ Partial Module ModuleTwoPinCalc
                     cdx = GetDimArtSize()
                     ReDim Preserve LandPatrn.DimPts(0 To cdx)
                     With LandPatrn.DimPts(cdx)
-                        .iLyr = LayerNumber.SilkTop
+                        .iLyr = LayerNumber.SST
                         .View = "T"
                         .PtA.X = pA.X
                         .PtA.Y = pA.Y - ThisDoc.Draft.SilkLn / 2
@@ -674,7 +674,7 @@ Partial Module ModuleTwoPinCalc
                     cdx = GetDimArtSize()
                     ReDim Preserve LandPatrn.DimPts(0 To cdx)
                     With LandPatrn.DimPts(cdx)
-                        .iLyr = LayerNumber.SilkTop
+                        .iLyr = LayerNumber.SST
                         .View = "T"
                         ' The R2 dimension sits on the right edge from pC to pD, shifted right by
                         ' half a line width.

@@ -893,13 +893,13 @@ Module Module_GACalc
             Dim tmpx As Integer = Artwork.GetArtworkSize()
             ReDim Preserve LandPatrn.Artworks(tmpx)
 
-            LandPatrn.Artworks(tmpx) = Artwork.CreateRect(LayerNumber.BdyOtl, fldA, "T", SzAB, ThisDoc.Draft.BdyOtl, "", False)
+            LandPatrn.Artworks(tmpx) = Artwork.CreateRect(LayerNumber.Otl, fldA, "T", SzAB, ThisDoc.Draft.BdyOtl, "", False)
 
             'Add dimensions
             tmpx = Artwork.GetDimArtSize()
 
             ReDim Preserve LandPatrn.DimPts(tmpx)
-            LandPatrn.DimPts(tmpx).iLyr = LayerNumber.BdyOtl
+            LandPatrn.DimPts(tmpx).iLyr = LayerNumber.Otl
             LandPatrn.DimPts(tmpx).View = "T"
             LandPatrn.DimPts(tmpx).PtA.X = -SzAB.size.W / 2.0#
             LandPatrn.DimPts(tmpx).PtA.Y = -SzAB.size.H / 2.0#
@@ -914,7 +914,7 @@ Module Module_GACalc
             tmpx = Artwork.GetDimArtSize()
 
             ReDim Preserve LandPatrn.DimPts(tmpx)
-            LandPatrn.DimPts(tmpx).iLyr = LayerNumber.BdyOtl
+            LandPatrn.DimPts(tmpx).iLyr = LayerNumber.Otl
             LandPatrn.DimPts(tmpx).View = "T"
             LandPatrn.DimPts(tmpx).PtA.X = SzAB.size.W / 2.0#
             LandPatrn.DimPts(tmpx).PtA.Y = -SzAB.size.H / 2.0#
@@ -994,7 +994,7 @@ Module Module_GACalc
         idimx = Artwork.GetCompArtSize()
         ReDim Preserve LandPatrn.Comp(idimx)
 
-        LandPatrn.Comp(idimx) = Artwork.CreateRect(LayerNumber.CompOutline, fldA, DimMod.Top, SzAB, 0.0#, "", False)
+        LandPatrn.Comp(idimx) = Artwork.CreateRect(LayerNumber.Comp, fldA, DimMod.Top, SzAB, 0.0#, "", False)
 
         'Add the Component pin1 location
         fldA.X = -SzAB.size.halfW
@@ -1030,7 +1030,7 @@ Module Module_GACalc
         idimx = Artwork.GetCompArtSize()
         ReDim Preserve LandPatrn.Comp(idimx)
 
-        LandPatrn.Comp(idimx) = Artwork.CreatePoly(LayerNumber.CompOutline, fldA, DimMod.Top, CbtAB, 0.0#, 0.0#, True, "", False)
+        LandPatrn.Comp(idimx) = Artwork.CreatePoly(LayerNumber.Comp, fldA, DimMod.Top, CbtAB, 0.0#, 0.0#, True, "", False)
 
     End Sub
 
@@ -1059,7 +1059,7 @@ Module Module_GACalc
 
         idimx = Artwork.GetCompArtSize()
         ReDim Preserve LandPatrn.Comp(idimx)
-        LandPatrn.Comp(idimx) = Artwork.CreateRect(LayerNumber.CompOutline, fldA, DimMod.Front, SzAB, 0.0#, "", False)
+        LandPatrn.Comp(idimx) = Artwork.CreateRect(LayerNumber.Comp, fldA, DimMod.Front, SzAB, 0.0#, "", False)
 
         Select Case ThisDoc.Calctype
             Case CompType.CGA, CompType.LGA
@@ -1074,7 +1074,7 @@ Module Module_GACalc
                 For PinCntr = 1 To ThisDoc.Comp.Pins.Col
                     idimx = Artwork.GetCompArtSize()
                     ReDim Preserve LandPatrn.Comp(idimx)
-                    LandPatrn.Comp(idimx) = Artwork.CreateRect(LayerNumber.CompOutline, fldA, DimMod.Front, SzAB, 0.0#, "", False)
+                    LandPatrn.Comp(idimx) = Artwork.CreateRect(LayerNumber.Comp, fldA, DimMod.Front, SzAB, 0.0#, "", False)
 
                     fldA.X = fldA.X + ThisDoc.Comp.Dimens.PitchCol
                 Next
@@ -1083,7 +1083,7 @@ Module Module_GACalc
                 If ThisDoc.Calctype = CompType.CGA Then
                     idimx = Artwork.GetDimArtSize()
                     ReDim Preserve LandPatrn.DimPts(idimx)
-                    LandPatrn.DimPts(idimx).iLyr = LayerNumber.CompOutline
+                    LandPatrn.DimPts(idimx).iLyr = LayerNumber.Comp
                     LandPatrn.DimPts(idimx).View = DimMod.Front
                     LandPatrn.DimPts(idimx).PtA.X = ThisDoc.Comp.Dimens.A.half
                     LandPatrn.DimPts(idimx).PtA.Y = -ThisDoc.Comp.Dimens.K.min
@@ -1108,7 +1108,7 @@ Module Module_GACalc
 
                     idimx = Artwork.GetCompArtSize()
                     ReDim Preserve LandPatrn.Comp(idimx)
-                    LandPatrn.Comp(idimx) = Artwork.CreateCircle(LayerNumber.CompOutline, fldA, DimMod.Front, Circ, 0.0#, "", False)
+                    LandPatrn.Comp(idimx) = Artwork.CreateCircle(LayerNumber.Comp, fldA, DimMod.Front, Circ, 0.0#, "", False)
 
                     fldA.X = fldA.X + ThisDoc.Comp.Dimens.PitchCol
                 Next
@@ -1122,7 +1122,7 @@ Module Module_GACalc
         idimx = Artwork.GetDimArtSize()
         ReDim Preserve LandPatrn.DimPts(idimx)
 
-        LandPatrn.DimPts(idimx).iLyr = LayerNumber.CompOutline
+        LandPatrn.DimPts(idimx).iLyr = LayerNumber.Comp
         LandPatrn.DimPts(idimx).View = "F"
         LandPatrn.DimPts(idimx).PtA.X = -tmp1
         LandPatrn.DimPts(idimx).PtA.Y = -Stmp - 0.1
@@ -1142,7 +1142,7 @@ Module Module_GACalc
         idimx = Artwork.GetDimArtSize()
         ReDim Preserve LandPatrn.DimPts(idimx)
 
-        LandPatrn.DimPts(idimx).iLyr = LayerNumber.CompOutline
+        LandPatrn.DimPts(idimx).iLyr = LayerNumber.Comp
         LandPatrn.DimPts(idimx).View = DimMod.Front
         LandPatrn.DimPts(idimx).PtA.X = tmp1
         LandPatrn.DimPts(idimx).Align = tmp1
@@ -1176,7 +1176,7 @@ Module Module_GACalc
             idimx = Artwork.GetDimArtSize()
             ReDim Preserve LandPatrn.DimPts(idimx)
 
-            LandPatrn.DimPts(idimx).iLyr = LayerNumber.CompOutline
+            LandPatrn.DimPts(idimx).iLyr = LayerNumber.Comp
             LandPatrn.DimPts(idimx).View = DimMod.Front
             LandPatrn.DimPts(idimx).PtA.X = tmp1
             LandPatrn.DimPts(idimx).PtA.Y = Stmp
@@ -1218,7 +1218,7 @@ Module Module_GACalc
 
         idimx = Artwork.GetCompArtSize()
         ReDim Preserve LandPatrn.Comp(idimx)
-        LandPatrn.Comp(idimx) = Artwork.CreateRect(LayerNumber.CompOutline, fldA, DimMod.Side, SzAB, 0.0#, "", False)
+        LandPatrn.Comp(idimx) = Artwork.CreateRect(LayerNumber.Comp, fldA, DimMod.Side, SzAB, 0.0#, "", False)
 
         'Add the leads
         '-------------
@@ -1233,7 +1233,7 @@ Module Module_GACalc
                 For PinCntr = 1 To ThisDoc.Comp.Pins.Row
                     idimx = Artwork.GetCompArtSize()
                     ReDim Preserve LandPatrn.Comp(idimx)
-                    LandPatrn.Comp(idimx) = Artwork.CreateRect(LayerNumber.CompOutline, fldA, DimMod.Side, SzAB, 0.0#, "", False)
+                    LandPatrn.Comp(idimx) = Artwork.CreateRect(LayerNumber.Comp, fldA, DimMod.Side, SzAB, 0.0#, "", False)
                     fldA.Y = fldA.Y - ThisDoc.Comp.Dimens.PitchRow
                 Next
             Case Else
@@ -1246,7 +1246,7 @@ Module Module_GACalc
                 For PinCntr = 1 To ThisDoc.Comp.Pins.Row
                     idimx = Artwork.GetCompArtSize()
                     ReDim Preserve LandPatrn.Comp(idimx)
-                    LandPatrn.Comp(idimx) = Artwork.CreateCircle(LayerNumber.CompOutline, fldA, DimMod.Side, Circ, 0.0#, "", False)
+                    LandPatrn.Comp(idimx) = Artwork.CreateCircle(LayerNumber.Comp, fldA, DimMod.Side, Circ, 0.0#, "", False)
                     fldA.Y = fldA.Y - ThisDoc.Comp.Dimens.PitchRow
                 Next
         End Select
@@ -1258,7 +1258,7 @@ Module Module_GACalc
         idimx = Artwork.GetDimArtSize()
         ReDim Preserve LandPatrn.DimPts(idimx)
 
-        LandPatrn.DimPts(idimx).iLyr = LayerNumber.CompOutline
+        LandPatrn.DimPts(idimx).iLyr = LayerNumber.Comp
         LandPatrn.DimPts(idimx).View = DimMod.Side
         LandPatrn.DimPts(idimx).PtA.X = tmp1
         LandPatrn.DimPts(idimx).PtA.Y = -Stmp
@@ -1279,7 +1279,7 @@ Module Module_GACalc
             idimx = Artwork.GetDimArtSize()
             ReDim Preserve LandPatrn.DimPts(idimx)
 
-            LandPatrn.DimPts(idimx).iLyr = LayerNumber.CompOutline
+            LandPatrn.DimPts(idimx).iLyr = LayerNumber.Comp
             LandPatrn.DimPts(idimx).View = DimMod.Side
             LandPatrn.DimPts(idimx).PtA.X = tmp1
             ' −Pin(1).Y is the bottom row for a centred grid, and the dimension spans one pitch
@@ -1302,7 +1302,7 @@ Module Module_GACalc
         idimx = Artwork.GetDimArtSize()
         ReDim Preserve LandPatrn.DimPts(idimx)
 
-        LandPatrn.DimPts(idimx).iLyr = LayerNumber.CompOutline
+        LandPatrn.DimPts(idimx).iLyr = LayerNumber.Comp
         LandPatrn.DimPts(idimx).View = DimMod.Side
 
         LandPatrn.DimPts(idimx).PtA.X = tmp1
@@ -1343,7 +1343,7 @@ Module Module_GACalc
         Dim tmpx As Integer = Artwork.GetArtworkSize()
         ReDim Preserve LandPatrn.Artworks(tmpx)
 
-        LandPatrn.Artworks(tmpx) = Artwork.CreateRect(LayerNumber.SlkOtl, FldA, "T", SzAB, ThisDoc.Draft.SilkLn, "", False)
+        LandPatrn.Artworks(tmpx) = Artwork.CreateRect(LayerNumber.SST, FldA, "T", SzAB, ThisDoc.Draft.SilkLn, "", False)
 
         tmp1 = Math.Sqrt((LandPatrn.Dimens.C1 ^ 2) + (LandPatrn.Dimens.C2 ^ 2))
         DiagR1R2 = Math.Sqrt((LandPatrn.Dimens.R1 ^ 2) + (LandPatrn.Dimens.R2 ^ 2))
@@ -1356,7 +1356,7 @@ Module Module_GACalc
             'Draw the polarity triangle
             FldA.X = -LandPatrn.Dimens.R1 / 2.0#
             FldA.Y = LandPatrn.Dimens.R2 / 2.0#
-            Artwork.CreatePolTriangle(LayerNumber.SlkOtl, FldA, 0.0#, polsize)
+            Artwork.CreatePolTriangle(LayerNumber.SST, FldA, 0.0#, polsize)
 
         End If
         AddSilkDims()
@@ -1375,7 +1375,7 @@ Module Module_GACalc
             If LandPatrn.Dimens.R1 > ThisDoc.Draft.SilkLn Then
                 idimx = Artwork.GetDimArtSize()
                 ReDim Preserve LandPatrn.DimPts(idimx)
-                LandPatrn.DimPts(idimx).iLyr = LayerNumber.SlkOtl
+                LandPatrn.DimPts(idimx).iLyr = LayerNumber.SST
                 LandPatrn.DimPts(idimx).View = "T"
                 LandPatrn.DimPts(idimx).PtA.X = -LandPatrn.Dimens.R1 / 2.0#
                 LandPatrn.DimPts(idimx).PtA.Y = -LandPatrn.Dimens.R2 / 2.0#
@@ -1393,7 +1393,7 @@ Module Module_GACalc
 
         idimx = Artwork.GetDimArtSize()
         ReDim Preserve LandPatrn.DimPts(idimx)
-        LandPatrn.DimPts(idimx).iLyr = LayerNumber.SlkOtl
+        LandPatrn.DimPts(idimx).iLyr = LayerNumber.SST
         LandPatrn.DimPts(idimx).View = "T"
         LandPatrn.DimPts(idimx).PtA.X = LandPatrn.Dimens.R1 / 2.0#
         LandPatrn.DimPts(idimx).PtA.Y = -LandPatrn.Dimens.R2 / 2.0#
@@ -1432,7 +1432,7 @@ Module Module_GACalc
         idimx = Artwork.GetArtworkSize()
         ReDim Preserve LandPatrn.Artworks(idimx)
 
-        LandPatrn.Artworks(idimx) = Artwork.CreateCircle(LayerNumber.SlkOtl, FldA, "T", CrcAB, CrcAB.D, "", False)
+        LandPatrn.Artworks(idimx) = Artwork.CreateCircle(LayerNumber.SST, FldA, "T", CrcAB, CrcAB.D, "", False)
     End Sub
 
     Private Sub CreateAsyOtl()
@@ -1488,13 +1488,13 @@ Module Module_GACalc
 
             itmp4 = Artwork.GetArtworkSize()
             ReDim Preserve LandPatrn.Artworks(itmp4)
-            LandPatrn.Artworks(itmp4) = Artwork.CreateRect(LayerNumber.AsmOtl, fldA, "T", SzAB, ThisDoc.Draft.AsyLn, "", False)
+            LandPatrn.Artworks(itmp4) = Artwork.CreateRect(LayerNumber.ADT, fldA, "T", SzAB, ThisDoc.Draft.AsyLn, "", False)
 
             'Add the dimensions
             itmp4 = Artwork.GetDimArtSize()
             ReDim Preserve LandPatrn.DimPts(itmp4)
 
-            LandPatrn.DimPts(itmp4).iLyr = LayerNumber.AsmOtl
+            LandPatrn.DimPts(itmp4).iLyr = LayerNumber.ADT
             LandPatrn.DimPts(itmp4).View = "T"
             LandPatrn.DimPts(itmp4).PtA.X = -SzAB.size.W / 2.0#
             LandPatrn.DimPts(itmp4).PtA.Y = -SzAB.size.H / 2.0#
@@ -1510,7 +1510,7 @@ Module Module_GACalc
             itmp4 = Artwork.GetDimArtSize()
             ReDim Preserve LandPatrn.DimPts(itmp4)
 
-            LandPatrn.DimPts(itmp4).iLyr = LayerNumber.AsmOtl
+            LandPatrn.DimPts(itmp4).iLyr = LayerNumber.ADT
             LandPatrn.DimPts(itmp4).View = "T"
             LandPatrn.DimPts(itmp4).PtA.X = SzAB.size.W / 2.0#
             LandPatrn.DimPts(itmp4).PtA.Y = -SzAB.size.H / 2.0#
@@ -1558,22 +1558,22 @@ Module Module_GACalc
                 Case 1 'top left corner
                     fldA.X = -halfR1R2
                     fldA.Y = halfAssyH
-                    Artwork.CreatePolTriangle(LayerNumber.AsmOtl, fldA, 0.0#, AssyPinSize)
+                    Artwork.CreatePolTriangle(LayerNumber.ADT, fldA, 0.0#, AssyPinSize)
 
                 Case jtmp4 ' bottom left corner
                     fldA.X = -halfR1R2
                     fldA.Y = -halfAssyH
-                    Artwork.CreatePolTriangle(LayerNumber.AsmOtl, fldA, 270.0#, AssyPinSize)
+                    Artwork.CreatePolTriangle(LayerNumber.ADT, fldA, 270.0#, AssyPinSize)
 
                 Case jtmp4 + 1 'bottom right corner
                     fldA.X = halfR1R2
                     fldA.Y = -halfAssyH
-                    Artwork.CreatePolTriangle(LayerNumber.AsmOtl, fldA, 180.0#, AssyPinSize)
+                    Artwork.CreatePolTriangle(LayerNumber.ADT, fldA, 180.0#, AssyPinSize)
 
                 Case ThisDoc.Comp.Pins.SigPos 'top right corner
                     fldA.X = halfR1R2
                     fldA.Y = halfAssyH
-                    Artwork.CreatePolTriangle(LayerNumber.AsmOtl, fldA, 90.0#, AssyPinSize)
+                    Artwork.CreatePolTriangle(LayerNumber.ADT, fldA, 90.0#, AssyPinSize)
             End Select
         End If
     End Sub

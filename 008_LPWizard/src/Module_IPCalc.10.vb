@@ -42,7 +42,7 @@ Partial Module Module_IPCalc
 		'Through Hole Resistor
 		iCount = Artwork.GetCompArtSize
 		ReDim Preserve LandPatrn.Comp(iCount)
-		LandPatrn.Comp(iCount) = Artwork.CreateRect(LayerNumber.eA, PinLoc, DimMod.Side, RectDim, 0, "", False)
+		LandPatrn.Comp(iCount) = Artwork.CreateRect(LayerNumber.Comp, PinLoc, DimMod.Side, RectDim, 0, "", False)
 		
 		CirCorn.D = 2
 		CirCorn.R = CalcHalf(CirCorn.D)
@@ -85,7 +85,7 @@ Partial Module Module_IPCalc
 		
 		iCount = Artwork.GetCompArtSize
 		ReDim Preserve LandPatrn.Comp(iCount)
-		LandPatrn.Comp(iCount) = Artwork.CreatePoly(LayerNumber.eA, PinLoc, DimMod.Side, ResPolySeg, 0, 0, True, "", False)
+		LandPatrn.Comp(iCount) = Artwork.CreatePoly(LayerNumber.Comp, PinLoc, DimMod.Side, ResPolySeg, 0, 0, True, "", False)
 		
 		'XXXXXXXXXXXXXXXXXXXXXXXXXXXXXXXXXX
 		'Through Hole Pins
@@ -118,11 +118,11 @@ Partial Module Module_IPCalc
 			If LandPatrn.Pins(LoopPin).bShow Then
 				iCount = Artwork.GetCompArtSize
 				ReDim Preserve LandPatrn.Comp(iCount)
-				LandPatrn.Comp(iCount) = Artwork.CreatePoly(LayerNumber.eA, PinLoc, DimMod.Side, ResPolySeg, 0, 0, True, "", False)
+				LandPatrn.Comp(iCount) = Artwork.CreatePoly(LayerNumber.Comp, PinLoc, DimMod.Side, ResPolySeg, 0, 0, True, "", False)
 			ElseIf LandPatrn.Pins(ThisDoc.Comp.Pins.SigPos + 1 - LoopPin).bShow Then 
 				iCount = Artwork.GetCompArtSize
 				ReDim Preserve LandPatrn.Comp(iCount)
-				LandPatrn.Comp(iCount) = Artwork.CreatePoly(LayerNumber.eA, PinLoc, DimMod.Side, ResPolySeg, 0, 0, True, "", False)
+				LandPatrn.Comp(iCount) = Artwork.CreatePoly(LayerNumber.Comp, PinLoc, DimMod.Side, ResPolySeg, 0, 0, True, "", False)
 			ElseIf LandPatrn.Pins(LoopPin).Loc.Y = Ytemp Then 
 				'Add extender
 				Xtemp = PinLoc.Y
@@ -133,7 +133,7 @@ Partial Module Module_IPCalc
 
                 iCount = Artwork.GetCompArtSize
                 ReDim Preserve LandPatrn.Comp(iCount)
-                LandPatrn.Comp(iCount) = Artwork.CreateLine(LayerNumber.eA, PinLoc, DimMod.Side, LineCord, 0, "H")
+                LandPatrn.Comp(iCount) = Artwork.CreateLine(LayerNumber.Comp, PinLoc, DimMod.Side, LineCord, 0, "H")
 				
 				PinLoc.X = ThisDoc.Comp.Dimens.d2.half
 				PinLoc.Y = Ytemp
@@ -143,14 +143,14 @@ Partial Module Module_IPCalc
 				
 				iCount = Artwork.GetCompArtSize
 				ReDim Preserve LandPatrn.Comp(iCount)
-				LandPatrn.Comp(iCount) = Artwork.CreateCircle(LayerNumber.eA, PinLoc, DimMod.Side, CirCorn, 0, "", False)
+				LandPatrn.Comp(iCount) = Artwork.CreateCircle(LayerNumber.Comp, PinLoc, DimMod.Side, CirCorn, 0, "", False)
 				
 				PinLoc.X = ThisDoc.Comp.Dimens.h2.max + ThisDoc.Comp.Dimens.K.min
 				PinLoc.Y = PinLoc.Y - ThisDoc.Comp.Dimens.d2.half
 				
 				iCount = Artwork.GetCompArtSize
 				ReDim Preserve LandPatrn.Comp(iCount)
-                LandPatrn.Comp(iCount) = Artwork.CreateLine(LayerNumber.eA, PinLoc, DimMod.Side, LineCord, 0, "H")
+                LandPatrn.Comp(iCount) = Artwork.CreateLine(LayerNumber.Comp, PinLoc, DimMod.Side, LineCord, 0, "H")
 				
 				' Restore the row position saved in Xtemp so the pitch step below continues from
 				' this row, not from the extender's lower edge.
@@ -167,7 +167,7 @@ Partial Module Module_IPCalc
 		PinLoc.Y = CornerPins(1).Y + ThisDoc.Comp.Dimens.d2.half
 		iCount = Artwork.GetCompArtSize
 		ReDim Preserve LandPatrn.Comp(iCount)
-		LandPatrn.Comp(iCount) = Artwork.CreatePoly(LayerNumber.eA, PinLoc, DimMod.Side, ResPolySeg, 0, 0, True, "", False)
+		LandPatrn.Comp(iCount) = Artwork.CreatePoly(LayerNumber.Comp, PinLoc, DimMod.Side, ResPolySeg, 0, 0, True, "", False)
 		
 		CirCorn.R = ThisDoc.Comp.Dimens.K.min
 		CirCorn.D = 2 * CirCorn.R
@@ -180,12 +180,12 @@ Partial Module Module_IPCalc
 		PinLoc.X = ThisDoc.Comp.Dimens.h2.max + ThisDoc.Comp.Dimens.K.min
 		iCount = Artwork.GetCompArtSize
 		ReDim Preserve LandPatrn.Comp(iCount)
-		LandPatrn.Comp(iCount) = Artwork.CreateCircle(LayerNumber.eA, PinLoc, DimMod.Side, CirCorn, 0, "", False)
+		LandPatrn.Comp(iCount) = Artwork.CreateCircle(LayerNumber.Comp, PinLoc, DimMod.Side, CirCorn, 0, "", False)
 		
 		PinLoc.Y = CornerPins(1).Y + ThisDoc.Comp.Dimens.d2.nom + CirCorn.R
 		iCount = Artwork.GetCompArtSize
 		ReDim Preserve LandPatrn.Comp(iCount)
-		LandPatrn.Comp(iCount) = Artwork.CreateCircle(LayerNumber.eA, PinLoc, DimMod.Side, CirCorn, 0, "", False)
+		LandPatrn.Comp(iCount) = Artwork.CreateCircle(LayerNumber.Comp, PinLoc, DimMod.Side, CirCorn, 0, "", False)
 		
 		'XXXXXXXXXXXXXXXXXXXXXXXXXXXXXXXXXX
 		'Add Screen Printing
@@ -195,7 +195,7 @@ Partial Module Module_IPCalc
 		LineCord.Y = ThisDoc.Comp.Dimens.B.nom
 		iCount = Artwork.GetCompArtSize
 		ReDim Preserve LandPatrn.Comp(iCount)
-		LandPatrn.Comp(iCount) = Artwork.CreateLine(LayerNumber.eA, PinLoc, DimMod.Side, LineCord, 0, "H")
+		LandPatrn.Comp(iCount) = Artwork.CreateLine(LayerNumber.Comp, PinLoc, DimMod.Side, LineCord, 0, "H")
 		
 		'----------------------------
 		'Add Dimensions
@@ -207,7 +207,7 @@ Partial Module Module_IPCalc
 		y2 = ThisDoc.Comp.Dimens.B.nom / 2
 		iCount = Artwork.GetDimArtSize
 		ReDim Preserve LandPatrn.DimPts(iCount)
-		LandPatrn.DimPts(iCount).iLyr = LayerNumber.eA
+		LandPatrn.DimPts(iCount).iLyr = LayerNumber.Comp
 		LandPatrn.DimPts(iCount).View = DimMod.Side
 		LandPatrn.DimPts(iCount).PtA.X = x2
 		LandPatrn.DimPts(iCount).PtA.Y = -y2
@@ -222,7 +222,7 @@ Partial Module Module_IPCalc
         'Dim '.d2'
         iCount = Artwork.GetDimArtSize
 		ReDim Preserve LandPatrn.DimPts(iCount)
-		LandPatrn.DimPts(iCount).iLyr = LayerNumber.eA
+		LandPatrn.DimPts(iCount).iLyr = LayerNumber.Comp
 		LandPatrn.DimPts(iCount).View = DimMod.Side
 		LandPatrn.DimPts(iCount).PtA.X = ThisDoc.Comp.Dimens.d2.half
 		LandPatrn.DimPts(iCount).PtA.Y = -ThisDoc.Comp.Pins.Pin(1).Loc.Y - ThisDoc.Comp.Dimens.d2.half
@@ -239,7 +239,7 @@ Partial Module Module_IPCalc
         x2 = 0
 		iCount = Artwork.GetDimArtSize
 		ReDim Preserve LandPatrn.DimPts(iCount)
-		LandPatrn.DimPts(iCount).iLyr = LayerNumber.eA
+		LandPatrn.DimPts(iCount).iLyr = LayerNumber.Comp
 		LandPatrn.DimPts(iCount).View = DimMod.Side
 		LandPatrn.DimPts(iCount).PtA.X = x2
 		LandPatrn.DimPts(iCount).PtA.Y = -ThisDoc.Comp.Pins.Pin(1).Loc.Y
@@ -270,12 +270,12 @@ Partial Module Module_IPCalc
 		Dim PinLoc As sLoc
 		
 		Select Case ThisDoc.Draft.AssyMap
-			Case Map.Max
+			Case AsyMapTo.Max
 				AssyRef.size.W = ThisDoc.Comp.Dimens.A.max
 				AssyRef.size.H = ThisDoc.Comp.Dimens.B.max
 				TextWord = My.Resources.String_max
 				
-			Case Map.Min
+			Case AsyMapTo.Min
 				AssyRef.size.W = ThisDoc.Comp.Dimens.A.min
 				AssyRef.size.H = ThisDoc.Comp.Dimens.B.min
 				TextWord = My.Resources.String_min
@@ -344,13 +344,13 @@ Partial Module Module_IPCalc
 			
 			iCount = Artwork.GetArtworkSize
 			ReDim Preserve LandPatrn.Artworks(iCount)
-			LandPatrn.Artworks(iCount) = Artwork.CreatePoly(LayerNumber.eH, PinLoc, DimMod.Top, PolySeg, ThisDoc.Draft.AsyLn,  _
+			LandPatrn.Artworks(iCount) = Artwork.CreatePoly(LayerNumber.ADT, PinLoc, DimMod.Top, PolySeg, ThisDoc.Draft.AsyLn,  _
 			 0, True, "", False)
 			
 			'FFFFFFFFFFFFFFFFFFFFFFFFFFFFFFFFFF
 			'Draw pin 1 of land pattern next to the assembly outline
 			
-			If ThisDoc.Proc.Setting.LandsOnAssembly = Map.Min Then
+			If ThisDoc.Proc.Setting.LandsOnAssembly = LndOnAsy.outline Then
 				' Only W, H and D are overwritten here. halfW, halfH and R keep the outline's
 				' values, and the A and B dimensions below read exactly those, so recomputing them
 				' here would move the dimensions onto pad size. Pad width comes from Y1 and height
@@ -372,12 +372,12 @@ Partial Module Module_IPCalc
 						
 						iCount = Artwork.GetArtworkSize
 						ReDim Preserve LandPatrn.Artworks(iCount)
-						If PinType = PinShp.eRect Then
-							LandPatrn.Artworks(iCount) = Artwork.CreateRect(LayerNumber.eH, PinLoc, DimMod.Top, AsyRect,  _
+						If PinType = PadShape.Rect Then
+							LandPatrn.Artworks(iCount) = Artwork.CreateRect(LayerNumber.ADT, PinLoc, DimMod.Top, AsyRect,  _
 							 ThisDoc.Draft.AsyLn,  _
 							 "", False)
 						Else
-							LandPatrn.Artworks(iCount) = Artwork.CreateCircle(LayerNumber.eH, PinLoc, DimMod.Top, AsyCirc,  _
+							LandPatrn.Artworks(iCount) = Artwork.CreateCircle(LayerNumber.ADT, PinLoc, DimMod.Top, AsyCirc,  _
 							 ThisDoc.Draft.AsyLn,  _
 							 "", False)
 						End If
@@ -391,7 +391,7 @@ Partial Module Module_IPCalc
 			'Assy 'A'
 			iCount = Artwork.GetDimArtSize
 			ReDim Preserve LandPatrn.DimPts(iCount)
-			LandPatrn.DimPts(iCount).iLyr = LayerNumber.eH
+			LandPatrn.DimPts(iCount).iLyr = LayerNumber.ADT
 			LandPatrn.DimPts(iCount).View = "T"
 			LandPatrn.DimPts(iCount).PtA.X = -AsyRect.size.halfW
 			LandPatrn.DimPts(iCount).PtA.Y = -AsyRect.size.halfH
@@ -409,7 +409,7 @@ Partial Module Module_IPCalc
 			'Assy 'B'
 			iCount = Artwork.GetDimArtSize
 			ReDim Preserve LandPatrn.DimPts(iCount)
-			LandPatrn.DimPts(iCount).iLyr = LayerNumber.eH
+			LandPatrn.DimPts(iCount).iLyr = LayerNumber.ADT
             LandPatrn.DimPts(iCount).View = "T"
             ' The top and bottom edges run straight only up to X = halfW - R before the corner
             ' arcs, so both ends of B lie on the outline.

@@ -27,10 +27,10 @@ Partial Module Module_IPCalc
         Select Case ThisDoc.Draft.SilkMap
             ' Any SilkMap value other than MAXIMUM or MINIMUM falls through to the nominal A and
             ' B.
-            Case Draft_IC.SilkMap.MAXIMUM
+            Case AsyMapTo.Max
                 SilkRef.size.W = ThisDoc.Comp.Dimens.A.max
                 SilkRef.size.H = ThisDoc.Comp.Dimens.B.max
-            Case Draft_IC.SilkMap.MINIMUM
+            Case AsyMapTo.Min
                 SilkRef.size.W = ThisDoc.Comp.Dimens.A.min
                 SilkRef.size.H = ThisDoc.Comp.Dimens.B.min
             Case Else 'By default, nominal used.
@@ -114,14 +114,14 @@ Partial Module Module_IPCalc
         'Increment array.
         ReDim Preserve LandPatrn.Artworks(AddNew_Idx)
         'Assign properties.
-        LandPatrn.Artworks(AddNew_Idx) = CreatePoly(LayerNumber.Silk, eLoc, DimMod.Top, PolySegment, _
+        LandPatrn.Artworks(AddNew_Idx) = CreatePoly(LayerNumber.SST, eLoc, DimMod.Top, PolySegment, _
                                                     ThisDoc.Draft.SilkLn, 0, True, "", False)
 
         'First dimension, R1.
         AddNew_Idx = GetDimArtSize()
         ' R1 spans the full outline width along the bottom.
         ReDim Preserve LandPatrn.DimPts(AddNew_Idx)
-        LandPatrn.DimPts(AddNew_Idx).iLyr = LayerNumber.Silk
+        LandPatrn.DimPts(AddNew_Idx).iLyr = LayerNumber.SST
         LandPatrn.DimPts(AddNew_Idx).View = "T"
         LandPatrn.DimPts(AddNew_Idx).PtA.X = -eSilk.size.halfW
         LandPatrn.DimPts(AddNew_Idx).PtA.Y = -eSilk.size.halfH
@@ -140,7 +140,7 @@ Partial Module Module_IPCalc
         'Second dimension, R2.
         AddNew_Idx = GetDimArtSize()
         ReDim Preserve LandPatrn.DimPts(AddNew_Idx)
-        LandPatrn.DimPts(AddNew_Idx).iLyr = LayerNumber.Silk
+        LandPatrn.DimPts(AddNew_Idx).iLyr = LayerNumber.SST
         LandPatrn.DimPts(AddNew_Idx).View = "T"
         ' R2 is measured at X = halfW - R, where the straight top and bottom edges end before the
         ' rounded right corners.
@@ -175,7 +175,7 @@ Partial Module Module_IPCalc
         AddNew_Idx = GetDimArtSize()
         ReDim Preserve LandPatrn.DimPts(AddNew_Idx)
 
-        LandPatrn.DimPts(AddNew_Idx).iLyr = LayerNumber.Land_Mask
+        LandPatrn.DimPts(AddNew_Idx).iLyr = LayerNumber.Top
         LandPatrn.DimPts(AddNew_Idx).View = DimMod.Top
         ' X spans one pad width centred on pin 1, using the 1-based pin index.
         LandPatrn.DimPts(AddNew_Idx).PtA.X = _
@@ -183,12 +183,12 @@ Partial Module Module_IPCalc
         LandPatrn.DimPts(AddNew_Idx).PtA.Y = -ThisDoc.Comp.Pins.Pin(1).Loc.Y
         ' The dimension line is lowered by half a pad only when pin 1's pad is rectangular. Pin 1
         ' uses its own shape setting when mapped STANDARD, otherwise the general pad shape.
-        If ThisDoc.Comp.Pins.Pin(1).Map = Pins.PinMap.STANDARD Then
-            If ThisDoc.Proc.Setting.Pin1Shape = Process.Pin1Shape.PIN_ONE_RECT Then 'Rectangular first pad.
+        If ThisDoc.Comp.Pins.Pin(1).Map = 1 Then
+            If ThisDoc.Proc.Setting.Pin1Shape = PadShape.Rect Then 'Rectangular first pad.
                 LandPatrn.DimPts(AddNew_Idx).PtA.Y = LandPatrn.DimPts(AddNew_Idx).PtA.Y - LandPatrn.Dimens.halfX1
             End If
         Else
-            If ThisDoc.Proc.Setting.PadShape = Process.Pads.RECT Then
+            If ThisDoc.Proc.Setting.PadShape = PadShape.Rect Then
                 LandPatrn.DimPts(AddNew_Idx).PtA.Y = LandPatrn.DimPts(AddNew_Idx).PtA.Y - LandPatrn.Dimens.halfX1
             End If
         End If
@@ -215,7 +215,7 @@ Partial Module Module_IPCalc
         ' SIPs have already returned above, so they get only the X dimension.
         ReDim Preserve LandPatrn.DimPts(AddNew_Idx)
 
-        LandPatrn.DimPts(AddNew_Idx).iLyr = LayerNumber.Land_Mask
+        LandPatrn.DimPts(AddNew_Idx).iLyr = LayerNumber.Top
         LandPatrn.DimPts(AddNew_Idx).View = DimMod.Top
         ' C1 is split evenly about the origin. C1 = 10 gives points at -5 and +5.
         LandPatrn.DimPts(AddNew_Idx).PtA.X = -LandPatrn.Dimens.halfC1
@@ -238,7 +238,7 @@ Partial Module Module_IPCalc
             AddNew_Idx = GetDimArtSize()
             ReDim Preserve LandPatrn.DimPts(AddNew_Idx)
 
-            LandPatrn.DimPts(AddNew_Idx).iLyr = LayerNumber.Land_Mask
+            LandPatrn.DimPts(AddNew_Idx).iLyr = LayerNumber.Top
             LandPatrn.DimPts(AddNew_Idx).View = DimMod.Top
             ' C2 sits half a pad left of the left pad centre, so its line clears the pad.
             LandPatrn.DimPts(AddNew_Idx).PtA.X = -LandPatrn.Dimens.halfC1 - LandPatrn.Dimens.halfX1
@@ -290,7 +290,7 @@ Partial Module Module_IPCalc
         'Increment array.
         ReDim Preserve LandPatrn.Artworks(AddNew_Idx)
         'Assign properties.
-        LandPatrn.Artworks(AddNew_Idx) = CreateRect(LayerNumber.Body_Outline, eLoc, "T", _
+        LandPatrn.Artworks(AddNew_Idx) = CreateRect(LayerNumber.Otl, eLoc, "T", _
                                                     eSize, ThisDoc.Draft.BdyOtl, "", False)
 
         '******************************************************
@@ -300,7 +300,7 @@ Partial Module Module_IPCalc
         'Add A maximum dimension.
         AddNew_Idx = GetDimArtSize()
         ReDim Preserve LandPatrn.DimPts(AddNew_Idx)
-        LandPatrn.DimPts(AddNew_Idx).iLyr = LayerNumber.Body_Outline
+        LandPatrn.DimPts(AddNew_Idx).iLyr = LayerNumber.Otl
         LandPatrn.DimPts(AddNew_Idx).View = "T"
         ' Amax runs along the bottom edge and Bmax along the right edge, from the same
         ' bottom-right corner point.
@@ -317,7 +317,7 @@ Partial Module Module_IPCalc
         'Add B maximum dimension.
         AddNew_Idx = GetDimArtSize()
         ReDim Preserve LandPatrn.DimPts(AddNew_Idx)
-        LandPatrn.DimPts(AddNew_Idx).iLyr = LayerNumber.Body_Outline
+        LandPatrn.DimPts(AddNew_Idx).iLyr = LayerNumber.Otl
         LandPatrn.DimPts(AddNew_Idx).View = "T"
         LandPatrn.DimPts(AddNew_Idx).PtA.X = eSize.size.W / 2
         LandPatrn.DimPts(AddNew_Idx).PtA.Y = -eSize.size.H / 2
@@ -413,7 +413,7 @@ Partial Module Module_IPCalc
                 'End body outline goal generation.
                 '*************************************************************
 
-                LandPatrn.Goals(AddNew_Idx) = CreatePoly(LayerNumber.Goalpost, _
+                LandPatrn.Goals(AddNew_Idx) = CreatePoly(LayerNumber.Goal, _
                                g1, DimMod.Top, PolySegment, 0, 0, True, "", False)
 
                 'Dimensions for goals at corners.
@@ -432,7 +432,7 @@ Partial Module Module_IPCalc
                 ' The rectangle goal takes nominal A and B and sets no location of its own.
                 LandPatrn.Goals(AddNew_Idx).View = "T"
                 LandPatrn.Goals(AddNew_Idx).Type = Shape.Rect.Name
-                LandPatrn.Goals(AddNew_Idx).iLyr = LayerNumber.Goalpost
+                LandPatrn.Goals(AddNew_Idx).iLyr = LayerNumber.Goal
                 LandPatrn.Goals(AddNew_Idx).Rect.size.W = ThisDoc.Comp.Dimens.A.nom
                 LandPatrn.Goals(AddNew_Idx).Rect.size.H = ThisDoc.Comp.Dimens.B.nom
 
@@ -442,10 +442,10 @@ Partial Module Module_IPCalc
                     ' goals, other shapes give W1 by T1.
                     Case CompType.DIPS 'No-lead packages; dimensions based on lead dimensions.
                         Select Case ThisDoc.Comp.Misc.LeadShp
-                            Case Component.Leads.ROUND
+                            Case LeadShp.Round
                                 Gd.size.H = ThisDoc.Comp.Dimens.d2.nom
                                 Gd.size.W = Gd.size.H
-                            Case Component.Leads.RECT_OVAL
+                            Case LeadShp.Square
                                 Gd.size.H = ThisDoc.Comp.Dimens.W1.nom
                                 Gd.size.W = Gd.size.H
                             Case Else
@@ -488,7 +488,7 @@ Partial Module Module_IPCalc
                     ' The goal is a circle only for round leads, and a rectangle for every other
                     ' lead shape.
                     Select Case ThisDoc.Comp.Misc.LeadShp
-                        Case Component.Leads.ROUND
+                        Case LeadShp.Round
                             CreateGoals(g1, Shape.Circ.sym, Gd.size, 0)
                         Case Else
                             CreateGoals(g1, Shape.Rect.sym, Gd.size, 0)

@@ -17,11 +17,11 @@ Partial Module Module_IPCalc
         ' is half of that, e.g. G1min 5.0 and AsyLn 0.1 give 4.7, so at most 2.35.
         AssySpc = LandPatrn.Dimens.G1min - (3 * ThisDoc.Draft.AsyLn)
         Select Case ThisDoc.Draft.AssyMap
-            Case LPCore.Data.LimitSn.Max
+            Case AsyMapTo.Max
                 AssyRef.size.W = ThisDoc.Comp.Dimens.A.max
                 AssyRef.size.H = ThisDoc.Comp.Dimens.B.max
                 AssyVal = My.Resources.String_max
-            Case LPCore.Data.LimitSn.Min
+            Case AsyMapTo.Min
                 AssyRef.size.W = ThisDoc.Comp.Dimens.A.min
                 AssyRef.size.H = ThisDoc.Comp.Dimens.B.min
                 AssyVal = My.Resources.String_min
@@ -48,7 +48,7 @@ Partial Module Module_IPCalc
             Ctr.Y = LandPatrn.Pins(1).Loc.Y
             iLy = GetArtworkSize()
             ReDim Preserve LandPatrn.Artworks(iLy)
-            LandPatrn.Artworks(iLy) = CreateCircle(LPCore.LayerNumber.Assembly, Ctr, "T", Cir, ThisDoc.Draft.AsyLn)
+            LandPatrn.Artworks(iLy) = CreateCircle(LPCore.LayerNumber.ADT, Ctr, "T", Cir, ThisDoc.Draft.AsyLn)
             ' Pad outlines go on the assembly layer only for setting 2. Each outline is one line
             ' width smaller than the pad, and round pads take the rectangle width as their
             ' diameter.
@@ -64,10 +64,10 @@ Partial Module Module_IPCalc
                         If iPin = 1 Then Shp = ThisDoc.Proc.Setting.Pin1Shape Else Shp = ThisDoc.Proc.Setting.PadShape
                         iLy = GetArtworkSize()
                         ReDim Preserve LandPatrn.Artworks(iLy)
-                        If Shp = LPCore.Data.Shape.Square Then
-                            LandPatrn.Artworks(iLy) = CreateRect(LPCore.LayerNumber.Assembly, Ctr, DimMod.Top, R, ThisDoc.Draft.AsyLn)
+                        If Shp = PadShape.Rect Then
+                            LandPatrn.Artworks(iLy) = CreateRect(LPCore.LayerNumber.ADT, Ctr, DimMod.Top, R, ThisDoc.Draft.AsyLn)
                         Else
-                            LandPatrn.Artworks(iLy) = CreateCircle(LPCore.LayerNumber.Assembly, Ctr, DimMod.Top, Cir, ThisDoc.Draft.AsyLn)
+                            LandPatrn.Artworks(iLy) = CreateCircle(LPCore.LayerNumber.ADT, Ctr, DimMod.Top, Cir, ThisDoc.Draft.AsyLn)
                         End If
                     End If
                 Next
@@ -78,10 +78,10 @@ Partial Module Module_IPCalc
             R.size.H = AssyRef.size.H
             iLy = GetArtworkSize()
             ReDim Preserve LandPatrn.Artworks(iLy)
-            LandPatrn.Artworks(iLy) = CreateRect(LPCore.LayerNumber.Assembly, Ctr, DimMod.Top, R, ThisDoc.Draft.AsyLn)
+            LandPatrn.Artworks(iLy) = CreateRect(LPCore.LayerNumber.ADT, Ctr, DimMod.Top, R, ThisDoc.Draft.AsyLn)
             iLy = GetDimArtSize()
             ReDim Preserve LandPatrn.DimPts(iLy)
-            LandPatrn.DimPts(iLy).iLyr = LPCore.LayerNumber.Assembly
+            LandPatrn.DimPts(iLy).iLyr = LPCore.LayerNumber.ADT
             LandPatrn.DimPts(iLy).View = "T"
             LandPatrn.DimPts(iLy).PtA.X = -R.size.W / 2
             LandPatrn.DimPts(iLy).PtA.Y = -R.size.H / 2
@@ -97,7 +97,7 @@ Partial Module Module_IPCalc
             LandPatrn.DimPts(iLy).Value = "A" & AssyVal
             iLy = GetDimArtSize()
             ReDim Preserve LandPatrn.DimPts(iLy)
-            LandPatrn.DimPts(iLy).iLyr = LPCore.LayerNumber.Assembly
+            LandPatrn.DimPts(iLy).iLyr = LPCore.LayerNumber.ADT
             LandPatrn.DimPts(iLy).View = "T"
             LandPatrn.DimPts(iLy).PtA.X = R.size.W / 2
             LandPatrn.DimPts(iLy).PtA.Y = -R.size.H / 2
@@ -119,10 +119,10 @@ Partial Module Module_IPCalc
         Dim Ctr As LPCore.Data.Structures.sLoc
         Dim Cir As LPCore.Data.Structures.sCirc
         Select Case ThisDoc.Draft.SilkMap
-            Case LPCore.Data.LimitSn.Max
+            Case AsyMapTo.Max
                 SilkRef.size.W = ThisDoc.Comp.Dimens.A.max
                 SilkRef.size.H = ThisDoc.Comp.Dimens.B.max
-            Case LPCore.Data.LimitSn.Min
+            Case AsyMapTo.Min
                 SilkRef.size.W = ThisDoc.Comp.Dimens.A.min
                 SilkRef.size.H = ThisDoc.Comp.Dimens.B.min
             Case Else
@@ -224,17 +224,17 @@ Partial Module Module_IPCalc
         ' must be set before this runs.
         Dim iLy = GetCompArtSize()
         ReDim Preserve LandPatrn.Comp(iLy)
-        LandPatrn.Comp(iLy) = CreateRect(LPCore.LayerNumber.Component, Ctr, DimMod.Top, Comp)
+        LandPatrn.Comp(iLy) = CreateRect(LPCore.LayerNumber.Comp, Ctr, DimMod.Top, Comp)
         Comp.size.W = AatK
         Comp.size.H = BatK
         iLy = GetCompArtSize()
         ReDim Preserve LandPatrn.Comp(iLy)
-        LandPatrn.Comp(iLy) = CreateRect(LPCore.LayerNumber.Component, Ctr, DimMod.Top, Comp, 0, "")
+        LandPatrn.Comp(iLy) = CreateRect(LPCore.LayerNumber.Comp, Ctr, DimMod.Top, Comp, 0, "")
         ' Both edge trackers start from the Y of CornerPins(1), so that array must hold index 1.
         xBoxLoc = CornerPins(1).Y
         yBoxLoc = xBoxLoc
         Select Case ThisDoc.Comp.Misc.LeadShp
-            Case LPCore.BodyNumberLead.Round
+            Case LeadShp.Round
                 Cir1.D = ThisDoc.Comp.Dimens.d2.nom
                 ' The outer ring is 2.5 times the lead diameter, e.g. a d2 of 0.5 gives 1.25.
                 Cir2.D = 2.5 * Cir1.D
@@ -249,10 +249,10 @@ Partial Module Module_IPCalc
                         Ctr.Y = PinLoc.Y
                         iLy = GetCompArtSize()
                         ReDim Preserve LandPatrn.Comp(iLy)
-                        LandPatrn.Comp(iLy) = CreateCircle(LPCore.LayerNumber.Component, Ctr, DimMod.Top, Cir1)
+                        LandPatrn.Comp(iLy) = CreateCircle(LPCore.LayerNumber.Comp, Ctr, DimMod.Top, Cir1)
                         iLy = GetCompArtSize()
                         ReDim Preserve LandPatrn.Comp(iLy)
-                        LandPatrn.Comp(iLy) = CreateCircle(LPCore.LayerNumber.Component, Ctr, DimMod.Top, Cir2)
+                        LandPatrn.Comp(iLy) = CreateCircle(LPCore.LayerNumber.Comp, Ctr, DimMod.Top, Cir2)
                         ' The highest Y is tracked separately for the left (X < 0) and right
                         ' columns.
                         If PinLoc.X < 0 Then
@@ -265,7 +265,7 @@ Partial Module Module_IPCalc
                 ' Half the lead size is subtracted, moving from the lead centre to its edge.
                 xBoxLoc = xBoxLoc - ThisDoc.Comp.Dimens.d2.half
                 yBoxLoc = yBoxLoc - ThisDoc.Comp.Dimens.d2.half
-            Case LPCore.BodyNumberLead.Square
+            Case LeadShp.Square
                 ' Square leads are drawn W1 by W1. Other lead shapes are T1 wide and W1 high.
                 Comp.size.H = ThisDoc.Comp.Dimens.W1.nom
                 Comp.size.W = ThisDoc.Comp.Dimens.W1.nom
@@ -278,7 +278,7 @@ Partial Module Module_IPCalc
                         Ctr.Y = PinLoc.Y
                         iLy = GetCompArtSize()
                         ReDim Preserve LandPatrn.Comp(iLy)
-                        LandPatrn.Comp(iLy) = CreateRect(LPCore.LayerNumber.Component, Ctr, DimMod.Top, Comp, , "H")
+                        LandPatrn.Comp(iLy) = CreateRect(LPCore.LayerNumber.Comp, Ctr, DimMod.Top, Comp, , "H")
                         If PinLoc.X < 0 Then
                             If PinLoc.Y > xBoxLoc Then xBoxLoc = PinLoc.Y
                         Else
@@ -300,7 +300,7 @@ Partial Module Module_IPCalc
                         Ctr.Y = PinLoc.Y
                         iLy = GetCompArtSize()
                         ReDim Preserve LandPatrn.Comp(iLy)
-                        LandPatrn.Comp(iLy) = CreateRect(LPCore.LayerNumber.Component, Ctr, DimMod.Top, Comp, , "H")
+                        LandPatrn.Comp(iLy) = CreateRect(LPCore.LayerNumber.Comp, Ctr, DimMod.Top, Comp, , "H")
                         If PinLoc.X < 0 Then
                             If PinLoc.Y > xBoxLoc Then xBoxLoc = PinLoc.Y
                         Else
@@ -313,7 +313,7 @@ Partial Module Module_IPCalc
         End Select
         iLy = GetDimArtSize()
         ReDim Preserve LandPatrn.DimPts(iLy)
-        LandPatrn.DimPts(iLy).iLyr = LPCore.LayerNumber.Component
+        LandPatrn.DimPts(iLy).iLyr = LPCore.LayerNumber.Comp
         LandPatrn.DimPts(iLy).View = DimMod.Top
         LandPatrn.DimPts(iLy).PtA.X = -ThisDoc.Comp.Dimens.TC.half
         ' The TC points use the negated tracked Y, offset by half the pad size X1, one per side.

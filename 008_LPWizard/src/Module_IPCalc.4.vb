@@ -50,7 +50,7 @@ Partial Module Module_IPCalc
                 ' Preserve keeps every earlier artwork entry while the array grows to the new
                 ' index.
                 ReDim Preserve LandPatrn.Comp(i)
-                LandPatrn.Comp(i) = Artwork.CreateRect(LayerNumber.Silk1, Loc, DimMod.Side, Rect, 0, "", False)
+                LandPatrn.Comp(i) = Artwork.CreateRect(LayerNumber.Comp, Loc, DimMod.Side, Rect, 0, "", False)
                 ' This lead polygon is built once and reused for every shown pin; only Loc moves.
                 ReDim Poly(2)
                 Poly(0).Type = Shape.Line.Name
@@ -85,7 +85,7 @@ Partial Module Module_IPCalc
                         Loc.X = eX1 - Rect.size.halfW
                         j = Artwork.GetCompArtSize()
                         ReDim Preserve LandPatrn.Comp(j)
-                        LandPatrn.Comp(j) = Artwork.CreateRect(LayerNumber.Silk1, Loc, DimMod.Side, Rect, 0, "", False)
+                        LandPatrn.Comp(j) = Artwork.CreateRect(LayerNumber.Comp, Loc, DimMod.Side, Rect, 0, "", False)
                         Rect.size.W = ThisDoc.Comp.Dimens.K.min
                         Rect.size.H = 2.5 * ThisDoc.Comp.Dimens.d2.nom
                         Rect.size.halfH = Rect.size.H / 2
@@ -94,14 +94,14 @@ Partial Module Module_IPCalc
                         Loc.Y = eY
                         j = Artwork.GetCompArtSize()
                         ReDim Preserve LandPatrn.Comp(j)
-                        LandPatrn.Comp(j) = Artwork.CreateRect(LayerNumber.Silk1, Loc, DimMod.Side, Rect, 0, "", False)
+                        LandPatrn.Comp(j) = Artwork.CreateRect(LayerNumber.Comp, Loc, DimMod.Side, Rect, 0, "", False)
                         ' The polygon starts d2.half above the pin centre, so the strip of width
                         ' d2.nom is centred on the pin.
                         Loc.Y = eY + ThisDoc.Comp.Dimens.d2.half
                         Loc.X = ThisDoc.Comp.Dimens.h2.max
                         j = Artwork.GetCompArtSize()
                         ReDim Preserve LandPatrn.Comp(j)
-                        LandPatrn.Comp(j) = Artwork.CreatePoly(LayerNumber.Silk1, Loc, DimMod.Side, Poly, 0, 0, True, "", False)
+                        LandPatrn.Comp(j) = Artwork.CreatePoly(LayerNumber.Comp, Loc, DimMod.Side, Poly, 0, 0, True, "", False)
                     End If
                     iPin = iPin - 1
                 Next i
@@ -112,7 +112,7 @@ Partial Module Module_IPCalc
                 eY = ThisDoc.Comp.Dimens.B.nom / 2
                 i = Artwork.GetDimArtSize()
                 ReDim Preserve LandPatrn.DimPts(i)
-                LandPatrn.DimPts(i).iLyr = LayerNumber.Silk1
+                LandPatrn.DimPts(i).iLyr = LayerNumber.Comp
                 LandPatrn.DimPts(i).View = DimMod.Side
                 LandPatrn.DimPts(i).PtA.X = eX1
                 LandPatrn.DimPts(i).PtA.Y = -eY
@@ -129,7 +129,7 @@ Partial Module Module_IPCalc
                 eY = -ThisDoc.Comp.Pins.Pin(ThisDoc.Comp.Pins.B).Loc.Y
                 i = Artwork.GetDimArtSize()
                 ReDim Preserve LandPatrn.DimPts(i)
-                LandPatrn.DimPts(i).iLyr = LayerNumber.Silk1
+                LandPatrn.DimPts(i).iLyr = LayerNumber.Comp
                 LandPatrn.DimPts(i).View = DimMod.Side
                 LandPatrn.DimPts(i).PtA.X = ThisDoc.Comp.Dimens.h2.max
                 LandPatrn.DimPts(i).PtA.Y = eY + 1.25 * ThisDoc.Comp.Dimens.d2.nom
@@ -143,7 +143,7 @@ Partial Module Module_IPCalc
 
                 i = Artwork.GetDimArtSize()
                 ReDim Preserve LandPatrn.DimPts(i)
-                LandPatrn.DimPts(i).iLyr = LayerNumber.Silk1
+                LandPatrn.DimPts(i).iLyr = LayerNumber.Comp
                 LandPatrn.DimPts(i).View = DimMod.Side
                 LandPatrn.DimPts(i).PtA.X = 0
                 LandPatrn.DimPts(i).PtA.Y = eY
@@ -157,7 +157,7 @@ Partial Module Module_IPCalc
 
                 i = Artwork.GetDimArtSize()
                 ReDim Preserve LandPatrn.DimPts(i)
-                LandPatrn.DimPts(i).iLyr = LayerNumber.Silk1
+                LandPatrn.DimPts(i).iLyr = LayerNumber.Comp
                 LandPatrn.DimPts(i).View = DimMod.Side
                 LandPatrn.DimPts(i).PtA.X = ThisDoc.Comp.Dimens.d2.half
                 ' The d mark spans d2.nom centred on pin 1, with the pin Y negated as in every
@@ -200,7 +200,7 @@ Partial Module Module_IPCalc
                 Loc.X = ThisDoc.Comp.Dimens.h2.max
                 i = Artwork.GetCompArtSize()
                 ReDim Preserve LandPatrn.Comp(i)
-                LandPatrn.Comp(i) = Artwork.CreatePoly(LayerNumber.Silk1, Loc, DimMod.Side, Poly, 0, 90, True, "", False)
+                LandPatrn.Comp(i) = Artwork.CreatePoly(LayerNumber.Comp, Loc, DimMod.Side, Poly, 0, 90, True, "", False)
 
                 iPin = ThisDoc.Comp.Pins.SigPos
                 eX1 = ThisDoc.Comp.Dimens.h2.max + ThisDoc.Comp.Dimens.H1.max
@@ -234,7 +234,7 @@ Partial Module Module_IPCalc
                         Poly(3).Line.Endpoint.Y = Poly(2).Line.Endpoint.Y
                         j = Artwork.GetCompArtSize()
                         ReDim Preserve LandPatrn.Comp(j)
-                        LandPatrn.Comp(j) = Artwork.CreatePoly(LayerNumber.Silk1, Loc, DimMod.Side, Poly, 0, 0, True, "", False)
+                        LandPatrn.Comp(j) = Artwork.CreatePoly(LayerNumber.Comp, Loc, DimMod.Side, Poly, 0, 0, True, "", False)
                     ElseIf ThisDoc.Comp.Pins.Pin(iPin).bShow Then
                         eX1 = ThisDoc.Comp.Dimens.h2.max
                         Loc.X = eX1
@@ -248,7 +248,7 @@ Partial Module Module_IPCalc
                         Poly(3).Line.Endpoint.Y = Poly(2).Line.Endpoint.Y
                         j = Artwork.GetCompArtSize()
                         ReDim Preserve LandPatrn.Comp(j)
-                        LandPatrn.Comp(j) = Artwork.CreatePoly(LayerNumber.Silk1, Loc, DimMod.Side, Poly, 0, 0, True, "", False)
+                        LandPatrn.Comp(j) = Artwork.CreatePoly(LayerNumber.Comp, Loc, DimMod.Side, Poly, 0, 0, True, "", False)
                     Else
                         ' Pins 1 and 2 get a full lead even when neither they nor their mirrored
                         ' pins are shown, and only this polygon carries the "H" text.
@@ -265,7 +265,7 @@ Partial Module Module_IPCalc
                             Poly(3).Line.Endpoint.Y = Poly(2).Line.Endpoint.Y
                             j = Artwork.GetCompArtSize()
                             ReDim Preserve LandPatrn.Comp(j)
-                            LandPatrn.Comp(j) = Artwork.CreatePoly(LayerNumber.Silk1, Loc, DimMod.Side, Poly, 0, 0, True, "H", False)
+                            LandPatrn.Comp(j) = Artwork.CreatePoly(LayerNumber.Comp, Loc, DimMod.Side, Poly, 0, 0, True, "H", False)
                         End If
                         ' A hidden pin still gets a vertical stroke W1.nom long at h2.max, closing
                         ' the outline where the lead would meet it.
@@ -275,7 +275,7 @@ Partial Module Module_IPCalc
                         eLoc.Y = -ThisDoc.Comp.Dimens.W1.nom
                         j = Artwork.GetCompArtSize()
                         ReDim Preserve LandPatrn.Comp(j)
-                        LandPatrn.Comp(j) = Artwork.CreateLine(LayerNumber.Silk1, Loc, DimMod.Side, eLoc, 0, "")
+                        LandPatrn.Comp(j) = Artwork.CreateLine(LayerNumber.Comp, Loc, DimMod.Side, eLoc, 0, "")
                     End If
 
                     ' The first and last pins close the body edge across the K.min standoff, on
@@ -291,7 +291,7 @@ Partial Module Module_IPCalc
                         eLoc.Y = 0
                         j = Artwork.GetCompArtSize()
                         ReDim Preserve LandPatrn.Comp(j)
-                        LandPatrn.Comp(j) = Artwork.CreateLine(LayerNumber.Silk1, Loc, DimMod.Side, eLoc, 0, "")
+                        LandPatrn.Comp(j) = Artwork.CreateLine(LayerNumber.Comp, Loc, DimMod.Side, eLoc, 0, "")
                     End If
 
                     If i < ThisDoc.Comp.Pins.B Then
@@ -304,7 +304,7 @@ Partial Module Module_IPCalc
                         eLoc.Y = -(ThisDoc.Comp.Dimens.Pitch - ThisDoc.Comp.Dimens.W1.nom)
                         j = Artwork.GetCompArtSize()
                         ReDim Preserve LandPatrn.Comp(j)
-                        LandPatrn.Comp(j) = Artwork.CreateLine(LayerNumber.Silk1, Loc, DimMod.Side, eLoc, 0, "")
+                        LandPatrn.Comp(j) = Artwork.CreateLine(LayerNumber.Comp, Loc, DimMod.Side, eLoc, 0, "")
                     End If
                     iPin = iPin - 1
                 Next i
@@ -313,7 +313,7 @@ Partial Module Module_IPCalc
                 eY = ThisDoc.Comp.Dimens.B.nom / 2
                 i = Artwork.GetDimArtSize()
                 ReDim Preserve LandPatrn.DimPts(i)
-                LandPatrn.DimPts(i).iLyr = LayerNumber.Silk1
+                LandPatrn.DimPts(i).iLyr = LayerNumber.Comp
                 LandPatrn.DimPts(i).View = DimMod.Side
                 LandPatrn.DimPts(i).PtA.X = eX1
                 LandPatrn.DimPts(i).PtA.Y = -eY
@@ -327,7 +327,7 @@ Partial Module Module_IPCalc
 
                 i = Artwork.GetDimArtSize()
                 ReDim Preserve LandPatrn.DimPts(i)
-                LandPatrn.DimPts(i).iLyr = LayerNumber.Silk1
+                LandPatrn.DimPts(i).iLyr = LayerNumber.Comp
                 LandPatrn.DimPts(i).View = DimMod.Side
                 LandPatrn.DimPts(i).PtA.X = ThisDoc.Comp.Dimens.W1.half
                 ' The W mark spans W1.nom centred on pin 1, with Y negated as for the other marks.
@@ -347,7 +347,7 @@ Partial Module Module_IPCalc
             eX1 = 0
             i = Artwork.GetDimArtSize()
             ReDim Preserve LandPatrn.DimPts(i)
-            LandPatrn.DimPts(i).iLyr = LayerNumber.Silk1
+            LandPatrn.DimPts(i).iLyr = LayerNumber.Comp
             LandPatrn.DimPts(i).View = DimMod.Side
             LandPatrn.DimPts(i).PtA.X = eX1
             LandPatrn.DimPts(i).PtA.Y = -ThisDoc.Comp.Pins.Pin(1).Loc.Y

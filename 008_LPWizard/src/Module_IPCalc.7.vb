@@ -36,12 +36,12 @@ Partial Module Module_IPCalc
                         i = Artwork.GetArtworkSize()
                         ' Growing to index i with Preserve keeps the artwork already placed.
                         ReDim Preserve LandPatrn.Artworks(i)
-                        LandPatrn.Artworks(i) = CreateCircle(Silk, pol, "T", cir, cir.D, "", False)
+                        LandPatrn.Artworks(i) = CreateCircle(LayerNumber.SST, pol, "T", cir, cir.D, "", False)
 
                     Case 1 ' Triangle
                         ' The triangle sits on the corner itself, and its rotation names which
                         ' corner it points into.
-                        CreatePolTriangle(Silk, pol, 0.0#, polsize)
+                        CreatePolTriangle(LayerNumber.SST, pol, 0.0#, polsize)
                 End Select
 
             Case PinB 'bottom left
@@ -55,10 +55,10 @@ Partial Module Module_IPCalc
                         cir.D = polsize / 2.0#
                         i = Artwork.GetArtworkSize()
                         ReDim Preserve LandPatrn.Artworks(i)
-                        LandPatrn.Artworks(i) = CreateCircle(Silk, pol, "T", cir, cir.D, "", False)
+                        LandPatrn.Artworks(i) = CreateCircle(LayerNumber.SST, pol, "T", cir, cir.D, "", False)
 
                     Case 1 ' Triangle
-                        CreatePolTriangle(Silk, pol, 270.0#, polsize)
+                        CreatePolTriangle(LayerNumber.SST, pol, 270.0#, polsize)
                 End Select
 
             Case PinB + 1 'bottom right
@@ -72,10 +72,10 @@ Partial Module Module_IPCalc
                         cir.D = polsize / 2.0#
                         i = Artwork.GetArtworkSize()
                         ReDim Preserve LandPatrn.Artworks(i)
-                        LandPatrn.Artworks(i) = CreateCircle(Silk, pol, "T", cir, cir.D, "", False)
+                        LandPatrn.Artworks(i) = CreateCircle(LayerNumber.SST, pol, "T", cir, cir.D, "", False)
 
                     Case 1 ' Triangle
-                        CreatePolTriangle(Silk, pol, 180.0#, polsize)
+                        CreatePolTriangle(LayerNumber.SST, pol, 180.0#, polsize)
                 End Select
 
             Case ThisDoc.Comp.Pins.SigPos 'top right
@@ -89,10 +89,10 @@ Partial Module Module_IPCalc
                         cir.D = polsize / 2.0#
                         i = Artwork.GetArtworkSize()
                         ReDim Preserve LandPatrn.Artworks(i)
-                        LandPatrn.Artworks(i) = CreateCircle(Silk, pol, "T", cir, cir.D, "", False)
+                        LandPatrn.Artworks(i) = CreateCircle(LayerNumber.SST, pol, "T", cir, cir.D, "", False)
 
                     Case 1 ' Triangle
-                        CreatePolTriangle(Silk, pol, 90.0#, polsize)
+                        CreatePolTriangle(LayerNumber.SST, pol, 90.0#, polsize)
                 End Select
         End Select
     End Sub
@@ -152,7 +152,7 @@ Partial Module Module_IPCalc
         PinB = ThisDoc.Comp.Pins.B
 
         ' Units beyond inches take 0.127 and others 0.125, so the dot is 0.254 or 0.25 across.
-        If ThisDoc.Unit > LP_Istr.EnumUnits.Inches Then
+        If ThisDoc.Unit > 1 Then
             diameter = 0.127
         Else
             diameter = 0.125
@@ -220,7 +220,7 @@ Partial Module Module_IPCalc
             ' the side where pin 1 lies.
             Case Else 'other
 
-                pol.Y = ThisDoc.Comp.Pins.Pin.Item(ThisDoc.Comp.Pins.Pin1Loc).Loc.Y
+                pol.Y = ThisDoc.Comp.Pins.Pin(ThisDoc.Comp.Pins.Pin1Loc).Loc.Y
                 If LandPatrn.Pins(1).Loc.X < 0 Then
                     x = LandPatrn.Pins(1).Loc.X - LandPatrn.Dimens.halfY1 - dx
                     pol.X = RoundDown(x, ThisDoc.Proc.Setting.XYrnd)
@@ -234,7 +234,7 @@ Partial Module Module_IPCalc
         csize.D = 2.0# * diameter
         i = Artwork.GetArtworkSize()
         ReDim Preserve LandPatrn.Artworks(i)
-        LandPatrn.Artworks(i) = CreateCircle(Silk, pol, "T", csize, csize.D)
+        LandPatrn.Artworks(i) = CreateCircle(LayerNumber.SST, pol, "T", csize, csize.D)
 
     End Sub
 
@@ -305,9 +305,9 @@ Partial Module Module_IPCalc
                         cir.D = polsize
                         j = Artwork.GetArtworkSize()
                         ReDim Preserve LandPatrn.Artworks(j)
-                        LandPatrn.Artworks(j) = CreateCircle(Assembly, pol, "T", cir, ThisDoc.Draft.AsyLn)
+                        LandPatrn.Artworks(j) = CreateCircle(LayerNumber.ADT, pol, "T", cir, ThisDoc.Draft.AsyLn)
                     Case 1 ' Triangle
-                        CreatePolTriangle(Assembly, pol, 0.0#, polsize)
+                        CreatePolTriangle(LayerNumber.ADT, pol, 0.0#, polsize)
                 End Select
 
             Case i 'bottom left
@@ -322,9 +322,9 @@ Partial Module Module_IPCalc
                         cir.D = polsize
                         j = Artwork.GetArtworkSize()
                         ReDim Preserve LandPatrn.Artworks(j)
-                        LandPatrn.Artworks(j) = CreateCircle(Assembly, pol, "T", cir, ThisDoc.Draft.AsyLn)
+                        LandPatrn.Artworks(j) = CreateCircle(LayerNumber.ADT, pol, "T", cir, ThisDoc.Draft.AsyLn)
                     Case 1 ' Triangle
-                        CreatePolTriangle(Assembly, pol, 270.0#, polsize)
+                        CreatePolTriangle(LayerNumber.ADT, pol, 270.0#, polsize)
                 End Select
 
             Case i + 1 'bottom right
@@ -339,9 +339,9 @@ Partial Module Module_IPCalc
                         cir.D = polsize
                         j = Artwork.GetArtworkSize()
                         ReDim Preserve LandPatrn.Artworks(j)
-                        LandPatrn.Artworks(j) = CreateCircle(Assembly, pol, "T", cir, ThisDoc.Draft.AsyLn)
+                        LandPatrn.Artworks(j) = CreateCircle(LayerNumber.ADT, pol, "T", cir, ThisDoc.Draft.AsyLn)
                     Case 1 ' Triangle
-                        CreatePolTriangle(Assembly, pol, 180.0#, polsize)
+                        CreatePolTriangle(LayerNumber.ADT, pol, 180.0#, polsize)
                 End Select
 
             Case ThisDoc.Comp.Pins.SigPos 'top right
@@ -356,15 +356,15 @@ Partial Module Module_IPCalc
                         cir.D = polsize
                         j = Artwork.GetArtworkSize()
                         ReDim Preserve LandPatrn.Artworks(j)
-                        LandPatrn.Artworks(j) = CreateCircle(Assembly, pol, "T", cir, ThisDoc.Draft.AsyLn)
+                        LandPatrn.Artworks(j) = CreateCircle(LayerNumber.ADT, pol, "T", cir, ThisDoc.Draft.AsyLn)
                     Case 1 ' Triangle
-                        CreatePolTriangle(Assembly, pol, 90.0#, polsize)
+                        CreatePolTriangle(LayerNumber.ADT, pol, 90.0#, polsize)
                 End Select
 
         End Select
 
         'Draw box on all pads
-        If ThisDoc.Proc.Setting.LandsOnAssembly = LP_Istr.EnumPadViewerParams.Corners Then
+        If ThisDoc.Proc.Setting.LandsOnAssembly = LndOnAsy.outline Then
             ' Each box is reduced by the line width so the stroke's outer edge meets the pad size.
             ' For example, Y1 = 1.6 and AsyLn = 0.1 gives a 1.5 box whose outer edge spans 1.6.
             otl.size.W = LandPatrn.Dimens.Y1 - ThisDoc.Draft.AsyLn
@@ -384,10 +384,10 @@ Partial Module Module_IPCalc
                     End If
                     j = Artwork.GetArtworkSize()
                     ReDim Preserve LandPatrn.Artworks(j)
-                    If k = PolyLibUI.PadShapeInt.Rectangular Then
-                        LandPatrn.Artworks(j) = CreateRect(Assembly, pol, DimMod.Top, otl, ThisDoc.Draft.AsyLn)
+                    If k = PadShape.Rect Then
+                        LandPatrn.Artworks(j) = CreateRect(LayerNumber.ADT, pol, DimMod.Top, otl, ThisDoc.Draft.AsyLn)
                     Else
-                        LandPatrn.Artworks(j) = CreateCircle(Assembly, pol, DimMod.Top, cir, ThisDoc.Draft.AsyLn)
+                        LandPatrn.Artworks(j) = CreateCircle(LayerNumber.ADT, pol, DimMod.Top, cir, ThisDoc.Draft.AsyLn)
                     End If
                 End If
             Next
@@ -400,7 +400,7 @@ Partial Module Module_IPCalc
         otl.size.H = AssyRef.size.H
         j = Artwork.GetArtworkSize()
         ReDim Preserve LandPatrn.Artworks(j)
-        LandPatrn.Artworks(j) = CreateRect(Assembly, pol, DimMod.Top, otl, ThisDoc.Draft.AsyLn)
+        LandPatrn.Artworks(j) = CreateRect(LayerNumber.ADT, pol, DimMod.Top, otl, ThisDoc.Draft.AsyLn)
 
         'Dim Measurement
         j = Artwork.GetDimArtSize()
@@ -450,7 +450,7 @@ Partial Module Module_IPCalc
         comp.size.H = ThisDoc.Comp.Dimens.B.nom
         i = Artwork.GetCompArtSize()
         ReDim Preserve LandPatrn.Comp(i)
-        LandPatrn.Comp(i) = CreateRect(Component, pol, DimMod.Top, comp, 0.0#)
+        LandPatrn.Comp(i) = CreateRect(LayerNumber.Comp, pol, DimMod.Top, comp, 0.0#)
 
         comp.size.W = ThisDoc.Comp.Dimens.T1.nom
         pol.X = 0.0#
@@ -489,7 +489,7 @@ Partial Module Module_IPCalc
                 End If
                 j = Artwork.GetCompArtSize()
                 ReDim Preserve LandPatrn.Comp(j)
-                LandPatrn.Comp(j) = CreateRect(Component, pol, DimMod.Top, comp, 0.0#, "H")
+                LandPatrn.Comp(j) = CreateRect(LayerNumber.Comp, pol, DimMod.Top, comp, 0.0#, "H")
             End If
         Next
 

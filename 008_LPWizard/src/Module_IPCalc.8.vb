@@ -29,7 +29,7 @@ Partial Module Module_IPCalc
         PtB.Y = SizeRect.size.halfH
         UpperBound = GetCompArtSize()
         ReDim Preserve LandPatrn.Comp(UpperBound)
-        LandPatrn.Comp(UpperBound) = CreateRect(LPCore.LayerNumber.ComponentBody, PtB, DimMod.Front, SizeRect, 0, "", False)
+        LandPatrn.Comp(UpperBound) = CreateRect(LPCore.LayerNumber.Comp, PtB, DimMod.Front, SizeRect, 0, "", False)
         ' The body rect stacks directly on the first rect, because its centre is the first rect's
         ' height plus half its own. With h2 3, K 0.5 and H1 10 it spans 3.5 to 13.
         PtB.Y = SizeRect.size.H + (ThisDoc.Comp.Dimens.H1.max - ThisDoc.Comp.Dimens.K.min) / 2
@@ -38,7 +38,7 @@ Partial Module Module_IPCalc
         SizeRect.size.H = ThisDoc.Comp.Dimens.H1.max - ThisDoc.Comp.Dimens.K.min
         UpperBound = GetCompArtSize()
         ReDim Preserve LandPatrn.Comp(UpperBound)
-        LandPatrn.Comp(UpperBound) = CreateRect(LPCore.LayerNumber.ComponentBody, PtB, DimMod.Front, SizeRect, 0, "", False)
+        LandPatrn.Comp(UpperBound) = CreateRect(LPCore.LayerNumber.Comp, PtB, DimMod.Front, SizeRect, 0, "", False)
         Dim loc1 As Double
         Dim loc2 As Double
         Dim HalfA As Double
@@ -81,7 +81,7 @@ Partial Module Module_IPCalc
         PtB.Y = 0
         UpperBound = GetCompArtSize()
         ReDim Preserve LandPatrn.Comp(UpperBound)
-        LandPatrn.Comp(UpperBound) = CreateLine(LPCore.LayerNumber.ComponentBody, PtA, DimMod.Front, PtB, 0, "H")
+        LandPatrn.Comp(UpperBound) = CreateLine(LPCore.LayerNumber.Comp, PtA, DimMod.Front, PtB, 0, "H")
         loc1 = ThisDoc.Comp.Dimens.A.nom / 2
         ' The K callout covers the band between h2 and h2 + K in negated Y, the same K.min gap
         ' that lies between the lead rect and the body rect.
@@ -128,7 +128,7 @@ Partial Module Module_IPCalc
 
         i = GetCompArtSize()
         ReDim Preserve LandPatrn.Comp(i)
-        LandPatrn.Comp(i) = CreateRect(LPCore.LayerNumber.ComponentBody, PtB, DimMod.Side, SizeRect, 0, "", False)
+        LandPatrn.Comp(i) = CreateRect(LPCore.LayerNumber.Comp, PtB, DimMod.Side, SizeRect, 0, "", False)
 
         'Leads
         SizeRect.size.H = ThisDoc.Comp.Dimens.W2.nom 'height
@@ -206,7 +206,7 @@ Partial Module Module_IPCalc
 
                 i = GetCompArtSize()
                 ReDim Preserve LandPatrn.Comp(i)
-                LandPatrn.Comp(i) = CreatePoly(LPCore.LayerNumber.ComponentBody, PtB, DimMod.Side, RectPts, 0, 0, False, "", False)
+                LandPatrn.Comp(i) = CreatePoly(LPCore.LayerNumber.Comp, PtB, DimMod.Side, RectPts, 0, 0, False, "", False)
             End If
             k = k - 1
         Next j

@@ -24,11 +24,11 @@ Partial Module Module_IPCalc
 
         'Determine nomenclature for assembly reference with respect to component dimensions
         Select Case ThisDoc.Draft.AssyMap
-            Case iOption.max
+            Case AsyMapTo.Max
                 AssyRef.size.W = ThisDoc.Comp.Dimens.A.max
                 AssyRef.size.H = ThisDoc.Comp.Dimens.B.max
                 dString = My.Resources.String_max
-            Case iOption.min
+            Case AsyMapTo.Min
                 AssyRef.size.W = ThisDoc.Comp.Dimens.A.min
                 AssyRef.size.H = ThisDoc.Comp.Dimens.B.min
                 dString = My.Resources.String_min
@@ -72,7 +72,7 @@ Partial Module Module_IPCalc
         'Top line is Silk-Screen Assembly Reference Rectangle from previous calculation
         iLineArt = Artwork.GetArtworkSize
         ReDim Preserve LandPatrn.Artworks(iLineArt)
-        LandPatrn.Artworks(iLineArt) = Artwork.CreateLine(LayerNumber.Assembly, AS_Orig2, DimMod.Top, AS_Orig1, ThisDoc.Draft.AsyLn, "")
+        LandPatrn.Artworks(iLineArt) = Artwork.CreateLine(LayerNumber.ADT, AS_Orig2, DimMod.Top, AS_Orig1, ThisDoc.Draft.AsyLn, "")
 
         'Create the bottom line only if the pin 1 position is neither at the Top Left \ Top Right of the component
         If LandPatrn.Pins(1).Loc.Y <> CornerPins(0).Y Or LandPatrn.Pins(1).Loc.Y <> CornerPins(0).Y Then
@@ -81,7 +81,7 @@ Partial Module Module_IPCalc
             AS_Orig2.Y -= ThisDoc.Comp.Dimens.Pitch
             iLineArt = Artwork.GetArtworkSize
             ReDim Preserve LandPatrn.Artworks(iLineArt)
-            LandPatrn.Artworks(iLineArt) = Artwork.CreateLine(LayerNumber.Assembly, AS_Orig2, DimMod.Top, AS_Orig1, ThisDoc.Draft.AsyLn, "")
+            LandPatrn.Artworks(iLineArt) = Artwork.CreateLine(LayerNumber.ADT, AS_Orig2, DimMod.Top, AS_Orig1, ThisDoc.Draft.AsyLn, "")
         End If
 
         'Is user defined to use land pattern for Reference Byte
@@ -107,9 +107,9 @@ Partial Module Module_IPCalc
                     ' Shape code 1 gives an unrotated rectangle. Any other value gives an oblong
                     ' that takes the pin's rotation.
                     If pinShape = 1 Then
-                        LandPatrn.Artworks(iLineArt) = Artwork.CreateRect(LayerNumber.Assembly, AS_Orig2, DimMod.Top, AssyRef_Size, ThisDoc.Draft.AsyLn, "", False)
+                        LandPatrn.Artworks(iLineArt) = Artwork.CreateRect(LayerNumber.ADT, AS_Orig2, DimMod.Top, AssyRef_Size, ThisDoc.Draft.AsyLn, "", False)
                     Else
-                        LandPatrn.Artworks(iLineArt) = Artwork.CreateObl(LayerNumber.Assembly, AS_Orig2, DimMod.Top, AssyRef_Size, ThisDoc.Draft.AsyLn, LandPatrn.Pins(iPin).Rot)
+                        LandPatrn.Artworks(iLineArt) = Artwork.CreateObl(LayerNumber.ADT, AS_Orig2, DimMod.Top, AssyRef_Size, ThisDoc.Draft.AsyLn, LandPatrn.Pins(iPin).Rot)
                     End If
                 End If
             Next
@@ -124,12 +124,12 @@ Partial Module Module_IPCalc
         AssyRef_Size.size.H = AssyRef.size.H
         iLineArt = Artwork.GetArtworkSize
         ReDim Preserve LandPatrn.Artworks(iLineArt)
-        LandPatrn.Artworks(iLineArt) = Artwork.CreateRect(LayerNumber.Assembly, AS_Orig2, DimMod.Top, AssyRef_Size, ThisDoc.Draft.AsyLn, "", False)
+        LandPatrn.Artworks(iLineArt) = Artwork.CreateRect(LayerNumber.ADT, AS_Orig2, DimMod.Top, AssyRef_Size, ThisDoc.Draft.AsyLn, "", False)
 
         'Add dimension String for the assembly reference size
         iLineArt = Artwork.GetDimArtSize()
         ReDim Preserve LandPatrn.DimPts(iLineArt)
-        LandPatrn.DimPts(iLineArt).iLyr = LayerNumber.Assembly
+        LandPatrn.DimPts(iLineArt).iLyr = LayerNumber.ADT
         LandPatrn.DimPts(iLineArt).View = "T"
         ' Lower edge from (-W/2, -H/2) to (W/2, -H/2); for example, W = 10 and H = 4 give (-5, -2)
         ' to (5, -2).
@@ -147,7 +147,7 @@ Partial Module Module_IPCalc
 
         iLineArt = Artwork.GetDimArtSize()
         ReDim Preserve LandPatrn.DimPts(iLineArt)
-        LandPatrn.DimPts(iLineArt).iLyr = LayerNumber.Assembly
+        LandPatrn.DimPts(iLineArt).iLyr = LayerNumber.ADT
         LandPatrn.DimPts(iLineArt).View = "T"
         ' Right edge from (W/2, -H/2) up to (W/2, H/2).
         LandPatrn.DimPts(iLineArt).PtA.X = AssyRef_Size.size.W / 2

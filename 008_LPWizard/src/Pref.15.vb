@@ -19,7 +19,7 @@ Partial Public Class Pref
         If ColorDialog1.ShowDialog <> Windows.Forms.DialogResult.Cancel Then
             InputChanged()
             BtnLyrDispKT.BackColor = ColorDialog1.Color
-            UpdateDispCol(Dat.Lyr.Kt)
+            UpdateDispCol(LayerNumber.KT)
         End If
     End Sub
     ''' <summary>
@@ -31,7 +31,7 @@ Partial Public Class Pref
         If ColorDialog1.ShowDialog <> Windows.Forms.DialogResult.Cancel Then
             InputChanged()
             BtnLyrPtrKT.BackColor = ColorDialog1.Color
-            UpdatePtrCol(Dat.Lyr.Kt)
+            UpdatePtrCol(LayerNumber.KT)
         End If
     End Sub
     Private Sub BtnLyrDispKI_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BtnLyrDispKI.Click
@@ -39,7 +39,7 @@ Partial Public Class Pref
         If ColorDialog1.ShowDialog <> Windows.Forms.DialogResult.Cancel Then
             InputChanged()
             BtnLyrDispKI.BackColor = ColorDialog1.Color
-            UpdateDispCol(Dat.Lyr.Ki)
+            UpdateDispCol(LayerNumber.KI)
         End If
     End Sub
     Private Sub BtnLyrPtrKI_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BtnLyrPtrKI.Click
@@ -47,7 +47,7 @@ Partial Public Class Pref
         If ColorDialog1.ShowDialog <> Windows.Forms.DialogResult.Cancel Then
             InputChanged()
             BtnLyrPtrKI.BackColor = ColorDialog1.Color
-            UpdatePtrCol(Dat.Lyr.Ki)
+            UpdatePtrCol(LayerNumber.KI)
         End If
     End Sub
     Private Sub BtnLyrDispKB_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BtnLyrDispKB.Click
@@ -55,7 +55,7 @@ Partial Public Class Pref
         If ColorDialog1.ShowDialog <> Windows.Forms.DialogResult.Cancel Then
             InputChanged()
             BtnLyrDispKB.BackColor = ColorDialog1.Color
-            UpdateDispCol(Dat.Lyr.Kb)
+            UpdateDispCol(LayerNumber.KB)
         End If
     End Sub
     Private Sub BtnLyrPtrKB_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BtnLyrPtrKB.Click
@@ -63,7 +63,7 @@ Partial Public Class Pref
         If ColorDialog1.ShowDialog <> Windows.Forms.DialogResult.Cancel Then
             InputChanged()
             BtnLyrPtrKB.BackColor = ColorDialog1.Color
-            UpdatePtrCol(Dat.Lyr.Kb)
+            UpdatePtrCol(LayerNumber.KB)
         End If
     End Sub
 
@@ -72,7 +72,7 @@ Partial Public Class Pref
         If ColorDialog1.ShowDialog <> Windows.Forms.DialogResult.Cancel Then
             InputChanged()
             BtnLyrDispBG.BackColor = ColorDialog1.Color
-            UpdateDispCol(Dat.Lyr.Grd)
+            UpdateDispCol(LayerNumber.BG)
         End If
     End Sub
     Private Sub BtnLyrPtrBG_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BtnLyrPtrBG.Click
@@ -80,7 +80,7 @@ Partial Public Class Pref
         If ColorDialog1.ShowDialog <> Windows.Forms.DialogResult.Cancel Then
             InputChanged()
             BtnLyrPtrBG.BackColor = ColorDialog1.Color
-            UpdatePtrCol(Dat.Lyr.Grd)
+            UpdatePtrCol(LayerNumber.BG)
         End If
     End Sub
     ''' <summary>
@@ -91,7 +91,7 @@ Partial Public Class Pref
         If ColorDialog1.ShowDialog <> Windows.Forms.DialogResult.Cancel Then
             InputChanged()
             BtnLyrDispHiLt.BackColor = ColorDialog1.Color
-            UpdateDispCol(Dat.Lyr.Ink)
+            UpdateDispCol(LayerNumber.HiLt)
         End If
     End Sub
     Private Sub BtnLyrDispComp_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BtnLyrDispComp.Click
@@ -99,7 +99,7 @@ Partial Public Class Pref
         If ColorDialog1.ShowDialog <> Windows.Forms.DialogResult.Cancel Then
             InputChanged()
             BtnLyrDispComp.BackColor = ColorDialog1.Color
-            UpdateDispCol(Dat.Lyr.Comp)
+            UpdateDispCol(LayerNumber.Comp)
         End If
     End Sub
     Private Sub BtnLyrPtrComp_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BtnLyrPtrComp.Click
@@ -107,7 +107,7 @@ Partial Public Class Pref
         If ColorDialog1.ShowDialog <> Windows.Forms.DialogResult.Cancel Then
             InputChanged()
             BtnLyrPtrComp.BackColor = ColorDialog1.Color
-            UpdatePtrCol(Dat.Lyr.Comp)
+            UpdatePtrCol(LayerNumber.Comp)
         End If
     End Sub
     Private Sub BtnLyrDispGoal_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BtnLyrDispGoal.Click
@@ -115,7 +115,7 @@ Partial Public Class Pref
         If ColorDialog1.ShowDialog <> Windows.Forms.DialogResult.Cancel Then
             InputChanged()
             BtnLyrDispGoal.BackColor = ColorDialog1.Color
-            UpdateDispCol(Dat.Lyr.Gl)
+            UpdateDispCol(LayerNumber.Goal)
         End If
     End Sub
     Private Sub BtnLyrPtrGoal_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BtnLyrPtrGoal.Click
@@ -123,7 +123,7 @@ Partial Public Class Pref
         If ColorDialog1.ShowDialog <> Windows.Forms.DialogResult.Cancel Then
             InputChanged()
             BtnLyrPtrGoal.BackColor = ColorDialog1.Color
-            UpdatePtrCol(Dat.Lyr.Gl)
+            UpdatePtrCol(LayerNumber.Goal)
         End If
     End Sub
     Private Sub BtnLyrDispDimens_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BtnLyrDispDimens.Click
@@ -131,7 +131,7 @@ Partial Public Class Pref
         If ColorDialog1.ShowDialog <> Windows.Forms.DialogResult.Cancel Then
             InputChanged()
             BtnLyrDispDimens.BackColor = ColorDialog1.Color
-            UpdateDispCol(Dat.Lyr.Dim)
+            UpdateDispCol(LayerNumber.Dimens)
         End If
     End Sub
     Private Sub BtnLyrPtrDimens_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BtnLyrPtrDimens.Click
@@ -139,7 +139,7 @@ Partial Public Class Pref
         If ColorDialog1.ShowDialog <> Windows.Forms.DialogResult.Cancel Then
             InputChanged()
             BtnLyrPtrDimens.BackColor = ColorDialog1.Color
-            UpdatePtrCol(Dat.Lyr.Dim)
+            UpdatePtrCol(LayerNumber.Dimens)
         End If
     End Sub
     Private Sub BtnLyrDispPinNo_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BtnLyrDispPinNo.Click
@@ -147,7 +147,7 @@ Partial Public Class Pref
         If ColorDialog1.ShowDialog <> Windows.Forms.DialogResult.Cancel Then
             InputChanged()
             BtnLyrDispPinNo.BackColor = ColorDialog1.Color
-            UpdateDispCol(Dat.Lyr.PinNo)
+            UpdateDispCol(LayerNumber.PinNo)
         End If
     End Sub
     Private Sub BtnLyrPtrPinNo_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BtnLyrPtrPinNo.Click
@@ -155,7 +155,7 @@ Partial Public Class Pref
         If ColorDialog1.ShowDialog <> Windows.Forms.DialogResult.Cancel Then
             InputChanged()
             BtnLyrPtrPinNo.BackColor = ColorDialog1.Color
-            UpdatePtrCol(Dat.Lyr.PinNo)
+            UpdatePtrCol(LayerNumber.PinNo)
         End If
     End Sub
 
@@ -512,16 +512,16 @@ Partial Public Class Pref
             ' The radio buttons map to environment suffix strings. The user environment maps to
             ' the Base suffix.
             Case PnlSMStg.RadBtnMost.Name
-                Return DfltPref.Glbl.eSufx(eSfx.Most)
+                Return DfltPref.Glbl.eSufx(SMEnvironment.Most)
 
             Case PnlSMStg.RadBtnNom.Name
-                Return DfltPref.Glbl.eSufx(eSfx.Nom)
+                Return DfltPref.Glbl.eSufx(SMEnvironment.Nom)
 
             Case PnlSMStg.RadBtnLeast.Name
-                Return DfltPref.Glbl.eSufx(eSfx.Least)
+                Return DfltPref.Glbl.eSufx(SMEnvironment.Least)
 
             Case PnlSMStg.RadBtnUsrEnviron.Name
-                Return DfltPref.Glbl.eSufx(eSfx.Base)
+                Return DfltPref.Glbl.eSufx(SMEnvironment.User)
 
             Case Else
                 Return String.Empty

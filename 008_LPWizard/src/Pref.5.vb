@@ -30,7 +30,7 @@ Partial Public Class Pref
             CboBxFidRot.SelectedIndex = 0
         End If
         ' Any shape other than the square name shows as index 0.
-        If (IntrmPref.Fiducial.Shape = Shape.Sqr.Name()) Then
+        If (IntrmPref.Fiducial.Shape = Shape.Sqr.Name) Then
             CboBxFidShp.SelectedIndex = 1
         Else
             CboBxFidShp.SelectedIndex = 0
@@ -81,7 +81,7 @@ Partial Public Class Pref
         TxtBxDfltTrmAtK.Text = IntrmPref.Glbl.Unit.ConvertToString(DfltPref.Rule.TrmAtK)
         'Environment and Fab Level...
         ReDim ThisStg.Dflt(2)                                   'Set the size of the default array
-        TxtBxGlblEnvSfx.Text = (IntrmPref.Glbl.eSufx(eEnvction.uSr))
+        TxtBxGlblEnvSfx.Text = (IntrmPref.Glbl.eSufx(SMEnvironment.User))
         ' The User entry takes its label from TxtBxGlblEnvSfx, so the suffix text has to be filled
         ' in first.
         UpdateUsrEnv()
@@ -89,7 +89,7 @@ Partial Public Class Pref
         ' selection made earlier would be lost. The offset of one skips the SetLocally entry at
         ' index 0, so iEnv 0 selects index 1 and iEnv -1 selects SetLocally.
         CboBxGlbEnv.SelectedIndex = IntrmPref.Glbl.iEnv + 1
-        TxtBxGlblFabLvlSfx.Text = (IntrmPref.Glbl.fSufx(eFabLvl.uSr))
+        TxtBxGlblFabLvlSfx.Text = (IntrmPref.Glbl.fSufx(PthFabLevel.User))
         ' Needs TxtBxGlblFabLvlSfx to be filled already, because the User entry copies its text.
         UpdateUsrFabLvl()
         ' Same offset of one as the environment list. This list has six entries, so iFabLvl must
@@ -175,7 +175,7 @@ Partial Public Class Pref
         ' PrefID.Glbl, the selection stays as it is.
         For i = 0 To (TreeView1.Nodes.Count - 1)                                    'Look for the corresponding Node
             Dim s As String = TreeView1.Nodes(i).Text
-            If (s = LP_Wizard.PrefID.Glbl) Then
+            If (s = PrefID.Glbl) Then
                 TreeView1.SelectedNode = TreeView1.Nodes(i)
                 TreeView1.SelectedNode.EnsureVisible()
                 Exit For
@@ -191,9 +191,9 @@ Partial Public Class Pref
         ' again afterwards.
         CboBxGlbEnv.Items.Clear()
         CboBxGlbEnv.Items.Add(My.Resources.SetLocally)
-        CboBxGlbEnv.Items.Add(My.Resources.Most & " - " & DfltPref.Glbl.eSufx(eEnvction.Most))
-        CboBxGlbEnv.Items.Add(My.Resources.Nominal & " - " & DfltPref.Glbl.eSufx(eEnvction.Nmnl))
-        CboBxGlbEnv.Items.Add(My.Resources.Least & " - " & DfltPref.Glbl.eSufx(eEnvction.Least))
+        CboBxGlbEnv.Items.Add(My.Resources.Most & " - " & DfltPref.Glbl.eSufx(SMEnvironment.Most))
+        CboBxGlbEnv.Items.Add(My.Resources.Nominal & " - " & DfltPref.Glbl.eSufx(SMEnvironment.Nom))
+        CboBxGlbEnv.Items.Add(My.Resources.Least & " - " & DfltPref.Glbl.eSufx(SMEnvironment.Least))
         ' The User label copies the current suffix text, so the list has to be rebuilt whenever
         ' that text changes.
         CboBxGlbEnv.Items.Add(My.Resources.User & " - " & TxtBxGlblEnvSfx.Text)
@@ -204,12 +204,12 @@ Partial Public Class Pref
         PaneW = Me.Width
         CboBxGlblFabLvl.Items.Clear()
         CboBxGlblFabLvl.Items.Add(My.Resources.SetLocally)
-        CboBxGlblFabLvl.Items.Add(My.Resources.Most & " - " & DfltPref.Glbl.fSufx(eFabLvl.Most))
-        CboBxGlblFabLvl.Items.Add(My.Resources.Nominal & " - " & DfltPref.Glbl.fSufx(eFabLvl.Nmnl))
-        CboBxGlblFabLvl.Items.Add(My.Resources.Least & " - " & DfltPref.Glbl.fSufx(eFabLvl.Least))
+        CboBxGlblFabLvl.Items.Add(My.Resources.Most & " - " & DfltPref.Glbl.fSufx(PthFabLevel.Most))
+        CboBxGlblFabLvl.Items.Add(My.Resources.Nominal & " - " & DfltPref.Glbl.fSufx(PthFabLevel.Nom))
+        CboBxGlblFabLvl.Items.Add(My.Resources.Least & " - " & DfltPref.Glbl.fSufx(PthFabLevel.Least))
         CboBxGlblFabLvl.Items.Add(My.Resources.User & " - " & TxtBxGlblFabLvlSfx.Text)
         ' Only the fab-level list has this sixth entry at index 5.
-        CboBxGlblFabLvl.Items.Add(My.Resources.Proportional & " - " & DfltPref.Glbl.fSufx(eFabLvl.Prp))
+        CboBxGlblFabLvl.Items.Add(My.Resources.Proportional & " - " & DfltPref.Glbl.fSufx(PthFabLevel.Prop))
     End Sub
 
     '***********************************
@@ -217,72 +217,72 @@ Partial Public Class Pref
     Private Sub LoadLayers()
         ' FromArgb needs each of A, R, G and B in the range 0 to 255, otherwise it throws
         ' ArgumentException. c is reused as the layer index for each pair of buttons.
-        Dim c As Integer = CInt(eLmr.PdTp)
+        Dim c As Integer = CInt(LayerNumber.Top)
         BtnLyrDispPadT.BackColor = Drawing.Color.FromArgb(IntrmPref.Lyr(c).DispCol.A, IntrmPref.Lyr(c).DispCol.R, IntrmPref.Lyr(c).DispCol.G, IntrmPref.Lyr(c).DispCol.B)
         BtnLyrPtrPadT.BackColor = Drawing.Color.FromArgb(IntrmPref.Lyr(c).PtrCol.A, IntrmPref.Lyr(c).PtrCol.R, IntrmPref.Lyr(c).PtrCol.G, IntrmPref.Lyr(c).PtrCol.B)
-        c = CInt(eLmr.PdIP)
+        c = CInt(LayerNumber.InrP)
         BtnLyrDispPadIP.BackColor = Drawing.Color.FromArgb(IntrmPref.Lyr(c).DispCol.A, IntrmPref.Lyr(c).DispCol.R, IntrmPref.Lyr(c).DispCol.G, IntrmPref.Lyr(c).DispCol.B)
         BtnLyrPtrPadIP.BackColor = Drawing.Color.FromArgb(IntrmPref.Lyr(c).PtrCol.A, IntrmPref.Lyr(c).PtrCol.R, IntrmPref.Lyr(c).PtrCol.G, IntrmPref.Lyr(c).PtrCol.B)
-        c = CInt(eLmr.PdAP)
+        c = CInt(LayerNumber.InrAP)
         BtnLyrDispPadAP.BackColor = Drawing.Color.FromArgb(IntrmPref.Lyr(c).DispCol.A, IntrmPref.Lyr(c).DispCol.R, IntrmPref.Lyr(c).DispCol.G, IntrmPref.Lyr(c).DispCol.B)
         BtnLyrPtrPadAP.BackColor = Drawing.Color.FromArgb(IntrmPref.Lyr(c).PtrCol.A, IntrmPref.Lyr(c).PtrCol.R, IntrmPref.Lyr(c).PtrCol.G, IntrmPref.Lyr(c).PtrCol.B)
-        c = CInt(eLmr.PdTh)
+        c = CInt(LayerNumber.InrTh)
         BtnLyrDispPadTh.BackColor = Drawing.Color.FromArgb(IntrmPref.Lyr(c).DispCol.A, IntrmPref.Lyr(c).DispCol.R, IntrmPref.Lyr(c).DispCol.G, IntrmPref.Lyr(c).DispCol.B)
         BtnLyrPtrPadTh.BackColor = Drawing.Color.FromArgb(IntrmPref.Lyr(c).PtrCol.A, IntrmPref.Lyr(c).PtrCol.R, IntrmPref.Lyr(c).PtrCol.G, IntrmPref.Lyr(c).PtrCol.B)
-        c = CInt(eLmr.PdBt)
+        c = CInt(LayerNumber.Bot)
         BtnLyrDispPadB.BackColor = Drawing.Color.FromArgb(IntrmPref.Lyr(c).DispCol.A, IntrmPref.Lyr(c).DispCol.R, IntrmPref.Lyr(c).DispCol.G, IntrmPref.Lyr(c).DispCol.B)
         BtnLyrPtrPadB.BackColor = Drawing.Color.FromArgb(IntrmPref.Lyr(c).PtrCol.A, IntrmPref.Lyr(c).PtrCol.R, IntrmPref.Lyr(c).PtrCol.G, IntrmPref.Lyr(c).PtrCol.B)
-        c = CInt(eLmr.Smt)
+        c = CInt(LayerNumber.SMT)
         BtnLyrDispSMT.BackColor = Drawing.Color.FromArgb(IntrmPref.Lyr(c).DispCol.A, IntrmPref.Lyr(c).DispCol.R, IntrmPref.Lyr(c).DispCol.G, IntrmPref.Lyr(c).DispCol.B)
         BtnLyrPtrSMT.BackColor = Drawing.Color.FromArgb(IntrmPref.Lyr(c).PtrCol.A, IntrmPref.Lyr(c).PtrCol.R, IntrmPref.Lyr(c).PtrCol.G, IntrmPref.Lyr(c).PtrCol.B)
-        c = CInt(eLmr.Smb)
+        c = CInt(LayerNumber.SMB)
         BtnLyrDispSMB.BackColor = Drawing.Color.FromArgb(IntrmPref.Lyr(c).DispCol.A, IntrmPref.Lyr(c).DispCol.R, IntrmPref.Lyr(c).DispCol.G, IntrmPref.Lyr(c).DispCol.B)
         BtnLyrPtrSMB.BackColor = Drawing.Color.FromArgb(IntrmPref.Lyr(c).PtrCol.A, IntrmPref.Lyr(c).PtrCol.R, IntrmPref.Lyr(c).PtrCol.G, IntrmPref.Lyr(c).PtrCol.B)
-        c = CInt(eLmr.Pmt)
+        c = CInt(LayerNumber.PMT)
         BtnLyrDispPMT.BackColor = Drawing.Color.FromArgb(IntrmPref.Lyr(c).DispCol.A, IntrmPref.Lyr(c).DispCol.R, IntrmPref.Lyr(c).DispCol.G, IntrmPref.Lyr(c).DispCol.B)
         BtnLyrPtrPMT.BackColor = Drawing.Color.FromArgb(IntrmPref.Lyr(c).PtrCol.A, IntrmPref.Lyr(c).PtrCol.R, IntrmPref.Lyr(c).PtrCol.G, IntrmPref.Lyr(c).PtrCol.B)
-        c = CInt(eLmr.SlkT)
+        c = CInt(LayerNumber.SST)
         BtnLyrDispSilkT.BackColor = Drawing.Color.FromArgb(IntrmPref.Lyr(c).DispCol.A, IntrmPref.Lyr(c).DispCol.R, IntrmPref.Lyr(c).DispCol.G, IntrmPref.Lyr(c).DispCol.B)
         BtnLyrPtrSilkT.BackColor = Drawing.Color.FromArgb(IntrmPref.Lyr(c).PtrCol.A, IntrmPref.Lyr(c).PtrCol.R, IntrmPref.Lyr(c).PtrCol.G, IntrmPref.Lyr(c).PtrCol.B)
-        c = CInt(eLmr.AssT)
+        c = CInt(LayerNumber.ADT)
         BtnLyrDispAsyT.BackColor = Drawing.Color.FromArgb(IntrmPref.Lyr(c).DispCol.A, IntrmPref.Lyr(c).DispCol.R, IntrmPref.Lyr(c).DispCol.G, IntrmPref.Lyr(c).DispCol.B)
         BtnLyrPtrAsyT.BackColor = Drawing.Color.FromArgb(IntrmPref.Lyr(c).PtrCol.A, IntrmPref.Lyr(c).PtrCol.R, IntrmPref.Lyr(c).PtrCol.G, IntrmPref.Lyr(c).PtrCol.B)
-        c = CInt(eLmr.AssB)
+        c = CInt(LayerNumber.ADB)
         BtnLyrDispAsyB.BackColor = Drawing.Color.FromArgb(IntrmPref.Lyr(c).DispCol.A, IntrmPref.Lyr(c).DispCol.R, IntrmPref.Lyr(c).DispCol.G, IntrmPref.Lyr(c).DispCol.B)
         BtnLyrPtrAsyB.BackColor = Drawing.Color.FromArgb(IntrmPref.Lyr(c).PtrCol.A, IntrmPref.Lyr(c).PtrCol.R, IntrmPref.Lyr(c).PtrCol.G, IntrmPref.Lyr(c).PtrCol.B)
-        c = CInt(eLmr.Bdy)
+        c = CInt(LayerNumber.CY)
         BtnLyrDispCY.BackColor = Drawing.Color.FromArgb(IntrmPref.Lyr(c).DispCol.A, IntrmPref.Lyr(c).DispCol.R, IntrmPref.Lyr(c).DispCol.G, IntrmPref.Lyr(c).DispCol.B)
         BtnLyrPtrCY.BackColor = Drawing.Color.FromArgb(IntrmPref.Lyr(c).PtrCol.A, IntrmPref.Lyr(c).PtrCol.R, IntrmPref.Lyr(c).PtrCol.G, IntrmPref.Lyr(c).PtrCol.B)
-        c = CInt(eLmr.Bdy3D)
+        c = CInt(LayerNumber.Otl)
         BtnLyrDisp3D.BackColor = Drawing.Color.FromArgb(IntrmPref.Lyr(c).DispCol.A, IntrmPref.Lyr(c).DispCol.R, IntrmPref.Lyr(c).DispCol.G, IntrmPref.Lyr(c).DispCol.B)
         BtnLyrPtr3D.BackColor = Drawing.Color.FromArgb(IntrmPref.Lyr(c).PtrCol.A, IntrmPref.Lyr(c).PtrCol.R, IntrmPref.Lyr(c).PtrCol.G, IntrmPref.Lyr(c).PtrCol.B)
-        c = CInt(eLmr.KeepTp)
+        c = CInt(LayerNumber.KT)
         BtnLyrDispKT.BackColor = Drawing.Color.FromArgb(UsrPref.Lyr(c).DispCol.A, UsrPref.Lyr(c).DispCol.R, UsrPref.Lyr(c).DispCol.G, UsrPref.Lyr(c).DispCol.B)
         BtnLyrPtrKT.BackColor = Drawing.Color.FromArgb(IntrmPref.Lyr(c).PtrCol.A, IntrmPref.Lyr(c).PtrCol.R, IntrmPref.Lyr(c).PtrCol.G, IntrmPref.Lyr(c).PtrCol.B)
-        c = CInt(eLmr.Keepin)
+        c = CInt(LayerNumber.KI)
         BtnLyrDispKI.BackColor = Drawing.Color.FromArgb(UsrPref.Lyr(c).DispCol.A, UsrPref.Lyr(c).DispCol.R, UsrPref.Lyr(c).DispCol.G, UsrPref.Lyr(c).DispCol.B)
         BtnLyrPtrKI.BackColor = Drawing.Color.FromArgb(IntrmPref.Lyr(c).PtrCol.A, IntrmPref.Lyr(c).PtrCol.R, IntrmPref.Lyr(c).PtrCol.G, IntrmPref.Lyr(c).PtrCol.B)
-        c = CInt(eLmr.Keepout)
+        c = CInt(LayerNumber.KB)
         BtnLyrDispKB.BackColor = Drawing.Color.FromArgb(UsrPref.Lyr(c).DispCol.A, UsrPref.Lyr(c).DispCol.R, UsrPref.Lyr(c).DispCol.G, UsrPref.Lyr(c).DispCol.B)
         BtnLyrPtrKB.BackColor = Drawing.Color.FromArgb(IntrmPref.Lyr(c).PtrCol.A, IntrmPref.Lyr(c).PtrCol.R, IntrmPref.Lyr(c).PtrCol.G, IntrmPref.Lyr(c).PtrCol.B)
-        c = CInt(eLmr.Base)
+        c = CInt(LayerNumber.BG)
         BtnLyrDispBG.BackColor = Drawing.Color.FromArgb(IntrmPref.Lyr(c).DispCol.A, IntrmPref.Lyr(c).DispCol.R, IntrmPref.Lyr(c).DispCol.G, IntrmPref.Lyr(c).DispCol.B)
         BtnLyrPtrBG.BackColor = Drawing.Color.FromArgb(IntrmPref.Lyr(c).PtrCol.A, IntrmPref.Lyr(c).PtrCol.R, IntrmPref.Lyr(c).PtrCol.G, IntrmPref.Lyr(c).PtrCol.B)
-        c = CInt(eLmr.HiLt)
+        c = CInt(LayerNumber.HiLt)
         BtnLyrDispHiLt.BackColor = Drawing.Color.FromArgb(IntrmPref.Lyr(c).DispCol.A, IntrmPref.Lyr(c).DispCol.R, IntrmPref.Lyr(c).DispCol.G, IntrmPref.Lyr(c).DispCol.B)
-        c = CInt(eLmr.Comp)
+        c = CInt(LayerNumber.Comp)
         BtnLyrDispComp.BackColor = Drawing.Color.FromArgb(IntrmPref.Lyr(c).DispCol.A, IntrmPref.Lyr(c).DispCol.R, IntrmPref.Lyr(c).DispCol.G, IntrmPref.Lyr(c).DispCol.B)
         BtnLyrPtrComp.BackColor = Drawing.Color.FromArgb(IntrmPref.Lyr(c).PtrCol.A, IntrmPref.Lyr(c).PtrCol.R, IntrmPref.Lyr(c).PtrCol.G, IntrmPref.Lyr(c).PtrCol.B)
-        c = CInt(eLmr.Goal)
+        c = CInt(LayerNumber.Goal)
         BtnLyrDispGoal.BackColor = Drawing.Color.FromArgb(IntrmPref.Lyr(c).DispCol.A, IntrmPref.Lyr(c).DispCol.R, IntrmPref.Lyr(c).DispCol.G, IntrmPref.Lyr(c).DispCol.B)
         BtnLyrPtrGoal.BackColor = Drawing.Color.FromArgb(IntrmPref.Lyr(c).PtrCol.A, IntrmPref.Lyr(c).PtrCol.R, IntrmPref.Lyr(c).PtrCol.G, IntrmPref.Lyr(c).PtrCol.B)
-        c = CInt(eLmr.HiLt)
+        c = CInt(LayerNumber.HiLt)
         BtnLyrDispDimens.BackColor = Drawing.Color.FromArgb(IntrmPref.Lyr(c).DispCol.A, IntrmPref.Lyr(c).DispCol.R, IntrmPref.Lyr(c).DispCol.G, IntrmPref.Lyr(c).DispCol.B)
         BtnLyrPtrDimens.BackColor = Drawing.Color.FromArgb(IntrmPref.Lyr(c).PtrCol.A, IntrmPref.Lyr(c).PtrCol.R, IntrmPref.Lyr(c).PtrCol.G, IntrmPref.Lyr(c).PtrCol.B)
-        c = CInt(eLmr.Dimens)
+        c = CInt(LayerNumber.Dimens)
         BtnLyrDispDimens.BackColor = Drawing.Color.FromArgb(IntrmPref.Lyr(c).DispCol.A, IntrmPref.Lyr(c).DispCol.R, IntrmPref.Lyr(c).DispCol.G, IntrmPref.Lyr(c).DispCol.B)
         BtnLyrPtrDimens.BackColor = Drawing.Color.FromArgb(IntrmPref.Lyr(c).PtrCol.A, IntrmPref.Lyr(c).PtrCol.R, IntrmPref.Lyr(c).PtrCol.G, IntrmPref.Lyr(c).PtrCol.B)
-        c = CInt(eLmr.Pin)
+        c = CInt(LayerNumber.PinNo)
         BtnLyrDispPinNo.BackColor = Drawing.Color.FromArgb(IntrmPref.Lyr(c).DispCol.A, IntrmPref.Lyr(c).DispCol.R, IntrmPref.Lyr(c).DispCol.G, IntrmPref.Lyr(c).DispCol.B)
         BtnLyrPtrPinNo.BackColor = Drawing.Color.FromArgb(IntrmPref.Lyr(c).PtrCol.A, IntrmPref.Lyr(c).PtrCol.R, IntrmPref.Lyr(c).PtrCol.G, IntrmPref.Lyr(c).PtrCol.B)
     End Sub

@@ -110,71 +110,71 @@ Partial Public Class Pref
                             ' Only the grid-array families (BGA, CGA, LGA) call Show_GAStg, and
                             ' they set no Check flags here.
                             Show_GAStg()
-                            GrpBxCalcPref.Text = Components.GetDescByCompType(CompType.BGA)
+                            GrpBxCalcPref.Text = Globals.Components.GetDescByCompType(CompType.BGA)
                             PrefCalcType = CompType.BGA
                             Load_GAProc(IntrmPref.Calc.BGA, DfltPref.Calc.BGA)
                         ElseIf .Equals(PrefID.CAE) Then
-                            GrpBxCalcPref.Text = Components.GetDescByCompType(CompType.CAE)
+                            GrpBxCalcPref.Text = Globals.Components.GetDescByCompType(CompType.CAE)
                             PrefCalcType = CompType.CAE
                             Check.CrnrRad = True
                             LoadToHlSdProc(IntrmPref.Calc.CAE, DfltPref.Calc.CAE)
                         ElseIf .Equals(PrefID.CGA) Then
                             Show_GAStg()
-                            GrpBxCalcPref.Text = Components.GetDescByCompType(CompType.CGA)
+                            GrpBxCalcPref.Text = Globals.Components.GetDescByCompType(CompType.CGA)
                             PrefCalcType = CompType.CGA
                             Load_GAProc(IntrmPref.Calc.CGA, DfltPref.Calc.CGA)
                         ElseIf .Equals(PrefID.XTL) Then
-                            GrpBxCalcPref.Text = Components.GetDescByCompType(CompType.XTL)
+                            GrpBxCalcPref.Text = Globals.Components.GetDescByCompType(CompType.XTL)
                             PrefCalcType = CompType.XTL
                             Check.CrnrRad = True
                             LoadToHlSdProc(IntrmPref.Calc.XTL, DfltPref.Calc.XTL)
                         ElseIf .Equals(PrefID.CHP) Then
-                            GrpBxCalcPref.Text = Components.GetDescByCompType(CompType.CHP)
+                            GrpBxCalcPref.Text = Globals.Components.GetDescByCompType(CompType.CHP)
                             PrefCalcType = CompType.CHP
                             Check.CrnrRad = True
                             LoadToHlSdProc(IntrmPref.Calc.CHP, DfltPref.Calc.CHP)
                         ElseIf .Equals(PrefID.CHPA) Then
-                            GrpBxCalcPref.Text = Components.GetDescByCompType(CompType.CHPArray)
+                            GrpBxCalcPref.Text = Globals.Components.GetDescByCompType(CompType.CHPArray)
                             PrefCalcType = CompType.CHPArray
                             Check.CrnrRad = True
                             LoadToHlSdProc(IntrmPref.Calc.CHPA, DfltPref.Calc.CHPA)
                         ElseIf .Equals(PrefID.DFN) Then
-                            GrpBxCalcPref.Text = Components.GetDescByCompType(CompType.DFN)
+                            GrpBxCalcPref.Text = Globals.Components.GetDescByCompType(CompType.DFN)
                             PrefCalcType = CompType.DFN
                             Check.CrnrRad = True
                             LoadDFNProc(IntrmPref.Calc.DFN, DfltPref.Calc.DFN)
                         ElseIf .Equals(PrefID.DIOSV) Then
-                            GrpBxCalcPref.Text = Components.GetDescByCompType(CompType.DIOSV)
+                            GrpBxCalcPref.Text = Globals.Components.GetDescByCompType(CompType.DIOSV)
                             PrefCalcType = CompType.DIOSV
                             Check.CrnrRad = True
                             LoadToHlSdProc(IntrmPref.Calc.DIOSV, DfltPref.Calc.DIOSV)
                         ElseIf .Equals(PrefID.LCC) Then
-                            GrpBxCalcPref.Text = Components.GetDescByCompType(CompType.LCC)
+                            GrpBxCalcPref.Text = Globals.Components.GetDescByCompType(CompType.LCC)
                             PrefCalcType = CompType.LCC
                             Check.CrnrRad = True
                             LoadToHlSdProc(IntrmPref.Calc.LCC, DfltPref.Calc.LCC)
                         ElseIf .Equals(PrefID.LGA) Then
                             Show_GAStg()
-                            GrpBxCalcPref.Text = Components.GetDescByCompType(CompType.LGA)
+                            GrpBxCalcPref.Text = Globals.Components.GetDescByCompType(CompType.LGA)
                             PrefCalcType = CompType.LGA
                             Load_GAProc(IntrmPref.Calc.LGA, DfltPref.Calc.LGA)
                         ElseIf .Equals(PrefID.MLD) Then
-                            GrpBxCalcPref.Text = Components.GetDescByCompType(CompType.MLD)
+                            GrpBxCalcPref.Text = Globals.Components.GetDescByCompType(CompType.MLD)
                             PrefCalcType = CompType.MLD
                             Check.CrnrRad = True
                             LoadToHlSdProc(IntrmPref.Calc.MLD, DfltPref.Calc.MLD)
                         ElseIf .Equals(PrefID.MLF) Then
-                            GrpBxCalcPref.Text = Components.GetDescByCompType(CompType.MLF)
+                            GrpBxCalcPref.Text = Globals.Components.GetDescByCompType(CompType.MLF)
                             PrefCalcType = CompType.MLF
                             Check.CrnrRad = True
                             LoadToHlSdProc(IntrmPref.Calc.MLF, DfltPref.Calc.MLF)
                         ElseIf .Equals(PrefID.OSC) Then
-                            GrpBxCalcPref.Text = Components.GetDescByCompType(CompType.OSC)
+                            GrpBxCalcPref.Text = Globals.Components.GetDescByCompType(CompType.OSC)
                             PrefCalcType = CompType.OSC
                             Check.CrnrRad = True
                             LoadOscProc(IntrmPref.Calc.OSC, DfltPref.Calc.OSC)
                         ElseIf .Equals(PrefID.PLC) Then
-                            GrpBxCalcPref.Text = Components.GetDescByCompType(CompType.PLC)
+                            GrpBxCalcPref.Text = Globals.Components.GetDescByCompType(CompType.PLC)
                             PrefCalcType = CompType.PLC
                             Check.PadShp = True
                             Check.Pin1Shp = True
@@ -182,7 +182,7 @@ Partial Public Class Pref
                             Check.CrnrRad = True
                             LoadToHlSdProc(IntrmPref.Calc.PLC, DfltPref.Calc.PLC)
                         ElseIf .Equals(PrefID.QFN) Then
-                            GrpBxCalcPref.Text = Components.GetDescByCompType(CompType.QFN)
+                            GrpBxCalcPref.Text = Globals.Components.GetDescByCompType(CompType.QFN)
                             PrefCalcType = CompType.QFN
                             Check.PadShp = True
                             Check.Pin1Shp = True
@@ -192,7 +192,7 @@ Partial Public Class Pref
                             Check.ThermalTabName = True
                             Load_FNProc(IntrmPref.Calc.QFN, DfltPref.Calc.QFN)
                         ElseIf .Equals(PrefID.QFP) Then
-                            GrpBxCalcPref.Text = Components.GetDescByCompType(CompType.QFP)
+                            GrpBxCalcPref.Text = Globals.Components.GetDescByCompType(CompType.QFP)
                             PrefCalcType = CompType.QFP
                             Check.PadShp = True
                             Check.Pin1Shp = True
@@ -202,7 +202,7 @@ Partial Public Class Pref
                             Check.ThermalTabName = True
                             LoadToHlSdProc(IntrmPref.Calc.QFP, DfltPref.Calc.QFP)
                         ElseIf .Equals(PrefID.SMTConnector) Then
-                            GrpBxCalcPref.Text = Components.GetDescByCompType(CompType.SMTConnector)
+                            GrpBxCalcPref.Text = Globals.Components.GetDescByCompType(CompType.SMTConnector)
                             PrefCalcType = CompType.SMTConnector
                             Check.PadShp = True
                             Check.Pin1Shp = True
@@ -213,7 +213,7 @@ Partial Public Class Pref
                             LblIPCLeadType.Visible = False
                             LoadToSMTConnProc(IntrmPref.Calc.SMTConnector, DfltPref.Calc.SMTConnector)
                         ElseIf .Equals(PrefID.SO) Then
-                            GrpBxCalcPref.Text = Components.GetDescByCompType(CompType.SO)
+                            GrpBxCalcPref.Text = Globals.Components.GetDescByCompType(CompType.SO)
                             PrefCalcType = CompType.SO
                             Check.PadShp = True
                             Check.Pin1Shp = True
@@ -223,14 +223,14 @@ Partial Public Class Pref
                             Check.ThermalTabName = True
                             LoadToHlSdProc(IntrmPref.Calc.SO, DfltPref.Calc.SO)
                         ElseIf .Equals(PrefID.SOD) Then
-                            GrpBxCalcPref.Text = Components.GetDescByCompType(CompType.SOD)
+                            GrpBxCalcPref.Text = Globals.Components.GetDescByCompType(CompType.SOD)
                             PrefCalcType = CompType.SOD
                             Check.PadShp = True
                             Check.Pin1Shp = True
                             Check.CrnrRad = True
                             LoadToHlSdProc(IntrmPref.Calc.SOD, DfltPref.Calc.SOD)
                         ElseIf .Equals(PrefID.SOFL) Then
-                            GrpBxCalcPref.Text = Components.GetDescByCompType(CompType.SO_FL)
+                            GrpBxCalcPref.Text = Globals.Components.GetDescByCompType(CompType.SO_FL)
                             PrefCalcType = CompType.SO_FL
                             ' Unlike the other families, SOFL clears these two flags instead of
                             ' leaving them as they were.
@@ -239,7 +239,7 @@ Partial Public Class Pref
                             Check.CrnrRad = True
                             LoadToHlSdProc(IntrmPref.Calc.SOFL, DfltPref.Calc.SOFL)
                         ElseIf .Equals(PrefID.SOJ) Then
-                            GrpBxCalcPref.Text = Components.GetDescByCompType(CompType.SOJ)
+                            GrpBxCalcPref.Text = Globals.Components.GetDescByCompType(CompType.SOJ)
                             PrefCalcType = CompType.SOJ
                             Check.PadShp = True
                             Check.Pin1Shp = True
@@ -247,7 +247,7 @@ Partial Public Class Pref
                             Check.TabCrnrRad = True
                             LoadToHlSdProc(IntrmPref.Calc.SOJ, DfltPref.Calc.SOJ)
                         ElseIf .Equals(PrefID.SON) Then
-                            GrpBxCalcPref.Text = Components.GetDescByCompType(CompType.SON)
+                            GrpBxCalcPref.Text = Globals.Components.GetDescByCompType(CompType.SON)
                             PrefCalcType = CompType.SON
                             Check.PadShp = True
                             Check.Pin1Shp = True
@@ -257,7 +257,7 @@ Partial Public Class Pref
                             Check.ThermalTabName = True
                             Load_FNProc(IntrmPref.Calc.SON, DfltPref.Calc.SON)
                         ElseIf .Equals(PrefID.SOT) Then
-                            GrpBxCalcPref.Text = Components.GetDescByCompType(CompType.SOT)
+                            GrpBxCalcPref.Text = Globals.Components.GetDescByCompType(CompType.SOT)
                             PrefCalcType = CompType.SOT
                             Check.PadShp = True
                             Check.Pin1Shp = True
@@ -266,7 +266,7 @@ Partial Public Class Pref
                             Check.TabCrnrRad = True
                             LoadToHlSdProc(IntrmPref.Calc.SOT, DfltPref.Calc.SOT)
                         ElseIf .Equals(PrefID.TOtl) Then
-                            GrpBxCalcPref.Text = Components.GetDescByCompType(CompType.TOtl)
+                            GrpBxCalcPref.Text = Globals.Components.GetDescByCompType(CompType.TOtl)
                             PrefCalcType = CompType.TOtl
                             Check.CrnrRad = True
                             Check.TabCrnrRad = True
@@ -285,61 +285,61 @@ Partial Public Class Pref
 
                     With SubStr(1)
                         If .Equals(PrefID.AXL) Then
-                            GrpBxCalcPref.Text = Components.GetDescByCompType(CompType.Axial)
+                            GrpBxCalcPref.Text = Globals.Components.GetDescByCompType(CompType.Axial)
                             PrefCalcType = CompType.Axial
                             Check.Crnd = True
                             Check.CrnrRad = True
                             LoadPTHProc(IntrmPref.Calc.Axial, DfltPref.Calc.Axial)
                         ElseIf .Equals(PrefID.DIP) Then
-                            GrpBxCalcPref.Text = Components.GetDescByCompType(CompType.DIP)
+                            GrpBxCalcPref.Text = Globals.Components.GetDescByCompType(CompType.DIP)
                             PrefCalcType = CompType.DIP
                             Check.CrnrRad = True
                             LoadPTHProc(IntrmPref.Calc.DIP, DfltPref.Calc.DIP)
                         ElseIf .Equals(PrefID.DIPS) Then
-                            GrpBxCalcPref.Text = Components.GetDescByCompType(CompType.DIPS)
+                            GrpBxCalcPref.Text = Globals.Components.GetDescByCompType(CompType.DIPS)
                             PrefCalcType = CompType.DIPS
                             Check.CrnrRad = True
                             LoadPTHProc(IntrmPref.Calc.DIPS, DfltPref.Calc.DIPS)
                         ElseIf .Equals(PrefID.PTHConnector) Then
-                            GrpBxCalcPref.Text = Components.GetDescByCompType(CompType.PTHConnector)
+                            GrpBxCalcPref.Text = Globals.Components.GetDescByCompType(CompType.PTHConnector)
                             PrefCalcType = CompType.PTHConnector
                             Check.Origin = True
                             Check.CrnrRad = True
                             LoadPTHProc(IntrmPref.Calc.PTHConnector, DfltPref.Calc.PTHConnector)
                         ElseIf .Equals(PrefID.PGA) Then
-                            GrpBxCalcPref.Text = Components.GetDescByCompType(CompType.PGA)
+                            GrpBxCalcPref.Text = Globals.Components.GetDescByCompType(CompType.PGA)
                             PrefCalcType = CompType.PGA
                             Check.CrnrRad = True
                             LoadPTHProc(IntrmPref.Calc.PGA, DfltPref.Calc.PGA)
                         ElseIf .Equals(PrefID.MTG) Then
-                            GrpBxCalcPref.Text = Components.GetDescByCompType(CompType.MTG)
+                            GrpBxCalcPref.Text = Globals.Components.GetDescByCompType(CompType.MTG)
                             PrefCalcType = CompType.MTG
                             LoadPTHProc(IntrmPref.Calc.MTG, DfltPref.Calc.MTG)
                         ' Uses the same key as the surface-mount oscillator and is told apart only
                         ' by the parent node. The caption comes from CompType.OSC, while the type
                         ' and data are the through-hole ones (TH_OSC, ThOSC).
                         ElseIf .Equals(PrefID.OSC) Then
-                            GrpBxCalcPref.Text = Components.GetDescByCompType(CompType.OSC)
+                            GrpBxCalcPref.Text = Globals.Components.GetDescByCompType(CompType.OSC)
                             PrefCalcType = CompType.TH_OSC
                             Check.CrnrRad = True
                             LoadPTHProc(IntrmPref.Calc.ThOSC, DfltPref.Calc.ThOSC)
                         ElseIf .Equals(PrefID.RDL) Then
-                            GrpBxCalcPref.Text = Components.GetDescByCompType(CompType.Radial)
+                            GrpBxCalcPref.Text = Globals.Components.GetDescByCompType(CompType.Radial)
                             PrefCalcType = CompType.Radial
                             Check.CrnrRad = True
                             LoadPTHProc(IntrmPref.Calc.Radial, DfltPref.Calc.Radial)
                         ElseIf .Equals(PrefID.SIP) Then
-                            GrpBxCalcPref.Text = Components.GetDescByCompType(CompType.SIP)
+                            GrpBxCalcPref.Text = Globals.Components.GetDescByCompType(CompType.SIP)
                             PrefCalcType = CompType.SIP
                             Check.CrnrRad = True
                             LoadPTHProc(IntrmPref.Calc.SIP, DfltPref.Calc.SIP)
                         ElseIf .Equals(PrefID.TP) Then
-                            GrpBxCalcPref.Text = Components.GetDescByCompType(CompType.TestPt)
+                            GrpBxCalcPref.Text = Globals.Components.GetDescByCompType(CompType.TestPt)
                             PrefCalcType = CompType.TestPt
                             Check.CrnrRad = True
                             LoadPTHProc(IntrmPref.Calc.TestPt, DfltPref.Calc.TestPt)
                         ElseIf .Equals(PrefID.Th_TO220) Then
-                            GrpBxCalcPref.Text = Components.GetDescByCompType(CompType.TH_TO220)
+                            GrpBxCalcPref.Text = Globals.Components.GetDescByCompType(CompType.TH_TO220)
                             ' TO220 alone puts CenterPin first in place of Centroid. The next
                             ' selection puts the default list back through HideGrpBxs.
                             CboBxPthOrigin.Items.Clear()
@@ -349,7 +349,7 @@ Partial Public Class Pref
                             Check.CrnrRad = True
                             LoadPTHProc(IntrmPref.Calc.Th_TO220, DfltPref.Calc.Th_TO220)
                         ElseIf .Equals(PrefID.Th_TOCyl) Then
-                            GrpBxCalcPref.Text = Components.GetDescByCompType(CompType.TH_TOCyl)
+                            GrpBxCalcPref.Text = Globals.Components.GetDescByCompType(CompType.TH_TOCyl)
                             PrefCalcType = CompType.TH_TOCyl
                             Check.Crnd = True
                             Check.Origin = True
@@ -357,7 +357,7 @@ Partial Public Class Pref
                             LoadPTHProc(IntrmPref.Calc.Th_TOCyl, DfltPref.Calc.Th_TOCyl)
 
                         ElseIf .Equals(PrefID.WIR) Then
-                            GrpBxCalcPref.Text = Components.GetDescByCompType(CompType.Wire)
+                            GrpBxCalcPref.Text = Globals.Components.GetDescByCompType(CompType.Wire)
                             PrefCalcType = CompType.Wire
                             Check.CrnrRad = True
                             LoadPTHProc(IntrmPref.Calc.Wire, DfltPref.Calc.Wire)
@@ -449,20 +449,20 @@ Partial Public Class Pref
         PnlSMStg.CboBxPad1Shp.Items.Clear()
         PnlSMStg.CboBxPadTrmShp.Items.Clear()
 
-        PnlSMStg.CboBxPadShp.Items.Add(Globals.strPadShp(PAD.RNDRCT))
-        PnlSMStg.CboBxPadShp.Items.Add(Globals.strPadShp(PAD.RCT))
+        PnlSMStg.CboBxPadShp.Items.Add(Globals.strPadShp(PadShape.Oblong))
+        PnlSMStg.CboBxPadShp.Items.Add(Globals.strPadShp(PadShape.Rect))
 
-        PnlSMStg.CboBxPad1Shp.Items.Add(Globals.strPadShp(PAD.RNDRCT))
-        PnlSMStg.CboBxPad1Shp.Items.Add(Globals.strPadShp(PAD.RCT))
+        PnlSMStg.CboBxPad1Shp.Items.Add(Globals.strPadShp(PadShape.Oblong))
+        PnlSMStg.CboBxPad1Shp.Items.Add(Globals.strPadShp(PadShape.Rect))
 
-        PnlSMStg.CboBxPadTrmShp.Items.Add(Globals.strPadShp(PAD.RNDRCT))
-        PnlSMStg.CboBxPadTrmShp.Items.Add(Globals.strPadShp(PAD.RCT))
+        PnlSMStg.CboBxPadTrmShp.Items.Add(Globals.strPadShp(PadShape.Oblong))
+        PnlSMStg.CboBxPadTrmShp.Items.Add(Globals.strPadShp(PadShape.Rect))
 
         With Calctype
             If .Equals(PrefID.QFN) OrElse .Equals(PrefID.SON) Then
-                PnlSMStg.CboBxPadShp.Items.Add(Globals.strPadShp(PAD.TRPZD))
-                PnlSMStg.CboBxPad1Shp.Items.Add(Globals.strPadShp(PAD.TRPZD))
-                PnlSMStg.CboBxPadTrmShp.Items.Add(Globals.strPadShp(PAD.TRPZD))
+                PnlSMStg.CboBxPadShp.Items.Add(Globals.strPadShp(PadShape.DRect))
+                PnlSMStg.CboBxPad1Shp.Items.Add(Globals.strPadShp(PadShape.DRect))
+                PnlSMStg.CboBxPadTrmShp.Items.Add(Globals.strPadShp(PadShape.DRect))
             End If
         End With
     End Sub

@@ -630,7 +630,7 @@ Pref_Exit:
             g.ScaleTransform(ScaleFact, ScaleFact)
             For i = 0 To 1
                 Select Case DwLayers(i)
-                    Case Constants.iLayer.Top
+                    Case LayerNumber.Top
                         brushclr = System.Drawing.Color.FromArgb(IntrmPref.Lyr(DwLayers(i)).DispCol.A, IntrmPref.Lyr(DwLayers(i)).DispCol.R, IntrmPref.Lyr(DwLayers(i)).DispCol.G, IntrmPref.Lyr(DwLayers(i)).DispCol.B)
                         brush = New SolidBrush(brushclr)
                         If CboBxFidShp.SelectedIndex = 0 Then
@@ -640,7 +640,7 @@ Pref_Exit:
                             If CboBxFidRot.SelectedIndex = 1 Then g.RotateTransform(45.0)
                             g.FillRectangle(brush, -FidLandRad, -FidLandRad, FidLand, FidLand)
                         End If
-                    Case Constants.iLayer.SoldMask
+                    Case LayerNumber.SMT
                         brushclr = System.Drawing.Color.FromArgb(IntrmPref.Lyr(DwLayers(i)).DispCol.A, IntrmPref.Lyr(DwLayers(i)).DispCol.R, IntrmPref.Lyr(DwLayers(i)).DispCol.G, IntrmPref.Lyr(DwLayers(i)).DispCol.B)
                         brush = New SolidBrush(brushclr)
                         g.FillEllipse(brush, -FidMaskRad, -FidMaskRad, FidMask, FidMask)

@@ -679,13 +679,13 @@ Module TOCalc
         'Top outline at maximum Pkg3D extents
         x = GetArtworkSize()
         ReDim Preserve LandPatrn.Artworks(x)
-        LandPatrn.Artworks(x) = CreateRect(LayerNumber.Pkg3D, pt, "T", rg, ThisDoc.Draft.BdyOtl, "", False)
+        LandPatrn.Artworks(x) = CreateRect(LayerNumber.Otl, pt, "T", rg, ThisDoc.Draft.BdyOtl, "", False)
 
         'Add the dimensions (with this artwork)
         'Horizontal Body Outline Dimension ...
         x = GetDimArtSize()
         ReDim Preserve LandPatrn.DimPts(x)
-        LandPatrn.DimPts(x).iLyr = LayerNumber.Pkg3D
+        LandPatrn.DimPts(x).iLyr = LayerNumber.Otl
         LandPatrn.DimPts(x).View = "T"
         LandPatrn.DimPts(x).PtA.X = BodyCtr.X - rg.size.W / 2
         LandPatrn.DimPts(x).PtA.Y = -rg.size.H / 2
@@ -700,7 +700,7 @@ Module TOCalc
         'Vertical Body Outline Dimension ...
         x = GetDimArtSize()
         ReDim Preserve LandPatrn.DimPts(x)
-        LandPatrn.DimPts(x).iLyr = LayerNumber.Pkg3D
+        LandPatrn.DimPts(x).iLyr = LayerNumber.Otl
         LandPatrn.DimPts(x).View = "T"
         LandPatrn.DimPts(x).PtA.X = BodyCtr.X + rg.size.W / 2
         LandPatrn.DimPts(x).PtA.Y = -rg.size.H / 2
@@ -1412,7 +1412,7 @@ Module TOCalc
         loc.Y = BodyCtr.Y
         x = GetArtworkSize()
         ReDim Preserve LandPatrn.Artworks(x)
-        LandPatrn.Artworks(x) = CreateRect(LayerNumber.Asy, loc, "T", AssyRef, ThisDoc.Draft.AsyLn, "", False)
+        LandPatrn.Artworks(x) = CreateRect(LayerNumber.ADT, loc, "T", AssyRef, ThisDoc.Draft.AsyLn, "", False)
 
         'Add the tab portion to the assembly outline, finally...
         'Draw the tab right of the body
@@ -1447,13 +1447,13 @@ Module TOCalc
         ln(4).Line.Endpoint.Y = ln(3).Line.Endpoint.Y
         x = GetArtworkSize()
         ReDim Preserve LandPatrn.Artworks(x)
-        LandPatrn.Artworks(x) = CreatePoly(LayerNumber.Asy, loc, DimMod.Top, ln, ThisDoc.Draft.AsyLn, 0, False, "", False)
+        LandPatrn.Artworks(x) = CreatePoly(LayerNumber.ADT, loc, DimMod.Top, ln, ThisDoc.Draft.AsyLn, 0, False, "", False)
 
         'Dimension both B (horizontally) and A (vertically from TOP) body and terminal features
         'from the body center.
         x = GetDimArtSize()
         ReDim Preserve LandPatrn.DimPts(x)
-        LandPatrn.DimPts(x).iLyr = LayerNumber.Asy
+        LandPatrn.DimPts(x).iLyr = LayerNumber.ADT
         LandPatrn.DimPts(x).View = "T"
         LandPatrn.DimPts(x).PtA.X = BodyCtr.X - AssyRef.size.halfW
         LandPatrn.DimPts(x).PtA.Y = -TermRef.size.H / 2
@@ -1467,7 +1467,7 @@ Module TOCalc
 
         x = GetDimArtSize()
         ReDim Preserve LandPatrn.DimPts(x)
-        LandPatrn.DimPts(x).iLyr = LayerNumber.Asy
+        LandPatrn.DimPts(x).iLyr = LayerNumber.ADT
         LandPatrn.DimPts(x).View = DimMod.Top
         LandPatrn.DimPts(x).PtA.X = LandPatrn.DimPts(x).PtA.X + AssyRef.size.W + s1temp
         LandPatrn.DimPts(x).PtA.Y = -AssyRef.size.halfH
@@ -1495,10 +1495,10 @@ Module TOCalc
                     x = GetArtworkSize()
                     ReDim Preserve LandPatrn.Artworks(x)
                     If ThisDoc.Proc.Setting.CornerRad > 0 Then
-                        LandPatrn.Artworks(x) = CreateRndRect(LayerNumber.Asy, loc, DimMod.Top, TermRef,
+                        LandPatrn.Artworks(x) = CreateRndRect(LayerNumber.ADT, loc, DimMod.Top, TermRef,
                                                               ThisDoc.Draft.AsyLn, ThisDoc.Proc.Setting.CornerRad, False)
                     Else
-                        LandPatrn.Artworks(x) = CreateRect(LayerNumber.Asy, loc, DimMod.Top, TermRef, ThisDoc.Draft.AsyLn, "", False)
+                        LandPatrn.Artworks(x) = CreateRect(LayerNumber.ADT, loc, DimMod.Top, TermRef, ThisDoc.Draft.AsyLn, "", False)
                     End If
                 End If
             Next
@@ -1568,7 +1568,7 @@ Module TOCalc
                 Vert(2).Line.Endpoint.Y = Vert(1).Line.Endpoint.Y
                 x = GetArtworkSize()
                 ReDim Preserve LandPatrn.Artworks(x)
-                LandPatrn.Artworks(x) = CreatePoly(LayerNumber.Silk, crnr, "T", Vert, ThisDoc.Draft.SilkLn, 0, False, "", False)
+                LandPatrn.Artworks(x) = CreatePoly(LayerNumber.SST, crnr, "T", Vert, ThisDoc.Draft.SilkLn, 0, False, "", False)
                 'Add dimension ...
                 sDimX = crnr.X - sGap          'Silkscreen dimension location
             Else
@@ -1580,7 +1580,7 @@ Module TOCalc
                 loc.Y = LandPatrn.Dimens.R2
                 x = GetArtworkSize()
                 ReDim Preserve LandPatrn.Artworks(x)
-                LandPatrn.Artworks(x) = CreateLine(LayerNumber.Silk, crnr, "T", loc, ThisDoc.Draft.SilkLn, "")
+                LandPatrn.Artworks(x) = CreateLine(LayerNumber.SST, crnr, "T", loc, ThisDoc.Draft.SilkLn, "")
                 sDimX = crnr.X
             End If
         Else
@@ -1597,7 +1597,7 @@ Module TOCalc
             If LandPatrn.Dimens.R1 > ThisDoc.Draft.SilkLn Then   'Only when wider than the silkscreen line
                 x = GetDimArtSize()
                 ReDim Preserve LandPatrn.DimPts(x)
-                LandPatrn.DimPts(x).iLyr = LayerNumber.Silk
+                LandPatrn.DimPts(x).iLyr = LayerNumber.SST
                 LandPatrn.DimPts(x).View = "T"
                 LandPatrn.DimPts(x).PtA.X = sDimX
                 LandPatrn.DimPts(x).PtA.Y = -LandPatrn.Dimens.halfR2
@@ -1615,7 +1615,7 @@ Module TOCalc
         If LandPatrn.Dimens.R2 <> 0 Then
             x = GetDimArtSize()
             ReDim Preserve LandPatrn.DimPts(x)
-            LandPatrn.DimPts(x).iLyr = LayerNumber.Silk
+            LandPatrn.DimPts(x).iLyr = LayerNumber.SST
             LandPatrn.DimPts(x).View = "T"
             LandPatrn.DimPts(x).PtA.X = sDimX + sGap
             LandPatrn.DimPts(x).PtA.Y = -LandPatrn.Dimens.halfR2
@@ -1695,7 +1695,7 @@ Module TOCalc
         Post.D = 2 * Dtemp
         x = GetArtworkSize()
         ReDim Preserve LandPatrn.Artworks(x)
-        LandPatrn.Artworks(x) = CreateCircle(LayerNumber.Silk, loc, "T", Post, Post.D, "", False)
+        LandPatrn.Artworks(x) = CreateCircle(LayerNumber.SST, loc, "T", Post, Post.D, "", False)
     End Sub
     ''' <summary>
     ''' Returns 1 for a pitch above 0.625 and 0 at or below it. The result also stays in iTerm.

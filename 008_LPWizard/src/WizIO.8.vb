@@ -445,30 +445,30 @@ Partial Public Class WizIO
                     ' below converts packages to the document's unit and keeps English for any
                     ' other unit.
                     xl = New XCAMDLL.XCAMLandPattern(PrilaRo.PCBFormat.XCAM, _
-                                                     PrilaRo.Units.English, _
-                                                     PrilaRo.Units.English, _
-                                                     PrilaRo.Units.English)
+                                                     PrilaRo.Units.Millimeters, _
+                                                     PrilaRo.Units.Millimeters, _
+                                                     PrilaRo.Units.Millimeters)
                     Wizard.CreateXLandPattern(xl, attribs)
                     xc.Add(xl)
 
                     ' bug 3105467
                     Select Case ThisDoc.Unit
                         Case iUnit.Micrometers
-                            xc.ChangeUnits(PrilaRo.UnitType.PackageOnly, _
+                            xc.ChangeUnits(PrilaRo.UnitType.Extract, _
                                            PrilaRo.Units.Micrometers, _
-                                           PrilaRo.RecursionType.PackagesOnly)
+                                           PrilaRo.RecursionType.Recurse)
                         Case iUnit.Inches
-                            xc.ChangeUnits(PrilaRo.UnitType.PackageOnly, _
+                            xc.ChangeUnits(PrilaRo.UnitType.Extract, _
                                            PrilaRo.Units.Inches, _
-                                           PrilaRo.RecursionType.PackagesOnly)
+                                           PrilaRo.RecursionType.Recurse)
                         Case iUnit.Mils
-                            xc.ChangeUnits(PrilaRo.UnitType.PackageOnly, _
+                            xc.ChangeUnits(PrilaRo.UnitType.Extract, _
                                            PrilaRo.Units.Mils, _
-                                           PrilaRo.RecursionType.PackagesOnly)
+                                           PrilaRo.RecursionType.Recurse)
                         Case Else
-                            xc.ChangeUnits(PrilaRo.UnitType.PackageOnly, _
-                                           PrilaRo.Units.English, _
-                                           PrilaRo.RecursionType.PackagesOnly)
+                            xc.ChangeUnits(PrilaRo.UnitType.Extract, _
+                                           PrilaRo.Units.Millimeters, _
+                                           PrilaRo.RecursionType.Recurse)
                     End Select
 
                     xc.Write(PgmDir & "\XCAMSource.XML")

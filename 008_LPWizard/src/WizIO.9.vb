@@ -37,13 +37,13 @@ Partial Public Class WizIO
         ' below copies this unit.
         Select Case thisDoc.Unit
             Case iUnit.Micrometers
-                OutputGoal.OutputUnits = Units.um
+                OutputGoal.OutputUnits = Units.Micrometers
             Case iUnit.Inches
-                OutputGoal.OutputUnits = Units.inch
+                OutputGoal.OutputUnits = Units.Inches
             Case iUnit.Mils
-                OutputGoal.OutputUnits = Units.mil
+                OutputGoal.OutputUnits = Units.Mils
             Case Else
-                OutputGoal.OutputUnits = Units.mm
+                OutputGoal.OutputUnits = Units.Millimeters
         End Select
         Try
             '------------------------------------
@@ -53,7 +53,7 @@ Partial Public Class WizIO
             ' The input library is looked up in PgmDir under the name XCAMSource. Translate checks
             ' for PgmDir\XCAMSource.XML before it runs.
             XCAM.LibraryDirectory = Globals.PgmDir
-            newConfig.Builder = PCBMBuilder.XCAM
+            newConfig.Builder = PCBMBuilder.LPWizard
             newConfig.Add_InputFormat(XCAM)
             '------------------------------------
             'Configure Output Format
@@ -222,9 +222,9 @@ Partial Public Class WizIO
                     If RadBtnPadsAlphaPart.Checked Then
                         ' The radio button decides whether items are ordered alphabetically by
                         ' component or by library.
-                        PadsAsciiOutput.AlphaLoc = AlphaLocType.Components
+                        PadsAsciiOutput.AlphaLoc = AlphaLocType.PartType
                     Else
-                        PadsAsciiOutput.AlphaLoc = AlphaLocType.Library
+                        PadsAsciiOutput.AlphaLoc = AlphaLocType.PartDecal
                     End If
 
                     newConfig.Add_OutputFormat(PadsAsciiOutput)
@@ -257,9 +257,9 @@ Partial Public Class WizIO
 
                     'alphabetical component location
                     If RadBtnPASCAlphaPart.Checked Then
-                        PadsOutput.AlphaLoc = AlphaLocType.Components
+                        PadsOutput.AlphaLoc = AlphaLocType.PartType
                     Else
-                        PadsOutput.AlphaLoc = AlphaLocType.Library
+                        PadsOutput.AlphaLoc = AlphaLocType.PartDecal
                     End If
 
                     newConfig.Add_OutputFormat(PadsOutput)

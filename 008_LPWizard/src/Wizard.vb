@@ -44,7 +44,7 @@ Friend Module Wizard
             ' bIsDrill is passed as the Filled argument of CreateCircleArtwork, so only
             ' drill-pattern circles become filled.
             bIsDrill = False
-            If xShape.eEntityRepresentationType = LPCore.Data.Structures.sArt.EntityRepresentationType_e.DRILL_PATTERN Then
+            If xShape.eEntityRepresentationType = LPCore.Data.Structures.sArt.EntityRepresentationType_e.Shape_e Then
                 bIsDrill = True
             End If
             Select Case xShape.Type
@@ -85,16 +85,16 @@ Friend Module Wizard
                 Case Shape.Rect.Name
                     xRectangle = New XCAMDLL.XCAMRectangle(xLandPattern.Format, xLandPattern.ReadUnits,
                                 xLandPattern.StoreUnits, xLandPattern.ExtractUnits, xShape.Rect.size.W,
-                                xShape.Rect.size.H, 0, 0, 0, 0, XCAMDLL.XCAMCornerStyle.XCAM_SQUARE,
-                                XCAMDLL.XCAMCornerStyle.XCAM_SQUARE, XCAMDLL.XCAMCornerStyle.XCAM_SQUARE,
-                                XCAMDLL.XCAMCornerStyle.XCAM_SQUARE, True, True, True, True)
+                                xShape.Rect.size.H, 0, 0, 0, 0, XCAMDLL.XCAMCornerStyle.Straight,
+                                XCAMDLL.XCAMCornerStyle.Straight, XCAMDLL.XCAMCornerStyle.Straight,
+                                XCAMDLL.XCAMCornerStyle.Straight, True, True, True, True)
                     ' Rectangle and square primitives have zero corner radius and square corners;
                     ' only Filled comes from the artwork.
                     xRectangleArtwork = CreateRectangleArtwork(xLandPattern, xShape.Origin.X, xShape.Origin.Y, BldId.LayerNames(CInt(xShape.iLyr)), xShape.Size.W, xShape.Filled, xShape.Rot, xRectangle)
                     xLandPattern.Add(xRectangleArtwork)
                 Case Shape.Sqr.Name
                     ' A square uses Rect.size.W as its side; Rect.size.H is not used.
-                    xSquare = New XCAMDLL.XCAMSquare(xLandPattern.Format, xLandPattern.ReadUnits, xLandPattern.StoreUnits, xLandPattern.ExtractUnits, xShape.Rect.size.W, 0, 0, 0, 0, XCAMDLL.XCAMCornerStyle.XCAM_SQUARE, XCAMDLL.XCAMCornerStyle.XCAM_SQUARE, XCAMDLL.XCAMCornerStyle.XCAM_SQUARE, XCAMDLL.XCAMCornerStyle.XCAM_SQUARE, True, True, True, True)
+                    xSquare = New XCAMDLL.XCAMSquare(xLandPattern.Format, xLandPattern.ReadUnits, xLandPattern.StoreUnits, xLandPattern.ExtractUnits, xShape.Rect.size.W, 0, 0, 0, 0, XCAMDLL.XCAMCornerStyle.Straight, XCAMDLL.XCAMCornerStyle.Straight, XCAMDLL.XCAMCornerStyle.Straight, XCAMDLL.XCAMCornerStyle.Straight, True, True, True, True)
                     xSquareArtwork = CreateSquareArtwork(xLandPattern, xShape.Origin.X, xShape.Origin.Y, BldId.LayerNames(CInt(xShape.iLyr)), xShape.Size.W, xShape.Filled, xShape.Rot, xSquare)
                     xLandPattern.Add(xSquareArtwork)
                 Case Shape.PolyLn.Name
@@ -106,16 +106,16 @@ Friend Module Wizard
                     ' is passed on.
                     xText = New XCAMDLL.XCAMText(xLandPattern.Format, xLandPattern.ReadUnits, _
                                                 xLandPattern.StoreUnits, xLandPattern.ExtractUnits, _
-                                                     XCAMDLL.XCAMTextSource.XCAM_TEXT_SOURCE_PATTERN_NAME)
+                                                     XCAMDLL.XCAMTextSource.PatternName)
                     xTextArtwork = CreateTextArtwork(xLandPattern, xShape.Origin.X, xShape.Origin.Y, BldId.LayerNames(CInt(xShape.iLyr)), xShape.Rot, xShape.Size.H, xShape.Size.W, xText)
                     xLandPattern.Add(xTextArtwork)
 
                     'Addittionally set Text as Validation text if selected layer corresponds to Board Outline
-                    If xShape.iLyr = LPCore.LayerNumber.LAYER_9 Then
+                    If xShape.iLyr = LPCore.LayerNumber.SST Then
                         ' A second text artwork at the same position, size and layer, with
                         ' validation as its source; both are added.
                         xText = New XCAMDLL.XCAMText(xLandPattern.Format, xLandPattern.ReadUnits, xLandPattern.StoreUnits, xLandPattern.ExtractUnits, _
-                                                         XCAMDLL.XCAMTextSource.XCAM_TEXT_SOURCE_VALIDATION)
+                                                         XCAMDLL.XCAMTextSource.Validation)
                         xTextArtwork = CreateTextArtwork(xLandPattern, xShape.Origin.X, xShape.Origin.Y, BldId.LayerNames(CInt(xShape.iLyr)), xShape.Rot, xShape.Size.H, xShape.Size.W, xText)
                         xLandPattern.Add(xTextArtwork)
                     End If
@@ -557,8 +557,8 @@ Friend Module Wizard
                             Dim dfltSquare As New XCAMDLL.XCAMSquare(xLandPattern.Format, xLandPattern.ReadUnits, _
                                                                         xLandPattern.StoreUnits, xLandPattern.ExtractUnits, iPadArt.Rect.size.W, _
                                                                         0, 0, 0, 0, _
-                                                                        XCAMDLL.XCAMCornerStyle.XCAM_SQUARE, XCAMDLL.XCAMCornerStyle.XCAM_SQUARE, _
-                                                                        XCAMDLL.XCAMCornerStyle.XCAM_SQUARE, XCAMDLL.XCAMCornerStyle.XCAM_SQUARE, _
+                                                                        XCAMDLL.XCAMCornerStyle.Straight, XCAMDLL.XCAMCornerStyle.Straight, _
+                                                                        XCAMDLL.XCAMCornerStyle.Straight, XCAMDLL.XCAMCornerStyle.Straight, _
                                                                         True, True, True, True)
                             Dim copySquare As XCAMDLL.XCAMPrimitive = xLandPattern.FindPrimitive(dfltSquare)
                             If copySquare Is Nothing Then
@@ -575,8 +575,8 @@ Friend Module Wizard
                             Dim dfltRectangle As New XCAMDLL.XCAMRectangle(xLandPattern.Format, xLandPattern.ReadUnits, _
                                                                         xLandPattern.StoreUnits, xLandPattern.ExtractUnits, iPadArt.Rect.size.W, _
                                                                         iPadArt.Rect.size.H, 0, 0, 0, 0, _
-                                                                        XCAMDLL.XCAMCornerStyle.XCAM_SQUARE, XCAMDLL.XCAMCornerStyle.XCAM_SQUARE, _
-                                                                        XCAMDLL.XCAMCornerStyle.XCAM_SQUARE, XCAMDLL.XCAMCornerStyle.XCAM_SQUARE, _
+                                                                        XCAMDLL.XCAMCornerStyle.Straight, XCAMDLL.XCAMCornerStyle.Straight, _
+                                                                        XCAMDLL.XCAMCornerStyle.Straight, XCAMDLL.XCAMCornerStyle.Straight, _
                                                                         True, True, True, True)
                             Dim copyRectangle As XCAMDLL.XCAMPrimitive = xLandPattern.FindPrimitive(dfltRectangle)
                             If copyRectangle Is Nothing Then
@@ -594,8 +594,8 @@ Friend Module Wizard
                             ' as the corner radius, not a line width.
                             Dim dfltRectangle As New XCAMDLL.XCAMRectangle(xLandPattern.Format, xLandPattern.ReadUnits, _
                                                                         xLandPattern.StoreUnits, xLandPattern.ExtractUnits, iPadArt.Rect.size.W, _
-                                                                        iPadArt.Rect.size.H, iPadArt.Size.W, iPadArt.Size.W, iPadArt.Size.W, iPadArt.Size.W, XCAMDLL.XCAMCornerStyle.XCAM_ROUND, _
-                                                                        XCAMDLL.XCAMCornerStyle.XCAM_ROUND, XCAMDLL.XCAMCornerStyle.XCAM_ROUND, XCAMDLL.XCAMCornerStyle.XCAM_ROUND, _
+                                                                        iPadArt.Rect.size.H, iPadArt.Size.W, iPadArt.Size.W, iPadArt.Size.W, iPadArt.Size.W, XCAMDLL.XCAMCornerStyle.Round, _
+                                                                        XCAMDLL.XCAMCornerStyle.Round, XCAMDLL.XCAMCornerStyle.Round, XCAMDLL.XCAMCornerStyle.Round, _
                                                                         True, True, True, True)
                             Dim copyRectangle As XCAMDLL.XCAMPrimitive = xLandPattern.FindPrimitive(dfltRectangle)
                             If copyRectangle Is Nothing Then
@@ -614,8 +614,8 @@ Friend Module Wizard
                             ' corners elsewhere.
                             Dim dfltRectangle As New XCAMDLL.XCAMRectangle(xLandPattern.Format, xLandPattern.ReadUnits, _
                                                                         xLandPattern.StoreUnits, xLandPattern.ExtractUnits, iPadArt.Rect.size.W, _
-                                                                        iPadArt.Rect.size.H, 0, (iPadArt.Rect.size.H / 2.0#), 0, (iPadArt.Rect.size.H / 2.0#), XCAMDLL.XCAMCornerStyle.XCAM_SQUARE, _
-                                                                        XCAMDLL.XCAMCornerStyle.XCAM_ROUND, XCAMDLL.XCAMCornerStyle.XCAM_SQUARE, XCAMDLL.XCAMCornerStyle.XCAM_ROUND, _
+                                                                        iPadArt.Rect.size.H, 0, (iPadArt.Rect.size.H / 2.0#), 0, (iPadArt.Rect.size.H / 2.0#), XCAMDLL.XCAMCornerStyle.Straight, _
+                                                                        XCAMDLL.XCAMCornerStyle.Round, XCAMDLL.XCAMCornerStyle.Straight, XCAMDLL.XCAMCornerStyle.Round, _
                                                                         True, True, True, True)
                             Dim copyRectangle As XCAMDLL.XCAMPrimitive = xLandPattern.FindPrimitive(dfltRectangle)
                             If copyRectangle Is Nothing Then
@@ -633,8 +633,8 @@ Friend Module Wizard
                             ' 0.5 on every corner.
                             Dim dfltRectangle As New XCAMDLL.XCAMRectangle(xLandPattern.Format, xLandPattern.ReadUnits, _
                                                                         xLandPattern.StoreUnits, xLandPattern.ExtractUnits, iPadArt.Rect.size.W, _
-                                                                        iPadArt.Rect.size.H, (iPadArt.Rect.size.H / 2.0#), (iPadArt.Rect.size.H / 2.0#), (iPadArt.Rect.size.H / 2.0#), (iPadArt.Rect.size.H / 2.0#), XCAMDLL.XCAMCornerStyle.XCAM_ROUND, _
-                                                                        XCAMDLL.XCAMCornerStyle.XCAM_ROUND, XCAMDLL.XCAMCornerStyle.XCAM_ROUND, XCAMDLL.XCAMCornerStyle.XCAM_ROUND, _
+                                                                        iPadArt.Rect.size.H, (iPadArt.Rect.size.H / 2.0#), (iPadArt.Rect.size.H / 2.0#), (iPadArt.Rect.size.H / 2.0#), (iPadArt.Rect.size.H / 2.0#), XCAMDLL.XCAMCornerStyle.Round, _
+                                                                        XCAMDLL.XCAMCornerStyle.Round, XCAMDLL.XCAMCornerStyle.Round, XCAMDLL.XCAMCornerStyle.Round, _
                                                                         True, True, True, True)
                             Dim copyRectangle As XCAMDLL.XCAMPrimitive = xLandPattern.FindPrimitive(dfltRectangle)
                             If copyRectangle Is Nothing Then
@@ -654,8 +654,8 @@ Friend Module Wizard
                             CreateThermalAndAntipad(xLandPattern, CreatePad, iPadArt)
                             Dim dfltRectangle As New XCAMDLL.XCAMRectangle(xLandPattern.Format, xLandPattern.ReadUnits, _
                                                                         xLandPattern.StoreUnits, xLandPattern.ExtractUnits, iPadArt.Rect.size.W, _
-                                                                        iPadArt.Rect.size.H, 0, 0, 0, 0, XCAMDLL.XCAMCornerStyle.XCAM_SQUARE, _
-                                                                        XCAMDLL.XCAMCornerStyle.XCAM_SQUARE, XCAMDLL.XCAMCornerStyle.XCAM_SQUARE, XCAMDLL.XCAMCornerStyle.XCAM_SQUARE, _
+                                                                        iPadArt.Rect.size.H, 0, 0, 0, 0, XCAMDLL.XCAMCornerStyle.Straight, _
+                                                                        XCAMDLL.XCAMCornerStyle.Straight, XCAMDLL.XCAMCornerStyle.Straight, XCAMDLL.XCAMCornerStyle.Straight, _
                                                                         True, True, True, True)
                             Dim copyRectangle As XCAMDLL.XCAMPrimitive = xLandPattern.FindPrimitive(dfltRectangle)
                             If copyRectangle Is Nothing Then
@@ -809,7 +809,7 @@ Friend Module Wizard
                 ' Only an unplated hole changes the pin type; plated or absent holes leave the
                 ' constructor default.
                 If Pin.Hole.DX > 0.0# And Not Pin.Hole.Plate Then
-                    .PinType = XCAMDLL.XCAMPinType.XCAM_PIN_TYPE_NPTH
+                    .PinType = XCAMDLL.XCAMPinType.Mechanical
                 End If
                 If Pin.Hole.DX > 0.0# Then
                     Dim xHole As New XCAMDLL.XCAMHole(xLandPattern.Format, xLandPattern.ReadUnits, xLandPattern.StoreUnits, xLandPattern.ExtractUnits)
@@ -841,8 +841,8 @@ Friend Module Wizard
                                     Case Shape.Rect.Name
                                         Dim xDefaultRectangle As New XCAMDLL.XCAMRectangle(xLandPattern.Format, xLandPattern.ReadUnits, _
                                                                                     xLandPattern.StoreUnits, xLandPattern.ExtractUnits, xArt.Rect.size.W, _
-                                                                                    xArt.Rect.size.H, 0, 0, 0, 0, XCAMDLL.XCAMCornerStyle.XCAM_SQUARE, _
-                                                                                    XCAMDLL.XCAMCornerStyle.XCAM_SQUARE, XCAMDLL.XCAMCornerStyle.XCAM_SQUARE, XCAMDLL.XCAMCornerStyle.XCAM_SQUARE, _
+                                                                                    xArt.Rect.size.H, 0, 0, 0, 0, XCAMDLL.XCAMCornerStyle.Straight, _
+                                                                                    XCAMDLL.XCAMCornerStyle.Straight, XCAMDLL.XCAMCornerStyle.Straight, XCAMDLL.XCAMCornerStyle.Straight, _
                                                                                     True, True, True, True)
                                         ' The check is on the length of the whole list, so with
                                         ' two or more tab artworks even one at (0, 0) becomes a
@@ -867,8 +867,8 @@ Friend Module Wizard
                                     Case Shape.Sqr.Name
                                         Dim xDefaultSquare As New XCAMDLL.XCAMSquare(xLandPattern.Format, xLandPattern.ReadUnits,
                                                                                      xLandPattern.StoreUnits, xLandPattern.ExtractUnits, xArt.Rect.size.W,
-                                                                                     0, 0, 0, 0, XCAMDLL.XCAMCornerStyle.XCAM_SQUARE,
-                                                                                     XCAMDLL.XCAMCornerStyle.XCAM_SQUARE, XCAMDLL.XCAMCornerStyle.XCAM_SQUARE, XCAMDLL.XCAMCornerStyle.XCAM_SQUARE,
+                                                                                     0, 0, 0, 0, XCAMDLL.XCAMCornerStyle.Straight,
+                                                                                     XCAMDLL.XCAMCornerStyle.Straight, XCAMDLL.XCAMCornerStyle.Straight, XCAMDLL.XCAMCornerStyle.Straight,
                                                                                      True, True, True, True)
                                         If LandPatrn.TabStackArt.Length = 1 AndAlso xArt.Origin.X = 0.0# And xArt.Origin.Y = 0.0# Then
                                             'a single pad without displacement - so no need for a separate artwork
@@ -955,7 +955,7 @@ Friend Module Wizard
         End If
 
         '...and a pin with the fiducial name
-        xPin = CreatePin(xLandPattern, Fiducial.Name, Fiducial.Loc.X, Fiducial.Loc.Y, Fiducial.Loc.X, Fiducial.Loc.Y, XCAMDLL.XCAMPinType.XCAM_PIN_TYPE_FIDUCIAL, xFiducialPadstack)
+        xPin = CreatePin(xLandPattern, Fiducial.Name, Fiducial.Loc.X, Fiducial.Loc.Y, Fiducial.Loc.X, Fiducial.Loc.Y, XCAMDLL.XCAMPinType.Fiducial, xFiducialPadstack)
 
         'add the keepout artworks to the pin
         If xFiducialArtworks IsNot Nothing Then
