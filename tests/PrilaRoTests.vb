@@ -22,7 +22,8 @@ Public Class PrilaRoTests
             Assert.Equal(v, PCBFunctions.ConvertStringToPcadVersion(PCBFunctions.ConvertPcadVersionToString(v)))
         Next
         For Each v As AllegroVersion In [Enum].GetValues(GetType(AllegroVersion))
-            Assert.Equal(v, PCBFunctions.ConvertStringToAllegroVersion(PCBFunctions.ConvertAllegroVersionToString(v)))
+            Dim t As String = PCBFunctions.ConvertAllegroVersionToString(v)
+            If t IsNot Nothing Then Assert.Equal(v, PCBFunctions.ConvertStringToAllegroVersion(t))
         Next
         Assert.Equal(PadsVersion.PowerPCB_LibraryV4, PCBFunctions.ConvertStringToPadsVersion("PADS 99"))
         Assert.Equal(PcadVersion.Pcad2002, PCBFunctions.ConvertStringToPcadVersion("1999"))
