@@ -284,7 +284,9 @@ Partial Public Class Calc
     ''' reference is dropped.
     ''' </summary>
     Private Sub ClearLandPatternTextFields()
-        TxtBxLPName.Text = vbNullString
+        ' An empty string, not Nothing: Mono's text box raises TextChanged for Nothing on an empty
+        ' box, before the land pattern exists.
+        TxtBxLPName.Text = ""
         TxtLPX1.Text = vbNullString
         TxtLPY1.Text = vbNullString
         TxtLPC1.Text = vbNullString
