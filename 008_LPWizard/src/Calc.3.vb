@@ -28,7 +28,7 @@ Partial Public Class Calc
 
 #Region "Event handlers"
 
-    Private Sub Calc_Paint(ByVal sender As Object, ByVal e As System.Windows.Forms.PaintEventArgs)
+    Private Sub Calc_Paint(ByVal sender As Object, ByVal e As System.Windows.Forms.PaintEventArgs) Handles Me.Paint
 
         'On re-display, set datasheet textbox caption bars to
         'user preference
@@ -48,7 +48,7 @@ Partial Public Class Calc
 
     End Sub
 
-    Private Sub Calc_Load(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub Calc_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Load
 
         ' The license decides whether the user setting choices can be picked.
         RadBtnStgUsr.Enabled = Lic.Wzrd.En
@@ -74,7 +74,7 @@ Partial Public Class Calc
         ToolTip1.SetToolTip(TxtBxDfltDat, TxtBxDfltDat.Text)
     End Sub
 
-    Private Sub Calc_Closing(ByVal sender As Object, ByVal e As CancelEventArgs)
+    Private Sub Calc_Closing(ByVal sender As Object, ByVal e As CancelEventArgs) Handles Me.Closing
         ' The prompt appears only while the wizard button is enabled and the part is unsaved. Any
         ' nonzero PartSaved counts as saved, because only zero is tested.
         If ToolStripButtonWzrd.Enabled AndAlso PartSaved = 0 Then
