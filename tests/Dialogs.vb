@@ -1,6 +1,9 @@
 Imports System.Reflection
 Imports System.Windows.Forms
 
+' The program's forms and globals are shared by every test: run the tests one at a time.
+<Assembly: CollectionBehavior(DisableTestParallelization:=True)>
+
 ''' <summary>
 ''' Runs a step of the program on the test's thread and answers every modal dialog that it opens
 ''' meanwhile (message boxes included), so that no test waits for a click. Returns what each dialog
@@ -26,5 +29,11 @@ Public Module Dialogs
             Watch.Stop()
         End Try
         Return Seen
+    End Function
+
+    ''' <summary>The program's main window: My.Forms' default instance, as My.Application makes it.</summary>
+    Public Function MainForm() As Form
+        Dim Forms As Object = Type.GetType("LP_Wizard.My.MyProject, LP_Wizard").GetProperty("Forms", BindingFlags.NonPublic Or BindingFlags.Static).GetValue(Nothing)
+        Return CType(Forms.GetType().GetProperty("Form1").GetValue(Forms), Form)
     End Function
 End Module

@@ -1,0 +1,19 @@
+Imports System.Windows.Forms
+
+Public Class StartTests
+    <Fact>
+    Public Sub Start_OpensTheMainWindowInCalculatorMode()
+        Dim Main As Form = Dialogs.MainForm()
+        ' Cancel keeps the update check on when its address can't be reached.
+        Dim Seen = Dialogs.Run(Sub() Main.Show(), DialogResult.Cancel)
+
+        Assert.Contains(Seen, Function(s) s.EndsWith("|License not found, LP Wizard will run in 'Calculator' mode"))
+        Dim Bar = CType(Main.Controls.Find("ToolStrip1", True)(0), ToolStrip)
+        Dim Calculators = CType(Bar.Items("ToolStripDropDownButtonCalc"), ToolStripDropDownButton)
+        Assert.Equal({"SMD Calculator", "PTH Calculator", "SMD Connector Calculator", "PTH Connector Calculator",
+                      "Hole Size Calculator", "Hole Padstack Calculator", "Via Calculator", "Convert Units"},
+                     Calculators.DropDownItems.Cast(Of ToolStripItem)().Select(Function(i) i.Text).ToArray())
+        ' The editor is offered only with a licence.
+        Assert.False(CType(Bar.Items("ToolStripDropDownButtonLibMgr"), ToolStripDropDownButton).DropDownItems("ToolStripMIEditor").Visible)
+    End Sub
+End Class
