@@ -458,7 +458,7 @@ Partial Public Class Calc
         ToolStripSepGenericKey.Visible = True
         ToolStripBtnGenericKey.Visible = True
         CboBxGeneric1.Items.Clear()
-        CboBxGeneric1.Items.AddRange(New Object() {RAName, VertName})
+        CboBxGeneric1.Items.AddRange(New Object() {My.Resources.RightAngle, My.Resources.Vertical})
         CboBxGeneric2.Items.Clear()
         ' Pin counts are plain text items. CboBxGeneric2 is given no selection here, so it stays
         ' at -1 after Clear.

@@ -10,6 +10,26 @@ Partial Module Extract
         ' Clears Comp so no value from a previous extraction survives. Each extractor fills only
         ' the fields its layout carries.
         .Comp = Nothing : .Comp.Pins.PinPol = 0
+        ' Create the Technology variable
+        Select Case CalcType
+          Case CompType.SO, CompType.SOD, CompType.SODFL, CompType.SOJ, CompType.SON, _
+          CompType.SOT23, CompType.SOT143, CompType.SOT223, CompType.SOTFL, CompType.BGA, CompType.CGA, _
+          CompType.CHPArray, CompType.DFN, CompType.DIOSV, CompType.OSC, CompType.CAE, _
+          CompType.CHP, CompType.MLD, CompType.MLF, CompType.QFN, CompType.CQFP, CompType.LCC, _
+          CompType.PLC, CompType.QFP, CompType.CFP, CompType.LGA, CompType.TOtl, CompType.XTL
+            .Technology = Technology.SMD_PART
+          Case CompType.DIP, CompType.DIPS, CompType.Radial, CompType.TH_OSC, CompType.TH_TO220, CompType.Axial, _
+          CompType.PGA, CompType.SIP, CompType.TH_TOCyl, CompType.Wire, CompType.MTG, CompType.TestPt
+            .Technology = Technology.PTH_PART
+          Case CompType.DSUB, CompType.DIN, CompType.HDR, CompType.RJ, CompType.SHDR, CompType.USB, CompType.SMA, _
+          CompType.GEN
+            .Technology = Technology.PTH_CONN
+          Case CompType.SMTConnector
+            .Technology = Technology.SMD_CONN
+          ' It is set before the data string is parsed, so a calculator opened with no sample part
+          ' (the Dummy strings hold none) still knows its technology. An unknown type ends here.
+          Case Else : .Comp.ErrCode = -2 : Exit Sub
+        End Select
         ' parse data string into component data array occording to the comp type
         sList = .plb.comp.Split(";"c) : UpperLimit = UBound(sList)
         ' A wrong field count throws before the extractor's Try, so it is caught here and ErrCode
@@ -68,26 +88,6 @@ Partial Module Extract
           Case CompType.SMTConnector : ExtractSMTConnComp(UpperLimit, sList)
           ' An unknown type leaves Technology unset.
           Case Else : .Comp.ErrCode = -2 : Exit Sub
-        End Select
-        ' Create the Technology variable
-        Select Case CalcType
-          Case CompType.SO, CompType.SOD, CompType.SODFL, CompType.SOJ, CompType.SON, _
-          CompType.SOT23, CompType.SOT143, CompType.SOT223, CompType.SOTFL, CompType.BGA, CompType.CGA, _
-          CompType.CHPArray, CompType.DFN, CompType.DIOSV, CompType.OSC, CompType.CAE, _
-          CompType.CHP, CompType.MLD, CompType.MLF, CompType.QFN, CompType.CQFP, CompType.LCC, _
-          CompType.PLC, CompType.QFP, CompType.CFP, CompType.LGA, CompType.TOtl, CompType.XTL
-            .Technology = Technology.SMD_PART
-          Case CompType.DIP, CompType.DIPS, CompType.Radial, CompType.TH_OSC, CompType.TH_TO220, CompType.Axial, _
-          CompType.PGA, CompType.SIP, CompType.TH_TOCyl, CompType.Wire, CompType.MTG, CompType.TestPt
-            .Technology = Technology.PTH_PART
-          Case CompType.DSUB, CompType.DIN, CompType.HDR, CompType.RJ, CompType.SHDR, CompType.USB, CompType.SMA, _
-          CompType.GEN
-            .Technology = Technology.PTH_CONN
-          Case CompType.SMTConnector
-            .Technology = Technology.SMD_CONN
-          ' Every type handled in the first Select must also appear here. Otherwise this throws
-          ' after extraction and ErrCode is not set to NoError.
-          Case Else : Throw New ArgumentOutOfRangeException
         End Select
         ' Reached only when both Selects have matched the type.
         .Comp.ErrCode = CalcError.None

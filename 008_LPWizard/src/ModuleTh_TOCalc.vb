@@ -44,7 +44,7 @@ Partial Module ModuleTh_TOCalc
         ThisDoc.Comp.Misc.Fit = 1
         ThisDoc.Comp.Pins.PinPol = 0
         ' Clears all results of a previous calculation before this one fills them in.
-        LandPatrn = Nothing
+        LandPatrn = New LPCore.Data.Structures.sLandPat
         ClearWarnings()                         'Reset the warning flags
         ThisDoc.Comp.Pins.PinPol = 0
         ' The tab thickness is a third of the max height, capped at 1.27. H1.max 3 gives 0.99, and
