@@ -379,6 +379,9 @@ Partial Public Class Pref
     ''' This runs after the settings panel has passed validation as focus leaves it.
     ''' </summary>
     Private Sub TabControlSMStg_Validated(ByVal sender As Object, ByVal e As System.EventArgs) Handles PnlSMStg.Validated
+        ' Mono validates every control of a closing form, also this panel while no surface-mount
+        ' page has filled it; only a panel on show holds values to write back.
+        If Not PnlSMStg.Visible Then Exit Sub
         WriteSMTSettingsToStructs()
     End Sub
 

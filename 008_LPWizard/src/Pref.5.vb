@@ -349,8 +349,9 @@ Partial Public Class Pref
     'Tree View Pane...
     Private Sub TreeView1_NodeMouseClick(sender As Object, e As TreeViewCancelEventArgs) Handles TreeView1.BeforeSelect
         ' With no node selected yet there is no page to validate, so the first selection is never
-        ' blocked.
-        If (TreeView1.SelectedNode Is Nothing) Then Exit Sub
+        ' blocked. Nor is a page validated while Init refills the form: Mono raises this event when
+        ' Nodes.Clear drops the selection, and then still reports the dropped node; Windows does neither.
+        If (InhibitInp OrElse TreeView1.SelectedNode Is Nothing) Then Exit Sub
         ' Cancelling the selection keeps the user on the current page until its errors are
         ' cleared.
         If (CheckPageErrorsFound()) Then e.Cancel = True
