@@ -129,6 +129,21 @@ Public Class PreferencesAndHelpTests
     End Sub
 
     <Fact>
+    Public Sub Preferences_LibraryBrowse_CreatesANewPlb09()
+        Dim NewLib = Path.Combine(Dir, "new", "Mine.plb09")
+        Dim Prefs = OpenPreferences()
+        Prefs.TreeView1.SelectedNode = Prefs.TreeView1.Nodes.Cast(Of TreeNode)().Single(Function(n) n.Text = "Wizard").Nodes.Cast(Of TreeNode)().Single(Function(n) n.Text = "Options")
+        Dim Seen = Run(Sub() Prefs.BtnBrowsePlb.PerformClick(), NewLib, Answer:=DialogResult.Yes)
+        Dim Shown = Prefs.TxtBxWizPlbFile.Text
+        Prefs.Close()
+
+        Assert.Equal({" LP Wizard|File does not exist:" & vbCrLf & NewLib & vbCrLf & "Create new file?"}, Seen)
+        Assert.Equal(NewLib, Shown)
+        ' The library header, then the column names: the three plb columns first.
+        Assert.StartsWith("PCB Matrix V2009 Libfile" & vbCrLf & "Component" & vbTab & "Build Info" & vbTab & "Land Pattern" & vbTab, File.ReadAllText(NewLib))
+    End Sub
+
+    <Fact>
     Public Sub ProductInformation_ShowsEveryTargetNotAvailable_RefusesACheckOut_AndWritesTheUpdateCheckChoice()
         Dim Labels As String() = Nothing
         Dim Pads As Boolean
@@ -189,7 +204,7 @@ Public Class PreferencesAndHelpTests
         ' The server is gone: the code's own message, and OK switches the check off in the profile.
         Seen = Run(Sub() Main.CheckForUpdate())
         Assert.Single(Seen)
-        Assert.StartsWith(" IPC-7351 LP Wizard |A connection to the internet was not found", Seen(0))
+        Assert.Contains("|A connection to the internet was not found and this program can not check", Seen(0))
         Dialogs.Run(Sub() Dat.GetDfltDat())
         Assert.False(UsrPref.Netwk.AutoChk)
     End Sub

@@ -294,8 +294,9 @@ Partial Public Class Pref
 
                     newDir = OpenFileDialog1.FileName
                     ' This splits off the folder. For "D:\Lib\My.plb09" the last backslash is at
-                    ' index 6, so os is "My.plb09" and newDir becomes "D:\Lib\".
-                    lngth = newDir.LastIndexOf("\")
+                    ' index 6, so os is "My.plb09" and newDir becomes "D:\Lib\". The separator is
+                    ' the system's: "/" where the dialog returns "/tmp/Lib/My.plb09".
+                    lngth = newDir.LastIndexOf(Path.DirectorySeparatorChar)
                     os = newDir.Remove(0, lngth + 1)
                     newDir = newDir.Replace(os, "")
                     If Not Directory.Exists(newDir) Then Directory.CreateDirectory(newDir)
