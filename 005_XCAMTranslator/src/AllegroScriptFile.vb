@@ -333,7 +333,7 @@ Public Class AllegroScriptFile
         Dim sCommand As String = "FORM padedit decimal_places "
 
         Select Case tUnits
-            Case PrilaRo.Units.METRIC
+            Case PrilaRo.Units.METRIC, PrilaRo.Units.Millimeters
                 sCommand += "4"
             Case PrilaRo.Units.MILS
                 sCommand += "2"

@@ -6,6 +6,8 @@ Public Class EagleTranslator
 #Region "Divers"
     Public Sub Translate_XCAM_To_Eagle(ByVal xXCAM As XCAMDLL.XCAM, ByRef Eagle As List(Of EagleLibrary), ByVal eOutputConfig As ConfigDLL.EagleOutputConfig)
         If xXCAM IsNot Nothing Then
+            ' The script is written on the inch grid that EagleLibrary sets.
+            xXCAM.ChangeUnits(PrilaRo.UnitType.Extract, PrilaRo.Units.Inches, RecursionType.Recurse)
             DisplayStatus_TS(PrilaRo.TranslationStatus.TranslatingData)
             ' Only libraries depend on LibraryGenerate. Land patterns below are converted
             ' regardless of that flag.
@@ -41,6 +43,7 @@ Public Class EagleTranslator
     Public Sub Translate_XCAM_To_Eagle(ByVal xLibrary As XCAMDLL.XCAMLibrary, ByRef Eagle As List(Of EagleLibrary), ByVal eOutputConfig As ConfigDLL.EagleOutputConfig)
         Dim eaglibrary As EagleLibrary
         If xLibrary IsNot Nothing Then
+            xLibrary.ChangeUnits(PrilaRo.UnitType.Extract, PrilaRo.Units.Inches, RecursionType.Recurse)
             DisplayStatus_TS(PrilaRo.TranslationStatus.TranslatingData)
             If eOutputConfig.LibraryGenerate Then
                 eaglibrary = New EagleLibrary(eOutputConfig)

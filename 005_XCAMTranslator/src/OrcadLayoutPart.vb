@@ -931,7 +931,7 @@ Public Class OrcadLayoutPart
     ''' tied to a pin finds the pin with FindPin.
     ''' </summary>
     Public Function Export() As XCAMLandPattern
-        Dim xLandPattern As New XCAMLandPattern(PrilaRo.PCBFormat.XCAM, Units.Metric, Units.Metric, Units.Metric)
+        Dim xLandPattern As New XCAMLandPattern(PrilaRo.PCBFormat.XCAM, Units.Millimeters, Units.Millimeters, Units.Millimeters) With {.LandPatternUnits = Units.Millimeters}
         Dim oPad As OrcadLayoutPad = Nothing
         'step 1 - Export the Pins
         If Not (Me.Symbol Is Nothing) Then
@@ -955,8 +955,8 @@ Public Class OrcadLayoutPart
                         Dim oThru As OrcadLayoutThru = oPin.Thru
                         If Not (oThru.ThruLayers Is Nothing) Then
                             Dim xPadStack As XCAMPadstack = Me.ExportPadstack(oThru, xLandPattern, xPin, CurrentPinNumber)
-                            xPin.Padstack = xPadStack
                             xLandPattern.Add(xPadStack)
+                            xPin.Padstack = xLandPattern.FindPadstack(xPadStack)
                         End If
                     End If
 

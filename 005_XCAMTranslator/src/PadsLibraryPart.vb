@@ -916,7 +916,7 @@ Imports ConfigDLL
                     End If
 
 
-                    xPadstack.Generate_IPCName(Nothing)
+                    xPadstack.IPCName = xPadstack.Generate_IPCName(Nothing)
                     ' A padstack equal to one already collected is merged into it. One
                     ' XCAMPadstack can therefore list several pin numbers, including 0 for the
                     ' default padstack.
@@ -1056,7 +1056,7 @@ Imports ConfigDLL
                     Dim xHole As XCAMHole = Pin.FindFirstHole()
                     If Not xHole Is Nothing AndAlso Not Pin.Padstack Is Nothing Then
                         Pin.Padstack.Hole = xHole
-                        Pin.Padstack.Generate_IPCName(xHole)
+                        Pin.Padstack.IPCName = Pin.Padstack.Generate_IPCName(xHole)
                     End If
                     BuildUserNames(Pin)
                 Next

@@ -1608,7 +1608,7 @@ Public Class PadsPartDecal
         StreamWrite.Write(Me.Name)
         StreamWrite.Write(" ")
         Select Case Me.Units
-            Case Units.Metric
+            Case Units.Metric, Units.Millimeters
                 StreamWrite.Write("M")
             Case Units.Mils
                 StreamWrite.Write("I")
@@ -1670,7 +1670,7 @@ Public Class PadsPartDecal
         StreamWrite.Write(Me.Name)
         StreamWrite.Write(" ")
         Select Case Me.Units
-            Case Units.Metric
+            Case Units.Metric, Units.Millimeters
                 StreamWrite.Write("M")
             Case Units.Mils
                 StreamWrite.Write("I")

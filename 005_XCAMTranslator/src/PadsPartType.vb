@@ -494,7 +494,7 @@ Public Class PadsPartType
             StreamWrite.Write(" ")
             ' Write Units
             Select Case Units
-                Case PrilaRo.Units.Metric
+                Case PrilaRo.Units.Metric, PrilaRo.Units.Millimeters
                     StreamWrite.Write("M")
                 Case PrilaRo.Units.Mils
                     StreamWrite.Write("I")

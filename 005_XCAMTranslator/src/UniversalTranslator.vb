@@ -822,7 +822,7 @@ Decals_not_imported:
         ByRef pParts As List(Of PadsLibraryPart), ByVal Write As Boolean, ByRef NumPartsTranslated As Integer)
 
         ' Create strings to point to the XCAM Input File
-        Dim FileName As String = IO.Path.Combine(xInputConfig.LibraryDirectory, LibraryName & ".xml")
+        Dim FileName As String = IO.Path.Combine(xInputConfig.LibraryDirectory, LibraryName & ".XML")
 
         ' Initialize a new XCAM File
         Dim xXCAM As New XCAMDLL.XCAM
@@ -841,6 +841,7 @@ Decals_not_imported:
         ' unchanged when that argument is rooted, so an absolute LibraryDirectory yields FileName
         ' as it is.
         xXCAM.Read(IO.Path.Combine((xInputConfig.LibraryDirectory), FileName))
+        xXCAM.ChangeUnits(UnitType.Extract, pOutputConfig.OutputUnits, RecursionType.Recurse)
 
         ' Find the total number of Parts that are going to be translated
         Dim NumParts As Long = xXCAM.NumLandPatterns
@@ -1084,7 +1085,7 @@ Decals_not_imported:
         ByVal pOutputConfig As ConfigDLL.PadsOutputConfig, ByRef NumPartsTranslated As Integer)
 
         ' Create strings to point to the XCAM Input File
-        Dim FileName As String = IO.Path.Combine(xInputConfig.LibraryDirectory, LibraryName & ".xml")
+        Dim FileName As String = IO.Path.Combine(xInputConfig.LibraryDirectory, LibraryName & ".XML")
 
         ' Initialize a new XCAM File
         Dim xXCAM As New XCAMDLL.XCAM
@@ -3255,6 +3256,7 @@ ByRef NumPartsWritten As Integer, ByVal NumParts As Long, ByVal PartCount As Int
                     Dim cpOutputConfig As New ConfigDLL.PadsOutputConfig
                     cpOutputConfig.LibraryDirectory = OutputConfig.LibraryDirectory
                     cpOutputConfig.Version = PadsVersion.Unknown
+                    cpOutputConfig.OutputUnits = Units.Millimeters
                     Translate_XCAM_To_PadsLibrary(ConfigLibrary.Name, xInputConfig, cpOutputConfig, pLibraries, pParts, False, NumPartsTranslated)
                     Dim mOutputConfig As ConfigDLL.McCadOutputConfig = OutputConfig
                     Translate_PadsLibrary_To_McCad(pLibraries, pParts, mOutputConfig, NumPartsTranslated)
@@ -3270,6 +3272,7 @@ ByRef NumPartsWritten As Integer, ByVal NumParts As Long, ByVal PartCount As Int
                     Dim cpOutputConfig As New ConfigDLL.PadsOutputConfig
                     cpOutputConfig.LibraryDirectory = OutputConfig.LibraryDirectory
                     cpOutputConfig.Version = PadsVersion.Unknown
+                    cpOutputConfig.OutputUnits = Units.Millimeters
                     Translate_XCAM_To_PadsLibrary(ConfigLibrary.Name, xInputConfig, cpOutputConfig, pLibraries, pParts, False, NumPartsTranslated)
                     Translate_PadsLibrary_To_Cadstar(pLibraries, pParts, cOutputConfig, NumPartsTranslated)
                 End If
@@ -3277,6 +3280,7 @@ ByRef NumPartsWritten As Integer, ByVal NumParts As Long, ByVal PartCount As Int
                 Dim cpOutputConfig As New ConfigDLL.PadsOutputConfig
                 cpOutputConfig.LibraryDirectory = OutputConfig.LibraryDirectory
                 cpOutputConfig.Version = PadsVersion.Unknown
+                cpOutputConfig.OutputUnits = Units.Millimeters
                 Translate_XCAM_To_PadsLibrary(ConfigLibrary.Name, xInputConfig, cpOutputConfig, pLibraries, pParts, False, NumPartsTranslated)
                 Dim pcOutputConfig As ConfigDLL.PCadOutputConfig = OutputConfig
                 Translate_PadsLibrary_To_Pcad(pLibraries, pParts, pcOutputConfig, NumPartsTranslated)
@@ -3291,6 +3295,7 @@ ByRef NumPartsWritten As Integer, ByVal NumParts As Long, ByVal PartCount As Int
                     Dim cpOutputConfig As New ConfigDLL.PadsOutputConfig
                     cpOutputConfig.LibraryDirectory = OutputConfig.LibraryDirectory
                     cpOutputConfig.Version = PadsVersion.Unknown
+                    cpOutputConfig.OutputUnits = Units.Millimeters
                     Translate_XCAM_To_PadsLibrary(ConfigLibrary.Name, xInputConfig, cpOutputConfig, pLibraries, pParts, False, NumPartsTranslated)
                     Dim crOutputConfig As ConfigDLL.CR5000OutputConfig = OutputConfig
                     Translate_PadsLibrary_To_CR5000(pLibraries, pParts, crOutputConfig, NumPartsTranslated)
@@ -3306,6 +3311,7 @@ ByRef NumPartsWritten As Integer, ByVal NumParts As Long, ByVal PartCount As Int
                     Dim cpOutputConfig As New ConfigDLL.PadsOutputConfig
                     cpOutputConfig.LibraryDirectory = OutputConfig.LibraryDirectory
                     cpOutputConfig.Version = PadsVersion.Unknown
+                    cpOutputConfig.OutputUnits = Units.Millimeters
                     Translate_XCAM_To_PadsLibrary(ConfigLibrary.Name, xInputConfig, cpOutputConfig, pLibraries, pParts, False, NumPartsTranslated)
                     Dim panOutputConfig As ConfigDLL.PantheonOutputConfig = OutputConfig
                     Translate_PadsLibrary_To_Pantheon(pLibraries, pParts, panOutputConfig, NumPartsTranslated)
@@ -3321,6 +3327,7 @@ ByRef NumPartsWritten As Integer, ByVal NumParts As Long, ByVal PartCount As Int
                     Dim cpOutputConfig As New ConfigDLL.PadsOutputConfig
                     cpOutputConfig.LibraryDirectory = OutputConfig.LibraryDirectory
                     cpOutputConfig.Version = PadsVersion.Unknown
+                    cpOutputConfig.OutputUnits = Units.Millimeters
                     Translate_XCAM_To_PadsLibrary(ConfigLibrary.Name, xInputConfig, cpOutputConfig, pLibraries, pParts, False, NumPartsTranslated)
                     Dim ultiOutputConfig As ConfigDLL.UltiboardOutputConfig = OutputConfig
                     Translate_PadsLibrary_To_Ultiboard(pLibraries, pParts, ultiOutputConfig, NumPartsTranslated)
@@ -3336,8 +3343,8 @@ ByRef NumPartsWritten As Integer, ByVal NumParts As Long, ByVal PartCount As Int
                     Dim cpOutputConfig As New ConfigDLL.PadsOutputConfig
                     cpOutputConfig.LibraryDirectory = OutputConfig.LibraryDirectory
                     cpOutputConfig.Version = PadsVersion.Unknown
-                    ' Only the Allegro and Expedition routes pass OutputUnits on; the others build
-                    ' parts in the throwaway config's default units.
+                    ' The Allegro, Expedition and Board Station routes pass OutputUnits on; the
+                    ' other older writers take millimetres.
                     cpOutputConfig.OutputUnits = OutputConfig.OutputUnits
                     Translate_XCAM_To_PadsLibrary(ConfigLibrary.Name, xInputConfig, cpOutputConfig, pLibraries, pParts, False, NumPartsTranslated)
                     Dim aOutputConfig As ConfigDLL.AllegroOutputConfig = OutputConfig
@@ -3347,6 +3354,7 @@ ByRef NumPartsWritten As Integer, ByVal NumParts As Long, ByVal PartCount As Int
                 Dim cpOutputConfig As New ConfigDLL.PadsOutputConfig
                 cpOutputConfig.LibraryDirectory = OutputConfig.LibraryDirectory
                 cpOutputConfig.Version = PadsVersion.Unknown
+                cpOutputConfig.OutputUnits = OutputConfig.OutputUnits
                 Translate_XCAM_To_PadsLibrary(ConfigLibrary.Name, xInputConfig, cpOutputConfig, pLibraries, pParts, False, NumPartsTranslated)
                 Dim bOutputConfig As ConfigDLL.BoardStationOutputConfig = OutputConfig
                 Translate_PadsLibrary_To_Boardstation(pLibraries, pParts, bOutputConfig, NumPartsTranslated)
@@ -3367,6 +3375,11 @@ ByRef NumPartsWritten As Integer, ByVal NumParts As Long, ByVal PartCount As Int
                     Translate_PadsLibrary_To_Expedition(pLibraries, pParts, eOutputConfig, NumPartsTranslated)
                 End If
 
+            Case PCBFormat.XCAM
+                Translate_File_To_XCAM(ConfigLibrary.Name, xInputConfig, xXCAM)
+                IO.Directory.CreateDirectory(OutputConfig.LibraryDirectory)
+                xXCAM.Write(IO.Path.Combine(OutputConfig.LibraryDirectory, ConfigLibrary.Name & ".XML"))
+                NumPartsTranslated = xXCAM.NumLandPatterns
             Case PCBFormat.OrCAD
                 Dim CenOutputConfig As ConfigDLL.OrcadOutputConfig = OutputConfig
                 Dim COrcad As List(Of OrCADLayoutLibrary) = Nothing
@@ -3416,7 +3429,7 @@ ByRef NumPartsWritten As Integer, ByVal NumParts As Long, ByVal PartCount As Int
                 End If
                 ' File.Delete does nothing if the file is absent. This line is not reached when
                 ' anything above throws, so the xml then stays in the input directory.
-                System.IO.File.Delete(System.IO.Path.Combine(xOutputConfig.LibraryDirectory, ConfigLibrary.Name & ".xml"))
+                System.IO.File.Delete(System.IO.Path.Combine(xOutputConfig.LibraryDirectory, ConfigLibrary.Name & ".XML"))
             Case PCBFormat.XCAM
                 Dim pInputConfig As ConfigDLL.PadsInputConfig = InputConfig
                 Dim xOutputConfig As ConfigDLL.XCAMOutputConfig = OutputConfig
