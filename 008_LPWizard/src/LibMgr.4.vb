@@ -447,7 +447,7 @@ Partial Public Class LibMgr
                         xXCAM.ChangeUnits(UnitType.Extract, Units.Millimeters, RecursionType.Recurse)
                 End Select
                 ' Save the XCAM library as a .xml file
-                XFName = Path.Combine(PgmDir, "XCAMSource.xml")
+                XFName = Path.Combine(PgmDir, "XCAMSource.XML")
 
                 ' The worker field is reused for writing the XML. This second worker reports no
                 ' progress, so the dialog shows a marquee instead.

@@ -486,7 +486,7 @@ Partial Public Class WizIO
 
                         ' This is the file written above. Windows paths ignore case, so ".xml" and
                         ' ".XML" name the same file.
-                        source = IO.Path.Combine(PgmDir, "XCAMSource.xml")
+                        source = IO.Path.Combine(PgmDir, "XCAMSource.XML")
                         destination = IO.Path.Combine(TxtBxXCAMDir.Text, _
                                                       LandPatrn.Name & ".xml")
 

@@ -297,7 +297,7 @@ Partial Public Class WizIO
             Else
                 ' The translator is given the configuration by bare file name, while
                 ' GenerateConfigFile writes it under PgmDir.
-                x = XCAMTranslator.XCAMTranslate.Process("default.config")
+                x = XCAMTranslator.XCAMTranslate.Process("Default.Config")
                 If x <> DialogResult.Cancel Then
                     Translate = False
                 End If
