@@ -238,9 +238,9 @@ Public Class XCAMLibrary
                 StoreUnits = xUnits
         End Select
 
-        ' Land patterns are updated only when Recurse is Stop, and they receive the same Recurse
-        ' value. Library-level primitives and padstacks keep their old units.
-        If Recurse = RecursionType.NoRecurse Then
+        ' Land patterns are updated only when Recurse asks for it, and they receive the same
+        ' Recurse value. Library-level primitives and padstacks keep their old units.
+        If Recurse = RecursionType.Recurse Then
             If _LandPatterns Is Nothing = False Then
                 For I1 = 0 To _LandPatterns.NumLandPatterns - 1
                     Dim xLandPattern As XCAMLandPattern = FindLandPattern(I1)
