@@ -21,8 +21,6 @@ Namespace Global.PowerPCB
         Private Shared _Version As String = "9.5"
         Private Shared ReadOnly _Document As New Document()
         Private Shared ReadOnly _Libraries As New List(Of Library)
-        ''' <summary>Every macro run, as "file|macro name", in order.</summary>
-        Public Shared ReadOnly RanMacros As New List(Of String)
 
         ''' <summary>The running program's version, as PADS reports it.</summary>
         Public Property Version As String
@@ -70,7 +68,6 @@ Namespace Global.PowerPCB
                 Dim m As Match = Regex.Match(Line, "(?:ImportDocument\(|PARAMETER STRING 1205 )""([^""]+)""")
                 If m.Success Then _Document.Imported.Add(File.ReadAllText(m.Groups(1).Value))
             Next
-            RanMacros.Add(FileName & "|" & MacroName)
         End Sub
 
     End Class
