@@ -4,7 +4,11 @@ Public Class StartTests
     <Fact>
     Public Sub Start_OpensTheMainWindowInCalculatorMode()
         Dim Main As Form = Dialogs.MainForm()
-        ' Cancel keeps the update check on when its address can't be reached.
+        If Main.Visible Then Main.Close() : Main = Dialogs.MainForm()
+        ' The profile goes to a folder of the test's own, and the update check's request to a proxy
+        ' on this machine where nothing listens; Cancel keeps the check on when it can't be reached.
+        LP_Wizard.DfltPref.Glbl.dat = IO.Path.Combine(IO.Path.GetTempPath(), "StartTests.xml")
+        Net.WebRequest.DefaultWebProxy = New Net.WebProxy("http://127.0.0.1:9/")
         Dim Seen = Dialogs.Run(Sub() Main.Show(), DialogResult.Cancel)
 
         Assert.Contains(Seen, Function(s) s.EndsWith("|License not found, LP Wizard will run in 'Calculator' mode"))
