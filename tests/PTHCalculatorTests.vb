@@ -1,46 +1,50 @@
+Imports System.IO
 Imports System.Windows.Forms
+Imports LP_Wizard
 Imports LPCore.Data.Structures
 
 ''' <summary>
 ''' The through-hole and connector calculators as the program reaches them: Form1's Calculator
-''' menu, the family list (SelType), the Calc window's entries and its OK button. The profile's
-''' fabrication level is Proportional, where the hole is the lead (a rectangular lead's diagonal)
-''' plus 0.2 rounded to 0.05, and the pad is the hole plus 0.5, or 1.5 times the hole (1.55 for leads
-''' to 0.45) rounded when that gives more (CalcPthScale, CalcPthLands).
+''' menu, the family list (SelType), the Calc window's entries and its OK button, on a profile of
+''' the test's own (the defaults) and with web requests sent to 127.0.0.1. The profile's fabrication
+''' level is Proportional: the hole is the lead (a rectangular lead's diagonal) plus 0.2 rounded to
+''' 0.05, and the pad the hole plus 0.5, or 1.5 times the hole (1.55 for leads to 0.45) rounded
+''' where that is more (CalcPthScale, CalcPthLands).
 ''' </summary>
 Public Class PTHCalculatorTests
+    Implements IDisposable
     Const PTH = "ToolstripMIPTHCalc", Conn = "ToolstripMIPTHConnCalc"
+    Private ReadOnly Main As Form1 = CType(Dialogs.MainForm(), Form1)
 
-    ''' <summary>Opens the family's calculator from the menu, makes the entries ("Box=text;Combo=index")
-    ''' and presses OK. Returns the window and the land pattern it computed.</summary>
-    Private Shared Function Calc(ByVal Menu As String, ByVal Family As String, ByVal Entries As String) As Tuple(Of Form, sLandPat)
-        Dim Main = Dialogs.MainForm()
-        If Not Main.Visible Then Dialogs.Run(Sub() Main.Show(), DialogResult.Cancel)
-        Dim Window As Form = Nothing
-        Dialogs.Run(Sub()
-                        For Each Open In Main.MdiChildren.Where(Function(f) f.Name = "Calc") : Open.Close() : Next
-                        CType(CType(Main.Controls.Find("ToolStrip1", True)(0), ToolStrip).Items("ToolStripDropDownButtonCalc"), ToolStripDropDownButton).DropDownItems(Menu).PerformClick()
-                        Dim Sel = Main.MdiChildren.First(Function(f) f.Name = "SelType")
-                        For Each Item As ListViewItem In CType(Sel.Controls.Find("ListView1", True)(0), ListView).Items
-                            Item.Selected = Item.SubItems(1).Text = Family
-                        Next
-                        CType(Sel.Controls.Find("BtnOK", True)(0), Button).PerformClick()
-                        Window = Main.MdiChildren.First(Function(f) f.Name = "Calc" AndAlso Not f.IsDisposed)
-                        Enter(Window, Entries)
-                    End Sub)
-        Return Tuple.Create(Window, LandPattern())
-    End Function
-
-    Private Shared Sub Enter(ByVal Window As Form, ByVal Entries As String)
-        For Each Entry In Entries.Split(";"c)
-            Dim Box = Window.Controls.Find(Entry.Split("="c)(0), True)(0), Text = Entry.Split("="c)(1)
-            If TypeOf Box Is ComboBox Then CType(Box, ComboBox).SelectedIndex = CInt(Text) Else Box.Text = Text
-        Next
-        CType(Window.Controls.Find("BtnCompOK", True)(0), Button).PerformClick()
+    Public Sub New()
+        Net.WebRequest.DefaultWebProxy = New Net.WebProxy("http://127.0.0.1:9/")
+        DfltPref.Glbl.dat = Path.Combine(Path.GetTempPath(), "PTHCalculatorTests", Guid.NewGuid().ToString("N"), "DefaultUser.xml")
+        Directory.CreateDirectory(Path.GetDirectoryName(DfltPref.Glbl.dat))
+        If Main.Visible Then Dialogs.Run(Sub() Dat.GetDfltDat()) Else Dialogs.Run(Sub() Main.Show(), DialogResult.Cancel)
     End Sub
 
-    Private Shared Function LandPattern() As sLandPat
-        Return CType(Type.GetType("LP_Wizard.Globals, LP_Wizard").GetField("LandPatrn").GetValue(Nothing), sLandPat)
+    Public Sub Dispose() Implements IDisposable.Dispose
+        Main.ToolStripButtonExit.PerformClick()
+        Directory.Delete(Path.GetDirectoryName(DfltPref.Glbl.dat), True)
+    End Sub
+
+    ''' <summary>Opens the family's calculator from the menu, makes the entries ("Box=text;Combo=index")
+    ''' and presses OK.</summary>
+    Private Function Calc(ByVal Menu As String, ByVal Family As String, ByVal Entries As String) As Calc
+        Dim Window As Calc = Nothing
+        Dialogs.Run(Sub()
+                        Main.ToolStripDropDownButtonCalc.DropDownItems(Menu).PerformClick()
+                        Dim Sel = Main.MdiChildren.OfType(Of SelType)().Single()
+                        For Each Item As ListViewItem In Sel.ListView1.Items : Item.Selected = Item.SubItems(1).Text = Family : Next
+                        Sel.BtnOK.PerformClick()
+                        Window = Main.MdiChildren.OfType(Of Calc)().Single()
+                        For Each Entry In Entries.Split(";"c)
+                            Dim Box = Window.Controls.Find(Entry.Split("="c)(0), True)(0), Text = Entry.Split("="c)(1)
+                            If TypeOf Box Is ComboBox Then CType(Box, ComboBox).SelectedIndex = CInt(Text) Else Box.Text = Text
+                        Next
+                        Window.BtnCompOK.PerformClick()
+                    End Sub)
+        Return Window
     End Function
 
     <Theory>
@@ -62,7 +66,8 @@ Public Class PTHCalculatorTests
     <InlineData(Conn, "RJ", "TxtBxGenericH=13.5;TxtBxGenericd=0.5", 0.5, 1.0)>
     <InlineData(Conn, "USB", "TxtBxGenericA=14.5;TxtBxGenericB=13;TxtBxGenericH=7;TxtBxGenericd=0.9;TxtBxGenericMd=2.3;TxtBxGenericMA=13.14", 0.9, 1.4)>
     Public Sub Family_ComputesHoleAndPadFromTheEnteredLead(ByVal Menu As String, ByVal Family As String, ByVal Entries As String, ByVal Hole As Double, ByVal Pad As Double)
-        Dim LP = Calc(Menu, Family, Entries).Item2
+        Calc(Menu, Family, Entries)
+        Dim LP = LandPatrn
         Assert.Equal(Hole, LP.Dimens.DX1, 4)
         Assert.Equal(Pad, LP.Dimens.X1, 4)
         Assert.False(String.IsNullOrEmpty(LP.Name))
@@ -79,10 +84,10 @@ Public Class PTHCalculatorTests
     <InlineData(1, 0.7, 1.3)> ' Nominal: 0.5 + 0.2; 0.7 + 0.5 + 0.1
     <InlineData(2, 0.65, 1.15)> ' Least: 0.5 + 0.15; 0.65 + 0.4 + 0.1
     Public Sub FabricationLevel_SetsHoleOverLeadAndPad(ByVal Level As Integer, ByVal Hole As Double, ByVal Pad As Double)
-        Dim Window = Calc(PTH, "DIP", Dip8).Item1
-        Dialogs.Run(Sub() CType(Window.Controls.Find("CboBxPthFabLvl", True)(0), ComboBox).SelectedIndex = Level)
-        Assert.Equal(Hole, LandPattern().Dimens.DX1, 4)
-        Assert.Equal(Pad, LandPattern().Dimens.X1, 4)
+        Dim Window = Calc(PTH, "DIP", Dip8)
+        Dialogs.Run(Sub() Window.CboBxPthFabLvl.SelectedIndex = Level)
+        Assert.Equal(Hole, LandPatrn.Dimens.DX1, 4)
+        Assert.Equal(Pad, LandPatrn.Dimens.X1, 4)
     End Sub
 
     ''' <summary>A DIP's two rows stand the lead span TC apart about the centre, the pins a pitch apart
@@ -93,7 +98,8 @@ Public Class PTHCalculatorTests
     <InlineData(Conn, "HDR", "CboBxComp1=0;TxtBx_GARowPitch=2.54;TxtBx_GAColPitch=2.54;TxtBx_GARowCnt=2;TxtBx_GAColCnt=3;TxtBx_GATtlPins=6;TxtBxAmin=7.5;TxtBxAmax=7.8;TxtBxBmin=5;TxtBxBmax=5.2;TxtBxHmin=8;TxtBxHmax=8.5;TxtBxh2min=3;TxtBxh2max=3.2;TxtBxT1min=0.6;TxtBxT1max=0.64;TxtBxW1min=0.6;TxtBxW1max=0.64;TxtBxd2min=0.6;TxtBxd2max=0.64",
                 5.08, 2.54, "0,0 0,2.54 2.54,0 2.54,2.54 5.08,0 5.08,2.54")> ' 3 columns x 2 rows at 2.54
     Public Sub Pins_StandAtPitchInTheirRows(ByVal Menu As String, ByVal Family As String, ByVal Entries As String, ByVal C1 As Double, ByVal C2 As Double, ByVal Places As String)
-        Dim LP = Calc(Menu, Family, Entries).Item2
+        Calc(Menu, Family, Entries)
+        Dim LP = LandPatrn
         Assert.Equal(C1, LP.Dimens.C1, 4)
         Assert.Equal(C2, LP.Dimens.C2, 4)
         Assert.Equal(Places, String.Join(" ", LP.Pins.Skip(1).Select(Function(p) Math.Round(p.Loc.X, 4) & "," & Math.Round(p.Loc.Y, 4)).OrderBy(Function(p) p, StringComparer.Ordinal)))
@@ -101,10 +107,9 @@ Public Class PTHCalculatorTests
 
     <Fact>
     Public Sub OddPinCountForADIP_IsRejectedWithTheCodesMessageAndComputesNothing()
-        Dim Result = Calc(PTH, "DIP", Dip8.Replace("TxtBxPinPkg=8", "TxtBxPinPkg=7"))
-        Dim Errors = CType(Result.Item1.GetType().GetProperty("ErrorProvider1", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(Result.Item1), ErrorProvider)
-        Assert.Equal("Entry must be an even number", Errors.GetError(Result.Item1.Controls.Find("TxtBxPinPkg", True)(0)))
-        Assert.Null(Result.Item2.Name)
-        Assert.Equal(0.0, Result.Item2.Dimens.DX1)
+        Dim Window = Calc(PTH, "DIP", Dip8.Replace("TxtBxPinPkg=8", "TxtBxPinPkg=7"))
+        Assert.Equal("Entry must be an even number", Window.ErrorProvider1.GetError(Window.TxtBxPinPkg))
+        Assert.Null(LandPatrn.Name)
+        Assert.Equal(0.0, LandPatrn.Dimens.DX1)
     End Sub
 End Class
