@@ -77,15 +77,18 @@ Public Class PTHCalculatorTests
     Const Dip8 = "TxtBxSigPins=8;TxtBxPinPkg=8;TxtBxPitch=2.54;TxtBxTCnom=7.62;TxtBxT1min=0.25;TxtBxT1max=0.3;TxtBxW1min=0.35;TxtBxW1max=0.4;TxtBxAmin=9;TxtBxAmax=10;TxtBxBmin=6.1;TxtBxBmax=7.1;TxtBxHmin=3.3;TxtBxHmax=5.3;TxtBxh2min=3;TxtBxh2max=3.5;TxtBxKmin=0.4;TxtBxKmax=0.5"
 
     ''' <summary>The level picked on the Calculator Settings tab recalculates with that level's hole
-    ''' over lead and fabrication allowance (Init.7's DIP table, kept in the profile): hole = lead
+    ''' over lead and fabrication allowance (Init.7's DIP table, kept in the profile), named as the
+    ''' code numbers the levels (PthFabLevel; 3 is User, 4 Proportional): hole = lead
     ''' diagonal 0.5 + hole over lead, pad = hole + allowance + 2 x annular ring 0.05.</summary>
     <Theory>
-    <InlineData(0, 0.75, 1.45)> ' Most: 0.5 + 0.25; 0.75 + 0.6 + 0.1
-    <InlineData(1, 0.7, 1.3)> ' Nominal: 0.5 + 0.2; 0.7 + 0.5 + 0.1
-    <InlineData(2, 0.65, 1.15)> ' Least: 0.5 + 0.15; 0.65 + 0.4 + 0.1
-    Public Sub FabricationLevel_SetsHoleOverLeadAndPad(ByVal Level As Integer, ByVal Hole As Double, ByVal Pad As Double)
+    <InlineData(0, "Most", 0.75, 1.45)> ' 0.5 + 0.25; 0.75 + 0.6 + 0.1
+    <InlineData(1, "Nominal", 0.7, 1.3)> ' 0.5 + 0.2; 0.7 + 0.5 + 0.1
+    <InlineData(2, "Least", 0.65, 1.15)> ' 0.5 + 0.15; 0.65 + 0.4 + 0.1
+    <InlineData(4, "Proportional", 0.7, 1.2)> ' the profile's level (CalcPthScale): 0.5 + 0.2; 0.7 + 0.5
+    Public Sub FabricationLevel_SetsHoleOverLeadAndPad(ByVal Level As Integer, ByVal Name As String, ByVal Hole As Double, ByVal Pad As Double)
         Dim Window = Calc(PTH, "DIP", Dip8)
         Dialogs.Run(Sub() Window.CboBxPthFabLvl.SelectedIndex = Level)
+        Assert.Equal(Name, Window.CboBxPthFabLvl.Text)
         Assert.Equal(Hole, LandPatrn.Dimens.DX1, 4)
         Assert.Equal(Pad, LandPatrn.Dimens.X1, 4)
     End Sub
