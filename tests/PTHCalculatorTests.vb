@@ -29,8 +29,8 @@ Public Class PTHCalculatorTests
     End Sub
 
     ''' <summary>Opens the family's calculator from the menu, makes the entries ("Box=text;Combo=index")
-    ''' and presses OK.</summary>
-    Private Function Calc(ByVal Menu As String, ByVal Family As String, ByVal Entries As String) As Calc
+    ''' and presses OK; with a library Part (and its Build), loads it first as a picked library row does.</summary>
+    Private Function Calc(ByVal Menu As String, ByVal Family As String, ByVal Entries As String, Optional ByVal Part As String = Nothing, Optional ByVal Build As String = Nothing) As Calc
         Dim Window As Calc = Nothing
         Dialogs.Run(Sub()
                         Main.ToolStripDropDownButtonCalc.DropDownItems(Menu).PerformClick()
@@ -38,7 +38,8 @@ Public Class PTHCalculatorTests
                         For Each Item As ListViewItem In Sel.ListView1.Items : Item.Selected = Item.SubItems(1).Text = Family : Next
                         Sel.BtnOK.PerformClick()
                         Window = Main.MdiChildren.OfType(Of Calc)().Single()
-                        For Each Entry In Entries.Split(";"c)
+                        If Part IsNot Nothing Then PCBL.comp = Part : PCBL.bld = Build : ThisDoc.plb.comp = Part : ThisDoc.plb.bld = Build
+                        For Each Entry In Entries.Split(";"c).Where(Function(e) e <> "")
                             Dim Box = Window.Controls.Find(Entry.Split("="c)(0), True)(0), Text = Entry.Split("="c)(1)
                             If TypeOf Box Is ComboBox Then CType(Box, ComboBox).SelectedIndex = CInt(Text) Else Box.Text = Text
                         Next
@@ -65,13 +66,21 @@ Public Class PTHCalculatorTests
     <InlineData(Conn, "DB", "TxtBxGenericH=12.5;TxtBxGenericd=1.0", 1.0, 1.5)>
     <InlineData(Conn, "RJ", "TxtBxGenericH=13.5;TxtBxGenericd=0.5", 0.5, 1.0)>
     <InlineData(Conn, "USB", "TxtBxGenericA=14.5;TxtBxGenericB=13;TxtBxGenericH=7;TxtBxGenericd=0.9;TxtBxGenericMd=2.3;TxtBxGenericMA=13.14", 0.9, 1.4)>
-    Public Sub Family_ComputesHoleAndPadFromTheEnteredLead(ByVal Menu As String, ByVal Family As String, ByVal Entries As String, ByVal Hole As Double, ByVal Pad As Double)
+    Public Sub Family_ComputesHoleAndPadFromTheEnteredLead_AndFromItsLibraryLine(ByVal Menu As String, ByVal Family As String, ByVal Entries As String, ByVal Hole As Double, ByVal Pad As Double)
         Calc(Menu, Family, Entries)
         Dim LP = LandPatrn
         Assert.Equal(Hole, LP.Dimens.DX1, 4)
         Assert.Equal(Pad, LP.Dimens.X1, 4)
         Assert.False(String.IsNullOrEmpty(LP.Name))
         Assert.NotEmpty(LP.Artworks)
+        ' Read back as a library part: the line the library writer makes (CompactBuild, behind the
+        ' licence) goes through the family's Extract reader on OK and gives the same lands.
+        Compact.CompactBuild()
+        Dim Part = LP.plbComp, Build = "<Build_Info>" & LP.plbBld & "</Build_Info>"
+        Main.MdiChildren.OfType(Of Calc)().Single().Close()
+        Calc(Menu, Family, "", Part, Build)
+        Assert.Equal(Hole, LandPatrn.Dimens.DX1, 4)
+        Assert.Equal(Pad, LandPatrn.Dimens.X1, 4)
     End Sub
 
     Const Dip8 = "TxtBxSigPins=8;TxtBxPinPkg=8;TxtBxPitch=2.54;TxtBxTCnom=7.62;TxtBxT1min=0.25;TxtBxT1max=0.3;TxtBxW1min=0.35;TxtBxW1max=0.4;TxtBxAmin=9;TxtBxAmax=10;TxtBxBmin=6.1;TxtBxBmax=7.1;TxtBxHmin=3.3;TxtBxHmax=5.3;TxtBxh2min=3;TxtBxh2max=3.5;TxtBxKmin=0.4;TxtBxKmax=0.5"

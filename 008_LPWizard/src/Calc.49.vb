@@ -472,6 +472,7 @@ skipd2:
 skipM:
             If ErrDescr.Desc = "" Then
                 ThisDoc.Comp.Dimens.M.min = CurUnit_str_2_mm_n(TxtBxMmin.Text, ThisDoc.Unit)
+                If CalcType = CompType.TH_TO220 Then ThisDoc.Comp.Dimens.M.max = CurUnit_str_2_mm_n(TxtBxMmax.Text, ThisDoc.Unit)
             Else
                 RetBool = True
             End If
