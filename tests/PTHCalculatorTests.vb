@@ -50,7 +50,7 @@ Public Class PTHCalculatorTests
 
     <Theory>
     <InlineData(PTH, "AX", "TxtBxL1min=6;TxtBxL1max=6.5;TxtBxd2min=0.55;TxtBxd2max=0.65;TxtBxD1min=2.2;TxtBxD1max=2.5", 0.85, 1.35)> ' lead d2 0.65: hole 0.85, pad 0.85 + 0.5
-    <InlineData(PTH, "DIP", "TxtBxSigPins=8;TxtBxPinPkg=8;TxtBxPitch=2.54;TxtBxTCnom=7.62;TxtBxT1min=0.25;TxtBxT1max=0.3;TxtBxW1min=0.35;TxtBxW1max=0.4;TxtBxAmin=9;TxtBxAmax=10;TxtBxBmin=6.1;TxtBxBmax=7.1;TxtBxHmin=3.3;TxtBxHmax=5.3;TxtBxh2min=3;TxtBxh2max=3.5;TxtBxKmin=0.4;TxtBxKmax=0.5", 0.7, 1.2)> ' lead 0.3 x 0.4, diagonal 0.5: hole 0.7, pad 1.2
+    <InlineData(PTH, "DIP", Dip8, 0.7, 1.2)> ' lead 0.3 x 0.4, diagonal 0.5: hole 0.7, pad 1.2
     <InlineData(PTH, "SIP", "TxtBxSigPins=8;TxtBxPinPkg=8;TxtBxPitch=2.54;TxtBxT1min=0.5;TxtBxT1max=0.6;TxtBxW1min=0.7;TxtBxW1max=0.8;TxtBxAmin=2.5;TxtBxAmax=3;TxtBxBmin=20;TxtBxBmax=20.5;TxtBxHmin=5;TxtBxHmax=6;TxtBxh2min=3;TxtBxh2max=3.5;TxtBxKmin=0.5;TxtBxKmax=1", 1.2, 1.8)> ' diagonal 1.0: hole 1.2, 1.5 x 1.2 = 1.8 is over hole + 0.5
     <InlineData(PTH, "DIPS", "CboBxCompA=0;TxtBxSigPins=8;TxtBxPinPkg=8;TxtBxPitch=2.54;TxtBxTCnom=7.62;TxtBxAmin=10;TxtBxAmax=10.5;TxtBxBmin=9;TxtBxBmax=9.5;TxtBxHmin=4;TxtBxHmax=4.5;TxtBxd2min=0.5;TxtBxd2max=0.6;TxtBxKmin=0.5;TxtBxKmax=1", 0.8, 1.3)> ' round pin 0.6: hole 0.8
     <InlineData(PTH, "PTHOSC", "TxtBxSigPins=4;TxtBxPinPkg=4;TxtBxPitch=7.62;TxtBxTCnom=15.24;TxtBxAmin=20;TxtBxAmax=20.5;TxtBxBmin=12.5;TxtBxBmax=13;TxtBxHmin=5;TxtBxHmax=5.5;TxtBxd2min=0.4;TxtBxd2max=0.45;TxtBxKmin=0.5;TxtBxKmax=1", 0.65, 1.15)> ' lead 0.45: 1.55 x 0.65 rounds up to 1.05, under hole + 0.5
