@@ -580,9 +580,9 @@ WriteReport:
                     Messages.MessageFileNotFound(Library.infile)
                     Exit Sub
                 End If
-                ' Splits at the last backslash. Example: "C:\Libs\a.plb" gives the name "a.plb"
+                ' Splits at the last backslash or slash. Example: "C:\Libs\a.plb" gives the name "a.plb"
                 ' and the directory "C:\Libs".
-                Dim i As Integer = Library.infile.LastIndexOf("\")
+                Dim i As Integer = Library.infile.LastIndexOfAny("\/".ToCharArray)
                 Library.name = Library.infile.Substring(i + 1)
                 Library.dir = Library.infile.Substring(0, i)
                 ' Saving writes back to the same file that was loaded.

@@ -477,10 +477,10 @@ newfile:
         'Open new library file and store data
         f = FreeFile()
         ' From here on the saved file is the loaded one, so the next save backs it up. The name
-        ' and folder are split at the last backslash, so the path must contain one. Otherwise
+        ' and folder are split at the last backslash or slash, so the path must contain one. Otherwise
         ' Substring throws and the write error is shown.
         Library.infile = Library.outfile
-        iBegChar = Library.infile.LastIndexOf("\")
+        iBegChar = Library.infile.LastIndexOfAny("\/".ToCharArray)
         Library.name = Library.infile.Substring(iBegChar + 1)
         Library.dir = Library.infile.Substring(0, iBegChar)
         FileOpen(f, Library.outfile, OpenMode.Output, OpenAccess.Write)

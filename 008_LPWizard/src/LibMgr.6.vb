@@ -154,7 +154,7 @@ Partial Public Class LibMgr
                             DataGridView1(x, y).Style.BackColor = SystemColors.Window
                         End If
                     Next
-                    If Not new_row_vis Then DataGridView1.Rows(y).Visible = False
+                    If Not new_row_vis Then HideRow(y)
                 End If
             Next
         Else 'show all mached cells 
@@ -162,7 +162,7 @@ Partial Public Class LibMgr
             ' hidden unless one of its cells in scope matches.
             ResetLib()
             For y As Integer = 0 To DataGridView1.Rows.Count - 1
-                DataGridView1.Rows(y).Visible = False
+                HideRow(y)
                 For x As Integer = dvstart To Me.DataGridView1.Columns.Count - 1
                     If FindRepl.strLook = strCurLib Or FindRepl.strLook = Me.DataGridView1.Columns(x).HeaderText Then
                         If CheckMatch(DataGridView1(x, y).Value.ToString) Then
@@ -350,6 +350,17 @@ Partial Public Class LibMgr
             ReportExceptionCatched(ex)
         End Try
     End Sub
+    ''' <summary>
+    ''' Hides grid row y. Mono's grid will not hide the row at the currency manager's position even
+    ''' with no current cell, as .NET does, so the position first moves on to the next row (from the
+    ''' last row to row 0). Where Mono keeps the position, as when no other row is left shown, the
+    ''' row stays shown.
+    ''' </summary>
+    Private Sub HideRow(ByVal y As Integer)
+        Dim cm As BindingManagerBase = DataGridView1.BindingContext(DataGridView1.DataSource)
+        If cm.Position = y Then cm.Position = (y + 1) Mod DataGridView1.Rows.Count
+        If cm.Position <> y Then DataGridView1.Rows(y).Visible = False
+    End Sub
     Private Function CheckMatch(ByVal stringToSearchIn As String) As Boolean
         'on grid
         Dim r As New System.Text.RegularExpressions.Regex(FindRepl.GetDecoratedFindString(), FindRepl.MatchCase)
@@ -396,7 +407,7 @@ Partial Public Class LibMgr
             Dim str As String
             ResetLib()
             For y As Integer = 0 To DataGridView1.Rows.Count - 1
-                DataGridView1.Rows(y).Visible = False
+                HideRow(y)
                 str = DataGridView1(stdCols.desc, y).Value.ToString
                 ' The match is a case-sensitive substring test on the description, so a category
                 ' also matches longer text that contains it.
