@@ -66,9 +66,9 @@ Module Utilities
                     'last directory name in an iterative loop, replacing its
                     'characters with "...".
 
-                    j = str.LastIndexOf("\")
-                    ' A backslash at index 3 or earlier, as in a drive root, leaves nothing to
-                    ' trim, so "..." is only inserted. With no backslash, j is -1, Insert throws,
+                    j = str.LastIndexOfAny("\/".ToCharArray)
+                    ' A backslash or slash at index 3 or earlier, as in a drive root, leaves nothing to
+                    ' trim, so "..." is only inserted. With neither, j is -1, Insert throws,
                     ' and the result is "error".
                     If j > 3 Then
 
@@ -84,12 +84,12 @@ Module Utilities
 
                     End If
 
-                    ' Each pass drops the character just before "...\". If the text still does not
+                    ' Each pass drops the character just before the last "...". If the text still does not
                     ' fit once "..." reaches the start, Remove gets a negative index and the catch
                     ' returns "error".
                     Do While txtsize.Width > Width
 
-                        j = str.LastIndexOf(dotdotdot & "\")
+                        j = str.LastIndexOf(dotdotdot)
                         str = str.Remove(j - 1, 1)
                         txtsize = txtgrf.MeasureString(str, f)
 
