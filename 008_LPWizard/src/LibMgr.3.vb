@@ -323,6 +323,7 @@ Partial Public Class LibMgr
                     Case Else : i1 += 1
                 End Select
             Next
+            Report = ""     ' Initialize report string, as the wizard's bw_DoWork does
             count = DataGridView1.SelectedRows.Count
             For i = 0 To DataGridView1.SelectedRows.Count - 1
                 hdrIdx = 110
