@@ -74,7 +74,13 @@ Partial Public Class Calc
        If Me.InhibitInp = True Then Exit Sub
        Select Case CalcType
            Case CompType.BGA
-               Calculations.Calculate()
+               ' Rows or columns may still be missing here (the calculator opens with no part),
+               ' and the grid calculation then fails; it is reported as OK reports it.
+               Try
+                   Calculations.Calculate()
+               Catch ex As Exception
+                   ReportExceptionCatched(ex)
+               End Try
            Case CompType.HDR
                ' An Order of -1 is below every Minimum set in AssignHdrPinPatrn, so leaving this
                ' box always resets the pattern to the first allowed value.
@@ -159,7 +165,13 @@ Partial Public Class Calc
        If Me.InhibitInp = True Then Exit Sub
        Select Case CalcType
            Case CompType.BGA
-               Calculations.Calculate()
+               ' Rows or columns may still be missing here (the calculator opens with no part),
+               ' and the grid calculation then fails; it is reported as OK reports it.
+               Try
+                   Calculations.Calculate()
+               Catch ex As Exception
+                   ReportExceptionCatched(ex)
+               End Try
            Case CompType.HDR
                Me.AssignHdrPinPatrn(-1, Me.CboBx_GAAlpha.SelectedIndex, Me.LblPinPatrnImage, Me.NumUDPinPatrn) 'PinPatrn, PinOrder...
        End Select

@@ -218,7 +218,7 @@ Partial Public Class Calc
                         Case Family.Led.Desc
                             ThisDoc.Comp.LandPrefix = Family.Led.RadID
                     End Select
-                Case CompType.TestPt
+                Case CompType.TestPt, CompType.OSC, CompType.CHPArray
                     ThisDoc.Comp.Misc.BodyStyle = CboBxCompA.SelectedIndex
                 Case CompType.TH_TO220
                     ThisDoc.Comp.Misc.MountStyle = CboBxCompA.SelectedIndex

@@ -345,8 +345,11 @@ Partial Public Class Calc
         ' treats Nothing as equal to "", so those counts go on to rebuild the form.
         If TempStr = "" Then
             ModifyForm()  'New line April 19 2010
-            ' The reset click runs while InhibitInp is still True.
+            ' The reset click runs while InhibitInp is still True. It clears ThisDoc, so the count
+            ' is carried over it.
+            Dim SigPos As Integer = ThisDoc.Comp.Pins.SigPos
             BtnCompRst.PerformClick()
+            ThisDoc.Comp.Pins.SigPos = SigPos
             ' SigPos is written back into the entry box after the reset, so the box shows the
             ' accepted count.
             TxtBxPinPkg.Text = ThisDoc.Comp.Pins.SigPos

@@ -35,6 +35,9 @@ Partial Module ModuleOSCCalc
 
         ThisDoc.Comp.Pins.A = 0
         ThisDoc.Comp.Pins.B = 2
+        ' Four corner pins, as ExtractOSCComp fixes for body styles 0 and 4; this style has no
+        ' pin count box.
+        ThisDoc.Comp.Pins.SigPos = 4
 
         LandPatrn.Dimens.H = ThisDoc.Comp.Dimens.H1.max
         LandPatrn.Dimens.VE = LandPatrn.Dimens.H
