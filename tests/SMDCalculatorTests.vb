@@ -1,4 +1,3 @@
-Imports System.ComponentModel
 Imports System.Reflection
 Imports System.Windows.Forms
 
@@ -13,23 +12,16 @@ Imports System.Windows.Forms
 ''' </summary>
 Public Class SMDCalculatorTests
     Private Const Any As BindingFlags = BindingFlags.Public Or BindingFlags.NonPublic Or BindingFlags.Instance Or BindingFlags.Static
-    Private Shared Main As Form
 
-    ''' <summary>The start, less its profile file and update check (issue 6): Form1's constructor
-    ''' (InitializeCalc), UsrPref as the copy of the defaults GetDfltDat makes without a file, Form1
-    ''' shown without its Load handler.</summary>
+    ''' <summary>The program's start as StartTests makes it (profile in a file of the test's own,
+    ''' update check to a proxy on this machine where nothing listens), then Calculators > SMD.</summary>
     Private Shared Function Open(ByVal Family As String) As Form
-        If Main Is Nothing Then
-            Dim Asm = GetType(LP_Wizard.Calc).Assembly
-            Dim Frms = Asm.GetType("LP_Wizard.My.MyProject").GetProperty("Forms", Any).GetValue(Nothing)
-            Main = CType(Frms.GetType().GetProperty("Form1", Any).GetValue(Frms), Form)
-            Dim Glb = Asm.GetType("LP_Wizard.Globals")
-            Dim Args() As Object = {Activator.CreateInstance(Glb.GetField("UsrPref").FieldType), Glb.GetField("DfltPref").GetValue(Nothing)}
-            Asm.GetType("LP_Wizard.mdlCopyPref").GetMethod("CopyPref").Invoke(Nothing, Args)
-            Glb.GetField("UsrPref").SetValue(Nothing, Args(0))
-            Dim LoadKey = GetType(Form).GetField("LoadEvent", BindingFlags.NonPublic Or BindingFlags.Static).GetValue(Nothing)
-            CType(GetType(Component).GetProperty("Events", Any).GetValue(Main), EventHandlerList)(LoadKey) = Nothing
-            Dialogs.Run(Sub() Main.Show())
+        Dim Main = Dialogs.MainForm()
+        If Not Main.Visible Then
+            LP_Wizard.DfltPref.Glbl.dat = IO.Path.Combine(IO.Path.GetTempPath(), "SMDCalculatorTests.xml")
+            IO.File.Delete(LP_Wizard.DfltPref.Glbl.dat)
+            Net.WebRequest.DefaultWebProxy = New Net.WebProxy("http://127.0.0.1:9/")
+            Dialogs.Run(Sub() Main.Show(), DialogResult.Cancel)
         End If
         Dialogs.Run(Sub() Main.GetType().GetMethod("OpenCalc", Any).Invoke(Main, {0}))
         Dim Sel = CType(Main.GetType().GetProperty("childformSelType", Any).GetValue(Main), LP_Wizard.SelType)
