@@ -260,6 +260,10 @@ Partial Public Class Calc
             PageNumber += 1
             ' All print routines draw through eGr, so they may only run inside a PrintPage call.
             eGr = e
+            ' The fonts the page routines write with; nothing else sets them.
+            TitleFont = New Font("Arial", 10, FontStyle.Bold)
+            DimensFont = New Font("Arial", 8)
+            WebFont = New Font("Arial", 8)
             With PrintDocument1.DefaultPageSettings.PaperSize
                 PageWidth = .Width
                 PageHeight = .Height
@@ -336,6 +340,8 @@ Partial Public Class Calc
     Private Sub PrintPage1()
         ' Figure numbering restarts at 1 for each printed first page.
         FigNo = 1
+        ' One row of figure numbers a page (Pages is 2), up to three figures (SetupPage(2)) each.
+        ReDim FigNos(1, 2)
         Select Case CalcType
             Case CompType.BGA, CompType.LGA, CompType.CGA
                 SetupPage(2)
