@@ -199,7 +199,8 @@ Public Class PreferencesAndHelpTests
         Assert.Equal("GET http://www.pcb-tools.example/productapi/lpwizard/version HTTP/1.1", Request)
         Assert.Equal({"Update Reminder|"}, Seen)
         Assert.Equal({"http://www.vendor.example", "http://support.vendor.example"}, Links)
-        Assert.Equal(Now.ToShortDateString, Microsoft.Win32.Registry.GetValue("HKEY_LOCAL_MACHINE\SOFTWARE\Mentor Graphics\LP Suite", "Chk4Updt", Nothing))
+        Dim Key = CStr(GetType(Form1).GetField("RegKey", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(Main)).Replace("HKLM", "HKEY_LOCAL_MACHINE").TrimEnd("\"c)
+        Assert.Equal(Now.ToShortDateString, Microsoft.Win32.Registry.GetValue(Key, "Chk4Updt", Nothing))
 
         ' The server is gone: the code's own message, and OK switches the check off in the profile.
         Seen = Run(Sub() Main.CheckForUpdate())
