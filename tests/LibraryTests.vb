@@ -1,8 +1,8 @@
 Imports System.IO
-Imports System.Linq.Expressions
 Imports System.Net
 Imports System.Reflection
 Imports System.Windows.Forms
+Imports LP_Wizard
 
 ''' <summary>
 ''' The part library (.plb09) through the library manager's own code, reached the way the main
@@ -10,8 +10,8 @@ Imports System.Windows.Forms
 ''' so their tests call what runs once it has passed (Form1's editor handler, the Tools items).
 ''' </summary>
 Public Class LibraryTests
-    Private Const Any As BindingFlags = BindingFlags.Public Or BindingFlags.NonPublic Or BindingFlags.Static Or BindingFlags.Instance
-    Private Shared ReadOnly Main As New LP_Wizard.Form1   ' a main window of its own: StartTests starts the default one
+    Private Const Any As BindingFlags = BindingFlags.Public Or BindingFlags.NonPublic Or BindingFlags.Instance
+    Private Shared ReadOnly Main As New Form1   ' a main window of its own: StartTests starts the default one
     Private Shared ReadOnly Dir As String = Path.Combine(Path.GetTempPath(), "LibraryTests")
     Private Shared ReadOnly Head As String = "PCB Matrix V2009 Libfile" & vbLf & String.Join(vbTab, "Component", "Build Info", "Land Pattern", "Description", "On Line Link", "Local Archive") & vbLf
     ' 0603 resistor, 0805 capacitor, 1206 resistor in 10 nm units (Extract's u2mm): type;family;polarity;L min;L max;T min;T max;W min;W max;H max
@@ -21,9 +21,11 @@ Public Class LibraryTests
 
     Shared Sub New()
         Directory.CreateDirectory(Dir)
-        ' The program's start (the library windows open inside the main window). Its update check is
-        ' switched off while the licence message is answered, so no outside address is asked.
-        Answer(AddressOf Main.Show, DialogResult.OK, , Sub() SetGlobal("UsrPref.Netwk.AutoChk", False))
+        ' The program's start, its profile in the test's folder (the library windows open inside the
+        ' main window). The update check is switched off while the licence message is answered, so no
+        ' outside address is asked.
+        DfltPref.Glbl.dat = Path.Combine(Dir, "LibraryTests.xml")
+        Answer(AddressOf Main.Show, DialogResult.OK, , Sub() UsrPref.Netwk.AutoChk = False)
         ' The README's start command puts the stand-ins (notepad.exe) on PATH.
         Environment.SetEnvironmentVariable("PATH", Path.GetFullPath(Path.Combine(AppContext.BaseDirectory, "..", "..", "..", "stubs", "bin")) & ":" & Environment.GetEnvironmentVariable("PATH"))
     End Sub
@@ -32,34 +34,34 @@ Public Class LibraryTests
     Public Sub Search_FiltersByCategoryAndFind_ViewOpensTheCalculator_WhoseFindSearchesTheSameFile()
         ' Library > Search on a library listed in the profile, which is also the chip calculator's read library.
         Dim Plb = Library("search", PartRow(C0805, "Capacitor;Chip;0805"), PartRow(R0603, "Resistor;Chip;0603"), PartRow(R1206, "Resistor;Chip;1206"))
-        SetGlobal("UsrPref.Calc.CHP.ReadFromLibraryName", Plb)
+        UsrPref.Calc.CHP.ReadFromLibraryName = Plb
         Dim L = Open("SearchToolStripMenuItem_Click", Plb)
         ' Names by the IPC-7351 rule: nominal L and W in 0.1 mm, H in 0.01 mm, density M (environment 0):
         ' 0805 cap L 2.0 W 1.25 (rounds to 13) H 1.00; 0603 L 1.6 W 0.8 H 0.55; 1206 L 3.2 W 1.6 H 0.60. Sorted by land pattern.
         Assert.Equal({"CAPC2013X100M", "RESC1608X55M", "RESC3216X60M"}, Shown(L))
 
-        CType(Field(L, "LstBxCat"), ListBox).SelectedItem = "Resistor"   ' categories: the description before the first ";"
+        L.LstBxCat.SelectedItem = "Resistor"   ' categories: the description before the first ";"
         Click(L, "Button1_Click")
         Assert.Equal({"RESC1608X55M", "RESC3216X60M"}, Shown(L))
 
         Click(L, "ToolStripButtonFind_Click")
-        Dim Find = CType(Field(L, "FindDLG"), Form)
-        Click(Find, "Find_Activated")   ' fills 'Look in', Current Library first
-        CType(Field(Find, "CboBxFind"), ComboBox).Text = "capc"   ' case is ignored unless Match Case
-        Click(Find, "BtnList_Click")
+        Dim Dlg = CType(Field(L, "FindDLG"), Find)
+        Click(Dlg, "Find_Activated")   ' fills 'Look in', Current Library first
+        Dlg.CboBxFind.Text = "capc"   ' case is ignored unless Match Case
+        Click(Dlg, "BtnList_Click")
         Assert.Equal({"CAPC2013X100M"}, Shown(L))
 
         Click(L, "ToolStripButtonShowAll_Click")
-        Grid(L).Rows(1).Selected = True
+        L.DataGridView1.Rows(1).Selected = True
         Answer(Sub() Click(L, "ToolStripButtonView_Click"))
-        Dim Calc = CType(Field(Main, "childformCalc"), Form)
-        Assert.Equal("Chip - RESC1608X55M", Calc.Text)
-        Assert.Equal({"1.45", "1.75"}, {Field(Calc, "TxtBxL1min").Text, Field(Calc, "TxtBxL1max").Text})
+        Dim Calculator = CType(Field(Main, "childformCalc"), Calc)
+        Assert.Equal("Chip - RESC1608X55M", Calculator.Text)
+        Assert.Equal({"1.45", "1.75"}, {Calculator.TxtBxL1min.Text, Calculator.TxtBxL1max.Text})
 
         ' The calculator's Find lists the rows of its read library with this part's dimensions: the one row.
-        Answer(Sub() Click(Calc, "ToolStripButtonFind_Click"))
-        Assert.Equal({"RESC1608X55M"}, CType(Field(Calc, "DGVSearch"), DataGridView).Rows.Cast(Of DataGridViewRow)().Select(Function(r) r.Cells(2).Value))
-        Answer(AddressOf Calc.Close) : Answer(AddressOf L.Close)
+        Answer(Sub() Click(Calculator, "ToolStripButtonFind_Click"))
+        Assert.Equal({"RESC1608X55M"}, Calculator.DGVSearch.Rows.Cast(Of DataGridViewRow)().Select(Function(r) r.Cells(2).Value))
+        Answer(AddressOf Calculator.Close) : Answer(AddressOf L.Close)
     End Sub
 
     <Fact>
@@ -71,7 +73,7 @@ Public Class LibraryTests
         Edit(E, 1, "Description", "Resistor;Chip;0603;1%")
         Click(E, "CntxtMINewRow_Click")
         Edit(E, 2, "Land Pattern", "NEWPART")
-        Grid(E).ClearSelection() : Grid(E).Rows(0).Selected = True
+        E.DataGridView1.ClearSelection() : E.DataGridView1.Rows(0).Selected = True
         Click(E, "CntxtMIDeleteRow_Click")
         Assert.Equal({"RESC1608X55M", "NEWPART"}, Shown(E))
         Click(E, "ToolStripButtonUndo_Click")
@@ -82,19 +84,19 @@ Public Class LibraryTests
         Click(E, "CntxtMINewColumn_Click")   ' the new header opens for its name
         Dim Name = CType(Field(E, "editTextBox"), TextBox)
         Name.Text = "Supplier"
-        E.GetType().GetMethod("editTextBox_KeyDown").Invoke(E, {Name, New KeyEventArgs(Keys.Enter)})
-        Grid(E).ClearSelection()
-        Grid(E)(Column(E, "Local Archive"), 0).Selected = True
+        E.editTextBox_KeyDown(Name, New KeyEventArgs(Keys.Enter))
+        E.DataGridView1.ClearSelection()
+        E.DataGridView1(Column(E, "Local Archive"), 0).Selected = True
         Click(E, "CntxtMIDeleteCol_Click")   ' hidden, so not saved
 
         Click(E, "ToolStripButtonFind_Click")
-        Dim Find = CType(Field(E, "FindDLG"), Form)
-        Click(Find, "Find_Activated")
-        Click(Find, "ToolStripButtonRepl_Click")
-        CType(Field(Find, "CboBxFind"), ComboBox).Text = "Chip"
-        CType(Field(Find, "CboBxReplace"), ComboBox).Text = "SMD"
-        CType(Field(Find, "CboBxLook"), ComboBox).SelectedItem = "Description"
-        Assert.Equal({"1Replacements were made"}, Answer(Sub() Click(Find, "BtnReplAll_Click")))   ' the count, then the resource text
+        Dim Dlg = CType(Field(E, "FindDLG"), Find)
+        Click(Dlg, "Find_Activated")
+        Click(Dlg, "ToolStripButtonRepl_Click")
+        Dlg.CboBxFind.Text = "Chip"
+        Dlg.CboBxReplace.Text = "SMD"
+        Dlg.CboBxLook.SelectedItem = "Description"
+        Assert.Equal({"1Replacements were made"}, Answer(Sub() Click(Dlg, "BtnReplAll_Click")))   ' the count, then the resource text
         Click(E, "SaveToolStripMenuItem_Click")
 
         Assert.Equal({"PCB Matrix V2009 Libfile", String.Join(vbTab, "Component", "Build Info", "Land Pattern", "Description", "On Line Link", "Supplier"),
@@ -110,7 +112,7 @@ Public Class LibraryTests
                            String.Join(vbTab, R1206, "b", "RESC3216X60M", "Resistor;Chip;1206", "", ""))
         Dim Into = Library("into", String.Join(vbTab, R0603, "old", "RESC1608X55M", "old", "", ""))
         Dim E1 = Open("EditorToolStripMenuItem_Click", From), E2 = Open("EditorToolStripMenuItem_Click", Into)
-        Grid(E1).Rows(0).Selected = True : Grid(E1).Rows(1).Selected = True
+        E1.DataGridView1.Rows(0).Selected = True : E1.DataGridView1.Rows(1).Selected = True
         Click(E1, "CntxtMICopy_Click")
         Dim Seen = Answer(Sub() Click(E2, "CntxtMIPaste_Click"), DialogResult.Yes, "BtnOverwrite")
         Assert.Equal({"RESC1608X55M" & vbCrLf & "exists in destination PLB library", "This operation cannot be undone. Continue?"}, Seen)
@@ -127,13 +129,13 @@ Public Class LibraryTests
         ' The stored land width of the 1206 says 1.7; recalculated, X = W min + 2 side goal + sqrt(W range^2 + (2 fab)^2 + (2 place)^2)
         ' = 1.40 + 2*0.05 + sqrt(0.4^2 + 0.1^2 + 0.1^2) = 1.924, on the 0.05 grid 1.90.
         Dim E = Open("EditorToolStripMenuItem_Click", Library("verify", Good, Bad.Replace(" x=""1.9""", " x=""1.7""")))
-        Grid(E).Rows(0).Selected = True : Grid(E).Rows(1).Selected = True
+        E.DataGridView1.Rows(0).Selected = True : E.DataGridView1.Rows(1).Selected = True
         Dim Opened = Path.Combine(Path.GetTempPath(), "opened.log")   ' where notepad.exe (stubs/bin) records what it opens
         File.Delete(Opened)
-        Dim Program = GetGlobal("PgmDir")
-        SetGlobal("PgmDir", Dir)   ' the report goes beside the program; here beside the test's libraries
+        Dim Program = PgmDir
+        PgmDir = Dir   ' the report goes beside the program; here beside the test's libraries
         Answer(Sub() Click(E, "ToolStripMIVerify_Click"))
-        SetGlobal("PgmDir", Program)
+        PgmDir = Program
         Dim Report = File.ReadAllText(Dir & "\Verify Report.txt")
         Assert.DoesNotContain("RESC1608X55M", Report)
         Assert.Contains("RESC3216X60M: Land Pattern ", Report)
@@ -159,12 +161,12 @@ Public Class LibraryTests
         Dim E = Open("EditorToolStripMenuItem_Click", Library("links", String.Join(vbTab, R0603, "", "A", "", Url & "ok", ""),
                      String.Join(vbTab, R0603, "", "B", "", Url & "gone", ""), String.Join(vbTab, R0603, "", "C", "", "", ""),
                      String.Join(vbTab, R0603, "", "D", "", "sheet.pdf", "")))
-        For Each R As DataGridViewRow In Grid(E).Rows : R.Selected = True : Next
+        For Each R As DataGridViewRow In E.DataGridView1.Rows : R.Selected = True : Next
         Dim Seen = Answer(Sub() Click(E, "CheckOnLineLinksToolStripMenuItem_Click"))
         Web.Stop()
         Assert.Equal({"On-Line-Link verification task was done." & vbLf & vbLf & "Scan results: " & vbLf & vbTab & "4 links checked" & vbLf &
                       vbTab & "1 links OK" & vbLf & vbTab & "1 links empty" & vbLf & vbTab & "2 links broken"}, Seen.Select(Function(s) s.Replace(vbCr, "")))
-        Dim Status = Grid(E).Rows.Cast(Of DataGridViewRow)().Select(Function(r) CStr(r.Cells("onLineLinkError").Value)).ToArray()
+        Dim Status = E.DataGridView1.Rows.Cast(Of DataGridViewRow)().Select(Function(r) CStr(r.Cells("onLineLinkError").Value)).ToArray()
         Assert.Equal({"OK", "Link address field is empty", "Incorrect link format"}, {Status(0), Status(2), Status(3)})
         Assert.Contains("(404)", Status(1))
         Answer(AddressOf E.Close)
@@ -193,71 +195,65 @@ Public Class LibraryTests
 
     ''' <summary>
     ''' A row as the multi-part wizard makes one from a component: a new build from the preferences,
-    ''' the calculation and the compacted build (Extract.CreateNewBuild, Calculate, CompactBuild).
+    ''' the calculation and the compacted build (CreateNewBuild, Calculate, CompactBuild).
     ''' </summary>
     Private Shared Function PartRow(Comp As String, Desc As String) As String
-        SetGlobal("ThisDoc", Nothing) : SetGlobal("LandPatrn", Nothing) : SetGlobal("CalcType", "CHP")
-        SetGlobal("ThisDoc.Calctype", "CHP") : SetGlobal("ThisDoc.plb.comp", Comp)
-        SetGlobal("ThisDoc.Attribs", Array.CreateInstance(Prog("Globals+sAttrib"), 1))
-        For Each Stage In {"Extract.ExtractComp", "Extract.CreateNewBuild", "Calculations.Calculate", "Compact.CompactBuild"}
-            Prog(Stage.Split("."c)(0)).GetMethod(Stage.Split("."c)(1), Any).Invoke(Nothing, Nothing)
-        Next
-        Return String.Join(vbTab, GetGlobal("LandPatrn.plbComp"), GetGlobal("LandPatrn.plbBld"), GetGlobal("LandPatrn.Name"), Desc, "", "")
+        ThisDoc = Nothing : LandPatrn = Nothing
+        CalcType = "CHP" : ThisDoc.Calctype = "CHP" : ThisDoc.plb.comp = Comp
+        ReDim ThisDoc.Attribs(0)
+        Extract.ExtractComp() : Extract.CreateNewBuild() : Calculations.Calculate() : Compact.CompactBuild()
+        Return String.Join(vbTab, LandPatrn.plbComp, LandPatrn.plbBld, LandPatrn.Name, Desc, "", "")
     End Function
 
     ''' <summary>
     ''' Library > Search or Editor (the handler, which for the editor runs once the licence has shown
     ''' the item) with the files listed in the profile; opens the first.
     ''' </summary>
-    Private Shared Function Open(Handler As String, ParamArray Files As String()) As Form
-        SetGlobal("UsrPref.Glbl.plbFiles", Files)
+    Private Shared Function Open(Handler As String, ParamArray Files As String()) As LibMgr
+        UsrPref.Glbl.plbFiles = Files
         Dim Before = Main.MdiChildren
         Click(Main, Handler)
-        Dim L = Main.MdiChildren.Except(Before).Single()
+        Dim L = CType(Main.MdiChildren.Except(Before).Single(), LibMgr)
         Pick(L, Files(0))
         Return L
     End Function
 
     ''' <summary>Picks a library from the window's list; returns the messages its loading shows.</summary>
-    Private Shared Function Pick(L As Form, Plb As String) As List(Of String)
-        Return Answer(Sub() CType(Field(L, "CboBxLibFiles"), ComboBox).SelectedItem = Plb)
+    Private Shared Function Pick(L As LibMgr, Plb As String) As List(Of String)
+        Return Answer(Sub() L.CboBxLibFiles.SelectedItem = Plb)
     End Function
 
-    Private Shared Function Grid(L As Form) As DataGridView
-        Return CType(Field(L, "DataGridView1"), DataGridView)
-    End Function
-
-    Private Shared Function Column(L As Form, Header As String) As Integer
-        Return Grid(L).Columns.Cast(Of DataGridViewColumn)().First(Function(c) c.HeaderText = Header).Index
+    Private Shared Function Column(L As LibMgr, Header As String) As Integer
+        Return L.DataGridView1.Columns.Cast(Of DataGridViewColumn)().First(Function(c) c.HeaderText = Header).Index
     End Function
 
     ''' <summary>The land pattern of each row shown, top to bottom.</summary>
-    Private Shared Function Shown(L As Form) As String()
-        If Grid(L).Columns.Count = 0 Then Return {}
-        Return Grid(L).Rows.Cast(Of DataGridViewRow)().Where(Function(r) r.Visible).Select(Function(r) CStr(r.Cells(Column(L, "Land Pattern")).Value)).ToArray()
+    Private Shared Function Shown(L As LibMgr) As String()
+        If L.DataGridView1.Columns.Count = 0 Then Return {}
+        Return L.DataGridView1.Rows.Cast(Of DataGridViewRow)().Where(Function(r) r.Visible).Select(Function(r) CStr(r.Cells(Column(L, "Land Pattern")).Value)).ToArray()
     End Function
 
     ''' <summary>Types Text into a cell as a user does (the grid's edit events run).</summary>
-    Private Shared Sub Edit(L As Form, Row As Integer, Header As String, Text As String)
-        Grid(L).CurrentCell = Grid(L)(Column(L, Header), Row)
-        Grid(L).BeginEdit(True)
-        Grid(L).EditingControl.Text = Text
-        Grid(L).EndEdit()
+    Private Shared Sub Edit(L As LibMgr, Row As Integer, Header As String, Text As String)
+        L.DataGridView1.CurrentCell = L.DataGridView1(Column(L, Header), Row)
+        L.DataGridView1.BeginEdit(True)
+        L.DataGridView1.EditingControl.Text = Text
+        L.DataGridView1.EndEdit()
     End Sub
 
     ''' <summary>
-    ''' Runs a step as Dialogs.Run does, answering message boxes with Reply and pressing Choice on the
-    ''' paste dialog (Ask2Copy), after OnMessage; a progress window is left to close itself when its work
-    ''' is done. Returns each message (Ask2Copy: its label).
+    ''' Runs a step as Dialogs.Run does, answering message boxes with Reply (after OnMessage) and
+    ''' pressing Choice on the paste dialog (Ask2Copy); a progress window is left to close itself when
+    ''' its work is done. Returns each message (Ask2Copy: its label).
     ''' </summary>
     Private Shared Function Answer(StepToRun As Action, Optional Reply As DialogResult = DialogResult.No, Optional Choice As String = "BtnCancel", Optional OnMessage As Action = Nothing) As List(Of String)
         Dim Seen As New List(Of String)
         Dim Watch As New Timer With {.Interval = 100}
         AddHandler Watch.Tick, Sub()
-                                   For Each f As Form In Application.OpenForms.Cast(Of Form)().Where(Function(x) x.Modal AndAlso Not TypeOf x Is LP_Wizard.Progress).ToList()
+                                   For Each f As Form In Application.OpenForms.Cast(Of Form)().Where(Function(x) x.Modal AndAlso Not TypeOf x Is Progress).ToList()
                                        Dim Text = f.GetType().GetField("msgbox_text", Any)
-                                       If TypeOf f Is LP_Wizard.Ask2Copy Then
-                                           Seen.Add(f.Controls.Find("Label1", True)(0).Text) : CType(f.Controls.Find(Choice, True)(0), Button).PerformClick()
+                                       If TypeOf f Is Ask2Copy Then
+                                           Seen.Add(CType(f, Ask2Copy).Label1.Text) : CType(f.Controls.Find(Choice, True)(0), Button).PerformClick()
                                        Else
                                            Seen.Add(If(Text IsNot Nothing, CStr(Text.GetValue(f)), f.Text)) : OnMessage?.Invoke() : f.DialogResult = Reply
                                        End If
@@ -272,11 +268,7 @@ Public Class LibraryTests
         Return Seen
     End Function
 
-    ' ---- reflection on the program's private members and its Globals module ----
-
-    Private Shared Function Prog(Name As String) As Type
-        Return Type.GetType("LP_Wizard." & Name & ", LP_Wizard")
-    End Function
+    ' ---- the forms' private members ----
 
     ''' <summary>A private field, or a control (WithEvents fields are properties).</summary>
     Private Shared Function Field(Target As Object, Name As String) As Object
@@ -286,24 +278,5 @@ Public Class LibraryTests
 
     Private Shared Sub Click(Target As Object, Handler As String)
         Target.GetType().GetMethod(Handler, Any).Invoke(Target, {Target, EventArgs.Empty})
-    End Sub
-
-    ''' <summary>Reads a field of the Globals module, e.g. "LandPatrn.Name".</summary>
-    Private Shared Function GetGlobal(FieldPath As String) As Object
-        Dim Value As Object = Nothing, T = Prog("Globals")
-        For Each Name In FieldPath.Split("."c)
-            Dim F = T.GetField(Name, Any)
-            Value = F.GetValue(Value) : T = F.FieldType
-        Next
-        Return Value
-    End Function
-
-    ''' <summary>Sets a field of the Globals module, also one inside its structures ("ThisDoc.plb.comp"); Nothing resets it.</summary>
-    Private Shared Sub SetGlobal(FieldPath As String, Value As Object)
-        Dim E As Expression = Nothing
-        For Each Name In FieldPath.Split("."c)
-            E = Expression.Field(E, If(E Is Nothing, Prog("Globals"), E.Type).GetField(Name, Any))
-        Next
-        Expression.Lambda(Of Action)(Expression.Assign(E, If(Value Is Nothing, Expression.Default(E.Type), Expression.Constant(Value, E.Type)))).Compile()()
     End Sub
 End Class
