@@ -130,7 +130,8 @@ Public Class LibraryTests
         ' = 1.40 + 2*0.05 + sqrt(0.4^2 + 0.1^2 + 0.1^2) = 1.924, on the 0.05 grid 1.90.
         Dim E = Open("EditorToolStripMenuItem_Click", Library("verify", Good, Bad.Replace(" x=""1.9""", " x=""1.7""")))
         E.DataGridView1.Rows(0).Selected = True : E.DataGridView1.Rows(1).Selected = True
-        Dim Opened = Path.Combine(Path.GetTempPath(), "opened.log")   ' where notepad.exe (stubs/bin) records what it opens
+        Environment.SetEnvironmentVariable("TMPDIR", Dir)   ' notepad.exe (stubs/bin) records what it opens in $TMPDIR/opened.log
+        Dim Opened = Path.Combine(Dir, "opened.log")
         File.Delete(Opened)
         Dim Program = PgmDir
         PgmDir = Dir   ' the report goes beside the program; here beside the test's libraries
