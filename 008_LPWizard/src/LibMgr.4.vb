@@ -438,7 +438,7 @@ Partial Public Class LibMgr
                 'Use plb file units in Translation
                 Select Case UsrPref.Glbl.Unit.CurrentUnit
                     Case iUnit.Micrometers
-                        xXCAM.ChangeUnits(UnitType.Extract, Units.Micrometers, RecursionType.Recurse)
+                        xXCAM.ChangeUnits(UnitType.Extract, Units.Microns, RecursionType.Recurse)
                     Case iUnit.Inches
                         xXCAM.ChangeUnits(UnitType.Extract, Units.Inches, RecursionType.Recurse)
                     Case iUnit.Mils

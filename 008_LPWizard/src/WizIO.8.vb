@@ -455,7 +455,7 @@ Partial Public Class WizIO
                     Select Case ThisDoc.Unit
                         Case iUnit.Micrometers
                             xc.ChangeUnits(PrilaRo.UnitType.Extract, _
-                                           PrilaRo.Units.Micrometers, _
+                                           PrilaRo.Units.Microns, _
                                            PrilaRo.RecursionType.Recurse)
                         Case iUnit.Inches
                             xc.ChangeUnits(PrilaRo.UnitType.Extract, _

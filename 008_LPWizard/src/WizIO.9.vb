@@ -37,7 +37,7 @@ Partial Public Class WizIO
         ' below copies this unit.
         Select Case thisDoc.Unit
             Case iUnit.Micrometers
-                OutputGoal.OutputUnits = Units.Micrometers
+                OutputGoal.OutputUnits = Units.Microns
             Case iUnit.Inches
                 OutputGoal.OutputUnits = Units.Inches
             Case iUnit.Mils
