@@ -243,17 +243,15 @@ Public Class ClassPadsAutoImport
   End Sub
   '---------------------------------------------------------------------------
   Private Sub CopyToGenericFile()
-    Dim Parttypefile As String = IO.Path.Combine(PadsDir, PadsPartName & ".p")
-    ' The whole path has "/" replaced by "_". Example: part "R0402/A" looks for "R0402_A.p".
-    Parttypefile = Parttypefile.Replace("/", "_")
+    ' The name has "/" replaced by "_". Example: part "R0402/A" looks for "R0402_A.p".
+    Dim Parttypefile As String = IO.Path.Combine(PadsDir, PadsPartName.Replace("/", "_") & ".p")
     'create generic part-type file:
     If IO.File.Exists(Parttypefile) Then
       ' Both source files must exist, whatever the export flags say. The decal is copied only
       ' after the part copy succeeds.
       FileCopy(Parttypefile, GenericP)
       If IO.File.Exists(GenericP) Then
-        Parttypefile = IO.Path.Combine(PadsDir, PadsDecalName & ".d")
-        Parttypefile = Parttypefile.Replace("/", "_")
+        Parttypefile = IO.Path.Combine(PadsDir, PadsDecalName.Replace("/", "_") & ".d")
         'create generic decal file:
         If IO.File.Exists(Parttypefile) Then
           FileCopy(Parttypefile, GenericD)
