@@ -4,6 +4,8 @@
 ' MailItem with To, CC, BCC, Subject, Body, Attachments.Add and Display. Instead of opening an
 ' Outlook window, Display keeps the draft (recipients, subject, body, attachment paths) in
 ' Application.DisplayedItems; every item made by CreateItem is kept in Application.CreatedItems.
+' Like Outlook, an attachment is copied into the item when it is added (its text is kept), so the
+' draft still holds it after the caller deletes the file.
 Imports System.Collections.Generic
 Imports System.Runtime.InteropServices
 
@@ -72,10 +74,11 @@ Namespace Global.Microsoft.Office.Interop.Outlook
 
     End Class
 
-    ''' <summary>The attachments of a mail item, held as the full paths of the files added.</summary>
+    ''' <summary>The attachments of a mail item: the full paths of the files added and their text.</summary>
     Public Class Attachments
 
         Public ReadOnly Paths As New List(Of String)
+        Public ReadOnly Contents As New List(Of String)
 
         Public ReadOnly Property Count As Integer
             Get
@@ -86,6 +89,7 @@ Namespace Global.Microsoft.Office.Interop.Outlook
         Public Sub Add(ByVal Source As Object)
             If Not System.IO.File.Exists(CStr(Source)) Then Throw New System.IO.FileNotFoundException("Cannot attach the file.", CStr(Source))
             Paths.Add(System.IO.Path.GetFullPath(CStr(Source)))
+            Contents.Add(System.IO.File.ReadAllText(CStr(Source)))
         End Sub
 
     End Class
