@@ -29,6 +29,9 @@ Public Class WizardTests
         ' The update check at start finds its address unreachable through a proxy on 127.0.0.1:9.
         WebRequest.DefaultWebProxy = New WebProxy("http://127.0.0.1:9/")
         If Not Main.Visible Then Dialogs.Run(Sub() Main.Show(), DialogResult.Cancel)
+        ' The README's start command puts the stand-ins (notepad.exe) on PATH.
+        Dim Bin = Path.GetFullPath(Path.Combine(AppContext.BaseDirectory, "..", "..", "..", "stubs", "bin"))
+        If Not Environment.GetEnvironmentVariable("PATH").StartsWith(Bin) Then Environment.SetEnvironmentVariable("PATH", Bin & ":" & Environment.GetEnvironmentVariable("PATH"))
     End Sub
 
     ''' <summary>Each test computes the part in a calculator of its own.</summary>
@@ -167,6 +170,62 @@ Public Class WizardTests
                           End Sub)
         Assert.EndsWith("|Error writing file", Seen.Single())
         Assert.False(File.Exists(Plb))
+    End Sub
+
+    <Fact>
+    Public Sub MultiPart_RecalculatesTheRows_WritesCadFilesLibraryAndReport()
+        Dim Folder = NewFolder("multi")
+        ' Two rows with no build: the 0603 capacitor above and a 0805 resistor (10 nm units, as the
+        ' library keeps them), under names that the wizard is to replace.
+        Dim Plb = Path.Combine(Folder, "two.plb09"), NewPlb = Path.Combine(Folder, "new.plb09")
+        File.WriteAllLines(Plb, {"PCB Matrix V2009 Libfile", String.Join(vbTab, "Component", "Build Info", "Land Pattern", "Description"),
+                                 String.Join(vbTab, "CHP;CAPC;0;145000;175000;15000;45000;15000;45000;65000;95000;95000", "", "OLDCAP", "cap"),
+                                 String.Join(vbTab, "CHP;RESC;0;190000;210000;25000;45000;25000;45000;115000;135000;60000", "", "OLDRES", "res")})
+        UsrPref.Glbl.plbFiles = {Plb}
+        Dim Before = Main.MdiChildren
+        Main.GetType().GetMethod("EditorToolStripMenuItem_Click", Any).Invoke(Main, {Main, EventArgs.Empty})
+        Dim Editor = CType(Main.MdiChildren.Except(Before).Single(), LibMgr)
+        Editor.CboBxLibFiles.SelectedItem = Plb
+        For Each Row As DataGridViewRow In Editor.DataGridView1.Rows : Row.Selected = True : Next
+        ' Tools > Wizard: new builds from the preferences and new names; PADS ASCII and a new .plb09.
+        ' Its background work reports to the window's thread, as under Application.Run.
+        Threading.SynchronizationContext.SetSynchronizationContext(New WindowsFormsSynchronizationContext())
+        Dim Seen = Run(Sub() Editor.GetType().GetMethod("ToolStripMIWzrd_Click", Any).Invoke(Editor, {Editor, EventArgs.Empty}),
+                       Function(f)
+                           If TypeOf f Is BatchQry Then
+                               Dim q = CType(f, BatchQry)
+                               q.RadioButtonDflt.Checked = True : q.RadioButtonNewName.Checked = True
+                               q.ButtonContinue.PerformClick()
+                           ElseIf TypeOf f Is WizIO Then
+                               Dim w = CType(f, WizIO)
+                               Offer(w, "Pads_Ascii", Folder)
+                               w.ChkBxWritePlb.Checked = True : w.TxtBxPlbFileName.Text = NewPlb
+                               w.ButtonCreateClose.PerformClick()
+                           ElseIf TypeOf f Is MultiPrtWarn Then
+                               CType(f, MultiPrtWarn).ButtonContinue.PerformClick()
+                           Else
+                               Return False
+                           End If
+                           Return True
+                       End Function)
+        Dialogs.Run(AddressOf Editor.Close)
+        ' The 0805 resistor recalculated as the capacitor above: S 1.3 +- sqrt(0.2^2 + 2 x 0.2^2) / 2, so
+        ' 1.13-1.47; G = 1.47 - sqrt(0.34^2 + 0.02) = 1.10176, Z = 1.90 + 0.70 + sqrt(0.06) = 2.84495;
+        ' Y = RoundOff(0.87159, 0.05) = 0.85, C = RoundOff(1.97336, 0.1) = 2.0 (pins at +-1),
+        ' X = RoundOff(1.15 + sqrt(0.06), 0.05) = 1.40; name RESC2013X60N (W 1.25 rounds to 13).
+        Dim Rows = File.ReadAllLines(NewPlb).Skip(2).Select(Function(r) r.Split(ControlChars.Tab)).ToArray()
+        Assert.Equal({"CAPC1608X95N", "RESC2013X60N"}, Rows.Select(Function(r) r(2)))
+        Assert.Contains("c=""1.6"" x=""1"" y=""0.9""", Rows(0)(1))
+        Assert.Contains("c=""2"" x=""1.4"" y=""0.85""", Rows(1)(1))
+        ' One PADS ASCII library named after the wizard's library name holds both decals.
+        Dim Asc = File.ReadAllText(Path.Combine(Folder, "NewParts.asc"))
+        For Each Line In {"CAPC1608X95N M 0 0", "T-0.8 0 -0.8 0 1", "-2 0.9 RF 90 1 0", "RESC2013X60N M 0 0", "T1 0 1 0 2", "-2 0.85 RF 90 1.4 0"}
+            Assert.Contains(Line, Asc)
+        Next
+        Assert.Equal({"XCAMTranslator|2 part(s) in library XCAMSource saved to directory:" & vbCrLf & Folder}, Seen)
+        Dim Report = Path.Combine(PgmDir, "Multi-Part Wizard Report.txt")
+        Assert.EndsWith("2 Land patterns were added to plb file:" & vbCrLf & NewPlb & "." & vbCrLf & vbCrLf &
+                        "2 Land patterns were added to library:" & vbCrLf & Path.Combine(Folder, "NewParts") & "." & vbCrLf & vbCrLf, File.ReadAllText(Report))
     End Sub
 
     ' ---- the program's forms ----

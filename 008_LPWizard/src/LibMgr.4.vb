@@ -410,7 +410,7 @@ Partial Public Class LibMgr
             Return
         Else
             PRGSDLG.CloseDialog()
-            PRGSDLG.Dispose()
+            ' Not disposed here, inside its own modal loop: under Mono neither that loop nor the next dialog's would end.
         End If
 
         Try
