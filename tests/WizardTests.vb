@@ -65,7 +65,7 @@ Public Class WizardTests
         Next
         ' Expedition's .hkp files are encoded as the format needs: only their presence is checked.
         Assert.NotEmpty(Text)
-        Assert.Contains(Seen, Function(s) s.Contains(" part(s) in library XCAMSource saved to directory:"))
+        Assert.Contains("XCAMTranslator|1 part(s) in library XCAMSource saved to directory:", Seen.Single())
     End Sub
 
     <Fact>

@@ -111,7 +111,7 @@ Public Class AllegroLibrary
         _DraScriptFiles.Add(DraScriptFile)
     End Sub
     Public Function NumParts() As Integer
-        NumParts = 0
+        NumParts = If(Parts Is Nothing, 0, Parts.Count)
     End Function
     ''' <summary>
     ''' With Option Compare Text, this name match ignores case. The loop ends after the first match.

@@ -92,6 +92,7 @@ Public Class ExpeditionLibrary
         Cell.CellUnits = xLandPattern.StoreUnits
         Cell.Import(xLandPattern, Padstacks, Pads, Holes)
         Add(Cell)
+        NumParts += 1
     End Sub
 
     ''' <summary>
