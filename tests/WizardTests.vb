@@ -56,7 +56,7 @@ Public Class WizardTests
         Dim Folder = NewFolder(Tool)
         Dim Seen = Wizard(Sub(w)
                               Offer(w, Tool, Folder)
-                              w.ChkBxAllRunBat.Checked = False   ' the batch run is another test's
+                              w.ChkBxAllRunBat.Checked = False   ' Mono starts no .bat (Allegroload.bat)
                               w.ChkBxOrcadPcbAutoRn.Checked = False
                           End Sub)
         Dim Text = String.Join(vbLf, Files.Split("|"c).Select(Function(f) File.ReadAllText(Path.Combine(Folder, f))))
@@ -189,6 +189,7 @@ Public Class WizardTests
         For Each Row As DataGridViewRow In Editor.DataGridView1.Rows : Row.Selected = True : Next
         ' Tools > Wizard: new builds from the preferences and new names; PADS ASCII and a new .plb09.
         ' Its background work reports to the window's thread, as under Application.Run.
+        Dim Context = Threading.SynchronizationContext.Current
         Threading.SynchronizationContext.SetSynchronizationContext(New WindowsFormsSynchronizationContext())
         Dim Seen = Run(Sub() Editor.GetType().GetMethod("ToolStripMIWzrd_Click", Any).Invoke(Editor, {Editor, EventArgs.Empty}),
                        Function(f)
@@ -208,6 +209,7 @@ Public Class WizardTests
                            End If
                            Return True
                        End Function)
+        Threading.SynchronizationContext.SetSynchronizationContext(Context)
         Dialogs.Run(AddressOf Editor.Close)
         ' The 0805 resistor recalculated as the capacitor above: S 1.3 +- sqrt(0.2^2 + 2 x 0.2^2) / 2, so
         ' 1.13-1.47; G = 1.47 - sqrt(0.34^2 + 0.02) = 1.10176, Z = 1.90 + 0.70 + sqrt(0.06) = 2.84495;
