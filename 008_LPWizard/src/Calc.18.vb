@@ -471,7 +471,7 @@ Partial Public Class Calc
                     doc.Add(xlib)
                     Select Case ThisDoc.Unit
                         Case iUnit.Micrometers
-                            doc.ChangeUnits(UnitType.Extract, Units.Micrometers, RecursionType.Recurse)
+                            doc.ChangeUnits(UnitType.Extract, Units.Microns, RecursionType.Recurse)
                         Case iUnit.Inches
                             doc.ChangeUnits(UnitType.Extract, CType(8, Units), RecursionType.Recurse)
                         Case iUnit.Mils
