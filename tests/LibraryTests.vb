@@ -30,6 +30,13 @@ Public Class LibraryTests
         Environment.SetEnvironmentVariable("PATH", Path.GetFullPath(Path.Combine(AppContext.BaseDirectory, "..", "..", "..", "stubs", "bin")) & ":" & Environment.GetEnvironmentVariable("PATH"))
     End Sub
 
+    ''' <summary>Each test starts from the program's default profile, whatever earlier tests changed.</summary>
+    Public Sub New()
+        DfltPref.Glbl.dat = Path.Combine(Dir, "LibraryTests.xml")
+        File.Delete(DfltPref.Glbl.dat)
+        Dialogs.Run(Sub() Dat.GetDfltDat())
+    End Sub
+
     <Fact>
     Public Sub Search_FiltersByCategoryAndFind_ViewOpensTheCalculator_WhoseFindSearchesTheSameFile()
         ' Library > Search on a library listed in the profile, which is also the chip calculator's read library.
