@@ -207,6 +207,9 @@ Public Class LibraryTests
     ''' </summary>
     Private Shared Function PartRow(Comp As String, Desc As String) As String
         ThisDoc = Nothing : LandPatrn = Nothing
+        ' The build carries the profile's user environment suffix (Compact.9), which the name ends with:
+        ' the rows here are made with M, whatever suffix an earlier test left in the shared preferences.
+        UsrPref.Glbl.eSufx(3) = "M"
         CalcType = "CHP" : ThisDoc.Calctype = "CHP" : ThisDoc.plb.comp = Comp
         ReDim ThisDoc.Attribs(0)
         Extract.ExtractComp() : Extract.CreateNewBuild() : Calculations.Calculate() : Compact.CompactBuild()
