@@ -148,8 +148,8 @@ Public Class LibraryTests
         Assert.DoesNotContain("RESC1608X55M", Report)
         Assert.Contains("RESC3216X60M: Land Pattern ", Report)
         Assert.Contains("Default X = 1.70 ; This X = 1.90", Report)
-        Threading.SpinWait.SpinUntil(Function() File.Exists(Opened), 5000)   ' the stand-in runs on its own
-        Assert.EndsWith("Report.txt", File.ReadAllText(Opened).Trim())
+        Threading.SpinWait.SpinUntil(Function() File.Exists(Opened) AndAlso New FileInfo(Opened).Length > 0, 5000)   ' the stand-in runs on its own
+        Assert.EndsWith("Verify Report.txt", File.ReadAllText(Opened).Trim())   ' one name, as Notepad takes it (Mono drops the "\")
         Answer(AddressOf E.Close)
     End Sub
 
@@ -207,9 +207,11 @@ Public Class LibraryTests
     ''' </summary>
     Private Shared Function PartRow(Comp As String, Desc As String) As String
         ThisDoc = Nothing : LandPatrn = Nothing
-        ' The build carries the profile's user environment suffix (Compact.9), which the name ends with:
-        ' the rows here are made with M, whatever suffix an earlier test left in the shared preferences.
-        UsrPref.Glbl.eSufx(3) = "M"
+        ' The name ends with the suffix of the environment the build takes (CreateNewEnv): the multi-part
+        ' wizard's global one unless that is none (-1), else the chip calculator's preference. Here none
+        ' and the chip's Most (M), whatever an earlier test (the wizard's BatchQry) left.
+        MultiPtOpt.MPEnviron = -1
+        UsrPref.Calc.CHP.proc(0).iEnv = SMEnvironment.Most : UsrPref.Calc.CHP.proc(1).iEnv = SMEnvironment.Most
         CalcType = "CHP" : ThisDoc.Calctype = "CHP" : ThisDoc.plb.comp = Comp
         ReDim ThisDoc.Attribs(0)
         Extract.ExtractComp() : Extract.CreateNewBuild() : Calculations.Calculate() : Compact.CompactBuild()
