@@ -344,6 +344,15 @@ Partial Public Class Calc
                     kRet = True
                 End If
 
+            ElseIf CalcType = CompType.SOD Or CalcType = CompType.SODFL Or CalcType = CompType.SOT143 Then
+                ' No pins box: the fixed count (SOT143 4, the diodes 2) gets its pin string once, as
+                ' a pins box's Leave makes it, with the polarity (SOT143's wide lead, the diode's
+                ' cathode) on pin 1, as Extract gives a line that carries none.
+                If ThisDoc.Comp.Pins.SigPos <> If(CalcType = CompType.SOT143, 4, 2) Then
+                    ThisDoc.Comp.Pins.SigPos = If(CalcType = CompType.SOT143, 4, 2)
+                    ThisDoc.Comp.Pins.PinPol = 1
+                    MakePinString()
+                End If
             End If
 
             '/// Pitch
