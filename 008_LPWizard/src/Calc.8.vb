@@ -350,6 +350,10 @@ Partial Public Class Calc
             Dim SigPos As Integer = ThisDoc.Comp.Pins.SigPos
             BtnCompRst.PerformClick()
             ThisDoc.Comp.Pins.SigPos = SigPos
+            ' The reset laid the form out for the sample's count; the restored count gets its own
+            ' layout, and its pin 1 is the first pin, as MakePinString starts it.
+            ThisDoc.Comp.Pins.Pin1Loc = 1
+            ModifyForm()
             ' SigPos is written back into the entry box after the reset, so the box shows the
             ' accepted count.
             TxtBxPinPkg.Text = ThisDoc.Comp.Pins.SigPos
