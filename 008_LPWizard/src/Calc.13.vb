@@ -706,7 +706,6 @@ Partial Public Class Calc
         'Increased header panel height 
         PnlCompHdr.Height += ChkBxPolTab.Height
         ChkBxPolTab.Visible = True
-        Check.PolAngle = True
         Return pLoc
     End Function
 

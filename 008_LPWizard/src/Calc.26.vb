@@ -660,6 +660,9 @@ Partial Public Class Calc
 
     Private Sub ChkBxPolTab_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ChkBxPolTab.CheckedChanged
 
+        ' ChkCompHdr reads the box with the angle, only while it is ticked and the angle shows, so
+        ' the polarity follows the box here.
+        ThisDoc.Comp.Misc.Polarized = ChkBxPolTab.Checked
         ModifyForm()
 
         ComponentChanged()
