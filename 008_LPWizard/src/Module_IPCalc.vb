@@ -338,11 +338,11 @@ Partial Module Module_IPCalc
             'up to 4.0 mm and uses the distance to the
             'leads at half height if outside tolerance.
             Case COMPTYPE.TH_OSC
-                ' An oscillator is named by its lead diameter d2. Every other type is named by the
-                ' lead width W1.
+                ' An oscillator is named by its lead diameter d2, and so is a socket for a round
+                ' lead. Every other type is named by the lead width W1.
                 LandName = LandName & mm2c(CurrentDoc.Comp.Dimens.d2.nom)
             Case Else
-                LandName = LandName & mm2c(CurrentDoc.Comp.Dimens.W1.nom)
+                If CurrentDoc.Comp.Misc.LeadShp = LeadShp.Round Then LandName = LandName & mm2c(CurrentDoc.Comp.Dimens.d2.nom) Else LandName = LandName & mm2c(CurrentDoc.Comp.Dimens.W1.nom)
 
         End Select
 
