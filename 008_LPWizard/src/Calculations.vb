@@ -82,6 +82,8 @@ Module Calculations
                 Calc_IP()
             Case CompType.HDR, CompType.GEN, CompType.SHDR, CompType.DIN, CompType.DSUB, CompType.RJ, CompType.SMA, CompType.USB
                 CalcHeader()
+            Case CompType.SMTConnector
+                CalcSMTConnector()
             Case CompType.MTG, CompType.TestPt, CompType.Wire
                 CalcWire()
             Case CompType.PGA
