@@ -210,6 +210,7 @@ Public Class LibraryTests
         ' The build carries the profile's user environment suffix (Compact.9), which the name ends with:
         ' the rows here are made with M, whatever suffix an earlier test left in the shared preferences.
         UsrPref.Glbl.eSufx(3) = "M"
+        MultiPtOpt.MPEnviron = 0   ' environment 0 (M), whatever environment an earlier multi-part run left
         CalcType = "CHP" : ThisDoc.Calctype = "CHP" : ThisDoc.plb.comp = Comp
         ReDim ThisDoc.Attribs(0)
         Extract.ExtractComp() : Extract.CreateNewBuild() : Calculations.Calculate() : Compact.CompactBuild()
