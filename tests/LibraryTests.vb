@@ -208,10 +208,9 @@ Public Class LibraryTests
     Private Shared Function PartRow(Comp As String, Desc As String) As String
         ThisDoc = Nothing : LandPatrn = Nothing
         ' The name ends with the suffix of the environment the build takes (CreateNewEnv): the multi-part
-        ' wizard's global one unless that is none (-1), else the chip calculator's preference. Here none
-        ' and the chip's Most (M), whatever an earlier test (the wizard's BatchQry) left.
-        MultiPtOpt.MPEnviron = -1
-        UsrPref.Calc.CHP.proc(0).iEnv = SMEnvironment.Most : UsrPref.Calc.CHP.proc(1).iEnv = SMEnvironment.Most
+        ' wizard's global one, here Most (M) as its BatchQry sets it, whatever an earlier test left (the
+        ' wizard test's BatchQry sets none, -1, and the chip calculator's Nominal then gave N names).
+        MultiPtOpt.MPEnviron = SMEnvironment.Most
         CalcType = "CHP" : ThisDoc.Calctype = "CHP" : ThisDoc.plb.comp = Comp
         ReDim ThisDoc.Attribs(0)
         Extract.ExtractComp() : Extract.CreateNewBuild() : Calculations.Calculate() : Compact.CompactBuild()
