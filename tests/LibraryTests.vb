@@ -9,7 +9,7 @@ Imports LP_Wizard
 ''' window's Library menu reaches it. The editor, verify and link check are behind the licence check,
 ''' so their tests call what runs once it has passed (Form1's editor handler, the Tools items).
 ''' </summary>
-Public Class LibraryTests
+Partial Public Class LibraryTests
     Private Const Any As BindingFlags = BindingFlags.Public Or BindingFlags.NonPublic Or BindingFlags.Instance
     Private Shared ReadOnly Main As New Form1   ' a main window of its own: StartTests starts the default one
     Private Shared ReadOnly Dir As String = Path.Combine(Path.GetTempPath(), "LibraryTests")

@@ -84,7 +84,7 @@ Partial Public Class LibMgr
     End Sub
     Private Sub DataGridView1_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles DataGridView1.KeyDown
         'on grid
-        strKey += Chr(e.KeyValue)
+        strKey += Chr(e.KeyCode) ' the key alone: under Mono KeyValue also carries the modifiers held
         ' Holding a key repeats KeyDown, so a character equal to the one before it is dropped.
         ' Holding Ctrl and pressing C fires codes 17,17,17,67, which collapse to Chr(17)+"C".
         Dim intCh As Integer = strKey.Length

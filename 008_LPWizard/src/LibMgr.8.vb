@@ -168,6 +168,8 @@ Partial Public Class LibMgr
     ' begin edit cell
     Private Sub DataGridView1_CellBeginEdit(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewCellCancelEventArgs) Handles DataGridView1.CellBeginEdit
         If Loading Then Exit Sub
+        ' Mono's grid starts an edit on Ctrl+C or Ctrl+V; they are left to KeyDown and KeyUp, as on Windows.
+        If ModifierKeys = Keys.Control Then e.Cancel = True : Exit Sub
         DataChanged = True
         BeginEdit(e.ColumnIndex, 0)
     End Sub
