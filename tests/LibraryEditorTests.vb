@@ -23,6 +23,18 @@ Partial Public Class LibraryTests
         Answer(AddressOf E1.Close) : Answer(AddressOf E2.Close)
     End Sub
 
+    <Fact>
+    Public Sub Editor_NewColumnNamedWithReturn_ShowsTheName()
+        Dim E = Open("EditorToolStripMenuItem_Click", Library("newcolreturn", Cap, Res))
+        Click(E, "CntxtMINewColumn_Click")
+        Dim Name = CType(Field(E, "editTextBox"), TextBox)
+        Name.Text = "Supplier"
+        Press(Name, Keys.Return)
+        Assert.False(Name.Visible)
+        Assert.Equal("Supplier", E.DataGridView1.Columns(E.DataGridView1.Columns.Count - 1).HeaderText)
+        Answer(AddressOf E.Close)
+    End Sub
+
     ' ---- keys ----
 
     ''' <summary>A key event on the grid as Mono raises it: KeyData carries the modifiers held, so KeyValue does too.</summary>
@@ -35,5 +47,18 @@ Partial Public Class LibraryTests
         Key(L, "DataGridView1_KeyDown", Keys.Control Or Keys.ControlKey) : Key(L, "DataGridView1_KeyDown", Keys.Control Or Keys.ControlKey)
         Key(L, "DataGridView1_KeyDown", Keys.Control Or Letter) : Key(L, "DataGridView1_KeyUp", Keys.Control Or Letter)
         Key(L, "DataGridView1_KeyUp", Keys.ControlKey)
+    End Sub
+
+    ''' <summary>
+    ''' A key pressed in a focused control, as the message loop hands it on: first to the key
+    ''' preprocessing of the control and its parents; unless taken there, to the control, followed by
+    ''' its character (for Return and Escape the key's code).
+    ''' </summary>
+    Private Shared Sub Press(C As Control, Code As Keys)
+        Dim M = Message.Create(C.Handle, &H100, New IntPtr(Code), IntPtr.Zero)   ' WM_KEYDOWN
+        If C.PreProcessMessage(M) Then Return
+        Dim WndProc = GetType(Control).GetMethod("WndProc", Any)
+        WndProc.Invoke(C, {M})
+        WndProc.Invoke(C, {Message.Create(C.Handle, &H102, New IntPtr(Code), IntPtr.Zero)})   ' WM_CHAR
     End Sub
 End Class

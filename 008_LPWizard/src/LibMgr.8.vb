@@ -557,6 +557,9 @@ Partial Public Class LibMgr
             editTextBox.Text = headerInEdit.HeaderText
             editTextBox.Visible = False
             editTextBox.Multiline = True
+            ' Return goes to editTextBox_KeyDown, not to the grid around the box, and types no line break.
+            editTextBox.AcceptsReturn = True
+            AddHandler editTextBox.KeyPress, Sub(s As Object, k As KeyPressEventArgs) k.Handled = (k.KeyChar = ControlChars.Cr)
             AddHandler editTextBox.LostFocus, New EventHandler(AddressOf editTextBox_LostFocus)
             AddHandler editTextBox.KeyDown, New KeyEventHandler(AddressOf editTextBox_KeyDown)
             AddHandler editTextBox.MouseDown, New MouseEventHandler(AddressOf editTextBox_MouseDown)
