@@ -35,6 +35,18 @@ Partial Public Class LibraryTests
         Answer(AddressOf E.Close)
     End Sub
 
+    <Fact>
+    Public Sub Editor_NewColumnNamedByClickingAway_ThenACellEdits()
+        Dim E = Open("EditorToolStripMenuItem_Click", Library("newcolclick", Cap, Res))
+        Click(E, "CntxtMINewColumn_Click")
+        Dim Name = CType(Field(E, "editTextBox"), TextBox)
+        Name.Text = "Supplier"
+        E.editTextBox_LostFocus(Name, EventArgs.Empty)   ' a click outside the box
+        Edit(E, 1, "Supplier", "Acme")   ' a double-click into a cell, then typing
+        Assert.Equal({"", "Acme"}, E.DataGridView1.Rows.Cast(Of DataGridViewRow)().Select(Function(r) CStr(r.Cells(Column(E, "Supplier")).Value)))
+        Answer(AddressOf E.Close)
+    End Sub
+
     ' ---- keys ----
 
     ''' <summary>A key event on the grid as Mono raises it: KeyData carries the modifiers held, so KeyValue does too.</summary>
