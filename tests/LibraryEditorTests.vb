@@ -47,6 +47,26 @@ Partial Public Class LibraryTests
         Answer(AddressOf E.Close)
     End Sub
 
+    <Fact>
+    Public Sub Editor_ReplaceAllAfterDeleteUndoDelete_ReplacesInTheRowsLeft()
+        Dim E = Open("EditorToolStripMenuItem_Click", Library("replafterdelete", Cap, Res, Big))
+        Click(E, "CntxtMINewRow_Click")   ' the new row, selected
+        Click(E, "CntxtMIDeleteRow_Click")
+        Click(E, "ToolStripButtonUndo_Click")
+        E.DataGridView1.Rows(2).Selected = True   ' the last part before the new row
+        Click(E, "CntxtMIDeleteRow_Click")
+        Click(E, "ToolStripButtonFind_Click")
+        Dim Dlg = CType(Field(E, "FindDLG"), Find)
+        Click(Dlg, "Find_Activated")
+        Click(Dlg, "ToolStripButtonRepl_Click")
+        Dlg.CboBxFind.Text = "Chip"
+        Dlg.CboBxReplace.Text = "SMD"
+        Dlg.CboBxLook.SelectedItem = "Description"
+        Assert.Equal({"2Replacements were made"}, Answer(Sub() Click(Dlg, "BtnReplAll_Click")))
+        Assert.Equal({"Capacitor;SMD;0805", "Resistor;SMD;0603", ""}, E.DataGridView1.Rows.Cast(Of DataGridViewRow)().Select(Function(r) CStr(r.Cells(Column(E, "Description")).Value)))
+        Answer(AddressOf Dlg.Close) : Answer(AddressOf E.Close)
+    End Sub
+
     ' ---- keys ----
 
     ''' <summary>A key event on the grid as Mono raises it: KeyData carries the modifiers held, so KeyValue does too.</summary>

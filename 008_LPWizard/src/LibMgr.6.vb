@@ -244,6 +244,7 @@ Partial Public Class LibMgr
         Dim tmpLoc As sploc
         Dim valstr As String
         Dim r As System.Text.RegularExpressions.Regex
+        If LookCell.Y > DataGridView1.Rows.Count - 1 Then LookCell.Y = 0 ' rows deleted since the cell was chosen
         While True
             ' tmpLoc is the cell tested on this turn. LookCell already points at the next cell, so
             ' a later FindNext resumes just after the last hit.
