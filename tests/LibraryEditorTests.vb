@@ -67,6 +67,22 @@ Partial Public Class LibraryTests
         Answer(AddressOf Dlg.Close) : Answer(AddressOf E.Close)
     End Sub
 
+    <Fact>
+    Public Sub Editor_NewColumnNamedAsAnExistingOne_IsRefusedThenTakesAnotherName()
+        Dim E = Open("EditorToolStripMenuItem_Click", Library("newcoldup", Cap, Res))
+        Click(E, "CntxtMINewColumn_Click")
+        Dim Name = CType(Field(E, "editTextBox"), TextBox)
+        Name.Text = "Description"
+        Assert.Equal({"Column name already exists"}, Answer(Sub() Press(Name, Keys.Return)))
+        Assert.Empty(Answer(Sub() E.editTextBox_LostFocus(Name, EventArgs.Empty)))   ' Mono's focus round trip as the message closes
+        Assert.Equal("Description", Name.Text)   ' the refused name, to be changed
+        Name.Text = "Supplier"
+        Press(Name, Keys.Return)
+        Assert.False(Name.Visible)
+        Assert.Equal("Supplier", E.DataGridView1.Columns(E.DataGridView1.Columns.Count - 1).HeaderText)
+        Answer(AddressOf E.Close)
+    End Sub
+
     ' ---- keys ----
 
     ''' <summary>A key event on the grid as Mono raises it: KeyData carries the modifiers held, so KeyValue does too.</summary>

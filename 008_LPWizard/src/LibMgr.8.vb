@@ -435,6 +435,9 @@ Partial Public Class LibMgr
     End Sub
 
     Public Sub editTextBox_KeyDown(ByVal sender As Object, ByVal e As KeyEventArgs)
+        ' A key in the box ends a commit left unfinished by a refused name. Until then the flag
+        ' keeps Mono's focus round trip after the message from committing the same name again.
+        isCommittingChanges = False
         If e.KeyData = Keys.Enter Then
             CommitChanges()
         ElseIf e.KeyData = Keys.Escape Then
