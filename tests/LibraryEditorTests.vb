@@ -83,6 +83,20 @@ Partial Public Class LibraryTests
         Answer(AddressOf E.Close)
     End Sub
 
+    <Fact>
+    Public Sub Editor_CellLeftWithEscape_KeepsUndoAndRedo()
+        Dim E = Open("EditorToolStripMenuItem_Click", Library("escape", Cap, Res))
+        Click(E, "CntxtMINewRow_Click") : Click(E, "CntxtMINewRow_Click")
+        Click(E, "ToolStripButtonUndo_Click")   ' one step to undo, one to redo
+        E.DataGridView1.CurrentCell = E.DataGridView1(Column(E, "Description"), 0)
+        E.DataGridView1.BeginEdit(True)   ' a double-click into the cell
+        Press(E.DataGridView1.EditingControl, Keys.Escape)
+        Assert.False(E.DataGridView1.IsCurrentCellInEditMode)
+        Assert.True(E.ToolStripButtonUndo.Enabled)
+        Assert.True(E.ToolStripButtonRedo.Enabled)
+        Answer(AddressOf E.Close)
+    End Sub
+
     ' ---- keys ----
 
     ''' <summary>A key event on the grid as Mono raises it: KeyData carries the modifiers held, so KeyValue does too.</summary>

@@ -195,7 +195,7 @@ Partial Public Class LibMgr
         ' Undo and redo stay off while a cell is in edit. EndEdit restores the saved states when
         ' the value did not change.
         ToolStripButtonUndo.Enabled = False
-        RedoState = ToolStripButtonUndo.Enabled
+        RedoState = ToolStripButtonRedo.Enabled
         ToolStripButtonRedo.Enabled = False
         'save values
 
@@ -214,6 +214,12 @@ Partial Public Class LibMgr
         If Loading Then Exit Sub
         EndEdit(0)
         AddUndo()
+    End Sub
+
+    ' Mono's grid ends an edit left with Escape without CellEndEdit; it only takes the edit box
+    ' away, so the buttons get back the states saved by BeginEdit here.
+    Private Sub DataGridView1_ControlRemoved(ByVal sender As Object, ByVal e As System.Windows.Forms.ControlEventArgs) Handles DataGridView1.ControlRemoved
+        If tmpUndo.action = sActions.editCell AndAlso Not DataGridView1.IsCurrentCellInEditMode Then EndEdit(0)
     End Sub
 
     Private Sub EndEdit(ByVal icell As Integer)
