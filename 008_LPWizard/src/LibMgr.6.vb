@@ -84,7 +84,7 @@ Partial Public Class LibMgr
     End Sub
     Private Sub DataGridView1_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles DataGridView1.KeyDown
         'on grid
-        strKey += Chr(e.KeyValue)
+        strKey += Chr(e.KeyCode) ' the key alone: under Mono KeyValue also carries the modifiers held
         ' Holding a key repeats KeyDown, so a character equal to the one before it is dropped.
         ' Holding Ctrl and pressing C fires codes 17,17,17,67, which collapse to Chr(17)+"C".
         Dim intCh As Integer = strKey.Length
@@ -244,6 +244,7 @@ Partial Public Class LibMgr
         Dim tmpLoc As sploc
         Dim valstr As String
         Dim r As System.Text.RegularExpressions.Regex
+        If LookCell.Y > DataGridView1.Rows.Count - 1 Then LookCell.Y = 0 ' rows deleted since the cell was chosen
         While True
             ' tmpLoc is the cell tested on this turn. LookCell already points at the next cell, so
             ' a later FindNext resumes just after the last hit.

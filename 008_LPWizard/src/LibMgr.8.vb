@@ -168,6 +168,8 @@ Partial Public Class LibMgr
     ' begin edit cell
     Private Sub DataGridView1_CellBeginEdit(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewCellCancelEventArgs) Handles DataGridView1.CellBeginEdit
         If Loading Then Exit Sub
+        ' Mono's grid starts an edit on Ctrl+C or Ctrl+V; they are left to KeyDown and KeyUp, as on Windows.
+        If ModifierKeys = Keys.Control Then e.Cancel = True : Exit Sub
         DataChanged = True
         BeginEdit(e.ColumnIndex, 0)
     End Sub
@@ -193,7 +195,7 @@ Partial Public Class LibMgr
         ' Undo and redo stay off while a cell is in edit. EndEdit restores the saved states when
         ' the value did not change.
         ToolStripButtonUndo.Enabled = False
-        RedoState = ToolStripButtonUndo.Enabled
+        RedoState = ToolStripButtonRedo.Enabled
         ToolStripButtonRedo.Enabled = False
         'save values
 
@@ -212,6 +214,12 @@ Partial Public Class LibMgr
         If Loading Then Exit Sub
         EndEdit(0)
         AddUndo()
+    End Sub
+
+    ' Mono's grid ends an edit left with Escape without CellEndEdit; it only takes the edit box
+    ' away, so the buttons get back the states saved by BeginEdit here.
+    Private Sub DataGridView1_ControlRemoved(ByVal sender As Object, ByVal e As System.Windows.Forms.ControlEventArgs) Handles DataGridView1.ControlRemoved
+        If tmpUndo.action = sActions.editCell AndAlso Not DataGridView1.IsCurrentCellInEditMode Then EndEdit(0)
     End Sub
 
     Private Sub EndEdit(ByVal icell As Integer)
@@ -433,6 +441,9 @@ Partial Public Class LibMgr
     End Sub
 
     Public Sub editTextBox_KeyDown(ByVal sender As Object, ByVal e As KeyEventArgs)
+        ' A key in the box ends a commit left unfinished by a refused name. Until then the flag
+        ' keeps Mono's focus round trip after the message from committing the same name again.
+        isCommittingChanges = False
         If e.KeyData = Keys.Enter Then
             CommitChanges()
         ElseIf e.KeyData = Keys.Escape Then
@@ -529,6 +540,7 @@ Partial Public Class LibMgr
         Next
         dtPLB.AcceptChanges()
         DataGridView1.DataSource = dsPLB.Tables("Plb")
+        DataGridView1.Sort(DataGridView1.Columns(0), ComponentModel.ListSortDirection.Ascending)
     End Sub
 
     Private Sub DiscardChanges()
@@ -555,6 +567,9 @@ Partial Public Class LibMgr
             editTextBox.Text = headerInEdit.HeaderText
             editTextBox.Visible = False
             editTextBox.Multiline = True
+            ' Return goes to editTextBox_KeyDown, not to the grid around the box, and types no line break.
+            editTextBox.AcceptsReturn = True
+            AddHandler editTextBox.KeyPress, Sub(s As Object, k As KeyPressEventArgs) k.Handled = (k.KeyChar = ControlChars.Cr)
             AddHandler editTextBox.LostFocus, New EventHandler(AddressOf editTextBox_LostFocus)
             AddHandler editTextBox.KeyDown, New KeyEventHandler(AddressOf editTextBox_KeyDown)
             AddHandler editTextBox.MouseDown, New MouseEventHandler(AddressOf editTextBox_MouseDown)
