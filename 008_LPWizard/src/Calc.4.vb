@@ -89,15 +89,17 @@ Partial Public Class Calc
                 End Select
 
             Case CompType.OSC
-                ' Indexes 2 and 3 share one sample. Index 4 and above, and no selection, give
-                ' OSCCFDummy.
+                ' Each style has its own sample, whose body style LoadOSCComp puts back in the
+                ' list. Index 4 and above, and no selection, give OSCCFDummy.
                 Select Case CboBxCompA.SelectedIndex
                     Case 0
                         ThisDoc.plb.comp = OSCCVDummy
                     Case 1
                         ThisDoc.plb.comp = OSC2Dummy
-                    Case 2, 3
+                    Case 2
                         ThisDoc.plb.comp = OSCJDummy
+                    Case 3
+                        ThisDoc.plb.comp = OSCLDummy
                     Case Else
                         ThisDoc.plb.comp = OSCCFDummy
                 End Select
