@@ -117,8 +117,9 @@ Partial Public Class Calc
                        'all pins shall be visible and enabled
                        Dim I As Integer
                        ' SigPos still holds the previous total here; Make_GAPhantom recomputes it
-                       ' afterwards, so this resets the pins of the old array.
-                       For I = 1 To ThisDoc.Comp.Pins.SigPos
+                       ' afterwards, so this resets the pins of the old array (none before a
+                       ' calculation has made them, or after a failed one reset the pattern).
+                       For I = 1 To If(LandPatrn.Pins Is Nothing, 0, ThisDoc.Comp.Pins.SigPos)
                            ThisDoc.Comp.Pins.Pin(LandPatrn.Pins(I).Map).bShow = True
                            'also all pins shall be selectable
                            ThisDoc.Comp.Pins.Pin(LandPatrn.Pins(I).Map).IsSelected = False
@@ -147,7 +148,7 @@ Partial Public Class Calc
                    ThisDoc.Comp.Pins.Col = CInt(Me.TxtBx_GAColCnt.Text) 'columns of the component
                    'all pins shall be visible and enabled
                    Dim I As Integer
-                   For I = 1 To ThisDoc.Comp.Pins.SigPos
+                   For I = 1 To If(LandPatrn.Pins Is Nothing, 0, ThisDoc.Comp.Pins.SigPos)
                        ThisDoc.Comp.Pins.Pin(LandPatrn.Pins(I).Map).bShow = True
                        'also all pins shall be selectable
                        ThisDoc.Comp.Pins.Pin(LandPatrn.Pins(I).Map).IsSelected = False
