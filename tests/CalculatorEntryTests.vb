@@ -56,4 +56,24 @@ Public Class CalculatorEntryTests
         Assert.StartsWith(Name, Window.TxtBxLPName.Text)
         Assert.Equal(Pins, Window.TxtBx_GATtlPins.Text)
     End Sub
+
+    ''' <summary>Land Pattern > Pad Data > Padstacks: the grid binds its columns anew when first
+    ''' shown; the old name stays hidden, and a click into the first cell the user sees (the stack
+    ''' name) and on to the next leaves the table as it was.</summary>
+    <Fact>
+    Public Sub PadstackTable_HidesTheOldName_AndAClickedCellLeavesItUnchanged()
+        Dim Window = Calc(PTH, "WIRE", "TxtBxCompWireDia=0.8")
+        Dim Grid = Window.DGVStackData
+        Window.ComponentDataTabControl.SelectedTab = Window.LandPatternTab
+        Window.BtnPadData.PerformClick()
+        Window.TabControlPads.SelectedIndex = 1
+        Dim Table = Function() String.Join("|", Grid.Rows.Cast(Of DataGridViewRow)().SelectMany(Function(r) r.Cells.Cast(Of DataGridViewCell)()).Select(Function(c) c.Value))
+        Dim Before = Table()
+        Dim Shown = Grid.Columns.Cast(Of DataGridViewColumn)().Where(Function(c) c.Visible).ToList()
+        Grid.CurrentCell = Grid.Rows(0).Cells(Shown(0).Index)
+        Grid.BeginEdit(True)
+        Grid.CurrentCell = Grid.Rows(0).Cells(Shown(1).Index)
+        Assert.Equal("Stack Name", Shown(0).HeaderText)
+        Assert.Equal(Before, Table())
+    End Sub
 End Class

@@ -198,10 +198,17 @@ Partial Public Class Calc
     DGVStackData.AutoResizeColumns()
     DGVStackData.AutoResizeRows()
 
+  End Sub
+
+  ''' <summary>
+  ''' Runs after every binding of the grid, also when it binds its columns anew on first being
+  ''' shown (the Padstacks tab), so the settings below hold for the columns the user sees.
+  ''' </summary>
+  Private Sub DGVStackData_DataBindingComplete(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewBindingCompleteEventArgs) Handles DGVStackData.DataBindingComplete
     ' Every column is reset to visible and read-only, then the exceptions apply: the old name
     ' hidden, the stack name editable, through-hole columns 4 to 10 hidden for SMT, paste mask
     ' hidden unless SMT.
-    For i = 0 To DGVStackData.Columns.Count - 1
+    For i As Integer = 0 To DGVStackData.Columns.Count - 1
       DGVStackData.Columns(i).Visible = True
       DGVStackData.Columns(i).ReadOnly = True
       Select Case i
