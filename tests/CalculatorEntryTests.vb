@@ -76,4 +76,13 @@ Public Class CalculatorEntryTests
         Assert.Equal("Stack Name", Shown(0).HeaderText)
         Assert.Equal(Before, Table())
     End Sub
+
+    ''' <summary>PTH > Mounting Holes with the hardware type left at None (no application
+    ''' profiles): the hole and the application diameter give the pattern, named by both.</summary>
+    <Fact>
+    Public Sub MountingHole_TypeNone_IsComputedFromTheApplicationDiameter()
+        Dim Window = Calc(PTH, "MTG", "TxtBxMtgHdwrDia=3.2;TxtBxMtgAppDia=6")
+        Assert.Equal("None", Window.CboBxMtgHdwrType.Text)
+        Assert.StartsWith("MTGNP600H320", Window.TxtBxLPName.Text)
+    End Sub
 End Class

@@ -361,9 +361,9 @@ Partial Public Class Calc
 
         ' Resetting the profile to index 0 under InhibitInp keeps the profile handler from calling
         ' CalcMtgHole and overwriting the diameter just typed. Index 0 is the profile
-        ' CalcMtgSupport computes no diameter for.
+        ' CalcMtgSupport computes no diameter for; hardware type None has no profiles.
         InhibitInp = True
-        CboBxMtgAppProfile.SelectedIndex = 0
+        If CboBxMtgAppProfile.Items.Count > 0 Then CboBxMtgAppProfile.SelectedIndex = 0
         InhibitInp = False
     End Sub
 

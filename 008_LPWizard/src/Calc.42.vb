@@ -130,7 +130,8 @@ Partial Public Class Calc
         End If
         CboBxMtgHdwrFit.SelectedIndex = ThisDoc.Comp.Misc.Fit
         ChkBxMtgHeadPlate.Checked = ThisDoc.Comp.Misc.Plate
-        CboBxMtgAppProfile.SelectedIndex = ThisDoc.Comp.Misc.MountStyle
+        ' Hardware type None leaves the profile list empty (and stores MountStyle -1).
+        If CboBxMtgAppProfile.Items.Count > 0 Then CboBxMtgAppProfile.SelectedIndex = ThisDoc.Comp.Misc.MountStyle
 
         TxtBxMtgHdwrDia.Text = mm_n_2CurUnit_str(ThisDoc.Comp.Dimens.Hole.nom, ThisDoc.Unit)
         TxtBxMtgAppDia.Text = mm_n_2CurUnit_str(ThisDoc.Comp.Dimens.D1.nom, ThisDoc.Unit)
