@@ -85,4 +85,13 @@ Public Class CalculatorEntryTests
         Assert.Equal("None", Window.CboBxMtgHdwrType.Text)
         Assert.StartsWith("MTGNP600H320", Window.TxtBxLPName.Text)
     End Sub
+
+    ''' <summary>The catalogue connectors' own grid entries (rows, then positions, typed key by
+    ''' key with their Leave) build the pins without reading a pattern's pins.</summary>
+    <Fact>
+    Public Sub ConnectorRowsThenPositions_GiveThePatternAndItsPinCount()
+        Dim Window = Calc(Conn, "SHDR", "TxtBxGenericRowCnt=2;TxtBxGenericRowPitch=2.54;TxtBxGenericPosCnt=12;TxtBxGenericPosPitch=2.54;TxtBxGenericd=0.64;TxtBxGenericH=9")
+        Assert.Contains("2X12", Window.TxtBxLPName.Text)
+        Assert.Equal("24", Window.TxtBxGenericTtlPins.Text)
+    End Sub
 End Class
