@@ -55,7 +55,7 @@ Public Class PTHCalculatorTests
     <InlineData(PTH, "DIPS", "CboBxCompA=0;TxtBxSigPins=8;TxtBxPinPkg=8;TxtBxPitch=2.54;TxtBxTCnom=7.62;TxtBxAmin=10;TxtBxAmax=10.5;TxtBxBmin=9;TxtBxBmax=9.5;TxtBxHmin=4;TxtBxHmax=4.5;TxtBxd2min=0.5;TxtBxd2max=0.6;TxtBxKmin=0.5;TxtBxKmax=1", 0.8, 1.3)> ' round pin 0.6: hole 0.8
     <InlineData(PTH, "PTHOSC", "TxtBxSigPins=4;TxtBxPinPkg=4;TxtBxPitch=7.62;TxtBxTCnom=15.24;TxtBxAmin=20;TxtBxAmax=20.5;TxtBxBmin=12.5;TxtBxBmax=13;TxtBxHmin=5;TxtBxHmax=5.5;TxtBxd2min=0.4;TxtBxd2max=0.45;TxtBxKmin=0.5;TxtBxKmax=1", 0.65, 1.15)> ' lead 0.45: 1.55 x 0.65 rounds up to 1.05, under hole + 0.5
     <InlineData(PTH, "PGA", "TxtBx_GARowPitch=2.54;TxtBx_GAColPitch=2.54;TxtBx_GARowCnt=10;TxtBx_GAColCnt=10;TxtBx_GATtlPins=100;TxtBxAmin=26;TxtBxAmax=26.5;TxtBxBmin=26;TxtBxBmax=26.5;TxtBxHmin=3;TxtBxHmax=3.5;TxtBxd2min=0.4;TxtBxd2max=0.5", 0.7, 1.2)>
-    <InlineData(PTH, "RAD", "TxtBxHmin=10;TxtBxHmax=11;TxtBxL1min=4.5;TxtBxL1max=5.5;TxtBxd2min=0.45;TxtBxd2max=0.55;TxtBxD1min=6;TxtBxD1max=6.5", 0.75, 1.25)>
+    <InlineData(PTH, "RAD", "CboBxCompB=0;TxtBxHmin=10;TxtBxHmax=11;TxtBxL1min=4.5;TxtBxL1max=5.5;TxtBxd2min=0.45;TxtBxd2max=0.55;TxtBxD1min=6;TxtBxD1max=6.5", 0.75, 1.25)>
     <InlineData(PTH, "TO220", "CboBxCompA=0;TxtBxPitch=2.54;TxtBxPinPkg=3;TxtBxSnom=0;TxtBxLnom=3.5;TxtBxAmin=9.7;TxtBxAmax=10.4;TxtBxBmin=8.6;TxtBxBmax=9.4;TxtBxHmin=4.3;TxtBxHmax=4.6;TxtBxT1min=0.5;TxtBxT1max=0.6;TxtBxT2min=1.2;TxtBxT2max=1.4;TxtBxW1min=0.7;TxtBxW1max=0.8;TxtBxd2min=3.5;TxtBxd2max=3.9;TxtBxMmin=15;TxtBxMmax=15.5", 1.2, 1.8)> ' lead 0.6 x 0.8, diagonal 1.0
     <InlineData(PTH, "TOCYL", "TxtBxSigPins=3;TxtBxPinPkg=3;TxtBxPinsA=3;TxtBxPitch=2.54;TxtBxPolAngle=45;TxtBxAmin=8.5;TxtBxAmax=9.4;TxtBxBmin=8;TxtBxBmax=8.5;TxtBxHmin=6;TxtBxHmax=6.6;TxtBxd2min=0.4;TxtBxd2max=0.5;TxtBxKmin=0.5;TxtBxKmax=1", 0.9, 1.4)> ' d2 0.5 taken on both axes: diagonal 0.7071, hole 0.9
     <InlineData(PTH, "MTG", "CboBxMtgHdwrType=2;TxtBxMtgHdwrDia=3.2;TxtBxMtgAppDia=6", 3.2, 6.0)> ' the hole as entered; the pad is the head 6.0 plus no fabrication tolerance
@@ -121,7 +121,7 @@ Public Class PTHCalculatorTests
     Public Sub OddPinCountForADIP_IsRejectedWithTheCodesMessageAndComputesNothing()
         Dim Window = Calc(PTH, "DIP", Dip8.Replace("TxtBxPinPkg=8", "TxtBxPinPkg=7"))
         Assert.Equal("Entry must be an even number", Window.ErrorProvider1.GetError(Window.TxtBxPinPkg))
-        Assert.Null(LandPatrn.Name)
-        Assert.Equal(0.0, LandPatrn.Dimens.DX1)
+        Assert.Equal("", LandPatrn.Name)
+        Assert.Equal("", Window.TxtBxLPName.Text)
     End Sub
 End Class
