@@ -50,7 +50,7 @@ Public Class CalculatorEntryTests
     ''' header has none yet; the column count then resets the pins of a pattern that holds none.</summary>
     <Theory>
     <InlineData(SMD, "BGA", "TxtBx_GARowCnt=10;TxtBx_GARowPitch=0.8;TxtBx_GAColCnt=10;TxtBxBGABall=0.45;TxtBxAmin=8.9;TxtBxAmax=9.1;TxtBxBmin=8.9;TxtBxBmax=9.1;TxtBxHmax=1.2", "BGA100C80P10X10", "100")>
-    <InlineData(Conn, "HDR", "CboBxComp1=0;TxtBx_GARowCnt=2;TxtBx_GARowPitch=2.54;TxtBx_GAColCnt=10;TxtBxAmin=25.2;TxtBxAmax=25.5;TxtBxBmin=5;TxtBxBmax=5.2;TxtBxHmin=8;TxtBxHmax=8.5;TxtBxh2min=3;TxtBxh2max=3.2;TxtBxT1min=0.6;TxtBxT1max=0.64;TxtBxW1min=0.6;TxtBxW1max=0.64;TxtBxd2min=0.6;TxtBxd2max=0.64", "HDRRA20W62P254_2X10", "20")>
+    <InlineData(Conn, "HDR", "CboBxComp1=0;TxtBx_GARowCnt=2;TxtBx_GARowPitch=2.54;TxtBx_GAColCnt=10;TxtBxAmin=25.2;TxtBxAmax=25.5;TxtBxBmin=5;TxtBxBmax=5.2;TxtBxHmin=8;TxtBxHmax=8.5;TxtBxh2min=3;TxtBxh2max=3.2;TxtBxT1min=0.6;TxtBxT1max=0.64;TxtBxW1min=0.6;TxtBxW1max=0.64;TxtBxd2min=0.6;TxtBxd2max=0.64", "HDRV20W62P254_2X10", "20")>
     Public Sub GridRowsThenColumns_GiveThePatternAndItsPinCount(ByVal Menu As String, ByVal Family As String, ByVal Entries As String, ByVal Name As String, ByVal Pins As String)
         Dim Window = Calc(Menu, Family, Entries)
         Assert.StartsWith(Name, Window.TxtBxLPName.Text)
