@@ -107,6 +107,8 @@ Partial Public Class Calc
         ShowRules(pLoc)
         pLoc = ShowGmin()
         pLoc = ShowSilk2Pad(pLoc)
+        ' ShowRules above emptied the stack that SetupPGAComp filled: Web is laid out again too.
+        pLoc = ShowWeb(pLoc)
         'Show the terminal options section
         TxtTermType.Height = 30
         pLoc = ShowLP(False)
@@ -406,7 +408,8 @@ Partial Public Class Calc
         pLoc = ShowHinName()
         pLoc = ShowDrafting(pLoc)
         ShowRules(pLoc)
-        pLoc = ShowSilk2Pad(pLoc)
+        ' No Min G row here: Silkscreen to Pad starts the rules stack where ShowGmin would.
+        pLoc = ShowSilk2Pad(PnlMinG.Location)
 
         'Set up terminal info 
         TxtTermType.Height = 30

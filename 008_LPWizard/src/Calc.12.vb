@@ -355,10 +355,9 @@ Partial Public Class Calc
         pLoc = ShowH1(pLoc)
         pLoc = Showh2(pLoc, False)
         pLoc = ShowT(pLoc)
-        ' The settings come from the SO setup, while the LP outputs reuse the through-hole header
-        ' layout.
+        ' The settings and the LP outputs (C, X, Y, R1, R2, V1, V2) come from the SO setup, which
+        ' ends in SetupSOOut.
         Call SetupSOStg()
-        Call SetupPthHdrOut()
     End Sub
     Private Sub SetupPthHdrComp()  'Mtg/Pins/Sides
         ComponentDataTabControl.TabPages.Remove(StatisticsTab)

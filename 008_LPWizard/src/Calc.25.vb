@@ -116,10 +116,11 @@ Partial Public Class Calc
                        ThisDoc.Comp.Pins.Col = CInt(Me.TxtBx_GAColCnt.Text) 'columns of the component
                        'all pins shall be visible and enabled
                        Dim I As Integer
-                       ' SigPos still holds the previous total here; Make_GAPhantom recomputes it
-                       ' afterwards, so this resets the pins of the old array (none before a
-                       ' calculation has made them, or after a failed one reset the pattern).
-                       For I = 1 To If(LandPatrn.Pins Is Nothing, 0, ThisDoc.Comp.Pins.SigPos)
+                       ' This resets the pins of the last calculated pattern (none before a
+                       ' calculation has made them, or after a failed one reset the pattern); SigPos
+                       ' may already count a larger grid that the row box made since, so the loop
+                       ' stops at the pattern's own pins.
+                       For I = 1 To If(LandPatrn.Pins Is Nothing, 0, Math.Min(ThisDoc.Comp.Pins.SigPos, UBound(LandPatrn.Pins)))
                            ThisDoc.Comp.Pins.Pin(LandPatrn.Pins(I).Map).bShow = True
                            'also all pins shall be selectable
                            ThisDoc.Comp.Pins.Pin(LandPatrn.Pins(I).Map).IsSelected = False
@@ -148,7 +149,7 @@ Partial Public Class Calc
                    ThisDoc.Comp.Pins.Col = CInt(Me.TxtBx_GAColCnt.Text) 'columns of the component
                    'all pins shall be visible and enabled
                    Dim I As Integer
-                   For I = 1 To If(LandPatrn.Pins Is Nothing, 0, ThisDoc.Comp.Pins.SigPos)
+                   For I = 1 To If(LandPatrn.Pins Is Nothing, 0, Math.Min(ThisDoc.Comp.Pins.SigPos, UBound(LandPatrn.Pins)))
                        ThisDoc.Comp.Pins.Pin(LandPatrn.Pins(I).Map).bShow = True
                        'also all pins shall be selectable
                        ThisDoc.Comp.Pins.Pin(LandPatrn.Pins(I).Map).IsSelected = False

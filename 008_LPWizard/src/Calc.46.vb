@@ -235,6 +235,9 @@ Partial Public Class Calc
   ''' 161, or 182 with the extra 21; nine rows give 249, cut to 200.
   ''' </summary>
   Private Sub SetDGVDataSize()
+    ' The panels are switched first: the tab control reports its tab height only once shown.
+    PnlLib.Visible = False
+    PnlShowData.Visible = True
     ' Perform layout calculations here.
     Try
       Dim ColResizeCnt As Integer
@@ -244,8 +247,7 @@ Partial Public Class Calc
       ColResizeCnt = TabControlPads.ItemSize.Height + 8
 
       TotColWidth = 0
-      ' Rows(0) throws on an empty grid; the catch reports it and skips the rest, but the panels
-      ' below are still switched.
+      ' Rows(0) throws on an empty grid; the catch reports it and skips the rest.
       ColResizeCnt = ColResizeCnt + DGVPinData.ColumnHeadersHeight + (DGVPinData.Rows.Count * DGVPinData.Rows(0).Height)
       For iCol = 0 To DGVPinData.Columns.Count - 1
         TotColWidth = TotColWidth + DGVPinData.Columns(iCol).Width
@@ -270,8 +272,6 @@ Partial Public Class Calc
     Catch ex As Exception
       ReportExceptionCatched(ex)
     End Try
-    PnlLib.Visible = False
-    PnlShowData.Visible = True
 
   End Sub
   Private Sub TxtTermType_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TxtTermType.Click
