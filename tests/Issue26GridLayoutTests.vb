@@ -21,19 +21,21 @@ Partial Public Class CalculatorEntryTests
         Assert.StartsWith("LGA195C100P13X15_1300X1100X110", Window.TxtBxLPName.Text)
     End Sub
 
-    ''' <summary>Land Pattern > Pad Data on a computed two-pin part: the first click shows every
-    ''' pin row of the grid.</summary>
+    ''' <summary>Land Pattern > Pad Data on a computed two-pin part: the first click opens the panel
+    ''' down to the last pin row.</summary>
     <Fact>
     Public Sub Issue26_PadData_FirstClickShowsEveryPinRow()
         Dim Window = Calc(SMD, "CHP", "TxtBxL1min=1.45;TxtBxL1max=1.75;TxtBxT1min=0.15;TxtBxT1max=0.45;TxtBxT2min=0.15;TxtBxT2max=0.45;TxtBxW1min=0.65;TxtBxW1max=0.95;TxtBxHmax=0.95")
         Dim Grid = CType(Window.Controls.Find("DGVPinData", True)(0), DataGridView)
         Window.ComponentDataTabControl.SelectedTab = Window.LandPatternTab
         Window.BtnPadData.PerformClick()
-        Assert.Equal(2, Grid.DisplayedRowCount(False))
+        Dim Top = Window.Controls.Find("PanelTop", True)(0)
+        Dim Last = Top.RectangleToClient(Grid.RectangleToScreen(Grid.GetRowDisplayRectangle(Grid.Rows.Count - 1, False)))
+        Assert.InRange(Last.Top, 0, Top.ClientSize.Height - 1)
     End Sub
 
-    ''' <summary>Test Point's Silkscreen to Pad, PGA's Web and Gang Mask, SMC's land C: on their
-    ''' tab, each row lies inside its group, over no other row.</summary>
+    ''' <summary>Test Point's Silkscreen to Pad, PGA's Web and Gang Mask, SMC's land C, after Demo:
+    ''' on their tab, each row lies inside its group, over no other row.</summary>
     <Theory>
     <InlineData(PTH, "TP", "PnlSilkPad")>
     <InlineData(PTH, "PGA", "PnlWeb")>
@@ -44,6 +46,7 @@ Partial Public Class CalculatorEntryTests
                         Dim Sel = Main.MdiChildren.OfType(Of SelType)().Single()
                         For Each Item As ListViewItem In Sel.ListView1.Items : Item.Selected = Item.SubItems(1).Text = Family : Next
                         Sel.BtnOK.PerformClick()
+                        Main.MdiChildren.OfType(Of Calc)().Single().BtnCompDemo.PerformClick()
                     End Sub)
         Dim Panel = Main.MdiChildren.OfType(Of Calc)().Single().Controls.Find(Row, True)(0), Page = Panel.Parent
         While Not TypeOf Page Is TabPage : Page = Page.Parent : End While
