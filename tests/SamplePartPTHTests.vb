@@ -37,7 +37,7 @@ Partial Public Class PTHCalculatorTests
     ''' and OK computes its pattern: lead 0.36 x 0.56 (diagonal 0.67) gives hole 0.85 and pad 1.35;
     ''' the jack's hole d 0.89 is taken as the hole, with its two shield holes 15.24 apart.</summary>
     <Theory>
-    <InlineData(PTH, "DIP", "TxtBxPinPkg TxtBxPitch TxtBxTCnom TxtBxAmin TxtBxAmax TxtBxBmin TxtBxBmax TxtBxW1max", "14 2.54 7.62 18.67 19.69 6.10 7.11 0.56", "DIP762W46P254L660H533Q14", 14, 0.85, 0)>
+    <InlineData(PTH, "DIP", "TxtBxPinPkg TxtBxPitch TxtBxTCnom TxtBxAmin TxtBxAmax TxtBxBmin TxtBxBmax TxtBxW1max", "14 2.54 7.62 6.10 7.11 18.67 19.69 0.56", "DIP762W46P254L1918H533Q14", 14, 0.85, 0)>
     <InlineData(Conn, "RJ", "TxtBxGenericd TxtBxGenericH TxtBxGenericA TxtBxGenericB TxtBxGenericMA TxtBxGenericKd1", "0.89 13.50 15.90 21.30 15.24 3.25", "RJ_RA-8", 8, 0.9, 15.24)>
     Public Sub Demo_FillsTheBoxesWithTheSample_AndOKComputesItsPattern(ByVal Menu As String, ByVal Family As String, ByVal Boxes As String, ByVal Texts As String, ByVal Name As String, ByVal Pins As Integer, ByVal Hole As Double, ByVal MtgApart As Double)
         Dim Window = SampleDemo(Menu, Family, "")

@@ -406,7 +406,7 @@ ValNOK: Me.ErrorProvider1.SetError(NumUDViaGrid, "Value must be > " & NumUDViaGr
                 PrintLine(temp_fname, "-1 " & Me.txtAntiPad.Text & " RA")
                 PrintLine(temp_fname, "0  " & Me.txtViaPadSize.Text & " R")
                 PrintLine(temp_fname, "0  " & Me.txtThermalID.Text & " RT " & txtThermalOD.Text & " 45 " & txtSpokeWidth.Text & " 0")
-                If Me.txtSoldermask.Text <> "0" Then
+                If Me.SolderMask <> 0 Then
                     PrintLine(temp_fname, "21  " & Me.txtSoldermask.Text & " R")
                     PrintLine(temp_fname, "28  " & Me.txtSoldermask.Text & " R")
                 End If
@@ -425,7 +425,7 @@ ValNOK: Me.ErrorProvider1.SetError(NumUDViaGrid, "Value must be > " & NumUDViaGr
                 PrintLine(temp_fname, "0  " & Utilities.mm_n_2CurUnit_str(Me.ViaPad, Globals.iUnit.Milimeters) & " R")
                 PrintLine(temp_fname, "0  " & Utilities.mm_n_2CurUnit_str(Me.ViaPad, Globals.iUnit.Milimeters) & " RT " &
                     Utilities.mm_n_2CurUnit_str(Me.ViaPad, Globals.iUnit.Milimeters) & " 45 " & Utilities.mm_n_2CurUnit_str(SpokeWidth, Globals.iUnit.Milimeters) & " 0")
-                If Me.txtSoldermask.Text <> "0" Then
+                If Me.SolderMask <> 0 Then
                     PrintLine(temp_fname, "21  " & Utilities.mm_n_2CurUnit_str(Me.SolderMask, Globals.iUnit.Milimeters) & " R")
                     PrintLine(temp_fname, "28  " & Utilities.mm_n_2CurUnit_str(Me.SolderMask, Globals.iUnit.Milimeters) & " R")
                 End If
@@ -454,9 +454,9 @@ ValNOK: Me.ErrorProvider1.SetError(NumUDViaGrid, "Value must be > " & NumUDViaGr
         End If
         ' Seven stack lines are written per via, plus two for the mask. This count goes into the
         ' file and must match the lines CreateAsciiToImport writes after the name line; the same
-        ' "0" test decides the mask lines in both places.
+        ' zero-mask test decides the mask lines in both places.
         Dim LineCount As Integer = 7
-        If (Me.txtSoldermask.Text <> "0") Then LineCount += 2
+        If (Me.SolderMask <> 0) Then LineCount += 2
 
         Try
             ' GetObject without a path only attaches to a running instance. When none is running
@@ -697,7 +697,7 @@ ValNOK: Me.ErrorProvider1.SetError(NumUDViaGrid, "Value must be > " & NumUDViaGr
         ' The BGA-derived pad no longer applies once routing inputs drive the calculation.
         If DrawBGA = False Then txtBGAViaPadSize.Text = "" 'hide box
         ' Holes under 0.4 mm get no mask opening. The import leaves out the two mask lines only
-        ' when this text is exactly "0".
+        ' when this mask is 0.
         If 0.4 > FinishedHole Then SolderMask = 0 Else SolderMask = FinishedHole
         txtSoldermask.Text = Utilities.mm_n_2CurUnit_str(SolderMask, CurrentUnit)
 
@@ -932,7 +932,7 @@ CalcNg: Dim PadSizeFont As Font = New Font("Microsoft Sans Serif", 16, FontStyle
         txtBGAViaPadSize.Text = Utilities.mm_n_2CurUnit_str(ViaPad, CurrentUnit)
         SetupNumUD(Me.NumUDTraceWidth, 0.025, 5.08, 0.005, TraceWidth)
         SetupNumUD(Me.NumUDSpaceWidth, 0.025, 5.08, 0.005, SpaceWidth)
-        SetupNumUD(Me.NumUDViaGrid, 0.025, 5.08, 0.005, RoutingGrid)
+        SetupNumUD(Me.NumUDViaGrid, 0.025, 5.08, 0.005, ViaGrid)
         txtViaPadSize.Text = Utilities.mm_n_2CurUnit_str(ViaPad, CurrentUnit)
         txtFinishedHole.Text = Utilities.mm_n_2CurUnit_str(FinishedHole, CurrentUnit)
         txtAntiPad.Text = Utilities.mm_n_2CurUnit_str(Antipad, CurrentUnit)

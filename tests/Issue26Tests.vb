@@ -1,0 +1,55 @@
+Imports System.IO
+Imports LP_Wizard
+
+''' <summary>Issue 26, items 2 and 3: the Via Calculator's grid across a unit switch, and its import
+''' with no solder mask.</summary>
+Partial Public Class HoleViaUnitsTests
+
+    ''' <summary>Grid 1.27 with two 0.10 traces and spaces gives v70h40 (see the import test above);
+    ''' Inches shows the grid entered, 0.0500, and the next calculation (trace 0.004 in = 0.1016)
+    ''' keeps the via: channel 0.50, pad 0.70, antipad 0.95, hole 0.40.</summary>
+    <Fact>
+    Public Sub Via_GridEntered_StaysAcrossAUnitSwitch()
+        Dim f = Open(Of LP_Wizard.ViaCalc)()
+        Box(f, "NumUDViaGrid").Text = "1.27"
+        Box(f, "NumUDNoTraces").Text = "2"
+        Box(f, "NumUDTraceWidth").Text = "0.1"
+        Box(f, "NumUDSpaceWidth").Text = "0.1"
+        Assert.Equal("v70h40", Box(f, "TextBoxViaName").Text)
+        Pick(f, "CbobxUnits", 2)
+        Assert.Equal("0.0500", Box(f, "NumUDViaGrid").Text)
+        Box(f, "NumUDTraceWidth").Text = "0.004"
+        Assert.Equal("v70h40", Box(f, "TextBoxViaName").Text)
+        f.Close()
+    End Sub
+
+    ''' <summary>The via the calculator opens with (pitch 1.0, two traces: pad 0.50, hole 0.25) has no mask
+    ''' (hole under 0.4), shown as 0.00 in mm: Import writes its 7 stack lines and no mask lines.</summary>
+    <Fact>
+    Public Sub Via_ImportWithNoSolderMask_WritesNoMaskLines()
+        Dim f = Open(Of LP_Wizard.ViaCalc)()
+        Assert.Equal({"v50h25", "0.00"}, {Box(f, "TextBoxViaName").Text, Box(f, "txtSoldermask").Text})
+        Dim Pads As Object = CreateObject("powerpcb.Application")
+        Dialogs.Run(Sub() CallHandler(f, "ButtonImport_Click"))
+        Dim Asc = File.ReadAllText(Path.Combine(Pads.DefaultFilePath, "temp_VIA.asc"))
+        Assert.Contains("v50h25          0.25 7" & vbCrLf, Asc)
+        Assert.DoesNotContain("21  ", Asc)
+        Assert.DoesNotContain("28  ", Asc)
+        f.Close()
+    End Sub
+End Class
+
+''' <summary>Issue 26, item 4: the DIP socket samples hold the width across the rows in A and the
+''' body length in B, so Demo names the socket by its length (L) and draws the body over the pins.</summary>
+Partial Public Class PTHCalculatorTests
+
+    <Theory>
+    <InlineData(0, "9.91 10.41 17.53 18.03", "DIPS762W50P254L1778H432Q14")>
+    <InlineData(1, "9.91 10.41 17.53 18.03", "DIPS762W63P254L1778H450Q14")>
+    <InlineData(2, "9.40 9.91 18.54 19.05", "DIPS762W51P254L1880H420Q14")>
+    Public Sub DipSocket_Demo_NamedByItsBodyLength(ByVal Lead As Integer, ByVal Body As String, ByVal Name As String)
+        Dim Window = SampleDemo(PTH, "DIPS", "CboBxCompA=" & Lead)
+        Assert.Equal(Body, SampleBoxes(Window, "TxtBxAmin", "TxtBxAmax", "TxtBxBmin", "TxtBxBmax"))
+        Assert.StartsWith(Name, Window.TxtBxLPName.Text)
+    End Sub
+End Class
