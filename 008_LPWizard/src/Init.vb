@@ -28,11 +28,11 @@ Partial Module Init
         ' grid arrays can be given another library by changing DfltSM_GA_Lib alone. A literal dot
         ' is placed before plbFileExt, so it must hold the extension without a leading dot and be
         ' set before InitializeCalc runs.
-        DfltSMLib = plbDir + "\PCBM-STARTER." + plbFileExt
-        DfltSM_GA_Lib = plbDir + "\PCBM-STARTER." + plbFileExt
-        DfltPTHLib = plbDir + "\THP7251." + plbFileExt
-        DfltConLib = plbDir + "\CNP7251." + plbFileExt
-        DfltUsrLib = plbDir + "\Wizard." + plbFileExt
+        DfltSMLib = System.IO.Path.Combine(plbDir, "PCBM-STARTER." + plbFileExt)
+        DfltSM_GA_Lib = System.IO.Path.Combine(plbDir, "PCBM-STARTER." + plbFileExt)
+        DfltPTHLib = System.IO.Path.Combine(plbDir, "THP7251." + plbFileExt)
+        DfltConLib = System.IO.Path.Combine(plbDir, "CNP7251." + plbFileExt)
+        DfltUsrLib = System.IO.Path.Combine(plbDir, "Wizard." + plbFileExt)
 
         InitCompType()
         InitLeadTypes()

@@ -19,7 +19,7 @@ Partial Public Class Pref
 			
 			OpenFileDialog1 = New OpenFileDialog()
 			OpenFileDialog1.Filter = "PCBM Library Files (*." & Globals.plbFileExt & ")|*." & Globals.plbFileExt & "|All Files|*.*"
-			OpenFileDialog1.InitialDirectory = Globals.PgmDir & Globals.plbDir
+			OpenFileDialog1.InitialDirectory = Path.Combine(Globals.PgmDir, Globals.plbDir)
 			
 			Dim i As Integer
 			If OpenFileDialog1.ShowDialog() = System.Windows.Forms.DialogResult.OK Then
