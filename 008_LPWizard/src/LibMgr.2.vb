@@ -278,6 +278,7 @@ Partial Public Class LibMgr
         'DataGridView1
         '
         Me.DataGridView1.AllowUserToAddRows = False
+        Me.DataGridView1.AllowUserToDeleteRows = False
         Me.DataGridView1.AllowUserToOrderColumns = True
         Me.DataGridView1.AllowUserToResizeRows = False
         Me.DataGridView1.BorderStyle = System.Windows.Forms.BorderStyle.None

@@ -169,7 +169,8 @@ Partial Public Class LibMgr
     Private Sub DataGridView1_CellBeginEdit(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewCellCancelEventArgs) Handles DataGridView1.CellBeginEdit
         If Loading Then Exit Sub
         ' Mono's grid starts an edit on Ctrl+C or Ctrl+V; they are left to KeyDown and KeyUp, as on Windows.
-        If ModifierKeys = Keys.Control Then e.Cancel = True : Exit Sub
+        ' Ctrl counts as held from its KeyDown on the grid until a key goes up (strKey): Mono's polled ModifierKeys may show it up already.
+        If InStr(strKey, Chr(17)) > 0 Then e.Cancel = True : Exit Sub
         DataChanged = True
         BeginEdit(e.ColumnIndex, 0)
     End Sub
