@@ -24,20 +24,21 @@ Partial Public Class LibraryTests
         FastCtrl(E1.DataGridView1, Keys.C)
         Assert.False(E1.DataGridView1.IsCurrentCellInEditMode)
         Assert.Equal({"This operation cannot be undone. Continue?"}, Answer(Sub() FastCtrl(E2.DataGridView1, Keys.V), DialogResult.Yes))
+        Assert.False(E2.DataGridView1.IsCurrentCellInEditMode)
         Assert.Equal({"CAPC2013X100M", "RESC1608X55M", "RESC3216X60M"}, Shown(E2))
         Answer(AddressOf E1.Close) : Answer(AddressOf E2.Close)
     End Sub
 
     ''' <summary>
-    ''' Ctrl and a letter pressed within milliseconds, as Mono hands the messages to the grid: Ctrl's
-    ''' key down, the letter's down and character, the ups. Mono's polled modifier state already shows
-    ''' Ctrl released, as here, where no key is held.
+    ''' Ctrl and a letter pressed within milliseconds, as Mono hands the messages to the grid: the downs,
+    ''' the letter's character, then Ctrl's release before the letter's. Mono's polled modifier state
+    ''' already shows Ctrl up, as here, where no key is held.
     ''' </summary>
     Private Shared Sub FastCtrl(G As Control, Letter As Keys)
         Dim WndProc = GetType(Control).GetMethod("WndProc", Any)
         For Each M In {Message.Create(G.Handle, &H100, New IntPtr(Keys.ControlKey), IntPtr.Zero), Message.Create(G.Handle, &H100, New IntPtr(Letter), IntPtr.Zero),
-                       Message.Create(G.Handle, &H102, New IntPtr(Letter + 32), IntPtr.Zero), Message.Create(G.Handle, &H101, New IntPtr(Letter), IntPtr.Zero),
-                       Message.Create(G.Handle, &H101, New IntPtr(Keys.ControlKey), IntPtr.Zero)}
+                       Message.Create(G.Handle, &H102, New IntPtr(Letter - 64), IntPtr.Zero), Message.Create(G.Handle, &H101, New IntPtr(Keys.ControlKey), IntPtr.Zero),
+                       Message.Create(G.Handle, &H101, New IntPtr(Letter), IntPtr.Zero)}
             If M.Msg = &H100 AndAlso G.PreProcessMessage(M) Then Continue For
             WndProc.Invoke(G, {M})
         Next

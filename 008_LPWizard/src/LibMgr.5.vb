@@ -672,6 +672,7 @@ subExit:
         Dim hiTestInfo As System.Windows.Forms.DataGridView.HitTestInfo = DataGridView1.HitTest(e.X, e.Y)
         ' HitTest gives -1 for a header click, so the next CheckOptions sees a row change.
         RowIndx.Cur = hiTestInfo.RowIndex               'stores the row clicked
+        intCtlKey = 0                                   ' a click starts no Ctrl combination
         Select Case hiTestInfo.Type
             Case DataGridViewHitTestType.ColumnHeader
                 DataGridView1.CurrentCell = Nothing     'prevent editing column header

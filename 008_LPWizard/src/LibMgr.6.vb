@@ -108,6 +108,7 @@ Partial Public Class LibMgr
             Paste()
         End If
         strKey = ""
+        If e.KeyCode = intCtlKey Then intCtlKey = 0
     End Sub
 
 #Region "Find and Replace"

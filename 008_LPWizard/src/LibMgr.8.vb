@@ -168,9 +168,9 @@ Partial Public Class LibMgr
     ' begin edit cell
     Private Sub DataGridView1_CellBeginEdit(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewCellCancelEventArgs) Handles DataGridView1.CellBeginEdit
         If Loading Then Exit Sub
-        ' Mono's grid starts an edit on Ctrl+C or Ctrl+V; they are left to KeyDown and KeyUp, as on Windows.
-        ' Ctrl counts as held from its KeyDown on the grid until a key goes up (strKey): Mono's polled ModifierKeys may show it up already.
-        If InStr(strKey, Chr(17)) > 0 Then e.Cancel = True : Exit Sub
+        ' Mono's grid starts an edit on Ctrl+C or Ctrl+V, on the letter's release too; they are left to KeyDown and KeyUp,
+        ' as on Windows. Ctrl is taken from the key events (intCtlKey), not the polled ModifierKeys, which lags fast keys.
+        If intCtlKey <> 0 Then e.Cancel = True : Exit Sub
         DataChanged = True
         BeginEdit(e.ColumnIndex, 0)
     End Sub
@@ -798,6 +798,8 @@ Partial Public Class LibMgr
 #End Region
 
     Private Sub LibMgr_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles Me.KeyDown
+        ' Before the grid takes the key (KeyPreview): Ctrl held as the key event says, or as the grid's last KeyDown was.
+        intCtlKey = If(e.Control OrElse Strings.Right(strKey, 1) = Chr(17), e.KeyCode, 0)
         If e.Control And e.KeyCode = Keys.F Then
             ShowFindDialog()
         End If

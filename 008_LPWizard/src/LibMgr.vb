@@ -102,6 +102,7 @@ Partial Public Class LibMgr
     Dim strFindRepl As String = "Find/Replace"
     Dim RowIndx As sRowIndx
     Dim strKey As String
+    Dim intCtlKey As Integer ' a key pressed with Ctrl, from its KeyDown to its KeyUp on the grid
     Dim ColumnsToIgnore As Integer = 2
 
     ''' <summary>
