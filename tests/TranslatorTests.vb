@@ -119,7 +119,7 @@ Public Class TranslatorTests
     <InlineData("Allegro old", "newdrawfillin ""sot23.dra""", "FORM padedit units Millimeter", "FORM padedit width 1.2", "FORM padedit height 0.6", "FORM padedit width 0.9", "pick -0.95 -1.1")>
     <InlineData("Expedition", "SOT23_Cell.hkp", "SOT23_Padstack.hkp")>
     <InlineData("Expedition old", ".PACKAGE_CELL ""SOT23""", ".UNITS MM", "...WIDTH 1.2", "...HEIGHT 0.6", "...DIAMETER 0.9", "...XY (-0.95, -1.1)")>
-    <InlineData("BoardStation", "GEOMETRY ""SOT23""", "UNITS MILLIMETERS", "PAD -2 ""Rectangle"" 1.2 0.6 0", "PAD -2 ""Round"" 0.9 0 0", "PIN ""1"" ""r120_60"" -0.95 -1.1 90")>
+    <InlineData("BoardStation", "GEOMETRY ""SOT23""", "UNITS MILLIMETERS", "PAD ""-2"" ""Rectangle"" 1.2 0.6 0", "PAD ""-2"" ""Round"" 0.9 0 0", "PIN ""1"" ""r120_60"" -0.95 -1.1 90")>
     <InlineData("PADS", "*PADS-LIBRARY-PCB-DECALS-V4*", "SOT23 M 0 0", "-2 0.6 RF 90 1.2 0", "-2 0.9 R", "T-0.95 -1.1")>
     <InlineData("PADS ASCII", "!PADS-POWERPCB-V2005.0-METRIC!", "SOT23 M 0 0", "-2 0.6 RF 90 1.2 0", "-2 0.9 R", "T-0.95 -1.1")>
     Public Sub XCAMLibrary_IsWrittenInEachFormat(Format As String, ParamArray Expected As String())

@@ -48,7 +48,7 @@ Public Class WizardTests
                 "newdrawfillin ""capc1608x95n.dra""|pick -0.8 0|pick 0.8 0|FORM padedit width 1|FORM padedit height 0.9|allegro -s capc1608x95n.scr")>
     <InlineData("Orcad_PCB", "CAPC1608X95N/capc1608x95n.scr|CAPC1608X95N/r100_90.psr|CAPC1608X95N/allegroload.bat",
                 "newdrawfillin ""capc1608x95n.dra""|pick -0.8 0|pick 0.8 0|FORM padedit width 1|FORM padedit height 0.9|allegro -orcad -s capc1608x95n.scr")>
-    <InlineData("BoardStation", "CAPC1608X95N.geoms_ascii", "GEOMETRY ""CAPC1608X95N""|PAD -2 ""Rectangle"" 1 0.9 0|PIN ""1"" ""r100_90"" -0.8 0 90|PIN ""2"" ""r100_90"" 0.8 0 90")>
+    <InlineData("BoardStation", "CAPC1608X95N.geoms_ascii", "GEOMETRY ""CAPC1608X95N""|PAD ""ELECT_TOP"" ""Rectangle"" 1 0.9 0|PIN ""1"" ""r100_90"" -0.8 0 90|PIN ""2"" ""r100_90"" 0.8 0 90")>
     <InlineData("Pads", "CAPC1608X95N.d|CAPC1608X95N.p", "CAPC1608X95N M 0 0|T-0.8 0 -0.8 0 1|T0.8 0 0.8 0 2|-2 0.9 RF 90 1 0|21 0.9 RF 90 1 0|CAPC1608X95N CAPC1608X95N M")>
     <InlineData("Pads_Ascii", "CAPC1608X95N.asc", "CAPC1608X95N M 0 0|T-0.8 0 -0.8 0 1|-2 0.9 RF 90 1 0|21 0.9 RF 90 1 0")>
     <InlineData("Expedition", "CAPC1608X95N/CAPC1608X95N_Cell.hkp|CAPC1608X95N/CAPC1608X95N_Padstack.hkp", "")>

@@ -569,6 +569,9 @@ Public Class XCAMLibrary
                         UserDeviceName = TempAttribute.Value
                 End Select
             Next
+            ' The library's primitives and padstacks are written in the units of its land patterns.
+            TempNode = Node.SelectSingleNode("LandPatterns/LandPattern/@Units")
+            If TempNode IsNot Nothing Then ReadUnits = PCBFunctions.ConvertStringToUnits(TempNode.Value) : StoreUnits = ReadUnits : ExtractUnits = ReadUnits
             For Each TempNode In Node.ChildNodes
                 Select Case TempNode.Name
                     Case "Primitives"

@@ -52,7 +52,11 @@ Public Class BoardStationLibrary : Inherits RSI
                     If .padforms IsNot Nothing Then
                         For Each Form As padform In .padforms
                             Dim aPad As pad = b.padList(Form.padIndex)
-                            geo.WriteLine("  PAD " & Form.layer & " " & quoteString(aPad.shape) & " " & CStr(aPad.dimA) & " " & CStr(aPad.dimB) & " " & CStr(Form.rotation))
+                            ' PADS top (-2) and bottom (0) copper take the configured copper layer names.
+                            Dim Layer As String = OutputLayer(Form.layer)
+                            If Form.layer = "-2" AndAlso Config.usrLayerNameElecT IsNot Nothing Then Layer = Config.usrLayerNameElecT
+                            If Form.layer = "0" AndAlso Config.usrLayerNameElecB IsNot Nothing Then Layer = Config.usrLayerNameElecB
+                            geo.WriteLine("  PAD " & quoteString(Layer) & " " & quoteString(aPad.shape) & " " & CStr(aPad.dimA) & " " & CStr(aPad.dimB) & " " & CStr(Form.rotation))
                         Next
                     End If
                     geo.WriteLine("END_PADSTACK")

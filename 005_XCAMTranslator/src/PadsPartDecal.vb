@@ -1149,7 +1149,9 @@ Public Class PadsPartDecal
             T.Size = TextArtwork.Height
             T.LineWidth = TextArtwork.Width
             T.Text = TextPrimitive.Value
-            Me.Add(T)
+            ' Each text record ends in its string line, which the readers need; a text with no
+            ' string (the wizard's pattern name and validation texts) has none and is left out.
+            If T.Text IsNot Nothing Then Me.Add(T)
         End If
     End Sub
     ''' <summary>

@@ -1,0 +1,86 @@
+Imports System.IO
+Imports ConfigDLL
+Imports PrilaRo
+Imports XCAMDLL
+
+''' <summary>
+''' Issue 29, through XCAMTranslate.Process as the README's example calls it (TranslatorTests.Run).
+''' </summary>
+Partial Public Class TranslatorTests
+
+    ''' <summary>
+    ''' A chip as the wizard builds it (Wizard.CreateXLandPattern), in mm: pins 1 and 2 at -1 and 1,
+    ''' each a 1.25 x 0.65 rectangle on TOP, a silkscreen line and the pattern name as a silkscreen text.
+    ''' </summary>
+    Private Shared Function Chip(Name As String) As XCAMLandPattern
+        Dim mm = Units.Millimeters, f = PCBFormat.XCAM
+        Dim lp As New XCAMLandPattern(f, mm, mm, mm) With {.LandPatternUnits = mm, .Name = Name}
+        Dim Rect As New XCAMRectangle(f, mm, mm, mm, 1.25, 0.65)
+        lp.Add(Rect)
+        Dim Stack As New XCAMPadstack(f, mm, mm, mm) With {.Username = "r125_65", .PinType = XCAMPinType.Electrical}
+        Stack.Add(New XCAMPad(f, mm, mm, mm) With {.Layer = "TOP", .Filled = True, .Primitive = Rect})
+        lp.Add(Stack)
+        For Each p In {("1", -1.0), ("2", 1.0)}
+            lp.Add(New XCAMPin(f, mm, mm, mm) With {.Name = p.Item1, .X = p.Item2, .PinNumberX = p.Item2, .Padstack = Stack})
+        Next
+        Dim Silk As New XCAMLine(f, mm, mm, mm, 1.0, 0.0)
+        lp.Add(Silk)
+        lp.Add(New XCAMLineArtwork(f, mm, mm, mm, -0.5, 0.6, "SILKSCREEN TOP", 0.2, 0) With {.Primitive = Silk})
+        Dim Text As New XCAMText(f, mm, mm, mm, XCAMTextSource.PatternName)
+        lp.Add(Text)
+        lp.Add(New XCAMTextArtwork(f, mm, mm, mm, 0, 0, "SILKSCREEN TOP", 0, 1.5, 0.15, False) With {.Primitive = Text})
+        Return lp
+    End Function
+
+    ''' <summary>The SOT23 to Board Station with the layer names of the wizard's Board Station group: each pad on its name.</summary>
+    <Fact>
+    Public Sub Issue29_BoardStation_PadsOnTheConfiguredLayerNames()
+        Dim Dir = NewDir("i29 bsta")
+        WriteXCAMSource(Dir)
+        Dim Seen As List(Of String) = Nothing
+        Dim Text = Run(Dir, New XCAMInputConfig, "XCAMSource", New BoardStationOutputConfig With {.usrLayerNameElecT = "ELECT_TOP", .usrLayerNameElecB = "ELECT_BOT", .usrLayerNamePmask = "PASTE_MASK"}, Seen)
+        AssertHolds(Text, {"PAD ""ELECT_TOP"" ""Rectangle"" 1.2 0.6 0", "PAD ""SOLDER_MASK_1"" ""Rectangle"" 1.3 0.7 0", "PAD ""PASTE_MASK"" ""Rectangle"" 1.2 0.6 0"}, Seen)
+    End Sub
+
+    ''' <summary>
+    ''' Two chips in one library, as the multi-part wizard writes it (LibMgr: one XCAMLibrary, in
+    ''' mm). Eagle writes inches: 1.25 / 25.4 = 0.0492126, 0.65 / 25.4 = 0.02559055; Pantheon mm.
+    ''' </summary>
+    <Theory>
+    <InlineData("Eagle", "SMD '1' 0.0492126 0.02559055")>
+    <InlineData("Pantheon", "rectangle(""PAD"", 0, 0, 1.25, 0.65")>
+    Public Sub Issue29_MultiPartLibrary_PadsInTheOutputUnits(Format As String, Pad As String)
+        Dim Dir = NewDir("i29 " & Format)
+        Dim Library As New XCAMLibrary(PCBFormat.Pads, Units.Millimeters, Units.Millimeters, Units.Millimeters) With {.Name = "NewParts"}
+        Library.Add(Chip("RESC2013X60N"))
+        Library.Add(Chip("CAPC2013X130N"))
+        Dim Doc As New XCAM
+        Doc.Add(Library)
+        Doc.ChangeUnits(UnitType.Extract, Units.Millimeters, RecursionType.Recurse)
+        Doc.Write(Path.Combine(Dir, "XCAMSource.XML"))
+        Dim Seen As List(Of String) = Nothing
+        Dim Text = Run(Dir, New XCAMInputConfig, "XCAMSource", If(Format = "Eagle", CType(New EagleOutputConfig, OutputFormatConfig), New PantheonOutputConfig), Seen)
+        AssertHolds(Text, {Pad}, Seen)
+    End Sub
+
+    ''' <summary>
+    ''' A chip written as the wizard's PADS library (version 9, mm, with its line and text), then read back as
+    ''' PADS input to XCAM: both pins and the 1.25 x 0.65 pad, and no message but the part count.
+    ''' </summary>
+    <Fact>
+    Public Sub Issue29_WizardsPadsLibrary_ReadsBack()
+        Dim Dir = NewDir("i29 pads")
+        Dim Doc As New XCAM
+        Doc.Add(Chip("CAPC2013X130N"))
+        Doc.Write(Path.Combine(Dir, "XCAMSource.XML"))
+        Dim Seen As List(Of String) = Nothing
+        Run(Dir, New XCAMInputConfig, "XCAMSource", New PadsOutputConfig With {.ExportAscii = False, .Version = PadsVersion.PowerPCB_V9_4, .DirectoryStructure = False}, Seen)
+        Dim Back = NewDir("i29 pads back")
+        For Each Ext In {".d", ".p"}
+            File.Copy(Path.Combine(Dir, "out", "CAPC2013X130N" & Ext), Path.Combine(Back, "CAPC2013X130N" & Ext))
+        Next
+        Dim Text = Run(Back, New PadsInputConfig, "CAPC2013X130N", New XCAMOutputConfig, Seen)
+        AssertHolds(Text, {"Name=""CAPC2013X130N""", "<Pin Name=""1"" X=""-1""", "<Pin Name=""2"" X=""1""", "Length=""1.25"" Width=""0.65"""}, Seen)
+        Assert.Equal({"XCAMTranslator|1 part(s) in library CAPC2013X130N saved to directory:"}, Seen.Select(Function(s) s.Split(vbCr(0), vbLf(0))(0)))
+    End Sub
+End Class
