@@ -348,8 +348,9 @@ Partial Public Class Calc
                 ' No pins box: the fixed count (SOT143 4, the diodes 2) gets its pin string once, as
                 ' a pins box's Leave makes it, with the polarity (SOT143's wide lead, the diode's
                 ' cathode) on pin 1, as Extract gives a line that carries none.
-                If ThisDoc.Comp.Pins.SigPos <> If(CalcType = CompType.SOT143, 4, 2) Then
-                    ThisDoc.Comp.Pins.SigPos = If(CalcType = CompType.SOT143, 4, 2)
+                Dim FixedPins As Integer = If(CalcType = CompType.SOT143, 4, 2)
+                If ThisDoc.Comp.Pins.SigPos <> FixedPins Then
+                    ThisDoc.Comp.Pins.SigPos = FixedPins
                     ThisDoc.Comp.Pins.PinPol = 1
                     MakePinString()
                 End If
