@@ -124,6 +124,8 @@ Partial Public Class Calc
                         Else
                             kRet = True
                         End If
+                    Else
+                        kRet = True
                     End If
                 End If
 
@@ -138,6 +140,8 @@ Partial Public Class Calc
                         Else
                             kRet = True
                         End If
+                    Else
+                        kRet = True
                     End If
                 Else
                     'Num column labels, Num or alpha row labels

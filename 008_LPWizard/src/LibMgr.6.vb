@@ -545,7 +545,7 @@ Partial Public Class LibMgr
             For myrow As Integer = 0 To arrRow.Count - 1
                 DataGridView1.Rows(arrRow(myrow)).Selected = DataGridView1.Rows(arrRow(myrow)).Visible
             Next
-        ElseIf DataGridView1.SelectedCells.Count > 1 Then
+        ElseIf DataGridView1.SelectedCells.Count > 0 Then
             ' copy cell value to clipboard
             Clipboard.SetText(DataGridView1.SelectedCells(0).Value.ToString)
         End If

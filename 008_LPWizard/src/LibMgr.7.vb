@@ -319,7 +319,7 @@ Partial Class LibMgr
             If Globals.dtCopy Is Nothing Then
                 If DataGridView1.CurrentCell Is Nothing Then Exit Sub
                 If Not DataGridView1.CurrentCell.Visible Then Exit Sub 'never should get here.....
-                If Clipboard.GetDataObject.GetDataPresent(DataFormats.Text) Then
+                If Clipboard.GetDataObject IsNot Nothing AndAlso Clipboard.GetDataObject.GetDataPresent(DataFormats.Text) Then
                     tmpUndo.action = 3
 
                     Dim bm As BindingManagerBase
