@@ -24,16 +24,21 @@ Public Class CalculatorEntryTests
         Directory.Delete(Path.GetDirectoryName(DfltPref.Glbl.dat), True)
     End Sub
 
+    ''' <summary>Opens the family's calculator from the menu (in the caller's Dialogs.Run).</summary>
+    Private Function Open(ByVal Menu As String, ByVal Family As String) As Calc
+        Main.ToolStripDropDownButtonCalc.DropDownItems(Menu).PerformClick()
+        Dim Sel = Main.MdiChildren.OfType(Of SelType)().Single()
+        For Each Item As ListViewItem In Sel.ListView1.Items : Item.Selected = Item.SubItems(1).Text = Family : Next
+        Sel.BtnOK.PerformClick()
+        Return Main.MdiChildren.OfType(Of Calc)().Single()
+    End Function
+
     ''' <summary>Opens the family's calculator from the menu, types "Box=text;Combo=index" box by
     ''' box and presses OK.</summary>
     Private Function Calc(ByVal Menu As String, ByVal Family As String, ByVal Entries As String) As Calc
         Dim Window As Calc = Nothing
         Dialogs.Run(Sub()
-                        Main.ToolStripDropDownButtonCalc.DropDownItems(Menu).PerformClick()
-                        Dim Sel = Main.MdiChildren.OfType(Of SelType)().Single()
-                        For Each Item As ListViewItem In Sel.ListView1.Items : Item.Selected = Item.SubItems(1).Text = Family : Next
-                        Sel.BtnOK.PerformClick()
-                        Window = Main.MdiChildren.OfType(Of Calc)().Single()
+                        Window = Open(Menu, Family)
                         For Each Entry In Entries.Split(";"c)
                             Dim Box = Window.Controls.Find(Entry.Split("="c)(0), True)(0), Text = Entry.Split("="c)(1)
                             Window.ActiveControl = Box

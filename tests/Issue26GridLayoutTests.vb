@@ -42,11 +42,7 @@ Partial Public Class CalculatorEntryTests
     <InlineData("ToolstripMISMDConnCalc", "SMC", "PnlLPC1")>
     Public Sub Issue26_RowLiesInsideItsGroup(ByVal Menu As String, ByVal Family As String, ByVal Row As String)
         Dialogs.Run(Sub()
-                        Main.ToolStripDropDownButtonCalc.DropDownItems(Menu).PerformClick()
-                        Dim Sel = Main.MdiChildren.OfType(Of SelType)().Single()
-                        For Each Item As ListViewItem In Sel.ListView1.Items : Item.Selected = Item.SubItems(1).Text = Family : Next
-                        Sel.BtnOK.PerformClick()
-                        Main.MdiChildren.OfType(Of Calc)().Single().BtnCompDemo.PerformClick()
+                        Open(Menu, Family).BtnCompDemo.PerformClick()
                     End Sub)
         Dim Panel = Main.MdiChildren.OfType(Of Calc)().Single().Controls.Find(Row, True)(0), Page = Panel.Parent
         While Not TypeOf Page Is TabPage : Page = Page.Parent : End While

@@ -11,11 +11,7 @@ Partial Public Class CalculatorEntryTests
     Public Sub Issue32_EmptyGridCount_IsRefusedAndComputesNothing(ByVal Menu As String, ByVal Family As String, ByVal Count As String)
         Dim Window As Calc = Nothing
         Dialogs.Run(Sub()
-                        Main.ToolStripDropDownButtonCalc.DropDownItems(Menu).PerformClick()
-                        Dim Sel = Main.MdiChildren.OfType(Of SelType)().Single()
-                        For Each Item As ListViewItem In Sel.ListView1.Items : Item.Selected = Item.SubItems(1).Text = Family : Next
-                        Sel.BtnOK.PerformClick()
-                        Window = Main.MdiChildren.OfType(Of Calc)().Single()
+                        Window = Open(Menu, Family)
                         Window.BtnCompDemo.PerformClick()
                         Window.BtnCompOK.PerformClick()
                         Window.ActiveControl = Window.Controls.Find(Count, True)(0)
