@@ -99,7 +99,7 @@ namespace Geometry
             // Check the X slope.
             if (SecondPoint.X - FirstPoint.X == 0)
             {
-                XOffset = B.X;
+                XOffset = B.X + Dpp;
                 YOffset = B.Y;
             }
 
@@ -107,7 +107,7 @@ namespace Geometry
             else if (SecondPoint.Y - FirstPoint.Y == 0)
             {
                 XOffset = B.X;
-                YOffset = B.Y;
+                YOffset = B.Y + Dpp;
             }
 
             // Check for a Normal slope.
@@ -191,6 +191,7 @@ namespace Geometry
             double rc = default(double);
 
             //Normalize the point to the origin (0, 0)
+            xPoint = new Point(xPoint);
             xPoint.X -= this.Center.X;
             xPoint.Y -= this.Center.Y;
 
@@ -396,7 +397,7 @@ namespace Geometry
 
                 // Each pair of neighbouring quadrants assumes the arc crosses the one axis between
                 // them, and pushes that side of the box out to the full radius. Arcs spanning
-                // non-adjacent quadrants match no branch and return an empty rectangle.
+                // opposite quadrants push out the two sides crossed going counterclockwise.
                 if (StartQuadrant != EndQuadrant)
                 {
                     // Crossing between quadrants 1 and 4 passes the positive X axis, so the right
@@ -509,6 +510,26 @@ namespace Geometry
                         // circle, Center.Y minus the radius.
                         rc.Height = (float)(rc.Y -
                             Center.Y + (this.Diameter / 2));
+                    }
+
+                    else if (Math.Abs(StartQuadrant - EndQuadrant) == 2)
+                    {
+                        int FromQuadrant = this.SweepAngle >= 0 ? StartQuadrant : EndQuadrant;
+                        double Left = Math.Min(TempStartPoint.X, TempEndPoint.X);
+                        double Right = Math.Max(TempStartPoint.X, TempEndPoint.X);
+                        double Top = Math.Max(TempStartPoint.Y, TempEndPoint.Y);
+                        double Bottom = Math.Min(TempStartPoint.Y, TempEndPoint.Y);
+
+                        // Going counterclockwise from FromQuadrant the arc crosses the next two axes.
+                        if (FromQuadrant == 1 | FromQuadrant == 4) Top = this.Center.Y + Radius();
+                        if (FromQuadrant == 1 | FromQuadrant == 2) Left = this.Center.X - Radius();
+                        if (FromQuadrant == 2 | FromQuadrant == 3) Bottom = this.Center.Y - Radius();
+                        if (FromQuadrant == 3 | FromQuadrant == 4) Right = this.Center.X + Radius();
+
+                        rc.X = (float)Left;
+                        rc.Y = (float)Top;
+                        rc.Width = (float)(Right - Left);
+                        rc.Height = (float)(Top - Bottom);
                     }
                 }
 
