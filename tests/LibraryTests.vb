@@ -168,15 +168,16 @@ Partial Public Class LibraryTests
                                  End Sub)
         Dim E = Open("EditorToolStripMenuItem_Click", Library("links", String.Join(vbTab, R0603, "", "A", "", Url & "ok", ""),
                      String.Join(vbTab, R0603, "", "B", "", Url & "gone", ""), String.Join(vbTab, R0603, "", "C", "", "", ""),
-                     String.Join(vbTab, R0603, "", "D", "", "sheet.pdf", "")))
+                     String.Join(vbTab, R0603, "", "D", "", "sheet.pdf", ""), String.Join(vbTab, R0603, "", "E", "", "http://www.vendor .com/sheet.pdf", "")))
         For Each R As DataGridViewRow In E.DataGridView1.Rows : R.Selected = True : Next
         Dim Seen = Answer(Sub() Click(E, "CheckOnLineLinksToolStripMenuItem_Click"))
         Web.Stop()
-        Assert.Equal({"On-Line-Link verification task was done." & vbLf & vbLf & "Scan results: " & vbLf & vbTab & "4 links checked" & vbLf &
-                      vbTab & "1 links OK" & vbLf & vbTab & "1 links empty" & vbLf & vbTab & "2 links broken"}, Seen.Select(Function(s) s.Replace(vbCr, "")))
+        Assert.Equal({"On-Line-Link verification task was done." & vbLf & vbLf & "Scan results: " & vbLf & vbTab & "5 links checked" & vbLf &
+                      vbTab & "1 links OK" & vbLf & vbTab & "1 links empty" & vbLf & vbTab & "3 links broken"}, Seen.Select(Function(s) s.Replace(vbCr, "")))
         Dim Status = E.DataGridView1.Rows.Cast(Of DataGridViewRow)().Select(Function(r) CStr(r.Cells("onLineLinkError").Value)).ToArray()
         Assert.Equal({"OK", "Link address field is empty", "Incorrect link format"}, {Status(0), Status(2), Status(3)})
         Assert.Contains("(404)", Status(1))
+        Assert.StartsWith("Invalid URI", Status(4))
         Answer(AddressOf E.Close)
     End Sub
 

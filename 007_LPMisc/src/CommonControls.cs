@@ -85,6 +85,11 @@ namespace LP_Misc
                        statusMessage = ex.Message;
                        return false;
                    }
+                   catch (UriFormatException ex)
+                   {
+                       statusMessage = ex.Message;
+                       return false;
+                   }
                    
                 }
                 else  
