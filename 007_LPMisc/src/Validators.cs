@@ -142,13 +142,14 @@ namespace LP_Misc
                 value = ChkNotZero(strInput);
                 if (string.IsNullOrEmpty(value))
                 {
-                    int n = Convert.ToInt32(strInput);
+                    int n;
+                    bool isInt = int.TryParse(strInput, out n);
                     // n / 2 ends in .5 if n is odd, so rounding it down and up gives different values
 
                     int i = (int)Rounding.RoundDown(n / 2D, 1);
                     int j = (int)Rounding.RoundUp(n / 2D, 1);
 
-                    if (i != j)
+                    if (!isInt || i != j)
                     {
                         value = Resources.EntryMustBeAnEvenNumber;
                     }
@@ -250,9 +251,10 @@ namespace LP_Misc
             value = ChkIsNum(strInput);
             if (string.IsNullOrEmpty(value))
             {
-                int n = Convert.ToInt32(strInput);
+                int n;
+                bool isInt = int.TryParse(strInput, out n);
 
-                if (n < Min | n > Max)
+                if (!isInt | n < Min | n > Max)
                 {
                     value = string.Format(Resources.EntryMustBeBetweenMinAndMax, Min, Max);
                 }
@@ -273,9 +275,10 @@ namespace LP_Misc
 
             if (string.IsNullOrEmpty(value))
             {              
-                int n = Convert.ToInt32(strInput);
+                int n;
+                bool isInt = int.TryParse(strInput, out n);
 
-                if (n < -100 | n > 100)
+                if (!isInt | n < -100 | n > 100)
                 {
                     value = Resources.EntryMustBeWithin100;
                 }
