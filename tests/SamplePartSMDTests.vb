@@ -76,4 +76,18 @@ Public Class SamplePartSMDTests
             Assert.Equal({Want(0), Want(1), Want(2)}, {Window.CboBxCompA.Text, Window.TxtBxTCnom.Text, Window.TxtBxLPName.Text})
         Next
     End Sub
+
+    ''' <summary>PLCC and SOJ samples, then the User environment (the list's fourth entry): its default
+    ''' goals are the Nominal ones, so the lands stay as the Nominal start computed them.</summary>
+    <Theory>
+    <InlineData("PLCC")>
+    <InlineData("SOJ")>
+    Public Sub JLead_UserEnvironment_KeepsTheNominalLands(ByVal Family As String)
+        Dim Window = Open(Family)
+        Dialogs.Run(Sub() Window.BtnCompDemo.PerformClick())
+        Dialogs.Run(Sub() Window.BtnCompOK.PerformClick())
+        Dim Nominal = String.Join(" ", Window.TxtLPX1.Text, Window.TxtLPY1.Text, Window.TxtLPC1.Text)
+        Dialogs.Run(Sub() Window.CboBxEnv.SelectedIndex = 3)
+        Assert.Equal(Nominal, String.Join(" ", Window.TxtLPX1.Text, Window.TxtLPY1.Text, Window.TxtLPC1.Text))
+    End Sub
 End Class

@@ -20,7 +20,7 @@ namespace LPCore.Initialize
             new SMDEnvironmentItem
                (SMDEnvironments.BuildIn.LEAST, 0.1 , -0.1 , 0.15 , 0.01 ),
             new SMDEnvironmentItem
-               (SMDEnvironments.BuildIn.USER, 0.25 , -0.2 , 0.35 , 0.03 ) 
+               (SMDEnvironments.BuildIn.USER, 0.25 , 0.0 , 0.35 , 0.03 ) 
          )
       };
 
