@@ -105,6 +105,23 @@ Public Class PreferencesAndHelpTests
         Assert.Equal(0.02, UsrPref.Calc.CHP.proc(0).Setting.CornerRadius)
     End Sub
 
+    ''' <summary>A paste mask percentage that is no number keeps the SMT settings on their page, as a
+    ''' wrong entry in any other box there does (CheckControlsValues).</summary>
+    <Fact>
+    Public Sub Preferences_PasteMaskPercentNotANumber_KeepsTheSettingsPage()
+        Dim Prefs = OpenPreferences()
+        Try
+            Dim Smt = Prefs.TreeView1.Nodes.Cast(Of TreeNode)().Single(Function(n) n.Text = "Surface Mount Calculators")
+            Prefs.TreeView1.SelectedNode = Smt.Nodes.Cast(Of TreeNode)().Single(Function(n) n.Text = "Chip")
+            Prefs.PnlSMStg.TxtBxUsrPMPct.Text = "abc"
+            Prefs.PnlSMStg.TabControlSMStg.SelectedIndex = 1
+            Assert.Equal(0, Prefs.PnlSMStg.TabControlSMStg.SelectedIndex)
+        Finally
+            Prefs.PnlSMStg.TxtBxUsrPMPct.Text = "100"
+            Prefs.Close()
+        End Try
+    End Sub
+
     <Fact>
     Public Sub Preferences_Browse_RejectsAFileThatIsNoProfile_AndSwitchesToAnother()
         Dim Bad = Path.Combine(Dir, "bad.xml"), Other = Path.Combine(Dir, "other.xml")

@@ -1726,6 +1726,7 @@ namespace LPWControlLibrary
             isControlNumericValue(TxtBxDfltCYXL, ref functionReturnValue);
             isControlNumericValue(TxtBxDfltCYXN, ref functionReturnValue);
             isControlNumericValue(TxtBxDfltCYXM, ref functionReturnValue);
+            isControlNumericValue(TxtBxUsrPMPct, ref functionReturnValue);
             isControlValueBetweenMinAndMax(TxtBxUsrPMPct, 1, 100, ref functionReturnValue);
             // Returns true when any check failed, so callers cancel on true; every check runs even
             // after one fails so that all bad entries get an error icon at once.
