@@ -255,7 +255,7 @@ namespace LPWControlLibrary
                     ZoomSize.X = Math.Abs(m_RubberPoint1.X - m_RubberPoint2.X);
                     ZoomSize.Y = Math.Abs(m_RubberPoint1.Y - m_RubberPoint2.Y);
 
-                    if ((ZoomSize.X > iMove | ZoomSize.X < iMove) & (ZoomSize.Y > iMove | ZoomSize.Y < iMove))
+                    if (ZoomSize.X > iMove | ZoomSize.Y > iMove)
                     {
                         MouseMoved = true;
                     }
