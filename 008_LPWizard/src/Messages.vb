@@ -145,8 +145,9 @@ Module Messages
         ChkIsBetween = ChkIsNum(strInput)
         If ChkIsBetween <> "" Then Exit Function
 
-        ' CInt rounds before the inclusive range test, so 10.4 with Max 10 passes.
-        Dim dtmp As Integer = CInt(strInput)
+        ' Rounding (halves to even, as CInt) comes before the inclusive range test, so 10.4 with
+        ' Max 10 passes; an entry past the Integer range fails the test instead of throwing.
+        Dim dtmp As Double = Math.Round(CDbl(strInput))
         If dtmp < Min Or dtmp > Max Then ChkIsBetween = String.Format(My.Resources.EntryMustBeBetweenMinAndMax, Min, Max)
 
     End Function
@@ -157,7 +158,7 @@ Module Messages
         If ChkPosPct <> "" Then Exit Function
 
         ' 0.4 rounds to 0 and fails, while 100.4 rounds to 100 and passes.
-        Dim dtmp As Integer = CInt(strInput)
+        Dim dtmp As Double = Math.Round(CDbl(strInput))
         If dtmp < 1 Or dtmp > 100 Then ChkPosPct = My.Resources.EntryMustBeBetween1And100
 
     End Function
@@ -167,8 +168,8 @@ Module Messages
         ChkBGAPct = ChkIsNum(strInput)
         If ChkBGAPct <> "" Then Exit Function
 
-        ' The range is -100 to 100 inclusive, tested after CInt rounding.
-        Dim dtmp As Integer = CInt(strInput)
+        ' The range is -100 to 100 inclusive, tested after rounding.
+        Dim dtmp As Double = Math.Round(CDbl(strInput))
         If dtmp < -100 Or dtmp > 100 Then ChkBGAPct = My.Resources.EntryMustBeWithin100
 
     End Function
