@@ -59,7 +59,7 @@ Public Class SMCCalculatorTests
     End Function
 
     ''' <summary>
-    ''' The issue's part (L 7.0-7.4 gives 7.4, T 1.0, W 0.5, A 14.2, B 5.2) computed, then again on
+    ''' A two-row part (L 7.0-7.4 gives 7.4, T 1.0, W 0.5, A 14.2, B 5.2) computed, then again on
     ''' the User environment with toe 0.3, heel 0.1, side 0.05, tolerances 0.05 and grid 0.05:
     ''' T(0) = sqrt(0.01 + 0.01) = 0.1414; S = 7.4 - 2.0 = 5.4; Z = 7.4 + 0.6 + 0.1414 = 8.1414,
     ''' G = 5.4 - 0.2 - 0.1414 = 5.0586; Y = RoundOff(1.5414, 0.05) = 1.55, C = 6.60;

@@ -2,7 +2,7 @@ Imports System.Windows.Forms
 Imports LP_Wizard
 
 ''' <summary>
-''' Issue 28: the Delete key and a fast Ctrl+C / Ctrl+V in the library editor, as the grid's own key
+''' The Delete key and a fast Ctrl+C / Ctrl+V in the library editor, as the grid's own key
 ''' handling (Mono's) takes the keys.
 ''' </summary>
 Partial Public Class LibraryTests

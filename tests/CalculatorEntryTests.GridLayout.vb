@@ -6,7 +6,7 @@ Partial Public Class CalculatorEntryTests
     ''' key by key: the columns reset the pins of the computed pattern, not of the larger grid the
     ''' rows already made, and OK names the new grid.</summary>
     <Fact>
-    Public Sub Issue26_GridRowsThenColumnsAfterACalculation_GiveTheNewGrid()
+    Public Sub GridRowsThenColumnsAfterACalculation_GiveTheNewGrid()
         Dim Window = Calc(SMD, "LGA", "TxtBx_GARowCnt=10;TxtBx_GARowPitch=1;TxtBx_GAColCnt=12;TxtBx_GAColPitch=1;TxtBxBGABall=0.5;TxtBxAmin=12.9;TxtBxAmax=13.1;TxtBxBmin=10.9;TxtBxBmax=11.1;TxtBxHmax=1.1")
         Assert.StartsWith("LGA120C100P12X10_1300X1100X110", Window.TxtBxLPName.Text)
         Dialogs.Run(Sub()
@@ -24,7 +24,7 @@ Partial Public Class CalculatorEntryTests
     ''' <summary>Land Pattern > Pad Data on a computed two-pin part: the first click opens the panel
     ''' down to the last pin row.</summary>
     <Fact>
-    Public Sub Issue26_PadData_FirstClickShowsEveryPinRow()
+    Public Sub PadData_FirstClickShowsEveryPinRow()
         Dim Window = Calc(SMD, "CHP", "TxtBxL1min=1.45;TxtBxL1max=1.75;TxtBxT1min=0.15;TxtBxT1max=0.45;TxtBxT2min=0.15;TxtBxT2max=0.45;TxtBxW1min=0.65;TxtBxW1max=0.95;TxtBxHmax=0.95")
         Dim Grid = CType(Window.Controls.Find("DGVPinData", True)(0), DataGridView)
         Window.ComponentDataTabControl.SelectedTab = Window.LandPatternTab
@@ -40,7 +40,7 @@ Partial Public Class CalculatorEntryTests
     <InlineData(PTH, "TP", "PnlSilkPad")>
     <InlineData(PTH, "PGA", "PnlWeb")>
     <InlineData("ToolstripMISMDConnCalc", "SMC", "PnlLPC1")>
-    Public Sub Issue26_RowLiesInsideItsGroup(ByVal Menu As String, ByVal Family As String, ByVal Row As String)
+    Public Sub RowLiesInsideItsGroup(ByVal Menu As String, ByVal Family As String, ByVal Row As String)
         Dialogs.Run(Sub()
                         Open(Menu, Family).BtnCompDemo.PerformClick()
                     End Sub)

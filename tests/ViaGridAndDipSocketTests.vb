@@ -1,7 +1,7 @@
 Imports System.IO
 Imports LP_Wizard
 
-''' <summary>Issue 26, items 2 and 3: the Via Calculator's grid across a unit switch, and its import
+''' <summary>The Via Calculator's grid across a unit switch, and its import
 ''' with no solder mask.</summary>
 Partial Public Class HoleViaUnitsTests
 
@@ -39,7 +39,7 @@ Partial Public Class HoleViaUnitsTests
     End Sub
 End Class
 
-''' <summary>Issue 26, item 4: the DIP socket samples hold the width across the rows in A and the
+''' <summary>The DIP socket samples hold the width across the rows in A and the
 ''' body length in B, so Demo names the socket by its length (L) and draws the body over the pins.</summary>
 Partial Public Class PTHCalculatorTests
 

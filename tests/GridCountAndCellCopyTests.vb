@@ -3,12 +3,12 @@ Imports System.Windows.Forms
 Imports LP_Wizard
 
 Partial Public Class CalculatorEntryTests
-    ''' <summary>Issue 32: Demo and OK, then the column count (BGA) or the row count (PGA, numbered
+    ''' <summary>Demo and OK, then the column count (BGA) or the row count (PGA, numbered
     ''' rows) emptied and OK again: the box is marked and no pattern is computed.</summary>
     <Theory>
     <InlineData(SMD, "BGA", "TxtBx_GAColCnt")>
     <InlineData(PTH, "PGA", "TxtBx_GARowCnt")>
-    Public Sub Issue32_EmptyGridCount_IsRefusedAndComputesNothing(ByVal Menu As String, ByVal Family As String, ByVal Count As String)
+    Public Sub EmptyGridCount_IsRefusedAndComputesNothing(ByVal Menu As String, ByVal Family As String, ByVal Count As String)
         Dim Window As Calc = Nothing
         Dialogs.Run(Sub()
                         Window = Open(Menu, Family)
@@ -25,7 +25,7 @@ Partial Public Class CalculatorEntryTests
 End Class
 
 Partial Public Class LibraryTests
-    ''' <summary>Issue 32: one cell copied with Ctrl+C and pasted with Ctrl+V into another row's cell
+    ''' <summary>One cell copied with Ctrl+C and pasted with Ctrl+V into another row's cell
     ''' of the same column.</summary>
     <Fact>
     Public Sub Editor_CtrlCOneCellCtrlVIntoAnother_PastesItsText()

@@ -4,7 +4,7 @@ Imports PrilaRo
 Imports XCAMDLL
 
 ''' <summary>
-''' Issue 29, through XCAMTranslate.Process as the README's example calls it (TranslatorTests.Run).
+''' Output written through XCAMTranslate.Process as the README's example calls it (TranslatorTests.Run).
 ''' </summary>
 Partial Public Class TranslatorTests
 
@@ -34,7 +34,7 @@ Partial Public Class TranslatorTests
 
     ''' <summary>The SOT23 to Board Station with the layer names of the wizard's Board Station group: each pad on its name.</summary>
     <Fact>
-    Public Sub Issue29_BoardStation_PadsOnTheConfiguredLayerNames()
+    Public Sub BoardStation_PadsOnTheConfiguredLayerNames()
         Dim Dir = NewDir("i29 bsta")
         WriteXCAMSource(Dir)
         Dim Seen As List(Of String) = Nothing
@@ -49,7 +49,7 @@ Partial Public Class TranslatorTests
     <Theory>
     <InlineData("Eagle", "SMD '1' 0.0492126 0.02559055")>
     <InlineData("Pantheon", "rectangle(""PAD"", 0, 0, 1.25, 0.65")>
-    Public Sub Issue29_MultiPartLibrary_PadsInTheOutputUnits(Format As String, Pad As String)
+    Public Sub MultiPartLibrary_PadsInTheOutputUnits(Format As String, Pad As String)
         Dim Dir = NewDir("i29 " & Format)
         Dim Library As New XCAMLibrary(PCBFormat.Pads, Units.Millimeters, Units.Millimeters, Units.Millimeters) With {.Name = "NewParts"}
         Library.Add(Chip("RESC2013X60N"))
@@ -68,7 +68,7 @@ Partial Public Class TranslatorTests
     ''' PADS input to XCAM: both pins and the 1.25 x 0.65 pad, and no message but the part count.
     ''' </summary>
     <Fact>
-    Public Sub Issue29_WizardsPadsLibrary_ReadsBack()
+    Public Sub WizardsPadsLibrary_ReadsBack()
         Dim Dir = NewDir("i29 pads")
         Dim Doc As New XCAM
         Doc.Add(Chip("CAPC2013X130N"))
