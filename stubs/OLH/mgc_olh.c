@@ -2,7 +2,7 @@
  * Stand-in for mgc_olh.dll, the Windows online-help library (InfoHub) that the program's Help menu
  * calls through OLHHelp.OlhHelpCall, and which is not to be had here. It opens no help viewer: it
  * records each call (handle, topic, type) as a line in $TMPDIR/help.log (/tmp/help.log when TMPDIR
- * is unset) and returns 0. 008_LPWizard's project builds it with gcc into libmgc_olh.so beside the
+ * is unset) and returns 0. LP_Wizard's project builds it with gcc into libmgc_olh.so beside the
  * exe, and the exe's config (app.config) maps the Declare's library name to it under Mono.
  */
 #include <stdio.h>
