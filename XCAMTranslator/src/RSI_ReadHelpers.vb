@@ -2,7 +2,7 @@ Option Strict Off
 Option Explicit On
 
 ''' <summary>
-''' Reader helpers of RSI that the decal and part readers (RSI.3 to RSI.6) call: the word splitter
+''' Reader helpers of RSI that the decal and part readers (RSI.CheckStacksPadstacksLabels.vb to RSI.ReadDecalAndPart.vb) call: the word splitter
 ''' for the text files, coordinate conversion, and the routines that build padstacks, pads and
 ''' complex pads in the doc.
 ''' </summary>

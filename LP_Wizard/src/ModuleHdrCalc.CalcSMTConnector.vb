@@ -34,7 +34,7 @@ Partial Module ModuleHdrCalc
         ThisDoc.Comp.Dimens.A.half = CalcHalf(ThisDoc.Comp.Dimens.A.nom)
         ThisDoc.Comp.Dimens.B.half = CalcHalf(ThisDoc.Comp.Dimens.B.nom)
 
-        ' Lands by the dual's steps 1 to 4 (ModuleDualCalc.5.vb): Z = Lmin + 2 toe + T(L range),
+        ' Lands by the dual's steps 1 to 4 (ModuleDualCalc.CalcSO.vb): Z = Lmin + 2 toe + T(L range),
         ' G = Smax - 2 heel - T(S range), then Y and C on the grid.
         Dimens = CalcS(ThisDoc.Comp.Dimens.L1, ThisDoc.Comp.Dimens.T1)
         ThisDoc.Comp.Dimens.T1.nom = Dimens.T1.nom
@@ -92,7 +92,7 @@ Partial Module ModuleHdrCalc
             LandPatrn.LandRef.Stacks(i).Sym = LandPatrn.PadStacks(i).Sym
         Next
         ' The rows run along X, across the dual's columns: such rows turn their pads by 90 degrees,
-        ' as the quad calculator's top and bottom rows do (ModuleQuadCalc.2.vb).
+        ' as the quad calculator's top and bottom rows do (ModuleQuadCalc.CalcCornerLayoutName.vb).
         LandPatrn.Pins(1).iStk = Syms.Count - 1
         For i = 1 To UBound(LandPatrn.Pins)
             LandPatrn.Pins(i).Rot = 90 - LandPatrn.PadStacks(LandPatrn.Pins(i).iStk).Rot
