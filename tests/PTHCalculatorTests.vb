@@ -86,9 +86,9 @@ Public Class PTHCalculatorTests
     Const Dip8 = "TxtBxSigPins=8;TxtBxPinPkg=8;TxtBxPitch=2.54;TxtBxTCnom=7.62;TxtBxT1min=0.25;TxtBxT1max=0.3;TxtBxW1min=0.35;TxtBxW1max=0.4;TxtBxAmin=9;TxtBxAmax=10;TxtBxBmin=6.1;TxtBxBmax=7.1;TxtBxHmin=3.3;TxtBxHmax=5.3;TxtBxh2min=3;TxtBxh2max=3.5;TxtBxKmin=0.4;TxtBxKmax=0.5"
 
     ''' <summary>The level picked on the Calculator Settings tab recalculates with that level's hole
-    ''' over lead and fabrication allowance (Init.DipPgaRadialDflt.vb's DIP table, kept in the profile), named as the
-    ''' code numbers the levels (PthFabLevel; 3 is User, 4 Proportional): hole = lead
-    ''' diagonal 0.5 + hole over lead, pad = hole + allowance + 2 x annular ring 0.05.</summary>
+    ''' over lead and fabrication allowance (Init.DipPgaRadialDflt.vb's DIP table, kept in the
+    ''' profile), named as the code numbers the levels (PthFabLevel; 3 is User, 4 Proportional): hole
+    ''' = lead diagonal 0.5 + hole over lead, pad = hole + allowance + 2 x annular ring 0.05.</summary>
     <Theory>
     <InlineData(0, "Most", 0.75, 1.45)> ' 0.5 + 0.25; 0.75 + 0.6 + 0.1
     <InlineData(1, "Nominal", 0.7, 1.3)> ' 0.5 + 0.2; 0.7 + 0.5 + 0.1

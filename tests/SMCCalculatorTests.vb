@@ -7,7 +7,8 @@ Imports LP_Wizard
 ''' SelType, the Calc window's boxes typed one after the other (each box's Leave runs, as when the
 ''' user tabs on) and OK, on a profile of the test's own (the defaults: SMCDefaults' environments,
 ''' toe, heel and side 0, fabrication and assembly tolerance 0, no rounding). The SMC form keeps
-''' each min and max equal, the box left last giving both (Calc.PinStringMinMaxEvents.vb), so every range is 0.
+''' each min and max equal, the box left last giving both (Calc.PinStringMinMaxEvents.vb), so every
+''' range is 0.
 ''' Lands (dual equations): S = L - 2T; Z = L + 2 toe + T(0), G = S - 2 heel - T(0) with
 ''' T(r) = sqrt(r^2 + (2 fab)^2 + (2 asy)^2); Y = RoundOff((Z - G) / 2, XYrnd),
 ''' C = RoundOff((Z + G) / 2, C rnd); X = RoundOff(W + 2 side + T(0), XYrnd). Pins (pin pattern 4):

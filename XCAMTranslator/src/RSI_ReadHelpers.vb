@@ -2,9 +2,9 @@ Option Strict Off
 Option Explicit On
 
 ''' <summary>
-''' Reader helpers of RSI that the decal and part readers (RSI.CheckStacksPadstacksLabels.vb to RSI.ReadDecalAndPart.vb) call: the word splitter
-''' for the text files, coordinate conversion, and the routines that build padstacks, pads and
-''' complex pads in the doc.
+''' Reader helpers of RSI that the decal and part readers (RSI.CheckStacksPadstacksLabels.vb to
+''' RSI.ReadDecalAndPart.vb) call: the word splitter for the text files, coordinate conversion, and
+''' the routines that build padstacks, pads and complex pads in the doc.
 ''' </summary>
 Partial Public Class RSI
 
