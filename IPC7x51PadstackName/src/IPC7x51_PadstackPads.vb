@@ -102,9 +102,11 @@ Public Class IPC7x51PadstackHole
         End Get
         Set(ByVal Value As Integer)
             _StartLayer = Value
+            _HasLayers = True
         End Set
     End Property
 
+    Private _HasLayers As Boolean
     Private _EndLayer As Integer
     Public Property EndLayer() As Integer
         Get
@@ -112,6 +114,7 @@ Public Class IPC7x51PadstackHole
         End Get
         Set(ByVal Value As Integer)
             _EndLayer = Value
+            _HasLayers = True
         End Set
     End Property
 
@@ -209,9 +212,10 @@ Public Class IPC7x51PadstackHole
         End If
         s += MyBase.ToString
 
-        ' The span is always written, so a hole imported without one comes back as "l0_0" unless
-        ' the layers were set.
-        s = s & "l" & CStr(StartLayer) & "_" & CStr(EndLayer)
+        ' The span is written only when it was imported or the layers were set.
+        If _HasLayers Then
+            s = s & "l" & CStr(StartLayer) & "_" & CStr(EndLayer)
+        End If
 
         Return s
     End Function
