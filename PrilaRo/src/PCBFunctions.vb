@@ -765,6 +765,7 @@ Public Module PCBFunctions
             Case ErrorCodes.GeneralError
                 ErrorText &= "General error extracting part or decal data."
         End Select
+        MsgBox(ErrorText, MsgBoxStyle.Critical)
     End Sub
 
     ''' <summary>
