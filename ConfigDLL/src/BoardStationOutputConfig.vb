@@ -44,7 +44,7 @@ Public Class BoardStationOutputConfig
             Doc.XmlResolver = Nothing
             Doc.Load(XMLFilename)
 
-            Read(Doc.DocumentElement)
+            Success = Read(Doc.DocumentElement)
         Catch ex As Exception
             MsgBox(My.Resources.UnableToLoadXMLFile)
             Trace.WriteLine(ex.ToString)
