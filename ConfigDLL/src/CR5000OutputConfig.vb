@@ -67,7 +67,7 @@ Public Class CR5000OutputConfig
         Read = True
         Try
             XMLDoc.Load(XMLFilename)
-            Read(XMLDoc.DocumentElement)
+            Read = Me.Read(XMLDoc.DocumentElement)
         Catch ex As Exception
             MsgBox(My.Resources.UnableToLoadXMLFile)
             Trace.WriteLine(ex.ToString)
