@@ -202,6 +202,7 @@ Public Class LPWizard_Config_File
         Config.usrLayerNameAssy = usrLayerNameAssy
         Config.usrLayerNamePmask = usrLayerNamePmask
         Config.usrLayerNameSmask = usrLayerNameSmask
+        Config.Layer_map_silk = LayerMapSilk
         Config.Layer_map_assembly = LayerMapAssembly
         Config.Layer_map_courtyard = LayerMapCourtyard
         Config.Layer_map_Pastemask = LayerMapPastemask
@@ -761,8 +762,9 @@ Public Class LPWizard_Config_File
                 Dim ItemToFind As String = Row.Name
                 If ItemToFind = SelectedItem Then
                     Me.ConfigLibraries.Libraries.Remove(Me.ConfigLibraries.Libraries(i))
+                Else
+                    i += 1
                 End If
-                i += 1
             End While
         End If
     End Sub
@@ -875,7 +877,7 @@ Public Class LPWizard_Config_File
         BReturn = True
         Try
             XMLDOC.Load(XMLFilename)
-            Me.Read(XMLDOC.DocumentElement)
+            BReturn = Me.Read(XMLDOC.DocumentElement)
 
         Catch ex As Exception
             MsgBox(My.Resources.UnableToLoadXMLFile)
