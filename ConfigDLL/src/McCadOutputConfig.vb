@@ -47,7 +47,7 @@ Public Class McCadOutputConfig
         XMLDoc.XmlResolver = Nothing
         Try
             XMLDoc.Load(XMLFilename)
-            Read(XMLDoc.DocumentElement)
+            Read = Me.Read(XMLDoc.DocumentElement)
         Catch e As Exception
 
             MsgBox(My.Resources.Resources.UnableToLoadXMLFile)
