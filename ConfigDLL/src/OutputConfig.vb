@@ -101,9 +101,9 @@ Public Class PadsOutputConfig
         Read = True
         Try
             ' Any exception from loading or from the node-level Read is caught, shown and traced.
-            ' Only an exception makes this return False.
+            ' An exception, or a False result from the node-level Read, makes this return False.
             Direction.Load(XMLFilename)
-            Me.Read(Direction.DocumentElement)
+            Read = Me.Read(Direction.DocumentElement)
         Catch Ex As Exception
             MsgBox(My.Resources.UnableToLoadXMLFile)
             Trace.WriteLine(Ex.ToString)
@@ -277,7 +277,7 @@ Public Class PantheonOutputConfig
         Read = True
         Try
             Direction.Load(XMLFilename)
-            Me.Read(Direction.DocumentElement)
+            Read = Me.Read(Direction.DocumentElement)
         Catch Ex As Exception
             MsgBox(My.Resources.UnableToLoadXMLFile)
             Trace.WriteLine(Ex.ToString)
@@ -386,7 +386,7 @@ Public Class PCadOutputConfig
         Read = True
         Try
             Direction.Load(XMLFilename)
-            Me.Read(Direction.DocumentElement)
+            Read = Me.Read(Direction.DocumentElement)
         Catch Ex As Exception
             MsgBox(My.Resources.UnableToLoadXMLFile)
             Trace.WriteLine(Ex.ToString)
@@ -505,7 +505,7 @@ Public Class ProtelOutputConfig
         Read = True
         Try
             Direction.Load(XMLFilename)
-            Me.Read(Direction.DocumentElement)
+            Read = Me.Read(Direction.DocumentElement)
         Catch Ex As Exception
             MsgBox(My.Resources.UnableToLoadXMLFile)
             Trace.WriteLine(Ex.ToString)
