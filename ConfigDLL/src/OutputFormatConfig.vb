@@ -399,7 +399,7 @@ Public Class OutputFormatConfig
 
             XMLDoc.Load(XMLFilename)
             ' The element-level checks run here, and a name mismatch shows its own message box.
-            Read(XMLDoc.DocumentElement)
+            Read = Read(XMLDoc.DocumentElement)
 
         Catch ex As Exception
             MsgBox(My.Resources.UnableToLoadXMLFile)
@@ -464,6 +464,8 @@ Public Class OutputFormatConfig
                     usrLayerNameAssyb = Attr.Value
                 Case "usrLayerNamePmask"
                     usrLayerNamePmask = Attr.Value
+                Case "usrLayerNamePmaskb"
+                    usrLayerNamePmaskb = Attr.Value
                 Case "usrLayerNameSmask"
                     usrLayerNameSmask = Attr.Value
                 Case "usrLayerNameSmaskb"
@@ -480,6 +482,8 @@ Public Class OutputFormatConfig
                     Layer_map_bottom = Attr.Value
                 Case "LayerMapSilk"
                     Layer_map_silk = Attr.Value
+                Case "LayerMapSilkb"
+                    Layer_map_silkb = Attr.Value
                 Case "LayerMapAssembly"
                     Layer_map_assembly = Attr.Value
                 Case "LayerMapAssemblyb"
@@ -496,6 +500,12 @@ Public Class OutputFormatConfig
                     Layer_map_Soldermaskb = Attr.Value
                 Case "ftin_path"
                     ftin_path = Attr.Value
+                Case "LineMapSilk"
+                    Line_map_silk = Attr.Value
+                Case "LineMapAssembly"
+                    Line_map_assembly = Attr.Value
+                Case "LineMapCourtyard"
+                    Line_map_courtyard = Attr.Value
                 Case "PadstackToFile"
                     ' If this attribute is absent, the property stays False from the constructor.
                     ' GenerateNode writes it only when it is True.
@@ -584,6 +594,7 @@ Public Class OutputFormatConfig
         SetAttributeNode(XMLDoc, Element, usrLayerNameAssy, "usrLayerNameAssy")
         SetAttributeNode(XMLDoc, Element, usrLayerNameAssyb, "usrLayerNameAssyb")
         SetAttributeNode(XMLDoc, Element, usrLayerNamePmask, "usrLayerNamePmask")
+        SetAttributeNode(XMLDoc, Element, usrLayerNamePmaskb, "usrLayerNamePmaskb")
         SetAttributeNode(XMLDoc, Element, usrLayerNameSmask, "usrLayerNameSmask")
         SetAttributeNode(XMLDoc, Element, usrLayerNameSmaskb, "usrLayerNameSmaskb")
 
@@ -598,6 +609,7 @@ Public Class OutputFormatConfig
         SetAttributeNode(XMLDoc, Element, Layer_map_top, "LayerMapTop")
         SetAttributeNode(XMLDoc, Element, Layer_map_bottom, "LayerMapBottom")
         SetAttributeNode(XMLDoc, Element, Layer_map_silk, "LayerMapSilk")
+        SetAttributeNode(XMLDoc, Element, Layer_map_silkb, "LayerMapSilkb")
         SetAttributeNode(XMLDoc, Element, Layer_map_assembly, "LayerMapAssembly")
         SetAttributeNode(XMLDoc, Element, Layer_map_assemblyb, "LayerMapAssemblyb")
         SetAttributeNode(XMLDoc, Element, Layer_map_courtyard, "LayerMapCourtyard")
@@ -606,6 +618,9 @@ Public Class OutputFormatConfig
         SetAttributeNode(XMLDoc, Element, Layer_map_Soldermask, "LayerMapSoldermask")
         SetAttributeNode(XMLDoc, Element, Layer_map_Soldermaskb, "LayerMapSoldermaskb")
         SetAttributeNode(XMLDoc, Element, ftin_path, "ftin_path")
+        SetAttributeNode(XMLDoc, Element, Line_map_silk, "LineMapSilk")
+        SetAttributeNode(XMLDoc, Element, Line_map_assembly, "LineMapAssembly")
+        SetAttributeNode(XMLDoc, Element, Line_map_courtyard, "LineMapCourtyard")
 
         ' Written only when True; a file without it reads back as False.
         If padstack_to_file = True Then
