@@ -10,7 +10,8 @@ Public Class XCAMInputConfig
     Inherits InputFormatConfig
 
     ''' <summary>
-    ''' Returns False if loading or reading the file throws; the user gets a message box and the
+    ''' Returns False if reading the root node fails, or if loading or reading the file throws; on a
+    ''' throw the user gets a message box and the
     ''' full exception goes to Trace.
     ''' </summary>
     Public Overrides Function Read(ByVal XMLFilename As String) As Boolean
@@ -18,7 +19,7 @@ Public Class XCAMInputConfig
         Read = True
         Try
             XmlDoc.Load(XMLFilename)
-            Read(CType(XmlDoc.DocumentElement, XmlNode))
+            Read = Read(CType(XmlDoc.DocumentElement, XmlNode))
         Catch Err As Exception
             MsgBox(My.Resources.UnableToLoadXMLFile)
             Trace.WriteLine(Err.ToString)
