@@ -223,7 +223,7 @@ Public Class XCAMSquares
          xmlDoc.Load(XMLFilename)
 
          ' Read the XML File
-         Read(xmlDoc.DocumentElement)
+         Read = Read(xmlDoc.DocumentElement)
       Catch ex As Exception
          ' Any failure, from loading or from Read(Node), lands here. The user sees one generic
          ' message, the details go to the trace output, and the result is False.
@@ -481,8 +481,8 @@ Public Class XCAMSquareArtwork
          Case UnitType.Read
             ReadUnits = xUnits
          Case UnitType.Store
-            ' Only the unit setting changes; _LineWidth is not converted, so the stored number
-            ' is afterwards taken to be in the new StoreUnits.
+            ' _LineWidth is converted to the new StoreUnits before the unit setting changes.
+            _LineWidth = ConvertUnits(_LineWidth, StoreUnits, xUnits)
             StoreUnits = xUnits
       End Select
 
@@ -513,7 +513,7 @@ Public Class XCAMSquareArtwork
          xDoc.Load(XMLFilename)
 
          ' Read the XML document
-         Read(xDoc.DocumentElement)
+         Read = Read(xDoc.DocumentElement)
       Catch ex As Exception
          MsgBox(My.Resources.UnableToLoadXMLFile)
          Trace.WriteLine(ex.ToString)
@@ -702,7 +702,7 @@ Public Class XCAMSquareArtwork
       xArtwork.Type = Type
       xArtwork.Rotation = Rotation
       xArtwork.Layer = Layer
-      xArtwork.LineWidth = LineWidth
+      xArtwork._LineWidth = _LineWidth
       xArtwork.Filled = Filled
       If Not Primitive Is Nothing Then
          ' The primitive is cloned rather than shared, so changes to the copy's primitive leave
@@ -848,7 +848,7 @@ Public Class XCAMText
          xDoc.Load(XMLFilename)
 
          ' Read the XML document
-         Read(xDoc.DocumentElement)
+         Read = Read(xDoc.DocumentElement)
       Catch ex As Exception
          MsgBox(My.Resources.UnableToLoadXMLFile)
          Trace.WriteLine(ex.ToString)
