@@ -178,7 +178,7 @@ Public Class XCAMGraphicPlacement
             ' value, are caught here. A message box is shown, the details go to the trace, and
             ' False is returned.
             document.Load(XMLFilename)
-            Read(document.DocumentElement)
+            Read = Me.Read(document.DocumentElement)
         Catch e As Exception
             MsgBox(My.Resources.UnableToLoadXMLFile)
             Trace.WriteLine(e.ToString)
