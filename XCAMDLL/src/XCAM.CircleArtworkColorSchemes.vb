@@ -122,7 +122,7 @@ Public Class XCAMCircleArtwork
         ' or false.
         Try
             XMLDoc.Load(XMLFilename)
-            Read(XMLDoc.DocumentElement)
+            Read = Read(XMLDoc.DocumentElement)
         Catch excep As Exception
             MsgBox(My.Resources.UnableToLoadXMLFile)
             Trace.WriteLine(excep.ToString)
@@ -346,8 +346,10 @@ Public Class XCAMCircleArtwork
         NewCircleArtwork.Type = Me.Type
         NewCircleArtwork.Rotation = Me.Rotation
         NewCircleArtwork.Layer = Me.Layer
-        NewCircleArtwork.LineWidth = Me.LineWidth
+        NewCircleArtwork._LineWidth = Me._LineWidth
         NewCircleArtwork.Filled = Me.Filled
+        NewCircleArtwork.Centroid = Me.Centroid
+        NewCircleArtwork.PrimitiveID = Me.PrimitiveID
         ' The copy receives the primitive's Clone result, not the same reference. When there
         ' is no primitive, the copy's Primitive stays unset.
         If (Me.Primitive IsNot Nothing) Then NewCircleArtwork.Primitive = Me.Primitive.Clone
@@ -482,7 +484,7 @@ Public Class XCAMCircles
         Read = True
         Try
             XMLDoc.Load(XMLFilename)
-            Read(XMLDoc.DocumentElement)
+            Read = Read(XMLDoc.DocumentElement)
         Catch excep As Exception
             MsgBox(My.Resources.UnableToLoadXMLFile)
             Trace.WriteLine(excep.ToString)
@@ -623,7 +625,7 @@ Public Class XCAMColorScheme
         Read = True
         Try
             XMLDoc.Load(XMLFilename)
-            Read(XMLDoc.DocumentElement)
+            Read = Read(XMLDoc.DocumentElement)
         Catch excep As Exception
             MsgBox(My.Resources.UnableToLoadXMLFile)
             Trace.WriteLine(excep.ToString)
@@ -753,7 +755,7 @@ Public Class XCAMColorSchemes
         Read = True
         Try
             XMLDoc.Load(XMLFilename)
-            Read(XMLDoc.DocumentElement)
+            Read = Read(XMLDoc.DocumentElement)
         Catch excep As Exception
             MsgBox(My.Resources.UnableToLoadXMLFile)
             Trace.WriteLine(excep.ToString)
