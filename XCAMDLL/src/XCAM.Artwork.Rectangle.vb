@@ -68,7 +68,7 @@ Public Class XCAMRectangleArtwork
         Success = True
         Try
             xmlDoc.Load(XMLFilename)
-            Me.Read(xmlDoc.DocumentElement)
+            Success = Me.Read(xmlDoc.DocumentElement)
         Catch ex As Exception
             MsgBox(My.Resources.UnableToLoadXMLFile)
             Trace.WriteLine(ex.ToString)
@@ -247,8 +247,8 @@ Public Class XCAMRectangleArtwork
 #Region " Cloning "
 
     ''' <summary>
-    ''' LineWidth passes through the getter and then the setter. The copy's stored width is
-    ''' therefore the source's width converted Store to Extract, then Read to Store.
+    ''' LineWidth is copied through the backing field, so the copy's stored width equals the
+    ''' source's stored width.
     ''' </summary>
     Public Overrides Function Clone() As XCAMArtwork
         Dim NewArtwork As XCAMRectangleArtwork
@@ -259,7 +259,7 @@ Public Class XCAMRectangleArtwork
         NewArtwork.Type = Me.Type
         NewArtwork.Rotation = Me.Rotation
         NewArtwork.Layer = Me.Layer
-        NewArtwork.LineWidth = Me.LineWidth
+        NewArtwork._LineWidth = Me._LineWidth
         NewArtwork.Filled = Me.Filled
         If Not Me.Primitive Is Nothing Then
             NewArtwork.Primitive = Me.Primitive.Clone()
