@@ -98,7 +98,7 @@ Public Class XCAMRectangles
     Public Function FindRectangle(index As Integer) As XCAMRectangle
         Dim FoundRectangle As XCAMRectangle
         FoundRectangle = Nothing
-        If Not Me.Rectangles Is Nothing AndAlso index >= 0 And index < Me.Rectangles.Count Then
+        If Not Me.Rectangles Is Nothing AndAlso index >= 0 AndAlso index < Me.Rectangles.Count Then
             FoundRectangle = Me.Rectangles.Item(index)
         End If
         Return FoundRectangle
@@ -121,7 +121,7 @@ Public Class XCAMRectangles
         Success = True
         Try
             xmlDoc.Load(XMLFilename)
-            Me.Read(xmlDoc.DocumentElement)
+            Success = Me.Read(xmlDoc.DocumentElement)
         Catch ex As Exception
             MsgBox(My.Resources.UnableToLoadXMLFile)
             Trace.WriteLine(ex.ToString)
@@ -327,24 +327,27 @@ Public Class XCAMShapeInfo
         ' mismatch returns False.
         If FirstShapeInfo.CornerLengths Is Nothing And Not SecondShapeInfo.CornerLengths Is Nothing Or Not FirstShapeInfo.CornerLengths Is Nothing And SecondShapeInfo.CornerLengths Is Nothing Or FirstShapeInfo.CornerStyles Is Nothing And Not SecondShapeInfo.CornerStyles Is Nothing Or Not FirstShapeInfo.CornerStyles Is Nothing And SecondShapeInfo.CornerStyles Is Nothing Or FirstShapeInfo.CornerSwitches Is Nothing And Not SecondShapeInfo.CornerSwitches Is Nothing Or Not FirstShapeInfo.CornerSwitches Is Nothing And SecondShapeInfo.CornerSwitches Is Nothing Then Return False
 
-        If FirstShapeInfo.CornerLengths(1) = FirstShapeInfo.CornerLengths(1) Then
-            If FirstShapeInfo.CornerLengths(2) <> FirstShapeInfo.CornerLengths(2) Then Return False
-            If FirstShapeInfo.CornerLengths(3) <> FirstShapeInfo.CornerLengths(3) Then Return False
-            If FirstShapeInfo.CornerLengths(4) <> FirstShapeInfo.CornerLengths(4) Then Return False
+        If FirstShapeInfo.CornerLengths Is Nothing Then
+        ElseIf FirstShapeInfo.CornerLengths(1) = SecondShapeInfo.CornerLengths(1) Then
+            If FirstShapeInfo.CornerLengths(2) <> SecondShapeInfo.CornerLengths(2) Then Return False
+            If FirstShapeInfo.CornerLengths(3) <> SecondShapeInfo.CornerLengths(3) Then Return False
+            If FirstShapeInfo.CornerLengths(4) <> SecondShapeInfo.CornerLengths(4) Then Return False
         Else
             Return False
         End If
-        If FirstShapeInfo.CornerStyles(1) = FirstShapeInfo.CornerStyles(1) Then
-            If FirstShapeInfo.CornerStyles(2) <> FirstShapeInfo.CornerStyles(2) Then Return False
-            If FirstShapeInfo.CornerStyles(3) <> FirstShapeInfo.CornerStyles(3) Then Return False
-            If FirstShapeInfo.CornerStyles(4) <> FirstShapeInfo.CornerStyles(4) Then Return False
+        If FirstShapeInfo.CornerStyles Is Nothing Then
+        ElseIf FirstShapeInfo.CornerStyles(1) = SecondShapeInfo.CornerStyles(1) Then
+            If FirstShapeInfo.CornerStyles(2) <> SecondShapeInfo.CornerStyles(2) Then Return False
+            If FirstShapeInfo.CornerStyles(3) <> SecondShapeInfo.CornerStyles(3) Then Return False
+            If FirstShapeInfo.CornerStyles(4) <> SecondShapeInfo.CornerStyles(4) Then Return False
         Else
             Return False
         End If
-        If FirstShapeInfo.CornerSwitches(1) = FirstShapeInfo.CornerSwitches(1) Then
-            If FirstShapeInfo.CornerSwitches(2) <> FirstShapeInfo.CornerSwitches(2) Then Return False
-            If FirstShapeInfo.CornerSwitches(3) <> FirstShapeInfo.CornerSwitches(3) Then Return False
-            If FirstShapeInfo.CornerSwitches(4) <> FirstShapeInfo.CornerSwitches(4) Then Return False
+        If FirstShapeInfo.CornerSwitches Is Nothing Then
+        ElseIf FirstShapeInfo.CornerSwitches(1) = SecondShapeInfo.CornerSwitches(1) Then
+            If FirstShapeInfo.CornerSwitches(2) <> SecondShapeInfo.CornerSwitches(2) Then Return False
+            If FirstShapeInfo.CornerSwitches(3) <> SecondShapeInfo.CornerSwitches(3) Then Return False
+            If FirstShapeInfo.CornerSwitches(4) <> SecondShapeInfo.CornerSwitches(4) Then Return False
         Else
             Return False
         End If
