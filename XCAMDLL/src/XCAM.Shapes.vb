@@ -147,7 +147,7 @@ Public MustInherit Class XCAMShape
         Success = True
         Try
             xmlDoc.Load(XMLFilename)
-            Me.Read(xmlDoc.DocumentElement, Nothing, Nothing)
+            Success = Me.Read(xmlDoc.DocumentElement, Nothing, Nothing)
         Catch ex As Exception
             MsgBox(My.Resources.UnableToLoadXMLFile)
             Trace.WriteLine(ex.ToString)
