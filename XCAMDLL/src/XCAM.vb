@@ -343,14 +343,14 @@ Public Class XCAM
                 ProgressTimer.Start()
 
                 XMLDoc.Load(XMLFilename)
-                Call Read(XMLDoc.DocumentElement)
+                Read = Read(XMLDoc.DocumentElement)
 
                 Call UpdateProgress_TS(100, 100)
 
                 inRead = False
             Else
                 XMLDoc.Load(XMLFilename)
-                Call Read(XMLDoc.DocumentElement)
+                Read = Read(XMLDoc.DocumentElement)
             End If
         Catch e1 As System.Threading.ThreadAbortException
             Throw e1
@@ -472,11 +472,13 @@ Public Class XCAM
             ProgressTimer.IsBackground = True
             ProgressTimer.Start()
 
-            NewNode = GenerateNode(XMLDoc)
-            Call XMLDoc.AppendChild(NewNode)
-            Call XMLDoc.Save(XMLFilename)
-
-            inWrite = False
+            Try
+                NewNode = GenerateNode(XMLDoc)
+                Call XMLDoc.AppendChild(NewNode)
+                Call XMLDoc.Save(XMLFilename)
+            Finally
+                inWrite = False
+            End Try
         Else
             NewNode = GenerateNode(XMLDoc)
             Call XMLDoc.AppendChild(NewNode)
