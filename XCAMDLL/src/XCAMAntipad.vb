@@ -29,11 +29,11 @@ Public Class XCAMAntipad
 
     'Rounds values that round to zero
     Public Overrides Sub RoundValues()
-        Size = XCAMFunctions.RoundValue(Size, StoreUnits)
+        _Size = XCAMFunctions.RoundValue(_Size, StoreUnits)
     End Sub
 
     ''' <summary>
-    ''' Only the unit setting changes; the stored _Size number is not converted. Recurse is ignored
+    ''' Changing StoreUnits converts the stored _Size number to the new unit. Recurse is ignored
     ''' because an antipad has no children.
     ''' </summary>
     Public Overrides Sub ChangeUnits(ByVal uType As UnitType, ByVal xUnits As Units, ByVal Recurse As RecursionType)
@@ -43,6 +43,7 @@ Public Class XCAMAntipad
             Case UnitType.Read
                 ReadUnits = xUnits
             Case UnitType.Store
+                _Size = ConvertUnits(_Size, StoreUnits, xUnits)
                 StoreUnits = xUnits
         End Select
     End Sub
