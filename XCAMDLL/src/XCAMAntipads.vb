@@ -97,7 +97,7 @@ Public Class XCAMAntipads
 
     Public Function FindAntipad(ByVal index As Integer) As XCAMAntipad
         Dim foundAntipad As XCAMAntipad = Nothing
-        If ((Antipads IsNot Nothing) And (index >= 0) And (index < Antipads.Count)) Then
+        If ((Antipads IsNot Nothing) AndAlso (index >= 0) AndAlso (index < Antipads.Count)) Then
             foundAntipad = Antipads.Item(index)
         End If
         Return foundAntipad
