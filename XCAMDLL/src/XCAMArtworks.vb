@@ -113,9 +113,9 @@ Public Class XCAMArtworks
 
         Try
             XMLDoc.Load(XMLFilename)
-            ' The result of Read(Node) is discarded, so False is returned only when loading or
-            ' parsing throws.
-            Read(XMLDoc.DocumentElement)
+            ' The result of Read(Node) is returned, so False is also returned when the root
+            ' element is not the expected one.
+            Read = Read(XMLDoc.DocumentElement)
         Catch ExceptionThrown
             MsgBox(My.Resources.UnableToLoadXMLFile)
             Trace.WriteLine(ExceptionThrown.ToString)
