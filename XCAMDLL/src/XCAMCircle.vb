@@ -77,9 +77,8 @@ Public Class XCAMCircle
     End Function
 
     Public Overrides Sub RoundValues()
-        ' The value passes out through the getter in ExtractUnits, is rounded for StoreUnits, and
-        ' comes back in through the setter as ReadUnits.
-        Me.Diameter = XCAMFunctions.RoundValue(Me.Diameter, Me.StoreUnits)
+        ' The stored value is rounded in StoreUnits, the units it is kept in.
+        Me._Diameter = XCAMFunctions.RoundValue(Me._Diameter, Me.StoreUnits)
     End Sub
 
     Public Overrides Function Read(ByVal XMLFilename As String) As Boolean
@@ -91,7 +90,7 @@ Public Class XCAMCircle
 
         Try
             XMLDoc.Load(XMLFilename)
-            Me.Read(XMLDoc.DocumentElement)
+            Status = Me.Read(XMLDoc.DocumentElement)
         Catch myException As Exception
             MsgBox(My.Resources.UnableToLoadXMLFile)
             Trace.WriteLine(myException.ToString)
@@ -205,9 +204,8 @@ Public Class XCAMCircle
         Dim clonedCircle As XCAMCircle
 
         clonedCircle = New XCAMCircle(Me.Format, Me.ReadUnits, Me.StoreUnits, Me.ExtractUnits)
-        ' The value goes through the getter and setter, so it comes out in ExtractUnits and is
-        ' taken back in as ReadUnits.
-        clonedCircle.Diameter = Me.Diameter
+        ' The stored value is copied directly, as both circles keep it in the same StoreUnits.
+        clonedCircle._Diameter = Me._Diameter
         clonedCircle.StartAngle = Me.StartAngle
         clonedCircle.SweepAngle = Me.SweepAngle
 
