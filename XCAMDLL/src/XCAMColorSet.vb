@@ -64,7 +64,7 @@ Public Class XCAMColorSet
         ' Load, parse and conversion errors are traced and returned as False.
         Try
             xXMLDoc.Load(XMLFilename)
-            Read(xXMLDoc.DocumentElement)
+            Result = Read(xXMLDoc.DocumentElement)
         Catch ex As Exception
             MsgBox(My.Resources.UnableToLoadXMLFile)
             Trace.WriteLine(ex.ToString)
@@ -76,9 +76,9 @@ Public Class XCAMColorSet
     ''' Reads in a ColorSet
     ''' </summary> 
     Public Function Read(ByVal Node As XmlNode) As Boolean
-        Dim R As Boolean = True
-        Dim G As Boolean = True
-        Dim B As Boolean = True
+        Dim R As Boolean = False
+        Dim G As Boolean = False
+        Dim B As Boolean = False
         Dim C As Boolean = False
         Dim Result As Boolean = True
         ' Option Compare Text makes this check and the attribute names below case-insensitive.
@@ -110,7 +110,7 @@ Public Class XCAMColorSet
                 End Select
             Next
             If C = False And (R Or G Or B) Then
-                If R = True And G = True And B = True Then
+                If Not (R = True And G = True And B = True) Then
                     MsgBox(My.Resources.ColorSetForLayer & Name & My.Resources.DidNotIncludeAColorForEitherRGOrBInputIgnored)
                 End If
             End If
@@ -136,6 +136,16 @@ Public Class XCAMColorSet
         If Color = Nothing = False Then
             xxmlAttribute = XMLDoc.CreateAttribute("Color")
             xxmlAttribute.Value = Color.Name
+            xmlRoot.SetAttributeNode(xxmlAttribute)
+        Else
+            xxmlAttribute = XMLDoc.CreateAttribute("Red")
+            xxmlAttribute.Value = Red.ToString
+            xmlRoot.SetAttributeNode(xxmlAttribute)
+            xxmlAttribute = XMLDoc.CreateAttribute("Green")
+            xxmlAttribute.Value = Green.ToString
+            xmlRoot.SetAttributeNode(xxmlAttribute)
+            xxmlAttribute = XMLDoc.CreateAttribute("Blue")
+            xxmlAttribute.Value = Blue.ToString
             xmlRoot.SetAttributeNode(xxmlAttribute)
         End If
 
