@@ -50,7 +50,7 @@ Public Class XCAMGraphic
                         ' ChangeUnits must come before Read to affect them.
                         Dim xprimitives As New XCAMPrimitives(Format, ReadUnits, StoreUnits, ExtractUnits, False)
                         xprimitives.Read(snode)
-                        Primitives = xprimitives
+                        Me.Primitives = xprimitives
                     Case "Artworks"
                         Dim xArtworks As New XCAMArtworks(Format, ReadUnits, StoreUnits, ExtractUnits)
                         xArtworks.Read(snode)
