@@ -436,14 +436,13 @@ Public Class XCAMLandPattern
                             If Not Pin.PadstackID Is Nothing Then
                                 If Not Padstacks Is Nothing Then
                                     ' When the land pattern has its own Padstacks, each PadstackID
-                                    ' must resolve here, since PinType is set on the result at
-                                    ' once. tPadstacks is searched only while Pin.Padstack is
-                                    ' still Nothing.
+                                    ' is looked up here first. tPadstacks is searched only while
+                                    ' Pin.Padstack is still Nothing.
                                     Pin.Padstack = Padstacks.FindPadstack(Pin.PadstackID)
                                     ' PinType is written onto the padstack, which several pins may
                                     ' share, so the last pin linked to a padstack decides its
                                     ' PinType.
-                                    Pin.Padstack.PinType = Pin.PinType
+                                    If Not Pin.Padstack Is Nothing Then Pin.Padstack.PinType = Pin.PinType
                                 End If
 
                                 If Not tPadstacks Is Nothing And Pin.Padstack Is Nothing Then
@@ -686,7 +685,7 @@ Public Class XCAMLandPattern
                             If xPin.Rotation > 360 Then
                                 xPin.Rotation -= (360 * CInt(Math.Floor(xPin.Rotation / 360)))
                             ElseIf xPin.Rotation < 360 Then
-                                xPin.Rotation += (360 * CInt(Math.Floor(xPin.Rotation / 360)))
+                                xPin.Rotation -= (360 * CInt(Math.Floor(xPin.Rotation / 360)))
                             End If
                         End If
 
@@ -919,7 +918,7 @@ Public Class XCAMLandPattern
 
         If Not Pins Is Nothing Then
             FindPin = FindPin(Number.ToString)
-            If FindPin Is Nothing Then
+            If FindPin Is Nothing AndAlso Number <= Pins.Pins.Count Then
                 FindPin = Pins.Pins(Number - 1)
             End If
         End If
@@ -1053,10 +1052,10 @@ Public Class XCAMLandPattern
 
             'Link the data together
             LinkPadstacks(tPrimitives)
-            ' Pins must be set by this point, and a node without a Pins child leaves it Nothing.
+            ' A node without a Pins child leaves Pins Nothing, and no default padstack is linked.
             ' The default padstack is looked up in the own Padstacks first, then in tPadstacks,
             ' and is otherwise determined from the pins.
-            If Not Pins.DefaultPadstackID Is Nothing AndAlso Pins.DefaultPadstack Is Nothing Then
+            If Not Pins Is Nothing AndAlso Not Pins.DefaultPadstackID Is Nothing AndAlso Pins.DefaultPadstack Is Nothing Then
                 'The padstack is temporary, so set it to the external padstack level
                 If Not Padstacks Is Nothing Then
                     Pins.DefaultPadstack = Padstacks.FindPadstack(Pins.DefaultPadstackID)
@@ -1078,6 +1077,8 @@ Public Class XCAMLandPattern
             LinkPins(tPadstacks)
             LinkArtworksToPrimitives(tPrimitives)
             LinkHolesToPadstacks()
+
+            Return True
 
         Else
 
@@ -1140,9 +1141,9 @@ Public Class XCAMLandPattern
             Node.SetAttributeNode(Attribute)
         End If
 
-        ' -1 means unset. Height is read through its getter, so it is already in ExtractUnits, and
-        ' it is rounded for those units.
-        If Height <> -1 Then
+        ' A stored -1 means unset. Height is read through its getter, so it is already in
+        ' ExtractUnits, and it is rounded for those units.
+        If _Height <> -1 Then
             Attribute = XMLDoc.CreateAttribute("Height")
             Attribute.Value = XCAMFunctions.RoundValue(Height, ExtractUnits).ToString
             Node.SetAttributeNode(Attribute)
@@ -1272,9 +1273,9 @@ Public Class XCAMLandPattern
     Public Sub New(Optional ByVal Format As PCBFormat = 3, Optional ByVal rUnits As Units = Units.Millimeters, Optional ByVal sUnits As Units = Units.Millimeters, Optional ByVal eUnits As Units = Units.Millimeters)
 
         MyBase.New(Format, rUnits, sUnits, eUnits)
-        ' -1 marks Height and Clearance as unset for GenerateNode. Height goes through its setter,
-        ' so the -1 is converted from rUnits to sUnits.
-        Height = -1
+        ' -1 marks Height and Clearance as unset for GenerateNode. Height is stored directly, so
+        ' the -1 is not unit-converted.
+        _Height = -1
         Clearance = -1
         ' Read accepts only a node with this name.
         ElementName = "LandPattern"
