@@ -95,7 +95,7 @@ Public Class XCAMLandPatternPlacement
 
         Try
             xmlDoc.Load(XMLFilename)
-            Read(xmlDoc.DocumentElement)
+            Read = Read(xmlDoc.DocumentElement)
         Catch ex As Exception
             MsgBox(My.Resources.UnableToLoadXMLFile)
             Trace.WriteLine(ex.ToString)
@@ -123,13 +123,13 @@ Public Class XCAMLandPatternPlacement
                     Case "X"
                         'Package X
                         If Location Is Nothing Then Location = New XCAMPoint
-                        ' The text is converted to Double implicitly, and a non-numeric value
-                        ' throws.
-                        Location.X = xAttr.Value
+                        ' The text is parsed as a Double with the invariant culture, and a
+                        ' non-numeric value throws.
+                        Location.X = Double.Parse(xAttr.Value, System.Globalization.CultureInfo.InvariantCulture)
                     Case "Y"
                         'Package Y
                         If Location Is Nothing Then Location = New XCAMPoint
-                        Location.Y = xAttr.Value
+                        Location.Y = Double.Parse(xAttr.Value, System.Globalization.CultureInfo.InvariantCulture)
                     Case "Orientation"
                         'Orientation
                         Orientation = xAttr.Value
@@ -190,11 +190,11 @@ Public Class XCAMLandPatternPlacement
         If (Not Location Is Nothing) Then
             If ((Location.X <> 0) Or (Location.Y <> 0)) Then
                 NodeAttribute = XMLDoc.CreateAttribute("X")
-                NodeAttribute.Value = RoundValue(Location.X, ExtractUnits).ToString
+                NodeAttribute.Value = RoundValue(Location.X, ExtractUnits).ToString(System.Globalization.CultureInfo.InvariantCulture)
                 NodeElement.SetAttributeNode(NodeAttribute)
 
                 NodeAttribute = XMLDoc.CreateAttribute("Y")
-                NodeAttribute.Value = RoundValue(Location.Y, ExtractUnits).ToString
+                NodeAttribute.Value = RoundValue(Location.Y, ExtractUnits).ToString(System.Globalization.CultureInfo.InvariantCulture)
                 NodeElement.SetAttributeNode(NodeAttribute)
             End If
         End If
