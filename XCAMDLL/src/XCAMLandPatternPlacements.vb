@@ -60,7 +60,7 @@ Public Class XCAMLandPatternPlacements
             xmlDoc.Load(XMLFilename)
             ' If a placement throws partway through, the placements read before it stay in the
             ' list and False is returned.
-            Read(xmlDoc.DocumentElement)
+            Read = Me.Read(xmlDoc.DocumentElement)
         Catch ex As Exception
             MsgBox(My.Resources.UnableToLoadXMLFile)
             Trace.WriteLine(ex.ToString)
