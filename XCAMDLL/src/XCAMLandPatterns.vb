@@ -174,7 +174,7 @@ Public Class XCAMLandPatterns
         Try
             xmlDoc.Load(XMLFilename)
             ' Reading from a file passes no primitives or padstacks to the patterns.
-            Read(xmlDoc.DocumentElement, Nothing, Nothing)
+            Read = Read(xmlDoc.DocumentElement, Nothing, Nothing)
         Catch ex As Exception
             MsgBox(My.Resources.UnableToLoadXMLFile)
             Trace.WriteLine(ex.ToString)
