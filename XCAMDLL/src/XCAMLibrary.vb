@@ -197,9 +197,11 @@ Public Class XCAMLibrary
             If Reader.HasAttributes = True Then
                 Reader.MoveToFirstAttribute()
                 Do While Reader.Name <> "Name"
-                    Reader.MoveToNextAttribute()
+                    If Reader.MoveToNextAttribute() = False Then Exit Do
                 Loop
-                ReadLandPatternName = Reader.Value
+                If Reader.Name = "Name" Then
+                    ReadLandPatternName = Reader.Value
+                End If
             End If
         End If
     End Function
@@ -212,17 +214,21 @@ Public Class XCAMLibrary
         Dim KeepReading As Boolean = True
         Dim CurrentLandPatternName As String
         LandPatternNames = Nothing
-        Do While KeepReading = True
-            CurrentLandPatternName = ReadLandPatternName(Reader)
-            If CurrentLandPatternName Is Nothing = False Then
-                If LandPatternNames Is Nothing Then
-                    LandPatternNames = New List(Of String)
+        Try
+            Do While KeepReading = True
+                CurrentLandPatternName = ReadLandPatternName(Reader)
+                If CurrentLandPatternName Is Nothing = False Then
+                    If LandPatternNames Is Nothing Then
+                        LandPatternNames = New List(Of String)
+                    End If
+                    LandPatternNames.Add(CurrentLandPatternName)
+                Else
+                    KeepReading = False
                 End If
-                LandPatternNames.Add(CurrentLandPatternName)
-            Else
-                KeepReading = False
-            End If
-        Loop
+            Loop
+        Finally
+            Reader.Close()
+        End Try
     End Function
     '-----------------------------------------------------------------------------------------------------------------
     '-----------------------------------------------------------------------------------------------------------------
@@ -504,6 +510,7 @@ Public Class XCAMLibrary
                                 End If
                                 CurrentPrimitive = TempPrimitive
                             ElseIf CurrentPrimitive.ID <> xPad.PrimitiveID Then
+                                TempPrimitive = Nothing
                                 If tPrimitives Is Nothing = False And xPad.PrimitiveID Is Nothing = False Then
                                     TempPrimitive = tPrimitives.FindID(xPad.PrimitiveID)
                                 End If
@@ -543,7 +550,7 @@ Public Class XCAMLibrary
             ' Any exception from loading, parsing or linking is reported here as a load failure.
             ' That includes a failed cast in LinkPadstacks.
             ParentDoc.Load(XMLFilename)
-            Call Read(ParentDoc.DocumentElement)
+            Read = Read(ParentDoc.DocumentElement)
         Catch ex As Exception
             MsgBox(My.Resources.Resources.UnableToLoadXMLFile)
             Trace.WriteLine(ex.ToString)
