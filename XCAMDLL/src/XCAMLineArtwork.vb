@@ -93,7 +93,7 @@ Public Class XCAMLineArtwork
 		' gives False.
 		Try
 			mXMLDoc.Load(XMLFilename)
-			Read(mXMLDoc.DocumentElement)
+			Read = Me.Read(mXMLDoc.DocumentElement)
 		Catch ex As Exception
 			MsgBox(My.Resources.Resources.UnableToLoadXMLFile)
 			Trace.WriteLine(ex.ToString)
