@@ -91,7 +91,7 @@ Public Class XCAMLines
 		Read = True
 		Try
 			mXMLDoc.Load(XMLFilename)
-			Read(mXMLDoc.DocumentElement)
+			Read = Read(mXMLDoc.DocumentElement)
 		Catch ex As Exception
 			MsgBox(My.Resources.Resources.UnableToLoadXMLFile)
 			Trace.WriteLine(ex.ToString)
