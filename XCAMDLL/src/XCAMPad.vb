@@ -177,7 +177,7 @@ Public Class XCAMPad
 		Read = True
 		Try
 			mXMLDoc.Load(XMLFilename)
-			Read(mXMLDoc.DocumentElement)
+			Read = Read(mXMLDoc.DocumentElement)
 		Catch ex As Exception
 			MsgBox(My.Resources.Resources.UnableToLoadXMLFile)
 			Trace.WriteLine(ex.ToString)
@@ -324,8 +324,8 @@ Public Class XCAMPad
     Function Clone() As XCAMPad
         Dim NewPad As New XCAMPad(Format, ReadUnits, StoreUnits, ExtractUnits)
 
-        NewPad.X = X
-        NewPad.Y = Y
+        NewPad._X = _X
+        NewPad._Y = _Y
         NewPad.Layer = Layer
         NewPad.Rotation = Rotation
         NewPad.Filled = Filled
@@ -342,8 +342,8 @@ Public Class XCAMPad
 	Sub New(ByVal Pad As XCAMPad)
 		MyBase.New(Pad.Format, Pad.ReadUnits, Pad.StoreUnits, Pad.ExtractUnits)
 		ElementName = "Pad"
-		X = Pad.X
-		Y = Pad.Y
+		_X = Pad._X
+		_Y = Pad._Y
 		Layer = Pad.Layer
 		Rotation = Pad.Rotation
 		Filled = Pad.Filled
