@@ -67,10 +67,10 @@ Public Class XCAMPin
     Private _Rotation As Double
     Public Property Rotation() As Double
         Get
-            Rotation = ConvertUnits(_Rotation, StoreUnits, ExtractUnits)
+            Rotation = _Rotation
         End Get
         Set(ByVal Value As Double)
-            _Rotation = ConvertUnits(Value, ReadUnits, StoreUnits)
+            _Rotation = Value
         End Set
     End Property
     Private _PinType As XCAMPinType
@@ -207,7 +207,7 @@ Public Class XCAMPin
         Read = True
         Try
             xmlDoc.Load(XMLFilename)
-            Read(xmlDoc.DocumentElement)
+            Return Read(xmlDoc.DocumentElement)
         Catch ex As Exception
             MsgBox(My.Resources.UnableToLoadXMLFile)
             Trace.WriteLine(ex.ToString)
@@ -260,10 +260,10 @@ Public Class XCAMPin
             ' defaults to the pin position, which matches GenerateNode leaving them out when they
             ' equal X or Y.
             If Not PinNumberXConfirm Then
-                PinNumberX = X
+                _PinNumberX = _X
             End If
             If Not PinNumberYConfirm Then
-                PinNumberY = Y
+                _PinNumberY = _Y
             End If
             ' Artworks are appended in document order, and equality compares them by position, so
             ' that order matters. Unknown child elements are skipped.
@@ -324,19 +324,19 @@ Public Class XCAMPin
         ' A zero rotation is not written, and a new pin reads it back as 0.
         If Rotation <> 0 Then
             XMLAttribute = XMLDoc.CreateAttribute("Rotation")
-            XMLAttribute.Value = Math.Round(Rotation, ExtractUnits).ToString
+            XMLAttribute.Value = Rotation.ToString
             XMLElement.SetAttributeNode(XMLAttribute)
         End If
         ' Compared at 5 decimals. X = 1.234561 and pX = 1.234564 both round to 1.23456, so pX is
         ' left out and reads back as 1.234561.
         If Math.Round(PinNumberX, 5) <> Math.Round(X, 5) Then
             XMLAttribute = XMLDoc.CreateAttribute("pX")
-            XMLAttribute.Value = Math.Round(PinNumberX, ExtractUnits).ToString
+            XMLAttribute.Value = RoundValue(PinNumberX, ExtractUnits).ToString
             XMLElement.SetAttributeNode(XMLAttribute)
         End If
         If Math.Round(PinNumberY, 5) <> Math.Round(Y, 5) Then
             XMLAttribute = XMLDoc.CreateAttribute("pY")
-            XMLAttribute.Value = Math.Round(PinNumberY, ExtractUnits).ToString
+            XMLAttribute.Value = RoundValue(PinNumberY, ExtractUnits).ToString
             XMLElement.SetAttributeNode(XMLAttribute)
         End If
         ' Electrical is not written. Read leaves a new pin Electrical when Type is absent.
@@ -402,7 +402,7 @@ Public Class XCAMPin
                         If FirstPin.PinNumberY = SecondPin.PinNumberY Then
                             If FirstPin.Rotation = SecondPin.Rotation Then
                                 If FirstPin.PinType = SecondPin.PinType Then
-                                    If Not (FirstPin.Padstack <> SecondPin.Padstack) Then
+                                    If Not (FirstPin.Padstack <> SecondPin.Padstack) AndAlso (FirstPin.Padstack IsNot Nothing OrElse FirstPin.PadstackID = SecondPin.PadstackID) Then
                                         ' A Nothing artwork list never equals an empty one.
                                         If FirstPin.Artworks Is Nothing And SecondPin.Artworks Is Nothing Then
                                             Return True
