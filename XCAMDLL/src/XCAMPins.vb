@@ -119,20 +119,20 @@ Public Class XCAMPins
 
     ''' <summary>
     ''' True when the names break the sequence "1", "2", "3"... before the end of the list. For "1",
-    ''' "2", "A", "4" the loop stops at 3, which differs from Count 4, so the result is True.
+    ''' "2", "A", "4" the loop stops at 3, which is not past Count 4, so the result is True.
     ''' </summary>
     Public Function IsAlpha() As Boolean
         Dim iCtr As Integer = 1
         IsAlpha = False
         If Pins IsNot Nothing Then
-            While iCtr <> Pins.Count
+            While iCtr <= Pins.Count
                 If Pins(iCtr - 1).Name = Convert.ToString(iCtr) Then
                     iCtr += 1
                 Else
                     Exit While
                 End If
             End While
-            If iCtr <> Pins.Count Then
+            If iCtr <= Pins.Count Then
                 IsAlpha = True
             End If
         End If
@@ -202,7 +202,9 @@ Public Class XCAMPins
                     AddPadstack(xPin.PadstackID, Padstacks, PadstackNumbers)
                 End If
             Next
-            MostUsedPadstack = GetMostUsedPadstack(Padstacks, PadstackNumbers)
+            If Padstacks IsNot Nothing Then
+                MostUsedPadstack = GetMostUsedPadstack(Padstacks, PadstackNumbers)
+            End If
         End If
     End Function
 
@@ -241,7 +243,7 @@ Public Class XCAMPins
         Read = True
         Try
             xmlDoc.Load(XMLFilename)
-            Read(xmlDoc.DocumentElement)
+            Return Read(xmlDoc.DocumentElement)
         Catch
 
             MsgBox(My.Resources.UnableToLoadXMLFile)
@@ -280,8 +282,8 @@ Public Class XCAMPins
                             ' A new ID gets count 1 at the end of the arrays.
                             ReDim Preserve xPadstackNumbers(0 To xPadstackNumbers.Length)
                             xPadstackNumbers(xPadstackNumbers.Length - 1) = 1
+                            ReDim Preserve xPadstacks(0 To xPadstacks.Length)
                             If xPin.Padstack IsNot Nothing Then
-                                ReDim Preserve xPadstacks(0 To xPadstacks.Length)
                                 xPadstacks(xPadstacks.Length - 1) = xPin.Padstack
                             End If
                             ReDim Preserve xPadstackIDs(0 To xPadstackIDs.Length)
@@ -290,8 +292,8 @@ Public Class XCAMPins
                             notComplete = True
                         End If
                     Else
+                        ReDim xPadstacks(0)
                         If xPin.Padstack IsNot Nothing Then
-                            ReDim xPadstacks(0)
                             xPadstacks(0) = xPin.Padstack
                         End If
                         ReDim xPadstackIDs(0)
@@ -303,7 +305,7 @@ Public Class XCAMPins
             Next
             If xPadstackNumbers IsNot Nothing Then
                 For iCtr = 0 To xPadstackNumbers.Length - 1
-                    If xPadstack Is Nothing Then
+                    If iCtr = 0 Then
                         If xPadstacks IsNot Nothing Then xPadstack = xPadstacks(iCtr)
                         xPadstackID = xPadstackIDs(iCtr)
                         MostUsed = xPadstackNumbers(iCtr)
