@@ -151,9 +151,9 @@ Public Class XCAMPolyArtwork
 
         Try
             xDoc.Load(XMLFilename)
-            ' The result of the node read is not used. Read returns False only when loading or
+            ' The result of the node read is returned. Read also returns False when loading or
             ' parsing throws.
-            Read(CType(xDoc.DocumentElement, XmlNode))
+            Read = Read(CType(xDoc.DocumentElement, XmlNode))
         Catch ex As Exception
             MsgBox(My.Resources.UnableToLoadXMLFile)
             Trace.WriteLine(ex.ToString)
@@ -337,7 +337,7 @@ Public Class XCAMPolyArtwork
         xrArtwork.Type = Type
         xrArtwork.Rotation = Rotation
         xrArtwork.Layer = Layer
-        xrArtwork.LineWidth = LineWidth
+        xrArtwork._LineWidth = _LineWidth
         xrArtwork.Filled = Filled
 
         If Primitive IsNot Nothing Then
