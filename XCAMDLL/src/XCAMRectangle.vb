@@ -67,7 +67,7 @@ Public Class XCAMRectangle
     End Property
     ''' <summary>
     ''' Returns the common length in ExtractUnits when the four entries are equal. It returns 0 when
-    ''' they differ or the list is Nothing, and -1 when fewer than four are held. For example,
+    ''' they differ or the list is Nothing, and -1 when fewer or more than four are held. For example,
     ''' stored 0.5,0.5,0.5,0.5 gives 0.5 converted, and 0.5,0,0,0 gives 0.
     ''' </summary>
     Public Function CornerLength() As Double
@@ -75,7 +75,7 @@ Public Class XCAMRectangle
         If Not CornerLengths Is Nothing Then
             If CornerLengths.Count < 4 Then
                 clen = -1
-            ElseIf CornerStyles.Count > 4 Then
+            ElseIf CornerLengths.Count > 4 Then
                 clen = -1
             Else
                 If CornerLengths(0) = CornerLengths(1) And CornerLengths(0) = CornerLengths(2) And CornerLengths(0) = CornerLengths(3) Then
@@ -241,6 +241,7 @@ Public Class XCAMRectangle
                 For i = (CornerLengths.Count - 1) To 4 Step -1
                     CornerLengths.RemoveAt(i)
                 Next
+                CornerLengths(0) = ConvertUnits(Length, ReadUnits, StoreUnits)
             End If
         Else
             Add_CornerLength(ConvertUnits(Length, ReadUnits, StoreUnits))
@@ -254,7 +255,7 @@ Public Class XCAMRectangle
 
         If Not CornerStyles Is Nothing Then
             If CornerStyles.Count <= 4 Then
-                For i = 1 To (4 - CornerLengths.Count)
+                For i = 1 To (4 - CornerStyles.Count)
                     Add_CornerStyle(XCAMCornerStyle.Straight)
                 Next
                 CornerStyles(0) = Style
@@ -323,6 +324,7 @@ Public Class XCAMRectangle
                 For i = (CornerLengths.Count - 1) To 4 Step -1
                     CornerLengths.RemoveAt(i)
                 Next
+                CornerLengths(1) = ConvertUnits(Length, ReadUnits, StoreUnits)
             End If
         Else
             Add_CornerLength(0)
@@ -335,7 +337,7 @@ Public Class XCAMRectangle
         Dim i As Integer
         If Not CornerStyles Is Nothing Then
             If CornerStyles.Count <= 4 Then
-                For i = 1 To (4 - CornerLengths.Count)
+                For i = 1 To (4 - CornerStyles.Count)
                     Add_CornerStyle(XCAMCornerStyle.Straight)
                 Next
                 CornerStyles(1) = Style
@@ -398,6 +400,7 @@ Public Class XCAMRectangle
                 For i = (CornerLengths.Count - 1) To 4 Step -1
                     CornerLengths.RemoveAt(i)
                 Next
+                CornerLengths(2) = ConvertUnits(Length, ReadUnits, StoreUnits)
             End If
         Else
             Add_CornerLength(0)
@@ -411,7 +414,7 @@ Public Class XCAMRectangle
 
         If Not CornerStyles Is Nothing Then
             If CornerStyles.Count <= 4 Then
-                For i = 1 To (4 - CornerLengths.Count)
+                For i = 1 To (4 - CornerStyles.Count)
                     Add_CornerStyle(XCAMCornerStyle.Straight)
                 Next
                 CornerStyles(2) = Style
@@ -477,6 +480,7 @@ Public Class XCAMRectangle
                 For i = (CornerLengths.Count - 1) To 4 Step -1
                     CornerLengths.RemoveAt(i)
                 Next
+                CornerLengths(3) = ConvertUnits(Length, ReadUnits, StoreUnits)
             End If
         Else
             Add_CornerLength(0)
@@ -490,7 +494,7 @@ Public Class XCAMRectangle
 
         If Not CornerStyles Is Nothing Then
             If CornerStyles.Count <= 4 Then
-                For i = 1 To (4 - CornerLengths.Count)
+                For i = 1 To (4 - CornerStyles.Count)
                     Add_CornerStyle(XCAMCornerStyle.Straight)
                 Next
                 CornerStyles(3) = Style
@@ -528,8 +532,8 @@ Public Class XCAMRectangle
         End If
     End Sub
     Public Overrides Sub RoundValues()
-        Length = XCAMFunctions.RoundValue(Length, StoreUnits)
-        Width = XCAMFunctions.RoundValue(Width, StoreUnits)
+        _Length = XCAMFunctions.RoundValue(_Length, StoreUnits)
+        _Width = XCAMFunctions.RoundValue(_Width, StoreUnits)
     End Sub
     ''' <summary>
     ''' Only the unit setting changes. _Length, _Width and CornerLengths keep their numbers, so
@@ -552,7 +556,7 @@ Public Class XCAMRectangle
 
         Try
             XMLDoc.Load(XMLFilename)
-            Read(XMLDoc.DocumentElement)
+            Return Read(XMLDoc.DocumentElement)
         Catch ex As Exception
             MsgBox(My.Resources.UnableToLoadXMLFile)
             Trace.WriteLine(ex.ToString)
@@ -949,8 +953,8 @@ Public Class XCAMRectangle
         ' clone and the original never share a list. Where a list here is Nothing, the clone keeps
         ' the constructor's four defaults.
         Dim myRectangle As New XCAMRectangle(Me.Format, Me.ReadUnits, Me.StoreUnits, Me.ExtractUnits)
-        myRectangle.Length = Me.Length
-        myRectangle.Width = Me.Width
+        myRectangle._Length = Me._Length
+        myRectangle._Width = Me._Width
         If Not Me.CornerLengths Is Nothing Then
             Dim cl As New List(Of Double)
             Dim cldb As Double
