@@ -223,6 +223,7 @@ Public Class XCAMSquare
                 For i = CornerLengths.Count - 1 To 4 Step -1
                     CornerLengths.RemoveAt(i)
                 Next
+                CornerLengths.Item(0) = ConvertUnits(Length, ReadUnits, StoreUnits)
             End If
         Else
             Add_CornerLength(ConvertUnits(Length, ReadUnits, StoreUnits))
@@ -246,6 +247,7 @@ Public Class XCAMSquare
                 For i = CornerStyles.Count - 1 To 4 Step -1
                     CornerStyles.RemoveAt(i)
                 Next
+                CornerStyles.Item(0) = Style
             End If
         Else
             Add_CornerStyle(Style)
@@ -268,6 +270,7 @@ Public Class XCAMSquare
                 For i = CornerSwitch.Count - 1 To 4 Step -1
                     CornerSwitch.RemoveAt(i)
                 Next
+                CornerSwitch.Item(0) = Switch
             End If
         Else
             Add_CornerSwitch(Switch)
@@ -305,6 +308,7 @@ Public Class XCAMSquare
                 For i = CornerLengths.Count - 1 To 4 Step -1
                     CornerLengths.RemoveAt(i)
                 Next
+                CornerLengths.Item(1) = ConvertUnits(Length, ReadUnits, StoreUnits)
             End If
         Else
             Add_CornerLength(0)
@@ -324,6 +328,7 @@ Public Class XCAMSquare
                 For i = CornerStyles.Count - 1 To 4 Step -1
                     CornerStyles.RemoveAt(i)
                 Next
+                CornerStyles.Item(1) = Style
             End If
         Else
             Add_CornerStyle(XCAMCornerStyle.Straight)
@@ -343,6 +348,7 @@ Public Class XCAMSquare
                 For i = CornerSwitch.Count - 1 To 4 Step -1
                     CornerSwitch.RemoveAt(i)
                 Next
+                CornerSwitch.Item(1) = Switch
             End If
         Else
             Add_CornerSwitch(True)
@@ -380,6 +386,7 @@ Public Class XCAMSquare
                 For i = CornerLengths.Count - 1 To 4 Step -1
                     CornerLengths.RemoveAt(i)
                 Next
+                CornerLengths.Item(2) = ConvertUnits(Length, ReadUnits, StoreUnits)
             End If
         Else
             Add_CornerLength(0)
@@ -399,6 +406,7 @@ Public Class XCAMSquare
                 For i = CornerStyles.Count - 1 To 4 Step -1
                     CornerStyles.RemoveAt(i)
                 Next
+                CornerStyles.Item(2) = Style
             End If
         Else
             Add_CornerStyle(XCAMCornerStyle.Straight)
@@ -418,6 +426,7 @@ Public Class XCAMSquare
                 For i = CornerSwitch.Count - 1 To 4 Step -1
                     CornerSwitch.RemoveAt(i)
                 Next
+                CornerSwitch.Item(2) = Switch
             End If
         Else
             Add_CornerSwitch(True)
@@ -455,6 +464,7 @@ Public Class XCAMSquare
                 For i = CornerLengths.Count - 1 To 4 Step -1
                     CornerLengths.RemoveAt(i)
                 Next
+                CornerLengths.Item(3) = ConvertUnits(Length, ReadUnits, StoreUnits)
             End If
         Else
             Add_CornerLength(0)
@@ -474,6 +484,7 @@ Public Class XCAMSquare
                 For i = CornerStyles.Count - 1 To 4 Step -1
                     CornerStyles.RemoveAt(i)
                 Next
+                CornerStyles.Item(3) = Style
             End If
         Else
             Add_CornerStyle(XCAMCornerStyle.Straight)
@@ -493,6 +504,7 @@ Public Class XCAMSquare
                 For i = CornerSwitch.Count - 1 To 4 Step -1
                     CornerSwitch.RemoveAt(i)
                 Next
+                CornerSwitch.Item(3) = Switch
             End If
         Else
             Add_CornerSwitch(True)
@@ -506,7 +518,7 @@ Public Class XCAMSquare
     ''' Only Size is rounded; corner lengths keep their precision.
     ''' </summary>
     Public Overrides Sub RoundValues()
-        Size = RoundValue(Size, StoreUnits)
+        _Size = RoundValue(_Size, StoreUnits)
     End Sub
     ''' <summary>
     ''' Only records the unit choice for the given role. Numbers already held are not rescaled.
@@ -530,7 +542,7 @@ Public Class XCAMSquare
         Read = True
         Try
             XMLDoc.Load(XMLFilename)
-            Call Read(XMLDoc.DocumentElement)
+            Return Me.Read(XMLDoc.DocumentElement)
         Catch ex As Exception
             MsgBox(My.Resources.UnableToLoadXMLFile)
             Trace.WriteLine(ex.ToString)
@@ -752,6 +764,10 @@ Public Class XCAMSquare
                 XMLAttribute = XMLDoc.CreateAttribute("CornerLength")
                 XMLAttribute.Value = CornerLength()
                 XMLElement.SetAttributeNode(XMLAttribute)
+            ElseIf CornerLengths.Count >= 4 Then
+                XMLAttribute = XMLDoc.CreateAttribute("CornerLength")
+                WriteCornerLengthsAttribute(CornerLengths, XMLAttribute)
+                XMLElement.SetAttributeNode(XMLAttribute)
             End If
         Else
             If CornerLengths Is Nothing = False AndAlso (CornerLengths(0) <> 0 Or CornerLengths(1) <> 0 Or CornerLengths(2) <> 0 Or CornerLengths(3) <> 0) Then
@@ -878,7 +894,7 @@ Public Class XCAMSquare
     ''' </summary>
     Public Overrides Function Clone() As XCAMPrimitive
         Dim retSquare As New XCAMSquare(Format, ReadUnits, StoreUnits, ExtractUnits)
-        retSquare.Size = Size
+        retSquare._Size = _Size
         If CornerLengths Is Nothing = False Then
             Dim newlengths As New List(Of Double)
             For Each value In CornerLengths
