@@ -128,9 +128,9 @@ Public Class XCAMTextArtwork
 
         Try
             xDoc.Load(XMLFilename)
-            ' The Boolean from Read(node) is not used. A wrong root element shows a message yet
-            ' this still returns True, and False means the load or a conversion threw.
-            Read(xDoc.DocumentElement)
+            ' The Boolean from Read(node) is returned. A wrong root element shows a message and
+            ' returns False, as does a load or conversion that threw.
+            tBoolean = Read(xDoc.DocumentElement)
         Catch e As Exception
             MsgBox(My.Resources.UnableToLoadXMLFile)
             Trace.WriteLine(e.ToString)
@@ -326,8 +326,8 @@ ObjectsEqual:
         TextArtwork.Type = Type
         TextArtwork.Rotation = Rotation
         TextArtwork.Layer = Layer
-        TextArtwork.Height = Height
-        TextArtwork.Width = Width
+        TextArtwork._Height = _Height
+        TextArtwork._Width = _Width
         TextArtwork.Mirror = Mirror
         ' The copy gets its own Clone of Primitive rather than the same reference.
         If Not (Me.Primitive Is Nothing) Then TextArtwork.Primitive = Me.Primitive.Clone()
