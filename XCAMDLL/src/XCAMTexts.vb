@@ -96,7 +96,7 @@ Public Class XCAMTexts
     Public Function FindText(ByVal index As Integer) As XCAMText
         Dim RetText As XCAMText = Nothing
 
-        If Not (Texts Is Nothing) And index >= 0 And index < Texts.Count Then
+        If Not (Texts Is Nothing) AndAlso index >= 0 AndAlso index < Texts.Count Then
             RetText = Texts(index)
         End If
 
