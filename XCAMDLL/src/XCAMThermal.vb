@@ -84,10 +84,10 @@ Public Class XCAMThermal
 
     ' Round Values
     Public Overrides Sub RoundValues()
-        ' Each diameter is read in ExtractUnits, rounded for StoreUnits and set back as ReadUnits.
+        ' Each stored diameter is rounded for StoreUnits and kept in StoreUnits.
         ' SpokeWidth, Spokes and SpokeAngle are left unrounded.
-        InnerDiameter = RoundValue(InnerDiameter, StoreUnits)
-        OuterDiameter = RoundValue(OuterDiameter, StoreUnits)
+        _InnerDiameter = RoundValue(_InnerDiameter, StoreUnits)
+        _OuterDiameter = RoundValue(_OuterDiameter, StoreUnits)
 
     End Sub
 
@@ -254,15 +254,15 @@ ObjectsEqual:
 
     'Create a copy of this object
     Public Overrides Function Clone() As XCAMPrimitive
-        ' The copy gets the same three unit settings. Values pass through the properties, read in
-        ' ExtractUnits and set as ReadUnits.
+        ' The copy gets the same three unit settings. Converted values are copied as stored, in
+        ' StoreUnits.
         Dim Thermal As New XCAMThermal(Me.Format, Me.ReadUnits, Me.StoreUnits, Me.ExtractUnits)
 
-        Thermal.InnerDiameter = InnerDiameter
-        Thermal.OuterDiameter = OuterDiameter
+        Thermal._InnerDiameter = _InnerDiameter
+        Thermal._OuterDiameter = _OuterDiameter
         Thermal.Spokes = Spokes
         Thermal.SpokeAngle = SpokeAngle
-        Thermal.SpokeWidth = SpokeWidth
+        Thermal._SpokeWidth = _SpokeWidth
 
         Return Thermal
     End Function
