@@ -236,7 +236,7 @@ Public Class XCAMThermals
         FindThermal = Nothing
 
         ' An index below 0 or at or past Count returns Nothing instead of throwing.
-        If Not Thermals Is Nothing And index >= 0 And index < Thermals.Count Then
+        If Not Thermals Is Nothing AndAlso index >= 0 AndAlso index < Thermals.Count Then
             FindThermal = Thermals(index)
         End If
     End Function
@@ -286,7 +286,7 @@ Public Class XCAMThermals
 
         Try
             xmlDoc.Load(XMLFilename)
-            Read(xmlDoc.DocumentElement)
+            Read = Read(xmlDoc.DocumentElement)
         Catch ex As Exception
             MsgBox(My.Resources.UnableToLoadXMLFile)
             Trace.WriteLine(ex.ToString)
