@@ -74,8 +74,8 @@ Public Class XCAMTrans
                         xXCAM = New XCAM
                         xXCAM.Add(xLandPattern)
                         xXCAM.Write(Path.Combine(xOutputConfig.LibraryDirectory, xLandPattern.Name & ".XML"))
-                        UpdateProgress_TS(NumFiles, count)
                         count += 1
+                        UpdateProgress_TS(NumFiles, count)
                     Next
                 End If
             End If
