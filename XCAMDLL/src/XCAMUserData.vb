@@ -294,12 +294,12 @@ Public Class XCAMUserDefinedData
 
 #Region " Function NameMatch() Args: tUserData As XCAMUserData Ret: Boolean "
     '*********************** 
-    ' Purpose: This function contains logic to determine if a Name matches a User Data Value.
+    ' Purpose: This function contains logic to determine if a Name matches a User Data Name.
 
     ' Accepts: A single argument.
     '	tUserData - Contains the data for a UserData.
 
-    ' Returns: This function returns true if the value matches.
+    ' Returns: This function returns true if the name matches.
 
     ' Dependencies: None.
 
@@ -310,7 +310,7 @@ Public Class XCAMUserDefinedData
     Private Function NameMatch(ByVal tUserData As XCAMUserData) As Boolean
         NameMatch = False
 
-        If tUserData.Value = FindName Then
+        If tUserData.Name = FindName Then
             NameMatch = True
         End If
     End Function
@@ -409,7 +409,7 @@ Public Class XCAMUserDefinedData
 
         Try
             xmlDoc.Load(XMLFilename)
-            Read(xmlDoc.DocumentElement)
+            Read = Read(xmlDoc.DocumentElement)
         Catch ex As Exception
             MsgBox(My.Resources.UnableToLoadXMLFile)
             Trace.WriteLine(ex.ToString)
