@@ -521,7 +521,7 @@ Public Class XCAMVertexGenerator
 
             If (CornerStyle = XCAMCornerStyle.Round) And Type = XCAMVertexType.StartPoint_Center_Angle_EndPoint Then
 
-                AddVertex(Vertexes, New XCAMVertex(LowerRightCircleCenter(Origin, Length, Width, CornerLength)))
+                AddVertex(Vertexes, New XCAMVertex(LowerLeftCircleCenter(Origin, Length, Width, CornerLength)))
 
             End If
 
@@ -545,7 +545,7 @@ Public Class XCAMVertexGenerator
 
             If (CornerStyle = XCAMCornerStyle.Round) And Type = XCAMVertexType.StartPoint_Center_Angle_EndPoint Then
 
-                AddVertex(Vertexes, New XCAMVertex(UpperRightCircleCenter(Origin, Length, Width, CornerLength)))
+                AddVertex(Vertexes, New XCAMVertex(UpperLeftCircleCenter(Origin, Length, Width, CornerLength)))
 
             End If
 
@@ -1153,7 +1153,7 @@ Public Class XCAMVertexGenerator
 
         If PathDirection = PrilaRo.Direction.None Then
 
-            If xVertex.X > PreviousVertex.X Then
+            If xVertex.Y > PreviousVertex.Y Then
 
                 'Reset Counters
                 Compass = CompassDirection.North
@@ -1163,7 +1163,7 @@ Public Class XCAMVertexGenerator
                 SouthWestCornerSwitch = OptionalBoolean.oTrue
                 WestEdge = xVertex.X
 
-            ElseIf xVertex.X < PreviousVertex.X Then
+            ElseIf xVertex.Y < PreviousVertex.Y Then
 
                 PolygonContinues = False
 
@@ -1509,10 +1509,10 @@ Public Class XCAMVertexGenerator
                 Compass = CompassDirection.East
                 PathDirection = PrilaRo.Direction.Clockwise
                 NumCompassChanges += 1
-                EastDistanceTravelled = EastDistanceTravelled + (xVertex.Y - PreviousVertex.Y)
+                EastDistanceTravelled = EastDistanceTravelled + (xVertex.X - PreviousVertex.X)
                 NorthWestCornerLength = EastDistanceTravelled
                 NorthWestCornerStyle = XCAMCornerStyle.Straight
-                NorthEdge = xVertex.X
+                NorthEdge = xVertex.Y
 
             ElseIf xVertex.X < PreviousVertex.X Then
 
@@ -1520,10 +1520,10 @@ Public Class XCAMVertexGenerator
                 Compass = CompassDirection.West
                 PathDirection = PrilaRo.Direction.CounterClockwise
                 NumCompassChanges += 1
-                WestDistanceTravelled = WestDistanceTravelled + (PreviousVertex.Y - xVertex.Y)
+                WestDistanceTravelled = WestDistanceTravelled + (PreviousVertex.X - xVertex.X)
                 NorthEastCornerLength = WestDistanceTravelled
                 NorthEastCornerStyle = XCAMCornerStyle.Straight
-                NorthEdge = xVertex.X
+                NorthEdge = xVertex.Y
 
             End If
 
@@ -1535,10 +1535,10 @@ Public Class XCAMVertexGenerator
                 Compass = CompassDirection.East
                 PathDirection = PrilaRo.Direction.Clockwise
                 NumCompassChanges += 1
-                EastDistanceTravelled = EastDistanceTravelled + (xVertex.Y - PreviousVertex.Y)
+                EastDistanceTravelled = EastDistanceTravelled + (xVertex.X - PreviousVertex.X)
                 NorthWestCornerLength = EastDistanceTravelled
                 NorthWestCornerStyle = XCAMCornerStyle.Straight
-                NorthEdge = xVertex.X
+                NorthEdge = xVertex.Y
 
             End If
 
@@ -1550,10 +1550,10 @@ Public Class XCAMVertexGenerator
                 Compass = CompassDirection.West
                 PathDirection = PrilaRo.Direction.CounterClockwise
                 NumCompassChanges += 1
-                WestDistanceTravelled = WestDistanceTravelled + (PreviousVertex.Y - xVertex.Y)
+                WestDistanceTravelled = WestDistanceTravelled + (PreviousVertex.X - xVertex.X)
                 NorthEastCornerLength = WestDistanceTravelled
                 NorthEastCornerStyle = XCAMCornerStyle.Straight
-                NorthEdge = xVertex.X
+                NorthEdge = xVertex.Y
 
             End If
 
@@ -1595,10 +1595,10 @@ Public Class XCAMVertexGenerator
                 Compass = CompassDirection.East
                 PathDirection = PrilaRo.Direction.CounterClockwise
                 NumCompassChanges += 1
-                EastDistanceTravelled = EastDistanceTravelled + (xVertex.Y - PreviousVertex.Y)
+                EastDistanceTravelled = EastDistanceTravelled + (xVertex.X - PreviousVertex.X)
                 SouthWestCornerLength = EastDistanceTravelled
                 SouthWestCornerStyle = XCAMCornerStyle.Straight
-                SouthEdge = xVertex.X
+                SouthEdge = xVertex.Y
 
             ElseIf xVertex.X < PreviousVertex.X Then
 
@@ -1606,10 +1606,10 @@ Public Class XCAMVertexGenerator
                 Compass = CompassDirection.West
                 PathDirection = PrilaRo.Direction.Clockwise
                 NumCompassChanges += 1
-                WestDistanceTravelled = WestDistanceTravelled + (PreviousVertex.Y - xVertex.Y)
+                WestDistanceTravelled = WestDistanceTravelled + (PreviousVertex.X - xVertex.X)
                 SouthEastCornerLength = WestDistanceTravelled
                 SouthEastCornerStyle = XCAMCornerStyle.Straight
-                SouthEdge = xVertex.X
+                SouthEdge = xVertex.Y
 
             End If
 
@@ -1621,10 +1621,10 @@ Public Class XCAMVertexGenerator
                 Compass = CompassDirection.West
                 PathDirection = PrilaRo.Direction.Clockwise
                 NumCompassChanges += 1
-                WestDistanceTravelled = WestDistanceTravelled + (PreviousVertex.Y - xVertex.Y)
+                WestDistanceTravelled = WestDistanceTravelled + (PreviousVertex.X - xVertex.X)
                 SouthEastCornerLength = WestDistanceTravelled
                 SouthEastCornerStyle = XCAMCornerStyle.Straight
-                SouthEdge = xVertex.X
+                SouthEdge = xVertex.Y
 
             End If
 
@@ -1636,10 +1636,10 @@ Public Class XCAMVertexGenerator
                 Compass = CompassDirection.East
                 PathDirection = PrilaRo.Direction.CounterClockwise
                 NumCompassChanges += 1
-                EastDistanceTravelled = EastDistanceTravelled + (xVertex.Y - PreviousVertex.Y)
+                EastDistanceTravelled = EastDistanceTravelled + (xVertex.X - PreviousVertex.X)
                 SouthWestCornerLength = EastDistanceTravelled
                 SouthWestCornerStyle = XCAMCornerStyle.Straight
-                SouthEdge = xVertex.X
+                SouthEdge = xVertex.Y
 
             End If
 
@@ -1719,7 +1719,7 @@ Public Class XCAMVertexGenerator
             If xVertex.Y > PreviousVertex.Y Then
 
                 'Reset Counters
-                Compass = CompassDirection.South
+                Compass = CompassDirection.North
                 PathDirection = PrilaRo.Direction.CounterClockwise
                 NumCompassChanges += 1
                 NorthDistanceTravelled = NorthDistanceTravelled + (xVertex.Y - PreviousVertex.Y)
@@ -2384,13 +2384,13 @@ Public Class XCAMVertexGenerator
             'We are already going west.
         ElseIf Compass = CompassDirection.West Then
 
-            ProcessWest90DegreeTurn(xVertex, PreviousVertex, NorthDistanceTravelled, SouthDistanceTravelled, NorthWestCornerLength, SouthWestCornerLength, NorthWestCornerStyle, SouthWestCornerStyle, WestEdge, Compass, NumCompassChanges, PathDirection)
+            PolygonContinues = ProcessWest90DegreeTurn(xVertex, PreviousVertex, NorthDistanceTravelled, SouthDistanceTravelled, NorthWestCornerLength, SouthWestCornerLength, NorthWestCornerStyle, SouthWestCornerStyle, WestEdge, Compass, NumCompassChanges, PathDirection)
 
 
             'We are already going east.
         ElseIf Compass = CompassDirection.East Then
 
-            ProcessEast90DegreeTurn(xVertex, PreviousVertex, NorthDistanceTravelled, SouthDistanceTravelled, NorthEastCornerLength, SouthEastCornerLength, NorthWestCornerStyle, SouthWestCornerStyle, EastEdge, Compass, NumCompassChanges, PathDirection)
+            PolygonContinues = ProcessEast90DegreeTurn(xVertex, PreviousVertex, NorthDistanceTravelled, SouthDistanceTravelled, NorthEastCornerLength, SouthEastCornerLength, NorthWestCornerStyle, SouthWestCornerStyle, EastEdge, Compass, NumCompassChanges, PathDirection)
 
             'If we are currently going northwards, positive direction is north.
         ElseIf Compass = CompassDirection.North Then
@@ -2415,19 +2415,19 @@ Public Class XCAMVertexGenerator
             'We Are Already travelling Diagonally. Lets see if we continue.
         ElseIf Compass = CompassDirection.NorthEast Then
 
-            ProcessNorthEastToNorthTurn(xVertex, PreviousVertex, NorthDistanceTravelled, SouthEastCornerSwitch, EastEdge, Compass, NumCompassChanges, PathDirection)
+            PolygonContinues = ProcessNorthEastToNorthTurn(xVertex, PreviousVertex, NorthDistanceTravelled, SouthEastCornerSwitch, EastEdge, Compass, NumCompassChanges, PathDirection)
 
         ElseIf Compass = CompassDirection.NorthWest Then
 
-            ProcessNorthWestToNorthTurn(xVertex, PreviousVertex, NorthDistanceTravelled, SouthWestCornerSwitch, WestEdge, Compass, NumCompassChanges, PathDirection)
+            PolygonContinues = ProcessNorthWestToNorthTurn(xVertex, PreviousVertex, NorthDistanceTravelled, SouthWestCornerSwitch, WestEdge, Compass, NumCompassChanges, PathDirection)
 
         ElseIf Compass = CompassDirection.SouthEast Then
 
-            ProcessSouthEastToSouthTurn(xVertex, PreviousVertex, SouthDistanceTravelled, NorthEastCornerSwitch, EastEdge, Compass, NumCompassChanges, PathDirection)
+            PolygonContinues = ProcessSouthEastToSouthTurn(xVertex, PreviousVertex, SouthDistanceTravelled, NorthEastCornerSwitch, EastEdge, Compass, NumCompassChanges, PathDirection)
 
         ElseIf Compass = CompassDirection.SouthWest Then
 
-            ProcessSouthWestToSouthTurn(xVertex, PreviousVertex, SouthDistanceTravelled, NorthWestCornerSwitch, WestEdge, Compass, NumCompassChanges, PathDirection)
+            PolygonContinues = ProcessSouthWestToSouthTurn(xVertex, PreviousVertex, SouthDistanceTravelled, NorthWestCornerSwitch, WestEdge, Compass, NumCompassChanges, PathDirection)
 
         End If
 
@@ -2513,27 +2513,27 @@ Public Class XCAMVertexGenerator
 
         ElseIf Compass = CompassDirection.North Then
 
-            ProcessNorth90DegreeTurn(xVertex, PreviousVertex, WestDistanceTravelled, EastDistanceTravelled, NorthWestCornerLength, NorthEastCornerLength, NorthWestCornerStyle, NorthEastCornerStyle, NorthEdge, Compass, NumCompassChanges, PathDirection)
+            PolygonContinues = ProcessNorth90DegreeTurn(xVertex, PreviousVertex, WestDistanceTravelled, EastDistanceTravelled, NorthWestCornerLength, NorthEastCornerLength, NorthWestCornerStyle, NorthEastCornerStyle, NorthEdge, Compass, NumCompassChanges, PathDirection)
 
         ElseIf Compass = CompassDirection.South Then
 
-            ProcessSouth90DegreeTurn(xVertex, PreviousVertex, WestDistanceTravelled, EastDistanceTravelled, SouthWestCornerLength, SouthEastCornerLength, SouthWestCornerStyle, SouthEastCornerStyle, SouthEdge, Compass, NumCompassChanges, PathDirection)
+            PolygonContinues = ProcessSouth90DegreeTurn(xVertex, PreviousVertex, WestDistanceTravelled, EastDistanceTravelled, SouthWestCornerLength, SouthEastCornerLength, SouthWestCornerStyle, SouthEastCornerStyle, SouthEdge, Compass, NumCompassChanges, PathDirection)
 
         ElseIf Compass = CompassDirection.NorthEast Then
 
-            ProcessNorthEastToEastTurn(xVertex, PreviousVertex, EastDistanceTravelled, NorthWestCornerSwitch, NorthEdge, Compass, NumCompassChanges, PathDirection)
+            PolygonContinues = ProcessNorthEastToEastTurn(xVertex, PreviousVertex, EastDistanceTravelled, NorthWestCornerSwitch, NorthEdge, Compass, NumCompassChanges, PathDirection)
 
         ElseIf Compass = CompassDirection.NorthWest Then
 
-            ProcessNorthWestToWestTurn(xVertex, PreviousVertex, WestDistanceTravelled, NorthEastCornerSwitch, NorthEdge, Compass, NumCompassChanges, PathDirection)
+            PolygonContinues = ProcessNorthWestToWestTurn(xVertex, PreviousVertex, WestDistanceTravelled, NorthEastCornerSwitch, NorthEdge, Compass, NumCompassChanges, PathDirection)
 
         ElseIf Compass = CompassDirection.SouthEast Then
 
-            ProcessSouthEastToEastTurn(xVertex, PreviousVertex, EastDistanceTravelled, SouthWestCornerSwitch, SouthEdge, Compass, NumCompassChanges, PathDirection)
+            PolygonContinues = ProcessSouthEastToEastTurn(xVertex, PreviousVertex, EastDistanceTravelled, SouthWestCornerSwitch, SouthEdge, Compass, NumCompassChanges, PathDirection)
 
         ElseIf Compass = CompassDirection.SouthWest Then
 
-            ProcessSouthWestToWestTurn(xVertex, PreviousVertex, WestDistanceTravelled, SouthEastCornerSwitch, SouthEdge, Compass, NumCompassChanges, PathDirection)
+            PolygonContinues = ProcessSouthWestToWestTurn(xVertex, PreviousVertex, WestDistanceTravelled, SouthEastCornerSwitch, SouthEdge, Compass, NumCompassChanges, PathDirection)
 
         End If
 
