@@ -446,6 +446,7 @@ Public Class AllegroLibrary
             Allegroload.StartInfo.WorkingDirectory = cConfig.LibraryDirectory
             Allegroload.Start()
             Allegroload.WaitForExit()
+            Allegroload.Dispose()
         End If
     End Sub
     ''' <summary>
