@@ -155,11 +155,11 @@ Partial Public Class AllegroLibrary_Old
     ' Changes made on October 4, 2013
     'Have the device file names end in ".txt"
     If UpperCase = True Then
-     ' Replace runs on the combined path, so a "/" anywhere in it becomes "-", not only in
-     ' devName.
-     VisualBasicLib = Path.Combine(outputDir, devName.ToUpper & ".txt".ToUpper).Replace("/", "-")
+     ' Replace runs on devName only, so a "/" in the device name becomes "-" while outputDir
+     ' is kept as given.
+     VisualBasicLib = Path.Combine(outputDir, devName.ToUpper.Replace("/", "-") & ".txt".ToUpper)
     Else
-     VisualBasicLib = Path.Combine(outputDir, devName.ToLower & ".txt".ToLower).Replace("/", "-")
+     VisualBasicLib = Path.Combine(outputDir, devName.ToLower.Replace("/", "-") & ".txt".ToLower)
     End If
 
     'Changes made on September 17th, 2013
