@@ -238,6 +238,7 @@ ErrHandler:
                          (pinType <> pins(pinIndex).pinType) Then
 
                     PrintLine(scr, "setwindow form.mini")
+                    bHasSetWindowPCB = True
                 End If
 
                 If pinAccum <> ThisPadName Then
@@ -429,7 +430,7 @@ ErrHandler:
         For padIndex = 0 To UBound(b.complexPads)
             On Error GoTo ErrHandler
             Dim b4 As Boolean
-            b4 = IsCircle_Flag <> IsPointPad_Flag
+            b4 = False
 
             IsPolyRect_Flag = True
             ' A UBound of 4 means the single shape has five vertex entries.
