@@ -69,6 +69,7 @@ errorHandler:
             If DeviceLayersUsed Is Nothing Then
                 DeviceLayersUsed = New List(Of String)
             End If
+            DeviceLayersUsed.Add(devSubclass)
             TextBlockNum = get_textindex(b, prop.textHeight)
             textJust = getHJust(prop.justification)
             textJust = UCase(Left(textJust, 1)) & Right(textJust, Len(textJust) - 1)
