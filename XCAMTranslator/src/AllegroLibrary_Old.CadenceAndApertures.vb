@@ -38,6 +38,7 @@ Partial Public Class AllegroLibrary_Old
         ' back to the caller.
         If ret < 0 Then
             PrintLine(Out, "Unknown error in: mdlWriteAllegro.writeUnnamedBrd")
+            FileClose(aBat)
             Return ret
         End If
 
@@ -45,6 +46,7 @@ Partial Public Class AllegroLibrary_Old
         ret = writeAllegroComplexApertures(b, 0, UpperCase)
         If ret < 0 Then
             PrintLine(Out, "Unknown error in: mdlWriteAllegro.writeCadenceAllegro->writeAllegroComplexApertures")
+            FileClose(aBat)
             Return ret
         End If
 
@@ -56,6 +58,7 @@ Partial Public Class AllegroLibrary_Old
         ret = writeAllegroPadstacks(b, UpperCase)   ' generates the padstack file for both Cadence Allegro and Cadence Orcad
         If ret < 0 Then
             PrintLine(Out, "Unknown error in: mdlWriteAllegro.writeCadenceAllegro->writeAllegroPadstacks")
+            FileClose(aBat)
             Return ret
         End If
         ' reloadbrd.scr is added again after the padstack scripts, so the batch reloads the board
@@ -66,6 +69,7 @@ Partial Public Class AllegroLibrary_Old
         ret = writeAllegroDeviceTypes(b, UpperCase)
         If ret < 0 Then
             PrintLine(Out, "Unknown error in: mdlWriteAllegro.writeCadenceAllegro->writeAllegroDeviceTypes")
+            FileClose(aBat)
             Return ret
         End If
 
@@ -83,6 +87,7 @@ Partial Public Class AllegroLibrary_Old
         ret = writeAllegroSymbols(b, a, LibraryGenerate, UpperCase)
         If ret < 0 Then
             PrintLine(Out, "Unknown error in: mdlWriteAllegro.writeCadenceAllegro->writeAllegroSymbols")
+            FileClose(aBat)
             Return ret
         End If
 
@@ -94,6 +99,7 @@ FileCreationErr:
         Return -100
 UnknownError:
         PrintLine(Out, "Unknown error in: mdlWriteAllegro.writeCadenceAllegro")
+        FileClose(aBat)
         Return -99
 
     End Function
@@ -248,6 +254,7 @@ UnknownError:
 
 fileCreationError:
         PrintLine(Out, "Unknown error in: mdlWriteAllegro.writeAllegroComplexApertures")
+        If fnum > 0 Then FileClose(fnum)
         Return -101
 UnknownError:
         Return ret
