@@ -97,7 +97,6 @@ Partial Public Class AllegroLibrary_Old
             Else
                 units = "Millimeter"
             End If
-            MsgBox("pad, " & b.docUnits)
             Print(k, "FORM padedit units ")
             PrintLine(k, units)
 
@@ -176,6 +175,7 @@ Partial Public Class AllegroLibrary_Old
                         GoTo smdnext
                     End If
 completecomplex:
+                    On Error GoTo ErrHandler2
                     ' Non-complex padforms fall through to here too. The layer decides which grid
                     ' row the geometry below is written to.
                     If (b.padstacks(i).padforms(j).layer = 1 Or _
@@ -407,6 +407,7 @@ smdnext:
                         GoTo 221117
                     End If
 completecomplex2:
+                    On Error GoTo ErrHandler2
                     If b.padstacks(i).padforms(j).layer = 1 Or _
                         b.padstacks(i).padforms(j).layer = -2 Then
                         PrintLine(k, "FORM padedit grid row 1")
@@ -556,6 +557,7 @@ nothinghere:
 
 ' Writes the failure to Out before returning -103.
 ErrHandler2:
+        If k > 0 Then FileClose(k)
         PrintLine(Out, "Unknown error in: mdlWriteAllegro.writeAllegroPadstacks")
         writeAllegroPadstacks = -103
 ErrHandler:
