@@ -200,6 +200,7 @@ Partial Public Class AllegroLibrary_Old
 
             fileNumSym = 110
             Dim i2 As Integer
+            If Not (b.deviceTypes Is Nothing) Then
             For i2 = 0 To UBound(b.deviceTypes)
                 fileNumSym = 120
                 ' Only the first device type whose parTypeName matches is written; later
@@ -212,6 +213,7 @@ Partial Public Class AllegroLibrary_Old
                     Exit For
                 End If
             Next i2
+            End If
 
             ''' these should go after and outside the reading of attributes' if statement
             fileNumSym = 140
@@ -302,9 +304,9 @@ Partial Public Class AllegroLibrary_Old
 
             writeAllegroFooter([lib], LibraryGenerate, numSym, maxNumberOfSymbol)
 
-            ' Must test the same limits as the rollover below, so the file is closed exactly when
-            ' numSym and iLib move on to a new library.
-            If LibraryGenerate And (numSym >= maxNumberOfSymbol Or numGraphics >= maxNumberOfGraphics) Then
+            ' Tests the same limits as the rollover below, plus the last geometry, so the file is
+            ' closed when numSym and iLib move on to a new library or no symbols remain.
+            If LibraryGenerate And (numSym >= maxNumberOfSymbol Or numGraphics >= maxNumberOfGraphics Or iSym + 1 = UBound(b.geometry) - LBound(b.geometry) + 1) Then
                 ' only close the file
                 FileClose([lib])
             End If
@@ -501,6 +503,7 @@ ErrHnd:
             runAllegroLoad.Start()
             ' Blocks until the batch, and with it every Allegro import, has finished.
             runAllegroLoad.WaitForExit()
+            runAllegroLoad.Dispose()
         End If
 
         FileClose(Out)
