@@ -327,9 +327,9 @@ Partial Public Class AllegroLibrary_Old
 			End If
 			If Len(fixedStr) > newLen Then
 				prevStr = fixedStr
-				' The result is always 31 characters: the first 25, an underscore, and the
-				' last 5.
-				fixedStr = Left(fixedStr, 25) & "_" & Right(fixedStr, 5)
+				' The result is 31 characters, or newLen if that is smaller: the first part,
+				' an underscore, and the last 5.
+				fixedStr = Left(fixedStr, Math.Min(newLen, 31) - 6) & "_" & Right(fixedStr, 5)
 				If fixedStr <> prevStr Then
 					strRenamed = True
 				End If
@@ -454,7 +454,6 @@ Partial Public Class AllegroLibrary_Old
 		End If
 
 		'Write "prmedit" or "drawing" depending on version
-		MsgBox("edit, " & b.docUnits)
 		If aVersion = AllegroVersion.Allegro16_0 Or aVersion = AllegroVersion.Allegro16_01 Or aVersion = AllegroVersion.Allegro16_2 Or aVersion = AllegroVersion.Allegro16_3 Or aVersion = AllegroVersion.Allegro16_5 Then
 			Print(scr, "FORM prmedit units ")
 			PrintLine(scr, stratUnit)
