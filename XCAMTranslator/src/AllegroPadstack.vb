@@ -424,7 +424,7 @@ Public Class AllegroPadstack
         If Not aPadstack.Hole Is Nothing And bPadstack.Hole Is Nothing Then Return False
         If aPadstack.Hole <> bPadstack.Hole Then Return False
         If (aPadstack.Pads Is Nothing And Not bPadstack.Pads Is Nothing) Or (Not aPadstack.Pads Is Nothing And bPadstack.Pads Is Nothing) Then Return False
-        If aPadstack.Pads Is Nothing And bPadstack.Pads Is Nothing Then Return False
+        If aPadstack.Pads Is Nothing And bPadstack.Pads Is Nothing Then Return True
         If aPadstack.Pads.Count <> bPadstack.Pads.Count Then Return False
         Dim Index As Integer = 0
         Dim Equal As Boolean = True
