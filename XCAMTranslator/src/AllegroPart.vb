@@ -392,7 +392,11 @@ Public Class AllegroPart
                 tName = tName.Substring(0, MaxLength - 2)
             End If
             If iName <> 0 Then
-                tName = tName & "-" & CStr(iName)
+                Dim Suffix As String = "-" & CStr(iName)
+                If tName.Length + Suffix.Length > MaxLength Then
+                    tName = tName.Substring(0, MaxLength - Suffix.Length)
+                End If
+                tName = tName & Suffix
             End If
             If Find_AllegroPadstack(aPadstacks, tName) Is Nothing Then
                 NameFound = tName
@@ -601,6 +605,7 @@ Public Class AllegroPart
                     If xPadstackName <> PadstackName Or PreviousPinPrefix <> PinName _
                        Or Rotation <> (aPin.Rotation + DetermineCurrentRotation(aPin.Padstack)) Or xPinType <> aPin.PinType Then
                         AddCommandSetWindow(AllegroFunctions.AllegroWindowType.FormMini)
+                        NeedToSwitchToPCBWindow = True
                     End If
 
                     If xPadstackName <> PadstackName Then
@@ -652,8 +657,8 @@ Public Class AllegroPart
                         AddCommandMiniOffsetY(0)
                         NeedToSwitchToPCBWindow = True
                     End If
-                    ' Returns to the PCB window before the pick whenever a form value was set for
-                    ' this pin.
+                    ' Returns to the PCB window before the pick whenever the mini form was opened or
+                    ' a form value was set for this pin.
                     If NeedToSwitchToPCBWindow = True Then
                         AddCommandSetWindow(AllegroFunctions.AllegroWindowType.PCB)
                         NeedToSwitchToPCBWindow = False
