@@ -1591,9 +1591,12 @@ Public Class AllegroScriptFile
             ' DrawLineTo then equals Count. An empty list never enters the loop, which leaves a
             ' shape add with its settings followed directly by done.
             While Not Done And DrawLineTo <> xVertexes.Count - 0
-                ' When only one vertex is left it is not picked. When two are left, both are
-                ' picked and the outline ends.
+                ' When only one vertex is left it is picked only if it follows an arc. When two
+                ' are left, both are picked and the outline ends.
                 If (DrawLineTo) + 1 = xVertexes.Count Then
+                    If CurrentArc Then
+                        AddCommandPick(Math.Round(xVertexes.Item(DrawLineTo).X, 4), Math.Round(xVertexes.Item(DrawLineTo).Y, 4))
+                    End If
                     Done = True
                 ElseIf (DrawLineTo) + 2 = xVertexes.Count Then
                     Dim xVertex1 = xVertexes.Item(DrawLineTo)
