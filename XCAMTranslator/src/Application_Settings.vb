@@ -37,7 +37,7 @@ Public Class Application_Settings
 
             ' The node overload shows its own message if the root element is not
             ' ApplicationSettings.
-            Read(MyXMLDoc.DocumentElement)
+            Read = Read(MyXMLDoc.DocumentElement)
         Catch
             ' Any load failure lands here, such as a missing file or malformed XML.
             MsgBox(My.Resources.UnableToLoadXMLFile)
