@@ -45,7 +45,7 @@ Public Class CADSTARHatch
     Public Sub Write(ByVal CADSTARFile As System.IO.StreamWriter, ByRef Indent As Integer)
         CADSTARFunctions.IndentAscii(CADSTARFile, Indent)
 
-        CADSTARFile.WriteLine("(HATCH " & HatchStep)
+        CADSTARFile.WriteLine("(HATCH " & CInt(HatchStep * CADSTAR_Multiplier))
         Indent += 1
 
         CADSTARFunctions.IndentAscii(CADSTARFile, Indent)
