@@ -292,7 +292,6 @@ Public Class CADSTARLayerDefinitions
         LayerStackup.Add(17) 'SILKSCREEN TOP
         LayerStackup.Add(10) 'SOLDERMASK TOP
         LayerStackup.Add(6) 'TOP
-        LayerStackup.Add(23) 'BOTTOM 3D Model Outline
         LayerStackup.Add(12) 'BOTTOM
         LayerStackup.Add(11) 'SOLDERMASK BOTTOM
         LayerStackup.Add(14) 'SILKSCREEN BOTTOM
@@ -301,6 +300,7 @@ Public Class CADSTARLayerDefinitions
         LayerStackup.Add(9) 'ASSEMBLY BOTTOM
         LayerStackup.Add(16) 'Bottom Placement
         LayerStackup.Add(19) 'Bottom Documentation
+        LayerStackup.Add(23) 'BOTTOM 3D Model Outline
     End Sub
     ''' <summary>
     ''' Adds layers 0-23 once each, in ascending number order. Calling this again appends a second
