@@ -359,9 +359,8 @@ Public Class CADSTARLibrary_Old
         Dim closed_direction, open_direction As String
         Dim closed_side, open_side As Integer
         ' Overwrites any existing file and writes ASCII, because the last argument is False. The
-        ' name uses int_decalname before "/" is replaced below, so that replacement only affects
-        ' the SYMDEF name.
-        writeobject_1 = FileSystemObject.CreateTextFile(LibDirectory & "\" & pData.int_decalname & Extension, True, False)
+        ' name uses int_decalname with "/" replaced by "_", as the SYMDEF name below does.
+        writeobject_1 = FileSystemObject.CreateTextFile(LibDirectory & "\" & Replace(pData.int_decalname, "/", "_") & Extension, True, False)
         mystring1 = Nothing
         padstack_rot_array = Nothing
         ' Must run before the CODEDEFS block, which writes pData.int_draw_Linemap.
@@ -802,10 +801,10 @@ Public Class CADSTARLibrary_Old
                                 circle_y = pData.int_draw_y(drawcounter)
                                 circle_radius = circle_radius * CADSTAR_multiply
                                 ' Here the start is moved left by one radius from the first
-                                ' point's x. Points (1, 0) and (1, 2) give radius 100000 and a
-                                ' start at (10000000, 10000000).
+                                ' point's x and up by one radius from its y. Points (1, 0) and
+                                ' (1, 2) give radius 100000 and a start at (10000000, 10100000).
                                 circle_x = circle_x * CADSTAR_multiply + CADSTAR_Offset - circle_radius
-                                circle_y = circle_y * CADSTAR_multiply + CADSTAR_Offset
+                                circle_y = circle_y * CADSTAR_multiply + CADSTAR_Offset + circle_radius
                                 writeobject_1.WriteLine("        (OUTLINE (PT " & Math.Round(circle_x, 0) & " " & Math.Round(circle_y, 0) & ")")
                                 writeobject_1.WriteLine("        (CWSEMI (PT " & Math.Round(circle_x + circle_radius * 2, 0) & " " & Math.Round(circle_y, 0) & "))")
                                 writeobject_1.WriteLine("        (CWSEMI (PT " & Math.Round(circle_x, 0) & " " & Math.Round(circle_y, 0) & "))")
@@ -1192,10 +1191,12 @@ Public Class CADSTARLibrary_Old
         counter_X = 0
         Dim aXX As Single = 0
         If Not pData.int_AC_draw_count Is Nothing Then
-            draw_type = pData.int_draw_type(drawcounter)
-            draw_count = pData.int_draw_count(drawcounter)
-            draw_layer = pData.int_draw_layer(drawcounter)
-            outlinex1 = pData.int_draw_width(drawcounter)
+            If Not pData.int_draw_count Is Nothing Then
+                draw_type = pData.int_draw_type(drawcounter)
+                draw_count = pData.int_draw_count(drawcounter)
+                draw_layer = pData.int_draw_layer(drawcounter)
+                outlinex1 = pData.int_draw_width(drawcounter)
+            End If
 
             ' Copper areas use the int_AC_draw arrays, laid out with header and point rows like
             ' the figures above.
@@ -1405,9 +1406,9 @@ BYPASSARC2:
             ' Pads are numbered from 1 in int_pin_x order and always placed on TOP. PAD n uses
             ' pin_padstackname(n), so int_pin_x may hold at most int_pin_count + 1 entries.
             writeobject_1.WriteLine("   (PAD " & pin_counter + 1 & " " & "(PT " & Math.Round(pData.int_pin_x(pin_counter) * CADSTAR_multiply + CADSTAR_Offset, 0) & " " & Math.Round(pData.int_pin_y(pin_counter) * CADSTAR_multiply + CADSTAR_Offset, 0) & ") " & pin_padstackname(pin_counter + 1) & " TOP")
-            ' The rotation text gets "000" appended rather than being multiplied. "90" becomes
-            ' 90000, and a fractional "22.5" would become 22.5000.
-            writeobject_1.WriteLine("     (ORIENT " & padstackrot(pin_counter + 1) & "000)")
+            ' The rotation text is multiplied by 1000 and rounded. "90" becomes 90000, and a
+            ' fractional "22.5" becomes 22500.
+            writeobject_1.WriteLine("     (ORIENT " & Math.Round(CSng(padstackrot(pin_counter + 1)) * 1000, 0) & ")")
             writeobject_1.WriteLine("    (EXITS N E S W)")
             writeobject_1.WriteLine("   )")
 
