@@ -515,11 +515,11 @@ Public Class CADSTARSymbolDefinition
 
                 'First determine if the padstack contains copper in the inner layers
                 'It appears that if the pin pad is defined on the "INNER LAYERS" the padstack is equal to a ThruHole, else it equals SMD
+                Drilled = (xPadstack.FindPad("INNER LAYERS") IsNot Nothing)
                 For Each xPad As XCAMPad In xPadstack.Pads
-                    ' Drilled turns True only once the INNER LAYERS pad is reached, so pads listed
-                    ' before it in the padstack are passed on as not through-hole and get the
-                    ' bottom mask copies. The INNER LAYERS pad itself adds nothing to the pad
-                    ' code, because UsableLayer rejects that layer.
+                    ' Drilled is already set from the whole padstack before this loop, so the
+                    ' order of the pads does not matter. The INNER LAYERS pad itself adds nothing
+                    ' to the pad code, because UsableLayer rejects that layer.
                     If xPad.Layer = "INNER LAYERS" Then
                         Drilled = True
                     End If
@@ -571,11 +571,10 @@ Public Class CADSTARSymbolDefinition
                             Else
                                 Dim tmpPadCodePadRoundedRect As CADSTARPadCodePadRoundedRectangle = New CADSTARPadCodePadRoundedRectangle(Format, ReadUnits, StoreUnits, ExtractUnits)
                                 tmpPadCodePadRoundedRect.Size = xSquare.Size
-                                ' Each side length is what remains after cutting both corners,
-                                ' halved. Example: size 1.0 with corner length 0.2 gives (1.0 -
-                                ' 0.4) / 2 = 0.3.
-                                tmpPadCodePadRoundedRect.LeftLength = (xSquare.Size - (xSquare.CornerLength * 2)) / 2
-                                tmpPadCodePadRoundedRect.RightLength = (xSquare.Size - (xSquare.CornerLength * 2)) / 2
+                                ' As with the rectangle formula, each side length is (length -
+                                ' width) / 2, which is 0 for a square.
+                                tmpPadCodePadRoundedRect.LeftLength = (xSquare.Size - xSquare.Size) / 2
+                                tmpPadCodePadRoundedRect.RightLength = (xSquare.Size - xSquare.Size) / 2
                                 tmpPadCodePadRoundedRect.InternalFeature = xSquare.CornerLength
                                 AddPadToPadCode(xPad, tmpPadCodePadRoundedRect, tmpPadCode, LayerDefinitions, Drilled)
                             End If
