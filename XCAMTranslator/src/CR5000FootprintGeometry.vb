@@ -67,8 +67,8 @@ Public Class CR5000FootprintGeometryCircle
         End If
 
         If FirstCircle.Radius = SecondCircle.Radius Then
-            If FirstCircle.Offset.X = SecondCircle.Offset.X Then
-                If FirstCircle.Offset.Y = SecondCircle.Offset.Y Then
+            If FirstCircle.Offset Is Nothing OrElse FirstCircle.Offset.X = SecondCircle.Offset.X Then
+                If FirstCircle.Offset Is Nothing OrElse FirstCircle.Offset.Y = SecondCircle.Offset.Y Then
                     Return True
                 End If
             End If
@@ -253,8 +253,8 @@ Public Class CR5000FootprintGeometryRectangle
                     If FirstRectangle.OutlineWidth = SecondRectangle.OutlineWidth Then
                         If FirstRectangle.FillWidth = SecondRectangle.FillWidth Then
                             If FirstRectangle.FillAngle = SecondRectangle.FillAngle Then
-                                If FirstRectangle.Offset.X = SecondRectangle.Offset.X Then
-                                    If FirstRectangle.Offset.Y = SecondRectangle.Offset.Y Then
+                                If FirstRectangle.Offset Is Nothing OrElse FirstRectangle.Offset.X = SecondRectangle.Offset.X Then
+                                    If FirstRectangle.Offset Is Nothing OrElse FirstRectangle.Offset.Y = SecondRectangle.Offset.Y Then
                                         Return True
                                     End If
                                 End If
