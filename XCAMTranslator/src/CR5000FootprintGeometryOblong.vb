@@ -148,13 +148,13 @@ Public Class CR5000FootprintGeometryOblong
             Return False
         Else
             If FirstOblong.Width = SecondOblong.Width Then
-                If FirstOblong.Point1.X <> SecondOblong.Point1.X Then
+                If FirstOblong.Point1 IsNot Nothing AndAlso FirstOblong.Point1.X <> SecondOblong.Point1.X Then
                     Return False
-                ElseIf FirstOblong.Point1.Y <> SecondOblong.Point1.Y Then
+                ElseIf FirstOblong.Point1 IsNot Nothing AndAlso FirstOblong.Point1.Y <> SecondOblong.Point1.Y Then
                     Return False
-                ElseIf FirstOblong.Point2.X <> SecondOblong.Point2.X Then
+                ElseIf FirstOblong.Point2 IsNot Nothing AndAlso FirstOblong.Point2.X <> SecondOblong.Point2.X Then
                     Return False
-                ElseIf FirstOblong.Point2.Y <> SecondOblong.Point2.Y Then
+                ElseIf FirstOblong.Point2 IsNot Nothing AndAlso FirstOblong.Point2.Y <> SecondOblong.Point2.Y Then
                     Return False
                 Else
                     Return True
