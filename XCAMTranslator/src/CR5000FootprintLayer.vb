@@ -263,8 +263,13 @@ Public Class CR5000FootprintLayer
         End If
 
         Dim i As Integer = 0
+        Dim FirstCount As Integer = 0
+        Dim SecondCount As Integer = 0
+        If Not FirstLayers.Layers Is Nothing Then : FirstCount = FirstLayers.Layers.Count : End If
+        If Not SecondLayers.Layers Is Nothing Then : SecondCount = SecondLayers.Layers.Count : End If
+        If Not FirstCount = SecondCount Then : Return False : End If
 
-        While i < FirstLayers.Layers.Count - 1
+        While i < FirstCount
             Dim FirstLayer As CR5000Layer = FirstLayers.Layers.Item(i)
             Dim SecondLayer As CR5000Layer = SecondLayers.Layers.Item(i)
 
