@@ -164,8 +164,8 @@ Public Class CR5000Library_Old
                             'Writing for FTF - Joined
 
                             CR5000_padstack_join_write = CR5000_padstack_join_write & "          " & "(padSet (footLayer " & pData.int_pad_Layer(PadstackStart + i + 1) & ")" & vbNewLine
-                            CR5000_padstack_join_write = CR5000_padstack_join_write & "            " & "(connect   (pad " & pData.int_pad_shape(PadstackStart + 1) & "X" & pData.int_pad_width(PadstackStart + i + 1) * CR5000_multiply & "X" & pData.int_pad_length(PadstackStart + i + 1) * CR5000_multiply & "))" & vbNewLine
-                            CR5000_padstack_join_write = CR5000_padstack_join_write & "            " & "(noconnect (pad " & pData.int_pad_shape(PadstackStart + 1) & "X" & pData.int_pad_width(PadstackStart + i + 1) * CR5000_multiply & "X" & pData.int_pad_length(PadstackStart + i + 1) * CR5000_multiply & "))" & vbNewLine
+                            CR5000_padstack_join_write = CR5000_padstack_join_write & "            " & "(connect   (pad " & pData.int_pad_shape(PadstackStart + i + 1) & "X" & pData.int_pad_width(PadstackStart + i + 1) * CR5000_multiply & "X" & pData.int_pad_length(PadstackStart + i + 1) * CR5000_multiply & "))" & vbNewLine
+                            CR5000_padstack_join_write = CR5000_padstack_join_write & "            " & "(noconnect (pad " & pData.int_pad_shape(PadstackStart + i + 1) & "X" & pData.int_pad_width(PadstackStart + i + 1) * CR5000_multiply & "X" & pData.int_pad_length(PadstackStart + i + 1) * CR5000_multiply & "))" & vbNewLine
                             CR5000_padstack_join_write = CR5000_padstack_join_write & "          " & ")" & vbNewLine
                         End If
                         i = i + 1
@@ -605,11 +605,11 @@ Public Class CR5000Library_Old
         Dim comp_pads_write As String
         Dim PinCount As Integer
         Dim FSO As New Scripting.FileSystemObject
-        ' The file is created, replacing any existing one, before '/' is replaced in
-        ' int_decalname, so its name keeps the original text. The import step builds its path
-        ' from the replaced name with a fixed .ftf extension. Direct import therefore expects
-        ' Extension to be ".ftf" and the name to hold no '/'.
-        Dim myfile As TextStream = FSO.CreateTextFile(Config.LibraryDirectory & "\" & pData.int_decalname & Extension, True)
+        ' The file is created, replacing any existing one, under the name with '/' replaced by
+        ' '_', the same name the import step uses. The import step builds its path with a fixed
+        ' .ftf extension. Direct import therefore expects Extension to be ".ftf".
+        Dim myfile As TextStream = FSO.CreateTextFile(Config.LibraryDirectory & "\" & Replace(pData.int_decalname, "/", "_") & Extension, True)
+        On Error GoTo Write_Failed
 
         ' Clears the field; the local array of the same name declared above is the one filled
         ' below.
@@ -1512,6 +1512,11 @@ Not_Loded:
         CR5000_padstack_join_write = Nothing
 
         CR5000_padstack_join_write = Nothing
+        Exit Sub
+' Reached when writing the file fails; the stream is closed and the error passed on.
+Write_Failed:
+        myfile.Close()
+        Throw Err.GetException()
 
     End Sub
 
