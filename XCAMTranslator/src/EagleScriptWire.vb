@@ -25,7 +25,7 @@ Public Class EagleScriptWire : Inherits EagleScriptShape
 
     Public Overrides Sub Write(ByVal ScriptStream As System.IO.StreamWriter)
         ' With no vertexes only "Wire <width>" is written.
-        ScriptStream.Write("Wire " & LineWidth)
+        ScriptStream.Write("Wire " & LineWidth.ToString(System.Globalization.CultureInfo.InvariantCulture))
 
         If Vertexes IsNot Nothing Then
             Dim Count As Integer = 1
