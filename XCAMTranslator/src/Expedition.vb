@@ -117,8 +117,8 @@ Public Class ExpeditionLibrary
     End Sub
 
     ''' <summary>
-    ''' The date text uses the thread's current culture. Write switches to en-US only after the
-    ''' padstack file is written, so only the cell file's date is formatted as en-US.
+    ''' The date text uses the thread's current culture. Write switches to en-US before the
+    ''' padstack file is written, so both files' dates are formatted as en-US.
     ''' </summary>
     Public Sub WriteHeader(File As System.IO.StreamWriter, FileType As ExpeditionFileType, WizardVersion As String)
         File.Write(".FILETYPE")
@@ -143,6 +143,7 @@ Public Class ExpeditionLibrary
         Dim Filename As String
         Dim PartNum As Integer = 0
 
+        System.Threading.Thread.CurrentThread.CurrentCulture = New System.Globalization.CultureInfo("en-US")
         Filename = BuildHKPFilename(Config.LibraryDirectory, "Padstack", LibraryName, ExtractUnits)
         File = New System.IO.StreamWriter(Filename)
         WriteHeader(File, ExpeditionFileType.Padstack, WizardVersion)
@@ -288,6 +289,9 @@ Public Class ExpeditionTranslator
         End If
         DisplayStatus_TS(TranslationStatus.TranslatingData)
         Dim ExpeditionLib As New ExpeditionLibrary(crOutputConfig)
+        ExpeditionLib.ReadUnits = crOutputConfig.OutputUnits
+        ExpeditionLib.StoreUnits = crOutputConfig.OutputUnits
+        ExpeditionLib.ExtractUnits = crOutputConfig.OutputUnits
 
         ExpeditionLib.LibraryName = xLibrary.Name
         ExpeditionLib.Import(xLibrary)
