@@ -254,7 +254,7 @@ Public Module ExpeditionFunctions
 				HKPFilename &= "_um"
 
 			Case Units.METERS
-				HKPFilename &= "_um"
+				HKPFilename &= "_m"
 
 			Case Units.Mils
 				HKPFilename &= "_th"
@@ -457,15 +457,17 @@ Public Module ExpeditionFunctions
 					If eVertexes Is Nothing Then eVertexes = New List(Of ExpeditionCoord)
 					eVertexes.Add(eCoord)
 
-					eCoord = New ExpeditionCoord(Format, ReadUnits, StoreUnits, ExtractUnits)
-					eCoord.X = NextVertex.X
-					eCoord.Y = NextVertex.Y
-					If eVertexes Is Nothing Then eVertexes = New List(Of ExpeditionCoord)
-					eVertexes.Add(eCoord)
+					If I + 2 >= xVertexes.Count OrElse xVertexes.Item(I + 2).RotationAngle = 0 Then
+						eCoord = New ExpeditionCoord(Format, ReadUnits, StoreUnits, ExtractUnits)
+						eCoord.X = NextVertex.X
+						eCoord.Y = NextVertex.Y
+						If eVertexes Is Nothing Then eVertexes = New List(Of ExpeditionCoord)
+						eVertexes.Add(eCoord)
 
-					' The arc end point has already been added, so the loop skips it. If it was
-					' the last vertex, the loop then ends without adding it again.
-					I += 1
+						' The arc end point has already been added, so the loop skips it. If it was
+						' the last vertex, the loop then ends without adding it again.
+						I += 1
+					End If
 
 				Else
 
