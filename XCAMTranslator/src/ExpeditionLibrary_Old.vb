@@ -172,13 +172,20 @@ Public Class ExpeditionLibrary_Old : Inherits RSI
     ''' <summary>
     ''' Writes a CUSTOM pad for pad pI turned by rot degrees, using each polygon's own filled flag.
     ''' COMPLEX pads are matched here by padIndex, whereas writeExpeditionPadshape matches them by
-    ''' name. Returns -543 for other shapes, after the CUSTOM line has been written.
+    ''' name. Returns -543 for other shapes without writing anything.
     ''' </summary>
     Private Function writeExpeditionRotatedPadshape(ByRef b As doc, ByVal hkp As StreamWriter, ByVal rot As Double, ByVal pI As Integer) As Integer
         Dim i As Integer
         Dim j As Integer
         Dim thisPoly(0) As polygon
         Dim rotPoly As New polygon
+
+        Select Case b.padList(pI).shape
+            Case "Square", "Rectangle", "Oblong", "Therm Sqr", "COMPLEX"
+            Case Else
+                writeExpeditionRotatedPadshape = -543
+                Exit Function
+        End Select
 
         hkp.WriteLine(" ..CUSTOM")
 
@@ -411,7 +418,7 @@ Public Class ExpeditionLibrary_Old : Inherits RSI
                 ' if the padshape of the pad is not "COMPLEX"
                 If b.padList(thisPS.padforms(i).padIndex).shape <> "COMPLEX" Then
 
-                    ' Simple pads are referenced by their plain padName; no angle is appended.
+                    ' Simple pads are referenced by their padName; a rotated non-round pad gets its angle appended.
                     padstackPadIndex = b.padList(thisPS.padforms(i).padIndex).padName
 
                     If thisPS.padforms(i).rotation <> 0 Then
@@ -437,6 +444,7 @@ Public Class ExpeditionLibrary_Old : Inherits RSI
                                     M_PI2 = False
                                 End If
                             Loop
+                            padstackPadIndex = padstackPadIndex & " " & CStr(thisPS.padforms(i).rotation)
 
                         Else
                             orig = thisPS.padforms(i).rotation
@@ -451,6 +459,7 @@ Public Class ExpeditionLibrary_Old : Inherits RSI
                                     M_PI3 = False
                                 End If
                             Loop
+                            padstackPadIndex = padstackPadIndex & " " & CStr(thisPS.padforms(i).rotation)
                         End If
                     End If
 
@@ -585,6 +594,7 @@ Public Class ExpeditionLibrary_Old : Inherits RSI
                                     M_PI4 = False
                                 End If
                             Loop
+                            padstackPadIndex = padstackPadIndex & " " & CStr(thisPS.padforms(i).rotation)
                         Else
                             orig = thisPS.padforms(i).rotation
                             M_PI5 = True
@@ -598,6 +608,7 @@ Public Class ExpeditionLibrary_Old : Inherits RSI
                                     M_PI5 = False
                                 End If
                             Loop
+                            padstackPadIndex = padstackPadIndex & " " & CStr(thisPS.padforms(i).rotation)
                         End If
                     End If
 
@@ -903,6 +914,7 @@ Public Class ExpeditionLibrary_Old : Inherits RSI
                                 hkp.WriteLine(".PAD " & quoteString(b.padList(padFoundIndex).padName))
                             End If
                             writeExpeditionPadshape(b, hkp, b.padList(padFoundIndex))
+                        End If
                             Dim doSMD As Boolean
                             Dim doTH As Boolean
                             For m = 0 To b.padstacks.GetUpperBound(0)
@@ -928,7 +940,6 @@ Public Class ExpeditionLibrary_Old : Inherits RSI
                                     End If
                                 Next pfIndex
                             Next m
-                        End If
                     Else
                         If AltDecimalSeparator Then
                             hkp.WriteLine(".PAD " & quoteString(replaceChar2(b.padList(pP).padName & " " & CStr(thisSymbRot(k)), ".", ",")))
@@ -938,7 +949,9 @@ Public Class ExpeditionLibrary_Old : Inherits RSI
                             ' the same rotation, after the same decimal-separator substitution.
                             hkp.WriteLine(".PAD " & quoteString(b.padList(pP).padName & " " & CStr(thisSymbRot(k))))
                         End If
-                        Call writeExpeditionRotatedPadshape(b, hkp, thisSymbRot(k), pP)
+                        If writeExpeditionRotatedPadshape(b, hkp, thisSymbRot(k), pP) = -543 Then
+                            writeExpeditionPadshape(b, hkp, b.padList(pP))
+                        End If
                     End If
 
                 Next k
@@ -1204,7 +1217,7 @@ ExitPoint:
                             hkp.WriteLine("  ...ROTATION " & CStr(b.geometry(j).pins(i).insertPoint.angle))
                             ' Fiducial options are chosen by a pinName starting with "FID", a
                             ' different test from the pinType check above.
-                            If b.geometry(j).pins(i).pinName.StartsWith("FID") Then
+                            If Not IsNothing(b.geometry(j).pins(i).pinName) AndAlso b.geometry(j).pins(i).pinName.StartsWith("FID") Then
                                 hkp.Write("  ...FIDUCIAL_OPTIONS ")
                             Else
                                 hkp.Write("  ...PIN_OPTIONS ")
@@ -1458,7 +1471,7 @@ ExitPoint:
                     ' pins, so numbers skip them: pins A, FID1, B give P0 and P2.
                     thisName = "P" & CStr(k)
 
-                    If Not b.geometry(geomIndex).pins(i).pinName.StartsWith("FID") Then
+                    If IsNothing(b.geometry(geomIndex).pins(i).pinName) OrElse Not b.geometry(geomIndex).pins(i).pinName.StartsWith("FID") Then
                         hkp.WriteLine("  ...SwapID " & quoteString(thisName))
                     End If
 
@@ -1484,7 +1497,7 @@ ExitPoint:
                 geomIndex = getGeomIndex(b, b.deviceTypes(j).geomName(0))
                 uBoundPinName = b.geometry(geomIndex).pins.GetUpperBound(0)
                 For i = 0 To uBoundPinName
-                    If Not b.geometry(geomIndex).pins(i).pinName.StartsWith("FID") Then
+                    If IsNothing(b.geometry(geomIndex).pins(i).pinName) OrElse Not b.geometry(geomIndex).pins(i).pinName.StartsWith("FID") Then
                         ' PinNumber is the 1-based position, skipping FID pins without
                         ' renumbering: pins A, FID1, B give 1 and 3.
                         hkp.WriteLine("   ....PinNumber " & quoteString(CStr(i + 1)))
