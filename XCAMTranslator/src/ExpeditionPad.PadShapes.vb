@@ -235,7 +235,7 @@ Public Class ExpeditionPadFourWebSquareThermal45
         ' This writes back through the setter, so the pad itself changes, not just its name. The
         ' 0.01 is converted from ReadUnits, and Write and equality later see the new clearance.
         If ThermalClearance = 0 Then ThermalClearance = 0.01
-        Return "Therm Rnd 4X " & ExpeditionFunctions.RoundValue(Width, StoreUnits) & " Width " & ExpeditionFunctions.RoundValue(TieLegWidth, StoreUnits) & " WebClear " & ExpeditionFunctions.RoundValue(ThermalClearance, StoreUnits)
+        Return "Therm Sqr 4X " & ExpeditionFunctions.RoundValue(Width, StoreUnits) & " Width " & ExpeditionFunctions.RoundValue(TieLegWidth, StoreUnits) & " WebClear " & ExpeditionFunctions.RoundValue(ThermalClearance, StoreUnits)
     End Function
 
     Public Overrides Sub Write(ByVal PadstackFile As System.IO.StreamWriter, ByRef Indent As Integer)
