@@ -388,7 +388,7 @@ Public Class ExpeditionPadRoundedRectangle
 
 	Public Overrides Function GenerateName() As String
 
-		GenerateName = "RndRec " & RoundValue(Width, StoreUnits).ToString("####0.00####") & " x " & RoundValue(Height, StoreUnits).ToString("####0.00####")
+		GenerateName = "RndRec " & RoundValue(Width, StoreUnits).ToString("####0.00####") & " x " & RoundValue(Height, StoreUnits).ToString("####0.00####") & " r " & RoundValue(Radius, StoreUnits).ToString("####0.00####")
 
 	End Function
 
