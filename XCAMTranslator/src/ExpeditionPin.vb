@@ -108,6 +108,8 @@ Public Class ExpeditionPin
         Select Case PinOptions
             Case ExpeditionPinOptionsType.None
                 CellFile.WriteLine("NONE")
+            Case Else
+                CellFile.WriteLine()
         End Select
 
         Indent = Indent - 1
