@@ -584,7 +584,7 @@ Public Class ExpeditionPolyArcPath
 				   ByVal sUnits As PrilaRo.Units, _
 				   ByVal eUnits As PrilaRo.Units)
         MyBase.New(Format, rUnits, sUnits, eUnits)
-        Me.Type = ExpeditionFunctions.ExpeditionPathType.PolyArcShape
+        Me.Type = ExpeditionFunctions.ExpeditionPathType.PolyArcPath
     End Sub
 End Class 'ExpeditionPolyArcPath
 
