@@ -101,7 +101,7 @@ Public MustInherit Class LineArrayLibrary
 		End If
 		' When the first size field is 0 but the one 8 fields later is not, the later group is
 		' used and the name ends in "B" instead of "T".
-		If CInt(LineArray(PadLength_index)) = 0 And CInt(LineArray(PadLength_index + 8)) <> 0 Then
+		If Single.Parse(CStr(LineArray(PadLength_index)), Globalization.CultureInfo.InvariantCulture) = 0 And Single.Parse(CStr(LineArray(PadLength_index + 8)), Globalization.CultureInfo.InvariantCulture) <> 0 Then
 			true_false = True
 			PadLength_index += 8
 		End If
