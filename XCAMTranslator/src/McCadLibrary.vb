@@ -27,6 +27,7 @@ Public Class McCadLibrary
         End If
 
         Me.Symbols.Add(mSymbol)
+        Me.NumParts = Me.NumParts + 1
 
     End Sub
 
@@ -219,7 +220,7 @@ Public Class McCadTranslator
             For Each mLibrary In McCad
                 ' Creates the whole directory path if it is missing, before Write resolves output
                 ' paths against it.
-                If Not IO.Directory.Exists(mLibrary.Config.LibraryDirectory) Then
+                If Not String.IsNullOrEmpty(mLibrary.Config.LibraryDirectory) AndAlso Not IO.Directory.Exists(mLibrary.Config.LibraryDirectory) Then
                     IO.Directory.CreateDirectory(mLibrary.Config.LibraryDirectory)
                 End If
                 mLibrary.ProgressBar = Me.ProgressBar
