@@ -547,11 +547,11 @@ Public Class McCadLibrary_Old
     Private Function CheckRect(ByVal index As Integer, ByVal draw_x() As Single, ByVal draw_y() As Single, ByVal draw_width() As Single, ByVal draw_layer() As String) As McCadShape
         Dim Rect As McCadShape = Nothing
 
-        If Not pData.int_draw_x Is Nothing Then
+        If Not draw_x Is Nothing Then
 
             ' Requires index+5 < Length-1, so the five point rows must all lie inside the array
             ' before any of them is compared.
-            If ((index + 5 < pData.int_draw_x.Length - 1) AndAlso (((draw_x(index + 2) = draw_x(index + 3)) And (draw_y(index + 1) = draw_y(index + 2)) And _
+            If ((index + 5 < draw_x.Length - 1) AndAlso (((draw_x(index + 2) = draw_x(index + 3)) And (draw_y(index + 1) = draw_y(index + 2)) And _
             (draw_x(index + 4) = draw_x(index + 5)) And (draw_y(index + 3) = draw_y(index + 4)) And (draw_x(index + 1) = draw_x(index + 5)) And (draw_y(index + 1) = draw_y(index + 5))) Or _
             ((draw_x(index + 1) = draw_x(index + 2)) And (draw_y(index + 2) = draw_y(index + 3)) And _
             (draw_x(index + 3) = draw_x(index + 4)) And (draw_y(index + 4) = draw_y(index + 5)) And (draw_x(index + 1) = draw_x(index + 5)) And (draw_y(index + 1) = draw_y(index + 5))))) Then
@@ -1064,7 +1064,7 @@ Public Class McCadLibrary_Old
             mytxtfile = objFileSystem.CreateTextFile(LibDirectory & "\" & Prefix & "-" & Convert.ToString(FileNumber) & Extension, True, False)
             Write_Header()
         ElseIf CurrentPartNumber = MaxParts + 1 Then
-            mytxtfile = objFileSystem.CreateTextFile(LibDirectory & "\" & Prefix & "-" & Convert.ToString(FileNumber) & Extension, True, False)
+            mytxtfile = objFileSystem.OpenTextFile(LibDirectory & "\" & Prefix & "-" & Convert.ToString(FileNumber) & Extension, Scripting.IOMode.ForAppending, False, Scripting.Tristate.TristateFalse)
             Write_Footer()
             mytxtfile.Close()
             FileNumber = FileNumber + 1
@@ -1072,7 +1072,7 @@ Public Class McCadLibrary_Old
             Write_Header()
             CurrentPartNumber = 1
         Else
-            mytxtfile = objFileSystem.CreateTextFile(LibDirectory & "\" & Prefix & "-" & Convert.ToString(FileNumber) & Extension, True, False)
+            mytxtfile = objFileSystem.OpenTextFile(LibDirectory & "\" & Prefix & "-" & Convert.ToString(FileNumber) & Extension, Scripting.IOMode.ForAppending, False, Scripting.Tristate.TristateFalse)
         End If
         ' Raised so the symbol nests inside the library block, then restored.
         indent = indent + 1

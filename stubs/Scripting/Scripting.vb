@@ -1,6 +1,6 @@
 ' Stand-in for the Windows Script Runtime (scrrun.dll, ProgId "Scripting.FileSystemObject"), a COM
 ' library that is not to be had here. It holds only the members the translators call: CreateTextFile
-' on FileSystemObject and Write, WriteLine and Close on TextStream. Files are written for real through
+' and OpenTextFile (for appending) on FileSystemObject and Write, WriteLine and Close on TextStream. Files are written for real through
 ' System.IO, like the script runtime does: ANSI text (or UTF-16 when asked for Unicode), CRLF line ends.
 Imports System.IO
 Imports System.Runtime.InteropServices
@@ -18,7 +18,23 @@ Namespace Global.Scripting
             Return New TextStream(New StreamWriter(New FileStream(FileName, mode, FileAccess.Write), enc))
         End Function
 
+        ''' <summary>Opens the file to write at its end; a missing file is created only when Create is True.</summary>
+        Public Function OpenTextFile(ByVal FileName As String, ByVal IOMode As IOMode, Optional ByVal Create As Boolean = False, Optional ByVal Format As Tristate = Tristate.TristateFalse) As TextStream
+            Dim mode As FileMode = If(Create, FileMode.Append, FileMode.Open)
+            Dim stream As New FileStream(FileName, mode, FileAccess.Write)
+            stream.Seek(0, SeekOrigin.End)
+            Return New TextStream(New StreamWriter(stream, Encoding.GetEncoding(Globalization.CultureInfo.CurrentCulture.TextInfo.ANSICodePage)))
+        End Function
+
     End Class
+
+    Public Enum IOMode
+        ForAppending = 8
+    End Enum
+
+    Public Enum Tristate
+        TristateFalse = 0
+    End Enum
 
     <ComVisible(True)>
     Public Class TextStream
