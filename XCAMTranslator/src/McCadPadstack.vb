@@ -49,7 +49,7 @@ Public Class McCadPadstack
             mytxtfile.Write(" (HEIGHT " & System.Convert.ToString(Height) & ")")
         End If
         mytxtfile.Write(" (LAYER ")
-        ' Only these six layers map to a number. Any other layer writes nothing after "(LAYER
+        ' Only these six layers map to a number. Any other layer writes no number after "(LAYER
         ' ".
         Select Case (Layer)
             Case McCadLayer.TopSilk
@@ -64,6 +64,8 @@ Public Class McCadPadstack
                 mytxtfile.Write("19)")
             Case McCadLayer.FabDetailBottom
                 mytxtfile.Write("21)")
+            Case Else
+                mytxtfile.Write(")")
         End Select
         mytxtfile.WriteLine(")")
         Indent -= 1
