@@ -18,8 +18,8 @@ Public Class McCadPin
         mytxtfile.Write("(PIN " & PinNum)
         mytxtfile.Write(" (PADSTACK ")
         mytxtfile.Write(System.Convert.ToString(PadstackNumber))
-        mytxtfile.Write(") (AT " & System.Convert.ToString(X))
-        mytxtfile.Write(", " & System.Convert.ToString(Y))
+        mytxtfile.Write(") (AT " & System.Convert.ToString(X, System.Globalization.CultureInfo.InvariantCulture))
+        mytxtfile.Write(", " & System.Convert.ToString(Y, System.Globalization.CultureInfo.InvariantCulture))
         mytxtfile.Write(")")
         ' An empty Alpha compares equal to Nothing and is skipped. PINNUMBER is written only
         ' when Alpha differs from the numeric pin text.
