@@ -174,9 +174,8 @@ Public Class McCadShape
                     mytxtfile.Write("WEDGE")
             End Select
         End If
-        ' Convert.ToString uses the current culture, so the decimal separator follows the
-        ' machine's regional settings.
-        mytxtfile.Write(" (AT " & System.Convert.ToString(Me.X) & ", " & System.Convert.ToString(Me.Y) & ")")
+        ' The AT coordinates use the invariant culture, so the decimal separator is always a point.
+        mytxtfile.Write(" (AT " & System.Convert.ToString(Me.X, System.Globalization.CultureInfo.InvariantCulture) & ", " & System.Convert.ToString(Me.Y, System.Globalization.CultureInfo.InvariantCulture) & ")")
         ' A line is given by start point plus offset, and it takes no fill clause.
         If Type = McCadShapeType.Line Then
             mytxtfile.Write(" (DELTA " & System.Convert.ToString(Me.DeltaX) & ", " & System.Convert.ToString(Me.DeltaY) & ")")
@@ -203,9 +202,9 @@ Public Class McCadShape
         End If
         
         ' A wedge gets only AT and LAYER.
-        mytxtfile.Write(" (LAYER ")
         ' Each case writes its layer number and the closing bracket of LAYER together.
         If Layer <> McCadLayer.None Then
+            mytxtfile.Write(" (LAYER ")
             Select Case Layer
                 Case McCadLayer.TopSilk
                     mytxtfile.Write("1)")
