@@ -131,11 +131,10 @@ Public Class McCadSymbolShape
             mytxtfile.Write(" (LINEWIDTH " & Convert.ToString(LineWidth) & ")")
         End If
 
-        mytxtfile.Write(" (LAYER ")
-
         ' Layers map to fixed numbers, such as TopSilk to 1 and FabDetailBottom to 21. Each case
         ' writes its own closing parenthesis for LAYER.
         If Layer <> McCadLayer.None Then
+            mytxtfile.Write(" (LAYER ")
             Select Case Layer
                 Case McCadLayer.TopSilk : mytxtfile.Write("1)")
                 Case McCadLayer.CommonPads : mytxtfile.Write("2)")
