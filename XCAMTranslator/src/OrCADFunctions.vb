@@ -130,7 +130,7 @@ Module OrCADFunctions
         Dim LayerName As String = Nothing
 
         Select Case Layer
-            Case OrcadLayer.Top : LayerName = "COURTYARD"
+            Case OrcadLayer.Top : LayerName = "TOP"
             Case OrcadLayer.Bottom : LayerName = "BOTTOM"
             Case OrcadLayer.SMTop : LayerName = "SOLDERMASK TOP"
             Case OrcadLayer.SMBot : LayerName = "SOLDERMASK BOTTOM"
@@ -170,8 +170,8 @@ Module OrCADFunctions
             MyCapture = MyCaptures(0)
 
             Parser.Eat_String(MyLine, Expression)
-            ' CDbl parses with the current culture's decimal separator.
-            Value = CDbl(MyCapture.ToString)
+            ' The value is parsed with the invariant culture's decimal separator.
+            Value = Double.Parse(MyCapture.ToString, System.Globalization.CultureInfo.InvariantCulture)
         Else
             Trace.TraceError("Error. Did not match a double attribute")
             Throw New Exception
