@@ -384,8 +384,8 @@ Public Class OrcadLayoutThruLayer
     ''' Consumes an entry such as "(L 1(Round 30000)(R 90))" from MyLine. The loop runs until the
     ''' closing ")", and if several pads appear, the last one sets Pad. Rotation is set only when
     ''' "(R" follows a pad or (UNDEF), so a missing rotation leaves the earlier value, which is 0 on
-    ''' a new instance. Only Rect, Round, Square and UNDEF are recognised; any other tag, including
-    ''' "(Oblong", throws.
+    ''' a new instance. Only Rect, Round, Square, Oblong and UNDEF are recognised; any other tag
+    ''' throws.
     ''' </summary>
     Public Sub Read(ByVal Parser As PCBMatrixParser, ByRef MyLine As String)
 
@@ -433,6 +433,20 @@ Public Class OrcadLayoutThruLayer
 
                     CurrentPad = New OrcadLayoutSquarePad
                     CType(CurrentPad, OrcadLayoutSquarePad).Read(Parser, MyLine)
+
+                    If Parser.StartsWith(MyLine, "^\(R") Then
+
+                        'Have rotation
+                        OrCADFunctions.ReadIntegerAttribute(Parser, MyLine, "R", Rotation)
+
+                    End If
+
+                    Pad = CurrentPad
+
+                ElseIf Parser.StartsWith(MyLine, "^\(Oblong") = True Then
+
+                    CurrentPad = New OrcadLayoutOblongPad
+                    CType(CurrentPad, OrcadLayoutOblongPad).Read(Parser, MyLine, Nothing)
 
                     If Parser.StartsWith(MyLine, "^\(R") Then
 
