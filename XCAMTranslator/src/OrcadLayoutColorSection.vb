@@ -163,7 +163,14 @@ Public Class OrcadLayoutColor
         CurrentChar += Tmp.Length()
         ScriptStream.Write(Tmp)
 
-        ScriptStream.WriteLine(")))")
+        If Me.Type IsNot Nothing Then
+            Tmp = "(" & Me.Type & ")"
+            CheckCurrentChar(ScriptStream, Tmp, CurrentChar)
+            CurrentChar += Tmp.Length()
+            ScriptStream.Write(Tmp)
+        End If
+
+        ScriptStream.WriteLine("))")
         CurrentChar = 0
     End Sub
 
