@@ -105,10 +105,10 @@ Public Class OrcadLayoutComp
                     OrCADFunctions.ReadIntegerAttribute(Parser, MyLine, "Uid", Data) 'N add another varaible to read the value if needed
                 ElseIf Parser.StartsWith(MyLine, "^\(Mirrored\)") Then
                     OrCADFunctions.ReadBooleanAttribute(Parser, MyLine, "Mirrored", Mirrored)
-                ElseIf Parser.StartsWith(MyLine, "^\(\d+ \d+\)") Then
+                ElseIf Parser.StartsWith(MyLine, "^\(-?\d+ -?\d+\)") Then
 
-                    ' The pattern only accepts digits, so a negative pair such as (-5 10) falls
-                    ' through to the error branch.
+                    ' The pattern accepts an optional minus sign, so a negative pair such as (-5 10)
+                    ' is read as coordinates.
                     If Parser.StartsWith(MyLine, "^\(") Then
                         Parser.Eat_String(MyLine, "^\(")
                         If Parser.ReadInteger(MyLine, X) = False Then
