@@ -635,6 +635,9 @@ Public Class OrcadLayoutMinFile
                                 oScript.Eat_String(sLine, "^\(End\)\)")
                                 'End of Block
                                 EndBlock = True
+                            Else
+                                Trace.TraceError("Error. Could not parse line:" & sLine)
+                                Throw (New Exception)
                             End If
                         End While
 
