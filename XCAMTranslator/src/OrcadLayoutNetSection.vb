@@ -244,6 +244,11 @@ Public Class OrcadLayoutNet
         CurrentChar += Tmp.Length()
         ScriptStream.Write(Tmp)
 
+        Tmp = "(Weight " & Me.Weight & ")"
+        CheckCurrentChar(ScriptStream, Tmp, CurrentChar)
+        CurrentChar += Tmp.Length()
+        ScriptStream.Write(Tmp)
+
         Tmp = "(Group " & Me.Group & ")"
         CheckCurrentChar(ScriptStream, Tmp, CurrentChar)
         CurrentChar += Tmp.Length()
@@ -367,7 +372,7 @@ Public Class OrcadLayoutNetSection
             Return Net
         Else
             'Net already added. Just return it.
-            Return Net
+            Return CurrentNet
         End If
     End Function
 
