@@ -42,6 +42,7 @@ Public Class OrcadLayoutPackagePin
                 System.Diagnostics.Trace.TraceError("Error. Could not parse integer in '(P'")
                 Throw New Exception
             End If
+            If Parser.StartsWith(MyLine, "^\)") Then Parser.Eat_String(MyLine, "^\)")
 
         Else
             System.Diagnostics.Trace.TraceError("Error. Could not locate (P start tag")
@@ -82,8 +83,6 @@ Public Class OrcadLayoutPackagePin
         CurrentChar = CurrentChar + MyLine.Length : ScriptStream.Write(MyLine)
 
         ScriptStream.WriteLine()
-        CurrentChar = 0
-        ScriptStream.WriteLine("  )")
         CurrentChar = 0
 
     End Sub
