@@ -499,9 +499,9 @@ Public Class OrcadLayoutPart
 
                         xHole.Primitive = xCircle
                         If (oThru.NonPlated = OrcadLayoutBoolean._On) Then
-                            xHole.Plated = True
-                        Else
                             xHole.Plated = False
+                        Else
+                            xHole.Plated = True
                         End If
 
                         xPin.Add(xHole)
@@ -685,8 +685,6 @@ Public Class OrcadLayoutPart
             End If
             'This is for pads
         End If
-
-        xLandPattern.Add(xPolyArtwork)
     End Sub
 
     ''' <summary>
