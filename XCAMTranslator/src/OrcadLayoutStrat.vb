@@ -616,10 +616,10 @@ Public Class OrcadLayoutStrat
                     Else
                         Passes.Insert(InsertPoint + 1, Pass)
                     End If
-                ElseIf (StratLayers.Count = 0) Then
+                ElseIf (Passes.Count = 0) Then
                     Passes.Add(Pass)
                 Else
-                    Passes.Insert(InsertPoint, Pass)
+                    Passes.Insert(0, Pass)
                 End If
             Else
                 'CurrentPassNumber not equal to zero
@@ -673,7 +673,7 @@ Public Class OrcadLayoutStrat
                 ElseIf (StratLayers.Count = 0) Then
                     StratLayers.Add(StratLayer)
                 Else
-                    StratLayers.Insert(InsertPoint, StratLayer)
+                    StratLayers.Insert(0, StratLayer)
                 End If
             Else
                 'CurrentStratLayerNumber not equal to zero
@@ -814,7 +814,7 @@ Public Class OrcadLayoutStrat
         End If
 
         'write out Dir
-        MyLine = "(Dir " & Chr(34) & Dir1 & " " & Dir2 & " " & Dir3 & " " & Dir4 & ")"
+        MyLine = "(Dir " & Dir1 & " " & Dir2 & " " & Dir3 & " " & Dir4 & ")"
         Call CheckCurrentChar(ScriptStream, MyLine, CurrentChar)
         CurrentChar = CurrentChar + MyLine.Length
         ScriptStream.WriteLine(MyLine)
@@ -835,7 +835,7 @@ Public Class OrcadLayoutStrat
         End If
 
         'Write out Box
-        MyLine = "(Box " & Chr(34) & Box1 & " " & Box2 & " " & Box3 & " " & Box4 & ")"
+        MyLine = "(Box " & Box1 & " " & Box2 & " " & Box3 & " " & Box4 & ")"
         Call CheckCurrentChar(ScriptStream, MyLine, CurrentChar)
         CurrentChar = CurrentChar + MyLine.Length
         ScriptStream.WriteLine(MyLine)
