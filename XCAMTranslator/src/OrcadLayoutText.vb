@@ -184,7 +184,7 @@ Public Class OrcadLayoutText
         ' gives 1.5.
         If X = -2500000 Or X = -3000000 Then xTextArtwork.X = 0 Else xTextArtwork.X = X / 1000000
         ' Only these two Y values export as 0; every other Y is divided by 1,000,000.
-        If Y = -2500000 Or Y = -7500000 Then xTextArtwork.Y = 0 Else xTextArtwork.Y = Y / 1000000
+        If Y = -2500000 Or Y = -750000 Then xTextArtwork.Y = 0 Else xTextArtwork.Y = Y / 1000000
         xTextArtwork.Width = W / 1000000
         xTextArtwork.Height = H / 1000000
         xTextArtwork.Layer = MapOrcadLayerToXCAMLayer(Layer)
