@@ -197,7 +197,7 @@ Public Class OrcadLayoutThru
             Else
                 Name = Name & "N"
             End If
-            If Not TopThruLayer Is Nothing Then
+            If Not TopThruLayer.Pad Is Nothing Then
                 Name = Name & " " & GeneratePadName(TopThruLayer)
             Else
                 Name = Name & " " & GeneratePadName(BottomThruLayer)
