@@ -369,8 +369,9 @@ Public Class CR5000Footprint
         If FirstFootprint.Toeprint Is Nothing And Not SecondFootprint.Toeprint Is Nothing Then Return False
         If Not FirstFootprint.Toeprint Is Nothing And SecondFootprint.Toeprint Is Nothing Then Return False
 
-        ' Name takes no part in the comparison, so FindFootprint(cFootprint) can return a
-        ' footprint stored under another name.
+        ' Name takes part in the comparison, so FindFootprint(cFootprint) only returns a
+        ' footprint stored under the same name.
+        If FirstFootprint.Name <> SecondFootprint.Name Then Return False
         If FirstFootprint.cUser <> SecondFootprint.cUser Then Return False
         If FirstFootprint.uUser <> SecondFootprint.uUser Then Return False
 
@@ -760,9 +761,9 @@ Public Class CR5000FootprintContainer
         Dim Padstack As CR5000FootprintPadstack
         DetermineUniquePadstackName = Nothing
 
-        If Not Pads Is Nothing Then
-            ' Candidates are checked against this container's own padstacks. When Pads is Nothing
-            ' the name is returned as given.
+        If Not Padstacks Is Nothing Then
+            ' Candidates are checked against this container's own padstacks. When no padstack is
+            ' stored the name is returned as given.
             Padstack = FindPadstack(testName)
             While Not Padstack Is Nothing
                 ' Same suffix rule as for pads: with "SOIC8" taken the result is "SOIC8_1", and
@@ -790,7 +791,7 @@ Public Class CR5000FootprintContainer
         Dim Footprint As CR5000Footprint
         DetermineUniqueFootprintName = Nothing
 
-        If Not Pads Is Nothing Then
+        If Not Footprints Is Nothing Then
             ' Candidates are checked against this container's footprints through FindFootprint,
             ' with the same suffix rule as for pads.
             Footprint = FindFootprint(testName)
@@ -942,7 +943,7 @@ Public Class CR5000FootprintContainer
                         'If the xCAM Padstack is not in the CR5000 footprint container, add it.
                         Dim cPadstack As CR5000FootprintPadstack = FindPadstack(NewPadstack)
                         ' A padstack equal to one already stored is not added again, and the land
-                        ' pattern username stays as it was.
+                        ' pattern username takes the stored padstack's name.
                         If cPadstack Is Nothing Then
                             NewPadstack.Name = DetermineUniquePadstackName(Pads, xPadstack.Username)
                             ' The unique name is written back to the land pattern padstack because
@@ -951,6 +952,8 @@ Public Class CR5000FootprintContainer
                             ' footprint.
                             xPadstack.Username = NewPadstack.Name
                             Add(NewPadstack)
+                        Else
+                            xPadstack.Username = cPadstack.Name
                         End If
                     Next
                 End If
@@ -1117,12 +1120,14 @@ Public Class CR5000Library
         ' Rotations are reduced before any part of the land pattern is converted.
         xLandPattern.ReducePadstackRotations()
 
-        Header = New CR5000Header(Format, ReadUnits, StoreUnits, ExtractUnits)
+        If Header Is Nothing Then Header = New CR5000Header(Format, ReadUnits, StoreUnits, ExtractUnits)
 
-        TechnologyContainer = New CR5000TechnologyContainer(Format, ReadUnits, StoreUnits, ExtractUnits)
-        TechnologyContainer.Import(xLandPattern, Config)
+        If TechnologyContainer Is Nothing Then
+            TechnologyContainer = New CR5000TechnologyContainer(Format, ReadUnits, StoreUnits, ExtractUnits)
+            TechnologyContainer.Import(xLandPattern, Config)
+        End If
 
-        FootprintContainer = New CR5000FootprintContainer(Config, Format, ReadUnits, StoreUnits, ExtractUnits)
+        If FootprintContainer Is Nothing Then FootprintContainer = New CR5000FootprintContainer(Config, Format, ReadUnits, StoreUnits, ExtractUnits)
         ' The layer map comes from the technology container, so that container must be imported
         ' before the footprint container.
         Dim Layers As CR5000FootprintLayer = TechnologyContainer.FootprintLayer()
