@@ -256,6 +256,8 @@ Public Class PadsText
         StreamWrite.Write(" ")
         StreamWrite.Write(Convert.ToString(LineWidth))
         StreamWrite.Write(" ")
+        If (Mirror) Then StreamWrite.Write("1") Else StreamWrite.Write("0")
+        StreamWrite.Write(" ")
         StreamWrite.Write(Convert.ToString(Unknown1))
         StreamWrite.Write(" ")
         StreamWrite.Write(Convert.ToString(Unknown2))
@@ -316,12 +318,13 @@ Public Class PadsText
                     VertJust = PadsVertJust.Down
             End Select
             ' The token after the vertical justification is either REUSE or an NDim integer.
+            Tag = ""
             .Parse_String(MyLine, Tag, StringType.NoQuotes, OptionalType.OptionalProp)
 
             If (Tag = "REUSE") Then
                 .Parse_String(MyLine, ReuseInstance, StringType.NoQuotes, OptionalType.NotOptionalProp)
                 .Parse_Integer(MyLine, NDim, OptionalType.OptionalProp)
-            Else
+            ElseIf (Tag <> "") Then
                 ' Any token here other than REUSE must be integer text; Convert.ToInt32 throws
                 ' FormatException otherwise.
                 NDim = Convert.ToInt32(Tag)
