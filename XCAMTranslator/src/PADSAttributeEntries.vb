@@ -332,14 +332,13 @@ Public Class PadsAttributeEntryFloat
 		'Min
 		If Minimum <> -1000 Then
 			StreamWrite.Write("MIN ")
-			' The number is formatted with the writer's format provider, by default the current
-			' culture, so 2.5 can appear as "2,5" under a culture with a comma separator.
-			StreamWrite.WriteLine(Minimum)
+			' The number is formatted with the invariant culture, so 2.5 is always written as "2.5".
+			StreamWrite.WriteLine(Minimum.ToString(Global.System.Globalization.CultureInfo.InvariantCulture))
 		End If
 		'Max
 		If Maximum <> -1000 Then
 			StreamWrite.Write("MAX ")
-			StreamWrite.WriteLine(Maximum)
+			StreamWrite.WriteLine(Maximum.ToString(Global.System.Globalization.CultureInfo.InvariantCulture))
 		End If
 		'Inherits
 		Dim Str As String
