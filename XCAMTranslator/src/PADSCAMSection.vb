@@ -212,8 +212,8 @@ Public Class PadsCAMSection
 		StreamWrite.WriteLine("CAM_SECTION PARENT")
 		StreamWrite.WriteLine("{")
 
-		StreamWrite.Write("CAM_Format ")
 		If CAMFormat = PadsCAMFormat.V2005_0 Then
+			StreamWrite.Write("CAM_VERSION ")
 			StreamWrite.WriteLine("V2005.0")
 		End If
 
