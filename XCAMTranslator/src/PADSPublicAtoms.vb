@@ -432,15 +432,18 @@ Public Class PadsAssignedPairedLayers
         Read = True
     End Function
     ''' <summary>
-    ''' Write expects AssignedPairedLayers to hold a list; only Add or the setter creates one.
+    ''' Write emits an empty block when AssignedPairedLayers is Nothing; only Add or the setter
+    ''' creates a list.
     ''' </summary>
     Public Sub Write(ByRef StreamWrite As StreamWriter)
         StreamWrite.WriteLine("ASSIGN_PAIRED LAYERS")
         StreamWrite.WriteLine("{")
         Dim aPadsPairedLayers As PadsPairedLayers
-        For Each aPadsPairedLayers In AssignedPairedLayers
-            aPadsPairedLayers.Write(StreamWrite)
-        Next aPadsPairedLayers
+        If AssignedPairedLayers IsNot Nothing Then
+            For Each aPadsPairedLayers In AssignedPairedLayers
+                aPadsPairedLayers.Write(StreamWrite)
+            Next aPadsPairedLayers
+        End If
         StreamWrite.WriteLine("}")
     End Sub
     Public Sub New(ByVal Format As PCBFormat, ByVal rUnits As Units, ByVal sUnits As Units, ByVal eUnits As Units)
