@@ -487,6 +487,8 @@ End Class 'PadsReuseInstance
                         PartNaming = PadsPartNamingType.Start
                     Case "INCREMENT"
                         PartNaming = PadsPartNamingType.Increment
+                    Case "NUM"
+                        PartNaming = PadsPartNamingType.Num
                 End Select
                 MyLine = Parser.ReadLine()
             ElseIf MyLine.StartsWith("PART") Then
