@@ -248,15 +248,15 @@ Public Class PadsCAMDrillSpeedFeed
         ' Two spaces follow the name and single spaces separate the other fields, matching the
         ' layout Write produces for the other record types here.
         StreamWrite.Write("  ")
-        ' Convert.ToString formats a Double with the current culture, so the decimal separator
-        ' depends on the thread's culture settings.
-        StreamWrite.Write(Convert.ToString(Me.MinDrillSize))
+        ' Convert.ToString is given the invariant culture, so the decimal separator does not
+        ' depend on the thread's culture settings.
+        StreamWrite.Write(Convert.ToString(Me.MinDrillSize, System.Globalization.CultureInfo.InvariantCulture))
         StreamWrite.Write(" ")
-        StreamWrite.Write(Convert.ToString(Me.MaxDrillSize))
+        StreamWrite.Write(Convert.ToString(Me.MaxDrillSize, System.Globalization.CultureInfo.InvariantCulture))
         StreamWrite.Write(" ")
-        StreamWrite.Write(Convert.ToString(Me.Feed))
+        StreamWrite.Write(Convert.ToString(Me.Feed, System.Globalization.CultureInfo.InvariantCulture))
         StreamWrite.Write(" ")
-        StreamWrite.Write(Convert.ToString(Me.Speed))
+        StreamWrite.Write(Convert.ToString(Me.Speed, System.Globalization.CultureInfo.InvariantCulture))
         ' Nothing means the optional field was not read. An empty string would still emit a
         ' trailing space.
         If (Not Me.AssemblyOption Is Nothing) Then
