@@ -928,7 +928,7 @@ Public Class PadsPinPairLine
         ' An empty ReuseInstance1 counts as Nothing here. The trailing space in the reuse branch
         ' separates the second pin.
         If Me.ReuseInstance1 <> Nothing Then
-            StreamWrite.Write(".REUSE. " & Me.ReuseInstance1 & " " & Me.ReuseSignal1 & " ")
+            StreamWrite.Write(" .REUSE. " & Me.ReuseInstance1 & " " & Me.ReuseSignal1 & " ")
         Else
             PadsAsciiHeaderSection.Add_Space(StreamWrite, CharCount, WhiteSpace)
         End If
@@ -936,7 +936,7 @@ Public Class PadsPinPairLine
         StreamWrite.Write(".")
         StreamWrite.Write(Me.Pin2)
         If Me.ReuseInstance2 <> Nothing Then
-            StreamWrite.Write(".REUSE. " & Me.ReuseInstance2 & " " & Me.ReuseSignal2)
+            StreamWrite.Write(" .REUSE. " & Me.ReuseInstance2 & " " & Me.ReuseSignal2)
         End If
         StreamWrite.WriteLine()
 
