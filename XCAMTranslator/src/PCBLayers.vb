@@ -466,6 +466,8 @@ Public Class PadsLayer
                               OptionalType.NotOptionalProp)
           Parser.Parse_Double(MyLine, Cost, OptionalType.NotOptionalProp)
           MyLine = Parser.ReadLine
+        Else
+          MyLine = Parser.ReadLine
         End If
       End While
     Else
@@ -755,10 +757,12 @@ Public Class PadsLayers
           ' Read, store and extract units are all set to the header's units, so a layer's
           ' thicknesses are kept in the units the file declares.
           Dim tmpLayer As New PadsLayer(Format, Units, Units, Units)
-          ' The loop only moves forward because PadsLayer.Read consumes the whole block, including
-          ' the line after its closing brace.
+          ' For a layer block the loop moves forward because PadsLayer.Read consumes the whole
+          ' block, including the line after its closing brace.
           tmpLayer.Read(MyLine, Parser)
           Add(tmpLayer)
+        Else
+          MyLine = Parser.ReadLine
         End If
       End While
     Else
