@@ -19,6 +19,10 @@ Public Class PCBMatrixParser
 		' Blank lines are skipped, so token reads carry on onto the next line.
 		While MyLine = ""
 			MyLine = _Stream.ReadLine	'Read Next Line
+			If MyLine Is Nothing Then
+				MyLine = ""
+				Exit While
+			End If
 			' Adds two characters per line for a CRLF break. This count is used only for
 			' PercentComplete.
 			_CurrentStreamLocation = _CurrentStreamLocation + (MyLine.Length + 2)
@@ -82,7 +86,7 @@ Public Class PCBMatrixParser
 			MyRegex = New Regex(MyPattern)
 			MyCaptures = MyRegex.Split(MyLine)
 			MyLine = MyCaptures(MyCaptures.Length - 1)
-			MyDouble = Double.Parse(MyCapture.ToString, Globalization.NumberStyles.Float)
+			MyDouble = Double.Parse(MyCapture.ToString, Globalization.NumberStyles.Float, Globalization.CultureInfo.InvariantCulture)
 			'Success
 			ReadDouble = True
 		Else
@@ -158,6 +162,7 @@ Public Class PCBMatrixParser
 		Dim sLine As String
 
 		sLine = _Stream.ReadLine
+		If sLine Is Nothing Then Return Nothing
 
 		_CurrentStreamLocation = _CurrentStreamLocation + (sLine.Length + 2)
 
