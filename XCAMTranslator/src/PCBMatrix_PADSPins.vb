@@ -291,7 +291,7 @@ Public Class PadsGate
             Add(myGatePin)
         Next
         ' Moves past the line that held the last gate pin.
-        MyLine = Parser.ReadLine
+        If NumGatePins > 0 Then MyLine = Parser.ReadLine
         Read = True
     End Function
     Public Sub Write(ByRef StreamWrite As System.IO.StreamWriter)
@@ -365,6 +365,7 @@ Public Class PadsSignalPin
 
         Dim tag As String = ""
         Parser.Parse_String(MyLine, tag, StringType.NoQuotes, OptionalType.NotOptionalProp)
+        Parser.Parse_String(MyLine, PinNumber, StringType.NoQuotes, OptionalType.NotOptionalProp)
         Parser.Parse_Double(MyLine, Width, OptionalType.NotOptionalProp)
         Parser.Parse_String(MyLine, SignalName, StringType.NoQuotes, OptionalType.NotOptionalProp)
         MyLine = Parser.ReadLine
