@@ -113,6 +113,7 @@ Public Class PCBParser
         If myString <> "" Then
             ' Advances by the character count, which equals the byte count only for single-byte
             ' text.
+            ReDim line(myString.Length)
             pp_Stream.Read(line, 0, myString.Length)
             EatStreamCRLF()
             LineNumber = LineNumber + 1
@@ -140,7 +141,7 @@ Public Class PCBParser
             MyStringArray = MyComma.Split(MyLine)
             MyLine = MyStringArray(MyStringArray.Length - 1)
             If MyLine = Nothing Then
-                MyLine = pp_StreamRead.ReadLine()
+                MyLine = ReadLine()
             End If
         End If
     End Function
@@ -425,7 +426,7 @@ Public Class PCBParser
             Dim MyStringArray As String()
             MyStringArray = MyDouble2.Split(MyLine)
             MyLine = MyStringArray(MyStringArray.Length - 1)
-            pDouble = MyCapture.ToString()
+            pDouble = Double.Parse(MyCapture.ToString(), System.Globalization.CultureInfo.InvariantCulture)
             Eat_CommaSep(MyLine)
             Return True
         End If
@@ -497,7 +498,7 @@ Public Class PCBParser
             MyStringArray = MyTag2.Split(MyLine)
             MyLine = MyStringArray(MyStringArray.Length - 1)
             tProperty = MyCapture.ToString()
-            tProperty.ToUpper()
+            tProperty = tProperty.ToUpper()
             Eat_CommaSep(MyLine)
             Return True
         End If
