@@ -41,7 +41,10 @@ Public Class PcadLibrary
             ' "OF" writes length as the width and width as the height. "R" and "S" use width for
             ' both sides, and any other shape writes length by width.
             If pData.int_pad_shape(PadstackStart + 1) = "OF" Then
-                PCAD_padstack_write = PCAD_padstack_write & "    (padShape (layerNumRef 1) (padShapeType Oval)" & " (shapeWidth " & Math.Round(pData.int_pad_length(PadstackStart + 1), 2) & " mm" & ") (shapeHeight " & Math.Round(pData.int_pad_width(PadstackStart + 1), 2) & " mm" & ") )" & vbCrLf
+                PCAD_padstack_write = PCAD_padstack_write & "    (padShape (layerNumRef 1) (padShapeType Oval)" & " (shapeWidth " & Math.Round(pData.int_pad_length(PadstackStart + 1), 2).ToString(System.Globalization.CultureInfo.InvariantCulture) & " mm" & ") (shapeHeight " & Math.Round(pData.int_pad_width(PadstackStart + 1), 2).ToString(System.Globalization.CultureInfo.InvariantCulture) & " mm" & ") )" & vbCrLf
+                If DrillSize <> 0 Then
+                    PCAD_padstack_write = PCAD_padstack_write & "    (padShape (layerNumRef 2) (padShapeType Oval)" & " (shapeWidth " & Math.Round(pData.int_pad_length(PadstackStart + 1), 2).ToString(System.Globalization.CultureInfo.InvariantCulture) & " mm" & ") (shapeHeight " & Math.Round(pData.int_pad_width(PadstackStart + 1), 2).ToString(System.Globalization.CultureInfo.InvariantCulture) & " mm" & ") )" & vbCrLf
+                End If
             ElseIf pData.int_pad_shape(PadstackStart + 1) = "R" Then
                 PCAD_padstack_write = PCAD_padstack_write & "    (padShape (layerNumRef 1) (padShapeType Ellipse)" & " (shapeWidth " & Math.Round(pData.int_pad_width(PadstackStart + 1), 2) & " mm" & ") (shapeHeight " & Math.Round(pData.int_pad_width(PadstackStart + 1), 2) & " mm" & ") )" & vbCrLf
                 ' For a drilled pad, layer 2 gets a copy of the top shape. A pad with no drill
@@ -261,7 +264,7 @@ Public Class PcadLibrary
         ElseIf layer_number = PrilaRo.PCBVariables.usrPadsLayerPmask Then
             map_layers = Config.usrLayerNamePmask
         ElseIf layer_number = 24 Then
-            map_layers = PrilaRo.PCBVariables.usrPadsLayerAssy
+            map_layers = Config.usrLayerNameAssy
         Else
             map_layers = "X"
         End If
@@ -371,7 +374,7 @@ Public Class PcadLibrary
         Dim array_counter As Integer
         Dim PCAD_column_counter As Integer
 
-        oStream = oFOA.CreateTextFile(LibDirectory & "\" & pData.int_decalname & Extension, True) ' open the footprint output file
+        oStream = oFOA.CreateTextFile(LibDirectory & "\" & Replace(pData.int_decalname, "/", "_") & Extension, True) ' open the footprint output file
 
         ' The loops below read padstack_pin_numbers, padstack_pin_rot and padstackname, so these
         ' calls must come before them. map_padstacks returns the padStyleDef text written out
@@ -380,8 +383,8 @@ Public Class PcadLibrary
         map_associated_to_poly()
         padstack_name = map_padstacks() ' write out pads, then the footprint
 
-        ' The output file is already open at this point. The "/" replacement therefore changes
-        ' only the names written inside the file, not the file path.
+        ' The output file is already open at this point, and its path used the same "/"
+        ' replacement. This one changes the names written inside the file.
         pData.int_decalname = Replace(pData.int_decalname, "/", "_")
 
         padstack_rot_count = 0
@@ -613,6 +616,7 @@ EndOfLoop1:
 
                             xsize2 = pData.int_draw_x(array_counter)
                             ysize2 = pData.int_draw_y(array_counter) + xsize1
+                            If xsize1 < 0 Then xsize1 = -xsize1
 
                             If t3str <> "X" Then
                                 If PCAD_VERSION = "2004" Then
