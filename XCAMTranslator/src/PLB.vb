@@ -173,7 +173,7 @@ Public Class PLB
     End Function
 
     Public Sub Read(ByVal Filename As String)
-        Dim MyFilestream As New FileStream(Filename, FileMode.Open)
+        Dim MyFilestream As New FileStream(Filename, FileMode.Open, FileAccess.Read, FileShare.ReadWrite)
         Dim MyStreamReader As New StreamReader(MyFilestream)
         Dim MyLine As String
         Dim MyHeaderLine1 As String = Nothing
