@@ -246,7 +246,7 @@ Public Class PadsAsciiMiscSection
     Public Sub Write(ByRef StreamWrite As IO.StreamWriter)
         ' Grid, pairing, test, layer, selectability and visibility data share one *MISC* block;
         ' rules, CAM and attributes each get their own.
-        If Not PolarGrid Is Nothing Or Not AssignedPairedLayers Is Nothing Or Not DFTConfiguration Is Nothing Or Not Layers Is Nothing Or Not SelectabilityData Is Nothing Or Not VisibilityData Is Nothing Then
+        If Not PolarGrid Is Nothing Or Not AssignedPairedLayers Is Nothing Or Not ClusterPlace Is Nothing Or Not DFTConfiguration Is Nothing Or Not Layers Is Nothing Or Not SelectabilityData Is Nothing Or Not VisibilityData Is Nothing Then
             ' Read stops at *MISC*, so each block written here reads back through a separate Read
             ' call.
             StreamWrite.WriteLine("*MISC*      MISCELLANEOUS PARAMETERS")
