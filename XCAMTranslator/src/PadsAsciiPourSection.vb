@@ -247,6 +247,7 @@ Public Class PadsPour
     Private pp_OwnerName As String
     Private pp_SignalName As String
     Private pp_HatchGrid As Double
+    Private pp_HatchRad As Double
     Private pp_Priority As Integer
     Private pp_Flags2 As Long
     Private pp_Pieces As List(Of PadsPourPiece)
@@ -387,6 +388,7 @@ Public Class PadsPour
         Parser.Parse_String(MyLine, OwnerName, StringType.NoQuotes, OptionalType.OptionalProp)
         Parser.Parse_String(MyLine, SignalName, StringType.NoQuotes, OptionalType.OptionalProp)
         Parser.Parse_Double(MyLine, HatchGrid, OptionalType.OptionalProp)
+        Parser.Parse_Double(MyLine, pp_HatchRad, OptionalType.OptionalProp)
         Parser.Parse_Integer(MyLine, Priority, OptionalType.OptionalProp)
         Parser.Parse_Long(MyLine, Flags2, OptionalType.OptionalProp)
         MyLine = Parser.ReadLine
@@ -447,6 +449,10 @@ Public Class PadsPour
             StreamWrite.Write(" ")
             StreamWrite.Write(Convert.ToString(HatchGrid))
         End If
+        If pp_HatchRad <> -1 Then
+            StreamWrite.Write(" ")
+            StreamWrite.Write(Convert.ToString(pp_HatchRad))
+        End If
         If Priority <> -1 Then
             StreamWrite.Write(" ")
             StreamWrite.Write(Convert.ToString(Priority))
@@ -466,12 +472,13 @@ Public Class PadsPour
     End Sub
 
     ''' <summary>
-    ''' -1 marks HatchGrid, Priority and Flags2 as unset so Write can omit them. A genuine value
+    ''' -1 marks HatchGrid, the hatch radius, Priority and Flags2 as unset so Write can omit them. A genuine value
     ''' of -1 is therefore never written.
     ''' </summary>
     Public Sub New(ByVal Format As PCBFormat, ByVal rUnits As Units, ByVal sUnits As Units, ByVal eUnits As Units)
         MyBase.New(Format, rUnits, sUnits, eUnits)
         HatchGrid = -1
+        pp_HatchRad = -1
         Priority = -1
         Flags2 = -1
     End Sub
