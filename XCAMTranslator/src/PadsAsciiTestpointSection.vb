@@ -193,7 +193,7 @@ Public Class PadsAsciiTestpointSection
                 Parser.Eat_White_Space(MyLine)
                 If MyLine.StartsWith("*REMARK*") Then
                     MyLine = Parser.ReadLine
-                ElseIf MyLine.StartsWith("*PCB*") Or MyLine.StartsWith("*REUSE*") Or MyLine.StartsWith("*CLUSTER*") Or MyLine.StartsWith("*GET*") Or MyLine.StartsWith("*JUMPER*") Or MyLine.StartsWith("*MISC*") Or MyLine.StartsWith("*NET*") Or MyLine.StartsWith("*PART*") Or MyLine.StartsWith("*PARTDECAL*") Or MyLine.StartsWith("*PARTTYPE*") Or MyLine.StartsWith("*POUR*") Or MyLine.StartsWith("*ROUTE*") Or MyLine.StartsWith("*TESTPOINT*") Or MyLine.StartsWith("*TEXT*") Or MyLine.StartsWith("*VIA*") Or MyLine.StartsWith("*CONNECTION*") Or MyLine.StartsWith("*CONN*") Or MyLine.StartsWith("*END*") Then
+                ElseIf MyLine.StartsWith("*PCB*") Or MyLine.StartsWith("*REUSE*") Or MyLine.StartsWith("*CLUSTER*") Or MyLine.StartsWith("*GET*") Or MyLine.StartsWith("*JUMPER*") Or MyLine.StartsWith("*MISC*") Or MyLine.StartsWith("*NET*") Or MyLine.StartsWith("*PART*") Or MyLine.StartsWith("*PARTDECAL*") Or MyLine.StartsWith("*PARTTYPE*") Or MyLine.StartsWith("*POUR*") Or MyLine.StartsWith("*ROUTE*") Or MyLine.StartsWith("*TESTPOINT*") Or MyLine.StartsWith("*TEXT*") Or MyLine.StartsWith("*LINES*") Or MyLine.StartsWith("*VIA*") Or MyLine.StartsWith("*CONNECTION*") Or MyLine.StartsWith("*CONN*") Or MyLine.StartsWith("*END*") Then
                     ' *TESTPOINT* is in this list too, so a repeated header also ends the
                     ' section.
                     EndOfSection = True
