@@ -1134,11 +1134,11 @@ Public Class PadsCAMDocument
                 StreamWrite.WriteLine("RT")
         End Select
         StreamWrite.Write("DOC_OFFSET  ")
-        ' Convert.ToString of a Double formats with the current culture, so the decimal separator
-        ' follows the machine's settings.
-        StreamWrite.Write(Convert.ToString(OffsetX))
+        ' The offsets are formatted with the invariant culture, so the decimal separator does not
+        ' follow the machine's settings.
+        StreamWrite.Write(Convert.ToString(OffsetX, System.Globalization.CultureInfo.InvariantCulture))
         StreamWrite.Write(" ")
-        StreamWrite.WriteLine(Convert.ToString(OffsetY))
+        StreamWrite.WriteLine(Convert.ToString(OffsetY, System.Globalization.CultureInfo.InvariantCulture))
         StreamWrite.Write("DOC_CLIP  ")
         ' Yes is written as 1; both No and None are written as 0.
         If Clip = PadsOptionalBoolean.Yes Then
