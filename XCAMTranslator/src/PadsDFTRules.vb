@@ -134,6 +134,8 @@ Public Class PadsDFTRules
                     Parser.Parse_String(MyLine, MyString, StringType.NoQuotes, OptionalType.NotOptionalProp)
                     Parser.Parse_Double(MyLine, PinToComponent, OptionalType.NotOptionalProp)
                     MyLine = Parser.ReadLine
+                Else
+                    MyLine = Parser.ReadLine
                 End If
             End While
         Else
