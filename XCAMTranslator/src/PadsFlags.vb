@@ -358,6 +358,7 @@ Public Class PadsThermalFlags
         ' already parsed.
         MyLine = Parser.ReadLine
         BreakdownFlag(MyFlag)
+        Return True
     End Function
     ''' <summary>
     ''' Writes the keyword, the number and a trailing description. StartChar and ValueStartChar are
