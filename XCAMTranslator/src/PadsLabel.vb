@@ -218,13 +218,15 @@ Public Class PadsLabel
         Parser.Parse_Double(MyLine, X, OptionalType.NotOptionalProp)
         Parser.Parse_Double(MyLine, Y, OptionalType.NotOptionalProp)
         Parser.Parse_Double(MyLine, Rotation, OptionalType.NotOptionalProp)
-        Parser.Parse_Double(MyLine, CType(Mirror, Double), OptionalType.NotOptionalProp)
+        Dim MirrorValue As Double = CType(Mirror, Double)
+        Parser.Parse_Double(MyLine, MirrorValue, OptionalType.NotOptionalProp)
+        Mirror = CType(MirrorValue, Boolean)
         Parser.Parse_Double(MyLine, Height, OptionalType.NotOptionalProp)
         Parser.Parse_Double(MyLine, Width, OptionalType.NotOptionalProp)
         Parser.Parse_Integer(MyLine, Layer, OptionalType.NotOptionalProp)
 
-        Parser.Parse_Integer(MyLine, CType(pl_Unknown1, Integer), OptionalType.NotOptionalProp)
-        Parser.Parse_Integer(MyLine, CType(pl_Unknown2, Integer), OptionalType.NotOptionalProp)
+        Parser.Parse_Double(MyLine, pl_Unknown1, OptionalType.NotOptionalProp)
+        Parser.Parse_Double(MyLine, pl_Unknown2, OptionalType.NotOptionalProp)
 
         Parser.Parse_String(MyLine, FontFace, StringType.Normal, OptionalType.NotOptionalProp)
         Dim LineRegEx As Regex
@@ -400,7 +402,7 @@ Public Class PadsLabel
     ''' Convert.ToString text.
     ''' </summary>
     Public Shared Function ConvertDouble(ByVal Rotation As Double, ByVal Precision As Integer) As String
-        Dim nrot As String = Convert.ToString(Rotation)
+        Dim nrot As String = Convert.ToString(Rotation, System.Globalization.CultureInfo.InvariantCulture)
         Dim LineRegEx As Regex
         Dim MyMatch As Match
         Dim MyGroup As Group
