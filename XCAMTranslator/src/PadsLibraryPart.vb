@@ -114,8 +114,8 @@ Imports ConfigDLL
                         End If
                     End If
                     Determine_PinType(Pin, Padstack, AlphaName)
-                    Index = Index + 1
                 End If
+                Index = Index + 1
             Next
         End If
 
@@ -1014,11 +1014,11 @@ Imports ConfigDLL
             If Not Me.PartType.Attributes Is Nothing Then
                 For Each Attribute As PadsAttribute In Me.PartType.Attributes
                     If Attribute.Name = "Geometry.Height" Then
-                        ' Only a lower-case mm or mil suffix is stripped, since the regex is
+                        ' Only a lower-case mm, mil or inch suffix is stripped, since the regex is
                         ' case-sensitive. The number is kept without unit conversion, so
                         ' "1.5mm" gives 1.5 and "2mil" gives 2. Any other value goes to
                         ' Double.Parse as is and must be a bare number.
-                        Dim regex As New System.Text.RegularExpressions.Regex("^(.*?)(mm|mil)$")
+                        Dim regex As New System.Text.RegularExpressions.Regex("^(.*?)(mm|mil|inch)$")
                         Dim match As System.Text.RegularExpressions.Match = regex.Match(Attribute.Value)
                         If match.Success Then
                             Dim ggroup As System.Text.RegularExpressions.Group = match.Groups.Item(1)
@@ -1104,15 +1104,18 @@ Imports ConfigDLL
                     PartTypeParser.Position = PartType.StartPosition
                 End If
             End If
-            Line = PartTypeParser.ReadLine()
-            PartTypeParser.Eat_White_Space(Line)
-            PartType.Read(Line, PartTypeParser)
-            PartType.InMemory = True
-            ' With Dispose True the parser is closed here, even though the caller's variable
-            ' still refers to it. With Dispose False the caller owns it and must dispose it.
-            If Dispose = True Then
-                PartTypeParser.Dispose()
-            End If
+            Try
+                Line = PartTypeParser.ReadLine()
+                PartTypeParser.Eat_White_Space(Line)
+                PartType.Read(Line, PartTypeParser)
+                PartType.InMemory = True
+            Finally
+                ' With Dispose True the parser is closed here, even though the caller's variable
+                ' still refers to it. With Dispose False the caller owns it and must dispose it.
+                If Dispose = True Then
+                    PartTypeParser.Dispose()
+                End If
+            End Try
         End If
         If Not PartDecal Is Nothing AndAlso PartDecal.InMemory = False Then
             If PartDecalParser Is Nothing Then
