@@ -182,8 +182,9 @@ Public Class PadsLine
             ' The graphic goes on the board before the placement that refers to it.
             xBoard.Add(Geometry)
 
-            xGeometry = New XCAMDLL.XCAMGraphicPlacement(PCBFormat.XCAM, Units.Mils, Units.Mils, Units.Mils)
-            xGeometry.Location = New XCAMDLL.XCAMPoint(X, Y)
+            xGeometry = New XCAMDLL.XCAMGraphicPlacement(PCBFormat.XCAM, xBoard.BoardUnits, xBoard.BoardUnits, xBoard.BoardUnits)
+            xGeometry.Location = New XCAMDLL.XCAMPoint(ConvertUnits(pl_X, StoreUnits, xBoard.BoardUnits), _
+                                                       ConvertUnits(pl_Y, StoreUnits, xBoard.BoardUnits))
             xGeometry.Graphic = Geometry
             xGeometry.GenerateName()
 
