@@ -354,6 +354,7 @@ Public Class PadsPartType
         Dim NumAlphaPins As Integer = 0
         Dim AlphaPin As String
         Dim Dummy As String = ""
+        Dim UnitsValid As Boolean = True
 
         Parser.Parse_String(MyLine, Name, StringType.NoQuotes, OptionalType.NotOptionalProp)
         Parser.Parse_String(MyLine, DecalName, StringType.NoQuotes, OptionalType.NotOptionalProp)
@@ -369,7 +370,7 @@ Public Class PadsPartType
             Case Nothing
                 Units = PrilaRo.Units.None
             Case Else
-                Read = False
+                UnitsValid = False
         End Select
 
         Parser.Parse_String(MyLine, FamilyType, StringType.NoQuotes, OptionalType.NotOptionalProp)
@@ -467,7 +468,7 @@ Public Class PadsPartType
             Add(AlphaPin)
         Next
 
-        Read = True
+        Read = UnitsValid
     End Function
 
     ''' <summary>
