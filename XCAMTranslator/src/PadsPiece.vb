@@ -476,7 +476,7 @@ Public Class PadsPiece
             Add(MySegment)
         End If
         ' ACPin is a 0-based index into the pin list, so pin number 3 becomes 2.
-        ACPin = PinNumber - 1
+        ACPin = If(PinNumber = -1, -1, PinNumber - 1)
     End Sub
 
     Public Function DetermineLength() As Double
@@ -1160,6 +1160,10 @@ Public Class PadsPiece
         ' parsed value back through the setter. LineWidth is therefore converted from ReadUnits to
         ' StoreUnits like any other assignment.
         Parser.Parse_Double(MyLine, LineWidth, OptionalType.NotOptionalProp)
+        If Version = PadsVersion.PowerPCB_V9_0 Then
+            Dim Ver9Field As Integer
+            Parser.Parse_Integer(MyLine, Ver9Field, OptionalType.NotOptionalProp)
+        End If
         Parser.Parse_Integer(MyLine, Layer, OptionalType.NotOptionalProp)
         If IsLibrary(Version) Then
             Parser.Parse_Integer(MyLine, ACPin, OptionalType.OptionalProp)
@@ -1201,6 +1205,8 @@ Public Class PadsPiece
                 StreamWrite.Write("CLOSED")
             Case PadsPieceType.Circle
                 StreamWrite.Write("CIRCLE")
+            Case PadsPieceType.Circut
+                StreamWrite.Write("CIRCUT")
             Case PadsPieceType.ArwLN1
                 StreamWrite.Write("ARWLN1")
             Case PadsPieceType.ArwLN2
