@@ -86,6 +86,8 @@ Public Class PadsProbingStrategy
                         ProbeNoConnect = False
                     End If
                     MyLine = Parser.ReadLine
+                Else
+                    MyLine = Parser.ReadLine
                 End If
             End While
         Else
