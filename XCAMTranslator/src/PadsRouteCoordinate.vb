@@ -376,6 +376,10 @@ Public Class PadsRouteCoordinate
                 If (TempString = "E") Then
                     Me.JumperFlag = PadsJumperFlag.EndingJumperPin
                 End If
+            ElseIf (Scrap = "CW") Then
+                Me.ArcDir = PrilaRo.Direction.Clockwise
+            ElseIf (Scrap = "CCW") Then
+                Me.ArcDir = PrilaRo.Direction.CounterClockwise
             ElseIf (Scrap = "THERMAL") Then
                 Me.Thermal = True
             ElseIf (Scrap = "TEARDROP") Then
