@@ -484,11 +484,11 @@ Public Class PadsNetClassSection : Inherits PCBAtom
                     Throw New Exception
                 End If
             End While
+            ' In the braced case this steps past the closing "}".
+            MyLine = Parser.ReadLine
         ElseIf Not MyLine.StartsWith("GROUP") Then
             Throw New Exception
         End If
-        ' In the braced case this steps past the closing "}".
-        MyLine = Parser.ReadLine
         Return True
     End Function
 
@@ -631,7 +631,6 @@ Public Class PadsGroup : Inherits PCBAtom
                 Else
                     Throw New Exception
                 End If
-                MyLine = Parser.ReadLine
             End While
             MyLine = Parser.ReadLine
         ElseIf Not MyLine.StartsWith("}") Then
