@@ -22,6 +22,7 @@ Friend Class PadsTranslator
         strPadsFileName = Path.Combine(pInputConfig.LibraryDirectory, LibraryName & ".p")
         strPCBFileName = Path.Combine(pInputConfig.LibraryDirectory, LibraryName & ".d")
         pPartData = New PartData(strPCBFileName, strPadsFileName, pInputConfig.LibraryDirectory)
+        Try
 
         DisplayStatus_TS(PrilaRo.TranslationStatus.ReadingInput)
 
@@ -58,7 +59,9 @@ Friend Class PadsTranslator
         ' The exit code is whichever Read result ended the loop.
         Environment.ExitCode = intRet
 
-        pPartData.Dispose()
+        Finally
+            pPartData.Dispose()
+        End Try
 
     End Sub
 
