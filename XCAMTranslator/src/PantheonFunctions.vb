@@ -370,6 +370,13 @@ Public Module PantheonFunctions
                         ' Set Layer
                         tPart.Layer = Map_XCAMLayer(nArtwork.Layer, Pantheon, False)
 
+                        tPart.Center = New PantheonPoint( _
+                        nArtwork.X, _
+                        nArtwork.Y, _
+                        xArtwork.Format, _
+                        xArtwork.ReadUnits, _
+                        xArtwork.StoreUnits, _
+                        xArtwork.ExtractUnits)
                         tPart.Length = nSquare.Size
                         tPart.Width = nSquare.Size
                         tPart.Rotation = nArtwork.Rotation
@@ -464,6 +471,13 @@ Public Module PantheonFunctions
                         ' Set Layer
                         tPart.Layer = Map_XCAMLayer(nArtwork.Layer, Pantheon, False)
 
+                        tPart.Center = New PantheonPoint( _
+                        nArtwork.X, _
+                        nArtwork.Y, _
+                        xArtwork.Format, _
+                        xArtwork.ReadUnits, _
+                        xArtwork.StoreUnits, _
+                        xArtwork.ExtractUnits)
                         tPart.Length = nRect.Length
                         tPart.Width = nRect.Width
                         tPart.Rotation = nArtwork.Rotation

@@ -39,6 +39,16 @@ Public Class PantheonPartLineRectangle
     Private _Width As Double
     Private _Rotation As Double
 
+    Private _Center As PantheonPoint
+    Public Property Center() As PantheonPoint
+        Get
+            Return _Center
+        End Get
+        Set(ByVal value As PantheonPoint)
+            _Center = value
+        End Set
+    End Property
+
     ''' _______________________________________________________________
     ''' Name:       Public Property Layer() As String
     ''' Inputs:     string
@@ -136,11 +146,11 @@ Public Class PantheonPartLineRectangle
         ' Indentation is written first and the entry closes with WriteLine, so each rectangle
         ' takes exactly one line.
         PantheonFunctions.IndentAscii(PartFile, Indent)
-        ' The rectangle is always placed at 0.0, 0.0; only length, width and rotation vary.
+        ' A rectangle without a Center (a pad's) is placed at 0.0, 0.0.
         ' Math.Round rounds halves to even by default, so a rotation of 0.25 is written as 0.2
         ' and 0.75 as 0.8.
         PartFile.WriteLine _
-            ("rectangle(""" & Layer & """, 0.0, 0.0, " & Math.Round(Length, _
+            ("rectangle(""" & Layer & """, " & If(Center Is Nothing, "0.0, 0.0", Math.Round(Center.X, 5) & ", " & Math.Round(Center.Y, 5)) & ", " & Math.Round(Length, _
                                                                     5) & ", " & Math.Round( _
                                                                     Width, _
                                                                     5) & ", " & Math.Round(Rotation, 1) & ")")
