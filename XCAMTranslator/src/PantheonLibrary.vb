@@ -112,6 +112,7 @@ Public Class PantheonLibrary
             PartFiles = New List(Of PantheonPartFile)
         End If
         PartFiles.Add(PartFile)
+        NumParts += 1
     End Sub
     Public Sub AddPadstackFile(ByVal PadstackFile As PantheonPartFile)
         If PadstackFiles Is Nothing Then
