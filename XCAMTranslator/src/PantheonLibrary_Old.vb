@@ -84,9 +84,9 @@ Public Class PantheonLibrary_Old
 
         MySubPadstackName.Append(Thelineallayers(9)) 'dh_code
         MySubPadstackName.Append("_")
-        MySubPadstackName.Append(ChrW(CInt(Thelineallayers(7)) * 100))
+        MySubPadstackName.Append(CSng(Thelineallayers(7)) * 100)
         MySubPadstackName.Append("x")
-        MySubPadstackName.Append(ChrW(CInt(Thelineallayers(10)) * 100))
+        MySubPadstackName.Append(CSng(Thelineallayers(10)) * 100)
         MyPin = MySubPadstackName.ToString
         If Not pData.UserNames Is Nothing Then
             ' A user name replaces the computed name. A nonzero rotation on the first layer entry
@@ -220,7 +220,7 @@ Public Class PantheonLibrary_Old
                 If pData.int_pad_shape(PadstackStart + 1) = "oval" Then
                     If pData.int_pad_rot(PadstackStart + 1) = 90 Then
 
-                        Pantheon_padstack_write_file.WriteLine("        apath(""PAD"", " & pData.int_pad_width(PadstackStart + 1) & ", @solid, @circular, 0.0, " & (-pData.int_pad_length(write_padstack_counter) / 2 + (pData.int_pad_width(PadstackStart + 1) / 2)) & ", 0.0, " & (pData.int_pad_length(PadstackStart + 1) / 2 - (pData.int_pad_width(PadstackStart + 1) / 2)) & ")") 'add the +1 for sub_shape change
+                        Pantheon_padstack_write_file.WriteLine("        apath(""PAD"", " & pData.int_pad_width(PadstackStart + 1) & ", @solid, @circular, 0.0, " & (-pData.int_pad_length(PadstackStart + 1) / 2 + (pData.int_pad_width(PadstackStart + 1) / 2)) & ", 0.0, " & (pData.int_pad_length(PadstackStart + 1) / 2 - (pData.int_pad_width(PadstackStart + 1) / 2)) & ")") 'add the +1 for sub_shape change
 
                         ' Extra layers are written only when the index is within int_pad_Layer and
                         ' the layer name is not empty. A String compared with = Nothing is True
@@ -250,7 +250,7 @@ Public Class PantheonLibrary_Old
                         End If
                     Else
 
-                        Pantheon_padstack_write_file.WriteLine("        epath(""PAD"", " & pData.int_pad_width(PadstackStart + 1) & ", @solid, @circular, " & (-pData.int_pad_length(write_padstack_counter) / 2 + (pData.int_pad_width(PadstackStart + 1) / 2)) & ", 0.0, " & (pData.int_pad_length(PadstackStart + 1) / 2 - (pData.int_pad_width(PadstackStart + 1) / 2)) & ", 0)") 'add the +1 for sub_shape change
+                        Pantheon_padstack_write_file.WriteLine("        epath(""PAD"", " & pData.int_pad_width(PadstackStart + 1) & ", @solid, @circular, " & (-pData.int_pad_length(PadstackStart + 1) / 2 + (pData.int_pad_width(PadstackStart + 1) / 2)) & ", 0.0, " & (pData.int_pad_length(PadstackStart + 1) / 2 - (pData.int_pad_width(PadstackStart + 1) / 2)) & ", 0)") 'add the +1 for sub_shape change
 
                         If PadstackStart + 4 <= layer_count Then
 
@@ -295,7 +295,7 @@ Public Class PantheonLibrary_Old
                         End If
                     End If
                 ElseIf pData.int_pad_rot(PadstackStart + 1) = 90 Then
-                    Pantheon_padstack_write_file.WriteLine("        " & pData.int_pad_shape(PadstackStart + 1) & "(""PAD"", " & 0 & ", " & 0 & ", " & pData.int_pad_width(PadstackStart + 1) & ", " & pData.int_pad_length(PadstackStart + 1) & ", " & 90 & ")")
+                    Pantheon_padstack_write_file.WriteLine("        " & pData.int_pad_shape(PadstackStart + 1) & "(""PAD"", " & 0 & ", " & 0 & ", " & pData.int_pad_length(PadstackStart + 1) & ", " & pData.int_pad_width(PadstackStart + 1) & ", " & 90 & ")")
 
                     If PadstackStart + 4 <= layer_count Then
 
@@ -337,9 +337,6 @@ Public Class PantheonLibrary_Old
                         End If
                     End If
                 End If
-                Pantheon_padstack_write_file.WriteLine("      }")
-                Pantheon_padstack_write_file.WriteLine("   }")
-                Pantheon_padstack_write_file.WriteLine("}")
             End If
         Else
             ' Through-hole pads use only the first layer entry and repeat its shape on the SIGNAL,
@@ -349,16 +346,16 @@ Public Class PantheonLibrary_Old
                 If pData.int_pad_shape(PadstackStart + 1) = "oval" Then
                     If pData.int_pad_rot(PadstackStart + 1) = 90 Then
 
-                        Pantheon_padstack_write_file.WriteLine("        path(""SIGNAL"", " & pData.int_pad_width(PadstackStart + 1) & ", @solid, @circular, 0.0, " & (pData.int_pad_length(PadstackStart + 1) / 2 - (pData.int_pad_width(PadstackStart + 1) / 2)) & ", 0.0, " & (-pData.int_pad_length(write_padstack_counter) / 2 + (pData.int_pad_width(PadstackStart + 1) / 2)) & ")")
-                        Pantheon_padstack_write_file.WriteLine("        path(""POWER"", " & pData.int_pad_width(PadstackStart + 1) & ", @solid, @circular, 0.0, " & (pData.int_pad_length(PadstackStart + 1) / 2 - (pData.int_pad_width(PadstackStart + 1) / 2)) & ", 0.0, " & (-pData.int_pad_length(write_padstack_counter) / 2 + (pData.int_pad_width(PadstackStart + 1) / 2)) & ")")
-                        Pantheon_padstack_write_file.WriteLine("        path(""SOLDER_MASK"", " & pData.int_pad_width(PadstackStart + 1) & ", @solid, @circular, 0.0, " & (pData.int_pad_length(PadstackStart + 1) / 2 - (pData.int_pad_width(PadstackStart + 1) / 2)) & ", 0.0, " & (-pData.int_pad_length(write_padstack_counter) / 2 + (pData.int_pad_width(PadstackStart + 1) / 2)) & ")")
-                        Pantheon_padstack_write_file.WriteLine("        path(""PAD"", " & pData.int_pad_width(PadstackStart + 1) & ", @solid, @circular, 0.0, " & (pData.int_pad_length(PadstackStart + 1) / 2 - (pData.int_pad_width(PadstackStart + 1) / 2)) & ", 0.0, " & (-pData.int_pad_length(write_padstack_counter) / 2 + (pData.int_pad_width(PadstackStart + 1) / 2)) & ")")
+                        Pantheon_padstack_write_file.WriteLine("        path(""SIGNAL"", " & pData.int_pad_width(PadstackStart + 1) & ", @solid, @circular, 0.0, " & (pData.int_pad_length(PadstackStart + 1) / 2 - (pData.int_pad_width(PadstackStart + 1) / 2)) & ", 0.0, " & (-pData.int_pad_length(PadstackStart + 1) / 2 + (pData.int_pad_width(PadstackStart + 1) / 2)) & ")")
+                        Pantheon_padstack_write_file.WriteLine("        path(""POWER"", " & pData.int_pad_width(PadstackStart + 1) & ", @solid, @circular, 0.0, " & (pData.int_pad_length(PadstackStart + 1) / 2 - (pData.int_pad_width(PadstackStart + 1) / 2)) & ", 0.0, " & (-pData.int_pad_length(PadstackStart + 1) / 2 + (pData.int_pad_width(PadstackStart + 1) / 2)) & ")")
+                        Pantheon_padstack_write_file.WriteLine("        path(""SOLDER_MASK"", " & pData.int_pad_width(PadstackStart + 1) & ", @solid, @circular, 0.0, " & (pData.int_pad_length(PadstackStart + 1) / 2 - (pData.int_pad_width(PadstackStart + 1) / 2)) & ", 0.0, " & (-pData.int_pad_length(PadstackStart + 1) / 2 + (pData.int_pad_width(PadstackStart + 1) / 2)) & ")")
+                        Pantheon_padstack_write_file.WriteLine("        path(""PAD"", " & pData.int_pad_width(PadstackStart + 1) & ", @solid, @circular, 0.0, " & (pData.int_pad_length(PadstackStart + 1) / 2 - (pData.int_pad_width(PadstackStart + 1) / 2)) & ", 0.0, " & (-pData.int_pad_length(PadstackStart + 1) / 2 + (pData.int_pad_width(PadstackStart + 1) / 2)) & ")")
                     Else
 
-                        Pantheon_padstack_write_file.WriteLine("        path(""SIGNAL"", " & pData.int_pad_width(PadstackStart + 1) & ", @solid, @circular, " & (pData.int_pad_length(PadstackStart + 1) / 2 - (pData.int_pad_width(PadstackStart + 1) / 2)) & ", 0.0, " & (-pData.int_pad_length(write_padstack_counter) / 2 + (pData.int_pad_width(PadstackStart + 1) / 2)) & ", 0)")
-                        Pantheon_padstack_write_file.WriteLine("        path(""POWER"", " & pData.int_pad_width(PadstackStart + 1) & ", @solid, @circular, " & (pData.int_pad_length(PadstackStart + 1) / 2 - (pData.int_pad_width(PadstackStart + 1) / 2)) & ", 0.0, " & (-pData.int_pad_length(write_padstack_counter) / 2 + (pData.int_pad_width(PadstackStart + 1) / 2)) & ", 0)")
-                        Pantheon_padstack_write_file.WriteLine("        path(""SOLDER_MASK"", " & pData.int_pad_width(PadstackStart + 1) & ", @solid, @circular, " & (pData.int_pad_length(PadstackStart + 1) / 2 - (pData.int_pad_width(PadstackStart + 1) / 2)) & ", 0.0, " & (-pData.int_pad_length(write_padstack_counter) / 2 + (pData.int_pad_width(PadstackStart + 1) / 2)) & ", 0)")
-                        Pantheon_padstack_write_file.WriteLine("        path(""PAD"", " & pData.int_pad_width(PadstackStart + 1) & ", @solid, @circular, " & (pData.int_pad_length(PadstackStart + 1) / 2 - (pData.int_pad_width(PadstackStart + 1) / 2)) & ", 0.0, " & (-pData.int_pad_length(write_padstack_counter) / 2 + (pData.int_pad_width(PadstackStart + 1) / 2)) & ", 0)")
+                        Pantheon_padstack_write_file.WriteLine("        path(""SIGNAL"", " & pData.int_pad_width(PadstackStart + 1) & ", @solid, @circular, " & (pData.int_pad_length(PadstackStart + 1) / 2 - (pData.int_pad_width(PadstackStart + 1) / 2)) & ", 0.0, " & (-pData.int_pad_length(PadstackStart + 1) / 2 + (pData.int_pad_width(PadstackStart + 1) / 2)) & ", 0)")
+                        Pantheon_padstack_write_file.WriteLine("        path(""POWER"", " & pData.int_pad_width(PadstackStart + 1) & ", @solid, @circular, " & (pData.int_pad_length(PadstackStart + 1) / 2 - (pData.int_pad_width(PadstackStart + 1) / 2)) & ", 0.0, " & (-pData.int_pad_length(PadstackStart + 1) / 2 + (pData.int_pad_width(PadstackStart + 1) / 2)) & ", 0)")
+                        Pantheon_padstack_write_file.WriteLine("        path(""SOLDER_MASK"", " & pData.int_pad_width(PadstackStart + 1) & ", @solid, @circular, " & (pData.int_pad_length(PadstackStart + 1) / 2 - (pData.int_pad_width(PadstackStart + 1) / 2)) & ", 0.0, " & (-pData.int_pad_length(PadstackStart + 1) / 2 + (pData.int_pad_width(PadstackStart + 1) / 2)) & ", 0)")
+                        Pantheon_padstack_write_file.WriteLine("        path(""PAD"", " & pData.int_pad_width(PadstackStart + 1) & ", @solid, @circular, " & (pData.int_pad_length(PadstackStart + 1) / 2 - (pData.int_pad_width(PadstackStart + 1) / 2)) & ", 0.0, " & (-pData.int_pad_length(PadstackStart + 1) / 2 + (pData.int_pad_width(PadstackStart + 1) / 2)) & ", 0)")
                     End If
                 ElseIf pData.int_pad_shape(PadstackStart + 1) = "circle" Then
 
@@ -395,6 +392,9 @@ Public Class PantheonLibrary_Old
                 End If
             End If
         End If
+        Pantheon_padstack_write_file.WriteLine("      }")
+        Pantheon_padstack_write_file.WriteLine("   }")
+        Pantheon_padstack_write_file.WriteLine("}")
         ' write_padstack_counter rises twice for each padstack written. Write sets it back to 0
         ' after map_padstacks has run.
         write_padstack_counter += 1
@@ -442,7 +442,7 @@ Public Class PantheonLibrary_Old
                     'zpath is "top", upath is "bottom, ypath is the underneath layer.
                     If pData.int_pad_rot(PadstackStart + 1) = 90 Then
 
-                        Pantheon_padstack_write = Pantheon_padstack_write & "        zpath(""PAD"", " & pData.int_pad_width(PadstackStart + 1) & ", @solid, @circular, 0.0, " & (-pData.int_pad_length(write_padstack_counter + 1) / 2 + (pData.int_pad_width(PadstackStart + 1) / 2)) & ", 0.0, " & (pData.int_pad_length(PadstackStart + 1) / 2 - (pData.int_pad_width(PadstackStart + 1) / 2)) & ")" & vbCrLf
+                        Pantheon_padstack_write = Pantheon_padstack_write & "        zpath(""PAD"", " & pData.int_pad_width(PadstackStart + 1) & ", @solid, @circular, 0.0, " & (-pData.int_pad_length(PadstackStart + 1) / 2 + (pData.int_pad_width(PadstackStart + 1) / 2)) & ", 0.0, " & (pData.int_pad_length(PadstackStart + 1) / 2 - (pData.int_pad_width(PadstackStart + 1) / 2)) & ")" & vbCrLf
 
                         If PadstackStart + 4 <= layer_count Then
 
@@ -464,7 +464,7 @@ Public Class PantheonLibrary_Old
                         End If
                     Else
 
-                        Pantheon_padstack_write = Pantheon_padstack_write & "        vpath(""PAD"", " & pData.int_pad_width(PadstackStart + 1) & ", @solid, @circular, " & (-pData.int_pad_length(write_padstack_counter) / 2 + (pData.int_pad_width(PadstackStart + 1) / 2)) & ", 0.0, " & (pData.int_pad_length(PadstackStart + 1) / 2 - (pData.int_pad_width(PadstackStart + 1) / 2)) & ", 0)" & vbCrLf 'add the +1 for sub_shape change
+                        Pantheon_padstack_write = Pantheon_padstack_write & "        vpath(""PAD"", " & pData.int_pad_width(PadstackStart + 1) & ", @solid, @circular, " & (-pData.int_pad_length(PadstackStart + 1) / 2 + (pData.int_pad_width(PadstackStart + 1) / 2)) & ", 0.0, " & (pData.int_pad_length(PadstackStart + 1) / 2 - (pData.int_pad_width(PadstackStart + 1) / 2)) & ", 0)" & vbCrLf 'add the +1 for sub_shape change
 
 
                         If PadstackStart + 4 <= layer_count Then
@@ -566,16 +566,16 @@ Public Class PantheonLibrary_Old
                 If pData.int_pad_shape(PadstackStart + 1) = "oval" Then
                     If pData.int_pad_rot(PadstackStart + 1) = 90 Then
 
-                        Pantheon_padstack_write = Pantheon_padstack_write & "        path(""SIGNAL"", " & pData.int_pad_width(PadstackStart + 1) & ", @solid, @circular, 0.0, " & (-pData.int_pad_length(write_padstack_counter) / 2 + (pData.int_pad_width(PadstackStart + 1) / 2)) & ", 0.0, " & (pData.int_pad_length(PadstackStart + 1) / 2 - (pData.int_pad_width(PadstackStart + 1) / 2)) & ")" & vbCrLf
-                        Pantheon_padstack_write = Pantheon_padstack_write & "        path(""POWER"", " & pData.int_pad_width(PadstackStart + 1) & ", @solid, @circular, 0.0, " & (-pData.int_pad_length(write_padstack_counter) / 2 + (pData.int_pad_width(PadstackStart + 1) / 2)) & ", 0.0, " & (pData.int_pad_length(PadstackStart + 1) / 2 - (pData.int_pad_width(PadstackStart + 1) / 2)) & ")" & vbCrLf
-                        Pantheon_padstack_write = Pantheon_padstack_write & "        path(""SOLDER_MASK"", " & pData.int_pad_width(PadstackStart + 1) & ", @solid, @circular, 0.0, " & (-pData.int_pad_length(write_padstack_counter) / 2 + (pData.int_pad_width(PadstackStart + 1) / 2)) & ", 0.0, " & (pData.int_pad_length(PadstackStart + 1) / 2 - (pData.int_pad_width(PadstackStart + 1) / 2)) & ")" & vbCrLf
-                        Pantheon_padstack_write = Pantheon_padstack_write & "        path(""PAD"", " & pData.int_pad_width(PadstackStart + 1) & ", @solid, @circular, 0.0, " & (-pData.int_pad_length(write_padstack_counter) / 2 + (pData.int_pad_width(PadstackStart + 1) / 2)) & ", 0.0, " & (pData.int_pad_length(PadstackStart + 1) / 2 - (pData.int_pad_width(PadstackStart + 1) / 2)) & ")" & vbCrLf
+                        Pantheon_padstack_write = Pantheon_padstack_write & "        path(""SIGNAL"", " & pData.int_pad_width(PadstackStart + 1) & ", @solid, @circular, 0.0, " & (-pData.int_pad_length(PadstackStart + 1) / 2 + (pData.int_pad_width(PadstackStart + 1) / 2)) & ", 0.0, " & (pData.int_pad_length(PadstackStart + 1) / 2 - (pData.int_pad_width(PadstackStart + 1) / 2)) & ")" & vbCrLf
+                        Pantheon_padstack_write = Pantheon_padstack_write & "        path(""POWER"", " & pData.int_pad_width(PadstackStart + 1) & ", @solid, @circular, 0.0, " & (-pData.int_pad_length(PadstackStart + 1) / 2 + (pData.int_pad_width(PadstackStart + 1) / 2)) & ", 0.0, " & (pData.int_pad_length(PadstackStart + 1) / 2 - (pData.int_pad_width(PadstackStart + 1) / 2)) & ")" & vbCrLf
+                        Pantheon_padstack_write = Pantheon_padstack_write & "        path(""SOLDER_MASK"", " & pData.int_pad_width(PadstackStart + 1) & ", @solid, @circular, 0.0, " & (-pData.int_pad_length(PadstackStart + 1) / 2 + (pData.int_pad_width(PadstackStart + 1) / 2)) & ", 0.0, " & (pData.int_pad_length(PadstackStart + 1) / 2 - (pData.int_pad_width(PadstackStart + 1) / 2)) & ")" & vbCrLf
+                        Pantheon_padstack_write = Pantheon_padstack_write & "        path(""PAD"", " & pData.int_pad_width(PadstackStart + 1) & ", @solid, @circular, 0.0, " & (-pData.int_pad_length(PadstackStart + 1) / 2 + (pData.int_pad_width(PadstackStart + 1) / 2)) & ", 0.0, " & (pData.int_pad_length(PadstackStart + 1) / 2 - (pData.int_pad_width(PadstackStart + 1) / 2)) & ")" & vbCrLf
                     Else
 
-                        Pantheon_padstack_write = Pantheon_padstack_write & "        path(""SIGNAL"", " & pData.int_pad_width(PadstackStart + 1) & ", @solid, @circular, " & (-pData.int_pad_length(write_padstack_counter) / 2 + (pData.int_pad_width(PadstackStart + 1) / 2)) & ", 0.0, " & (pData.int_pad_length(PadstackStart + 1) / 2 - (pData.int_pad_width(PadstackStart + 1) / 2)) & ", 0)" & vbCrLf 'add the +1 for sub_shape change
-                        Pantheon_padstack_write = Pantheon_padstack_write & "        path(""POWER"", " & pData.int_pad_width(PadstackStart + 1) & ", @solid, @circular, " & (-pData.int_pad_length(write_padstack_counter) / 2 + (pData.int_pad_width(PadstackStart + 1) / 2)) & ", 0.0, " & (pData.int_pad_length(PadstackStart + 1) / 2 - (pData.int_pad_width(PadstackStart + 1) / 2)) & ", 0)" & vbCrLf 'add the +1 for sub_shape change
-                        Pantheon_padstack_write = Pantheon_padstack_write & "        path(""SOLDER_MASK"", " & pData.int_pad_width(PadstackStart + 1) & ", @solid, @circular, " & (-pData.int_pad_length(write_padstack_counter) / 2 + (pData.int_pad_width(PadstackStart + 1) / 2)) & ", 0.0, " & (pData.int_pad_length(PadstackStart + 1) / 2 - (pData.int_pad_width(PadstackStart + 1) / 2)) & ", 0)" & vbCrLf 'add the +1 for sub_shape change
-                        Pantheon_padstack_write = Pantheon_padstack_write & "        path(""PAD"", " & pData.int_pad_width(PadstackStart + 1) & ", @solid, @circular, " & (-pData.int_pad_length(write_padstack_counter) / 2 + (pData.int_pad_width(PadstackStart + 1) / 2)) & ", 0.0, " & (pData.int_pad_length(PadstackStart + 1) / 2 - (pData.int_pad_width(PadstackStart + 1) / 2)) & ", 0)" & vbCrLf 'add the +1 for sub_shape change
+                        Pantheon_padstack_write = Pantheon_padstack_write & "        path(""SIGNAL"", " & pData.int_pad_width(PadstackStart + 1) & ", @solid, @circular, " & (-pData.int_pad_length(PadstackStart + 1) / 2 + (pData.int_pad_width(PadstackStart + 1) / 2)) & ", 0.0, " & (pData.int_pad_length(PadstackStart + 1) / 2 - (pData.int_pad_width(PadstackStart + 1) / 2)) & ", 0)" & vbCrLf 'add the +1 for sub_shape change
+                        Pantheon_padstack_write = Pantheon_padstack_write & "        path(""POWER"", " & pData.int_pad_width(PadstackStart + 1) & ", @solid, @circular, " & (-pData.int_pad_length(PadstackStart + 1) / 2 + (pData.int_pad_width(PadstackStart + 1) / 2)) & ", 0.0, " & (pData.int_pad_length(PadstackStart + 1) / 2 - (pData.int_pad_width(PadstackStart + 1) / 2)) & ", 0)" & vbCrLf 'add the +1 for sub_shape change
+                        Pantheon_padstack_write = Pantheon_padstack_write & "        path(""SOLDER_MASK"", " & pData.int_pad_width(PadstackStart + 1) & ", @solid, @circular, " & (-pData.int_pad_length(PadstackStart + 1) / 2 + (pData.int_pad_width(PadstackStart + 1) / 2)) & ", 0.0, " & (pData.int_pad_length(PadstackStart + 1) / 2 - (pData.int_pad_width(PadstackStart + 1) / 2)) & ", 0)" & vbCrLf 'add the +1 for sub_shape change
+                        Pantheon_padstack_write = Pantheon_padstack_write & "        path(""PAD"", " & pData.int_pad_width(PadstackStart + 1) & ", @solid, @circular, " & (-pData.int_pad_length(PadstackStart + 1) / 2 + (pData.int_pad_width(PadstackStart + 1) / 2)) & ", 0.0, " & (pData.int_pad_length(PadstackStart + 1) / 2 - (pData.int_pad_width(PadstackStart + 1) / 2)) & ", 0)" & vbCrLf 'add the +1 for sub_shape change
 
                     End If
                 ElseIf pData.int_pad_shape(PadstackStart + 1) = "circle" Then
