@@ -821,7 +821,7 @@ Public Class PantheonPartLineText
                                                                                 Height, _
                                                                                 5) & ", @CC, " & _
                             Math.Round(Rotation, _
-                                   1) & ", " & ConvertUnits(0.75, PrilaRo.Units.Millimeters, StoreUnits) & ", " & Math.Round(Width, 5) & _
+                                   1) & ", " & ConvertUnits(0.75, PrilaRo.Units.Millimeters, ExtractUnits) & ", " & Math.Round(Width, 5) & _
                                                                          ", ""std"", 0, @nomirror, @right_reading, @no_multiline)")
 
     End Sub
