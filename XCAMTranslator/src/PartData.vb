@@ -1444,7 +1444,7 @@ Public Class PartData
         Dim PartLine As String
 
         ExitCode = 20
-        PartFS = New IO.FileStream(SourcePartFile, IO.FileMode.Open)
+        PartFS = New IO.FileStream(SourcePartFile, IO.FileMode.Open, IO.FileAccess.Read)
         PartStreamRead = New IO.StreamReader(PartFS)
 
         ExitCode = 21
@@ -1554,14 +1554,12 @@ Public Class PartData
 
         EndSearch = False
         ' The search is circular. It runs from the current decal to the end of the file, then from
-        ' the start back up to this position, because parts need not come in the same order as
-        ' their decals. The limit is the underlying stream's position, which is ahead of the line
-        ' just returned by whatever StreamReader has already buffered.
+        ' the start of the file, because parts need not come in the same order as their decals.
+        ' EndSearchPosition records the underlying stream's position when the search began.
         EndSearchPosition = _DecalStreamRead.BaseStream.Position
-        ' Decals are matched by prefix, so a header whose name only begins with DecalName also
-        ' matches. The first such header reached wins. DecalLine must not be Nothing here, which
-        ' holds while the file still has its *END* line ahead of the reader.
-        If DecalLine.StartsWith(DecalName) Then
+        ' Decals are matched by the whole first field of the header line. When DecalLine is
+        ' Nothing, the previous search ended at the end of the file and this one wraps at once.
+        If DecalLine IsNot Nothing AndAlso (DecalLine & " ").StartsWith(DecalName & " ") Then
             DefinitionFound = True
         End If
         PartName = DecalName
@@ -1576,7 +1574,7 @@ Public Class PartData
             Loop
             'if a section line is found or the end of file is reached, stop
             If DecalLine IsNot Nothing Then
-                If DecalLine.StartsWith(DecalName) Then
+                If (DecalLine & " ").StartsWith(DecalName & " ") Then
                     DefinitionFound = True
                     Exit Do
                 End If
@@ -1597,24 +1595,23 @@ Public Class PartData
             DecalLine = _DecalStreamRead.ReadLine()
         End If
 
-        ' Second pass, from the start of the file up to the original position. A False result
-        ' leaves the reader somewhere before that position, and Read then skips the decal without
-        ' counting it.
-        Do While Not DefinitionFound And EndSearchPosition > _DecalStreamRead.BaseStream.Position
+        ' Second pass, from the start of the file up to *END* or the end of the file. A False
+        ' result leaves the reader there, and Read then skips the decal without counting it.
+        Do While Not DefinitionFound And DecalLine IsNot Nothing
 
-            Do While EndSearchPosition > _DecalStreamRead.BaseStream.Position And DecalLine = ""
+            Do While DecalLine IsNot Nothing AndAlso DecalLine = ""
                 DecalLine = _DecalStreamRead.ReadLine()
             Loop
 
-            If EndSearchPosition <= _DecalStreamRead.BaseStream.Position Then Exit Do
+            If DecalLine Is Nothing OrElse DecalLine.StartsWith("*END*") Then Exit Do
 
             'if a section line is found stop
-            If DecalLine.StartsWith(DecalName) Then
+            If (DecalLine & " ").StartsWith(DecalName & " ") Then
                 DefinitionFound = True
                 Exit Do
             End If
 
-            Do While EndSearchPosition > _DecalStreamRead.BaseStream.Position And DecalLine <> ""
+            Do While DecalLine IsNot Nothing AndAlso DecalLine <> ""
                 DecalLine = _DecalStreamRead.ReadLine()
             Loop
         Loop
@@ -1684,8 +1681,9 @@ Public Class PartData
                 If int_part_attributes_name(I) = """Geometry.Height""" Then
                     int_part_geometryheight_att = -1
                     int_part_geometryheight = int_part_attributes_value(I)
-                    ' The part-type reading removes only "mm" and spaces, not "mil".
+                    ' The unit text is removed without converting, as in the decal reading.
                     int_part_geometryheight = Replace(int_part_geometryheight, "mm", "")
+                    int_part_geometryheight = Replace(int_part_geometryheight, "mil", "")
                     int_part_geometryheight = Replace(int_part_geometryheight, " ", "")
                 End If
 
@@ -2477,7 +2475,7 @@ ReadDecalPins1:
             If _PartFS Is Nothing Then
                 ExitCode = 20
                 'Open the source part file
-                _PartFS = New IO.FileStream(SourcePartFile, IO.FileMode.Open)
+                _PartFS = New IO.FileStream(SourcePartFile, IO.FileMode.Open, IO.FileAccess.Read)
                 _PartStreamRead = New IO.StreamReader(_PartFS)
 
                 'skip the first line
@@ -2492,7 +2490,7 @@ ReadDecalPins1:
                 ExitCode = 25
 
                 'Open the source decal file
-                _DecalFS = New IO.FileStream(SourceDecalFile, IO.FileMode.Open)
+                _DecalFS = New IO.FileStream(SourceDecalFile, IO.FileMode.Open, IO.FileAccess.Read)
                 _DecalStreamRead = New IO.StreamReader(_DecalFS)
 
                 'skip the first line
@@ -2505,12 +2503,12 @@ ReadDecalPins1:
 
             'moreparts
             ExitCode = 27
-            ' And does not short-circuit, so ReadToNext_PartType runs on every call, not just the
-            ' last one. Each call moves _Partline past blank lines onto the next part header even
-            ' when this part still has decals left, and ReadPartTypeHeader below relies on that
-            ' position. The run ends only when the decal count has reached the precomputed total
-            ' and the part file has no further part type before *END* or the end of the file.
-            If ((_PartCount = NumberOfParts) And (ReadToNext_PartType(_Partline) = False)) Then
+            ' AndAlso short-circuits, so ReadToNext_PartType runs here only once the decal count
+            ' has reached the total. Before a new part's header is parsed, _Partline is moved past
+            ' blank lines onto that header below. The run ends only when the decal count has reached
+            ' the precomputed total and the part file has no further part type before *END* or the
+            ' end of the file.
+            If ((_PartCount = NumberOfParts) AndAlso (ReadToNext_PartType(_Partline) = False)) Then
                 ExitCode = 99
                 txtMessage = txtMessage & PartCounter.ToString("0") & " part(s) saved to directory:" & vbCrLf & LibDirectory
             Else
@@ -2523,6 +2521,7 @@ ReadDecalPins1:
                 ' DecalNames is Nothing at the start of each part. The header is parsed once per
                 ' part, and its colon-separated decal field gives one Read call per decal.
                 If DecalNames Is Nothing Then
+                    ReadToNext_PartType(_Partline)
                     ReadPartTypeHeader(_Partline)
                     DecalNames = int_part_decal_name.Split(New Char() {":"c})
                     CurrentDecal = 0
