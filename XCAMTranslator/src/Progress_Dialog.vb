@@ -14,7 +14,7 @@ Public Class Progress_Dialog
 
     Sub HandleFormClosed(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosedEventArgs) Handles MyBase.FormClosed
         ' Thread should not alive at this moment, but...
-        If oThread.IsAlive Then
+        If oThread IsNot Nothing AndAlso oThread.IsAlive Then
             oThread.Abort()
         End If
     End Sub
