@@ -77,20 +77,21 @@ Public Class XCAMLine
 
     '-----------------------------------------------------------------------------------------------------------------
     Public Overrides Sub RoundValues()
-        ' Goes through the properties. Each value is read in ExtractUnits, rounded for StoreUnits,
-        ' then stored through the ReadUnits conversion.
-        EndPointX = XCAMFunctions.RoundValue(EndPointX, StoreUnits)
-        EndPointY = XCAMFunctions.RoundValue(EndPointY, StoreUnits)
+        ' The stored values are rounded in StoreUnits, the units they are kept in.
+        _EndPointX = XCAMFunctions.RoundValue(_EndPointX, StoreUnits)
+        _EndPointY = XCAMFunctions.RoundValue(_EndPointY, StoreUnits)
     End Sub
     '-----------------------------------------------------------------------------------------------------------------
     Public Overrides Sub ChangeUnits(ByVal uType As UnitType, ByVal xUnits As Units, ByVal Recurse As RecursionType)
-        ' Only the unit setting changes here. The stored end-point numbers are not converted.
+        ' A StoreUnits change converts the stored end-point numbers to the new unit.
         Select Case uType
             Case UnitType.Extract
                 ExtractUnits = xUnits
             Case UnitType.Read
                 ReadUnits = xUnits
             Case UnitType.Store
+                _EndPointX = ConvertUnits(_EndPointX, StoreUnits, xUnits)
+                _EndPointY = ConvertUnits(_EndPointY, StoreUnits, xUnits)
                 StoreUnits = xUnits
         End Select
     End Sub
@@ -100,7 +101,7 @@ Public Class XCAMLine
         Read = True
         Try
             ParentDoc.Load(XMLFilename)
-            Call Read(ParentDoc.DocumentElement)
+            Read = Read(ParentDoc.DocumentElement)
         Catch ex As Exception
             MsgBox(My.Resources.Resources.UnableToLoadXMLFile)
             Trace.WriteLine(ex.ToString)
@@ -198,10 +199,10 @@ Public Class XCAMLine
     End Operator
     '-----------------------------------------------------------------------------------------------------------------
     Public Overrides Function Clone() As XCAMPrimitive
-        ' The clone gets no ID. Its values pass through both the getter and setter conversions.
+        ' The clone gets no ID. The stored values are copied, as both lines keep them in StoreUnits.
         Dim ReturnLine As New XCAMLine(Format, ReadUnits, StoreUnits, ExtractUnits)
-        ReturnLine.EndPointX = EndPointX
-        ReturnLine.EndPointY = EndPointY
+        ReturnLine._EndPointX = _EndPointX
+        ReturnLine._EndPointY = _EndPointY
         Clone = ReturnLine
     End Function
     '-----------------------------------------------------------------------------------------------------------------
