@@ -398,12 +398,12 @@ Public Class XCAMPadstack
     ''' <returns>true if successful</returns>
     Public Overloads Function Read(ByVal XMLFilename As String) As Boolean
         Dim LoadedXML As New XmlDocument
-        ' Only an exception from loading or reading makes this return False. The user is shown a
-        ' message and the exception is written to the trace.
+        ' An exception from loading or reading, or a False from Read(Node), makes this return
+        ' False. On an exception the user is shown a message and it is written to the trace.
         Read = True
         Try
             LoadedXML.Load(XMLFilename)
-            Read(LoadedXML.DocumentElement)
+            Read = Read(LoadedXML.DocumentElement)
         Catch ex As Exception
             MsgBox(My.Resources.UnableToLoadXMLFile)
             Trace.WriteLine(ex.ToString)
