@@ -199,7 +199,7 @@ Public Class XCAMPadstacks
         Read = True
         Try
             LoadedXML.Load(XMLFilename)
-            Read(LoadedXML.DocumentElement)
+            Read = Read(LoadedXML.DocumentElement)
         Catch ex As Exception
             MsgBox(My.Resources.UnableToLoadXMLFile)
             Trace.WriteLine(ex.ToString)
