@@ -228,7 +228,7 @@ Public Class XCAMBoard
 
         Try
             XMLDoc.Load(XMLFilename)
-            Me.Read(XMLDoc.DocumentElement)
+            Status = Me.Read(XMLDoc.DocumentElement)
         Catch myException As Exception
             MsgBox(My.Resources.UnableToLoadXMLFile)
             Trace.WriteLine(myException.ToString)
