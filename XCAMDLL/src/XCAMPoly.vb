@@ -1139,10 +1139,10 @@ Public Class XCAMPoly
         Try
             xdoc.Load(XMLFilename)                          'Read the document.
 
-            ' The Boolean from Read(node) is not checked. A root element with another name shows
-            ' its own message, and this method still returns True. Exceptions from either step,
-            ' such as a bad Closed value, end in the Catch.
-            Read(xdoc.DocumentElement)                      'Populate the value based on the XML
+            ' The Boolean from Read(node) is returned. A root element with another name shows
+            ' its own message and gives False. Exceptions from either step, such as a bad Closed
+            ' value, end in the Catch.
+            Result = Read(xdoc.DocumentElement)                      'Populate the value based on the XML
         Catch ex As Exception
             ' Failure is reported with a message box and a trace line, then as a False return;
             ' nothing is rethrown.
