@@ -412,7 +412,7 @@ Public Class XCAMGraphicPlacements
 
         Try
             document.Load(XMLFilename)
-            Read(document.DocumentElement)
+            Read = Me.Read(document.DocumentElement)
         Catch e As Exception
             MsgBox(My.Resources.UnableToLoadXMLFile)
             Trace.WriteLine(e.ToString)
@@ -616,7 +616,7 @@ Public Class XCAMGraphics
 
         Try
             document.Load(XMLFilename)
-            Read(document.DocumentElement)
+            Read = Me.Read(document.DocumentElement)
         Catch e As Exception
             MsgBox(My.Resources.UnableToLoadXMLFile)
             Trace.WriteLine(e.ToString)
@@ -854,7 +854,7 @@ Public Class XCAMHole
 
         Try
             document.Load(XMLFilename)
-            Read(document.DocumentElement)
+            Read = Me.Read(document.DocumentElement)
         Catch e As Exception
             MsgBox(My.Resources.UnableToLoadXMLFile)
             Trace.WriteLine(e.ToString)
