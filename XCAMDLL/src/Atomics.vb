@@ -185,7 +185,7 @@ Public Class XCAMSquares
       FindSquare = Nothing
 
       ' A negative or too-large index returns Nothing rather than throwing, unlike RemoveAt.
-      If (Not Squares Is Nothing) And (index >= 0) And (index < Squares.Count) Then
+      If (Not Squares Is Nothing) AndAlso (index >= 0) AndAlso (index < Squares.Count) Then
          FindSquare = Squares(index)
       End If
 
