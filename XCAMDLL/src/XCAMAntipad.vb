@@ -57,9 +57,8 @@ Public Class XCAMAntipad
 
         Try
             XMLDoc.Load(XMLFilename)
-            ' The result of Read(Node) is discarded, so this overload returns False only when
-            ' loading or parsing throws.
-            Read(XMLDoc.DocumentElement)
+            ' The result of Read(Node) is returned, so a wrong root element also gives False.
+            Read = Read(XMLDoc.DocumentElement)
         Catch ExceptionThrown
             MsgBox(My.Resources.UnableToLoadXMLFile)
             Trace.WriteLine(ExceptionThrown.ToString)
@@ -161,7 +160,7 @@ Public Class XCAMAntipad
     Public Overrides Function Clone() As XCAMPrimitive
         ' The clone keeps Format and all three units but not the ID.
         Dim tAntipad As New XCAMAntipad(Format, ReadUnits, StoreUnits, ExtractUnits)
-        tAntipad.Size = Size
+        tAntipad._Size = _Size
         Clone = tAntipad
     End Function
 
