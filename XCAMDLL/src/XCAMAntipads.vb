@@ -120,8 +120,8 @@ Public Class XCAMAntipads
 
         Try
             XMLDoc.Load(XMLFilename)
-            ' The result of Read(Node) is discarded; only a load or parse exception returns False.
-            Read(XMLDoc.DocumentElement)
+            ' The result of Read(Node) is returned, so a wrong root element also gives False.
+            Read = Read(XMLDoc.DocumentElement)
         Catch ExceptionThrown
             MsgBox(My.Resources.UnableToLoadXMLFile)
             Trace.WriteLine(ExceptionThrown.ToString)
