@@ -87,4 +87,27 @@ Public Class XCAMDLLTests
         doc.ChangeUnits(UnitType.Extract, Units.Millimeters, RecursionType.Recurse)
         Assert.Equal(mm, Lengths(lp))
     End Sub
+
+    <Fact>
+    Public Sub LandPattern_WithoutHeight_WrittenInMils_StaysWithoutHeight()
+        Dim doc = NewPart()
+        doc.LandPatterns(0).Height = -1
+        doc.ChangeUnits(UnitType.Extract, Units.Mils, RecursionType.Recurse)
+        Assert.Equal(-1.0, WriteAndRead(doc).Height)
+    End Sub
+
+    <Fact>
+    Public Sub LandPattern_WithoutPins_ReadsBack()
+        Dim doc As New XCAM
+        doc.Add(New XCAMLandPattern(PCBFormat.XCAM, Units.Millimeters, Units.Millimeters, Units.Millimeters) With {.LandPatternUnits = Units.Millimeters, .Name = "FID1"})
+        Assert.Equal("FID1", WriteAndRead(doc).Name)
+    End Sub
+
+    <Fact>
+    Public Sub ReducePadstackRotations_PadsAtMinus90_TurnsThePinTo270()
+        Dim lp = NewPart().LandPatterns(0)
+        lp.FindPin("1").Padstack.Pads(0).Rotation = -90
+        lp.ReducePadstackRotations()
+        Assert.Equal(270.0, lp.FindPin("1").Rotation)
+    End Sub
 End Class
