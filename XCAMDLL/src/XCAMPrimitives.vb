@@ -303,6 +303,7 @@ Public Class XCAMPrimitives
     End Sub
 
     Private Sub Add(ByVal xSquare As XCAMSquare)
+        If Squares IsNot Nothing Then _CurrentSquareNumber = Math.Max(_CurrentSquareNumber, Squares.NumSquares + 1)
         xSquare.ID = "SQ" & _CurrentSquareNumber
         _CurrentSquareNumber = _CurrentSquareNumber + 1
         If Squares Is Nothing Then
@@ -312,6 +313,7 @@ Public Class XCAMPrimitives
     End Sub
 
     Private Sub Add(ByVal xLine As XCAMLine)
+        If Lines IsNot Nothing Then _CurrentLineNumber = Math.Max(_CurrentLineNumber, Lines.NumLines + 1)
         xLine.ID = "L" & _CurrentLineNumber
         _CurrentLineNumber = _CurrentLineNumber + 1
         If Lines Is Nothing Then
@@ -321,6 +323,7 @@ Public Class XCAMPrimitives
     End Sub
 
     Private Sub Add(ByVal xCircle As XCAMCircle)
+        If Circles IsNot Nothing Then _CurrentCircleNumber = Math.Max(_CurrentCircleNumber, Circles.NumCircles + 1)
         xCircle.ID = "C" & _CurrentCircleNumber
         _CurrentCircleNumber = _CurrentCircleNumber + 1
         If Circles Is Nothing Then
@@ -330,6 +333,7 @@ Public Class XCAMPrimitives
     End Sub
 
     Private Sub Add(ByVal xText As XCAMText)
+        If Texts IsNot Nothing Then _CurrentTextNumber = Math.Max(_CurrentTextNumber, Texts.NumTexts + 1)
         xText.ID = "T" & _CurrentTextNumber
         _CurrentTextNumber = _CurrentTextNumber + 1
         If Texts Is Nothing Then
@@ -339,6 +343,7 @@ Public Class XCAMPrimitives
     End Sub
 
     Private Sub Add(ByVal xThermal As XCAMThermal)
+        If Thermals IsNot Nothing Then _CurrentThermalNumber = Math.Max(_CurrentThermalNumber, Thermals.NumThermals + 1)
         xThermal.ID = "TH" & _CurrentThermalNumber
         _CurrentThermalNumber = _CurrentThermalNumber + 1
         If Thermals Is Nothing Then
@@ -348,6 +353,7 @@ Public Class XCAMPrimitives
     End Sub
 
     Private Sub Add(ByVal xAntipad As XCAMAntipad)
+        If Antipads IsNot Nothing Then _CurrentAntipadNumber = Math.Max(_CurrentAntipadNumber, Antipads.NumAntipads + 1)
         xAntipad.ID = "AP" & _CurrentAntipadNumber
         _CurrentAntipadNumber = _CurrentAntipadNumber + 1
         If Antipads Is Nothing Then
@@ -357,6 +363,7 @@ Public Class XCAMPrimitives
     End Sub
 
     Private Sub Add(ByVal xPoly As XCAMPoly)
+        If Polys IsNot Nothing Then _CurrentPolyNumber = Math.Max(_CurrentPolyNumber, Polys.NumPolys + 1)
         xPoly.ID = "PL" & _CurrentPolyNumber
         _CurrentPolyNumber = _CurrentPolyNumber + 1
         If Polys Is Nothing Then
@@ -453,7 +460,7 @@ Public Class XCAMPrimitives
         xmlDoc.XmlResolver = Nothing
         Try
             xmlDoc.Load(XMLFilename)
-            Read(xmlDoc.DocumentElement)
+            Rtn = Read(xmlDoc.DocumentElement)
         Catch ex As Exception
             MsgBox(My.Resources.UnableToLoadXMLFile)
             Trace.WriteLine(ex.ToString)
