@@ -263,6 +263,7 @@ Public Class XCAMRectangle
                 For i = (CornerStyles.Count - 1) To 4 Step -1
                     CornerStyles.RemoveAt(i)
                 Next
+                CornerStyles(0) = Style
             End If
         Else
             Add_CornerStyle(Style)
@@ -289,6 +290,7 @@ Public Class XCAMRectangle
                 For i = (CornerSwitch.Count - 1) To 4 Step -1
                     CornerSwitch.RemoveAt(i)
                 Next
+                CornerSwitch(0) = [Switch]
             End If
         Else
             Add_CornerSwitch([Switch])
@@ -345,6 +347,7 @@ Public Class XCAMRectangle
                 For i = (CornerStyles.Count - 1) To 4 Step -1
                     CornerStyles.RemoveAt(i)
                 Next
+                CornerStyles(1) = Style
             End If
         Else
             Add_CornerStyle(XCAMCornerStyle.Straight)
@@ -366,6 +369,7 @@ Public Class XCAMRectangle
                 For i = (CornerSwitch.Count - 1) To 4 Step -1
                     CornerSwitch.RemoveAt(i)
                 Next
+                CornerSwitch(1) = [Switch]
             End If
         Else
             Add_CornerSwitch(True)
@@ -422,6 +426,7 @@ Public Class XCAMRectangle
                 For i = (CornerStyles.Count - 1) To 4 Step -1
                     CornerStyles.RemoveAt(i)
                 Next
+                CornerStyles(2) = Style
             End If
         Else
             Add_CornerStyle(XCAMCornerStyle.Straight)
@@ -443,6 +448,7 @@ Public Class XCAMRectangle
                 For i = (CornerSwitch.Count - 1) To 4 Step -1
                     CornerSwitch.RemoveAt(i)
                 Next
+                CornerSwitch(2) = [Switch]
             End If
         Else
             Add_CornerSwitch(True)
@@ -502,6 +508,7 @@ Public Class XCAMRectangle
                 For i = (CornerStyles.Count - 1) To 4 Step -1
                     CornerStyles.RemoveAt(i)
                 Next
+                CornerStyles(3) = Style
             End If
         Else
             Add_CornerStyle(XCAMCornerStyle.Straight)
@@ -523,6 +530,7 @@ Public Class XCAMRectangle
                 For i = (CornerSwitch.Count - 1) To 4 Step -1
                     CornerSwitch.RemoveAt(i)
                 Next
+                CornerSwitch(3) = [Switch]
             End If
         Else
             Add_CornerSwitch(True)
