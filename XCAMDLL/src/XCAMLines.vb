@@ -77,7 +77,7 @@ Public Class XCAMLines
 
 	Public Function FindLine(ByVal index As Integer) As XCAMLine
 		FindLine = Nothing
-		If Not (Lines Is Nothing) And index >= 0 And index < Lines.Count Then FindLine = Lines(index)
+		If Not (Lines Is Nothing) AndAlso index >= 0 AndAlso index < Lines.Count Then FindLine = Lines(index)
 	End Function
 	
 	Public Function NumLines() As Integer
