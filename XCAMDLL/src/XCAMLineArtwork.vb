@@ -232,7 +232,7 @@ Public Class XCAMLineArtwork
 		NewLineArtwork.Type = Type
 		NewLineArtwork.Rotation = Rotation
 		NewLineArtwork.Layer = Layer
-		NewLineArtwork.LineWidth = LineWidth
+		NewLineArtwork._LineWidth = _LineWidth
         If (Primitive IsNot Nothing) Then NewLineArtwork.Primitive = Primitive.Clone()
 		Clone = NewLineArtwork
 	End Function
