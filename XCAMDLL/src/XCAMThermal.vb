@@ -112,9 +112,9 @@ Public Class XCAMThermal
 
         Try
             xDoc.Load(XMLFilename)
-            ' The Boolean from Read(node) is not used. False here means the load or a conversion
+            ' The Boolean from Read(node) is returned. False also means the load or a conversion
             ' threw.
-            Read(xDoc.DocumentElement)
+            tBoolean = Read(xDoc.DocumentElement)
         Catch e As Exception
             MsgBox(My.Resources.UnableToLoadXMLFile)
             Trace.WriteLine(e.ToString)
