@@ -116,7 +116,7 @@ Public Class XCAMTexts
 
         Try
             xDoc.Load(XMLFilename)
-            Read(xDoc.DocumentElement)
+            tBoolean = Read(xDoc.DocumentElement)
         Catch e As Exception
             MsgBox(My.Resources.UnableToLoadXMLFile)
             Trace.WriteLine(e.ToString)
