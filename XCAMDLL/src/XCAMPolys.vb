@@ -132,8 +132,8 @@ Public Class XCAMPolys
 
         Try
             xDoc.Load(XMLFilename)
-            ' The node result is ignored. Only a load or parse exception returns False.
-            Read(CType(xDoc.DocumentElement, XmlNode))
+            ' The node result is returned. A load or parse exception also returns False.
+            Read = Read(CType(xDoc.DocumentElement, XmlNode))
         Catch ex As Exception
             MsgBox(My.Resources.UnableToLoadXMLFile)
             Trace.WriteLine(ex.ToString)
