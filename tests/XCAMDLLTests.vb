@@ -89,11 +89,14 @@ Public Class XCAMDLLTests
     End Sub
 
     <Fact>
-    Public Sub LandPattern_WithoutHeight_WrittenInMils_StaysWithoutHeight()
+    Public Sub WrittenInMils_NoHeightAndPinRotation_ReadBackUnscaled()
         Dim doc = NewPart()
         doc.LandPatterns(0).Height = -1
+        doc.LandPatterns(0).FindPin("1").Rotation = 90
         doc.ChangeUnits(UnitType.Extract, Units.Mils, RecursionType.Recurse)
-        Assert.Equal(-1.0, WriteAndRead(doc).Height)
+        Dim back = WriteAndRead(doc)
+        Assert.Equal(-1.0, back.Height)
+        Assert.Equal(90.0, back.FindPin("1").Rotation)
     End Sub
 
     <Fact>
@@ -109,5 +112,21 @@ Public Class XCAMDLLTests
         lp.FindPin("1").Padstack.Pads(0).Rotation = -90
         lp.ReducePadstackRotations()
         Assert.Equal(270.0, lp.FindPin("1").Rotation)
+    End Sub
+
+    <Fact>
+    Public Sub Square_WithDifferentCornerLengths_KeepsThemThroughXml()
+        Dim mm = Units.Millimeters, f = PCBFormat.XCAM
+        Dim sq As New XCAMSquare(f, mm, mm, mm, 1.0, 0.1, 0, 0, 0.1), back As New XCAMSquare(f, mm, mm, mm)
+        back.Read(sq.GenerateNode(New Xml.XmlDocument))
+        Assert.Equal({0.1, 0, 0, 0.1}, back.CornerLengths)
+    End Sub
+
+    <Fact>
+    Public Sub StraightRectangleOutline_IsRecognisedWithItsSize()
+        Dim gen As New XCAMVertexGenerator
+        Dim shape = gen.DetermineShape(gen.GenerateVertexes_4SidedShape(New XCAMPoint(0, 3), 0, 2.0, 1.0, XCAMCornerStyle.Straight, 0, Nothing))
+        Assert.Equal(XCAMPrimitiveType.Rectangle, shape.PrimitiveType)
+        Assert.Equal({2.0, 1.0, 3.0}, {shape.Length, shape.Width, shape.Y})
     End Sub
 End Class
