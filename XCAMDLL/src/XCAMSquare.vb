@@ -66,7 +66,7 @@ Public Class XCAMSquare
         End Get
     End Property
     ''' <summary>
-    ''' Returns 0 when there is no list and -1 when fewer than four lengths or more than four styles
+    ''' Returns 0 when there is no list and -1 when fewer or more than four lengths
     ''' are held. Otherwise it returns the shared length, in store units and unconverted, or -1 if
     ''' the lengths differ. For example, {0.5,0.5,0.5,0.5} gives 0.5 and {0.5,0,0.5,0.5} gives -1.
     ''' All zeros give 0, the same as no list.
@@ -75,7 +75,7 @@ Public Class XCAMSquare
         CornerLength = 0
         If CornerLengths Is Nothing Then Exit Function
         If CornerLengths.Count < 4 Then Return -1
-        If CornerStyles.Count > 4 Then Return -1
+        If CornerLengths.Count > 4 Then Return -1
         If CornerLengths(0) = CornerLengths(1) And CornerLengths(0) = CornerLengths(2) And CornerLengths(0) = CornerLengths(3) Then Return CornerLengths(0)
         Return -1
     End Function
