@@ -298,6 +298,9 @@ Fail:
                 b.deviceTypes(numDevices).attrs(t).keyword = pPartType.Attributes(t).Name
                 b.deviceTypes(numDevices).attrs(t).value = pPartType.Attributes(t).Value
             Next
+        Else
+            ' Empty rather than Nothing, as the Part-file ReadPart below leaves it: the writers loop over it.
+            ReDim b.deviceTypes(numDevices).attrs(-1)
         End If
 
         If Not pPartType.AlphaPins Is Nothing Then
