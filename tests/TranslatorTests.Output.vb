@@ -83,4 +83,31 @@ Partial Public Class TranslatorTests
         AssertHolds(Text, {"Name=""CAPC2013X130N""", "<Pin Name=""1"" X=""-1""", "<Pin Name=""2"" X=""1""", "Length=""1.25"" Width=""0.65"""}, Seen)
         Assert.Equal({"XCAMTranslator|1 part(s) in library CAPC2013X130N saved to directory:"}, Seen.Select(Function(s) s.Split(vbCr(0), vbLf(0))(0)))
     End Sub
+
+    ''' <summary>The two chips of one library to McCad's (default, older) writer in library mode: one file holding both symbols.</summary>
+    <Fact>
+    Public Sub McCadLibraryFile_HoldsEveryPart()
+        Dim Dir = NewDir("mccad two")
+        Dim Library As New XCAMLibrary(PCBFormat.Pads, Units.Millimeters, Units.Millimeters, Units.Millimeters) With {.Name = "NewParts"}
+        Library.Add(Chip("RESC2013X60N"))
+        Library.Add(Chip("CAPC2013X130N"))
+        Dim Doc As New XCAM
+        Doc.Add(Library)
+        Doc.Write(Path.Combine(Dir, "XCAMSource.XML"))
+        Dim Seen As List(Of String) = Nothing
+        Dim Text = Run(Dir, New XCAMInputConfig, "XCAMSource", New McCadOutputConfig, Seen)
+        AssertHolds(Text, {"(MCCAD PCB Library", "(SYMBOL ""RESC2013X60N""", "(SYMBOL ""CAPC2013X130N"""}, Seen)
+    End Sub
+
+    ''' <summary>The chip, which has no attributes, to Expedition's older writer: the cell file gets both pins.</summary>
+    <Fact>
+    Public Sub ExpeditionOld_CellOfAPartWithoutAttributes()
+        Dim Dir = NewDir("exp old chip")
+        Dim Doc As New XCAM
+        Doc.Add(Chip("CAPC2013X130N"))
+        Doc.Write(Path.Combine(Dir, "XCAMSource.XML"))
+        Dim Seen As List(Of String) = Nothing
+        Dim Text = Run(Dir, New XCAMInputConfig, "XCAMSource", New ExpeditionOutputConfig With {.NewCodeVersion = False}, Seen)
+        AssertHolds(Text, {".PACKAGE_CELL ""CAPC2013X130N""", "..PIN ""1""", "..PIN ""2"""}, Seen)
+    End Sub
 End Class
