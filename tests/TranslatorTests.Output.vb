@@ -110,4 +110,18 @@ Partial Public Class TranslatorTests
         Dim Text = Run(Dir, New XCAMInputConfig, "XCAMSource", New ExpeditionOutputConfig With {.NewCodeVersion = False}, Seen)
         AssertHolds(Text, {".PACKAGE_CELL ""CAPC2013X130N""", "..PIN ""1""", "..PIN ""2"""}, Seen)
     End Sub
+
+    ''' <summary>
+    ''' Two clockwise half circles of diameter 2 in a row, turned into Expedition coordinates (its cell
+    ''' writer garbles the file, so ExpeditionFunctions is called itself): each arc's start point holds
+    ''' radius -1, the end point 0.
+    ''' </summary>
+    <Fact>
+    Public Sub ExpeditionVertexes_TwoArcsInARow()
+        Dim mm = Units.Millimeters
+        Dim Vertexes As New List(Of XCAMVertex) From {New XCAMVertex(0, 0), New XCAMVertex(2, 0, -180.0) With {.Diameter = 2}, New XCAMVertex(0, 0, -180.0) With {.Diameter = 2}}
+        Dim Coords As List(Of XCAMTranslator.ExpeditionCoord) = Nothing
+        XCAMTranslator.ExpeditionFunctions.GenerateVertexes(Vertexes, Coords, PCBFormat.Expedition, mm, mm, mm)
+        Assert.Equal({-1.0, -1.0, 0.0}, Coords.Select(Function(c) c.Radius))
+    End Sub
 End Class
