@@ -84,10 +84,15 @@ Partial Public Class TranslatorTests
         Assert.Equal({"XCAMTranslator|1 part(s) in library CAPC2013X130N saved to directory:"}, Seen.Select(Function(s) s.Split(vbCr(0), vbLf(0))(0)))
     End Sub
 
-    ''' <summary>The two chips of one library to McCad's (default, older) writer in library mode: one file holding both symbols.</summary>
-    <Fact>
-    Public Sub McCadLibraryFile_HoldsEveryPart()
-        Dim Dir = NewDir("mccad two")
+    ''' <summary>
+    ''' The two chips of one library to a writer that puts a library in one file: McCad's (default, older) and
+    ''' CR5000's new one: both parts, and CR5000's technologies once.
+    ''' </summary>
+    <Theory>
+    <InlineData("McCad", "(MCCAD PCB Library|(SYMBOL ""RESC2013X60N""|(SYMBOL ""CAPC2013X130N""", 0)>
+    <InlineData("CR5000", "(footprint RESC2013X60N|(footprint CAPC2013X130N", 1)>
+    Public Sub MultiPartLibrary_HoldsEveryPart(Format As String, Expected As String, Technologies As Integer)
+        Dim Dir = NewDir("two " & Format)
         Dim Library As New XCAMLibrary(PCBFormat.Pads, Units.Millimeters, Units.Millimeters, Units.Millimeters) With {.Name = "NewParts"}
         Library.Add(Chip("RESC2013X60N"))
         Library.Add(Chip("CAPC2013X130N"))
@@ -95,8 +100,9 @@ Partial Public Class TranslatorTests
         Doc.Add(Library)
         Doc.Write(Path.Combine(Dir, "XCAMSource.XML"))
         Dim Seen As List(Of String) = Nothing
-        Dim Text = Run(Dir, New XCAMInputConfig, "XCAMSource", New McCadOutputConfig, Seen)
-        AssertHolds(Text, {"(MCCAD PCB Library", "(SYMBOL ""RESC2013X60N""", "(SYMBOL ""CAPC2013X130N"""}, Seen)
+        Dim Text = Run(Dir, New XCAMInputConfig, "XCAMSource", If(Format = "McCad", CType(New McCadOutputConfig, OutputFormatConfig), New CR5000OutputConfig With {.NewCodeVersion = True}), Seen)
+        AssertHolds(Text, Expected.Split("|"c), Seen)
+        Assert.Equal(Technologies, Text.Split({"(technology FootprintDB"}, StringSplitOptions.None).Length - 1)
     End Sub
 
     ''' <summary>The chip, which has no attributes, to Expedition's older writer: the cell file gets both pins.</summary>

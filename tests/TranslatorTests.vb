@@ -185,6 +185,27 @@ Public Class TranslatorTests
         AssertHolds(Text, {"Name=""SOT23""", Rectangle, "Diameter=""0.9""", "X=""-0.95"" Y=""-1.1"""}, Seen)
     End Sub
 
+    ''' <summary>
+    ''' OrCAD Layout input to XCAM, one pin on THRU 1: without a NonPlated flag the drill (layer 13,
+    ''' Round 200000 = 0.4 mm) is a plated hole; an Oblong pad is read and the part still comes through.
+    ''' </summary>
+    <Theory>
+    <InlineData("(L 1(Round 450000))", "Plated=""true""")>
+    <InlineData("(L 1(Oblong 300000 600000 300000 600000))", "Name=""DIP1""")>
+    Public Sub OrcadThru_IsReadIntoXCAM(Top As String, Expected As String)
+        Dim Dir = NewDir("in OrCAD thru")
+        Dim Layers = String.Concat(Enumerable.Range(2, 11).Select(Function(i) "  (L " & i & "(UNDEF))" & vbLf))
+        File.WriteAllText(Path.Combine(Dir, "LIB.min"), "(MIN" & vbLf & "(Version 9200)" & vbLf & "(Begin" & vbLf &
+            "(Header" & vbLf & "  (InchFactor 0.00000003937007874016)" & vbLf & "  (Metric)(Library)" & vbLf & "  )" & vbLf &
+            "(L 1(N ""TOP"")(N ""TOP"")(N ""TOP"")(Uid -2)(Etch))" & vbLf &
+            "(THRU 1(N ""P"")(Uid -3)" & vbLf & "  " & Top & vbLf & Layers & "  (L 13(Round 200000))" & vbLf & "  )" & vbLf &
+            "(SYM 1(N ""DIP1"")(Uid -5 0 0 1100000 0)(Derived 0)" & vbLf &
+            "  (P 1(N ""1"") 0 0 1(ExitRule ""Std""))" & vbLf & "  )" & vbLf & "(End)))" & vbLf)
+        Dim Seen As List(Of String) = Nothing
+        Dim Text = Run(Dir, New OrcadInputConfig, "LIB", New XCAMOutputConfig, Seen)
+        AssertHolds(Text, {Expected}, Seen)
+    End Sub
+
     ''' <summary>A configuration naming an input library that is not there: XCAM.Read's own message, and nothing written.</summary>
     <Fact>
     Public Sub MissingInputLibrary_ShowsTheReadersMessage()
