@@ -32,9 +32,8 @@ Partial Public Class UltiboardLibrary_Old
 
         'Open File for writing
         Dim fs As New Scripting.FileSystemObject
-        ' The slash replacement comes after this line. It changes only the names written inside
-        ' the file, not this file name.
-        draw_file = fs.CreateTextFile(LibDirectory & "\" & pData.int_decalname & Extension, True)
+        ' The file name gets the same slash replacement as the names written inside the file below.
+        draw_file = fs.CreateTextFile(LibDirectory & "\" & Replace(pData.int_decalname, "/", "_") & Extension, True)
         'Create a follow layer which maps to an associated polypart layer
         map_associated_to_poly()
         '---------------------------------------------------------------------------------------------------
