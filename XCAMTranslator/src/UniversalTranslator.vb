@@ -1378,6 +1378,7 @@ Decals_not_imported:
 
         ' Instantiate the PartData class
         Dim PartData As New PartData(DecalFile, PartFile, pInputConfig.LibraryDirectory)
+        Try
         pLibrary = New PadsLibrary(PadsVersion.Unknown, False, LibraryName, Nothing, Nothing, PCBFormat.Pads, Units.Millimeters, Units.Millimeters, Units.Millimeters)
         Dim nResult As Single = PartData.Read
         Dim PartCount As Integer = 0
@@ -1397,7 +1398,9 @@ Decals_not_imported:
             nResult = PartData.Read
         Loop
 
-        PartData.Dispose()
+        Finally
+            PartData.Dispose()
+        End Try
 
     End Sub
 
