@@ -63,6 +63,20 @@ Partial Public Class TranslatorTests
         AssertHolds(Text, {Pad}, Seen)
     End Sub
 
+    ''' <summary>The SOT23 named SOT23/1: its P-CAD and Ultiboard files are written, the slash made "_".</summary>
+    <Theory>
+    <InlineData("P-CAD", "(patternDefExtended ""SOT23_1""")>
+    <InlineData("Ultiboard", "Name=""&amp;ASCSOT23_1""")>
+    Public Sub SlashInPartName_ItsFileIsWritten(Format As String, Expected As String)
+        Dim Dir = NewDir("slash " & Format)
+        WriteXCAMSource(Dir)
+        Dim Source = Path.Combine(Dir, "XCAMSource.XML")
+        File.WriteAllText(Source, File.ReadAllText(Source).Replace("Name=""SOT23""", "Name=""SOT23/1"""))
+        Dim Seen As List(Of String) = Nothing
+        Dim Text = Run(Dir, New XCAMInputConfig, "XCAMSource", If(Format = "P-CAD", CType(New PCadOutputConfig, OutputFormatConfig), New UltiboardOutputConfig), Seen)
+        AssertHolds(Text, {Expected}, Seen)
+    End Sub
+
     ''' <summary>
     ''' A chip written as the wizard's PADS library (version 9, mm, with its line and text), then read back as
     ''' PADS input to XCAM: both pins and the 1.25 x 0.65 pad, and no message but the part count.

@@ -206,6 +206,27 @@ Public Class TranslatorTests
         AssertHolds(Text, {Expected}, Seen)
     End Sub
 
+    ''' <summary>
+    ''' A PADS library whose decals SOT23X (a 0.6 x 1.2 rectangle, turned 90), SOT23 (0.9 round) and
+    ''' SOT89 (1.5 round) come in another order than the part types naming them; one row has a part
+    ''' with two decals (SOT23:SOT23X) and pin names before the next part. Each decal is read under
+    ''' its own name.
+    ''' </summary>
+    <Theory>
+    <InlineData("SOT89 SOT89 M SOT 0 0 0 0 0 2", "SOT23 SOT23 M SOT 0 0 0 0 0 2", "SOT23X SOT23X M SOT 0 0 0 0 0 2")>
+    <InlineData("ALT SOT23:SOT23X M SOT 0 0 0 2 0" & vbLf & "A K", "SOT89 SOT89 M SOT 0 0 0 0 0 2")>
+    Public Sub PadsLibrary_EachDecalIsReadUnderItsName(ParamArray PartTypes As String())
+        Dim Dir = NewDir("in PADS " & PartTypes.Length)
+        Dim Decal = Function(Name As String, Pad As String) Name & " M 0 0 0 0 0 0 2 2" & vbLf & "T-0.95 -1.1 -0.95 -1.1" & vbLf & "T0.95 -1.1 0.95 -1.1" & vbLf &
+            "PAD 1 3 N 0" & vbLf & Pad & vbLf & "-1 0 R" & vbLf & "0 0 R" & vbLf & "PAD 2 3 N 0" & vbLf & Pad & vbLf & "-1 0 R" & vbLf & "0 0 R" & vbLf & vbLf
+        File.WriteAllText(Path.Combine(Dir, "LIB.d"), "*PADS-LIBRARY-PCB-DECALS-V4*" & vbLf & vbLf & Decal("SOT23X", "-2 0.6 RF 90 1.2 0") &
+            Decal("SOT23", "-2 0.9 R") & Decal("SOT89", "-2 1.5 R") & "*END*" & vbLf)
+        File.WriteAllText(Path.Combine(Dir, "LIB.p"), "*PADS-LIBRARY-PART-TYPES-V4*" & vbLf & vbLf & String.Join(vbLf & vbLf, PartTypes) & vbLf & vbLf & "*END*" & vbLf)
+        Dim Seen As List(Of String) = Nothing
+        Dim Text = Run(Dir, New PadsInputConfig, "LIB", New XCAMOutputConfig, Seen)
+        AssertHolds(Text, {"Name=""SOT23X""", "Length=""1.2"" Width=""0.6""", "Name=""SOT23""", "Diameter=""0.9""", "Name=""SOT89""", "Diameter=""1.5"""}, Seen)
+    End Sub
+
     ''' <summary>A configuration naming an input library that is not there: XCAM.Read's own message, and nothing written.</summary>
     <Fact>
     Public Sub MissingInputLibrary_ShowsTheReadersMessage()
