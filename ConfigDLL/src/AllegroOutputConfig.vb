@@ -97,7 +97,7 @@ Public Class AllegroOutputConfig
             Doc.XmlResolver = Nothing
             Doc.Load(XMLFilename)
 
-            Read(Doc.DocumentElement)
+            Success = Read(Doc.DocumentElement)
         Catch ex As Exception
             MsgBox(My.Resources.UnableToLoadXMLFile)
             Trace.WriteLine(ex.ToString)
