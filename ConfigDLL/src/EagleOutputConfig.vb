@@ -52,7 +52,7 @@ Public Class EagleOutputConfig
         Read = True
         Try
             XMLDoc.Load(XMLFilename)
-            Read(XMLDoc.DocumentElement)
+            Read = Read(XMLDoc.DocumentElement)
         Catch ex As Exception
             MsgBox(My.Resources.UnableToLoadXMLFile)
             Trace.WriteLine(ex.ToString)
