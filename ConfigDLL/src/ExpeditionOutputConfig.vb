@@ -26,7 +26,7 @@ Public Class ExpeditionOutputConfig
         Read = True
         Try
             XMLDoc.Load(XMLFilename)
-            Read(XMLDoc.DocumentElement)
+            Read = Read(XMLDoc.DocumentElement)
         Catch ex As Exception
             MsgBox(My.Resources.UnableToLoadXMLFile)
             Trace.WriteLine(ex.ToString)
