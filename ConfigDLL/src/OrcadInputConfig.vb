@@ -5,14 +5,14 @@ Public Class OrcadInputConfig
     Public Overrides Function Read(ByVal XMLFilename As String) As Boolean
         Dim XMLDoc As New System.Xml.XmlDocument
 
-        ' Only an exception from loading or reading makes this return False; the result of the
-        ' node read is not used.
+        ' An exception from loading or reading, or a False from the node read, makes this return
+        ' False.
         Read = True
         ' Stops Load from fetching external DTDs or entities that the file refers to.
         XMLDoc.XmlResolver = Nothing
         Try
             XMLDoc.Load(XMLFilename)
-            Read(XMLDoc.DocumentElement)
+            Read = Read(XMLDoc.DocumentElement)
         Catch e As Exception
 
             MsgBox(My.Resources.Resources.UnableToLoadXMLFile)
