@@ -26,9 +26,9 @@ Public Class PadsInputConfig
         Read = True
         Try
             ' An exception from loading or from the node-level Read is caught, shown and traced.
-            ' Only an exception makes this return False.
+            ' An exception, or a False result from the node-level Read, makes this return False.
             Direction.Load(XMLFilename)
-            Me.Read(Direction.DocumentElement)
+            Read = Me.Read(Direction.DocumentElement)
         Catch Ex As Exception
             MsgBox(My.Resources.UnableToLoadXMLFile)
             Trace.WriteLine(Ex.ToString)
