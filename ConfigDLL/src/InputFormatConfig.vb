@@ -42,15 +42,15 @@ Public Class InputFormatConfig
     End Property
 
     ''' <summary>
-    ''' Returns False only when loading or parsing throws. The user sees a message box, and the
-    ''' exception text goes to Trace.
+    ''' Returns False when the root element does not match or when loading or parsing throws. On a
+    ''' throw the user sees a message box, and the exception text goes to Trace.
     ''' </summary>
     Public Overridable Function Read(ByVal XMLFilename As String) As Boolean
         Dim XMLDoc As New XmlDocument
         Read = True
         Try
             XMLDoc.Load(XMLFilename)
-            Read(XMLDoc.DocumentElement)
+            Read = Read(XMLDoc.DocumentElement)
         Catch ex As Exception
             MsgBox(My.Resources.UnableToLoadXMLFile)
             Trace.WriteLine(ex.ToString)
