@@ -25,15 +25,15 @@ Public Class ConfigLibrary
     End Property
 
     ''' <summary>
-    ''' Returns False only when loading or parsing throws. A wrong root name shows its own message
-    ''' box.
+    ''' Returns False when loading or parsing throws, or on a wrong root name, which shows its own
+    ''' message box.
     ''' </summary>
     Public Function Read(ByVal XMLFilename As String) As Boolean
         Dim XMLDoc As New XmlDocument
         Read = True
         Try
             XMLDoc.Load(XMLFilename)
-            Read(XMLDoc.DocumentElement)
+            Read = Read(XMLDoc.DocumentElement)
         Catch ex As Exception
             MsgBox(My.Resources.UnableToLoadXMLFile)
             Trace.WriteLine(ex.ToString)
