@@ -129,4 +129,10 @@ Public Class XCAMDLLTests
         Assert.Equal(XCAMPrimitiveType.Rectangle, shape.PrimitiveType)
         Assert.Equal({2.0, 1.0, 3.0}, {shape.Length, shape.Width, shape.Y})
     End Sub
+
+    ''' <summary>A padstack name whose hole has no layer span is written back as it was read.</summary>
+    <Fact>
+    Public Sub IPCPadstackName_HoleWithoutLayerSpan_IsWrittenBackUnchanged()
+        Assert.Equal("c150hc100", New IPC7x51PadstackName.IPC7x51PSName("c150hc100").ToString())
+    End Sub
 End Class
