@@ -63,20 +63,6 @@ Partial Public Class TranslatorTests
         AssertHolds(Text, {Pad}, Seen)
     End Sub
 
-    ''' <summary>The SOT23 named SOT23/1: its P-CAD and Ultiboard files are written, the slash made "_".</summary>
-    <Theory>
-    <InlineData("P-CAD", "(patternDefExtended ""SOT23_1""")>
-    <InlineData("Ultiboard", "Name=""&amp;ASCSOT23_1""")>
-    Public Sub SlashInPartName_ItsFileIsWritten(Format As String, Expected As String)
-        Dim Dir = NewDir("slash " & Format)
-        WriteXCAMSource(Dir)
-        Dim Source = Path.Combine(Dir, "XCAMSource.XML")
-        File.WriteAllText(Source, File.ReadAllText(Source).Replace("Name=""SOT23""", "Name=""SOT23/1"""))
-        Dim Seen As List(Of String) = Nothing
-        Dim Text = Run(Dir, New XCAMInputConfig, "XCAMSource", If(Format = "P-CAD", CType(New PCadOutputConfig, OutputFormatConfig), New UltiboardOutputConfig), Seen)
-        AssertHolds(Text, {Expected}, Seen)
-    End Sub
-
     ''' <summary>
     ''' A chip written as the wizard's PADS library (version 9, mm, with its line and text), then read back as
     ''' PADS input to XCAM: both pins and the 1.25 x 0.65 pad, and no message but the part count.
@@ -143,5 +129,48 @@ Partial Public Class TranslatorTests
         Dim Coords As List(Of XCAMTranslator.ExpeditionCoord) = Nothing
         XCAMTranslator.ExpeditionFunctions.GenerateVertexes(Vertexes, Coords, PCBFormat.Expedition, mm, mm, mm)
         Assert.Equal({-1.0, -1.0, 0.0}, Coords.Select(Function(c) c.Radius))
+    End Sub
+
+    ''' A chip named with a slash, its pads turned 22.5 degrees, through the old writers: each file lands in the
+    ''' output folder, the slash made "_" (P-CAD, CADSTAR, Ultiboard) or "-" (the Allegro device file); CADSTAR turns
+    ''' 22.5 degrees into thousandths, ORIENT 22500.
+    ''' </summary>
+    <Theory>
+    <InlineData("P-CAD", "(patternDefExtended ""RES_C2013""")>
+    <InlineData("CADSTAR", "/RES_C2013.cpa", "(ORIENT 22500)")>
+    <InlineData("Ultiboard", "/RES_C2013.")>
+    <InlineData("Allegro", "/res-c2013.txt")>
+    Public Sub OldWriters_NameWithSlash_InTheOutputFolder(Format As String, ParamArray Expected As String())
+        Dim Dir = NewDir("slash " & Format)
+        Dim lp = Chip("RES/C2013")
+        lp.Height = 0.6
+        lp.Pins.Pins(0).Padstack.Pads(0).Rotation = 22.5
+        Dim Doc As New XCAM
+        Doc.Add(lp)
+        Doc.Write(Path.Combine(Dir, "XCAMSource.XML"))
+        Dim Output As OutputFormatConfig = If(Format = "CADSTAR", New CADSTAROutputConfig, If(Format = "Ultiboard", CType(New UltiboardOutputConfig, OutputFormatConfig), If(Format = "P-CAD", CType(New PCadOutputConfig, OutputFormatConfig), New AllegroOutputConfig)))
+        Output.NewCodeVersion = False
+        Dim Seen As List(Of String) = Nothing
+        AssertHolds(Run(Dir, New XCAMInputConfig, "XCAMSource", Output, Seen), Expected, Seen)
+    End Sub
+
+    ''' <summary>
+    ''' A chip whose pads are 1.0 mm squares with 0.2 mm chamfers, to CADSTAR: a square has no side extensions,
+    ''' ROUNDED 100000 0 0 20000 in hundredths of a micron.
+    ''' </summary>
+    <Fact>
+    Public Sub Cadstar_ChamferedSquarePad_HasNoSideExtensions()
+        Dim Dir = NewDir("cadstar chamfer")
+        Dim mm = Units.Millimeters, f = PCBFormat.XCAM, c = XCAMCornerStyle.Chamfer
+        Dim lp = Chip("CHAMFER")
+        lp.Height = 0.6
+        Dim Sq As New XCAMSquare(f, mm, mm, mm, 1.0, 0.2, 0.2, 0.2, 0.2, c, c, c, c)
+        lp.Add(Sq)
+        lp.Pins.Pins(0).Padstack.Pads(0).Primitive = Sq
+        Dim Doc As New XCAM
+        Doc.Add(lp)
+        Doc.Write(Path.Combine(Dir, "XCAMSource.XML"))
+        Dim Seen As List(Of String) = Nothing
+        AssertHolds(Run(Dir, New XCAMInputConfig, "XCAMSource", New CADSTAROutputConfig With {.NewCodeVersion = True}, Seen), {"(ROUNDED 100000 0 0 20000"}, Seen)
     End Sub
 End Class
