@@ -131,6 +131,7 @@ Partial Public Class TranslatorTests
         Assert.Equal({-1.0, -1.0, 0.0}, Coords.Select(Function(c) c.Radius))
     End Sub
 
+    ''' <summary>
     ''' A chip named with a slash, its pads turned 22.5 degrees, through the old writers: each file lands in the
     ''' output folder, the slash made "_" (P-CAD, CADSTAR, Ultiboard) or "-" (the Allegro device file); CADSTAR turns
     ''' 22.5 degrees into thousandths, ORIENT 22500.
