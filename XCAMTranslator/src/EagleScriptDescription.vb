@@ -18,7 +18,7 @@ Public Class EagleScriptDescription : Inherits EagleScriptInstruction
 
     Public Overrides Sub Write(ByVal ScriptStream As System.IO.StreamWriter)
         ' The description is wrapped in single quotes as given.
-        ScriptStream.Write("Description '" & If(Description, "").Replace("'", "''") & "'")
+        ScriptStream.Write("Description '" & QuoteText(Description) & "'")
         TerminateScriptLine(ScriptStream)
     End Sub
 

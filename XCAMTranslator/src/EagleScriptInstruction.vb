@@ -26,6 +26,13 @@ Public Class EagleScriptInstruction
     End Sub
 
     ''' <summary>
+    ''' Text for a single-quoted argument: a quote inside is doubled, and Nothing gives "".
+    ''' </summary>
+    Protected Shared Function QuoteText(ByVal Text As String) As String
+        Return If(Text, "").Replace("'", "''")
+    End Function
+
+    ''' <summary>
     ''' The base writes nothing. Each subclass overrides this to emit its own line.
     ''' </summary>
     Public Overridable Sub Write(ByVal ScriptStream As StreamWriter)

@@ -130,7 +130,7 @@ Public Class EagleScriptPad : Inherits EagleScriptInstruction
         If PadType = EaglePadType.SurfaceMount Then
             ' Example: pad "1", length 1.5, width 0.6, roundness 25, rotation 90 gives "SMD '1'
             ' 1.5 0.6 -25 R90 " followed by the location.
-            ScriptStream.Write("SMD '" & If(PadName, "").Replace("'", "''") & "' " & Length & " " & Width & " ")
+            ScriptStream.Write("SMD '" & QuoteText(PadName) & "' " & Length & " " & Width & " ")
             ScriptStream.Write("-" & Roundness & " ")
             ScriptStream.Write("R" & Rotation & " ")
 
@@ -139,7 +139,7 @@ Public Class EagleScriptPad : Inherits EagleScriptInstruction
             If CustomSoldermask Then ScriptStream.Write("NOSTOP ")
 
         ElseIf PadType = EaglePadType.ThroughHole Then
-            ScriptStream.Write("PAD '" & If(PadName, "").Replace("'", "''") & "' ")
+            ScriptStream.Write("PAD '" & QuoteText(PadName) & "' ")
             ' The shape word is left out when Shape is Nothing.
             If Shape IsNot Nothing Then ScriptStream.Write(Shape & " ")
             ' This writes Length, which the through-hole constructor does not set, so it stays 0

@@ -69,7 +69,7 @@ Public Class EagleScriptText : Inherits EagleScriptShape
 
         ' Example: Text "U1" at rotation 90 gives "Text 'U1' R90", followed by the location when
         ' one is set.
-        ScriptStream.Write("Text '" & If(Text, "").Replace("'", "''") & "' R" & Rotation.ToString(System.Globalization.CultureInfo.InvariantCulture))
+        ScriptStream.Write("Text '" & QuoteText(Text) & "' R" & Rotation.ToString(System.Globalization.CultureInfo.InvariantCulture))
 
         If Location IsNot Nothing Then
             ScriptStream.Write(" ")
