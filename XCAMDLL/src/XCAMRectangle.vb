@@ -236,13 +236,12 @@ Public Class XCAMRectangle
                 For i = 1 To (4 - CornerLengths.Count)
                     Add_CornerLength(0)
                 Next
-                CornerLengths(0) = ConvertUnits(Length, ReadUnits, StoreUnits)
             Else
                 For i = (CornerLengths.Count - 1) To 4 Step -1
                     CornerLengths.RemoveAt(i)
                 Next
-                CornerLengths(0) = ConvertUnits(Length, ReadUnits, StoreUnits)
             End If
+            CornerLengths(0) = ConvertUnits(Length, ReadUnits, StoreUnits)
         Else
             Add_CornerLength(ConvertUnits(Length, ReadUnits, StoreUnits))
             Add_CornerLength(0)
@@ -258,13 +257,12 @@ Public Class XCAMRectangle
                 For i = 1 To (4 - CornerStyles.Count)
                     Add_CornerStyle(XCAMCornerStyle.Straight)
                 Next
-                CornerStyles(0) = Style
             Else
                 For i = (CornerStyles.Count - 1) To 4 Step -1
                     CornerStyles.RemoveAt(i)
                 Next
-                CornerStyles(0) = Style
             End If
+            CornerStyles(0) = Style
         Else
             Add_CornerStyle(Style)
             Add_CornerStyle(XCAMCornerStyle.Straight)
@@ -285,13 +283,12 @@ Public Class XCAMRectangle
                 For i = 1 To (4 - CornerSwitch.Count)
                     Add_CornerSwitch(True)
                 Next
-                CornerSwitch(0) = [Switch]
             Else
                 For i = (CornerSwitch.Count - 1) To 4 Step -1
                     CornerSwitch.RemoveAt(i)
                 Next
-                CornerSwitch(0) = [Switch]
             End If
+            CornerSwitch(0) = [Switch]
         Else
             Add_CornerSwitch([Switch])
             Add_CornerSwitch(True)
@@ -321,13 +318,12 @@ Public Class XCAMRectangle
                 For i = 1 To (4 - CornerLengths.Count)
                     Add_CornerLength(0)
                 Next
-                CornerLengths(1) = ConvertUnits(Length, ReadUnits, StoreUnits)
             Else
                 For i = (CornerLengths.Count - 1) To 4 Step -1
                     CornerLengths.RemoveAt(i)
                 Next
-                CornerLengths(1) = ConvertUnits(Length, ReadUnits, StoreUnits)
             End If
+            CornerLengths(1) = ConvertUnits(Length, ReadUnits, StoreUnits)
         Else
             Add_CornerLength(0)
             Add_CornerLength(ConvertUnits(Length, ReadUnits, StoreUnits))
@@ -342,13 +338,12 @@ Public Class XCAMRectangle
                 For i = 1 To (4 - CornerStyles.Count)
                     Add_CornerStyle(XCAMCornerStyle.Straight)
                 Next
-                CornerStyles(1) = Style
             Else
                 For i = (CornerStyles.Count - 1) To 4 Step -1
                     CornerStyles.RemoveAt(i)
                 Next
-                CornerStyles(1) = Style
             End If
+            CornerStyles(1) = Style
         Else
             Add_CornerStyle(XCAMCornerStyle.Straight)
             Add_CornerStyle(Style)
@@ -364,13 +359,12 @@ Public Class XCAMRectangle
                 For i = 1 To (4 - CornerSwitch.Count)
                     Add_CornerSwitch(True)
                 Next
-                CornerSwitch(1) = [Switch]
             Else
                 For i = (CornerSwitch.Count - 1) To 4 Step -1
                     CornerSwitch.RemoveAt(i)
                 Next
-                CornerSwitch(1) = [Switch]
             End If
+            CornerSwitch(1) = [Switch]
         Else
             Add_CornerSwitch(True)
             Add_CornerSwitch([Switch])
@@ -399,13 +393,12 @@ Public Class XCAMRectangle
                 For i = 1 To (4 - CornerLengths.Count)
                     Add_CornerLength(0)
                 Next
-                CornerLengths(2) = ConvertUnits(Length, ReadUnits, StoreUnits)
             Else
                 For i = (CornerLengths.Count - 1) To 4 Step -1
                     CornerLengths.RemoveAt(i)
                 Next
-                CornerLengths(2) = ConvertUnits(Length, ReadUnits, StoreUnits)
             End If
+            CornerLengths(2) = ConvertUnits(Length, ReadUnits, StoreUnits)
         Else
             Add_CornerLength(0)
             Add_CornerLength(0)
@@ -421,13 +414,12 @@ Public Class XCAMRectangle
                 For i = 1 To (4 - CornerStyles.Count)
                     Add_CornerStyle(XCAMCornerStyle.Straight)
                 Next
-                CornerStyles(2) = Style
             Else
                 For i = (CornerStyles.Count - 1) To 4 Step -1
                     CornerStyles.RemoveAt(i)
                 Next
-                CornerStyles(2) = Style
             End If
+            CornerStyles(2) = Style
         Else
             Add_CornerStyle(XCAMCornerStyle.Straight)
             Add_CornerStyle(XCAMCornerStyle.Straight)
@@ -443,13 +435,12 @@ Public Class XCAMRectangle
                 For i = 1 To (4 - CornerSwitch.Count)
                     Add_CornerSwitch(True)
                 Next
-                CornerSwitch(2) = [Switch]
             Else
                 For i = (CornerSwitch.Count - 1) To 4 Step -1
                     CornerSwitch.RemoveAt(i)
                 Next
-                CornerSwitch(2) = [Switch]
             End If
+            CornerSwitch(2) = [Switch]
         Else
             Add_CornerSwitch(True)
             Add_CornerSwitch(True)
@@ -481,13 +472,12 @@ Public Class XCAMRectangle
                 For i = 1 To (4 - CornerLengths.Count)
                     Add_CornerLength(0)
                 Next
-                CornerLengths(3) = ConvertUnits(Length, ReadUnits, StoreUnits)
             Else
                 For i = (CornerLengths.Count - 1) To 4 Step -1
                     CornerLengths.RemoveAt(i)
                 Next
-                CornerLengths(3) = ConvertUnits(Length, ReadUnits, StoreUnits)
             End If
+            CornerLengths(3) = ConvertUnits(Length, ReadUnits, StoreUnits)
         Else
             Add_CornerLength(0)
             Add_CornerLength(0)
@@ -503,13 +493,12 @@ Public Class XCAMRectangle
                 For i = 1 To (4 - CornerStyles.Count)
                     Add_CornerStyle(XCAMCornerStyle.Straight)
                 Next
-                CornerStyles(3) = Style
             Else
                 For i = (CornerStyles.Count - 1) To 4 Step -1
                     CornerStyles.RemoveAt(i)
                 Next
-                CornerStyles(3) = Style
             End If
+            CornerStyles(3) = Style
         Else
             Add_CornerStyle(XCAMCornerStyle.Straight)
             Add_CornerStyle(XCAMCornerStyle.Straight)
@@ -525,13 +514,12 @@ Public Class XCAMRectangle
                 For i = 1 To (4 - CornerSwitch.Count)
                     Add_CornerSwitch(True)
                 Next
-                CornerSwitch(3) = [Switch]
             Else
                 For i = (CornerSwitch.Count - 1) To 4 Step -1
                     CornerSwitch.RemoveAt(i)
                 Next
-                CornerSwitch(3) = [Switch]
             End If
+            CornerSwitch(3) = [Switch]
         Else
             Add_CornerSwitch(True)
             Add_CornerSwitch(True)

@@ -218,13 +218,12 @@ Public Class XCAMSquare
                 For i = 1 To 4 - CornerLengths.Count
                     Add_CornerLength(0.0)
                 Next
-                CornerLengths.Item(0) = ConvertUnits(Length, ReadUnits, StoreUnits)
             Else
                 For i = CornerLengths.Count - 1 To 4 Step -1
                     CornerLengths.RemoveAt(i)
                 Next
-                CornerLengths.Item(0) = ConvertUnits(Length, ReadUnits, StoreUnits)
             End If
+            CornerLengths.Item(0) = ConvertUnits(Length, ReadUnits, StoreUnits)
         Else
             Add_CornerLength(ConvertUnits(Length, ReadUnits, StoreUnits))
             Add_CornerLength(0)
@@ -242,13 +241,12 @@ Public Class XCAMSquare
                 For i = 1 To 4 - CornerStyles.Count
                     Add_CornerStyle(XCAMCornerStyle.Straight)
                 Next
-                CornerStyles.Item(0) = Style
             Else
                 For i = CornerStyles.Count - 1 To 4 Step -1
                     CornerStyles.RemoveAt(i)
                 Next
-                CornerStyles.Item(0) = Style
             End If
+            CornerStyles.Item(0) = Style
         Else
             Add_CornerStyle(Style)
             Add_CornerStyle(XCAMCornerStyle.Straight)
@@ -265,13 +263,12 @@ Public Class XCAMSquare
                 For i = 1 To 4 - CornerSwitch.Count
                     Add_CornerSwitch(True)
                 Next
-                CornerSwitch.Item(0) = Switch
             Else
                 For i = CornerSwitch.Count - 1 To 4 Step -1
                     CornerSwitch.RemoveAt(i)
                 Next
-                CornerSwitch.Item(0) = Switch
             End If
+            CornerSwitch.Item(0) = Switch
         Else
             Add_CornerSwitch(Switch)
             Add_CornerSwitch(True)
@@ -303,13 +300,12 @@ Public Class XCAMSquare
                 For i = 1 To 4 - CornerLengths.Count
                     Add_CornerLength(0.0)
                 Next
-                CornerLengths.Item(1) = ConvertUnits(Length, ReadUnits, StoreUnits)
             Else
                 For i = CornerLengths.Count - 1 To 4 Step -1
                     CornerLengths.RemoveAt(i)
                 Next
-                CornerLengths.Item(1) = ConvertUnits(Length, ReadUnits, StoreUnits)
             End If
+            CornerLengths.Item(1) = ConvertUnits(Length, ReadUnits, StoreUnits)
         Else
             Add_CornerLength(0)
             Add_CornerLength(ConvertUnits(Length, ReadUnits, StoreUnits))
@@ -323,13 +319,12 @@ Public Class XCAMSquare
                 For i = 1 To 4 - CornerStyles.Count
                     Add_CornerStyle(XCAMCornerStyle.Straight)
                 Next
-                CornerStyles.Item(1) = Style
             Else
                 For i = CornerStyles.Count - 1 To 4 Step -1
                     CornerStyles.RemoveAt(i)
                 Next
-                CornerStyles.Item(1) = Style
             End If
+            CornerStyles.Item(1) = Style
         Else
             Add_CornerStyle(XCAMCornerStyle.Straight)
             Add_CornerStyle(Style)
@@ -343,13 +338,12 @@ Public Class XCAMSquare
                 For i = 1 To 4 - CornerSwitch.Count
                     Add_CornerSwitch(True)
                 Next
-                CornerSwitch.Item(1) = Switch
             Else
                 For i = CornerSwitch.Count - 1 To 4 Step -1
                     CornerSwitch.RemoveAt(i)
                 Next
-                CornerSwitch.Item(1) = Switch
             End If
+            CornerSwitch.Item(1) = Switch
         Else
             Add_CornerSwitch(True)
             Add_CornerSwitch(Switch)
@@ -381,13 +375,12 @@ Public Class XCAMSquare
                 For i = 1 To 4 - CornerLengths.Count
                     Add_CornerLength(0.0)
                 Next
-                CornerLengths.Item(2) = ConvertUnits(Length, ReadUnits, StoreUnits)
             Else
                 For i = CornerLengths.Count - 1 To 4 Step -1
                     CornerLengths.RemoveAt(i)
                 Next
-                CornerLengths.Item(2) = ConvertUnits(Length, ReadUnits, StoreUnits)
             End If
+            CornerLengths.Item(2) = ConvertUnits(Length, ReadUnits, StoreUnits)
         Else
             Add_CornerLength(0)
             Add_CornerLength(0)
@@ -401,13 +394,12 @@ Public Class XCAMSquare
                 For i = 1 To 4 - CornerStyles.Count
                     Add_CornerStyle(XCAMCornerStyle.Straight)
                 Next
-                CornerStyles.Item(2) = Style
             Else
                 For i = CornerStyles.Count - 1 To 4 Step -1
                     CornerStyles.RemoveAt(i)
                 Next
-                CornerStyles.Item(2) = Style
             End If
+            CornerStyles.Item(2) = Style
         Else
             Add_CornerStyle(XCAMCornerStyle.Straight)
             Add_CornerStyle(XCAMCornerStyle.Straight)
@@ -421,13 +413,12 @@ Public Class XCAMSquare
                 For i = 1 To 4 - CornerSwitch.Count
                     Add_CornerSwitch(True)
                 Next
-                CornerSwitch.Item(2) = Switch
             Else
                 For i = CornerSwitch.Count - 1 To 4 Step -1
                     CornerSwitch.RemoveAt(i)
                 Next
-                CornerSwitch.Item(2) = Switch
             End If
+            CornerSwitch.Item(2) = Switch
         Else
             Add_CornerSwitch(True)
             Add_CornerSwitch(True)
@@ -459,13 +450,12 @@ Public Class XCAMSquare
                 For i = 1 To 4 - CornerLengths.Count
                     Add_CornerLength(0.0)
                 Next
-                CornerLengths.Item(3) = ConvertUnits(Length, ReadUnits, StoreUnits)
             Else
                 For i = CornerLengths.Count - 1 To 4 Step -1
                     CornerLengths.RemoveAt(i)
                 Next
-                CornerLengths.Item(3) = ConvertUnits(Length, ReadUnits, StoreUnits)
             End If
+            CornerLengths.Item(3) = ConvertUnits(Length, ReadUnits, StoreUnits)
         Else
             Add_CornerLength(0)
             Add_CornerLength(0)
@@ -479,13 +469,12 @@ Public Class XCAMSquare
                 For i = 1 To 4 - CornerStyles.Count
                     Add_CornerStyle(XCAMCornerStyle.Straight)
                 Next
-                CornerStyles.Item(3) = Style
             Else
                 For i = CornerStyles.Count - 1 To 4 Step -1
                     CornerStyles.RemoveAt(i)
                 Next
-                CornerStyles.Item(3) = Style
             End If
+            CornerStyles.Item(3) = Style
         Else
             Add_CornerStyle(XCAMCornerStyle.Straight)
             Add_CornerStyle(XCAMCornerStyle.Straight)
@@ -499,13 +488,12 @@ Public Class XCAMSquare
                 For i = 1 To 4 - CornerSwitch.Count
                     Add_CornerSwitch(True)
                 Next
-                CornerSwitch.Item(3) = Switch
             Else
                 For i = CornerSwitch.Count - 1 To 4 Step -1
                     CornerSwitch.RemoveAt(i)
                 Next
-                CornerSwitch.Item(3) = Switch
             End If
+            CornerSwitch.Item(3) = Switch
         Else
             Add_CornerSwitch(True)
             Add_CornerSwitch(True)
