@@ -678,13 +678,11 @@ Public Class XCAMLandPattern
 
                         xPin.Rotation += Rotation
 
-                        ' Brings a sum above 360 back by whole turns: 300 + 90 = 390, Floor(390 /
-                        ' 360) = 1, and 390 - 360 = 30.
+                        ' Brings a sum outside 0 to 360 back by whole turns: 300 + 90 = 390,
+                        ' Floor(390 / 360) = 1, and 390 - 360 = 30; -450 gives 270.
                         If CInt(Math.Floor(xPin.Rotation / 360)) <> 0 Then
                             'Rotate to the correct angle
-                            If xPin.Rotation > 360 Then
-                                xPin.Rotation -= (360 * CInt(Math.Floor(xPin.Rotation / 360)))
-                            ElseIf xPin.Rotation < 360 Then
+                            If xPin.Rotation <> 360 Then
                                 xPin.Rotation -= (360 * CInt(Math.Floor(xPin.Rotation / 360)))
                             End If
                         End If
