@@ -293,12 +293,12 @@ Public Class XCAMPrimitives
     ''' along this object's format and units. These overloads do not call RoundValues.
     ''' </summary>
     Private Sub Add(ByVal xRectangle As XCAMRectangle)
+        If Rectangles IsNot Nothing Then _CurrentRectangleNumber = Math.Max(_CurrentRectangleNumber, Rectangles.NumRectangles + 1)
+        xRectangle.ID = "R" & _CurrentRectangleNumber
+        _CurrentRectangleNumber = _CurrentRectangleNumber + 1
         If Rectangles Is Nothing Then
             Rectangles = New XCAMRectangles(Format, ReadUnits, StoreUnits, ExtractUnits)
         End If
-        _CurrentRectangleNumber = Math.Max(_CurrentRectangleNumber, Rectangles.NumRectangles + 1)
-        xRectangle.ID = "R" & _CurrentRectangleNumber
-        _CurrentRectangleNumber = _CurrentRectangleNumber + 1
         Rectangles.Add(xRectangle)
     End Sub
 
