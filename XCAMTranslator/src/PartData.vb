@@ -1550,13 +1550,10 @@ Public Class PartData
             DecalLine = _DecalStreamRead.ReadLine()
         Loop
         Dim EndSearch As Boolean
-        Dim EndSearchPosition As Long
 
         EndSearch = False
         ' The search is circular. It runs from the current decal to the end of the file, then from
         ' the start of the file, because parts need not come in the same order as their decals.
-        ' EndSearchPosition records the underlying stream's position when the search began.
-        EndSearchPosition = _DecalStreamRead.BaseStream.Position
         ' Decals are matched by the whole first field of the header line. When DecalLine is
         ' Nothing, the previous search ended at the end of the file and this one wraps at once.
         If DecalLine IsNot Nothing AndAlso (DecalLine & " ").StartsWith(DecalName & " ") Then
