@@ -517,12 +517,9 @@ Public Class CADSTARSymbolDefinition
                 'It appears that if the pin pad is defined on the "INNER LAYERS" the padstack is equal to a ThruHole, else it equals SMD
                 Drilled = (xPadstack.FindPad("INNER LAYERS") IsNot Nothing)
                 For Each xPad As XCAMPad In xPadstack.Pads
-                    ' Drilled is already set from the whole padstack before this loop, so the
-                    ' order of the pads does not matter. The INNER LAYERS pad itself adds nothing
-                    ' to the pad code, because UsableLayer rejects that layer.
-                    If xPad.Layer = "INNER LAYERS" Then
-                        Drilled = True
-                    End If
+                    ' Drilled is set from the whole padstack before this loop, so the order of
+                    ' the pads does not matter. The INNER LAYERS pad itself adds nothing to the
+                    ' pad code, because UsableLayer rejects that layer.
 
                     ' A pad whose Primitive is Nothing throws here. Primitive types other than
                     ' circle, rectangle and square are skipped without a pad.
@@ -571,10 +568,10 @@ Public Class CADSTARSymbolDefinition
                             Else
                                 Dim tmpPadCodePadRoundedRect As CADSTARPadCodePadRoundedRectangle = New CADSTARPadCodePadRoundedRectangle(Format, ReadUnits, StoreUnits, ExtractUnits)
                                 tmpPadCodePadRoundedRect.Size = xSquare.Size
-                                ' As with the rectangle formula, each side length is (length -
-                                ' width) / 2, which is 0 for a square.
-                                tmpPadCodePadRoundedRect.LeftLength = (xSquare.Size - xSquare.Size) / 2
-                                tmpPadCodePadRoundedRect.RightLength = (xSquare.Size - xSquare.Size) / 2
+                                ' The rectangle formula's side length, (length - width) / 2, is 0
+                                ' for a square.
+                                tmpPadCodePadRoundedRect.LeftLength = 0
+                                tmpPadCodePadRoundedRect.RightLength = 0
                                 tmpPadCodePadRoundedRect.InternalFeature = xSquare.CornerLength
                                 AddPadToPadCode(xPad, tmpPadCodePadRoundedRect, tmpPadCode, LayerDefinitions, Drilled)
                             End If
