@@ -1,7 +1,8 @@
 ' Stand-in for the Windows Script Runtime (scrrun.dll, ProgId "Scripting.FileSystemObject"), a COM
 ' library that is not to be had here. It holds only the members the translators call: CreateTextFile
-' and OpenTextFile (for appending) on FileSystemObject and Write, WriteLine and Close on TextStream. Files are written for real through
-' System.IO, like the script runtime does: ANSI text (or UTF-16 when asked for Unicode), CRLF line ends.
+' and OpenTextFile (for appending) on FileSystemObject and Write, WriteLine and Close on TextStream.
+' Files are written for real through System.IO, like the script runtime does: ANSI text (or UTF-16
+' when asked for Unicode), CRLF line ends.
 Imports System.IO
 Imports System.Runtime.InteropServices
 Imports System.Text
@@ -14,16 +15,18 @@ Namespace Global.Scripting
         ''' <summary>Creates the file (replacing it when Overwrite is True) and opens it for writing.</summary>
         Public Function CreateTextFile(ByVal FileName As String, Optional ByVal Overwrite As Boolean = True, Optional ByVal Unicode As Boolean = False) As TextStream
             Dim mode As FileMode = If(Overwrite, FileMode.Create, FileMode.CreateNew)
-            Dim enc As Encoding = If(Unicode, Encoding.Unicode, Encoding.GetEncoding(Globalization.CultureInfo.CurrentCulture.TextInfo.ANSICodePage))
-            Return New TextStream(New StreamWriter(New FileStream(FileName, mode, FileAccess.Write), enc))
+            Return New TextStream(New StreamWriter(New FileStream(FileName, mode, FileAccess.Write), If(Unicode, Encoding.Unicode, Ansi())))
         End Function
 
         ''' <summary>Opens the file to write at its end; a missing file is created only when Create is True.</summary>
         Public Function OpenTextFile(ByVal FileName As String, ByVal IOMode As IOMode, Optional ByVal Create As Boolean = False, Optional ByVal Format As Tristate = Tristate.TristateFalse) As TextStream
-            Dim mode As FileMode = If(Create, FileMode.Append, FileMode.Open)
-            Dim stream As New FileStream(FileName, mode, FileAccess.Write)
+            Dim stream As New FileStream(FileName, If(Create, FileMode.Append, FileMode.Open), FileAccess.Write)
             stream.Seek(0, SeekOrigin.End)
-            Return New TextStream(New StreamWriter(stream, Encoding.GetEncoding(Globalization.CultureInfo.CurrentCulture.TextInfo.ANSICodePage)))
+            Return New TextStream(New StreamWriter(stream, Ansi()))
+        End Function
+
+        Private Shared Function Ansi() As Encoding
+            Return Encoding.GetEncoding(Globalization.CultureInfo.CurrentCulture.TextInfo.ANSICodePage)
         End Function
 
     End Class
