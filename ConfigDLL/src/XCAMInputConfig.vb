@@ -11,8 +11,7 @@ Public Class XCAMInputConfig
 
     ''' <summary>
     ''' Returns False if reading the root node fails, or if loading or reading the file throws; on a
-    ''' throw the user gets a message box and the
-    ''' full exception goes to Trace.
+    ''' throw the user gets a message box and the full exception goes to Trace.
     ''' </summary>
     Public Overrides Function Read(ByVal XMLFilename As String) As Boolean
         Dim XmlDoc As New XmlDocument()

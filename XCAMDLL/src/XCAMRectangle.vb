@@ -67,8 +67,8 @@ Public Class XCAMRectangle
     End Property
     ''' <summary>
     ''' Returns the common length in ExtractUnits when the four entries are equal. It returns 0 when
-    ''' they differ or the list is Nothing, and -1 when fewer or more than four are held. For example,
-    ''' stored 0.5,0.5,0.5,0.5 gives 0.5 converted, and 0.5,0,0,0 gives 0.
+    ''' they differ or the list is Nothing, and -1 when fewer or more than four are held. For
+    ''' example, stored 0.5,0.5,0.5,0.5 gives 0.5 converted, and 0.5,0,0,0 gives 0.
     ''' </summary>
     Public Function CornerLength() As Double
         Dim clen As Double = 0

@@ -418,7 +418,8 @@ Public Class ExpeditionLibrary_Old : Inherits RSI
                 ' if the padshape of the pad is not "COMPLEX"
                 If b.padList(thisPS.padforms(i).padIndex).shape <> "COMPLEX" Then
 
-                    ' Simple pads are referenced by their padName; a rotated non-round pad gets its angle appended.
+                    ' Simple pads are referenced by their padName; a rotated non-round pad gets its
+                    ' angle appended.
                     padstackPadIndex = b.padList(thisPS.padforms(i).padIndex).padName
 
                     If thisPS.padforms(i).rotation <> 0 Then

@@ -472,8 +472,8 @@ Public Class PadsPour
     End Sub
 
     ''' <summary>
-    ''' -1 marks HatchGrid, the hatch radius, Priority and Flags2 as unset so Write can omit them. A genuine value
-    ''' of -1 is therefore never written.
+    ''' -1 marks HatchGrid, the hatch radius, Priority and Flags2 as unset so Write can omit them.
+    ''' A genuine value of -1 is therefore never written.
     ''' </summary>
     Public Sub New(ByVal Format As PCBFormat, ByVal rUnits As Units, ByVal sUnits As Units, ByVal eUnits As Units)
         MyBase.New(Format, rUnits, sUnits, eUnits)

@@ -299,7 +299,8 @@ Fail:
                 b.deviceTypes(numDevices).attrs(t).value = pPartType.Attributes(t).Value
             Next
         Else
-            ' Empty rather than Nothing, as the Part-file ReadPart below leaves it: the writers loop over it.
+            ' Empty rather than Nothing, as the Part-file ReadPart below leaves it: the writers loop
+            ' over it.
             ReDim b.deviceTypes(numDevices).attrs(-1)
         End If
 
