@@ -330,6 +330,7 @@ Cleanup:
                 thisPad.stackType = "SMD"
                 thisPad.drill.drillSize = 0
                 thisPad.drill.Plated = False
+                thisPad.drill.slotLength = 0
                 curLayerString = "SMD"
             Else
                 '0 < drill size is THT
@@ -365,6 +366,9 @@ Cleanup:
                 End If
                 slotOffset = CDbl(currentWord)
                 thisPad.drill.offset = Round(slotOffset, 4)
+            Else
+                thisPad.drill.angle = 0
+                thisPad.drill.offset = 0
             End If
 
             'size the padforms structure, it grows with each padform added.
@@ -450,6 +454,7 @@ Cleanup:
                 ' Reset per padform because Round, Square and Donut leave some of these untouched.
                 padThermalLeader2 = 0
                 rotation = 0
+                complexRotation = 0
                 padYAxis = 0
                 padXOffset = 0
                 padYOffset = 0
@@ -667,7 +672,7 @@ Cleanup:
 
             'Text box Mirror left/right
             If testSelection >= 16 Then
-                testSelection -= 13
+                testSelection -= 16
                 b.geometry(thisGeom).attribs(xloop).rightReading = True
                 b.geometry(thisGeom).attribs(xloop).orthogonal = False
             End If
