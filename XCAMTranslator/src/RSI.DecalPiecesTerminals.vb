@@ -125,7 +125,7 @@ Partial Public Class RSI
                 b.geometry(thisGeom).attribs(l).visible = True
             End If
             If temp >= 16 Then
-                temp = temp - 13
+                temp = temp - 16
                 b.geometry(thisGeom).attribs(l).rightReading = True
                 b.geometry(thisGeom).attribs(l).orthogonal = False
             End If
