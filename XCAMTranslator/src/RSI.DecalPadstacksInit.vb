@@ -77,6 +77,8 @@ Partial Public Class RSI
         For pps = 0 To num_pps - 1                                                                  ' begin pass pps padstack within footprint
 
             padstackType = ""
+            TopSide = 0
+            BotSide = 0
             pinName = Padstacks.Item(pps).PinNumber
 
             If PadstackIsValid(PartDecal.Padstacks(pps)) Then
@@ -122,6 +124,10 @@ Partial Public Class RSI
                     thisPadstack.drill.slotLength = Round(slotLength, 4)
                     slotOffset = Padstacks(pps).SlotOffset
                     thisPadstack.drill.offset = Round(slotOffset, 4)
+                Else
+                    thisPadstack.drill.slotLength = 0
+                    thisPadstack.drill.angle = 0
+                    thisPadstack.drill.offset = 0
                 End If
 
                 ' Starts with one empty padform slot. The first recorded flash fills slot 0
@@ -240,8 +246,8 @@ Partial Public Class RSI
                             If padThermalFixGap = 0.0 Then
                                 padThermalFixGap = 0.01
                             End If
-                            padName = "Therm Rnd 4X " & pcbPadDiam.ToString("####0.00##") & " Width " & padThermalFixWidth & " WebClear " & padThermalFixGap.ToString("####0.00##")
-                            pcbPadArea = Round((pcbPadDiam / 2) ^ 2 * PI, 2)
+                            padName = "Therm Sqr 4X " & pcbPadDiam.ToString("####0.00##") & " Width " & padThermalFixWidth & " WebClear " & padThermalFixGap.ToString("####0.00##")
+                            pcbPadArea = Round(pcbPadDiam ^ 2, 2)
 
                         Case "Donut", "Donut_t", "Donut_a"
                             ' [pcb layer] [shape] [x-offset] [y-offset] [str1] [str2] [str3]
@@ -535,7 +541,8 @@ errorTrap:
         End If
 
         If b.geometry(thisGeom).numPadstacks > 0 Then
-            readDecalPadstacks(b, thisGeom, pPartDecal, pPartDecal.Version)
+            Dim padstackResult As Integer = readDecalPadstacks(b, thisGeom, pPartDecal, pPartDecal.Version)
+            If padstackResult < 0 Then Return padstackResult
         End If
 
         Return 1
