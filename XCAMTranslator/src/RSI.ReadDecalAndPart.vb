@@ -245,10 +245,10 @@ Partial Public Class RSI
         Trace.TraceError("Reading Decal ended: " & Today & " " & TimeOfDay)
         Exit Function
 
-' Any runtime error, including the Throw statements above, lands here. The method then returns -99
-' and logs the last footprint line number read.
+' Any runtime error, including the Throw statements above, lands here. The method then returns the
+' error code already set, or -99 if none was set, and logs the last footprint line number read.
 Fail:
-        ReadDecal = -99
+        If ReadDecal >= 0 Then ReadDecal = -99
         Trace.TraceError("ERROR Reading Decal: " & CStr(DecalLineNumber))
         Exit Function
     End Function
@@ -570,7 +570,7 @@ Fail:
                     If b.deviceTypes(numberDeviceTypes).geomName(geomCount) = b.geometry(j).geomName Then
                         b.geometry(j).parTypeName = b.deviceTypes(numberDeviceTypes).parTypeName
 
-                        If Not (b.deviceTypes(numberDeviceTypes).pinName Is Nothing) Then
+                        If Not (b.deviceTypes(numberDeviceTypes).pinName Is Nothing) AndAlso Not (b.geometry(j).pins Is Nothing) Then
                             If UBound(b.deviceTypes(numberDeviceTypes).pinName) = _
                                 UBound(b.geometry(j).pins) Then
 
