@@ -27,13 +27,20 @@ Partial Public Class RSI
             Catch exThreadAbort As System.Threading.ThreadAbortException
                 Throw exThreadAbort
             Catch ex As Exception
-                Dim iii As Integer = 100
+                Throw
             End Try
             desdencrypt = des.CreateDecryptor()
             Dim cryptostreamDecr As New System.Security.Cryptography.CryptoStream(fsInput, desdencrypt, System.Security.Cryptography.CryptoStreamMode.Read)
 
-            DecryptFile = New System.IO.StreamReader(cryptostreamDecr).ReadToEnd
-            cryptostreamDecr.Close()
+            Try
+                DecryptFile = New System.IO.StreamReader(cryptostreamDecr).ReadToEnd
+            Finally
+                Try
+                    cryptostreamDecr.Close()
+                Finally
+                    fsInput.Close()
+                End Try
+            End Try
         End If
 
     End Function
@@ -229,17 +236,11 @@ Partial Public Class RSI
         top = MidAngle + Delta
         bottom = MidAngle - Delta
 
-        If Target = 0 Then 'if target is 0 (3:00) make 360
-            Target = 360
-        Else 'else confine range to 0-360
-            If top > 360 Then top = top - 360
-            If top < 0 Then top = top + 360
-            If bottom > 360 Then bottom = bottom - 360
-            If bottom < 0 Then bottom = bottom + 360
-        End If
+        'measure target from bottom of range, confined to 0-360
+        Target = (Target - bottom) Mod 360
+        If Target < 0 Then Target = Target + 360
 
-        If Target < bottom Then Exit Function
-        If Target > top Then Exit Function
+        If Target > top - bottom Then Exit Function
         IncludeAngle = True
 
     End Function
@@ -288,6 +289,7 @@ Partial Public Class RSI
                 guu = aPoly(0).y_loc
                 For j = 1 To UBound(aPoly)
                     err_num = 120
+                    arc = aPoly(j - 1).arc
                     If arc.dA <> 0 Then
                         err_num = 130
                         get_arc_extents(ii, guu, aPoly(j).x_loc, aPoly(j).y_loc, arc, poly(i).lineWidth, xmin, xmax, ymin, ymax)
@@ -346,7 +348,7 @@ errorHandler:
             ii = aPoly(0).x_loc
             guu = aPoly(0).y_loc
             For j = 0 To UBound(aPoly)
-                If arc.dA <> 0 Then
+                If j > 0 AndAlso arc.dA <> 0 Then
                     get_arc_extents(ii, guu, aPoly(j).x_loc, aPoly(j).y_loc, arc, 0, xmin, xmax, ymin, ymax)
                     ii = aPoly(j).x_loc
                     guu = aPoly(j).y_loc
@@ -422,6 +424,7 @@ errorHandler:
         Exit Sub
 errorHandler:
         PrintLine(Out, "Unknown error in: mdlExtents.getPolyExtents")
+        Err.Raise(Err.Number)
 
     End Sub
 
@@ -479,14 +482,7 @@ errorHandler:
 
             'rotate the rectangle if we need to
             If aText(i).insertPoint.angle <> 0 Then
-                hypo = getCord(minX, minY)
-                angle = Arccos(minX / hypo, minY) + aText(i).insertPoint.angle
-                minY = Math.Sin(d2r(angle)) * hypo
-                minX = Math.Cos(d2r(angle)) * hypo
-                hypo = getCord(maxX, maxY)
-                angle = Arccos(maxX / hypo, maxY) + aText(i).insertPoint.angle
-                maxY = Math.Sin(d2r(angle)) * hypo
-                maxX = Math.Cos(d2r(angle)) * hypo
+                rotateBoxCorners(aText(i).insertPoint.x_loc, aText(i).insertPoint.y_loc, aText(i).insertPoint.angle, minX, minY, maxX, maxY)
             End If
 
             'look for min extents
@@ -516,6 +512,26 @@ errorHandler:
         Next i
 
 
+    End Sub
+
+    Private Sub rotateBoxCorners(ByVal cx As Double, ByVal cy As Double, ByVal rotAngle As Double, ByRef minX As Double, ByRef minY As Double, ByRef maxX As Double, ByRef maxY As Double)
+        Dim xs() As Double = {minX, maxX, maxX, minX}
+        Dim ys() As Double = {minY, minY, maxY, maxY}
+        Dim c As Double = Math.Cos(d2r(rotAngle))
+        Dim s As Double = Math.Sin(d2r(rotAngle))
+        Dim k As Integer, rx As Double, ry As Double
+        For k = 0 To 3
+            rx = cx + (xs(k) - cx) * c - (ys(k) - cy) * s
+            ry = cy + (xs(k) - cx) * s + (ys(k) - cy) * c
+            If k = 0 Then
+                minX = rx : maxX = rx : minY = ry : maxY = ry
+            Else
+                If rx < minX Then minX = rx
+                If rx > maxX Then maxX = rx
+                If ry < minY Then minY = ry
+                If ry > maxY Then maxY = ry
+            End If
+        Next k
     End Sub
 
     Protected Sub getVisAttribExtents(ByRef aAttrib() As attrib, ByRef xmin As Double, ByRef xmax As Double, _
