@@ -381,6 +381,7 @@ Public Class CADSTARLibrary
             Library = New CADSTARAsciiLibrary(Format, ReadUnits, StoreUnits, ExtractUnits)
         End If
         Library.Add(SymbolDefinition, FolderName)
+        NumParts = NumParts + 1
     End Sub
 
     Public Sub GenerateDefaultInfo()
