@@ -201,7 +201,7 @@ Public Function Read(ByVal XMLFilename As String) As Boolean
     Read = True
     Try
         xmlDoc.Load(XMLFilename)
-        Read(xmlDoc.DocumentElement)
+        Read = Me.Read(xmlDoc.DocumentElement)
     Catch
         MsgBox(My.Resources.UnableToLoadXMLFile)
         Read = False
@@ -241,6 +241,14 @@ Public Function Read(ByVal Node As XmlNode) As Boolean
                     TempPolygons = New UltiboardPath
                     TempPolygons.Read(childNode)
                     Path = TempPolygons
+                Case "ViewState"
+                    Dim TempViewState As New UltiboardViewState(False)
+                    TempViewState.Read(childNode)
+                    ViewState = TempViewState
+                Case "LayerViewState"
+                    Dim TempLayerViewState As New UltiboardLayerViewState(Nothing, Nothing, Nothing, Nothing)
+                    TempLayerViewState.Read(childNode)
+                    Me.Add(TempLayerViewState)
                 Case Else
             End Select
         Next
@@ -696,7 +704,7 @@ Public Function Read(ByVal XMLFilename As String) As Boolean
     Read = True
     Try
         xmlDoc.Load(XMLFilename)
-        Read(xmlDoc.DocumentElement)
+        Read = Me.Read(xmlDoc.DocumentElement)
     Catch
         MsgBox(My.Resources.UnableToLoadXMLFile)
         Read = False
