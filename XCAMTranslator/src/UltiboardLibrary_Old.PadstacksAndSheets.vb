@@ -101,7 +101,7 @@ Partial Public Class UltiboardLibrary_Old
                 ' pad_exist, pmask, smask, pmask_pindata, smask_pindata. Sizes are scaled by
                 ' ULTI_multiply, so a width of 0.0015 is written as 1500. Only the drill is
                 ' rounded, so width and length may carry fractional digits.
-                Link_Ulti_Pad_data(write_padstack_counter) = mystring2 & "_" & (write_padstack_counter + 1) & "," & pData.int_pad_shape(PadstackStart + 1) & "," & (pData.int_pad_width(PadstackStart + 1)) * ULTI_multiply & "," & (pData.int_pad_length(PadstackStart + 1)) * ULTI_multiply & "," & Round(DrillSize * ULTI_multiply) & "," & pad_exist & "," & pmask & "," & smask & "," & pmask_pindata & "," & smask_pindata
+                Link_Ulti_Pad_data(write_padstack_counter) = mystring2 & "_" & (write_padstack_counter + 1) & "," & pData.int_pad_shape(PadstackStart + 1) & "," & ((pData.int_pad_width(PadstackStart + 1)) * ULTI_multiply).ToString(System.Globalization.CultureInfo.InvariantCulture) & "," & ((pData.int_pad_length(PadstackStart + 1)) * ULTI_multiply).ToString(System.Globalization.CultureInfo.InvariantCulture) & "," & Round(DrillSize * ULTI_multiply) & "," & pad_exist & "," & pmask & "," & smask & "," & pmask_pindata & "," & smask_pindata
             ElseIf Not pData.int_pad_width(PadstackStart + 3) = 0 Then
                 Link_Ulti_Pad_data(write_padstack_counter) = mystring2 & "_" & (write_padstack_counter + 1) & "," & pData.int_pad_shape(PadstackStart + 3) & "," & (pData.int_pad_width(PadstackStart + 3)) * ULTI_multiply & "," & (pData.int_pad_length(PadstackStart + 3)) * ULTI_multiply & "," & Round(DrillSize * ULTI_multiply) & "," & pad_exist & "," & pmask & "," & smask & "," & pmask_pindata & "," & smask_pindata
             Else
@@ -360,6 +360,7 @@ Public Class UltiboardSheetContainer
                     Case "ExtenableObject"
                         Dim extobj As New UltiboardExtenableObject
                         extobj.Read(subNode)
+                        ExtenableObject = extobj
                 End Select
             Next
         End If
@@ -455,6 +456,7 @@ Public Class UltiboardSheetInfos
                     Case "SheetContainer"
                         Dim sheetcont As New UltiboardSheetContainer
                         sheetcont.Read(subNode)
+                        SheetContainer = sheetcont
                 End Select
             Next
         End If
@@ -534,6 +536,7 @@ Public Class UltiboardUniqueSheets
                     Case "SheetInfos"
                         Dim infos As New UltiboardSheetInfos
                         infos.Read(subNode)
+                        SheetInfos = infos
                 End Select
             Next
         End If
