@@ -74,8 +74,8 @@ Public Class UltiboardDesignSheet
         Try
             XMLDoc.Load(XMLFilename)
             ' Inside this function, Read with an argument calls the XmlNode overload, not the
-            ' return variable. That overload's result is not assigned to Read.
-            Read(XMLDoc.DocumentElement)
+            ' return variable. That overload's result is assigned to Read.
+            Read = Read(XMLDoc.DocumentElement)
         Catch
             MsgBox(My.Resources.UnableToLoadXMLFile)
             Read = False
@@ -305,7 +305,7 @@ Public Class UltiboardDocType
         Read = True
         Try
             XMLDoc.Load(XMLFilename)
-            Read(XMLDoc.DocumentElement)
+            Read = Read(XMLDoc.DocumentElement)
         Catch
             MsgBox(My.Resources.UnableToLoadXMLFile)
             Read = False
@@ -398,7 +398,7 @@ Public Class UltiboardDocTypes
         Read = True
         Try
             XMLDoc.Load(XMLFilename)
-            Read(XMLDoc.DocumentElement)
+            Read = Read(XMLDoc.DocumentElement)
         Catch
             MsgBox(My.Resources.UnableToLoadXMLFile)
             Read = False
@@ -481,7 +481,7 @@ Public Class UltiboardPathElement
         Read = True
         Try
             XMLDoc.Load(XMLFilename)
-            Read(XMLDoc.DocumentElement)
+            Read = Read(XMLDoc.DocumentElement)
         Catch
             MsgBox(My.Resources.UnableToLoadXMLFile)
             Read = False
@@ -565,7 +565,7 @@ Public Class UltiboardPath
         Read = True
         Try
             XMLDoc.Load(XMLFilename)
-            Read(XMLDoc.DocumentElement)
+            Read = Read(XMLDoc.DocumentElement)
         Catch
             MsgBox(My.Resources.UnableToLoadXMLFile)
             Read = False
@@ -645,7 +645,7 @@ Public Class UltiboardLayerViewState
         Read = True
         Try
             XMLDoc.Load(XMLFilename)
-            Read(XMLDoc.DocumentElement)
+            Read = Read(XMLDoc.DocumentElement)
         Catch
             MsgBox(My.Resources.UnableToLoadXMLFile)
             Read = False
