@@ -837,10 +837,8 @@ Decals_not_imported:
 
         ' Read the XCAM file
         xXCAM.ProgressBar = ProgressBar
-        ' FileName already contains the directory. Path.Combine returns its second argument
-        ' unchanged when that argument is rooted, so an absolute LibraryDirectory yields FileName
-        ' as it is.
-        xXCAM.Read(IO.Path.Combine((xInputConfig.LibraryDirectory), FileName))
+        ' FileName already contains the directory.
+        xXCAM.Read(FileName)
         xXCAM.ChangeUnits(UnitType.Extract, pOutputConfig.OutputUnits, RecursionType.Recurse)
 
         ' Find the total number of Parts that are going to be translated
@@ -861,7 +859,7 @@ Decals_not_imported:
                                                         Nothing, Nothing, PCBFormat.Pads, Units.Millimeters, _
                                                         Units.Millimeters, Units.Millimeters)
                         ' Process the Landpatterns in the board
-                        For Each xLandPattern As XCAMDLL.XCAMLandPattern In xXCAM.LandPatterns
+                        For Each xLandPattern As XCAMDLL.XCAMLandPattern In xBoard.LandPatterns.LandPatterns
                             ' Convert the landpattern into a Pads Layout Part
                             pPart = New PadsLibraryPart(pOutputConfig.Version, pOutputConfig.ExportAscii, xLandPattern.UserLandPatternName, _
                                                         xLandPattern.UserDeviceName, _
@@ -877,6 +875,7 @@ Decals_not_imported:
                             PartCount += 1
                         Next
                         ' Add the library to the library collection
+                        If pLibraries Is Nothing Then pLibraries = New List(Of PadsLibrary)
                         pLibraries.Add(pLibrary)
                     End If
                 Next
@@ -884,7 +883,7 @@ Decals_not_imported:
             ' Process the Libraries
             If xXCAM.Libraries IsNot Nothing Then
                 ' Instantiate the Pads Library object
-                pLibraries = New List(Of PadsLibrary)
+                If pLibraries Is Nothing Then pLibraries = New List(Of PadsLibrary)
                 ' For each library found in the XCAM library collection
                 For Each xLibrary As XCAMDLL.XCAMLibrary In xXCAM.Libraries
                     If xLibrary IsNot Nothing Then
@@ -937,7 +936,7 @@ Decals_not_imported:
                             ' Direct import runs once for each library written.
                             If pOutputConfig.DirectImport = True Then
                                 ' Direct Import into PowerPCB
-                                Translate_PadsLibrary_To_PadsBinary(pOutputConfig.LibraryDirectory, LibraryName, pOutputConfig)
+                                Translate_PadsLibrary_To_PadsBinary(pOutputConfig.LibraryDirectory, pLibrary.Name, pOutputConfig)
                             End If
                         Next
                     End If
@@ -985,7 +984,7 @@ Decals_not_imported:
                             CurrentLibrary.Write(pOutputConfig.LibraryDirectory, pPart.Name.Replace("/", "_"), True)
                             If pOutputConfig.DirectImport = True Then
                                 ' Direct Import into PowerPCB
-                                Translate_PadsLibrary_To_PadsBinary(pOutputConfig.LibraryDirectory, pPart.Name, pOutputConfig)
+                                Translate_PadsLibrary_To_PadsBinary(pOutputConfig.LibraryDirectory, pPart.Name.Replace("/", "_"), pOutputConfig)
                             End If
                         Next
 
@@ -1126,7 +1125,7 @@ Decals_not_imported:
                                                         Nothing, Nothing, PCBFormat.Pads, Units.Millimeters, _
                                                         Units.Millimeters, Units.Millimeters)
                         ' Process the Landpatterns in the board
-                        For Each xLandPattern As XCAMDLL.XCAMLandPattern In xXCAM.LandPatterns
+                        For Each xLandPattern As XCAMDLL.XCAMLandPattern In xBoard.LandPatterns.LandPatterns
                             ' Convert the landpattern into a Pads Layout Part
                             pPart = New PadsLibraryPart(pOutputConfig.Version, pOutputConfig.ExportAscii, _
                                         xLandPattern.UserLandPatternName, xLandPattern.UserDeviceName, _
@@ -1755,8 +1754,9 @@ Decals_not_imported:
         ' Same stop rule as in Translate_Pads_To_PadsLibrary: only -1 or 99 end the loop.
         Do While Not nResult = -1 And Not nResult = 99 Or nResult = 10
 
-            ' pPartCount2 changes in only two places. It is passed ByRef to Write as its written
-            ' count when LibraryGenerate is set, and it is incremented here for slotted parts. The
+            ' pPartCount2 changes in three places. It is passed ByRef to Write as its written
+            ' count when LibraryGenerate is set, and it is incremented here for parts written
+            ' singly and for slotted parts. The
             ' same variable is the progress count and the value reported as NumPartsTranslated.
             If PartData.SlotFound = False Then
 
@@ -1774,6 +1774,7 @@ Decals_not_imported:
                     pPartCount2)
                 Else
                     McCad_Lib.Write(mOutputConfig.LibraryDirectory, ".pcbasc")
+                    pPartCount2 += 1
                 End If
             Else
                 pPartCount2 += 1
@@ -2186,7 +2187,7 @@ ByRef NumPartsWritten As Integer, ByVal NumParts As Long, ByVal PartCount As Int
         cr_Lib.CR5000Import = CR5000Import
         cr_Lib.Read(PartData)
         cr_Lib.FTPLibrary = crOutputConfig.FTPLibrary
-        cr_Lib.Write(LibraryName, ".ftf")
+        cr_Lib.Write(crOutputConfig.LibraryDirectory, ".ftf")
 
         ' Dispose of the part data
         PartData.Dispose()
@@ -3508,8 +3509,9 @@ ByRef NumPartsWritten As Integer, ByVal NumParts As Long, ByVal PartCount As Int
                 Translate_File_To_PadsLibrary(ConfigLibrary.Name, pInputConfig, pLibrary)
                 Translate_PadsLibrary_To_XCAM(pLibrary, xLibrary)
                 ' This writes through to the OutputFormat object that Translate reuses for every
-                ' library and input format. Later translations with this config therefore also see
-                ' True, including the "_OLD" suffix choice in CreateLibraryDirectory.
+                ' library and input format, so the earlier value is put back once this library
+                ' is done.
+                Dim NewCodeChoice As Boolean = aOutputConfig.NewCodeVersion
                 aOutputConfig.NewCodeVersion = True
                 If aOutputConfig.NewCodeVersion = True Then
                     Dim aAllegro As List(Of AllegroLibrary) = Nothing
@@ -3529,6 +3531,7 @@ ByRef NumPartsWritten As Integer, ByVal NumParts As Long, ByVal PartCount As Int
                     pLibraries.Add(pLib)
                     Translate_PadsLibrary_To_Allegro(pLibraries, pParts, aOutputConfig, NumPartsTranslated)
                 End If
+                aOutputConfig.NewCodeVersion = NewCodeChoice
             ' These routes read through PartData via Translate_Pads_To_PadsLibrary and do not
             ' assign NumPartsTranslated themselves. The exception is Board Station, which sets the
             ' field from its geometry count.
