@@ -132,13 +132,13 @@ Public Class XCAMLandPatternViewer
 
             Corner4.Rotate(ArtworkLocation, ArtworkRotation)
 
-            TopLeft.Rotate(LandPatternRotation)
+            Corner1.Rotate(LandPatternRotation)
 
-            TopRight.Rotate(LandPatternRotation)
+            Corner2.Rotate(LandPatternRotation)
 
-            BottomLeft.Rotate(LandPatternRotation)
+            Corner3.Rotate(LandPatternRotation)
 
-            BottomRight.Rotate(LandPatternRotation)
+            Corner4.Rotate(LandPatternRotation)
 
             Corner1.X = (Origin.X) + ((LandPatternLocation.X) + (Corner1.X)) * Scale
             Corner1.Y = (Origin.Y) - ((LandPatternLocation.Y) + (Corner1.Y)) * Scale
@@ -176,10 +176,10 @@ Public Class XCAMLandPatternViewer
             CornerExtra3.Rotate(ArtworkLocation, ArtworkRotation)
             CornerExtra4.Rotate(ArtworkLocation, ArtworkRotation)
 
-            TopLeft.Rotate(LandPatternRotation)
-            TopRight.Rotate(LandPatternRotation)
-            BottomLeft.Rotate(LandPatternRotation)
-            BottomRight.Rotate(LandPatternRotation)
+            CornerExtra1.Rotate(LandPatternRotation)
+            CornerExtra2.Rotate(LandPatternRotation)
+            CornerExtra3.Rotate(LandPatternRotation)
+            CornerExtra4.Rotate(LandPatternRotation)
 
             CornerExtra1.X = (Origin.X) + ((LandPatternLocation.X) + (CornerExtra1.X)) * Scale
             CornerExtra1.Y = (Origin.Y) - ((LandPatternLocation.Y) + (CornerExtra1.Y)) * Scale
@@ -391,8 +391,8 @@ Public Class XCAMLandPatternViewer
                     ' Puts the arc centre one radius back from CurPoint along the rotated start
                     ' angle, so the arc begins at the current point.
                     Dim center As XCAMPoint = New XCAMPoint((CurPoint.X - ((rCircle.Diameter / 2) * Math.Cos(myAngle * Math.PI / 180))), CurPoint.Y - ((rCircle.Diameter / 2) * Math.Sin(myAngle * Math.PI / 180)))
-                    CurPoint.X = center.X + ((rCircle.Diameter / 2) * Math.Cos((rCircle.StartAngle() + rCircle.SweepAngle()) * Math.PI / 180))
-                    CurPoint.Y = center.Y + ((rCircle.Diameter / 2) * Math.Sin((rCircle.StartAngle() + rCircle.SweepAngle()) * Math.PI / 180))
+                    CurPoint.X = center.X + ((rCircle.Diameter / 2) * Math.Cos((myAngle + rCircle.SweepAngle()) * Math.PI / 180))
+                    CurPoint.Y = center.Y + ((rCircle.Diameter / 2) * Math.Sin((myAngle + rCircle.SweepAngle()) * Math.PI / 180))
 
                     ' The bounds' top-left uses center.Y plus the radius, because after the Y flip
                     ' that edge becomes the top.
@@ -448,14 +448,18 @@ Public Class XCAMLandPatternViewer
     End Function
 
     ''' <summary>
-    ''' A hole is placed at the pin position, ignores TopLayer and is always filled with the DRILL
-    ''' colour.
+    ''' A hole is placed at the pin position (its own position when no pin is passed), ignores
+    ''' TopLayer and is always filled with the DRILL colour.
     ''' </summary>
     Private Sub DisplayHole(ByRef Canvas As PaintEventArgs, ByVal Pin As XCAMPin, ByVal Hole As XCAMHole, ByVal Origin As XCAMPoint, ByVal Location As XCAMPoint, ByVal Rotation As Double, ByVal Scale As Double, ByVal ColorScheme As XCAMColorScheme)
         Dim dSize As Double = DetermineHoleSize(Hole)
         Dim CenterPoint As XCAMPoint
 
-        CenterPoint = New XCAMPoint(Pin.X, Pin.Y)
+        If Pin Is Nothing Then
+            CenterPoint = New XCAMPoint(Hole.X, Hole.Y)
+        Else
+            CenterPoint = New XCAMPoint(Pin.X, Pin.Y)
+        End If
         CenterPoint.Rotate(Rotation)
         Dim CircleLocation As XCAMPoint = New XCAMPoint((CenterPoint.X) - (dSize / 2.0), (CenterPoint.Y) + (dSize / 2.0))
         CircleLocation.X = (Origin.X) + ((Location.X) + (CircleLocation.X)) * Scale
