@@ -58,6 +58,7 @@ Public Module XCAMTranslate
             ' Create the default configuration file for session customization
             Dim config As New LPWizard_Config_File
             config.Write(ConfigFileName_Windows)
+            ConfigFilename = ConfigFileName_Windows
         End If
 
         result = ConfigFilename
@@ -74,12 +75,13 @@ Public Module XCAMTranslate
 
 		Config.Read(Determine_ConfigFilename(ConfigFilename))
 
-		Dim Progress As New Progress_Dialog
+        Using Progress As New Progress_Dialog
 
-        Progress.Config = Config
+            Progress.Config = Config
 
-        ' Blocks until the worker closes the dialog through CloseForm.
-        Return Progress.ShowDialog()
+            ' Blocks until the worker closes the dialog through CloseForm.
+            Return Progress.ShowDialog()
+        End Using
 
     End Function
 End Module
