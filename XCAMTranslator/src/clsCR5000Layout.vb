@@ -417,9 +417,8 @@ Public Class CR5000ToeprintPin
     End Sub
 
     ''' <summary>
-    ''' Two pins count as equal when Point and Layout are each set or unset in the same way. Name,
-    ''' Point values and Layout contents are not compared, so FindPin(cPin) returns the first pin
-    ''' with that same pattern.
+    ''' Two pins count as equal when Name, Point and Layout all match, with Point and Layout each
+    ''' set or unset in the same way, so FindPin(cPin) returns the first such pin.
     ''' </summary>
     Public Overloads Shared Operator =(ByVal FirstToeprintPin As CR5000ToeprintPin, ByVal SecondToeprintPin As CR5000ToeprintPin) As Boolean
         If FirstToeprintPin Is Nothing And SecondToeprintPin Is Nothing Then Return True
@@ -427,6 +426,9 @@ Public Class CR5000ToeprintPin
 
         If (FirstToeprintPin.Point Is Nothing And SecondToeprintPin.Point IsNot Nothing) Or (FirstToeprintPin.Point IsNot Nothing And SecondToeprintPin.Point Is Nothing) Then Return False
         If (FirstToeprintPin.Layout Is Nothing And SecondToeprintPin.Layout IsNot Nothing) Or (FirstToeprintPin.Layout IsNot Nothing And SecondToeprintPin.Layout Is Nothing) Then Return False
+        If FirstToeprintPin.Name <> SecondToeprintPin.Name Then Return False
+        If FirstToeprintPin.Point IsNot Nothing AndAlso FirstToeprintPin.Point <> SecondToeprintPin.Point Then Return False
+        If FirstToeprintPin.Layout <> SecondToeprintPin.Layout Then Return False
 
         Return True
     End Operator
