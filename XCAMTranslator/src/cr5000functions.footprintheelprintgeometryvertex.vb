@@ -152,6 +152,8 @@ Public Class CR5000FootprintHeelprintGeometryVertex
         ElseIf FirstVertex Is Nothing = True And SecondVertex Is Nothing = False OrElse
                FirstVertex Is Nothing = False And SecondVertex Is Nothing = True Then
             Return False
+        ElseIf FirstVertex.Segments Is Nothing = True And SecondVertex.Segments Is Nothing = True Then
+            Return True
         ElseIf FirstVertex.Segments Is Nothing = True And SecondVertex.Segments Is Nothing = False OrElse
                FirstVertex.Segments Is Nothing = False And SecondVertex.Segments Is Nothing = True Then
             Return False
