@@ -256,6 +256,10 @@ Public Class CR5000FootprintPadstack
                FirstPadstack.Hole = SecondPadstack.Hole Then
                 ' Pad sets must match pairwise by position; the same pad sets in another order
                 ' do not match.
+                If FirstPadstack.PadSets Is Nothing Then
+                    Return True
+                End If
+
                 If FirstPadstack.PadSets.Count <> SecondPadstack.PadSets.Count Then
                     Return False
                 End If
