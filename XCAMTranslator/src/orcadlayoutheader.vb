@@ -282,9 +282,9 @@ Public Class OrcadLayoutHeader
         ScriptStream.WriteLine("  (Origin " & Me.OriginX & " " & Me.OriginY & ")")
         ' Default Double.ToString would print the default value in exponent form as
         ' 3.937007874016E-08. This format forces fixed notation with up to 20 decimals, giving
-        ' 0.00000003937007874016. A value below 5E-21 comes out as 0. The decimal separator comes
-        ' from the current culture.
-        ScriptStream.WriteLine("  (InchFactor " + Me.InchFactor.ToString("0.####################") + ")")
+        ' 0.00000003937007874016. A value below 5E-21 comes out as 0. The decimal separator is
+        ' always a point, whatever the current culture.
+        ScriptStream.WriteLine("  (InchFactor " + Me.InchFactor.ToString("0.####################", System.Globalization.CultureInfo.InvariantCulture) + ")")
         ScriptStream.WriteLine("  (View " & Me.View1 & " " & Me.View2 & " " & Me.View3 & " " & Me.View4 & ")")
 
         ' Indent for the first flag line. The flags that follow use Write and share this line
