@@ -104,11 +104,11 @@ E:
             poly(0).vertex(2).y_loc = (b.padList(aI).dimB - width) / 2 + b.padList(aI).dimD
             poly(0).vertex(3).x_loc = b.padList(aI).dimA / 2 + b.padList(aI).dimC
             poly(0).vertex(3).y_loc = -(b.padList(aI).dimB - width) / 2 + b.padList(aI).dimD
-            poly(0).vertex(1).arc.dA = -180
-            poly(0).vertex(1).arc.cX = (b.padList(aI).dimA - width) / 2 + b.padList(aI).dimC
-            poly(0).vertex(1).arc.cY = poly(0).vertex(1).y_loc
-            poly(0).vertex(1).arc.r = width / 2
-            poly(0).vertex(1).arc.sa = 0
+            poly(0).vertex(3).arc.dA = -180
+            poly(0).vertex(3).arc.cX = (b.padList(aI).dimA - width) / 2 + b.padList(aI).dimC
+            poly(0).vertex(3).arc.cY = poly(0).vertex(3).y_loc
+            poly(0).vertex(3).arc.r = width / 2
+            poly(0).vertex(3).arc.sa = 0
             poly(0).vertex(4).x_loc = -b.padList(aI).dimA / 2 + b.padList(aI).dimC
             poly(0).vertex(4).y_loc = -(b.padList(aI).dimB - width) / 2 + b.padList(aI).dimD
         Else
@@ -127,11 +127,11 @@ E:
             poly(0).vertex(2).y_loc = -b.padList(aI).dimB / 2 + b.padList(aI).dimD
             poly(0).vertex(3).x_loc = -(b.padList(aI).dimA - width) / 2 + b.padList(aI).dimC
             poly(0).vertex(3).y_loc = -b.padList(aI).dimB / 2 + b.padList(aI).dimD
-            poly(0).vertex(1).arc.dA = -180
-            poly(0).vertex(1).arc.cX = poly(0).vertex(1).x_loc
-            poly(0).vertex(1).arc.cY = -(b.padList(aI).dimB - width) / 2 + b.padList(aI).dimD
-            poly(0).vertex(1).arc.r = width / 2
-            poly(0).vertex(1).arc.sa = 270
+            poly(0).vertex(3).arc.dA = -180
+            poly(0).vertex(3).arc.cX = poly(0).vertex(3).x_loc
+            poly(0).vertex(3).arc.cY = -(b.padList(aI).dimB - width) / 2 + b.padList(aI).dimD
+            poly(0).vertex(3).arc.r = width / 2
+            poly(0).vertex(3).arc.sa = 270
             poly(0).vertex(4).x_loc = -(b.padList(aI).dimA - width) / 2 + b.padList(aI).dimC
             poly(0).vertex(4).y_loc = b.padList(aI).dimB / 2 + b.padList(aI).dimD
         End If
@@ -244,10 +244,12 @@ E:
             line = 20
             If rot <> 0 Then
                 line = 30
-                sinslot = Sin(d2r(rot)) * slotLength
-                slotLength = Cos(d2r(rot)) * slotLength
-                coslot = Sin(d2r(rot)) * slotOffset
-                slotOffset = Cos(d2r(rot)) * slotOffset
+                d = slotLength
+                slotLength = Cos(d2r(rot)) * d - Sin(d2r(rot)) * sinslot
+                sinslot = Sin(d2r(rot)) * d + Cos(d2r(rot)) * sinslot
+                d = slotOffset
+                slotOffset = Cos(d2r(rot)) * d - Sin(d2r(rot)) * coslot
+                coslot = Sin(d2r(rot)) * d + Cos(d2r(rot)) * coslot
             End If
 
             line = 40
@@ -418,7 +420,7 @@ E:
             line = 100
             If b.complexPads(i).geomName = thisGeom.geomName Then
                 line = 110
-                If UBound(b.complexPads(i).shape) > 0 Then
+                If UBound(b.complexPads(i).shape) >= 0 Then
                     line = 120
                     getPolyListExtents(b.complexPads(i).shape, xmin, xmax, ymin, ymax)
                 End If
