@@ -193,7 +193,7 @@ Partial Module Artwork
             .X = LandPatrn.Dimens.X1
             .Y = LandPatrn.Dimens.X1
             .IPX = LandPatrn.Dimens.IPX1
-            .IPY = LandPatrn.Dimens.IPY1
+            .IPY = LandPatrn.Dimens.IPX1
             .APX = LandPatrn.Dimens.APX1
             .APY = LandPatrn.Dimens.APX1
             .ThIDX = LandPatrn.Dimens.ThIDX1
