@@ -587,7 +587,7 @@ Partial Module Artwork
 
             Cir.D = UsrPref.Fiducial.Mask
 
-            If (UsrPref.Fiducial.Shape = Shape.Circ.sym And s = Cir.D) = False Then
+            If (UsrPref.Fiducial.Shape = Shape.Circ.Name And s = Utilities.mm2c(Cir.D)) = False Then
                 .Fiducials(i).StkName = .Fiducials(i).StkName & "m"
                 ' A non-circular land gets the circle symbol before the mask size, since the mask
                 ' itself is always round.
@@ -604,7 +604,7 @@ Partial Module Artwork
 
             Cir.D = UsrPref.Fiducial.KpOut
 
-            If (UsrPref.Fiducial.Shape = Shape.Circ.sym And s = Cir.D) = False Then
+            If (UsrPref.Fiducial.Shape = Shape.Circ.Name And s = Utilities.mm2c(Cir.D)) = False Then
 
                 .Fiducials(i).StkName = .Fiducials(i).StkName & "k"
                 If UsrPref.Fiducial.Shape <> Shape.Circ.Name Then .Fiducials(i).StkName = .Fiducials(i).StkName & Shape.Circ.sym
