@@ -446,6 +446,7 @@ Partial Module Artwork
         ' clearance on both sides. For example, SilkLn 0.12 and Silk2Pad 0.2 give 0.26, which is
         ' rounded up on the XYrnd grid and then doubled.
         MinSpc = 2.0# * LP_Misc.Rounding.RoundUp(MinSpc, ThisDoc.Proc.Setting.XYrnd)
+        ' True means no piece was drawn; callers keep it as the SilkOtl warning.
         RtnSuccess = True
 
         ' The cut logic below measures length as end minus start, so each line is put in
@@ -495,6 +496,8 @@ Partial Module Artwork
                         Rect.size.W = LP_Misc.Rounding.Round5(Rect.size.W + MinSpc)
                         Rect.size.H = LP_Misc.Rounding.Round5(Rect.size.H + MinSpc)
                     End If
+                    Rect.size.halfW = Rect.size.W / 2.0#
+                    Rect.size.halfH = Rect.size.H / 2.0#
                     Rect.Loc.X = PadCoord.X
                     Rect.Loc.Y = PadCoord.Y
                     If ChkLineInsideRect(Rect, Line) Then
