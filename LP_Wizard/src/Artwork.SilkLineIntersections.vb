@@ -159,29 +159,29 @@ Partial Module Artwork
         Dim Existing, Current As sLine
         If Orient = 0 Then
             For i = 0 To iLast
-                Existing = CType(XSegments(iLast), sLine)
+                Existing = CType(XSegments(i), sLine)
                 ' New segment covers the existing one, so both ends are taken from it.
                 If XSeg.Startpoint.X < Existing.Startpoint.X And XSeg.Endpoint.X > Existing.Endpoint.X Then
                     Existing.Startpoint.X = XSeg.Startpoint.X
                     Existing.Endpoint.X = XSeg.Endpoint.X
-                    ' Inserting at iLast and then removing the entry pushed to iLast + 1
+                    ' Inserting at i and then removing the entry pushed to i + 1
                     ' replaces that slot with the widened segment.
-                    XSegments.Insert(iLast, Existing)
-                    XSegments.RemoveAt(iLast + 1)
+                    XSegments.Insert(i, Existing)
+                    XSegments.RemoveAt(i + 1)
                     Exit For
                 End If
                 ' New segment overlaps the existing start, so only the start moves.
                 If XSeg.Startpoint.X < Existing.Startpoint.X And XSeg.Endpoint.X > Existing.Startpoint.X And XSeg.Endpoint.X < Existing.Endpoint.X Then
                     Existing.Startpoint.X = XSeg.Startpoint.X
-                    XSegments.Insert(iLast, Existing)
-                    XSegments.RemoveAt(iLast + 1)
+                    XSegments.Insert(i, Existing)
+                    XSegments.RemoveAt(i + 1)
                     Exit For
                 End If
                 ' New segment overlaps the existing end, so only the end moves.
                 If XSeg.Startpoint.X > Existing.Startpoint.X And XSeg.Startpoint.X < Existing.Endpoint.X And XSeg.Endpoint.X > Existing.Endpoint.X Then
                     Existing.Endpoint.X = XSeg.Endpoint.X
-                    XSegments.Insert(iLast, Existing)
-                    XSegments.RemoveAt(iLast + 1)
+                    XSegments.Insert(i, Existing)
+                    XSegments.RemoveAt(i + 1)
                     Exit For
                 End If
             Next
@@ -203,24 +203,24 @@ Partial Module Artwork
             End If
         Else
             For i = 0 To iLast
-                Existing = CType(XSegments(iLast), sLine)
+                Existing = CType(XSegments(i), sLine)
                 If XSeg.Startpoint.Y < Existing.Startpoint.Y And XSeg.Endpoint.Y > Existing.Endpoint.Y Then
                     Existing.Startpoint.Y = XSeg.Startpoint.Y
                     Existing.Endpoint.Y = XSeg.Endpoint.Y
-                    XSegments.Insert(iLast, Existing)
-                    XSegments.RemoveAt(iLast + 1)
+                    XSegments.Insert(i, Existing)
+                    XSegments.RemoveAt(i + 1)
                     Exit For
                 End If
                 If XSeg.Startpoint.Y < Existing.Startpoint.Y And XSeg.Endpoint.Y > Existing.Startpoint.Y And XSeg.Endpoint.Y < Existing.Endpoint.Y Then
                     Existing.Startpoint.Y = XSeg.Startpoint.Y
-                    XSegments.Insert(iLast, Existing)
-                    XSegments.RemoveAt(iLast + 1)
+                    XSegments.Insert(i, Existing)
+                    XSegments.RemoveAt(i + 1)
                     Exit For
                 End If
                 If XSeg.Startpoint.Y > Existing.Startpoint.Y And XSeg.Startpoint.Y < Existing.Endpoint.Y And XSeg.Endpoint.Y > Existing.Endpoint.Y Then
                     Existing.Endpoint.Y = XSeg.Endpoint.Y
-                    XSegments.Insert(iLast, Existing)
-                    XSegments.RemoveAt(iLast + 1)
+                    XSegments.Insert(i, Existing)
+                    XSegments.RemoveAt(i + 1)
                     Exit For
                 End If
             Next
