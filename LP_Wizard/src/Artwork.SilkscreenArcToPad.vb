@@ -289,11 +289,11 @@ Partial Module Artwork
                     P2.X = Lines(1).Startpoint.X
                     P2.Y = Lines(1).Startpoint.Y
                     CreateXArc(P1, P2, Circ1, XArcs, False)
-                    If nLines > 2 And Lines(2).Valid Then
-                        P1.X = Lines(2).Startpoint.X
-                        P1.Y = Lines(2).Startpoint.Y
-                        P2.X = Lines(2).Endpoint.X
-                        P2.Y = Lines(2).Endpoint.Y
+                    If nLines > 2 And Lines(0).Valid Then
+                        P1.X = Lines(0).Startpoint.X
+                        P1.Y = Lines(0).Startpoint.Y
+                        P2.X = Lines(0).Endpoint.X
+                        P2.Y = Lines(0).Endpoint.Y
                         CreateXArc(P1, P2, Circ1, XArcs, False)
                     End If
                 ElseIf Corners(2).Valid And Corners(3).Valid Then
@@ -310,16 +310,16 @@ Partial Module Artwork
                         CreateXArc(P1, P2, Circ1, XArcs, False)
                     End If
                 ElseIf Corners(3).Valid And Corners(0).Valid Then
-                    P1.X = Lines(3).Startpoint.X
-                    P1.Y = Lines(3).Startpoint.Y
-                    P2.X = Lines(1).Startpoint.X
-                    P2.Y = Lines(1).Startpoint.Y
+                    P1.X = Lines(1).Startpoint.X
+                    P1.Y = Lines(1).Startpoint.Y
+                    P2.X = Lines(3).Startpoint.X
+                    P2.Y = Lines(3).Startpoint.Y
                     CreateXArc(P1, P2, Circ1, XArcs, False)
-                    If nLines > 2 And Lines(0).Valid Then
-                        P1.X = Lines(0).Startpoint.X
-                        P1.Y = Lines(0).Startpoint.Y
-                        P2.X = Lines(0).Endpoint.X
-                        P2.Y = Lines(0).Endpoint.Y
+                    If nLines > 2 And Lines(2).Valid Then
+                        P1.X = Lines(2).Startpoint.X
+                        P1.Y = Lines(2).Startpoint.Y
+                        P2.X = Lines(2).Endpoint.X
+                        P2.Y = Lines(2).Endpoint.Y
                         CreateXArc(P1, P2, Circ1, XArcs, False)
                     End If
                 End If
@@ -412,8 +412,9 @@ Partial Module Artwork
                         ' now at j + 1, writes it back.
                         Xarcs.RemoveAt(j + 1)
                     End If
+                Else
+                    k += 1
                 End If
-                k += 1
             Loop
             j += 1
         Loop
