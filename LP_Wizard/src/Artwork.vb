@@ -848,7 +848,7 @@ Partial Module Artwork
                         ReDim Preserve LandPatrn.TabStackArt(iTab)
                         'Set tab or tab finger outline
                         LandPatrn.TabStackArt(iTab) = CreateRect(PSLayer, Loc, "T", _
-                                  PadRect, 0.1, "", True)
+                                  PadRect, 0.01, "", True)
                         LandPatrn.TabStackArt(iTab).iPin = iPin
 
                         'Next tab finger outline to the right
