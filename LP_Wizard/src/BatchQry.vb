@@ -104,6 +104,7 @@ Public Class BatchQry
             PanelGlobal.Enabled = False
             PanelDefaults.Enabled = False
             RadioButtonKeepName.Checked = True
+            ChkBxDesc.Checked = False
             ChkBxPadstacks.Checked = False
             PanelHeight.Enabled = False
             PanelEnviron.Enabled = False
