@@ -521,7 +521,7 @@ Partial Public Class Calc
                     ElseIf CboBxCompA.SelectedIndex = 1 Then
                         pLoc = ShowWnomtol(pLoc)
                     Else
-                        PnlD1.Visible = False
+                        PnlD1NomTol.Visible = False
                         pLoc = ShowTnomtol(pLoc)
                         pLoc = ShowWnomtol(pLoc)
                     End If
