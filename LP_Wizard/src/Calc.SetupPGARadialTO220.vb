@@ -212,8 +212,8 @@ Partial Public Class Calc
                     pLoc = ShowAnomtol(pLoc)
                     pLoc = ShowBnomtol(pLoc)
                 Else
-                    PnlT1NomTol.Visible = False
-                    PnlHNomTol.Visible = False
+                    PnlANomTol.Visible = False
+                    PnlBNomTol.Visible = False
                     pLoc = ShowD1nomtol(pLoc)
                 End If
                 pLoc = Showd2nomtol(pLoc)
