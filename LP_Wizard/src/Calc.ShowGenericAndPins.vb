@@ -82,7 +82,7 @@ Partial Public Class Calc
         ' here.
         pLoc = ShowFabLvls()
 
-        TabIndex = ChkBxStgHinName.TabIndex
+        TabIndx = ChkBxStgHinName.TabIndex
         pLoc = ShowHinName()
         pLoc = ShowDrafting(pLoc)
         ShowRules(pLoc)
@@ -163,7 +163,7 @@ Partial Public Class Calc
         pLoc = ShowPthlndOnAsy(pLoc)
         pLoc = ShowFabLvls()
 
-        TabIndex = ChkBxStgHinName.TabIndex
+        TabIndx = ChkBxStgHinName.TabIndex
 
         pLoc = ShowHinName()
         pLoc = ShowDrafting(pLoc)
