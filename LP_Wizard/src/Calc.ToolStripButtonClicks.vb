@@ -142,6 +142,7 @@ Partial Public Class Calc
                 PrintDocument1.Print()
             End If
         Catch ex As Exception
+            Utilities.ReportExceptionCatched(ex)
         End Try
     End Sub
 
@@ -247,6 +248,7 @@ Partial Public Class Calc
                 ' RaiseEvent runs its handlers before returning, so any Cancel set while the
                 ' wizard was open is already visible here.
                 If MultiPtOpt.Cancel = True Then
+                    Me.Cursor = Cursors.Default
                     Exit Sub
                 End If
 
@@ -503,6 +505,9 @@ Partial Public Class Calc
                 Me.Cursor = Cursors.Default
             Catch ex As Exception
                 Me.Cursor = Cursors.Default
+                If RptFileNum <> 0 Then
+                    FileClose(RptFileNum)
+                End If
                 If PRGSDLG IsNot Nothing Then
                     PRGSDLG.Close()
                 End If
