@@ -365,7 +365,7 @@ Partial Public Class Calc
                 Add2Srch(17, TxtBxh2max.Text, cu)
                 Add2Srch(18, TxtBxKmin.Text, cu)
             Case Else
-                Trace.TraceError("unexpected family detected: " + CalcType)
+                Trace.TraceError("unexpected family detected: " + CalcType.ToString)
         End Select
     End Sub
 
@@ -531,7 +531,7 @@ Partial Public Class Calc
                 Add2Srch(7, TxtBxd2min.Text, cu)
                 Add2Srch(8, TxtBxd2max.Text, cu)
             Case Else
-                Trace.TraceError("unexpected TestPoint body style detected:" + CboBxCompA.SelectedItem.ToString)
+                Trace.TraceError("unexpected TestPoint body style detected:" + Convert.ToString(CboBxCompA.SelectedItem))
         End Select
         ' This runs after the branch for every style, including one that was only traced.
         Add2Srch(12, TxtBxHmax.Text, cu)
@@ -579,7 +579,7 @@ Partial Public Class Calc
                 ' Param 28 = ML2
             Case Else : Trace.TraceError _
                       ("unexpected TO220 (Range mount) mount style detected:" _
-                      + CboBxCompA.SelectedItem.ToString)
+                      + Convert.ToString(CboBxCompA.SelectedItem))
         End Select
     End Sub
     ''' <summary>
