@@ -269,6 +269,7 @@ Partial Public Class Calc
         End If
         InhibitInp = True
         ComponentChanged()
+        InhibitInp = False
 
     End Sub
     Private Sub TxtBxGenericPosPitch_Leave(ByVal sender As Object, ByVal e As System.EventArgs) Handles TxtBxGenericPosPitch.Leave
