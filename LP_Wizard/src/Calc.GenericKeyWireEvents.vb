@@ -5,7 +5,7 @@ Partial Public Class Calc
     Inherits System.Windows.Forms.Form
 
     Private Sub TxtBxGenericKB_TextChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles TxtBxGenericKB.TextChanged
-        ErrorProvider1.SetError(TxtBxGenericMB, "")
+        ErrorProvider1.SetError(TxtBxGenericKB, "")
         If InhibitInp Then Exit Sub
         ComponentChanged()
     End Sub
@@ -352,6 +352,7 @@ Partial Public Class Calc
                 ErrorProvider1.SetError(CboBxCompWireGa, "Entry must be in the range " & low.ToString & " to " & high.ToString)
             Else
                 CalcWireDia(Gauge)
+                InhibitInp = False
             End If
         End If
     End Sub
