@@ -232,8 +232,8 @@ Partial Public Class Calc
                    End If
                Next
                ' After the For loop completes, IStr equals str.Length, so this limits the entry
-               ' to 400 characters.
-               If IStr > 400 Then
+               ' to 2 characters, the longest label the sequence below builds.
+               If IStr > 2 Then
                    CheckAlpha = "Illegal size"
                    Exit Function
                Else
@@ -487,6 +487,7 @@ Partial Public Class Calc
        Me.InhibitInp = True
        Me._GAPitchChanged()
        If CalcType = CompType.HDR Then Me.FillInHdrSizeA()
+       Me.InhibitInp = False
        Me.ComponentChanged()
    End Sub
 
@@ -500,7 +501,7 @@ Partial Public Class Calc
            'update the display
            Me.TxtBx_GAColPitch.Text = Utilities.mm_n_2CurUnit_str(ThisDoc.Comp.Dimens.PitchCol, Globals.ThisDoc.Unit)
 
-           If CalcType = CompType.HDR Then Me.FillInHdrSizeB()
+           If CalcType = CompType.HDR Then Me.FillInHdrSizeA()
        End If
        Me.InhibitInp = False
    End Sub
