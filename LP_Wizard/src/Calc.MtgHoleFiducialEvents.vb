@@ -446,7 +446,7 @@ Partial Public Class Calc
         End If
 
         ' head plate keepout
-        If Not ChkBxMtgHeadPlate.Checked And ThisDoc.Comp.Dimens.D1.nom = 0 Then
+        If Not ChkBxMtgHeadPlate.Checked And ThisDoc.Comp.Dimens.D1.nom > 0 Then
             TxtBxMtgKeepoutDia.Text = TxtBxMtgAppDia.Text
         Else
             TxtBxMtgKeepoutDia.Text = "0.00"
