@@ -365,7 +365,7 @@ Partial Public Class Calc
         If e.KeyCode = Keys.Enter Then
             ' Enter stores the count without the per-type handling done on Leave. DFN is reset and
             ' stays open; every other type is accepted.
-            ThisDoc.Comp.Pins.SigPos = CInt(TxtBxPinPkg.Text)
+            If IsNumeric(TxtBxPinPkg.Text) = True Then ThisDoc.Comp.Pins.SigPos = CInt(TxtBxPinPkg.Text)
             If CalcType = CompType.DFN Then
                 ResetDFN()
             Else
@@ -473,7 +473,7 @@ Partial Public Class Calc
     End Sub
 
     Private Sub TxtBxL2Pins_TextChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles TxtBxL2Pins.TextChanged
-        ErrorProvider1.SetError(TxtBxL1Pins, "")
+        ErrorProvider1.SetError(TxtBxL2Pins, "")
         If InhibitInp = True Then Exit Sub
         ComponentChanged()
     End Sub
