@@ -142,14 +142,15 @@ Partial Public Class Calc
 
             'Load component input data
             Extract.ExtractComp()
+            Dim compLoaded As Boolean = False
 
             Try
 
                 ' Set first so the error branch can append which data sets failed to it.
                 MsgTxt = My.Resources.IncompatibleOrCorrupted
-                ' Or evaluates both sides, so ExtractBldInfo runs here whatever ErrCode holds, and
+                ' And evaluates both sides, so ExtractBldInfo runs here whatever ErrCode holds, and
                 ' it runs again in the error branch.
-                If ThisDoc.Comp.ErrCode = 0 Or Extract.ExtractBldInfo = 0 Then
+                If ThisDoc.Comp.ErrCode = 0 And Extract.ExtractBldInfo = 0 Then
                     'check for possible component parm errors
 
                     'load before rules are evaluated
@@ -182,6 +183,7 @@ Partial Public Class Calc
                     InhibitInp = False
 
                     EnFirstDrw = True
+                    compLoaded = True
 
                 Else
                     If ThisDoc.Comp.ErrCode <> 0 Then MsgTxt &= My.Resources.Component
@@ -195,8 +197,10 @@ Partial Public Class Calc
             End Try
 
             Try
-                Calc1()
-                PartSaved = True
+                If compLoaded Then
+                    Calc1()
+                    PartSaved = True
+                End If
             Catch ex As Exception
                 MsgBox(My.Resources.CalculationUsingPlbDataFailed, MsgBoxStyle.Critical, FormHdrText)
                 Trace.WriteLine(ex.ToString)
