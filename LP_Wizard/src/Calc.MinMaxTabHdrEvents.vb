@@ -125,9 +125,9 @@ Partial Class Calc
             Inp.max = TxtBxMmax.Text
             Conv2NomTol()
             TxtBxMNomTol.Text = Inp.nom
-            ' From the min side only the nominal and minus tolerance are written. TxtBxMtolP keeps
-            ' its value.
+            ' From the min side the nominal and both tolerances are written.
             TxtBxMtolM.Text = Inp.tolm
+            TxtBxMtolP.Text = Inp.tolp
             InhibitInp = False
 
         End If
