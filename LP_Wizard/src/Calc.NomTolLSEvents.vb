@@ -34,7 +34,7 @@ Partial Public Class Calc
     ''' <summary>
     ''' Enter in this box accepts the dialog through OK() without leaving the box first.
     ''' </summary>
-    Private Sub TxtBxTabFtmax_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles TxtBxTabRt.KeyDown
+    Private Sub TxtBxTabFtmax_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles TxtBxTabFt.KeyDown
         If e.KeyCode = Windows.Forms.Keys.Enter Then
             OK()
         End If
@@ -146,9 +146,9 @@ Partial Public Class Calc
     ''' </summary>
     Private Sub TxtBxL1TolM_Leave(ByVal sender As Object, ByVal e As System.EventArgs) Handles TxtBxL1tolM.Leave
         If InhibitInp Then Exit Sub
-        If IsNumeric(TxtBxL1tolM.Text) Then
+        If IsNumeric(TxtBxL1tolM.Text) AndAlso IsNumeric(TxtBxL1tolP.Text) Then
             InhibitInp = True
-            ' Only the minus box is checked by IsNumeric. CDbl on a non-numeric plus box throws
+            ' Both boxes are checked by IsNumeric above, so CDbl on either box cannot throw
             ' here.
             TxtBxL1tolM.Text = CStr(-Math.Abs(CDbl(TxtBxL1tolM.Text)))
             TxtBxL1tolP.Text = CStr(Math.Abs(CDbl(TxtBxL1tolP.Text)))
@@ -282,7 +282,7 @@ Partial Public Class Calc
     ''' </summary>
     Private Sub TxtBxL2TolM_Leave(ByVal sender As Object, ByVal e As System.EventArgs) Handles TxtBxL2TolM.Leave
         If InhibitInp Then Exit Sub
-        If IsNumeric(TxtBxL2TolM.Text) Then
+        If IsNumeric(TxtBxL2TolM.Text) AndAlso IsNumeric(TxtBxL2TolP.Text) Then
             InhibitInp = True
             TxtBxL2TolM.Text = CStr(-Math.Abs(CDbl(TxtBxL2TolM.Text)))
             TxtBxL2TolP.Text = CStr(Math.Abs(CDbl(TxtBxL2TolP.Text)))
@@ -395,7 +395,7 @@ Partial Public Class Calc
     ''' </summary>
     Private Sub TxtBxS1TolM_Leave(ByVal sender As Object, ByVal e As System.EventArgs) Handles TxtBxS1tolM.Leave
         If InhibitInp Then Exit Sub
-        If IsNumeric(TxtBxS1tolM.Text) Then
+        If IsNumeric(TxtBxS1tolM.Text) AndAlso IsNumeric(TxtBxS1tolP.Text) Then
             InhibitInp = True
             TxtBxS1tolM.Text = CStr(-Math.Abs(CDbl(TxtBxS1tolM.Text)))
             TxtBxS1tolP.Text = CStr(Math.Abs(CDbl(TxtBxS1tolP.Text)))
@@ -503,7 +503,7 @@ Partial Public Class Calc
     ''' </summary>
     Private Sub TxtBxS2TolM_Leave(ByVal sender As Object, ByVal e As System.EventArgs) Handles TxtBxS2TolM.Leave
         If InhibitInp Then Exit Sub
-        If IsNumeric(TxtBxS2TolM.Text) Then
+        If IsNumeric(TxtBxS2TolM.Text) AndAlso IsNumeric(TxtBxS2TolP.Text) Then
             InhibitInp = True
             TxtBxS2TolM.Text = CStr(-Math.Abs(CDbl(TxtBxS2TolM.Text)))
             TxtBxS2TolP.Text = CStr(Math.Abs(CDbl(TxtBxS2TolP.Text)))
