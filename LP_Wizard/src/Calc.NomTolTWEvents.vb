@@ -413,7 +413,7 @@ Partial Public Class Calc
             TxtBxW1min.Text = Inp.min
             TxtBxW1max.Text = Inp.max
             If CalcType = CompType.MLD Then
-                TxtBxW2tolP.Text = TxtBxW1tolP.Text
+                TxtBxW2TolM.Text = TxtBxW1tolM.Text
                 TxtBxW2tolP.Text = TxtBxW1tolP.Text
                 TxtBxW2min.Text = Inp.min
                 TxtBxW2max.Text = Inp.max
