@@ -170,7 +170,7 @@ Partial Public Class Calc
       TxtBxD1min.Text = Inp.min
       TxtBxD1max.Text = Inp.max
       If CalcType = CompType.MLD Then
-        TxtBxW2tolP.Text = TxtBxD1tolP.Text
+        TxtBxW2TolM.Text = TxtBxD1tolM.Text
         TxtBxW2tolP.Text = TxtBxD1tolP.Text
         TxtBxW2min.Text = Inp.min
         TxtBxW2max.Text = Inp.max
@@ -318,6 +318,7 @@ Partial Public Class Calc
       TxtBxMNomTol.Text = mm_n_2CurUnit_str(ThisDoc.Comp.Dimens.M.nom, ThisDoc.Unit)
       Inp.nom = TxtBxMNomTol.Text
       Inp.tolp = TxtBxMtolP.Text
+      Inp.tolm = TxtBxMtolM.Text
       Conv2MnMx()
       TxtBxMmin.Text = Inp.min
       TxtBxMmax.Text = Inp.max
