@@ -16,13 +16,13 @@ Partial Public Class Calc
 		TxtBxBtolM.Text = -System.Math.Abs(CDbl(TxtBxBtolM.Text))
 		' The plus side is made non-negative at the same time, so the pair stays consistent even
 		' if only the minus box was edited.
-		TxtBxBtolP.Text = System.Math.Abs(CDbl(TxtBxBtolP.Text))
+		If IsNumeric(TxtBxBtolP.Text) Then TxtBxBtolP.Text = System.Math.Abs(CDbl(TxtBxBtolP.Text))
 		ThisDoc.Comp.Dimens.B.minus = CurUnit_str_2_mm_n(TxtBxBtolM.Text, ThisDoc.Unit)
-		ThisDoc.Comp.Dimens.B.plus = CurUnit_str_2_mm_n(TxtBxBtolP.Text, ThisDoc.Unit)
+		If IsNumeric(TxtBxBtolP.Text) Then ThisDoc.Comp.Dimens.B.plus = CurUnit_str_2_mm_n(TxtBxBtolP.Text, ThisDoc.Unit)
 		' Converting to the internal value and back again makes the box show exactly what was
 		' stored, in the current unit's format.
 		TxtBxBtolM.Text = mm_n_2CurUnit_str(ThisDoc.Comp.Dimens.B.minus, ThisDoc.Unit)
-		TxtBxBtolP.Text = mm_n_2CurUnit_str(ThisDoc.Comp.Dimens.B.plus, ThisDoc.Unit)
+		If IsNumeric(TxtBxBtolP.Text) Then TxtBxBtolP.Text = mm_n_2CurUnit_str(ThisDoc.Comp.Dimens.B.plus, ThisDoc.Unit)
 
 		Inp.nom = TxtBxBNomTol.Text
 		Inp.tolp = TxtBxBtolP.Text
@@ -319,8 +319,8 @@ Partial Public Class Calc
 		If Not IsNumeric(TxtBxTabTtolP.Text) Then Exit Sub
 		InhibitInp = True
 		'These values have to be in the same unit as ini file!
-		ThisDoc.Comp.Dimens.TabT.max = CurUnit_str_2_mm_n(TxtBxTabTtolP.Text, ThisDoc.Unit)
-		TxtBxTabTtolP.Text = mm_n_2CurUnit_str(ThisDoc.Comp.Dimens.TabT.max, ThisDoc.Unit)
+		ThisDoc.Comp.Dimens.TabT.plus = CurUnit_str_2_mm_n(TxtBxTabTtolP.Text, ThisDoc.Unit)
+		TxtBxTabTtolP.Text = mm_n_2CurUnit_str(ThisDoc.Comp.Dimens.TabT.plus, ThisDoc.Unit)
 		'Calc nom, tolm, tolp and min into max
 		Inp.nom = TxtBxTabTNomTol.Text
 		Inp.tolp = TxtBxTabTtolP.Text
