@@ -123,12 +123,11 @@ Partial Public Class Calc
             ThisDoc.Proc.Setting.PasteMaskX = CurUnit_str_2_mm_n(TxtBx_GAPMx.Text, ThisDoc.Unit)
             ThisDoc.Proc.Setting.PasteMaskY = CurUnit_str_2_mm_n(TxtBx_GAPMx.Text, ThisDoc.Unit)
 
-            ' The user set's X value is updated only while RadBtnStgUsr is checked. The Y value
-            ' below is copied whatever button is checked.
+            ' The user set's X and Y values are updated only while RadBtnStgUsr is checked.
             If RadBtnStgUsr.Checked Then
                 ThisCalc.Usr.Proc.Setting.PasteMaskX = ThisDoc.Proc.Setting.PasteMaskX
+                ThisCalc.Usr.Proc.Setting.PasteMaskY = ThisDoc.Proc.Setting.PasteMaskY
             End If
-            ThisCalc.Usr.Proc.Setting.PasteMaskY = ThisDoc.Proc.Setting.PasteMaskY
 
             TxtBx_GAPMx.Text = mm_n_2CurUnit_str(ThisDoc.Proc.Setting.PasteMaskX, ThisDoc.Unit)
             InhibitRst = False
@@ -518,7 +517,7 @@ Partial Public Class Calc
             ' The courtyard excess is copied into the user environment only when index 3 ("User")
             ' is selected. Other environments keep only ThisGoal.CYX.
             If CboBxEnv.SelectedIndex = 3 Then
-                ThisCalc.Usr.Proc.Env.User.Courtyard = CDbl(TxtBxCYExcess.Text)
+                ThisCalc.Usr.Proc.Env.User.Courtyard = ThisGoal.CYX
             End If
             TxtBxCYExcess.Text = mm_n_2CurUnit_str(ThisGoal.CYX, ThisDoc.Unit)
             InhibitRst = False
