@@ -331,12 +331,13 @@ Partial Public Class Calc
             'This prevents the Form from reseting before this addin can do any needed processing.
             InhibitRst = True
 
-            ' The value goes only to the document. The box is rewritten in the current unit only
-            ' while the user draft option is checked.
+            ' The document always takes the value. The user selection takes it only while the
+            ' user setting option is checked, and the box is rewritten in the current unit.
             ThisDoc.Proc.Setting.CornerRad = CurUnit_str_2_mm_n(TxtBxPthCrnrRad.Text, ThisDoc.Unit)
-            If RadBtnDraftUsr.Checked = True Then
-                TxtBxPthCrnrRad.Text = mm_n_2CurUnit_str(ThisDoc.Proc.Setting.CornerRad, ThisDoc.Unit)
+            If RadBtnPTHStgUsr.Checked = True Then
+                ThisCalc.Usr.Proc.Setting.CornerRad = ThisDoc.Proc.Setting.CornerRad
             End If
+            TxtBxPthCrnrRad.Text = mm_n_2CurUnit_str(ThisDoc.Proc.Setting.CornerRad, ThisDoc.Unit)
 
             'This allows the Form to reset if it needs to.
             InhibitRst = False
@@ -643,12 +644,12 @@ Done:
         'This prevents the Form from reseting before this addin can do any needed processing.
         If InhibitRst = True Then Exit Sub
 
-        If IsNumeric(TxtBxPthSpkPct.Text) = True Then
+        If IsNumeric(TxtBxPthSpkPct.Text) = True AndAlso CDbl(TxtBxPthSpkPct.Text) >= Integer.MinValue AndAlso CDbl(TxtBxPthSpkPct.Text) <= Integer.MaxValue Then
             'This prevents the Form from reseting before this addin can do any needed processing.
             InhibitRst = True
 
             ' CInt rounds half to even, so "12.5" stores 12 and "13.5" stores 14. Text beyond the
-            ' Integer range still passes IsNumeric, but CInt then throws OverflowException. The
+            ' Integer range is not stored and stays in the box. The
             ' percentage is not converted from the current unit.
             ThisDoc.Proc.FabLvl.ThrmlSpokePct = CInt(TxtBxPthSpkPct.Text)
             If RadBtnPTHStgUsr.Checked = True Then
