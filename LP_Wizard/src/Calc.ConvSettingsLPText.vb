@@ -127,7 +127,7 @@ Partial Public Class Calc
         TxtLPX2.Text = mm_n_2CurUnit_str(LandPatrn.Dimens.X2, ThisDoc.Unit)
         TxtLPY1.Text = mm_n_2CurUnit_str(LandPatrn.Dimens.Y1, ThisDoc.Unit)
         TxtLPY2.Text = mm_n_2CurUnit_str(LandPatrn.Dimens.Y2, ThisDoc.Unit)
-        TxtLPTabX.Text = mm_n_2CurUnit_str(LandPatrn.Dimens.Y2, ThisDoc.Unit)
+        TxtLPTabX.Text = mm_n_2CurUnit_str(LandPatrn.Dimens.X2, ThisDoc.Unit)
         TxtLPTabY.Text = mm_n_2CurUnit_str(LandPatrn.Dimens.Y2, ThisDoc.Unit)
         TxtLPR1.Text = mm_n_2CurUnit_str(LandPatrn.Dimens.R1, ThisDoc.Unit)
         TxtLPR2.Text = mm_n_2CurUnit_str(LandPatrn.Dimens.R2, ThisDoc.Unit)
