@@ -106,6 +106,7 @@ Partial Public Class Calc
       End If
       dtLPStacks.Rows(iTh).Item(10) = CStr(dtLPStacks.Rows(iTh).Item(10)) + "PL"
       For Each Art In LandPatrn.PadStacks(iPad).iArt
+        sStk = ""
         sOD = Art.Type + ", "
         ' Underscores in the type name show as hyphens; circles use their lower-case label
         ' instead.
@@ -462,7 +463,7 @@ sc0:
 
       ' Sizes here are in millimetres; a hole over 13.9 is rejected.
       If ThisDoc.Comp.Dimens.Hole.nom > 13.9 Then
-        ErrorProvider1.SetError(TxtBxMtgHdwrDia, "Hole size limit (" + mm_n_2CurUnit_str(ThisDoc.Comp.Dimens.d2.nom, ThisDoc.Unit) + ") exceeded") : oEr = True
+        ErrorProvider1.SetError(TxtBxMtgHdwrDia, "Hole size limit (" + mm_n_2CurUnit_str(13.9, ThisDoc.Unit) + ") exceeded") : oEr = True
       End If
 
       If TxtBxMtgKeepoutDia.Text = "" Then
