@@ -90,7 +90,7 @@ Partial Public Class Calc
                 End If
             End If
 
-            If ThisDoc.Comp.Pins.Row > 1 Then
+            If ThisDoc.Comp.Pins.Col > 1 Then
                 errString = Messages.ChkNotZero(Me.TxtBxGenericPosPitch.Text)
                 Me.ErrorProvider1.SetError(Me.TxtBxGenericPosPitch, errString)
                 If errString = "" Then
