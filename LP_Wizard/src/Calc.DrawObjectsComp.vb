@@ -27,9 +27,10 @@ Partial Public Class Calc
 
   Public Sub DrawObjects()
 
+    Dim Pen As Pen = New Pen(Color.White)
+
     Try
 
-      Dim Pen As Pen = New Pen(Color.White)
       Dim Pad As Structures.sArt
       Dim fPad As Structures.sArt
       Dim mPad As Structures.sArt
@@ -317,6 +318,9 @@ Partial Public Class Calc
       ' Errors are reported rather than rethrown, and Invalidate still runs, so whatever was drawn
       ' before the failure is shown.
       ReportExceptionCatched(ex)
+
+    Finally
+      Pen.Dispose()
 
     End Try
 
