@@ -183,7 +183,7 @@ Partial Class Calc
                 Gr.DrawLine(DimPen, DimPosA.X, Align, DimPosB.X, Align)
                 DimStrngPt.Y = Align - (DimTxt.Height / 2)
 
-                Gr.DrawString(DimStr, DimF, New System.Drawing.SolidBrush(DimColor), DimStrngPt.X, DimStrngPt.Y)
+                Gr.DrawString(DimStr, DimF, DimBrush, DimStrngPt.X, DimStrngPt.Y)
             Else
                 DimStrngPt.X = DimPosA.X + ((LgthA - DimTxt.Width) / 2)
                 ' Here LgthA becomes the length of each half line, leaving a centred gap of text
@@ -198,7 +198,7 @@ Partial Class Calc
 
                 DimStrngPt.Y = Align - (DimTxt.Height / 2)
 
-                Gr.DrawString(DimStr, DimF, New System.Drawing.SolidBrush(DimColor), DimStrngPt.X, DimStrngPt.Y)
+                Gr.DrawString(DimStr, DimF, DimBrush, DimStrngPt.X, DimStrngPt.Y)
 
                 ArwPt.X = TagPtA.X
                 ArwPt.Y = Align
@@ -292,7 +292,7 @@ Partial Class Calc
                     Gr.DrawLine(DimPen, Align, DimPosA.Y, DimPosA.X, DimPosA.Y)
                 End If
 
-                Gr.DrawString(DimStr, DimF, New System.Drawing.SolidBrush(DimColor), DimStrngPt.X, DimStrngPt.Y)
+                Gr.DrawString(DimStr, DimF, DimBrush, DimStrngPt.X, DimStrngPt.Y)
             Else
                 DimStrngPt.Y = DimPosA.Y + ((LgthA - DimTxt.Height) / 2)
                 ' The vertical inside gap is 1.25 text heights, since the label is horizontal.
@@ -304,7 +304,7 @@ Partial Class Calc
                 Gr.DrawLine(DimPen, Align, TagPtB.Y, Align, DimPosB.Y)
 
                 DimStrngPt.X = Align - (DimTxt.Width / 2)
-                Gr.DrawString(DimStr, DimF, New System.Drawing.SolidBrush(DimColor), DimStrngPt.X, DimStrngPt.Y)
+                Gr.DrawString(DimStr, DimF, DimBrush, DimStrngPt.X, DimStrngPt.Y)
 
                 ArwPt.X = Align
                 ArwPt.Y = TagPtA.Y
@@ -316,6 +316,7 @@ Partial Class Calc
         Else
             ' Angular labels use an 18 pixel Symbol font, so they are measured again here.
             SzF = 18 / PctrBxViewer.ThisPicture.DrawScale
+            DimF.Dispose()
             DimF = New Font("Symbol", SzF, FontStyle.Regular)
             DimTxt = Gr.MeasureString(DimStr, DimF)
 
@@ -372,7 +373,7 @@ Partial Class Calc
                 ' The next line turns that length back into degrees for DrawArc.
                 TxtArrowLen = (TxtArrowLen - (TagLgth / 2)) / 2
 
-                ArcSwp = (TxtArrowLen / Yoff) * 360
+                ArcSwp = (TxtArrowLen / Yoff) * 360 * Math.Sign(DimPt.Sweep)
 
                 Gr.DrawArc(DimPen, RotPt.X, RotPt.Y, Xoff, Xoff, DimPt.StartAngle, ArcSwp)
                 Gr.DrawArc(DimPen, RotPt.X, RotPt.Y, Xoff, Xoff, EndAng, -ArcSwp)
@@ -409,9 +410,12 @@ Partial Class Calc
             TxtPt.X = TxtPt.X - (DimTxt.Width / 2)
             TxtPt.Y = TxtPt.Y - (DimTxt.Height / 2)
 
-            Gr.DrawString(DimStr, DimF, New System.Drawing.SolidBrush(DimColor), TxtPt.X, TxtPt.Y)
+            Gr.DrawString(DimStr, DimF, DimBrush, TxtPt.X, TxtPt.Y)
         End If
 DrawExit:
+        If DimF IsNot Nothing Then DimF.Dispose()
+        DimBrush.Dispose()
+        DimPen.Dispose()
 
     End Sub
 
@@ -478,7 +482,10 @@ DrawExit:
             Case Else : DimStrngPt.Y = Cmnt.Origin.Y - (DimTxt.Height / 2)
         End Select
 
-        Gr.DrawString(DimStr, DimF, New System.Drawing.SolidBrush(DimColor), DimStrngPt.X, DimStrngPt.Y)
+        Gr.DrawString(DimStr, DimF, DimBrush, DimStrngPt.X, DimStrngPt.Y)
+        DimF.Dispose()
+        DimBrush.Dispose()
+        DimPen.Dispose()
     End Sub
 
     ''' <summary>
@@ -564,7 +571,7 @@ DrawExit:
         ' With a positive DrawScale this also returns when GridSp is zero or negative. Without it,
         ' the stepping loops below would never end. Otherwise it skips the grid when dots would be
         ' under 10 screen pixels apart.
-        If SpaceH < GridH * 10 Then Exit Sub
+        If SpaceH < GridH * 10 Then GridBrush.Dispose() : Exit Sub
         With MinPt
             ' After the translate, the top-left of the pane is at minus OrgPt in drawing units.
             .X = -OrgPt.X
@@ -612,6 +619,7 @@ DrawExit:
                 .Y = .Y + SpaceH
             Loop
         End With
+        GridBrush.Dispose()
     End Sub
 
 End Class
