@@ -314,6 +314,7 @@ NextArtRec:
 
             ' Only holes no taller than they are wide are drawn, as a circle of diameter DX.
             If LandPatrn.PadStacks(iStk).Hole.DY <= LandPatrn.PadStacks(iStk).Hole.DX Then
+                ColorBrush.Dispose()
                 ColorBrush = New SolidBrush(LineColor)
                 R501 = LandPatrn.PadStacks(iStk).Hole.DX / 2
                 R = LandPatrn.PadStacks(iStk).Hole.DX
@@ -366,9 +367,13 @@ NextArtRec:
                 CtrB.Y = -F2.Height / 2
                 TextBrush = New SolidBrush(LineColor)
                 Gr.DrawString(PinText, F, TextBrush, CtrB.X, CtrB.Y)
+                TextBrush.Dispose()
+                F.Dispose()
             End If
         End If
 
+        apad.Dispose()
+        ColorBrush.Dispose()
     End Sub
 
 
