@@ -58,7 +58,10 @@ Partial Public Class Calc
         ' The angle is negated because of the flipped Y axis, so a positive Art.Rot turns
         ' counterclockwise on screen.
         Gr.RotateTransform(-Art.Rot)
-        Gr.DrawString(Art.Text.Value, ThisFont, New SolidBrush(ThisColor), TextBoxOffsetLocInInches.X, TextBoxOffsetLocInInches.Y)
+        Using ThisBrush As New SolidBrush(ThisColor)
+            Gr.DrawString(Art.Text.Value, ThisFont, ThisBrush, TextBoxOffsetLocInInches.X, TextBoxOffsetLocInInches.Y)
+        End Using
+        ThisFont.Dispose()
 
     End Sub
 
@@ -99,6 +102,7 @@ Partial Public Class Calc
         ' upper right.
         Gr.RotateTransform(-45)
         Gr.DrawLine(ThisPen, CSng(Loc1.X), CSng(Loc1.Y), Sz, 0)
+        ThisPen.Dispose()
     End Sub
 
     Private Function DrawInBGColor(ByVal Filled As Boolean, ByVal ilyr As Integer) As Color
