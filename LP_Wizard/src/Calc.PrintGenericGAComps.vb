@@ -336,7 +336,7 @@ Partial Public Class Calc
                         Str &= "Pin Count................." & TxtBxSigPins.Text & vbCrLf
                         i += 3 * LineHeight
                     ElseIf CalcType = CompType.PGA Then
-                        Str = "Pins Row.................." & TxtBx_GARowCnt.Text & vbCrLf
+                        Str &= "Pins Row.................." & TxtBx_GARowCnt.Text & vbCrLf
                         Str &= "Pins Col.................." & TxtBx_GAColCnt.Text & vbCrLf
                         Str &= "Pitch Row................." & TxtBx_GARowPitch.Text & vbCrLf
                         Str &= "Pitch Col................." & TxtBx_GAColPitch.Text & vbCrLf
