@@ -98,9 +98,9 @@ Partial Public Class Calc
         ThisPrint.Origin.X = PtrPoints.Origin(1).X
         ThisPrint.Origin.Y = PtrPoints.Origin(1).Y
         With ThisPrint.LPExtents
-            ' Scales by the longer extent so that side fills the window along that axis. For
+            ' Scales by the tighter of the two axes so both extents fit the window. For
             ' example, extents 10 x 4 in a 300 x 200 window give a scale of 30.
-            If .X > .Y Then PrintScale = PtrWindowSize.X / .X Else PrintScale = PtrWindowSize.Y / .Y
+            PrintScale = Min(PtrWindowSize.X / .X, PtrWindowSize.Y / .Y)
         End With
         ' PrintPads reads this flag, so it has to be assigned before the call.
         PrintPinNo = False ' printing of Pin1 indicator
@@ -172,7 +172,7 @@ Partial Public Class Calc
             ' The hole line appears only when column 10 is visible.
             If DGVStackData.Columns(10).Visible = True Then
                 lbl = lbl & "Hole......................." & DGVStackData.Rows(i).Cells(10).Value.ToString & vbCrLf
-                NoLines += 7 * LineHeight
+                NoLines += LineHeight
             End If
         Next
         y = y + 2 * LineHeight
@@ -431,7 +431,7 @@ Partial Public Class Calc
                 ' A missing space, or a space beyond the next line break, means the break comes
                 ' first. LineLength then becomes 2, the width of vbCrLf, so the break is removed
                 ' along with the text before it.
-                If iSpace < 0 Or iSpace > Delim Then
+                If iSpace < 0 Or (Delim >= 0 And iSpace > Delim) Then
                     iSpace = Delim
                     LineLength = 2
                 Else
@@ -440,6 +440,8 @@ Partial Public Class Calc
                 ' With no space and no break left, any partly built line is flushed and the loop
                 ' stops.
                 If (iSpace < 0) And (Delim < 0) Then
+                    ' What is left is a last word with nothing after it, so it joins the line.
+                    Line = Line & Warnings
                     If Line = "" Then
                         Exit Do
                     Else
