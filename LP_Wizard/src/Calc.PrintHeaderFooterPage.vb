@@ -155,6 +155,8 @@ Partial Public Class Calc
 
             eGr.Graphics.FillRectangle(TextBrush, RectView.X, RectView.Y, RectView.Width, RectView.Height)
             eGr.Graphics.DrawRectangle(RectPen, RectView.X, RectView.Y, RectView.Width, RectView.Height)
+            RectPen.Dispose()
+            TextBrush.Dispose()
         Next
         'print footer
         PrintFooter()
@@ -270,7 +272,7 @@ Partial Public Class Calc
 
             For ii = 0 To UBound(LandPatrn.Cmnts)
 
-                Select Case LandPatrn.DimPts(ii).View
+                Select Case LandPatrn.Cmnts(ii).View
                     Case "T"
                         ThisPrint.Origin.X = AbsOrigin.X + lpext.X + PtrXess6 - dblSize.X - OrigOff.X
                         ThisPrint.Origin.Y = AbsOrigin.Y - lpext.Y - PtrXess6 + dblSize.Y
