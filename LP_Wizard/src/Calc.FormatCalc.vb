@@ -296,7 +296,7 @@ Partial Public Class Calc
 
         Case CompType.SOJ
           strDfltLib = UsrPref.Calc.SOJ.ReadFromLibraryName
-          ThisCalc.Usr.Save2Lib = UsrPref.Calc.SOD.WriteToLibraryName
+          ThisCalc.Usr.Save2Lib = UsrPref.Calc.SOJ.WriteToLibraryName
 
         Case CompType.SON
           strDfltLib = UsrPref.Calc.SON.ReadFromLibraryName
@@ -357,12 +357,12 @@ Partial Public Class Calc
           ThisCalc.Usr.Save2Lib = UsrPref.Calc.TestPt.WriteToLibraryName
 
         Case CompType.TH_TO220
-          strDfltLib = UsrPref.Calc.Th_TOCyl.ReadFromLibraryName
-          ThisCalc.Usr.Save2Lib = UsrPref.Calc.Th_TOCyl.WriteToLibraryName
-
-        Case CompType.TH_TOCyl
           strDfltLib = UsrPref.Calc.Th_TO220.ReadFromLibraryName
           ThisCalc.Usr.Save2Lib = UsrPref.Calc.Th_TO220.WriteToLibraryName
+
+        Case CompType.TH_TOCyl
+          strDfltLib = UsrPref.Calc.Th_TOCyl.ReadFromLibraryName
+          ThisCalc.Usr.Save2Lib = UsrPref.Calc.Th_TOCyl.WriteToLibraryName
 
         Case CompType.Wire
           strDfltLib = UsrPref.Calc.Wire.ReadFromLibraryName
