@@ -80,6 +80,7 @@ Partial Public Class Calc
                 R = LandPatrn.PadStacks(iStk).Hole.DX / 2
                 Dim2 = LandPatrn.PadStacks(iStk).Hole.DX
                 eGr.Graphics.FillEllipse(ThisBrush, -R, -R, Dim2, Dim2)
+                ThisBrush.Dispose()
             End If
         End If
 
@@ -218,6 +219,9 @@ Partial Public Class Calc
             End Select
         End If
 
+        ThePen.Dispose()
+        ThisBrush.Dispose()
+
         ' Non-circular pads, and circular pads with a smaller hole, get the hole painted over the
         ' pad.
         If Not (Art.Type = Shape.Circ.Name) Or _
@@ -233,6 +237,7 @@ Partial Public Class Calc
                 R = LandPatrn.PadStacks(iStk).Hole.DX / 2
                 Dim2 = LandPatrn.PadStacks(iStk).Hole.DX
                 eGr.Graphics.FillEllipse(ThisBrush, -R, -R, Dim2, Dim2)
+                ThisBrush.Dispose()
             End If
         End If
 
@@ -275,7 +280,10 @@ Partial Public Class Calc
             UL.X = -sz.Width / 2
             UL.Y = -sz.Height / 2
 
-            eGr.Graphics.DrawString(s, thefont, New SolidBrush(ThisColor), UL.X, UL.Y)
+            Using TextBrush As New SolidBrush(ThisColor)
+                eGr.Graphics.DrawString(s, thefont, TextBrush, UL.X, UL.Y)
+            End Using
+            thefont.Dispose()
         End If
     End Sub
     Private Sub PrintCircle(ByVal Art As Structures.sArt)
@@ -374,6 +382,9 @@ Partial Public Class Calc
         Else
             eGr.Graphics.DrawPath(ThePen, ThisPoly)
         End If
+        ThisPoly.Dispose()
+        ThePen.Dispose()
+        ThisBrush.Dispose()
     End Sub
     ''' <summary>
     ''' Prints a line from Art.Origin to Art.Origin plus Art.Line.Endpoint; Endpoint is an offset,
@@ -522,5 +533,8 @@ Partial Public Class Calc
         Else
             eGr.Graphics.FillPath(ThisBrush, ThisPoly)
         End If
+        ThisPoly.Dispose()
+        ThePen.Dispose()
+        ThisBrush.Dispose()
     End Sub
 End Class
