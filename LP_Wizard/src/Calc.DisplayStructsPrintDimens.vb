@@ -155,6 +155,7 @@ Partial Public Class Calc
 
         ThisPen.StartCap = Drawing2D.LineCap.Round
         ThisPen.EndCap = Drawing2D.LineCap.Round
+        Try
 
         With eGr.Graphics
             Dim OrTrans As sGrPt
@@ -309,7 +310,7 @@ Partial Public Class Calc
                 eGr.Graphics.DrawLine(ThisPen, AngStrtPtX.X, h, AngEndPt.X, h)
 
                 TextPt.Y = h - ThisExt.Height / 2
-                eGr.Graphics.DrawString(TextStr, NewFont, New SolidBrush(ThisPenColor), TextPt.X, TextPt.Y)
+                eGr.Graphics.DrawString(TextStr, NewFont, ThisBrush, TextPt.X, TextPt.Y)
             Else
                 ' The text is centred between the extension lines, and BaseBarLen is reused as the
                 ' length of each bar. With spacing 100, text width 40 and height 8, the text runs
@@ -322,7 +323,7 @@ Partial Public Class Calc
                 eGr.Graphics.DrawLine(ThisPen, ExtPtA.X, h, AngStrtPtX.X, h)
                 eGr.Graphics.DrawLine(ThisPen, ExtPtB.X, h, AngEndPt.X, h)
                 TextPt.Y = h - ThisExt.Height / 2
-                eGr.Graphics.DrawString(TextStr, NewFont, New SolidBrush(ThisPenColor), TextPt.X, TextPt.Y)
+                eGr.Graphics.DrawString(TextStr, NewFont, ThisBrush, TextPt.X, TextPt.Y)
 
                 'Draw arrows
                 Dim ThisCenter As sGrPt
@@ -419,7 +420,7 @@ Partial Public Class Calc
                     TextPt.Y = AngStrtPtX.Y - ThisExt.Height / 2.0F
                     eGr.Graphics.DrawLine(ThisPen, h, AngStrtPtX.Y, AngStrtPtX.X, AngStrtPtX.Y)
                 End If
-                eGr.Graphics.DrawString(TextStr, NewFont, New SolidBrush(ThisPenColor), TextPt.X, TextPt.Y)
+                eGr.Graphics.DrawString(TextStr, NewFont, ThisBrush, TextPt.X, TextPt.Y)
             Else
                 ' BaseBarLen becomes each bar's length, leaving 2.75 text heights between the
                 ' bars. With a span of 60 and height 8, the text top is at 26, each bar is 19 and
@@ -431,7 +432,7 @@ Partial Public Class Calc
                 eGr.Graphics.DrawLine(ThisPen, h, ExtPtA.Y, h, AngStrtPtX.Y)
                 eGr.Graphics.DrawLine(ThisPen, h, ExtPtB.Y, h, AngEndPt.Y)
                 TextPt.X = h - ThisExt.Width / 2.0F
-                eGr.Graphics.DrawString(TextStr, NewFont, New SolidBrush(ThisPenColor), TextPt.X, TextPt.Y)
+                eGr.Graphics.DrawString(TextStr, NewFont, ThisBrush, TextPt.X, TextPt.Y)
 
                 'Draw arrows
                 Dim ThisCenter As sGrPt
@@ -445,6 +446,7 @@ Partial Public Class Calc
 
             ' Angular text uses the Symbol font sized by the viewer's DrawScale and is measured on
             ' Gr, so Gr must be set whenever an angular dimension prints.
+            NewFont.Dispose()
             NewFont = New Font("Symbol", 20.0F / Me.PctrBxViewer.ThisPicture.DrawScale, FontStyle.Regular)
             ThisExt = Gr.MeasureString(TextStr, NewFont)
             ' VerShft is reused as the arc radius. It is Align plus half a text height plus the
@@ -515,8 +517,13 @@ Partial Public Class Calc
                 End If
             End If
             ArTxPt.X = ArTxPt.X - ThisExt.Width / 2 : ArTxPt.Y = ArTxPt.Y - ThisExt.Height / 2
-            eGr.Graphics.DrawString(TextStr, NewFont, New SolidBrush(ThisPenColor), ArTxPt.X, ArTxPt.Y)
+            eGr.Graphics.DrawString(TextStr, NewFont, ThisBrush, ArTxPt.X, ArTxPt.Y)
         End If
+        NewFont.Dispose()
+        Finally
+            ThisPen.Dispose()
+            ThisBrush.Dispose()
+        End Try
 
     End Sub
 
@@ -576,7 +583,10 @@ Partial Public Class Calc
             End Select
         End With
 
-        eGr.Graphics.DrawString(TextStr, NewFont, New SolidBrush(ThisColor), Origin.X, Origin.Y)
+        eGr.Graphics.DrawString(TextStr, NewFont, ThisBrush, Origin.X, Origin.Y)
+        NewFont.Dispose()
+        ThisBrush.Dispose()
+        ThisPen.Dispose()
 
     End Sub
 
