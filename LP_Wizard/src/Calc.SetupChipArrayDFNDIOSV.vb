@@ -44,6 +44,7 @@ Partial Public Class Calc
             CntxtViewSep6.Visible = True
             CntxtMIRestoreAll.Visible = True
             CntxtViewSep7.Visible = True
+            CntxtMIPinOrder.Visible = True
 
             ' The list was cleared above, so calling this again replaces the entries instead of
             ' adding duplicates.
@@ -51,6 +52,7 @@ Partial Public Class Calc
                 {Family.CapNP.Desc, Family.Dio.Desc, Family.IC.Desc, Family.Ind.Desc,
                   Family.Res.Desc, Family.Trans.Desc})
         Else
+            ToolStripSeparator7.Visible = False
             ToolStripButtonSel.Visible = False
             ToolStripDropDownButtonMod.Visible = False
             ToolStripMIPin1.Visible = False
@@ -232,7 +234,7 @@ Partial Public Class Calc
         ShowGoalPic(pLoc)
 
         'Set tablndx back to where it was and apply to all settings controls
-        TabIndex = ChkBxStgHinName.TabIndex
+        TabIndx = ChkBxStgHinName.TabIndex
         ' ShowHinName and ShowGmin take no location, so they start their own placement instead of
         ' following pLoc.
         pLoc = ShowHinName()
@@ -601,7 +603,7 @@ Partial Public Class Calc
         ShowGoalPic(pLoc)
 
         'Set tablndx back to where it was and apply to all settings controls
-        TabIndex = ChkBxStgHinName.TabIndex
+        TabIndx = ChkBxStgHinName.TabIndex
         pLoc = ShowHinName()
         pLoc = ShowDrafting(pLoc)
         ShowRules(pLoc)
@@ -759,7 +761,7 @@ Partial Public Class Calc
         ShowGoalPic(pLoc)
 
         'Set tablndx back to where it was and apply to all settings controls
-        TabIndex = ChkBxStgHinName.TabIndex
+        TabIndx = ChkBxStgHinName.TabIndex
         pLoc = ShowHinName()
         pLoc = ShowDrafting(pLoc)
         ShowRules(pLoc)
