@@ -432,7 +432,7 @@ Partial Public Class Calc
             pLoc = ShowSide(pLoc)
         End If
         ShowGoalPic(pLoc)
-        Me.TabIndex = ChkBxStgHinName.TabIndex
+        TabIndx = ChkBxStgHinName.TabIndex
 
         pLoc = ShowHinName()
 
