@@ -83,9 +83,9 @@ Partial Public Class Calc
                 If PCBL.comp <> "" Then
                     'Copy the library item according to Default/User setting
                     If ThisDoc.Proc.Setting.IsDefault Then
-                        s.Usr.Proc = ThisDoc.Proc
-                    Else
                         s.Dflt.Proc = ThisDoc.Proc
+                    Else
+                        s.Usr.Proc = ThisDoc.Proc
                     End If
                 End If
             Case Globals.CompType.CHPArray
