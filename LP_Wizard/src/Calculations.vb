@@ -34,7 +34,7 @@ Module Calculations
 
     Public Sub Calculate()
         ' Change as per CR0132
-        If ThisDoc.Proc.Setting.CornerRadius > 0.1 Then
+        If ThisDoc.Proc.Setting.CornerRadius < 0.1 Then
             If ((ThisDoc.Unit = iUnit.Milimeters) Or (ThisDoc.Unit = iUnit.Micrometers)) Then
                 ThisDoc.Draft.CyRnd = 0.1 'min radius 0.1mm
             Else
@@ -479,7 +479,7 @@ Module Calculations
         If StartPt.X > Circ.Loc.X And StartPt.Y < Circ.Loc.Y Then
             StartAngle += 360
         ElseIf StartPt.X < Circ.Loc.X And StartPt.Y < Circ.Loc.Y Then
-            StartAngle += 270
+            StartAngle = 180 - StartAngle
         ElseIf StartPt.X < Circ.Loc.X And StartPt.Y > Circ.Loc.Y Then
             StartAngle = 180 - StartAngle
         End If
@@ -487,7 +487,7 @@ Module Calculations
         If EndPt.X > Circ.Loc.X And EndPt.Y < Circ.Loc.Y Then
             EndAngle += 360
         ElseIf EndPt.X < Circ.Loc.X And EndPt.Y < Circ.Loc.Y Then
-            EndAngle += 270
+            EndAngle = 180 - EndAngle
         ElseIf EndPt.X < Circ.Loc.X And EndPt.Y > Circ.Loc.Y Then
             EndAngle = 180 - EndAngle
         End If
@@ -1006,7 +1006,7 @@ Module Calculations
             Case "1" : Return 0.073
             Case "2" : Return 0.086
             Case "3" : Return 0.099
-            Case "4" : Return 0.125
+            Case "4" : Return 0.112
             Case "6" : Return 0.138
             Case "8" : Return 0.164
             Case "10" : Return 0.19
@@ -1103,7 +1103,7 @@ Module Calculations
             Slop = 0.004 : Fit = 0.011
         ElseIf hole > 3.6576 And hole <= 4.3053 Then
             Slop = 0.006 : Fit = 0.0115
-        ElseIf hole < 4.9784 Then
+        ElseIf hole <= 4.9784 Then
             Slop = 0.006 : Fit = 0.013
         ElseIf hole > 4.9784 And hole <= 5.6134 Then
             Slop = 0.006 : Fit = 0.011
@@ -1629,12 +1629,12 @@ Module Calculations
         rect2.size.halfH = rect2.size.H / 2
 
 
-        If rect1.size.H > rect2.size.H Then
+        If rect1.size.W > rect2.size.W Then
             f.X = rect2.Loc.X
-            X = CheckPoint1(rect1.Loc.X - rect1.size.halfH, rect1.Loc.X + rect1.size.halfH, f.X)
+            X = CheckPoint1(rect1.Loc.X - rect1.size.halfW, rect1.Loc.X + rect1.size.halfW, f.X)
         Else
             f.X = rect1.Loc.X
-            X = CheckPoint1(rect2.Loc.X - rect2.size.halfH, rect2.Loc.X + rect2.size.halfH, f.X)
+            X = CheckPoint1(rect2.Loc.X - rect2.size.halfW, rect2.Loc.X + rect2.size.halfW, f.X)
         End If
         If rect1.size.H > rect2.size.H Then
             f.Y = rect2.Loc.Y
