@@ -88,7 +88,8 @@ Public Class ChpArrayCalc
             MinSpace = xyRnd
         End If
 
-        ' Only extentsB is set here. CrnrSpc still reads extentsA, which only CalcBasic4 sets.
+        ' Both extents are set here, because CrnrSpc reads extentsA as well as extentsB.
+        extentsA = Round5(pitchA * (pinsA - 1) + x)
         extentsB = Round5(pitchB * (pinsB - 1) + x)
 
         Basic = CalcCYZG(Trial)
