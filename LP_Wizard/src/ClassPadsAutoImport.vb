@@ -169,9 +169,8 @@ Public Class ClassPadsAutoImport
         ErrorLibraryFileAlreadyExists(LibraryPath)
         Return Nothing
       Catch ex As Exception
-        ' Any exception from the tool lands here. Name is this class's own label field, not the
-        ' library name.
-        ErrorLibraryNotFound(Name)
+        ' Any exception from the tool lands here. The library name is reported.
+        ErrorLibraryNotFound(PadsLib)
         Return Nothing
       End Try
     End If
