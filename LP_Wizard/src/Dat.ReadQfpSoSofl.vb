@@ -29,6 +29,7 @@ Partial Module Dat
                         UsrPref.Calc.QFP.WriteToLibraryName = XmlReader.Value
                 End Select
             Next i
+            i = 0
             ' -----------------------------------
             ' read the rest of the preferences
             While XmlReader.Read()
@@ -151,6 +152,7 @@ Partial Module Dat
                         UsrPref.Calc.SO.WriteToLibraryName = XmlReader.Value
                 End Select
             Next i
+            i = 0
             ' -----------------------------------
             ' read the rest of the preferences
             While XmlReader.Read()
