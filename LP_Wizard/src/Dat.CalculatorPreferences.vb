@@ -178,7 +178,7 @@ Partial Module Dat
     Dim tData As String = "<" & DatId.CHP
     tData &= MakeLine(DatId.DfltRLib, UsrPref.Calc.CHP.ReadFromLibraryName)
     tData &= MakeLine(DatId.DfltWLib, UsrPref.Calc.CHP.WriteToLibraryName) & ">"
-    For ii As Int32 = 0 To UBound(UsrPref.Calc.CAE.proc)
+    For ii As Int32 = 0 To UBound(UsrPref.Calc.CHP.proc)
       ' The element name again comes from DfltPref.Calc.CHP, while its values come from
       ' UsrPref.Calc.CHP at the same index.
       tData &= "<" & DfltPref.Calc.CHP.proc(ii).Term
