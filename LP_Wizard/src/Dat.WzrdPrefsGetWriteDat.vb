@@ -357,6 +357,7 @@ err:
                     If File.Exists(OldFn1) Then Kill(OldFn1)
                     ' The unreadable file is kept under the new name. A fresh file is then written
                     ' at the original path by the caller's WriteDat.
+                    XmlReader.Close()
                     Rename(UsrPref.Glbl.dat, OldFn1)
                     Return True
                 End If
@@ -440,6 +441,7 @@ err:
                 Return True
             End If
         Catch genExc As Exception
+            If XmlReader IsNot Nothing Then XmlReader.Close()
             ReportExceptionCatched(genExc)
             Return True
         End Try
