@@ -133,6 +133,8 @@ BaildOut:
   Public Function ReadFiles() As Boolean
     Dim i As Integer
 
+    ReadFiles = True
+
     Try
       i = 0
       Do While XmlReader.Read()
