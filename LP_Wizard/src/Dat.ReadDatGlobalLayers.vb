@@ -73,8 +73,9 @@ Partial Module Dat
                   Case DatId.WIR : If ReadWire() = True Then GoTo BaildOut
                   Case Else
                     ' An unknown package name is passed to ReadNothing rather than stopping the
-                    ' load, so the remaining packages still get read.
-                    ReadNothing(XmlReader.Name)
+                    ' load, so the remaining packages still get read. A skip that fails ends the
+                    ' load, as a failed package reader does.
+                    If ReadNothing(XmlReader.Name) = True Then GoTo BaildOut
                 End Select
               ElseIf nType = Xml.XmlNodeType.EndElement Then
                 Exit Do

@@ -289,13 +289,15 @@ Partial Module Dat
     End Function
     ''' <summary>
     ''' Moves the reader past an element that is not used, stopping at the first end tag whose name
-    ''' equals name. The reader must sit on that element's start tag. A child with the same name
+    ''' equals name, or staying on the start tag of an empty element. The reader must sit on that
+    ''' element's start tag. A child with the same name
     ''' would end the skip early, at the child's own end tag.
     ''' </summary>
     Public Function ReadNothing(ByVal name As String) As Boolean
         Try
             Dim j As Integer
             With XmlReader
+                If .IsEmptyElement Then Exit Function
                 ' These loops only move across attributes. Their values are never read, and the
                 ' following Read leaves the attribute node either way.
                 For j = 0 To .AttributeCount - 1
@@ -320,6 +322,7 @@ Partial Module Dat
             ' Errors are reported and not rethrown, so a failed skip can leave the reader anywhere
             ' inside the element.
             ReportExceptionCatched(ex)
+            ReadNothing = True
         End Try
     End Function
 End Module
