@@ -17,7 +17,7 @@ Partial Module Dat
         strXml = strXml & strSp & DatId.Comp & strEq & Chr(34) & Form1.DatCompatibility & Chr(34)
         ' This ">" closes the root's opening tag; every section below is appended inside the root,
         ' which is closed at the end of the string.
-        strXml = strXml & strSp & DatId.DfltDat & strEq & Chr(34) & UsrPref.Glbl.dat & Chr(34) & ">"
+        strXml = strXml & strSp & DatId.DfltDat & strEq & Chr(34) & System.Security.SecurityElement.Escape(UsrPref.Glbl.dat) & Chr(34) & ">"
         strXml = strXml & AddNetPreferences()
         ' With no .plb files the file list element is left out entirely; AddFiles needs an array
         ' because UBound throws on Nothing.
@@ -101,7 +101,7 @@ Partial Module Dat
     ''' inside an opening tag; MakeLine("a", "5") gives  a="5".
     ''' </summary>
     Private Function MakeLine(ByVal name As String, ByVal value As String) As String
-        MakeLine = strSp & name & strEq & Chr(34) & value & Chr(34)
+        MakeLine = strSp & name & strEq & Chr(34) & System.Security.SecurityElement.Escape(value) & Chr(34)
     End Function
 
     Private Function AddNetPreferences() As String
