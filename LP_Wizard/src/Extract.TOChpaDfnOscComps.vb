@@ -129,15 +129,15 @@ Partial Module Extract
             ' extractor, and that is reported by the Catch below.
             Select Case Globals.ThisDoc.Comp.Misc.BodyStyle
                 Case 2
-                    ExtractCHPA2X(upperLimit, LineItem)
+                    If ExtractCHPA2X(upperLimit, LineItem) Then Throw New ArgumentOutOfRangeException()
                 Case 3, 4
-                    ExtractCHPA4(upperLimit, LineItem)
+                    If ExtractCHPA4(upperLimit, LineItem) Then Throw New ArgumentOutOfRangeException()
                 Case Else
-                    ExtractCHPA2(upperLimit, LineItem)
+                    If ExtractCHPA2(upperLimit, LineItem) Then Throw New ArgumentOutOfRangeException()
             End Select
         Catch exp As Exception
             ' Count mismatches thrown by the extractors land here. Conversion failures inside
-            ' their loops do not, because those only set the returned flag.
+            ' their loops set the returned flag, which is turned into a throw above.
             Utilities.ReportExceptionCatched(exp)
         End Try
     End Sub
