@@ -193,10 +193,11 @@ Partial Module Extract
                                 ThisDoc.Comp.Pins.PinOrder = num
                             Case Globals.QFNV10.SignalType
                                 ThisDoc.Comp.Pins.Showtype = num
-                            ' Unlike every other layout here, the legacy QFN map does not call
+                            ' As in every other layout here, the legacy QFN map calls
                             ' CreateShowArray.
                             Case Globals.QFNV10.SignalPositions
                                 ThisDoc.Comp.Pins.SigPos = Calculations.ReparsePinString(Primitive)
+                                Calculations.CreateShowArray(ThisDoc.Comp.Pins, Primitive)
                             Case Globals.QFNV10.Pitch
                                 ThisDoc.Comp.Dimens.Pitch = dnum
                             Case Globals.QFNV10.A
