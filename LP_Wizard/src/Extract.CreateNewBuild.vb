@@ -31,7 +31,7 @@ Partial Module Extract
                        ' RowIdx selects the row that CreateNew_GAProc reads from both the default
                        ' and the user proc tables. Here the row is looked up by the ball's
                        ' nominal size.
-                       TmpCalc.Usr._GAProc.RowIdx = FindBallSize(DfltPref.Calc.BGA.proc(TmpBallType).Proc, ThisDoc.Comp.Dimens.Ball.nom)
+                       TmpCalc.Usr._GAProc.RowIdx = FindBallSize(If(TmpCalc.Usr._GAProc.Dflt, TmpCalc.Dflt._GAProc.Proc, TmpCalc.Usr._GAProc.Proc), ThisDoc.Comp.Dimens.Ball.nom)
 					CreateNew_GAProc()
                    ' LGA and CGA always use row 0 for their proc entry. The row index passed to
                    ' CreateNew_GAProc still comes from the ball size.
