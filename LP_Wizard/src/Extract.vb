@@ -34,7 +34,7 @@ Partial Module Extract
         sList = .plb.comp.Split(";"c) : UpperLimit = UBound(sList)
         ' A wrong field count throws before the extractor's Try, so it is caught here and ErrCode
         ' is not set to NoError. Errors raised inside an extractor's own Try are handled there
-        ' instead.
+        ' instead, except for BGA, which passes them on to be caught here.
         Select Case CalcType
           Case CompType.BGA : ExtractBGAComp(UpperLimit, sList)
           Case CompType.CGA : ExtractCGAComp(UpperLimit, sList)
@@ -92,7 +92,8 @@ Partial Module Extract
         ' Reached only when both Selects have matched the type.
         .Comp.ErrCode = CalcError.None
       End With
-    Catch ex As Exception : ReportExceptionCatched(ex) : End Try
+      ' Comp was cleared above, so ErrCode is 0 until set: a failed extraction sets -1 here.
+    Catch ex As Exception : ReportExceptionCatched(ex) : ThisDoc.Comp.ErrCode = -1 : End Try
   End Sub
 
   ''' <summary>
@@ -190,7 +191,7 @@ Partial Module Extract
         ' if the component has no LeadW then there is no Thermal Tab
         If .Comp.Dimens.TabW.max = 0.0# Then .Comp.Misc.hasThermalTab = False Else .Comp.Misc.hasThermalTab = True
       End With
-    Catch ex As Exception : ReportExceptionCatched(ex) : End Try
+    Catch ex As Exception : Throw : End Try
   End Sub
 
   Public Sub ExtractLGAComp(ByVal upperLimit As Integer, ByVal LineItem() As String)
