@@ -196,7 +196,11 @@ Public Class Find
             LibMgr.FindRepl.strFind = CboBxFind.Text
         Else
             LibMgr.FindRepl.MatchCase = RegexOptions.IgnoreCase
-            LibMgr.FindRepl.strFind = CboBxFind.Text.ToLower
+            If ChkBxMatchAdvanced.Checked AndAlso CboBxMatchAdvanced.SelectedIndex = 1 Then
+                LibMgr.FindRepl.strFind = CboBxFind.Text
+            Else
+                LibMgr.FindRepl.strFind = CboBxFind.Text.ToLower
+            End If
         End If
         LibMgr.FindRepl.MatchWord = ChkBxMatchWord.Checked
         LibMgr.FindRepl.strRepl = CboBxReplace.Text
