@@ -162,15 +162,15 @@ Public Partial Class Form1
         Dim logFileName As String
         ' "LogFiles" is a relative path, so it resolves against the current working directory, not
         ' the program folder.
-        If System.IO.Directory.Exists("LogFiles") = False Then
-            System.IO.Directory.CreateDirectory("LogFiles")
-        End If
-
-        ' A timestamp down to milliseconds plus a GUID keeps two launches from sharing a file
-        ' name. The name has no extension.
-        logFileName = Date.Now.ToString("yyyyMMddHHmmssfff") + "_" + Guid.NewGuid().ToString
-
         Try
+            If System.IO.Directory.Exists("LogFiles") = False Then
+                System.IO.Directory.CreateDirectory("LogFiles")
+            End If
+
+            ' A timestamp down to milliseconds plus a GUID keeps two launches from sharing a file
+            ' name. The name has no extension.
+            logFileName = Date.Now.ToString("yyyyMMddHHmmssfff") + "_" + Guid.NewGuid().ToString
+
             Dim logfile As New System.IO.FileStream("LogFiles/" & logFileName, IO.FileMode.Create, IO.FileAccess.Write)
             Dim logTxtWriter As New TextWriterTraceListener(logfile)
             ' The new listener is appended at the end of the list. RemoveAt(0) then drops the
@@ -182,8 +182,11 @@ Public Partial Class Form1
             Trace.AutoFlush = True
 
         Catch ex As IO.IOException
-            ' Only IOException is caught. When the file cannot be created, the listeners are left
-            ' unchanged, and the lines below go to the existing listeners instead.
+            ' IOException and UnauthorizedAccessException are caught. When the folder or file cannot
+            ' be created, the listeners are left unchanged, and the lines below go to the existing
+            ' listeners instead.
+            MsgBox("Unable to create log file")
+        Catch ex As UnauthorizedAccessException
             MsgBox("Unable to create log file")
         End Try
         Trace.WriteLine("#############################################################")
@@ -680,7 +683,7 @@ Public Partial Class Form1
     End Sub
 
     Private Sub ActivateCalculator() Handles childformSelType.SelTypeCancel
-        frmOpenCalculator.Activate()
+        If frmOpenCalculator IsNot Nothing Then frmOpenCalculator.Activate()
     End Sub
 
     Private Sub UpdateViewer() Handles WUPDDLG.OpenViewerLink
@@ -1007,6 +1010,8 @@ Public Partial Class Form1
                     iTargetSize -= iLoopCounter
                 End While
             End With
+            objVerWebDTStream.Close()
+            objVerWebDTResponse.Close()
 
             strVersionAvail = ""
             For iCounter = 0 To UBound(MWbuf)
