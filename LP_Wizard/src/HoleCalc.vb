@@ -21,6 +21,11 @@ Public Class HoleCalc
     ''' output and clear the result.
     ''' </summary>
     Private InhibitInp As Boolean
+
+    ''' <summary>
+    ''' Box a drag started from. Cleared when it is moved onto itself, so its text is kept.
+    ''' </summary>
+    Private DragSrc As TextBox
 #End Region
 
 #Region " Form Events "
@@ -57,7 +62,9 @@ Public Class HoleCalc
         ' rounding.
         Me.TxtBxMtgHdwrDia.Text = mm_n_2CurUnit_str(HoleSize, Me.CboBxUnits.SelectedIndex)
 
-        FormatUserSize()
+        If Me.CboBxType.SelectedIndex = 3 Then
+            FormatUserSize()
+        End If
     End Sub
 
     Private Sub FormatUserSize()
@@ -192,7 +199,9 @@ Public Class HoleCalc
 
     Private Sub CboBxSize_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles CboBxSize.KeyDown
         If e.KeyCode = Keys.Enter Then                  ' Was Enter Key Pressed?
-            FormatUserSize()
+            If Me.CboBxType.SelectedIndex = 3 Then
+                FormatUserSize()
+            End If
             Me.CboBxFit.Select()
         End If
     End Sub
@@ -279,16 +288,18 @@ Public Class HoleCalc
             d.SetData(DataFormats.Text, tb.SelectedText)
         End If
         ret = DragDropEffects.Copy Or DragDropEffects.Move
+        DragSrc = tb
         ret = tb.DoDragDrop(d, ret)
-        ' A Move drop removes the dragged text from the source. Setting Text from code works even
-        ' though the box is read-only.
-        If ret = DragDropEffects.Move Then
+        ' A Move drop removes the dragged text from the source. A Move onto the box itself leaves
+        ' its text as it is. Setting Text from code works even though the box is read-only.
+        If ret = DragDropEffects.Move AndAlso DragSrc IsNot Nothing Then
             If tb.SelectionLength = 0 Then
                 tb.Text = ""
             Else
                 tb.SelectedText = ""
             End If
         End If
+        DragSrc = Nothing
     End Sub
 
     Private Sub TextBox_DragEnter(ByVal sender As Object, ByVal e As System.Windows.Forms.DragEventArgs) Handles TxtBxMtgHdwrDia.DragEnter
@@ -310,6 +321,10 @@ Public Class HoleCalc
             e.Effect = DragDropEffects.Copy
         Else
             e.Effect = DragDropEffects.Move
+        End If
+        If e.Effect = DragDropEffects.Move AndAlso sender Is DragSrc Then
+            DragSrc = Nothing
+            Return
         End If
         Dim tb As TextBox = DirectCast(sender, TextBox)
         ' Replaces the current selection, or inserts at the caret.
