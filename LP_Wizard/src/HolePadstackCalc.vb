@@ -516,6 +516,8 @@ Public Class HolePadstackCalc
         ' back here. With EnableCalc cleared, those nested calls return at once. It is set again
         ' only at the end.
         If Not EnableCalc Then Exit Sub
+        If Not IsNumeric(TextBoxDia.Text) Then Exit Sub
+        If Not RadioButtonRound.Checked AndAlso Not IsNumeric(TextBoxX.Text) Then Exit Sub
         EnableCalc = False
 
         Lead.y = CDbl(TextBoxDia.Text) 'Converts to Double from string
@@ -540,6 +542,7 @@ Public Class HolePadstackCalc
                 Pstack.MinFinHoleD.x = Lead.x + Lead.y + FabLvl.HoleOverLead
                 If CheckBoxPrFit.Checked = False Then Pstack.MinFinHoleD.x = Pstack.MinFinHoleD.x + FabLvl.HoleOverLead
                 Pstack.MinFinHoleD.y = Lead.y + FabLvl.HoleOverLead
+                Pstack.MinFinHoleD.max = Math.Max(Pstack.MinFinHoleD.x, Pstack.MinFinHoleD.y)
 
                 ' Per axis, land = hole + two rings + fabrication allowance. At level B the 0.70
                 ' slot gets 0.70 + 0.10 + 0.50 = 1.30.
@@ -933,8 +936,11 @@ Public Class HolePadstackCalc
 
         ' A new bitmap sized to the picture box on each call, so a resized box gets a matching
         ' canvas and the old image is replaced.
+        If Me.Gr IsNot Nothing Then Me.Gr.Dispose()
+        Dim OldImage As Image = PictureBoxViewer.Image
         Dim BMP As New Bitmap(PictureBoxViewer.Width, PictureBoxViewer.Height) 'associates graphics class with picturebox
         PictureBoxViewer.Image = BMP
+        If OldImage IsNot Nothing Then OldImage.Dispose()
         Dim GR As Graphics = Graphics.FromImage(BMP)
 
         Return GR
