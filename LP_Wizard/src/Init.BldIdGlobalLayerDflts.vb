@@ -325,7 +325,7 @@ Partial Module Init
       End If
       dvPlb = New DataView(dtPlb)
       dvPlb.Sort = "Lib"
-      dtPlb = dvPlb.Table
+      dtPlb = dvPlb.ToTable()
       Dim plbcount As Integer = dtPlb.Rows.Count - 1
       ' Each of these five loops moves one named library to row 0, so the one handled last ends up
       ' first. The final order is PCBM-STARTER, BGA7351B, SMN7351B, SMM7351B, SML7351B, then the
