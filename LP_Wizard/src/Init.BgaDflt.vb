@@ -277,7 +277,7 @@ Partial Module Init
         DfltPref.Calc.BGA.proc(1).Proc(i).Setting.SolderMaskX = 0
         DfltPref.Calc.BGA.proc(1).Proc(i).Setting.SolderMaskY = 0
         DfltPref.Calc.BGA.proc(1).Proc(i).Setting.PasteMaskX = 0
-        DfltPref.Calc.BGA.proc(1).Proc(i).Setting.CYX = 1
+        DfltPref.Calc.BGA.proc(1).Proc(i).Setting.CYX = 2
 
         i += 1
         DfltPref.Calc.BGA.proc(1).Proc(i).BallSize = 0.5
