@@ -69,7 +69,8 @@ Public Class InstalledOptions
     Private Sub LinkLabelSupport_LinkClicked(ByVal sender As System.Object, ByVal e As System.Windows.Forms.LinkLabelLinkClickedEventArgs) Handles LinkLabelSupport.LinkClicked
         Try
             Form1.VisitSupport()
-        Catch
+        Catch ex As Exception
+            ReportExceptionCatched(ex)
         End Try
     End Sub
 #End Region
