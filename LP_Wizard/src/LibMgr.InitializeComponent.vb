@@ -541,7 +541,7 @@ Partial Public Class LibMgr
     ''' grid.
     ''' </summary>
     Private Sub Init()
-        ToolTip1 = New ToolTip
+        ToolTip1 = New ToolTip(Me.components)
 
         ' Zero width plus a hidden splitter keeps the category pane fully out of view; both must
         ' change together to show it.
