@@ -293,7 +293,7 @@ Partial Public Class LibMgr
                                                             ' attributes adds one field for each.
                                                             If ViewData.Attribs(i).Name = DataGridView1.Columns(iCol).HeaderText Then
                                                                 WizOutErrCode = 330
-                                                                sRow &= vbTab & ViewData.Attribs(i).Value.ToString
+                                                                sRow &= vbTab & Convert.ToString(ViewData.Attribs(i).Value)
                                                             End If
                                                         Next
                                                     Else
@@ -306,7 +306,7 @@ Partial Public Class LibMgr
                                                         WizOutErrCode = 360
                                                         If ViewData.Attribs(i).Name = DataGridView1.Columns(iCol).HeaderText Then
                                                             WizOutErrCode = 370
-                                                            sRow &= vbTab & ViewData.Attribs(i).Value.ToString
+                                                            sRow &= vbTab & Convert.ToString(ViewData.Attribs(i).Value)
                                                         End If
                                                     Next
                                             End Select
@@ -316,10 +316,12 @@ Partial Public Class LibMgr
                                     End If
                                 Else    ' Calculations failed
                                     WizOutErrCode = 390
+                                    xComp = Nothing
                                     Report &= FileName & " - calculation failed".ToLower & vbCrLf & vbCrLf
                                 End If
                             Else    ' Potential Pad Stack is missing or incomplete
                                 WizOutErrCode = 400
+                                xComp = Nothing
                                 Report &= FileName & " - bad build data".ToLower & vbCrLf & vbCrLf
                             End If
                         Else
@@ -404,6 +406,7 @@ Partial Public Class LibMgr
     ''' </summary>
     Private Sub bw_RunWorkerCompleted(ByVal sender As Object, ByVal e As System.ComponentModel.RunWorkerCompletedEventArgs)
         Dim BuildErrCode As Integer
+        Dim FP As Integer = 0
         If e.Cancelled Then
             ' Report cancellation to user here
             PRGSDLG.CancelDialog()
@@ -415,7 +418,7 @@ Partial Public Class LibMgr
 
         Try
             BuildErrCode = 470
-            Dim FP As Integer = FreeFile()
+            FP = FreeFile()
             ' OpenMode.Output replaces the report from the previous run.
             Dim Fp1 = PgmDir & "\Multi-Part Wizard Report.txt"
             FileOpen(FP, Fp1, OpenMode.Output)
@@ -502,6 +505,7 @@ WriteReport:
             Process.Start("notepad.exe", Fp1)
         Catch ex As Exception
             ' BuildErrCode names the last step reached before the exception.
+            If FP <> 0 Then FileClose(FP)
             MsgBox(My.Resources.GeneralErrorCreatingMultipartOutputErrorCode & BuildErrCode, vbExclamation, FormHdrText)
             Trace.WriteLine(ex.ToString)
         End Try
