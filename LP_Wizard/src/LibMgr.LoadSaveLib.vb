@@ -347,6 +347,7 @@ subEnd:
         stdCols.link = -1
         stdCols.lclarch = -1
 
+        dvstart = 0                     'starting location of array in datagrid
         For i = 0 To dtPLB.Columns.Count - 1
             strCol = dtPLB.Columns(i).ColumnName
             ' The column with the first default attribute's name stays in the table but gets no
@@ -364,23 +365,23 @@ subEnd:
                         c.Visible = False
                         dvstart += 1
                     Case DfltPref.Glbl.PCBL(0).Name.ToLower
-                        stdCols.comp = i
+                        stdCols.comp = c.Index
                         c.Visible = DfltPref.Glbl.PCBL(0).include
                         dvstart += 1
                     Case DfltPref.Glbl.PCBL(1).Name.ToLower
-                        stdCols.bld = i
+                        stdCols.bld = c.Index
                         c.Visible = DfltPref.Glbl.PCBL(1).include
                         dvstart += 1
                     Case DfltPref.Glbl.PCBL(2).Name.ToLower
-                        stdCols.lp = i
+                        stdCols.lp = c.Index
                     Case DfltPref.Glbl.Attribs(0).Name.ToLower
-                        stdCols.desc = i
+                        stdCols.desc = c.Index
                     Case DfltPref.Glbl.Attribs(7).Name.ToLower
-                        stdCols.link = i
+                        stdCols.link = c.Index
                         CheckOnLineLinksToolStripMenuItem.Enabled = True
                         CheckOnLineLinksToolStripMenuItem1.Enabled = True
                     Case DfltPref.Glbl.Attribs(8).Name.ToLower
-                        stdCols.lclarch = i
+                        stdCols.lclarch = c.Index
                     Case "onLineLinkError".ToLower
                         c.Visible = False
                         dvstart += 1
@@ -461,7 +462,7 @@ subEnd:
             bakfile = bakfile.Remove(iBegChar, iCharCnt)
             bakfile = bakfile & ".bak"
             If IO.File.Exists(bakfile) Then Kill(bakfile)
-            If IO.File.Exists(Library.infile) Then Rename(Library.infile, bakfile)
+            If IO.File.Exists(Library.outfile) Then Rename(Library.outfile, bakfile)
         End If
 
         GoTo newfile
@@ -542,6 +543,7 @@ newfile:
         ToolStripMISave.Enabled = True
         GoTo subExit
 WriteErrorHandler:        
+        FileClose(f)
         MsgBox(String.Format(My.Resources.UnableToCreateLibraryFile0TrySavingByAnotherFileName, Environment.NewLine), MsgBoxStyle.Exclamation, FormHdrText)
         
 subExit:
