@@ -497,6 +497,7 @@ DuplicatesChecked:
                     ' The undo history is reset before any change, as the confirmation message
                     ' warns.
                     ResetUndo()
+                    tmpUndo.action = 1
 
                     ' The column scan repeats for every copied row; after the first pass the
                     ' columns exist, so later passes only make matching grid columns visible.
@@ -549,7 +550,7 @@ DuplicatesChecked:
                             Case 0 'overwrite
                                 Edit.CopyName = Globals.dtCopy.Rows(ilp).Item(k).ToString
                                 For remrow = 0 To dtPLB.Rows.Count - 1
-                                    If dtPLB.Rows(remrow).Item(stdCols.lp).ToString = Edit.CopyName Then
+                                    If dtPLB.Rows(remrow).Item(stdCols.lp).ToString.ToLower = Edit.CopyName.ToLower Then
                                         ' The replaced row keeps its existing index value sIndx,
                                         ' and its old contents are saved for undo under the same
                                         ' row index.
@@ -573,9 +574,11 @@ DuplicatesChecked:
                                         ' Removing and inserting at the same index keeps the row's
                                         ' position in the table.
                                         dtPLB.Rows.RemoveAt(remrow)
-                                        dtPLB.Rows.InsertAt(ur, remrow)
+                                        Dim nr As DataRow = dtPLB.NewRow
+                                        nr.ItemArray = ur.ItemArray
+                                        dtPLB.Rows.InsertAt(nr, remrow)
 
-                                        tmpRedo.dt.Rows.Add(rr)
+                                        tmpRedo.dt.Rows.Add(rr.ItemArray)
                                         remCol = tmpRedo.dt.Rows.Count - 1
                                         ReDim Preserve tmpRedo.irow(remCol)
                                         tmpRedo.irow(remCol) = remrow
