@@ -88,7 +88,7 @@ Module Messages
     Public Function ChkNotNothing(ByVal strInput As String) As String
 
         ' Text made only of whitespace counts as blank.
-        strInput = strInput.Trim()
+        strInput = Trim(strInput)
 
         ChkNotNothing = ""
         If strInput = "" Then ChkNotNothing = My.Resources.EntryCannotBeBlank
