@@ -1677,9 +1677,6 @@ Module ModuleAxialCalc
             aPinCenter.X = LandPatrn.Dimens.halfC1
             aPinCenter.Y = 0
 
-            iArt = GetArtworkSize()
-            ReDim Preserve LandPatrn.Artworks(iArt)
-
             ' A single lead line runs from pin 2 back across the full pitch to pin 1.
             aEndPnt.X = -LandPatrn.Dimens.C1
             aEndPnt.Y = 0
@@ -2604,7 +2601,7 @@ Module ModuleAxialCalc
                                                   0, False, "", False)
 
                 'Create Dimension text for Prizm Body
-                adj = BoardTh + Standoff + ThisDoc.Comp.Dimens.T1.nom
+                adj = BoardTh + Standoff + ThisDoc.Comp.Dimens.H1.max
                 hypot = ThisDoc.Comp.Dimens.T1.half
 
                 iDimPt = GetDimArtSize()
@@ -2939,7 +2936,7 @@ Module ModuleAxialCalc
                     Else F1 = 0.8
 
                 Else
-                    F1 = ThisDoc.Comp.Dimens.A.nom * 0.67
+                    F1 = LandPatrn.Dimens.R1 * 0.67
 
                 End If
 
@@ -2947,15 +2944,15 @@ Module ModuleAxialCalc
                     Case PolOrient.Right 'A,A
                         aPinCenter.X = F2
 
-                        n = -ThisDoc.Draft.AsyLn
+                        n = -ThisDoc.Draft.SilkLn
 
                     Case Else
                         aPinCenter.X = -F2
-                        n = ThisDoc.Draft.AsyLn
+                        n = ThisDoc.Draft.SilkLn
 
                 End Select
 
-                stakpin = CInt(F1 / ThisDoc.Draft.AsyLn) - 1 'Use this as a counter
+                stakpin = CInt(F1 / ThisDoc.Draft.SilkLn) - 1 'Use this as a counter
 
                 aPinCenter.Y = -LandPatrn.Dimens.halfR2
                 aEndPnt.Y = LandPatrn.Dimens.R2
