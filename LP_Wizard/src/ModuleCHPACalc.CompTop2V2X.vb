@@ -455,7 +455,7 @@ Partial Module ModuleCHPACalc
                 'Small lines for all other pins
                 sPoly(1).Line.Endpoint.Y = -ThisDoc.Comp.Dimens.W1.nom 'From T1 to W1 (Line #2)
                 sPoly(2).Line.Endpoint.Y = sPoly(1).Line.Endpoint.Y
-                If LandPatrn.Pins(iPins).Map > CornerPins(0) And LandPatrn.Pins(iPins).Map >= CornerPins(1) Then
+                If LandPatrn.Pins(iPins).Map > CornerPins(0) And LandPatrn.Pins(iPins).Map < CornerPins(1) Then
                     PinLoc.Y = LandPatrn.Pins(iPins).Loc.Y + Globals.ThisDoc.Comp.Dimens.W1.nom / 2
                     PinLoc.X = -HalfL1
                     Theta = 0.0#
