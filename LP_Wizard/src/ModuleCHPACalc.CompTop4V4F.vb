@@ -55,8 +55,8 @@ Partial Module ModuleCHPACalc
         Poly2D4(2).Line.Endpoint.X = 0
         Poly2D4(2).Line.Endpoint.Y = -ThisDoc.Comp.Dimens.W2.nom
 
-        ' A hidden pin gets this plain W1 line instead of the arc profile, so the housing edge
-        ' stays closed.
+        ' A hidden pin gets a plain line across the lead width instead of the arc profile, so the
+        ' housing edge stays closed. Its direction is set per side below.
         LineEnd.X = 0
         LineEnd.Y = -ThisDoc.Comp.Dimens.W1.nom
 
@@ -71,18 +71,26 @@ Partial Module ModuleCHPACalc
                 Pin.X = LandPatrn.Pins(Pad).Loc.X + ThisDoc.Comp.Dimens.W2.nom / 2
                 Pin.Y = HousingHalfW2
                 Rotate = 90
+                LineEnd.X = -ThisDoc.Comp.Dimens.W2.nom
+                LineEnd.Y = 0
             ElseIf LandPatrn.Pins(Pad).Map > 1 And LandPatrn.Pins(Pad).Map < iPad Then
                 Pin.Y = LandPatrn.Pins(Pad).Loc.Y + ThisDoc.Comp.Dimens.W1.nom / 2
                 Pin.X = -HousingHalfW1
                 Rotate = 0
+                LineEnd.X = 0
+                LineEnd.Y = -ThisDoc.Comp.Dimens.W1.nom
             ElseIf LandPatrn.Pins(Pad).Map = iPad Then
                 Pin.X = LandPatrn.Pins(Pad).Loc.X - ThisDoc.Comp.Dimens.W2.nom / 2
                 Pin.Y = -HousingHalfW2
                 Rotate = 270
+                LineEnd.X = ThisDoc.Comp.Dimens.W2.nom
+                LineEnd.Y = 0
             Else
                 Pin.Y = LandPatrn.Pins(Pad).Loc.Y - ThisDoc.Comp.Dimens.W1.nom / 2
                 Pin.X = HousingHalfW1
                 Rotate = 180
+                LineEnd.X = 0
+                LineEnd.Y = ThisDoc.Comp.Dimens.W1.nom
             End If
 
             ArtSize = GetCompArtSize()
