@@ -75,7 +75,7 @@ Partial Module ModuleCHPACalc
                     iPin = ElemsIdx
                     If ThisDoc.Comp.Misc.BodyStyle = 3 Or ThisDoc.Comp.Misc.BodyStyle = 4 Then iPin += 1
                     Loc.Y = ThisDoc.Comp.Pins.Pin(iPin).Loc.Y
-                    If ThisDoc.Comp.Pins.Pin(ElemsIdx).bShow Then
+                    If ThisDoc.Comp.Pins.Pin(iPin).bShow Then
                         iArtElem = GetCompArtSize()
                         ReDim Preserve LandPatrn.Comp(iArtElem)
                         LandPatrn.Comp(iArtElem) = CreateRect(LayerNumber.Comp, Loc, DimMod.Side, Sq, 0, "", True)
@@ -146,10 +146,10 @@ Partial Module ModuleCHPACalc
             ReDim Preserve LandPatrn.Comp(iArtElem)
             LandPatrn.Comp(iArtElem) = CreateRect(LayerNumber.Comp, Loc, DimMod.Side, Sq, 0, "", True)
 
-            ' With four or more pins, the inner pins 2 to B - 1 are drawn and pitch is taken
+            ' With three or more pins, the inner pins 2 to B - 1 are drawn and pitch is taken
             ' between pins 2 and 3. Otherwise iPin = 1 and pitch is taken between pins 1 and 2,
             ' which needs B >= 2.
-            If ThisDoc.Comp.Pins.B > 3 Then
+            If ThisDoc.Comp.Pins.B > 2 Then
                 iPin = 2
                 For ElemsIdx = iPin To ThisDoc.Comp.Pins.B - 1
                     Sq.size.W = ThisDoc.Comp.Dimens.H1.max
