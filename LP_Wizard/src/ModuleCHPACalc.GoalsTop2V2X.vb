@@ -41,8 +41,10 @@ Partial Module ModuleCHPACalc
             ' rest form the right row and are passed 180, so one outline serves both rows.
             If LandPatrn.Pins(i).Map >= CornerPins(0) And LandPatrn.Pins(i).Map <= CornerPins(1) Then
                 drnLoc.Y = LandPatrn.Pins(i).Loc.Y + ThisDoc.Comp.Dimens.W1.nom / 2 : drnLoc.X = -half_span : sign = 0
+                minLoc.Y = -ThisDoc.Comp.Dimens.W1.nom
             Else
                 drnLoc.Y = LandPatrn.Pins(i).Loc.Y - ThisDoc.Comp.Dimens.W1.nom / 2 : drnLoc.X = half_span : sign = 180
+                minLoc.Y = ThisDoc.Comp.Dimens.W1.nom
             End If
             ArtPtr = Artwork.AddGoalArt()
             ReDim Preserve LandPatrn.Goals(ArtPtr)
@@ -282,7 +284,7 @@ Partial Module ModuleCHPACalc
                 minLoc.Y = -poly(2).Line.Endpoint.Y
             Else
                 poly(1).Line.Endpoint.Y = -ThisDoc.Comp.Dimens.W1.nom : poly(2).Line.Endpoint.Y = poly(1).Line.Endpoint.Y
-                If LandPatrn.Pins(i).Map > CornerPins(0) And LandPatrn.Pins(i).Map >= CornerPins(1) Then
+                If LandPatrn.Pins(i).Map >= CornerPins(0) And LandPatrn.Pins(i).Map <= CornerPins(1) Then
                     drnLoc.Y = LandPatrn.Pins(i).Loc.Y + ThisDoc.Comp.Dimens.W1.nom / 2 : drnLoc.X = -half_span : sign = 0
                     minLoc.Y = poly(2).Line.Endpoint.Y
                 Else
