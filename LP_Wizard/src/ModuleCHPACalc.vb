@@ -180,11 +180,11 @@ Partial Module ModuleCHPACalc
                 .Comp.Dimens.W2.Nom = CalcNom(.Comp.Dimens.W2.Max, .Comp.Dimens.W2.Min)
                 .Comp.Dimens.W2.Range = CalcRange(.Comp.Dimens.W2.Max, .Comp.Dimens.W2.Min)
 
-                SPTol = CalculateTol(.Comp.Dimens.S2.Range, .Proc.Setting.FabricationTolerance, .Proc.Setting.AsyTol)
-                TPTol = CalculateTol(.Comp.Dimens.L2.Range, .Proc.Setting.FabricationTolerance, .Proc.Setting.AsyTol)
+                Dim SPTol2 As Double = CalculateTol(.Comp.Dimens.S2.Range, .Proc.Setting.FabricationTolerance, .Proc.Setting.AsyTol)
+                Dim TPTol2 As Double = CalculateTol(.Comp.Dimens.L2.Range, .Proc.Setting.FabricationTolerance, .Proc.Setting.AsyTol)
 
 
-                ValueToRound = .Comp.Dimens.W2.Min + 2 * .Proc.Goal.Side + WPTol
+                ValueToRound = .Comp.Dimens.W2.Min + 2 * .Proc.Goal.Side + CalculateTol(.Comp.Dimens.W2.Range, .Proc.Setting.FabricationTolerance, .Proc.Setting.AsyTol)
                 LandPatrn.Dimens.X2 = RoundOff(ValueToRound, .Proc.Setting.XYrnd)
                 LandPatrn.Dimens.halfX2 = CalcHalf(LandPatrn.Dimens.X2)
 
@@ -220,8 +220,8 @@ Partial Module ModuleCHPACalc
                 CHPArrayCalc.Ref.g1 = .Comp.Dimens.S1.Max - 2 * .Proc.Goal.Inside - SPTol
                 CHPArrayCalc.Ref.z1 = .Comp.Dimens.L1.Min + 2 * .Proc.Goal.Outside + TPTol
 
-                CHPArrayCalc.Ref.g2 = .Comp.Dimens.S2.Max - 2 * .Proc.Goal.Inside - SPTol
-                CHPArrayCalc.Ref.z2 = .Comp.Dimens.L2.Min + 2 * .Proc.Goal.Outside + TPTol
+                CHPArrayCalc.Ref.g2 = .Comp.Dimens.S2.Max - 2 * .Proc.Goal.Inside - SPTol2
+                CHPArrayCalc.Ref.z2 = .Comp.Dimens.L2.Min + 2 * .Proc.Goal.Outside + TPTol2
                 CHPArrayCalc.CalcBasic4()
 
                 LandPatrn.Warn.PadShapeChanged = CHPArrayCalc.Basic.trim
