@@ -103,7 +103,7 @@ Module ModuleCalcWire
                         ThisDoc.Comp.Dimens.A.min = ThisDoc.Comp.Dimens.D1.min
                         ThisDoc.Comp.Dimens.B.min = ThisDoc.Comp.Dimens.A.min
                         ThisDoc.Comp.Dimens.B.max = ThisDoc.Comp.Dimens.A.max
-                        ThisDoc.Comp.Dimens.B.nom = ThisDoc.Comp.Dimens.A.nom
+                        ThisDoc.Comp.Dimens.B.nom = ThisDoc.Comp.Dimens.D1.nom
                         ThisDoc.Comp.Dimens.d2.nom = CalcNom(ThisDoc.Comp.Dimens.d2.min, ThisDoc.Comp.Dimens.d2.max)
                         LeadSize.X = ThisDoc.Comp.Dimens.d2.max
                         If (ThisDoc.Comp.Misc.LeadShp = LeadShp.Round) Then
@@ -1151,7 +1151,11 @@ Module ModuleCalcWire
 
         Select Case ThisDoc.Calctype
             Case CompType.MTG
-                compC.D = ThisDoc.Comp.Dimens.D1.max
+                If ThisDoc.Comp.Dimens.D1.nom > 0 Then
+                    compC.D = ThisDoc.Comp.Dimens.D1.max
+                Else
+                    compC.D = ThisDoc.Comp.Dimens.d2.max
+                End If
             Case CompType.TestPt
                 If ThisDoc.Comp.Misc.BodyStyle = BodyStyle.Round Then
                     compC.D = ThisDoc.Comp.Dimens.A.max
@@ -1284,8 +1288,10 @@ Module ModuleCalcWire
             comp1.X = 0
             comp1.Y = 0
 
-            iCnt = GetArtworkSize()
-            ReDim Preserve LandPatrn.Artworks(iCnt)
+            If ThisDoc.Calctype <> CompType.Wire Then
+                iCnt = GetArtworkSize()
+                ReDim Preserve LandPatrn.Artworks(iCnt)
+            End If
             Select Case ThisDoc.Calctype
                 Case CompType.MTG
                     ' With no body width the hole diameter is used and the dimension reads "Hole".
