@@ -110,8 +110,8 @@ Module ModuleDFN
       'calculate X1 width
       Dim d1, g1, g2, toll, x1 As Double
       Dim pins As Integer
-      ' toll is reassigned below when W2.nom differs, and the side fillet sums read whichever
-      ' value is current.
+      ' toll is reassigned below when W2.nom differs, and is taken from W1 again before the side
+      ' fillet sums.
       toll = CalculateTol(ThisDoc.Comp.Dimens.W1.range,
                           ThisDoc.Proc.Setting.FabricationTolerance, ThisDoc.Proc.Setting.AsyTol)
             ValueToRound = CalculateXref(ThisDoc.Comp.Dimens.W1.min,
@@ -262,6 +262,7 @@ Module ModuleDFN
       LandPatrn.Dimens.Toe.max = LandPatrn.Dimens.Toe.min + d1 / 2
       LandPatrn.Dimens.Heel.max = LandPatrn.Dimens.Heel.min + d1 / 2
 
+      toll = CalculateTol(ThisDoc.Comp.Dimens.W1.range, ThisDoc.Proc.Setting.FabricationTolerance, ThisDoc.Proc.Setting.AsyTol)
       LandPatrn.Dimens.Side.min = (LandPatrn.Dimens.X1 - (ThisDoc.Comp.Dimens.W1.min + toll)) / 2
       LandPatrn.Dimens.Side.max = LandPatrn.Dimens.Side.min + (toll / 2)
 
@@ -391,14 +392,14 @@ Module ModuleDFN
             For pin1 = 1 To ThisDoc.Comp.Pins.SigPos Step 2
                ThisDoc.Comp.Pins.Pin(pin1).Loc.X = xn
                ThisDoc.Comp.Pins.Pin(pin1).Loc.Y = zx
-               ThisDoc.Comp.Pins.Pin(pin1).Rot = 0
+               ThisDoc.Comp.Pins.Pin(pin1).Rot = pins
                ThisDoc.Comp.Pins.Pin(pin1).iStk = 0
                ThisDoc.Comp.Pins.Pin(pin1).Name = pin1.ToString
                pin2 = pin1 + 1
                ThisDoc.Comp.Pins.Pin(pin2).Loc.X = -xn
                ThisDoc.Comp.Pins.Pin(pin2).Loc.Y = zx
                ThisDoc.Comp.Pins.Pin(pin2).iStk = 0
-               ThisDoc.Comp.Pins.Pin(pin2).Rot = 0
+               ThisDoc.Comp.Pins.Pin(pin2).Rot = pins
                ThisDoc.Comp.Pins.Pin(pin2).Name = pin2.ToString
                zx = Round5(zx - ThisDoc.Comp.Dimens.Pitch)
             Next
@@ -1096,9 +1097,9 @@ Module ModuleDFN
          ReDim Preserve LandPatrn.DimPts(v1)
          LandPatrn.DimPts(v1).iLyr = LayerNumber.ADT
          LandPatrn.DimPts(v1).View = DimMod.Top
-         LandPatrn.DimPts(v1).PtA.X = -ThisDoc.Comp.Dimens.A.half
-         LandPatrn.DimPts(v1).PtA.Y = -ThisDoc.Comp.Dimens.B.half - (ThisDoc.Draft.AsyLn / 2)
-         LandPatrn.DimPts(v1).PtB.X = ThisDoc.Comp.Dimens.A.half
+         LandPatrn.DimPts(v1).PtA.X = -AssyRef.size.halfW
+         LandPatrn.DimPts(v1).PtA.Y = -AssyRef.size.halfH - (ThisDoc.Draft.AsyLn / 2)
+         LandPatrn.DimPts(v1).PtB.X = AssyRef.size.halfW
          LandPatrn.DimPts(v1).PtB.Y = LandPatrn.DimPts(v1).PtA.Y
          LandPatrn.DimPts(v1).Align = -((LandPatrn.Dimens.V2 + ThisDoc.Draft.AsyLn) / 2)
          LandPatrn.DimPts(v1).Offset = DimMod.Up
@@ -1110,10 +1111,10 @@ Module ModuleDFN
          ReDim Preserve LandPatrn.DimPts(v1)
          LandPatrn.DimPts(v1).iLyr = LayerNumber.ADT
          LandPatrn.DimPts(v1).View = DimMod.Top
-         LandPatrn.DimPts(v1).PtA.X = ThisDoc.Comp.Dimens.A.half + (ThisDoc.Draft.AsyLn / 2)
-         LandPatrn.DimPts(v1).PtA.Y = -ThisDoc.Comp.Dimens.B.half
+         LandPatrn.DimPts(v1).PtA.X = AssyRef.size.halfW + (ThisDoc.Draft.AsyLn / 2)
+         LandPatrn.DimPts(v1).PtA.Y = -AssyRef.size.halfH
          LandPatrn.DimPts(v1).PtB.X = LandPatrn.DimPts(v1).PtA.X
-         LandPatrn.DimPts(v1).PtB.Y = ThisDoc.Comp.Dimens.B.half
+         LandPatrn.DimPts(v1).PtB.Y = AssyRef.size.halfH
          LandPatrn.DimPts(v1).Align = (LandPatrn.Dimens.V1 + ThisDoc.Draft.AsyLn) / 2
          LandPatrn.DimPts(v1).Offset = DimMod.Up
          LandPatrn.DimPts(v1).Extend = DimMod.DnRt
