@@ -313,7 +313,7 @@ Module ModuleDIOSVCalc
         Desc = Desc & Utilities.mm2UnitDesc(CurrentDoc.Comp.Dimens.L1.nom) & " W X "
         Desc = Desc & Utilities.mm2UnitDesc(CurrentDoc.Comp.Dimens.L2.nom) & " L X "
         Desc = Desc & Utilities.mm2UnitDesc(CurrentDoc.Comp.Dimens.H1.max) & " H"
-        If CurrentDoc.Comp.Pins.PinOrder = 0 Then
+        If CurrentDoc.Comp.Pins.PinOrder = 2 Then
             Desc &= " (w/reversed pins)"
         End If
         Return Desc
