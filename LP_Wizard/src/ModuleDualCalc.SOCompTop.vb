@@ -234,6 +234,7 @@ Partial Module ModuleDualCalc
 
                     ' A pad left at the origin stands for a pin moved onto the tab, so a rectangle
                     ' of the maximum TabW and TabT is drawn at the origin instead of a lead.
+                    LeadTop.size.W = (ThisDoc.Comp.Dimens.L1.nom - ThisDoc.Comp.Dimens.A.nom) / 2
                     If LandPatrn.Pins(idx).Loc.X = 0 And LandPatrn.Pins(idx).Loc.Y = 0 Then 'if the pin has been relocated then create the tab
                         LocStart.X = 0
                         LocStart.Y = 0
