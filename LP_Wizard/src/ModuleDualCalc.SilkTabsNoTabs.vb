@@ -404,7 +404,7 @@ Partial Module ModuleDualCalc
                 ' For a SON whose T2.max differs from T1.max, no box is drawn and R1 keeps the
                 ' SilkRef width.
                 If ThisDoc.Calctype <> CompType.SON Or ThisDoc.Comp.Dimens.T2.max = ThisDoc.Comp.Dimens.T1.max Then
-                    r = ThisDoc.Rule.Silk2Pad + 2 * ThisDoc.Draft.SilkLn
+                    r = ThisDoc.Draft.SilkLn + 2 * ThisDoc.Rule.Silk2Pad
                     zx = (LandPatrn.Dimens.G1min - r)
                     LandPatrn.Dimens.R1 = RoundOff(zx, ThisDoc.Proc.Setting.XYrnd)
                     rect.Size.W = LandPatrn.Dimens.R1
