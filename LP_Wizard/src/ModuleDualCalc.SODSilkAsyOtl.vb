@@ -189,7 +189,7 @@ Partial Module ModuleDualCalc
                 wT = RoundUp(wT, ThisDoc.Draft.SilkRnd)
 
                 If LandPatrn.Dimens.G1min > wT Then
-                    tmpVal = LandPatrn.Dimens.G1min - 2 * ThisDoc.Rule.Silk2Pad + ThisDoc.Draft.SilkLn
+                    tmpVal = LandPatrn.Dimens.G1min - 2 * ThisDoc.Rule.Silk2Pad - ThisDoc.Draft.SilkLn
                     LandPatrn.Dimens.R1 = RoundDown(tmpVal, ThisDoc.Draft.SilkRnd)
                     pt1.X = 0
                     pt1.Y = 0
