@@ -249,6 +249,8 @@ Partial Module ModuleDualCalc
         If ThisDoc.Calctype = CompType.SOT223 Then
             FatPinSideTol = CalculateTol(ThisDoc.Comp.Dimens.W2.range, ThisDoc.Proc.Setting.FabricationTolerance, ThisDoc.Proc.Setting.AsyTol)
         End If
+        ValueToRound = ThisDoc.Comp.Dimens.W1.min + 2 * ThisDoc.Proc.Goal.Side + SideTol   ' W1.min + 2*J + La tolerance
+        LandPatrn.Dimens.X1 = RoundOff(ValueToRound, ThisDoc.Proc.Setting.XYrnd)
 
         'Calc primary family toe unconstrained
 
