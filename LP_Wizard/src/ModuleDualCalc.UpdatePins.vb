@@ -294,7 +294,7 @@ Partial Module ModuleDualCalc
                     End If
                     'create thin pin stack with fat pin width and y1 length
                     If Pin1Sym <> DfltSym Then
-                        Stacks = Stacks + 1
+                        Stacks = LandPatrn.PadStacks.Count
                         LandPatrn.PadStacks.Add(New sPadstack)
                         LandPatrn.PadStacks(Stacks).Sym = Pin1Sym
                         If LandPatrn.Dimens.Y1 > LandPatrn.Dimens.X2 Then
@@ -306,7 +306,6 @@ Partial Module ModuleDualCalc
                         End If
                         'Assign Pin1 Pad Stack
                         LandPatrn.Pins(1).iStk = Stacks
-                        Stacks = Stacks + 1
                         ReDim Preserve LandPatrn.LandRef.Stacks(Stacks)
                         LandPatrn.LandRef.Stacks(Stacks).Pins = "pin_1"
                         LandPatrn.LandRef.Stacks(Stacks).Name = LandPatrn.PadStacks(Stacks).Name
@@ -376,7 +375,7 @@ Partial Module ModuleDualCalc
             End If
             Stacks = Stacks + 1
             ReDim Preserve LandPatrn.LandRef.Stacks(Stacks)
-            LandPatrn.LandRef.Stacks(Stacks).Pins = LandPatrn.PadStacks(ChamferPin).Sym
+            LandPatrn.LandRef.Stacks(Stacks).Pins = "pin_" & LandPatrn.Pins(ThisDoc.Comp.Pins.Pin(UBound(LandPatrn.Pins)).Map).Name
             LandPatrn.LandRef.Stacks(Stacks).Name = LandPatrn.PadStacks(ChamferPin).Name
             LandPatrn.LandRef.Stacks(Stacks).Sym = LandPatrn.PadStacks(ChamferPin).Sym
         ElseIf ThisDoc.Comp.Misc.hasThermalTab Then
