@@ -211,7 +211,7 @@ Partial Module ModuleDualCalc
         If ThisDoc.Comp.Dimens.B.max > n Then
             ValueToRound = ThisDoc.Comp.Dimens.B.max + 2 * ThisDoc.Proc.Goal.CYX
         Else
-            ValueToRound = LandPatrn.Dimens.X1 + 2 * ThisDoc.Proc.Goal.CYX
+            ValueToRound = n + 2 * ThisDoc.Proc.Goal.CYX
         End If
 
         LandPatrn.Dimens.V2 = RoundUp(ValueToRound, ThisDoc.Draft.CyRnd)
@@ -348,7 +348,7 @@ Partial Module ModuleDualCalc
             LandPatrn.Warn.TrimRadius = True
             R = LandPatrn.Dimens.halfY2
 
-        Else
+        ElseIf Not LandPatrn.Warn.TrimRadius Then
 
             LandPatrn.Warn.TrimRadius = False
             R = ThisDoc.Proc.Setting.CornerRad
