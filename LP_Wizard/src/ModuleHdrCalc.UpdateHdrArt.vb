@@ -34,8 +34,8 @@ Partial Module ModuleHdrCalc
             If PinMrkLoc.Y < LandPatrn.Pins(1).Loc.Y + LandPatrn.Dimens.halfX1 Then
                 ' This moves the dot left of pin 1's land, clearing its half width by DotLoc.
                 PinMrkLoc.X = Rounding.Round5(LandPatrn.Pins(1).Loc.X - LandPatrn.Dimens.halfX1 - DotLoc)
-                If PinMrkLoc.Y < LandPatrn.Pins(1).Loc.X - DotLoc Then
-                    PinMrkLoc.Y = LandPatrn.Pins(1).Loc.X
+                If PinMrkLoc.Y < LandPatrn.Pins(1).Loc.Y - DotLoc Then
+                    PinMrkLoc.Y = LandPatrn.Pins(1).Loc.Y
                 Else
                     PinMrkLoc.Y = Rounding.Round5(PinMrkLoc.Y + DotLoc)
                 End If
