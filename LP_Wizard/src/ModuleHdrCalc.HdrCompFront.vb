@@ -88,6 +88,7 @@ Partial Module ModuleHdrCalc
             Rect.size.W = ThisDoc.Comp.Dimens.d2.nom
             Rect.size.halfW = Rect.size.W / 2
             Rect.size.H = ThisDoc.Comp.Dimens.d2.nom
+            Rect.size.halfH = Rect.size.H / 2
             Cp.D = ThisDoc.Comp.Dimens.d2.nom
 
             REM Draw a column a time begining with column one
