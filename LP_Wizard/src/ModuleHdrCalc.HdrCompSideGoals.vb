@@ -381,7 +381,7 @@ Partial Module ModuleHdrCalc
         LandPatrn.DimPts(ArtSize).PtA.X = TmpLoc.X + Rect.size.halfW
         LandPatrn.DimPts(ArtSize).PtA.Y = -TmpLoc.Y - Rect.size.halfH
         LandPatrn.DimPts(ArtSize).PtB.X = LandPatrn.DimPts(ArtSize).PtA.X
-        LandPatrn.DimPts(ArtSize).PtB.Y = -LandPatrn.OriginOffset.Y + Rect.size.halfH
+        LandPatrn.DimPts(ArtSize).PtB.Y = -TmpLoc.Y + Rect.size.halfH
         LandPatrn.DimPts(ArtSize).Align = TmpLoc.X + (LandPatrn.Dimens.V1 + ThisDoc.Draft.BdyOtl) / 2
         LandPatrn.DimPts(ArtSize).Offset = DimMod.Up
         LandPatrn.DimPts(ArtSize).Extend = DimMod.DnRt
