@@ -97,6 +97,7 @@ Partial Module ModuleOSCCalc
             If LandPatrn.Pins(iID).bShow Then
                 LandPatrn.Comp(nID) = Artwork.CreatePoly(21, Loc, DimMod.Top, Lead, , iStart)
             Else
+                ShowLine.Y = If(iStart = 180, ThisDoc.Comp.Dimens.W1.nom, -ThisDoc.Comp.Dimens.W1.nom)
                 LandPatrn.Comp(nID) = Artwork.CreateLine(21, Loc, DimMod.Top, ShowLine)
             End If
         Next
