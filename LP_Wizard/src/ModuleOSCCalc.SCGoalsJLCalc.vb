@@ -341,7 +341,7 @@ Partial Module ModuleOSCCalc
         ' Modified for case 4322, on a J-lead K = T, on a L-lead works out the same
         If ThisDoc.Comp.Misc.BodyStyle = 2 Then
             ' K.min must be set before the trigonometry below, which subtracts it from H1.max.
-            ThisDoc.Comp.Dimens.K.min = ThisDoc.Comp.Dimens.T1.nom / 2
+            ThisDoc.Comp.Dimens.K.min = ThisDoc.Comp.Dimens.T1.nom
         Else
             ThisDoc.Comp.Dimens.K.min = TTh
         End If
