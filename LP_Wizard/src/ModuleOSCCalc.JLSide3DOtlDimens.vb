@@ -62,8 +62,8 @@ Partial Module ModuleOSCCalc
         PL(7).Line.Endpoint.X = PL(0).Line.Endpoint.X
         PL(7).Line.Endpoint.Y = PL(6).Line.Endpoint.Y + YDim
         PL(8).Line.Endpoint.X = PL(0).Line.Endpoint.X
-        ' PL(4) and PL(7) both sit at PL(0).Y - BatK, so this ends at 2 * PL(0).Y - BatK.
-        PL(8).Line.Endpoint.Y = PL(7).Line.Endpoint.Y + PL(0).Line.Endpoint.Y
+        ' PL(4) and PL(7) both sit at PL(0).Y - BatK, so adding BatK returns to PL(0).Y.
+        PL(8).Line.Endpoint.Y = PL(7).Line.Endpoint.Y + BatK
         ' XDim is reused from here on as the X of the B dimension, (H1.max + K.min) / 2. It must
         ' stay after the polygon, which needs the earlier value.
         XDim = (ThisDoc.Comp.Dimens.H1.max + ThisDoc.Comp.Dimens.K.min) / 2
