@@ -193,18 +193,19 @@ Partial Module ModuleOSCCalc
                     StubLt = ThisDoc.Comp.Dimens.Pitch - LandPatrn.Dimens.X1 - (2 * AddVal)
 
                     ' Gap lines here are drawn only for BodyStyle 1. The length is Pitch less
-                    ' X1 and two clearances, rounded down so it never eats into the clearance.
+                    ' X1, one line width and two clearances, rounded down so it never eats
+                    ' into the clearance.
                     If ThisDoc.Comp.Misc.BodyStyle = 1 And StubLt > (ThisDoc.Draft.SilkLn * 2) Then
 
                         StubLt = RoundDown(ThisDoc.Comp.Dimens.Pitch - LandPatrn.Dimens.X1 -
-                                           2 * ThisDoc.Rule.Silk2Pad, ThisDoc.Draft.SilkRnd)
+                                           ThisDoc.Draft.SilkLn - 2 * ThisDoc.Rule.Silk2Pad, ThisDoc.Draft.SilkRnd)
 
                         'Center loop on distance between pitch and marker width
                         LineLn = StubLt / 2
                         ' Each line is centred on the midpoint between a pin and the next.
-                        ' Example: Pitch 2.54, X1 0.8, Silk2Pad 0.1 and SilkRnd 0.05 give
-                        ' StubLt 1.5. With pin 1 at Y 1.27, the line runs from 0.75 down to
-                        ' -0.75.
+                        ' Example: Pitch 2.54, X1 0.8, SilkLn 0.2, Silk2Pad 0.1 and SilkRnd
+                        ' 0.05 give StubLt 1.3. With pin 1 at Y 1.27, the line runs from 0.65
+                        ' down to -0.65.
                         PinY = ThisDoc.Comp.Pins.Pin(1).Loc.Y - ThisDoc.Comp.Dimens.Pitch / 2
                         For LoopCtr = 1 To ThisDoc.Comp.Pins.B - 1
 
