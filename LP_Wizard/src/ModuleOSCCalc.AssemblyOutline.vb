@@ -104,7 +104,7 @@ Partial Module ModuleOSCCalc
             End If
             'create circle or triangle to match pad
             If AssyRef.size.W < TBar Or AssyRef.size.H < TBar Then
-                If AssyRef.size.W < SilkRef.size.H Then
+                If AssyRef.size.W < AssyRef.size.H Then
                     TBar = AssyRef.size.W
                 Else
                     TBar = AssyRef.size.H
