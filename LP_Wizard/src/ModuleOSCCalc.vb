@@ -101,11 +101,10 @@ Partial Module ModuleOSCCalc
 
             End If
 
-            ' These lines run along Y and are spaced by R1, which is taken from AssyRef rather
-            ' than SilkRef.
+            ' These lines run along Y and are spaced by R1, which is taken from SilkRef.
             If x_len > MinLen Then
 
-                LandPatrn.Dimens.R1 = RoundOff(AssyRef.size.W, ThisDoc.Draft.SilkRnd)
+                LandPatrn.Dimens.R1 = RoundOff(SilkRef.size.W, ThisDoc.Draft.SilkRnd)
 
                 ox = LandPatrn.Dimens.R1 / 2
                 oy = x_len / 2
