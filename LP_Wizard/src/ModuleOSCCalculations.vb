@@ -161,9 +161,11 @@ Partial Module ModuleOSCCalc
         LandPatrn.Xtents.W = LandPatrn.Dimens.V1
         LandPatrn.Xtents.H = LandPatrn.Dimens.V2
 
+        tol = Calculations.CalculateTol(ThisDoc.Comp.Dimens.L1.range, ThisDoc.Proc.Setting.FabricationTolerance, ThisDoc.Proc.Setting.AsyTol)
         LandPatrn.Dimens.Toe.min = (LandPatrn.Dimens.C1 + LandPatrn.Dimens.Y1 - (ThisDoc.Comp.Dimens.L1.min + tol)) / 2
         LandPatrn.Dimens.Toe.max = LandPatrn.Dimens.Toe.min + tol / 2
 
+        tolS = Calculations.CalculateTol(ThisDoc.Comp.Dimens.S1.range, ThisDoc.Proc.Setting.FabricationTolerance, ThisDoc.Proc.Setting.AsyTol)
         LandPatrn.Dimens.Heel.min = (ThisDoc.Comp.Dimens.S1.max - tolS - (LandPatrn.Dimens.C1 - LandPatrn.Dimens.Y1)) / 2
         LandPatrn.Dimens.Heel.max = LandPatrn.Dimens.Heel.min + tolS / 2
 
