@@ -348,8 +348,6 @@ Partial Module ModuleQuadCalc
                     T2.Y = T2.Y - SilkO
                     i = Artwork.GetArtworkSize()
                     ReDim Preserve LandPatrn.Artworks(i)
-                    i = Artwork.GetArtworkSize()
-                    ReDim Preserve LandPatrn.Artworks(i)
                     LandPatrn.Artworks(i) = Artwork.CreateCircle(LayerNumber.SST, T2, "T", T1, T1.D, "", False)
                 Case 1
                     Artwork.CreatePolTriangle(LayerNumber.SST, T2, 90, Side)
