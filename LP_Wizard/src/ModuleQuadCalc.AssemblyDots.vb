@@ -148,7 +148,7 @@ Partial Module ModuleQuadCalc
             Spoke = ThisDoc.Comp.Dimens.A.nom / 2 + DotLength
             DotOffset = ThisDoc.Comp.Pins.Pin(Cpin1).Loc.X + LandPatrn.Dimens.halfY1 - Circles.D
             ' Change the X-offset to the comp outline X, if the y-offset is smaller.
-            If Spoke < DotOffset Then
+            If Spoke > DotOffset Then
                 Pnt1.X = RoundDown(Spoke, ThisDoc.Proc.Setting.XYrnd)
             Else
                 Pnt1.X = RoundUp(DotOffset, ThisDoc.Proc.Setting.XYrnd)
