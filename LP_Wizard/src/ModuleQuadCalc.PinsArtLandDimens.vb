@@ -130,6 +130,7 @@ Partial Module ModuleQuadCalc
             End If
 
         End If
+        PinFile = 0
 
         ' A separate pin 1 padstack is built only when its symbol differs or the LCC step changed
         ' its length. Otherwise pin 1 keeps the default stack through Pin1Indx = DfltIndx.
