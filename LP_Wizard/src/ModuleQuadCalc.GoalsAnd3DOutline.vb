@@ -541,7 +541,7 @@ Partial Module ModuleQuadCalc
                         ' gives 0.28.
                         Widths = ExpVal * SideL
                     Else
-                        Widths = ExpVal * SideL
+                        Widths = ExpVal * SideW
                     End If
                     If Widths > ExpVal Then
                         Widths = ExpVal
