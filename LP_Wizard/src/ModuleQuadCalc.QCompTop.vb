@@ -279,9 +279,9 @@ Partial Module ModuleQuadCalc
             LandPatrn.DimPts(I).View = DimMod.Top
             ' Mirrors L1: each X is the top or bottom side's highest lead X plus half a lead
             ' width.
-            LandPatrn.DimPts(I).PtA.X = CmpHf2 + X
+            LandPatrn.DimPts(I).PtA.X = CmpHf2Old + X
             LandPatrn.DimPts(I).PtA.Y = -Y
-            LandPatrn.DimPts(I).PtB.X = CmpHf2Old + X
+            LandPatrn.DimPts(I).PtB.X = CmpHf2 + X
             LandPatrn.DimPts(I).PtB.Y = Y
             LandPatrn.DimPts(I).Align = (LandPatrn.Dimens.V1 + ThisDoc.Draft.CyLn) / 2
             LandPatrn.DimPts(I).Offset = DimMod.Rt + DimMod.Rt
@@ -310,6 +310,9 @@ Partial Module ModuleQuadCalc
             Dim PtTR As sLoc
             Dim PtBL As sLoc
             Dim PtBR As sLoc
+
+            ArtPt.X = 0
+            ArtPt.Y = 0
 
             If ThisDoc.Comp.Dimens.TabF.nom > 0 Then
 
