@@ -269,7 +269,7 @@ Partial Module ModuleQuadCalc
                     LandPatrn.Comp(i) = Artwork.CreateLine(21, Pt, DimMod.Front, sq, )
                 End If
 
-                If j < ThisDoc.Comp.Pins.B Then
+                If j < ThisDoc.Comp.Pins.A Then
                     Pt.Y = ThisDoc.Comp.Dimens.K.min
                     sq.Y = 0
                     sq.X = bend
