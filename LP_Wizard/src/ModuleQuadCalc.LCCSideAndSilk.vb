@@ -287,8 +287,8 @@ Partial Module ModuleQuadCalc
 
             End If
         ElseIf bArtLft Then
-            ' This is the same thin-gap test as the top case, measured on R2 against Y2.
-            If LandPatrn.Dimens.R2 - LandPatrn.Dimens.Y2 < Clearance2 Then
+            ' This is the same thin-gap test as the top case, measured on G2min against Y2.
+            If (LandPatrn.Dimens.G2min - LandPatrn.Dimens.Y2) < Clearance2 Then
 
                 Dim temparray(0) As LPCore.Data.Structures.sLoc
 
