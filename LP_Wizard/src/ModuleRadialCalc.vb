@@ -507,7 +507,7 @@ Module ModuleRadialCalc
 
         Dim PinDx As LPCore.Data.Structures.sThruHole = Copy2ThisStack(LandPatrn.Dimens)
 
-        PinDx.CornerRad = ThisDoc.Proc.Setting.CornerRad
+        PinDx.CornerRad = CornerRad
         ' Each mask opening is the pad plus the mask expansion on both sides. Example: X 1.6 with
         ' SolderMaskX 0.05 gives 1.7.
         PinDx.MX = PinDx.X + 2.0# * ThisDoc.Proc.Setting.SolderMaskX
@@ -2812,7 +2812,7 @@ Exit_AddRadSilk:
                 PolRect(1).size.W = 0.75 * LandPatrn.Dimens.R1
                 ' With the lands outside the body, window 1 lies inside the body near its -X edge.
                 ' Window 0 uses the courtyard width left over by the body, at pin 1's X.
-                PolRect(1).size.H = Round5(LandPatrn.Dimens.R2 - (6.0# * ThisDoc.Draft.SilkLn))
+                PolRect(1).size.H = Round5(LandPatrn.Dimens.R1 - (6.0# * ThisDoc.Draft.SilkLn))
                 PolRect(1).Loc.X = -LandPatrn.Dimens.halfR1 + PolWindx
                 PolRect(1).Loc.Y = 0.0#      'Marker is right of the shortest device
                 PolRect(1).Valid = True
