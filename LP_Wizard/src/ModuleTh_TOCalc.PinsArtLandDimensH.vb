@@ -151,11 +151,11 @@ Partial Module ModuleTh_TOCalc
             Tab.MY = Tab.MX
 
             ' The tab shape follows the signal pad corner radius, and with none it is square only
-            ' when X1 equals Y1.
+            ' when X2 equals Y2.
             If Crad > 0 Then
                 LandPatrn.PadStacks(Idx).Sym = Shape.RndRect.sym
                 LandPatrn.Warn.HasRndRect = True
-            ElseIf LandPatrn.Dimens.X1 = LandPatrn.Dimens.Y1 Then
+            ElseIf LandPatrn.Dimens.X2 = LandPatrn.Dimens.Y2 Then
                 LandPatrn.PadStacks(Idx).Sym = Shape.Sqr.sym
             Else
                 LandPatrn.PadStacks(Idx).Sym = Shape.Rect.sym
@@ -404,7 +404,7 @@ Partial Module ModuleTh_TOCalc
         LandPatrn.DimPts(ArtSize).iLyr = 14
         LandPatrn.DimPts(ArtSize).View = "T"
         LandPatrn.DimPts(ArtSize).PtA.X = Loc.X - Rect.size.halfW
-        LandPatrn.DimPts(ArtSize).PtA.Y = Loc.Y - Rect.size.halfH
+        LandPatrn.DimPts(ArtSize).PtA.Y = -Loc.Y - Rect.size.halfH
         LandPatrn.DimPts(ArtSize).PtB.X = LandPatrn.DimPts(ArtSize).PtA.X + Rect.size.W
         LandPatrn.DimPts(ArtSize).PtB.Y = LandPatrn.DimPts(ArtSize).PtA.Y
         LandPatrn.DimPts(ArtSize).Align = LandPatrn.OriginOffset.Y - (LandPatrn.Dimens.V2 + ThisDoc.Draft.BdyOtl) / 2
