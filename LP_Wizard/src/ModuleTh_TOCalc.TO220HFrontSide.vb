@@ -113,9 +113,9 @@ Partial Module ModuleTh_TOCalc
     LandPatrn.DimPts(iArt).View = DimMod.Front
     LandPatrn.DimPts(iArt).PtA.X = BodyLt
     ' This Y sits level with the top of the T1 band in the end-view body.
-    LandPatrn.DimPts(iArt).PtA.Y = -ArtPt.Y - ThisDoc.Comp.Dimens.T1.half
+    LandPatrn.DimPts(iArt).PtA.Y = -ArtPt.Y
     LandPatrn.DimPts(iArt).PtB.X = TabLt
-    LandPatrn.DimPts(iArt).PtB.Y = -ArtPt.Y - ThisDoc.Comp.Dimens.T1.half
+    LandPatrn.DimPts(iArt).PtB.Y = -ArtPt.Y
     LandPatrn.DimPts(iArt).Align = -ThisDoc.Comp.Dimens.H1.max - BoardTh
     LandPatrn.DimPts(iArt).Offset = DimMod.Up
     LandPatrn.DimPts(iArt).Extend = DimMod.Lt
