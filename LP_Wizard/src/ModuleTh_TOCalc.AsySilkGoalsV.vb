@@ -495,8 +495,8 @@ Partial Module ModuleTh_TOCalc
       Globals.LandPatrn.DimPts(NewArtSize).View = DimMod.Top
       Globals.LandPatrn.DimPts(NewArtSize).PtA.X = SilkPos.X + Globals.LandPatrn.Dimens.R1
       Globals.LandPatrn.DimPts(NewArtSize).PtA.Y = -SilkPos.Y
-      Globals.LandPatrn.DimPts(NewArtSize).PtB.X = TabRt
-      ' R2 spans from the silk box's right edge to TabRt, so it changes when either R1 or TabRt
+      Globals.LandPatrn.DimPts(NewArtSize).PtB.X = Globals.LandPatrn.DimPts(NewArtSize).PtA.X
+      ' R2 runs vertically along the silk box's right edge, so its position changes when R1
       ' changes.
       Globals.LandPatrn.DimPts(NewArtSize).PtB.Y = Globals.LandPatrn.DimPts(NewArtSize).PtA.Y + Globals.LandPatrn.Dimens.R2
       Globals.LandPatrn.DimPts(NewArtSize).Align = (Globals.LandPatrn.Dimens.V1 + Globals.ThisDoc.Draft.CyLn) / 2 + _
