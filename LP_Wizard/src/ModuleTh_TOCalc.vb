@@ -151,7 +151,7 @@ Partial Module ModuleTh_TOCalc
             Package.size.W = LP_Misc.Rounding.Round5(ThisDoc.Comp.Dimens.B.nom + ThisDoc.Comp.Dimens.T2.nom)
             Package.size.halfW = CalcHalf(Package.size.W)
             Package.size.H = ThisDoc.Comp.Dimens.A.nom
-            Package.size.halfH = CalcHalf(Package.size.W)
+            Package.size.halfH = CalcHalf(Package.size.H)
             ' C2 is the negative of the distance from M to the body centre, rounded to the XY
             ' grid.
             LandPatrn.Dimens.C2 = -LP_Misc.Rounding.RoundOff(ThisDoc.Comp.Dimens.M.nom - TtlBodyLen2, ThisDoc.Proc.Setting.XYrnd)
@@ -254,7 +254,7 @@ Partial Module ModuleTh_TOCalc
             If ThisDoc.Comp.Dimens.S1.nom < 0.0# Then   'Negative lead
                 CompCenter.X = ThisDoc.Comp.Dimens.S1.nom
                 MountPt9oClk.X = ThisDoc.Comp.Dimens.L1.nom + ThisDoc.Comp.Dimens.S1.nom
-                LandPatrn.Dimens.C1 = LP_Misc.Rounding.Round5(ThisDoc.Comp.Dimens.L1.nom - ThisDoc.Comp.Dimens.S1.nom)
+                LandPatrn.Dimens.C1 = LP_Misc.Rounding.Round5(ThisDoc.Comp.Dimens.L1.nom + ThisDoc.Comp.Dimens.S1.nom)
             Else
                 CompCenter.X = 0.0#
                 MountPt9oClk.X = ThisDoc.Comp.Dimens.L1.nom
@@ -279,7 +279,7 @@ Partial Module ModuleTh_TOCalc
             Package.size.W = LP_Misc.Rounding.Round5(ThisDoc.Comp.Dimens.H1.max)                        'package is same dims as H1
             Package.size.halfW = CalcHalf(Package.size.W)
             Package.size.H = ThisDoc.Comp.Dimens.A.nom
-            Package.size.halfH = CalcHalf(Package.size.W)
+            Package.size.halfH = CalcHalf(Package.size.H)
             ' The window centre moves to 0 only when X 0 falls inside the window. When both S1 and
             ' 0 are outside it, the centre computed above is kept.
             If (ThisDoc.Comp.Dimens.S1.nom > LeadWindow.size.Wmin And ThisDoc.Comp.Dimens.S1.nom < LeadWindow.size.Wmax) And _
