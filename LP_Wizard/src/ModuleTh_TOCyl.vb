@@ -873,7 +873,7 @@ Module ModuleTh_TOCyl
                     Cnt = Artwork.GetCompArtSize()
                     ReDim Preserve LandPatrn.Comp(Cnt)
                     LandPatrn.Comp(Cnt) = Artwork.CreateRect(LPCore.LayerNumber.Comp, p, Globals.DimMod.Front, CompRect, 0.0, "", False)
-                    CompRect.size.W = Round5(Corners(1).X - Corners(2).X) : If (CompRect.size.W > 0.0) AndAlso (Corners(2).X > OriginX) Then OriginX = Corners(1).X
+                    CompRect.size.W = Round5(Corners(1).X - Corners(2).X) : If (CompRect.size.W > 0.0) AndAlso (Corners(1).X > OriginX) Then OriginX = Corners(1).X
                     CompRect.size.halfW = Calculations.CalcHalf(CompRect.size.W) : p.X = Corners(1).X - CompRect.size.halfW
                     Cnt = Artwork.GetCompArtSize()
                     ReDim Preserve LandPatrn.Comp(Cnt)
