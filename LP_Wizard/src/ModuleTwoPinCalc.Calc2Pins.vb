@@ -150,7 +150,7 @@ Partial Module ModuleTwoPinCalc
                         ThisDoc.Comp.Misc.Polarized = False
                         ThisDoc.Comp.Pins.PinPol = 0
                 End Select
-                ThisDoc.Comp.Family = ThisDoc.Comp.Family & "," & CompType.MLF
+                ThisDoc.Comp.Family = ThisDoc.Comp.Family & "," & Components.GetDescByCompType(CompType.MLF)
 
             Case CompType.MLD
                 ThisDoc.Comp.Dimens.A.min = ThisDoc.Comp.Dimens.L1.min
