@@ -113,7 +113,7 @@ Partial Module ModuleTwoPinCalc
             ' tests are reached.
             If Radi > 0 Then
                 LandPatrn.PadStacks(iPad).Sym = Shape.RndRect.sym
-            ElseIf LandPatrn.Dimens.X1 = LandPatrn.Dimens.Y1 Then
+            ElseIf LandPatrn.Dimens.X2 = LandPatrn.Dimens.Y2 Then
                 LandPatrn.PadStacks(iPad).Sym = Shape.Sqr.sym
             Else
                 LandPatrn.PadStacks(iPad).Sym = Shape.Rect.sym
@@ -138,13 +138,13 @@ Partial Module ModuleTwoPinCalc
                 LandPatrn.Pins(Pin).iStk = 0
             Next
             ' Second clamp against halfX1 for the pin-1 pad. The Else keeps the Radi from the
-            ' first check, and TrimRadius is overwritten, so afterwards it reflects only this
-            ' check.
+            ' first check, and TrimRadius stays set when either check trimmed the
+            ' radius.
             If .Proc.Setting.CornerRad > LandPatrn.Dimens.halfX1 Then
                 LandPatrn.Warn.TrimRadius = True
                 Radi = LandPatrn.Dimens.halfX1
             Else
-                LandPatrn.Warn.TrimRadius = False
+                LandPatrn.Warn.TrimRadius = .Proc.Setting.CornerRad > LandPatrn.Dimens.halfX2
                 Radi = Radi
             End If
             ' A second padstack is built only when pad 1 differs from pad 2 in X or Y. Otherwise
