@@ -95,7 +95,7 @@ Partial Module ModuleTwoPinCalc
                     pW = LandPatrn.Dimens.R1 / 4
                     tW = Rounding.Round5(LandPatrn.Dimens.halfR2 - SlkPt.Y)
 
-                    sW = Rounding.Round5(tW * Tan(45))
+                    sW = Rounding.Round5(tW * Tan(45 * Math.PI / 180))
 
                     p = SilkRef.size.H / 4
 
@@ -386,7 +386,7 @@ Partial Module ModuleTwoPinCalc
                             SlkPt.X = LandPatrn.Dimens.halfR1
                             ValueToRound = ((LandPatrn.Dimens.X2 + ThisDoc.Draft.SilkLn) / 2) + ThisDoc.Rule.Silk2Pad
                             SlkPt.Y = Rounding.RoundUp(ValueToRound, ThisDoc.Draft.SilkRnd)
-                            p = LandPatrn.Dimens.halfV1 - SlkPt.Y
+                            p = LandPatrn.Dimens.halfR2 - SlkPt.Y
 
                             Pts(0).Line.Endpoint.X = 0
                             Pts(0).Line.Endpoint.Y = p
@@ -516,6 +516,17 @@ Partial Module ModuleTwoPinCalc
                                 NextArt = GetArtworkSize()
                                 ReDim Preserve LandPatrn.Artworks(0 To NextArt)
                                 LandPatrn.Artworks(NextArt) = CreateLine(LayerNumber.SST, SlkPt, "T", LnPt, ThisDoc.Draft.SilkLn, "")
+
+                                pA.X = SlkPt.X
+                                pA.Y = -LandPatrn.Dimens.halfR2
+
+                                pB.X = SlkPt.X + LandPatrn.Dimens.R1
+                                pB.Y = pA.Y
+
+                                pC.X = pB.X
+                                pC.Y = -LandPatrn.Dimens.halfR2
+                                pD.X = pB.X
+                                pD.Y = -pC.Y
                             End If
                         Else
                             ValueToRound = SilkRef.size.W / 2 + LandPatrn.Dimens.G2min / 2 - pW
@@ -534,6 +545,17 @@ Partial Module ModuleTwoPinCalc
                             NextArt = GetArtworkSize()
                             ReDim Preserve LandPatrn.Artworks(0 To NextArt)
                             LandPatrn.Artworks(NextArt) = CreateLine(LayerNumber.SST, SlkPt, "T", LnPt, ThisDoc.Draft.SilkLn, "")
+
+                            pA.X = SlkPt.X - LandPatrn.Dimens.R1
+                            pA.Y = -LandPatrn.Dimens.halfR2
+
+                            pB.X = SlkPt.X
+                            pB.Y = pA.Y
+
+                            pC.X = pB.X
+                            pC.Y = -LandPatrn.Dimens.halfR2
+                            pD.X = pB.X
+                            pD.Y = -pC.Y
                         End If
                     Else
                         ' With class 0 on both sides, lines go only in the gap between the pads.
