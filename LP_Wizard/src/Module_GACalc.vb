@@ -667,7 +667,7 @@ Module Module_GACalc
             Dim FiducialKpOutMask As Double
             Dim Fld As sLoc
 
-            FiducialKpOutMask = Math.Sqrt((UsrPref.Draft.SilkLn + 2.0# * UsrPref.Rule.Silk2Pad) + UsrPref.Fiducial.KpOut)
+            FiducialKpOutMask = (UsrPref.Draft.SilkLn + 2.0# * UsrPref.Rule.Silk2Pad) + UsrPref.Fiducial.KpOut
             ValueToRound = -1 * ((LandPatrn.Dimens.R1 + FiducialKpOutMask) / 2)
             ' Two fiducials are placed: the first at the lower left outside R1 and R2, then its
             ' mirror through the origin at the upper right. The offset reads UsrPref, not ThisDoc.
