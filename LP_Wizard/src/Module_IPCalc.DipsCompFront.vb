@@ -242,9 +242,10 @@ Partial Module Module_IPCalc
                     ' span.
                     Rect.size.H = Globals.ThisDoc.Comp.Dimens.h2.max + Globals.ThisDoc.Comp.Dimens.K.min
                     Rect.size.halfH = Rect.size.H / 2
-                    ' halfW is not set here. Rect still holds the marker's halfW from above, so a
-                    ' reader of halfW would get the marker's half-width, not T1/2.
+                    ' halfW is set here as well, so the leads use T1/2 rather than the marker's
+                    ' half-width left in Rect from above.
                     Rect.size.W = Globals.ThisDoc.Comp.Dimens.T1.nom
+                    Rect.size.halfW = Rect.size.W / 2
 
                     FrptA.X = -LeadLength
                     FrptA.Y = Rect.size.halfH
