@@ -69,8 +69,8 @@ Partial Module Module_IPCalc
                 For i = 1 To ThisDoc.Comp.Pins.B
                     eY = ThisDoc.Comp.Pins.Pin(i).Loc.Y
                     Loc.Y = eY
-                    iPin = ThisDoc.Comp.Pins.B - i + 1
-                    ' A lead is drawn when either the pin or its mirror (B - i + 1) is shown, so
+                    iPin = ThisDoc.Comp.Pins.SigPos - i + 1
+                    ' A lead is drawn when either the pin or its mirror (SigPos - i + 1) is shown, so
                     ' mirrored pairs always draw together.
                     If ThisDoc.Comp.Pins.Pin(i).bShow Or ThisDoc.Comp.Pins.Pin(iPin).bShow Then
                         ' The halves are kept in step with W and H by hand; changing one without
@@ -211,8 +211,7 @@ Partial Module Module_IPCalc
                 For i = 1 To ThisDoc.Comp.Pins.B
                     eY = ThisDoc.Comp.Pins.Pin(i).Loc.Y
                     Loc.Y = eY
-                    ' The mirrored index counts down from SigPos here, while the tab case counts
-                    ' down from Pins.B.
+                    ' The mirrored index counts down from SigPos here, as in the tab case.
                     iPin = ThisDoc.Comp.Pins.SigPos - i + 1
                     ' Lead polygons start at the lead's lower edge, W1.half below the pin centre.
                     Loc.Y = eY - ThisDoc.Comp.Dimens.W1.half
