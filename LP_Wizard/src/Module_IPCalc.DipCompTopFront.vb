@@ -240,10 +240,6 @@ Partial Module Module_IPCalc
             Seg(5).Circ.D = yDim
             Seg(5).Circ.StartAngle = 0
             Seg(5).Circ.Sweep = -Seg(5).Circ.Sweep
-
-            r = GetCompArtSize()
-            ReDim Preserve LandPatrn.Comp(r)
-            LandPatrn.Comp(r) = CreatePoly(21, Pt, DimMod.Front, Seg, 0, 0, True, "", False)
         Else
 
             '* Pockets do not exist so use indended arc design
