@@ -198,7 +198,7 @@ Partial Module Module_IPCalc
 
                 Extent = (ThisDoc.Comp.Dimens.A.nom / 2.0#) + dx
                 maxext = LandPatrn.Pins(1).Loc.X + (LandPatrn.Dimens.Y1 / 2.0#) - csize.D
-                If Extent < maxext Then
+                If Extent > maxext Then
                     pol.X = RoundDown(Extent, ThisDoc.Proc.Setting.XYrnd)
                 Else
                     pol.X = RoundUp(maxext, ThisDoc.Proc.Setting.XYrnd)
