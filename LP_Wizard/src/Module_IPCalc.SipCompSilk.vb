@@ -387,7 +387,7 @@ Partial Module Module_IPCalc
             i = GetArtworkSize()
             ReDim Preserve LandPatrn.Artworks(i)
             LandPatrn.Artworks(i) = CreateLine(9, PtA, DimMod.Top, PtB, ThisDoc.Draft.SilkLn, "")
-            If Not (LandPatrn.Pins(1).Loc.Y = CornerPins(0).Y Or LandPatrn.Pins(1).Loc.Y = CornerPins(0).Y) Then
+            If Not (LandPatrn.Pins(1).Loc.Y = CornerPins(0).Y Or LandPatrn.Pins(1).Loc.Y = CornerPins(1).Y) Then
                 PtA.Y = PtA.Y - ThisDoc.Comp.Dimens.Pitch
                 i = GetArtworkSize()
                 ReDim Preserve LandPatrn.Artworks(i)
