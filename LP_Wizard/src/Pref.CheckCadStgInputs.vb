@@ -284,8 +284,8 @@ Partial Public Class Pref
     Private Function CheckSMStgInp() As Boolean
         CheckSMStgInp = False
         Try
-            ' The panel's result only decides whether the values are copied. It is not returned,
-            ' so this function returns True only when an exception occurs.
+            ' The panel's result decides whether the values are copied. When the panel reports
+            ' invalid values, or an exception occurs, this function returns True.
             If Not PnlSMStg.CheckControlsValues() Then
 
                 tmpProc.Setting.IsDefault = PnlSMStg.RadBtnDfltStg.Checked
@@ -332,6 +332,8 @@ Partial Public Class Pref
                     tmpProc.Env.User.Side = ThisStg.Enviroments("User").Gl3
 
                 End If
+            Else
+                CheckSMStgInp = True
             End If
 
         Catch ex As Exception
