@@ -65,19 +65,20 @@ Partial Public Class Pref
                 IntrmPref.Calc.XTL.proc(i) = tmpProc
 
             Case CompType.CFP
-                ' CFP reads and writes SO's slots, and this branch leaves the library names
-                ' unchanged.
+                ' CFP reads and writes SO's slots and library names.
                 tmpProc = IntrmPref.Calc.SO.proc(i)
                 If CheckSMStgInp() = True Then GoTo skipout
+                IntrmPref.Calc.SO.ReadFromLibraryName = ReadLib
+                IntrmPref.Calc.SO.WriteToLibraryName = WriteLib
                 IntrmPref.Calc.SO.proc(i) = tmpProc
 
 
             Case CompType.CHP
                 'CHIP remains a stand alone
-                IntrmPref.Calc.CHP.ReadFromLibraryName = ReadLib
-                IntrmPref.Calc.CHP.WriteToLibraryName = WriteLib
                 tmpProc = IntrmPref.Calc.CHP.proc(i)
                 If CheckSMStgInp() = True Then GoTo skipout
+                IntrmPref.Calc.CHP.ReadFromLibraryName = ReadLib
+                IntrmPref.Calc.CHP.WriteToLibraryName = WriteLib
                 IntrmPref.Calc.CHP.proc(i) = tmpProc
 
             Case CompType.CHPArray
