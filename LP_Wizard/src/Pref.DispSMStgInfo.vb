@@ -325,7 +325,7 @@ Partial Public Class Pref
     Private Sub LblPthCrnrRad_MouseEnter(ByVal sender As Object, ByVal e As System.EventArgs) Handles LblPthCrnrRad.MouseEnter
         DispPTHStgInfo(Dat.DatId.CrnrRad)
     End Sub
-    Private Sub LblPthCrnrRad_Leave(ByVal sender As Object, ByVal e As System.EventArgs) Handles LblPthCrnrRad.Leave
+    Private Sub LblPthCrnrRad_Leave(ByVal sender As Object, ByVal e As System.EventArgs) Handles LblPthCrnrRad.MouseLeave
         PnlStgInfo.Visible = False
     End Sub
 
