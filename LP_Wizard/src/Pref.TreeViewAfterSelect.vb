@@ -82,7 +82,7 @@ Partial Public Class Pref
                         ' row 0, so that name is listed once.
                         If Not IntrmPref.Glbl.Attribs(Cnt).Name = DfltPref.Glbl.Attribs(0).Name Then
                             ListViewLibData.Items.Add(IntrmPref.Glbl.Attribs(Cnt).Name)
-                            ListViewLibData.Items.Item(Cnt).Checked = IntrmPref.Glbl.Attribs(Cnt).include
+                            ListViewLibData.Items.Item(ListViewLibData.Items.Count - 1).Checked = IntrmPref.Glbl.Attribs(Cnt).include
                         End If
                     Next
                 End If
