@@ -43,6 +43,7 @@ Partial Public Class Pref
             Else
                 ' Only the first element is examined. A file whose root element is not the user
                 ' profile element is rejected at once, without reading further.
+                Try
                 Do While DatReader.Read
                     Select Case DatReader.NodeType
                         Case XmlNodeType.Element
@@ -54,6 +55,10 @@ Partial Public Class Pref
                             End If
                     End Select
                 Loop
+                Catch ex As XmlException
+                    MsgBox(My.Resources.TheSelectedFileIsNotAValidUserProfile, MsgBoxStyle.Information, My.Resources.InvalidFileFormat)
+                    GoTo Pref_Exit
+                End Try
 UsrProfFnd:
                 ' Only the first attribute of the root element is checked. The compatibility
                 ' prompt appears only when that attribute is the compatibility number.
@@ -404,7 +409,7 @@ Pref_Exit:
         ' Shape is applied after rotation on purpose. Picking the circle forces the rotation combo
         ' back to index 0 and disables it.
         IntrmPref.Fiducial.Shape = DfltPref.Fiducial.Shape
-        If DfltPref.Fiducial.Shape = Shape.Rect.Name Then CboBxFidShp.SelectedIndex = 1 Else CboBxFidShp.SelectedIndex = 0
+        If DfltPref.Fiducial.Shape = Shape.Sqr.Name OrElse DfltPref.Fiducial.Shape = Shape.Rect.Name Then CboBxFidShp.SelectedIndex = 1 Else CboBxFidShp.SelectedIndex = 0
         DrawFiducial()
         InputChanged()
         InhibitInp = False
@@ -640,10 +645,12 @@ Pref_Exit:
                             If CboBxFidRot.SelectedIndex = 1 Then g.RotateTransform(45.0)
                             g.FillRectangle(brush, -FidLandRad, -FidLandRad, FidLand, FidLand)
                         End If
+                        brush.Dispose()
                     Case LayerNumber.SMT
                         brushclr = System.Drawing.Color.FromArgb(IntrmPref.Lyr(DwLayers(i)).DispCol.A, IntrmPref.Lyr(DwLayers(i)).DispCol.R, IntrmPref.Lyr(DwLayers(i)).DispCol.G, IntrmPref.Lyr(DwLayers(i)).DispCol.B)
                         brush = New SolidBrush(brushclr)
                         g.FillEllipse(brush, -FidMaskRad, -FidMaskRad, FidMask, FidMask)
+                        brush.Dispose()
                 End Select
             Next i
             'draw the outline 
@@ -654,11 +661,14 @@ Pref_Exit:
             ' stays thin at any zoom.
             p.Width = 0
             g.DrawEllipse(p, -FidKpOutRad, -FidKpOutRad, FidKpOut, FidKpOut)
+            p.Dispose()
             'draw the hatched section
             Dim hatch As New System.Drawing.Drawing2D.HatchBrush(System.Drawing.Drawing2D.HatchStyle.ForwardDiagonal, brushclr, System.Drawing.Color.Transparent)
             ' The hatch is painted after the discs, over the whole keep-out circle. Its
             ' transparent background leaves the land and mask visible beneath the diagonal lines.
             g.FillEllipse(hatch, -FidKpOutRad, -FidKpOutRad, FidKpOut, FidKpOut)
+            hatch.Dispose()
+            g.Dispose()
 
 
         Catch ex As Exception
@@ -679,7 +689,9 @@ Pref_Exit:
         'reset the picture box to a blank bitmap. the graphics object will draw on this bitmap
         Dim tempbitmap As Bitmap
         tempbitmap = New Bitmap(PctrBxFid.Width, PctrBxFid.Height)
+        Dim oldImage As Image = PctrBxFid.Image
         PctrBxFid.Image = tempbitmap
+        If oldImage IsNot Nothing Then oldImage.Dispose()
         'create graphics object from the image
         Dim g As Graphics = System.Drawing.Graphics.FromImage(tempbitmap)
         GetGRaphicsObject = g
