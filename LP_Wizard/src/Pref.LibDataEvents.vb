@@ -81,11 +81,11 @@ Partial Public Class Pref
 	Private Sub ListViewLibData_BeforeLabelEdit(ByVal sender As Object, ByVal e As System.Windows.Forms.LabelEditEventArgs) Handles ListViewLibData.BeforeLabelEdit
 		Try
 			' Row 0 holds the fixed first attribute and cannot be renamed.
-			If ListViewLibData.SelectedItems(0).Index = 0 Then
+			If e.Item = 0 Then
 				MsgBox("This selection cannot be modified", MsgBoxStyle.Exclamation, My.Resources.Resources.DataAttribute)
 				e.CancelEdit = True
 			Else
-				BeginEdit(ListViewLibData.SelectedItems(0).Index)
+				BeginEdit(e.Item)
 			End If
 		Catch excep As Exception
 			Utilities.ReportExceptionCatched(excep)
@@ -102,7 +102,7 @@ Partial Public Class Pref
 		PnlAttribBtns.Enabled = False
 
 		EditIndex = e.Item
-		i = ListViewLibData.SelectedItems(0).Index
+		i = e.Item
 		' Label is Nothing when the user cancels or leaves the text unchanged.
 		If e.Label IsNot Nothing Then
 			If e.Label.Trim() = "" Then
@@ -228,7 +228,7 @@ EndEdit:
 	Private Sub BeginEdit(ByVal i As Integer)
 		CntxtMnuAttrib.Enabled = False
 		PnlAttribBtns.Enabled = False
-		EditVal = ListViewLibData.Items(i).ToString()
+		EditVal = ListViewLibData.Items(i).Text
 	End Sub
 	
 	Private Sub ListViewLibData_SelectedIndexChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles ListViewLibData.SelectedIndexChanged
@@ -449,7 +449,7 @@ EndEdit:
 				Case Globals.CompType.SOJ
 					ShowToHl()
 					ShowSd()
-					LoadSMProc(Globals.IntrmPref.Calc.SOJ.proc(0), Globals.DfltPref.Calc.SOD.proc(0))
+					LoadSMProc(Globals.IntrmPref.Calc.SOJ.proc(0), Globals.DfltPref.Calc.SOJ.proc(0))
 				Case Globals.CompType.SON
 					Load_FNEnv(Globals.IntrmPref.Calc.SON.proc(i), Globals.DfltPref.Calc.SON.proc(i), i)
 				Case Globals.CompType.SOT
