@@ -512,7 +512,7 @@ Public Function Read(ByVal XMLFilename As String) As Boolean
     Read = True
     Try
         xmlDoc.Load(XMLFilename)
-        Read(xmlDoc.DocumentElement)
+        Read = Me.Read(xmlDoc.DocumentElement)
     Catch
         MsgBox(My.Resources.UnableToLoadXMLFile)
         Read = False

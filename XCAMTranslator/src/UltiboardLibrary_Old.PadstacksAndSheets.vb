@@ -155,8 +155,8 @@ Public Class UltiboardExtenableObject
     End Sub
 
     ''' <summary>
-    ''' Load or parse failures are caught here. The user gets a message and the result is False. The
-    ''' result of checking the root element name is not passed back.
+    ''' Load or parse failures are caught here. The user gets a message and the result is False. A
+    ''' root element of another name also gives False.
     ''' </summary>
     Public Function Read(ByVal XMLFilename As String) As Boolean
         Dim xmldoc As New XmlDocument
@@ -164,7 +164,7 @@ Public Class UltiboardExtenableObject
 
         Try
             xmldoc.Load(XMLFilename)
-            Read(xmldoc.DocumentElement)
+            bRet = Read(xmldoc.DocumentElement)
         Catch
             MsgBox(My.Resources.UnableToLoadXMLFile)
             bRet = False
@@ -227,7 +227,7 @@ Public Class UltiboardSheet
 
         Try
             xmldoc.Load(XMLFilename)
-            Read(xmldoc.DocumentElement)
+            bRet = Read(xmldoc.DocumentElement)
         Catch
             MsgBox(My.Resources.UnableToLoadXMLFile)
             bRet = False
@@ -329,7 +329,7 @@ Public Class UltiboardSheetContainer
 
         Try
             xmldoc.Load(XMLFilename)
-            Read(xmldoc.DocumentElement)
+            bRet = Read(xmldoc.DocumentElement)
         Catch
             MsgBox(My.Resources.UnableToLoadXMLFile)
             bRet = False
@@ -436,7 +436,7 @@ Public Class UltiboardSheetInfos
 
         Try
             xmldoc.Load(XMLFilename)
-            Read(xmldoc.DocumentElement)
+            bRet = Read(xmldoc.DocumentElement)
         Catch
             MsgBox(My.Resources.UnableToLoadXMLFile)
             bRet = False
@@ -516,7 +516,7 @@ Public Class UltiboardUniqueSheets
 
         Try
             xmldoc.Load(XMLFilename)
-            Read(xmldoc.DocumentElement)
+            bRet = Read(xmldoc.DocumentElement)
         Catch
             MsgBox(My.Resources.UnableToLoadXMLFile)
             bRet = False
