@@ -19,8 +19,8 @@ Public Class XCAMLandPatternViewer
 
     ''' <summary>
     ''' Picks the smaller of the two axis scales so the whole extent fits both ways, rounded down to
-    ''' a whole number. Example: a 400 x 300 view with a 20 x 10 extent gives 20 and 30, so 20. Any
-    ''' scale below 1 floors to 0.
+    ''' a whole number. Example: a 400 x 300 view with a 20 x 10 extent gives 20 and 30, so 20. A
+    ''' scale below 1 is kept as it is.
     ''' </summary>
     Public Overrides Function CalculateScale(ByVal ViewWidth As Double, ByVal ViewHeight As Double) As Double
         Dim Extent As RectangleF
@@ -32,9 +32,9 @@ Public Class XCAMLandPatternViewer
         Dim yScale As Double
         yScale = (ViewHeight - viewYOffset) / Extent.Height
         If xScale < yScale Then
-            CalculateScale = Math.Floor(xScale)
+            CalculateScale = If(xScale < 1, xScale, Math.Floor(xScale))
         Else
-            CalculateScale = Math.Floor(yScale)
+            CalculateScale = If(yScale < 1, yScale, Math.Floor(yScale))
         End If
     End Function
 
