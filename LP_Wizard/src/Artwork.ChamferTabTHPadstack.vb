@@ -222,7 +222,7 @@ Partial Module Artwork
                     For j = 1 To iYCount
                         iArtSize = GetTabStackArtSize()
                         ReDim Preserve LandPatrn.TabStackArt(iArtSize)
-                        LandPatrn.TabStackArt(iArtSize) = CreateRect(LayerNumber.PMT, L, "T", r, 0.1, "", True)
+                        LandPatrn.TabStackArt(iArtSize) = CreateRect(LayerNumber.PMT, L, "T", r, 0.01, "", True)
                         LandPatrn.TabStackArt(iArtSize).iPin = iPin
                         L.X = Round5(L.X + PstartYfab)
                         np = np + 1
