@@ -345,13 +345,13 @@ Partial Public Class LibMgr
                                         Case DescIdx        ' The desc is identified as the Pad Stack - however it might have subsequently been renamed
                                             For i = 0 To UBound(ViewData.Attribs)
                                                 If ViewData.Attribs(i).Name = DataGridView1.Columns(idx).HeaderText Then
-                                                    sRow &= vbTab & ViewData.Attribs(i).Value.ToString
+                                                    sRow &= vbTab & Convert.ToString(ViewData.Attribs(i).Value)
                                                 End If
                                             Next
                                         Case Else
                                             For i = 0 To UBound(ViewData.Attribs)
                                                 If ViewData.Attribs(i).Name = DataGridView1.Columns(idx).HeaderText Then
-                                                    sRow &= vbTab & ViewData.Attribs(i).Value.ToString
+                                                    sRow &= vbTab & Convert.ToString(ViewData.Attribs(i).Value)
                                                 End If
                                             Next
                                     End Select
