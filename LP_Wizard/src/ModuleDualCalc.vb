@@ -414,7 +414,7 @@ Partial Module ModuleDualCalc
                 LandPatrn.Warn.TrimRadius = True
                 R = LandPatrn.Dimens.halfY1
 
-            Else
+            ElseIf Not LandPatrn.Warn.TrimRadius Then
 
                 LandPatrn.Warn.TrimRadius = False
                 R = ThisDoc.Proc.Setting.CornerRad
