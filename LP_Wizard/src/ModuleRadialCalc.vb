@@ -2822,7 +2822,7 @@ Exit_AddRadSilk:
                 'Set up the small rect on the left of the device to provide a narrow area for the polarity marker
                 PolRect(0).size.W = Round5(LandPatrn.Dimens.V1 - LandPatrn.Dimens.R1 - PolWindx)
                 PolRect(0).Loc.X = -LandPatrn.Dimens.halfC1
-                PolRect(0).size.H = Round5(LandPatrn.Dimens.halfR2 + ThisDoc.Comp.Dimens.W1.nom - LandPatrn.Dimens.halfX1 - PolWindx)
+                PolRect(0).size.H = Round5(LandPatrn.Dimens.halfR1 + ThisDoc.Comp.Dimens.W1.nom - LandPatrn.Dimens.halfX1 - PolWindx)
                 PolRect(0).Loc.Y = ThisDoc.Comp.Dimens.W1.nom + LandPatrn.Dimens.halfX1 + PolWindx
                 PolDir(0).Y = -1.0#
                 PolRect(0).Valid = True
