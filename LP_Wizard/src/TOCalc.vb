@@ -478,9 +478,9 @@ Module TOCalc
         If rr > 0 Then              'Rectangular pad with round corners
             LandPatrn.PadStacks(stak).Sym = Shape.RndRect.sym
             LandPatrn.Warn.HasRndRect = True
-        ElseIf LandPatrn.Dimens.X1 = LandPatrn.Dimens.Y1 Then   'Squared pad
+        ElseIf LandPatrn.Dimens.X2 = LandPatrn.Dimens.Y2 Then   'Squared pad
             LandPatrn.PadStacks(stak).Sym = Shape.Sqr.sym
-        Else                        'Rectangular using X1 and Y1 in any orientation
+        Else                        'Rectangular using X2 and Y2 in any orientation
             LandPatrn.PadStacks(stak).Sym = Shape.Rect.sym
         End If
         If LandPatrn.Dimens.X2 > LandPatrn.Dimens.Y2 Then    'Rotate vertically to minimize space usage
