@@ -491,13 +491,9 @@ Partial Public Class Calc
         ThisPrint.Origin.X = PtrPoints.Origin(1).X
         ThisPrint.Origin.Y = PtrPoints.Origin(1).Y
 
-        ' The scale is taken from the larger extent. Example: an X extent of 10 with a window of
-        ' 350 gives 35 per unit.
-        If ThisPrint.LPExtents.X > ThisPrint.LPExtents.Y Then
-            PrintScale = PtrWindowSize.X / ThisPrint.LPExtents.X
-        Else
-            PrintScale = PtrWindowSize.Y / ThisPrint.LPExtents.Y
-        End If
+        ' The scale is taken from the tighter of the two axes, so both extents fit the window.
+        ' Example: an X extent of 10 with a window of 350 gives at most 35 per unit.
+        PrintScale = Min(PtrWindowSize.X / ThisPrint.LPExtents.X, PtrWindowSize.Y / ThisPrint.LPExtents.Y)
         ' Figure 2 (pads without pin numbers, layer-22 dimensions) and figure 3 (pin numbers,
         ' layer-0 dimensions) share this one PrintScale.
         PrintPinNo = False
@@ -597,13 +593,9 @@ Partial Public Class Calc
         ThisPrint.Origin.X = PtrPoints.Origin(1).X
         ThisPrint.Origin.Y = PtrPoints.Origin(1).Y
 
-        ' This is the same scaling rule as on the grid-array page: the larger extent sets the
+        ' This is the same scaling rule as on the grid-array page: the tighter axis sets the
         ' scale for figures 2 and 3.
-        If ThisPrint.LPExtents.X > ThisPrint.LPExtents.Y Then
-            PrintScale = PtrWindowSize.X / ThisPrint.LPExtents.X
-        Else
-            PrintScale = PtrWindowSize.Y / ThisPrint.LPExtents.Y
-        End If
+        PrintScale = Min(PtrWindowSize.X / ThisPrint.LPExtents.X, PtrWindowSize.Y / ThisPrint.LPExtents.Y)
         PrintPinNo = False
 
         PrintPads(True)
