@@ -104,7 +104,7 @@ Partial Public Class Calc
     If InhibitInp Then
       Exit Sub
     End If
-    If IsNumeric(TxtBxD1tolM.Text) Then
+    If IsNumeric(TxtBxD1tolM.Text) AndAlso IsNumeric(TxtBxD1tolP.Text) Then
       InhibitInp = True
       ' Signs are forced before conversion so the model always gets a negative minus and a
       ' positive plus tolerance. For example, 0.1 typed as the minus becomes -0.1, and -0.1
@@ -240,7 +240,7 @@ Partial Public Class Calc
     If InhibitInp Then
       Exit Sub
     End If
-    If IsNumeric(TxtBxd2tolM.Text) Then
+    If IsNumeric(TxtBxd2tolM.Text) AndAlso IsNumeric(TxtBxd2tolP.Text) Then
       InhibitInp = True
       ' The d2 tolerances are sign-forced the same way as D1 before they reach the model.
       TxtBxd2tolM.Text = CStr(-System.Math.Abs(CDbl(TxtBxd2tolM.Text)))
@@ -357,7 +357,7 @@ Partial Public Class Calc
     If InhibitInp Then
       Exit Sub
     End If
-    If IsNumeric(TxtBxMtolM.Text) Then
+    If IsNumeric(TxtBxMtolM.Text) AndAlso (CalcType <> CompType.TH_TO220 OrElse IsNumeric(TxtBxMtolP.Text)) Then
       InhibitInp = True
       ' Only the minus sign is forced here; for types other than TH_TO220 the plus box is left
       ' as typed.
@@ -503,7 +503,7 @@ Partial Public Class Calc
     If InhibitInp Then
       Exit Sub
     End If
-    If IsNumeric(TxtBxAtolM.Text) Then
+    If IsNumeric(TxtBxAtolM.Text) AndAlso IsNumeric(TxtBxAtolP.Text) Then
       InhibitInp = True
       ' The A tolerances are sign-forced and round-tripped through millimetres like D1, then
       ' both A limits are refreshed.

@@ -66,7 +66,7 @@ Partial Public Class Calc
     End Sub
     Private Sub TxtBxT1TolM_Leave(ByVal sender As Object, ByVal e As EventArgs) Handles TxtBxT1tolM.Leave
         If InhibitInp Then Exit Sub
-        If IsNumeric(TxtBxT1tolM.Text) Then
+        If IsNumeric(TxtBxT1tolM.Text) AndAlso IsNumeric(TxtBxT1tolP.Text) Then
             InhibitInp = True
             ' Sign rule: minus is stored negative and plus positive whatever sign was typed, e.g.
             ' "0.1" in the minus box becomes "-0.1".
@@ -194,7 +194,7 @@ Partial Public Class Calc
     Private Sub TxtBxT2TolM_Leave(ByVal sender As Object, ByVal e As EventArgs) Handles TxtBxT2tolM.Leave
         If InhibitInp Then Exit Sub
 
-        If IsNumeric(TxtBxT2tolM.Text) Then
+        If IsNumeric(TxtBxT2tolM.Text) AndAlso IsNumeric(TxtBxT2tolP.Text) Then
             InhibitInp = True
             TxtBxT2tolM.Text = CStr(-Math.Abs(CDbl(TxtBxT2tolM.Text)))
             TxtBxT2tolP.Text = CStr(Math.Abs(CDbl(TxtBxT2tolP.Text)))
@@ -358,7 +358,7 @@ Partial Public Class Calc
     End Sub
     Private Sub TxtBxW1TolM_Leave(ByVal sender As Object, ByVal e As EventArgs) Handles TxtBxW1tolM.Leave
         If InhibitInp Then Exit Sub
-        If IsNumeric(TxtBxW1tolM.Text) Then
+        If IsNumeric(TxtBxW1tolM.Text) AndAlso IsNumeric(TxtBxW1tolP.Text) Then
             InhibitInp = True
             TxtBxW1tolM.Text = CStr(-Math.Abs(CDbl(TxtBxW1tolM.Text)))
             TxtBxW1tolP.Text = CStr(Math.Abs(CDbl(TxtBxW1tolP.Text)))
@@ -466,7 +466,7 @@ Partial Public Class Calc
     Private Sub TxtBxW2TolM_Leave(ByVal sender As Object, ByVal e As EventArgs) Handles TxtBxW2TolM.Leave
         If InhibitInp Then Exit Sub
 
-        If IsNumeric(TxtBxW2TolM.Text) Then
+        If IsNumeric(TxtBxW2TolM.Text) AndAlso IsNumeric(TxtBxW2tolP.Text) Then
             InhibitInp = True
             TxtBxW2TolM.Text = CStr(-Math.Abs(CDbl(TxtBxW2TolM.Text)))
             TxtBxW2tolP.Text = CStr(Math.Abs(CDbl(TxtBxW2tolP.Text)))
