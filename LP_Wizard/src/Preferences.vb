@@ -512,7 +512,7 @@ Partial Public Class Pref
         InputChanged()
     End Sub
     Private Sub TxtBxPthSpkPctU_Leave(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TxtBxPthSpkPctU.Leave
-        If IsNumeric(TxtBxPthSpkPctU.Text) Then
+        If IsNumeric(TxtBxPthSpkPctU.Text) AndAlso CDbl(TxtBxPthSpkPctU.Text) >= Integer.MinValue AndAlso CDbl(TxtBxPthSpkPctU.Text) <= Integer.MaxValue Then
 
             InhibitInp = True
             'Since this is  a percent we only allow whole numbers. to do this the number in TxtBxSolderMaskPMUsr
