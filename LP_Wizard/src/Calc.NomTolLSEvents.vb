@@ -148,8 +148,7 @@ Partial Public Class Calc
         If InhibitInp Then Exit Sub
         If IsNumeric(TxtBxL1tolM.Text) AndAlso IsNumeric(TxtBxL1tolP.Text) Then
             InhibitInp = True
-            ' Both boxes are checked by IsNumeric above, so CDbl on either box cannot throw
-            ' here.
+            ' Both boxes are checked by IsNumeric above, so CDbl on either box cannot throw here.
             TxtBxL1tolM.Text = CStr(-Math.Abs(CDbl(TxtBxL1tolM.Text)))
             TxtBxL1tolP.Text = CStr(Math.Abs(CDbl(TxtBxL1tolP.Text)))
             ' Both tolerances are stored because the minus edit may have rewritten the plus box.
