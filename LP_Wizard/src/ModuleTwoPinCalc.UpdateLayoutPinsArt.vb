@@ -138,8 +138,7 @@ Partial Module ModuleTwoPinCalc
                 LandPatrn.Pins(Pin).iStk = 0
             Next
             ' Second clamp against halfX1 for the pin-1 pad. The Else keeps the Radi from the
-            ' first check, and TrimRadius stays set when either check trimmed the
-            ' radius.
+            ' first check, and TrimRadius stays set when either check trimmed the radius.
             If .Proc.Setting.CornerRad > LandPatrn.Dimens.halfX1 Then
                 LandPatrn.Warn.TrimRadius = True
                 Radi = LandPatrn.Dimens.halfX1
