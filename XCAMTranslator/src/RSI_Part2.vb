@@ -431,7 +431,7 @@ errorHandler:
     Protected Sub getTextExtents(ByRef aText() As textLoc, ByRef xmin As Double, ByRef xmax As Double, _
                                ByRef ymin As Double, ByRef ymax As Double)
         Dim sizeFactor As Double
-        Dim angle As Double, i As Integer, hypo As Double
+        Dim i As Integer
         Dim xfix As Double, yfix As Double
         Dim stringLen As Double
         Dim minX As Double, minY As Double, maxX As Double, maxY As Double
@@ -537,7 +537,7 @@ errorHandler:
     Protected Sub getVisAttribExtents(ByRef aAttrib() As attrib, ByRef xmin As Double, ByRef xmax As Double, _
                               ByRef ymin As Double, ByRef ymax As Double)
         Dim sizeFactor As Double
-        Dim angle As Double, i As Integer, hypo As Double
+        Dim i As Integer
         Dim xfix As Double, yfix As Double
         Dim stringLen As Double
         Dim minX As Double, minY As Double, maxX As Double, maxY As Double
@@ -591,14 +591,7 @@ errorHandler:
 
                 'rotate the rectangle if we need to
                 If aAttrib(i).attribLoc.angle <> 0 Then
-                    hypo = getCord(minX, minY)
-                    angle = Arccos(minX / hypo, minY) + aAttrib(i).attribLoc.angle
-                    minY = Math.Sin(d2r(angle)) * hypo
-                    minX = Math.Cos(d2r(angle)) * hypo
-                    hypo = getCord(maxX, maxY)
-                    angle = Arccos(maxX / hypo, maxY) + aAttrib(i).attribLoc.angle
-                    maxY = Math.Sin(d2r(angle)) * hypo
-                    maxX = Math.Cos(d2r(angle)) * hypo
+                    rotateBoxCorners(aAttrib(i).attribLoc.x_loc, aAttrib(i).attribLoc.y_loc, aAttrib(i).attribLoc.angle, minX, minY, maxX, maxY)
                 End If
 
                 'look for min extents
