@@ -1756,8 +1756,8 @@ Decals_not_imported:
 
             ' pPartCount2 changes in three places. It is passed ByRef to Write as its written
             ' count when LibraryGenerate is set, and it is incremented here for parts written
-            ' singly and for slotted parts. The
-            ' same variable is the progress count and the value reported as NumPartsTranslated.
+            ' singly and for slotted parts. The same variable is the progress count and the value
+            ' reported as NumPartsTranslated.
             If PartData.SlotFound = False Then
 
                 Dim McCad_Lib As New McCadLibrary_Old(mOutputConfig)
