@@ -57,8 +57,6 @@ Partial Module ModuleCHPACalc
 
         ' A hidden pin gets a plain line across the lead width instead of the arc profile, so the
         ' housing edge stays closed. Its direction is set per side below.
-        LineEnd.X = 0
-        LineEnd.Y = -ThisDoc.Comp.Dimens.W1.nom
 
         ' Map selects the side: 1 is the top edge, 2 to B+1 the left edge, B+2 the bottom edge,
         ' and any other value the right edge.
