@@ -649,8 +649,8 @@ Done:
             InhibitRst = True
 
             ' CInt rounds half to even, so "12.5" stores 12 and "13.5" stores 14. Text beyond the
-            ' Integer range is not stored and stays in the box. The
-            ' percentage is not converted from the current unit.
+            ' Integer range is not stored and stays in the box. The percentage is not converted
+            ' from the current unit.
             ThisDoc.Proc.FabLvl.ThrmlSpokePct = CInt(TxtBxPthSpkPct.Text)
             If RadBtnPTHStgUsr.Checked = True Then
                 ThisCalc.Usr.Proc.FabLvl.ThrmlSpokePct = ThisDoc.Proc.FabLvl.ThrmlSpokePct

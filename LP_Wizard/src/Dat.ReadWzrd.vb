@@ -290,8 +290,8 @@ Partial Module Dat
     ''' <summary>
     ''' Moves the reader past an element that is not used, stopping at the first end tag whose name
     ''' equals name, or staying on the start tag of an empty element. The reader must sit on that
-    ''' element's start tag. A child with the same name
-    ''' would end the skip early, at the child's own end tag.
+    ''' element's start tag. A child with the same name would end the skip early, at the child's
+    ''' own end tag.
     ''' </summary>
     Public Function ReadNothing(ByVal name As String) As Boolean
         Try

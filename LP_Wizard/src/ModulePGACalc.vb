@@ -831,8 +831,8 @@ Module ModulePGACalc
         LandPatrn.DimPts(cl).Extend = DimMod.UpRt
         LandPatrn.DimPts(cl).Orient = DimMod.V
         LandPatrn.DimPts(cl).Value = "B"
-        ' The row-pitch dimension is added only when there are at least 2 rows. It spans one row pitch,
-        ' starting at the mirror of pin 1's y.
+        ' The row-pitch dimension is added only when there are at least 2 rows. It spans one row
+        ' pitch, starting at the mirror of pin 1's y.
         If ThisDoc.Comp.Pins.Row >= 2 Then
             LyrLn = 0
             cl = Artwork.GetDimArtSize()

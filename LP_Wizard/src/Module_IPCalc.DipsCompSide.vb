@@ -70,8 +70,8 @@ Partial Module Module_IPCalc
                     eY = ThisDoc.Comp.Pins.Pin(i).Loc.Y
                     Loc.Y = eY
                     iPin = ThisDoc.Comp.Pins.SigPos - i + 1
-                    ' A lead is drawn when either the pin or its mirror (SigPos - i + 1) is shown, so
-                    ' mirrored pairs always draw together.
+                    ' A lead is drawn when either the pin or its mirror (SigPos - i + 1) is shown,
+                    ' so mirrored pairs always draw together.
                     If ThisDoc.Comp.Pins.Pin(i).bShow Or ThisDoc.Comp.Pins.Pin(iPin).bShow Then
                         ' The halves are kept in step with W and H by hand; changing one without
                         ' the other leaves the rectangle inconsistent.

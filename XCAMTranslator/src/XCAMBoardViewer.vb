@@ -52,9 +52,9 @@ Public Class XCAMBoardViewer
         Dim ScaleWidth As Double = (ViewWidth - WindowBorder) / _Extents.Width
         Dim ScaleHeight As Double = (ViewHeight - WindowBorder) / _Extents.Height
 
-        ' The smaller ratio is taken so the board fits both ways, then floored to whole units when it
-        ' is at least one. For example, a 800 x 600 view with 50 x 40 extents gives 16 and 15, so the
-        ' scale is 15.
+        ' The smaller ratio is taken so the board fits both ways, then floored to whole units when
+        ' it is at least one. For example, a 800 x 600 view with 50 x 40 extents gives 16 and 15, so
+        ' the scale is 15.
         If ScaleWidth < ScaleHeight Then
             CalculateScale = If(ScaleWidth < 1, ScaleWidth, System.Math.Floor(ScaleWidth))
         Else
