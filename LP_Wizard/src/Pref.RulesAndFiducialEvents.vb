@@ -44,17 +44,17 @@ Partial Public Class Pref
                 ' Only the first element is examined. A file whose root element is not the user
                 ' profile element is rejected at once, without reading further.
                 Try
-                Do While DatReader.Read
-                    Select Case DatReader.NodeType
-                        Case XmlNodeType.Element
-                            If DatReader.Name = Dat.DatId.UsrProfile Then
-                                GoTo UsrProfFnd
-                            Else
-                                MsgBox(My.Resources.TheSelectedFileIsNotAValidUserProfile, MsgBoxStyle.Information, My.Resources.InvalidFileFormat)
-                                GoTo Pref_Exit
-                            End If
-                    End Select
-                Loop
+                    Do While DatReader.Read
+                        Select Case DatReader.NodeType
+                            Case XmlNodeType.Element
+                                If DatReader.Name = Dat.DatId.UsrProfile Then
+                                    GoTo UsrProfFnd
+                                Else
+                                    MsgBox(My.Resources.TheSelectedFileIsNotAValidUserProfile, MsgBoxStyle.Information, My.Resources.InvalidFileFormat)
+                                    GoTo Pref_Exit
+                                End If
+                        End Select
+                    Loop
                 Catch ex As XmlException
                     MsgBox(My.Resources.TheSelectedFileIsNotAValidUserProfile, MsgBoxStyle.Information, My.Resources.InvalidFileFormat)
                     GoTo Pref_Exit
