@@ -298,7 +298,7 @@ Partial Public Class Pref
                     ' the system's: "/" where the dialog returns "/tmp/Lib/My.plb09".
                     lngth = newDir.LastIndexOf(Path.DirectorySeparatorChar)
                     os = newDir.Remove(0, lngth + 1)
-                    newDir = newDir.Replace(os, "")
+                    newDir = newDir.Remove(lngth + 1)
                     If Not Directory.Exists(newDir) Then Directory.CreateDirectory(newDir)
                     ' The header is plbFileHdr and a line break, then one tab-separated row. The
                     ' row holds the named Boolean columns taken from the defaults, then the
