@@ -120,9 +120,9 @@ Partial Public Class Pref
             PnlSMStg.PnlSMCrnrRad.Visible = False
         End If
         If Check.LndOnAsy = True Then
-            ' The returned point is not stored, so Globals.pLoc does not move past this row.
-            ' ShowThermalTabName below is given the same starting point.
-            ShowSMLndOnAsy(Globals.pLoc)
+            ' The returned point is stored, so Globals.pLoc moves past this row.
+            ' ShowThermalTabName below starts below this row.
+            Globals.pLoc = ShowSMLndOnAsy(Globals.pLoc)
         Else
             PnlSMStg.PnlLandOnAsy.Visible = False
         End If
@@ -524,8 +524,7 @@ Partial Public Class Pref
         If Check.CrnrRad = True Then
             Globals.pLoc = ShowPTHCrnrRad(Globals.pLoc)
         End If
-        ' Like the SM land-on-assembly row, this is the last PTH row, and its returned point is
-        ' dropped.
+        ' This is the last PTH row, and its returned point is dropped.
         If Check.LndOnAsy = True Then
             ShowPTHLndOnAsy(Globals.pLoc)
         End If
