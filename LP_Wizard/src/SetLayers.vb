@@ -79,6 +79,8 @@ Public Class SetLayers
 
         ChkBxLyrCY.Checked = Calc.DispLyrs.CourtYard.IsOn
         ChkBxLyrKT.Checked = Calc.DispLyrs.KeepoutTop.IsOn
+        ChkBxLyrKI.Checked = Calc.DispLyrs.KeepOutInner.IsOn
+        ChkBxLyrKB.Checked = Calc.DispLyrs.KeepOutBottom.IsOn
         ChkBxLyrBdyOtl.Checked = Calc.DispLyrs.BodyOutline3D.IsOn
         ChkBxLyrComp.Checked = Calc.DispLyrs.Component.IsOn
         ChkBxLyrGoals.Checked = Calc.DispLyrs.Goals.IsOn
