@@ -104,6 +104,8 @@ Module Utilities
 
         Catch ex As Exception
             ReportExceptionCatched(ex)
+            If txtgrf IsNot Nothing Then txtgrf.Dispose()
+            If txtbx IsNot Nothing Then txtbx.Dispose()
             str = "error"
         End Try
 
@@ -151,7 +153,7 @@ Module Utilities
 
     Public Function mm2c(ByVal mm As Double) As String
         ' 100 1/100
-        Dim str As String = Math.Round(100 * mm, 0).ToString("0.0")
+        Dim str As String = Math.Round(100 * mm, 0).ToString("0.0", System.Globalization.CultureInfo.InvariantCulture)
         Dim idx As Integer = str.IndexOf(".")
         str = str.Substring(0, idx)
         Return str
@@ -305,9 +307,8 @@ Module Utilities
 
         ' This uses UTC, so LastDateTime must also come from GetLastWriteTimeUtc. Any difference,
         ' older or newer, returns 1.
-        FileDateTime = System.IO.File.GetLastWriteTimeUtc(Filename)
-
         Try
+            FileDateTime = System.IO.File.GetLastWriteTimeUtc(Filename)
             If LastDateTime = FileDateTime Then Return (0)
             Return (1)
         Catch
