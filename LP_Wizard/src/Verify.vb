@@ -289,10 +289,9 @@ lblPTHExit: 'exit subroutine as pseudodelegate and reference land pattern dimens
                 Case CompType.BGA, CompType.LGA, CompType.CGA
                     If CalcType = CompType.CGA Then
                         iProc = 0
-                        ' The table searched for the ball size follows the document's grid-array
-                        ' flag, while the setting copied below follows the user preference flag,
-                        ' and the two flags can differ.
-                        If ThisDoc._GAProc.Dflt Then
+                        ' The table searched for the ball size and the setting copied below both
+                        ' follow the user preference flag.
+                        If UsrPref.Calc.CGA.proc(iProc).Dflt Then
                             iBall = FindBallSize(DfltPref.Calc.CGA.proc(iProc).Proc, ThisDoc.Comp.Dimens.Ball.nom)
                         Else
                             iBall = FindBallSize(UsrPref.Calc.CGA.proc(iProc).Proc, ThisDoc.Comp.Dimens.Ball.nom)
@@ -307,7 +306,7 @@ lblPTHExit: 'exit subroutine as pseudodelegate and reference land pattern dimens
                         Setting.Setting.IsDefault = UsrPref.Calc.CGA.proc(iProc).Dflt
                     ElseIf CalcType = CompType.LGA Then
                         iProc = 0
-                        If ThisDoc._GAProc.Dflt Then
+                        If UsrPref.Calc.LGA.proc(iProc).Dflt Then
                             iBall = FindBallSize(DfltPref.Calc.LGA.proc(iProc).Proc, ThisDoc.Comp.Dimens.Ball.nom)
                         Else
                             iBall = FindBallSize(UsrPref.Calc.LGA.proc(iProc).Proc, ThisDoc.Comp.Dimens.Ball.nom)
@@ -844,7 +843,7 @@ lblSMExit:
         If (LandPatrn.LandRef.DX2 = LandPatrn.LandRef.DX1 And ThisDoc.LandRef.DX2 = ThisDoc.LandRef.DX1) _
             Or (LandPatrn.LandRef.DX2 = 0 And ThisDoc.LandRef.DX2 = ThisDoc.LandRef.DX1) Then
             If LandPatrn.LandRef.DX1 <> ThisDoc.LandRef.DX1 Then
-                VerifyDX = CreateRptNum("X", mm_n_2CurUnit_str(ThisDoc.LandRef.DX1, ThisDoc.Unit), mm_n_2CurUnit_str(LandPatrn.Dimens.DX1, ThisDoc.Unit))
+                VerifyDX = CreateRptNum("DX", mm_n_2CurUnit_str(ThisDoc.LandRef.DX1, ThisDoc.Unit), mm_n_2CurUnit_str(LandPatrn.Dimens.DX1, ThisDoc.Unit))
             End If
         ElseIf LandPatrn.LandRef.DX1 <> ThisDoc.LandRef.DX1 Then
             VerifyDX = CreateRptNum("DX1", mm_n_2CurUnit_str(ThisDoc.LandRef.DX1, ThisDoc.Unit), mm_n_2CurUnit_str(LandPatrn.Dimens.DX1, ThisDoc.Unit))
