@@ -116,22 +116,23 @@ Partial Class WizIO
                 DataGridView1.Rows.Clear()
                 'Grid "CurrAttrib" = 0, attribute Array "ThisAttrib" = 0
                 'Put height as the first attribute.
+                PrevAttrib = CurrAttrib
                 CurrAttrib = 0
                 DataGridView1.Rows.Add()
-                DataGridView1.Rows.Item(CurrAttrib).Cells(0).Value = ThisDoc.Attribs(CurrAttrib).include
-                DataGridView1.Rows.Item(CurrAttrib).Cells(1).Value = ThisDoc.Attribs(CurrAttrib).Name
-                DataGridView1.Rows.Item(CurrAttrib).Cells(2).Value = ThisDoc.Attribs(CurrAttrib).Value
+                DataGridView1.Rows.Item(CurrAttrib).Cells(0).Value = ThisDoc.Attribs(PrevAttrib).include
+                DataGridView1.Rows.Item(CurrAttrib).Cells(1).Value = ThisDoc.Attribs(PrevAttrib).Name
+                DataGridView1.Rows.Item(CurrAttrib).Cells(2).Value = ThisDoc.Attribs(PrevAttrib).Value
                 ' The height row's name and value cannot be edited; only its include box can.
                 DataGridView1.Rows.Item(CurrAttrib).Cells(1).ReadOnly = True
                 DataGridView1.Rows.Item(CurrAttrib).Cells(2).ReadOnly = True
-                ' Writing to row CurrAttrib assumes the height attribute is element 0, so each
-                ' later element adds the row that carries its own index.
+                ' Each element other than the height attribute is written to the row just added
+                ' for it.
                 For CurrAttrib = 0 To ThisAttrib
                     If Not (ThisDoc.Attribs(CurrAttrib).Name = DfltPref.Glbl.Attribs(0).Name) Then
-                        DataGridView1.Rows.Add()
-                        DataGridView1.Rows.Item(CurrAttrib).Cells(0).Value = ThisDoc.Attribs(CurrAttrib).include
-                        DataGridView1.Rows.Item(CurrAttrib).Cells(1).Value = ThisDoc.Attribs(CurrAttrib).Name
-                        DataGridView1.Rows.Item(CurrAttrib).Cells(2).Value = ThisDoc.Attribs(CurrAttrib).Value
+                        PrevAttrib = DataGridView1.Rows.Add()
+                        DataGridView1.Rows.Item(PrevAttrib).Cells(0).Value = ThisDoc.Attribs(CurrAttrib).include
+                        DataGridView1.Rows.Item(PrevAttrib).Cells(1).Value = ThisDoc.Attribs(CurrAttrib).Name
+                        DataGridView1.Rows.Item(PrevAttrib).Cells(2).Value = ThisDoc.Attribs(CurrAttrib).Value
                     End If
                 Next
             End If
