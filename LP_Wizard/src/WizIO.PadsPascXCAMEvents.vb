@@ -118,13 +118,12 @@ Partial Public Class WizIO
     Private Sub ButtonPadsLayerDflt_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ButtonPadsLayerDflt.Click
         Dim layer As Integer
 
-        ' Setting Checked below would otherwise run ChkBxPadsExtLyr_CheckedChanged and reload the
-        ' values this method is about to overwrite. Because that handler is skipped, the Maximum
-        ' limits keep their current range. Each value assigned here must fit within it, or the
-        ' assignment throws.
-        InhibitInp = True
-
+        ' Checked is set before InhibitInp so that ChkBxPadsExtLyr_CheckedChanged sets the Maximum
+        ' limits for the stored range. The values it loads are then overwritten here. Each value
+        ' assigned here must fit within that range, or the assignment throws.
         ChkBxPadsExtLyr.Checked = UsrPref.Wzrd.CadTool.Pads.ExtLyr
+
+        InhibitInp = True
 
         If (ChkBxPadsExtLyr.Checked = False) Then 'layer numbers should be in the Range (1 - 30)
             ' In extended mode every default is shifted up by 100, e.g. a default of 21 becomes
@@ -211,7 +210,8 @@ Partial Public Class WizIO
         ' Cleared explicitly because setting the same text again does not raise TextChanged, which
         ' is the other place the error is cleared.
         ErrorProvider1.SetError(TxtBxPascDir, "")
-        TxtBxPascDir.Text = GetFolder()
+        Dim strDir As String = GetFolder()
+        If strDir <> "" Then TxtBxPascDir.Text = strDir
     End Sub
 
     ''' <summary>
@@ -303,33 +303,33 @@ Partial Public Class WizIO
     Private Sub ButtonPascLayerDflt_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BtnPascDflts.Click
         Dim layer As Integer
 
-        ' Suppresses the checkbox handlers while Checked and the values are set, as in the Pads
-        ' defaults button.
-        InhibitInp = True
-
+        ' Sets Checked before suppressing the checkbox handlers, then sets the values, as in the
+        ' Pads defaults button.
         ChkBxPascExtLyr.Checked = UsrPref.Wzrd.CadTool.Pads_Ascii.ExtLyr
 
-        If ChkBxPadsExtLyr.Checked = False Then 'layer numbers should be in the Range (1 - 30)
+        InhibitInp = True
+
+        If ChkBxPascExtLyr.Checked = False Then 'layer numbers should be in the Range (1 - 30)
             layer = 0
         Else
             layer = 100
         End If
 
-        NumUDPadsSMT.Value = CInt(DfltPref.Wzrd.CadTool.Pads.LyrNos(0)) + layer
-        NumUDPadsSMB.Value = CInt(DfltPref.Wzrd.CadTool.Pads.LyrNos(1)) + layer
-        NumUDPadsPMT.Value = CInt(DfltPref.Wzrd.CadTool.Pads.LyrNos(2)) + layer
-        NumUDPadsPMB.Value = CInt(DfltPref.Wzrd.CadTool.Pads.LyrNos(3)) + layer
-        NumUDPadsSST.Value = CInt(DfltPref.Wzrd.CadTool.Pads.LyrNos(4)) + layer
-        NumUDPadsSSB.Value = CInt(DfltPref.Wzrd.CadTool.Pads.LyrNos(5)) + layer
-        NumUDPadsRDT.Value = CInt(DfltPref.Wzrd.CadTool.Pads.LyrNos(10))
-        If NumUDPadsRDT.Value > 1 Then NumUDPadsRDT.Value += layer
+        NumUDPascSMT.Value = CInt(DfltPref.Wzrd.CadTool.Pads_Ascii.LyrNos(0)) + layer
+        NumUDPascSMB.Value = CInt(DfltPref.Wzrd.CadTool.Pads_Ascii.LyrNos(1)) + layer
+        NumUDPascPMT.Value = CInt(DfltPref.Wzrd.CadTool.Pads_Ascii.LyrNos(2)) + layer
+        NumUDPascPMB.Value = CInt(DfltPref.Wzrd.CadTool.Pads_Ascii.LyrNos(3)) + layer
+        NumUDPascSST.Value = CInt(DfltPref.Wzrd.CadTool.Pads_Ascii.LyrNos(4)) + layer
+        NumUDPascSSB.Value = CInt(DfltPref.Wzrd.CadTool.Pads_Ascii.LyrNos(5)) + layer
+        NumUDPascRDT.Value = CInt(DfltPref.Wzrd.CadTool.Pads_Ascii.LyrNos(10))
+        If NumUDPascRDT.Value > 1 Then NumUDPascRDT.Value += layer
         ' Here PTT, like RDT, is shifted only when its default is above 1.
-        NumUDPadsPTT.Value = CInt(DfltPref.Wzrd.CadTool.Pads.LyrNos(11))
-        If NumUDPadsPTT.Value > 1 Then NumUDPadsPTT.Value += layer
-        NumUDPadsADT.Value = CInt(DfltPref.Wzrd.CadTool.Pads.LyrNos(6)) + layer
-        NumUDPadsADB.Value = CInt(DfltPref.Wzrd.CadTool.Pads.LyrNos(7)) + layer
-        NumUDPadsCY.Value = CInt(DfltPref.Wzrd.CadTool.Pads.LyrNos(8)) + layer
-        NumUDPads3D.Value = CInt(DfltPref.Wzrd.CadTool.Pads.LyrNos(9)) + layer
+        NumUDPascPTT.Value = CInt(DfltPref.Wzrd.CadTool.Pads_Ascii.LyrNos(11))
+        If NumUDPascPTT.Value > 1 Then NumUDPascPTT.Value += layer
+        NumUDPascADT.Value = CInt(DfltPref.Wzrd.CadTool.Pads_Ascii.LyrNos(6)) + layer
+        NumUDPascADB.Value = CInt(DfltPref.Wzrd.CadTool.Pads_Ascii.LyrNos(7)) + layer
+        NumUDPascCY.Value = CInt(DfltPref.Wzrd.CadTool.Pads_Ascii.LyrNos(8)) + layer
+        NumUDPasc3D.Value = CInt(DfltPref.Wzrd.CadTool.Pads_Ascii.LyrNos(9)) + layer
 
         InhibitInp = False
     End Sub
@@ -341,7 +341,8 @@ Partial Public Class WizIO
     Private Sub BtnXCAMDir_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BtnXCAMDir.Click
         ' Cleared before the dialog because an unchanged path would not raise TextChanged.
         ErrorProvider1.SetError(TxtBxXCAMDir, "")
-        TxtBxXCAMDir.Text = GetFolder()
+        Dim strDir As String = GetFolder()
+        If strDir <> "" Then TxtBxXCAMDir.Text = strDir
     End Sub
 
     'Called on typing into the XCAM TxtBoxes, this clear the ErrorProviders
@@ -354,13 +355,12 @@ Partial Public Class WizIO
 
 #Region "Support Routines"
     ''' <summary>
-    ''' Shows the folder browser and returns SelectedPath. The dialog result is not checked: on
-    ''' Cancel, SelectedPath keeps its previous value (empty on first use), and that value is still
-    ''' returned to the caller.
+    ''' Shows the folder browser and returns SelectedPath. On Cancel an empty string is returned,
+    ''' so the caller can keep its current text.
     ''' </summary>
     Private Function GetFolder() As String
 
-        FolderBrowserDialog1.ShowDialog()
+        If FolderBrowserDialog1.ShowDialog() <> System.Windows.Forms.DialogResult.OK Then Return ""
         Return (FolderBrowserDialog1.SelectedPath)
 
     End Function
