@@ -45,8 +45,11 @@ Partial Public Class WizIO
       DT.Rows(0)(J) = LandPatrn.Name
       J += 1
       For I = 0 To DataGridView1.Rows.Count - 1
-         If DataGridView1.Rows(I).Cells(2).Value IsNot Nothing Then
-            DT.Rows(0)(J + I) = DataGridView1.Rows(I).Cells(2).Value
+         If DataGridView1.Rows(I).Cells(1).Value IsNot Nothing Then
+            If DataGridView1.Rows(I).Cells(2).Value IsNot Nothing Then
+               DT.Rows(0)(J) = DataGridView1.Rows(I).Cells(2).Value
+            End If
+            J += 1
          End If
       Next
       Dim RBuf As String = ""
@@ -97,7 +100,7 @@ Partial Public Class WizIO
                   NC += 1
                   ' An exact, case-sensitive match on the name column decides whether a row
                   ' belongs to this part.
-                  If RF(BComp) = TxtBxLPName.Text Then
+                  If RF.Length > BComp AndAlso RF(BComp) = TxtBxLPName.Text Then
                      If Not Answered Then
                         AddPtDLG.ShowDialog()
                         If Cancel Then
@@ -232,7 +235,7 @@ CloseFile:
          For cnt = 0 To DataGridView1.Rows.Count - 1   'Build the two lines for the ODBC file; 1. field names 2. data
             If DataGridView1.Rows(cnt).Cells(1).Value IsNot Nothing Then
                Msg += dlm & DataGridView1.Rows(cnt).Cells(1).Value.ToString
-               Msg2 += dlm & DataGridView1.Rows(cnt).Cells(2).Value.ToString
+               Msg2 += dlm & Convert.ToString(DataGridView1.Rows(cnt).Cells(2).Value)
             End If
          Next
          PrintLine(FileNbr, Msg)
