@@ -422,7 +422,7 @@ Partial Public Class WizIO
                         If (CBool(DataGridView1.Rows(k).Cells(0).Value)) Then
                             If DataGridView1.Rows(k).Cells(1).Value Is Nothing Then Continue For 'empty row at end of grid
                             If WizOut.TargetSys = DfltPref.Wzrd.CadTool.Expedition.Name And
-                             Trim(DataGridView1.Rows(k).Cells(2).Value.ToString) = "" Then
+                             Trim(Convert.ToString(DataGridView1.Rows(k).Cells(2).Value)) = "" Then
                                 'Expedition library wants a value for some standard keys which LP doesn't normally produce
                                 Continue For ' don't include empty Expedition defined attributes
                             End If
