@@ -14,6 +14,10 @@ Friend Module Wizard
     ''' Indexed from 1 like LandPatrn.Pins; element 0 stays unset.
     ''' </summary>
     Private XPins() As LPCore.Data.Structures.sPin
+    ''' <summary>
+    ''' The land pattern pad stack that each XPadStacks position became; equal stacks share one.
+    ''' </summary>
+    Private XStacks As List(Of XCAMDLL.XCAMPadstack)
 
     ''' <summary>
     ''' Adds one artwork per wizard artwork of a handled type; other types are skipped and an empty
@@ -468,22 +472,27 @@ Friend Module Wizard
         Dim iStk As LPCore.Data.Structures.sPadstack
 
         'create a padstack for each XPadStack and add the ones not yet in the land pattern
+        XStacks = New List(Of XCAMDLL.XCAMPadstack)
         If XPadStacks IsNot Nothing Then
-            ' Stacks are processed in XPadStacks order. CreatePin later picks a land pattern pad
-            ' stack by the pin's iStk index, so the land pattern pad stacks are expected to line
-            ' up with XPadStacks positions.
+            ' Stacks are processed in XPadStacks order, and XStacks gets one entry for each, so
+            ' CreatePin picks a pin's land pattern pad stack by its iStk index there.
             For Each iStk In XPadStacks
                 xPadstack = CreatePadstack(xLandPattern, iStk)
-                'add to the land pattern only if the pad stack was created
-                If xPadstack IsNot Nothing Then
-                    'add decal name to padstack (will be used to synchronize pad stacks)
-                    xPadstack.Username = iStk.Name
-                    Dim existing As XCAMDLL.XCAMPadstack = xLandPattern.FindPadstack(xPadstack)
-                    ' When an equal pad stack is already present, the new one is dropped.
-                    If existing Is Nothing Then
-                        xLandPattern.Add(xPadstack)
-                    End If
+                'a stack without artworks still takes its position, as an empty pad stack
+                If xPadstack Is Nothing Then
+                    xPadstack = New XCAMDLL.XCAMPadstack(xLandPattern.Format, xLandPattern.ReadUnits, _
+                        xLandPattern.StoreUnits, xLandPattern.ExtractUnits)
                 End If
+                'add decal name to padstack (will be used to synchronize pad stacks)
+                xPadstack.Username = iStk.Name
+                Dim existing As XCAMDLL.XCAMPadstack = xLandPattern.FindPadstack(xPadstack)
+                ' When an equal pad stack is already present, the new one is dropped and the
+                ' existing one takes this position.
+                If existing Is Nothing Then
+                    xLandPattern.Add(xPadstack)
+                    existing = xPadstack
+                End If
+                XStacks.Add(existing)
             Next
         End If
 
@@ -785,7 +794,8 @@ Friend Module Wizard
     End Function
 
     ''' <summary>
-    ''' i is the caller's loop index; it only decides whether this pin receives the tab artwork.
+    ''' i is the caller's pin loop index, or 0 for mounting holes and keys; it only decides whether
+    ''' this pin receives the tab artwork.
     ''' </summary>
     Private Function CreatePin(ByVal xLandPattern As XCAMDLL.XCAMLandPattern, ByVal Pin As LPCore.Data.Structures.sPin, ByVal i As Integer) As XCAMDLL.XCAMPin
         '--------------------------------------------------------------------------------------
@@ -831,9 +841,9 @@ Friend Module Wizard
                 End If
                 If Pin.bShow Then
                     'set its padstack to match the pad in the pin its numbered tab is shown
-                    .Padstack = xPadstacks.Padstacks(Pin.iStk)
+                    .Padstack = XStacks(Pin.iStk)
                     ' Tab artwork goes only to the pin whose index equals UBound(XPins).
-                    If i = UBound(XPins) Then
+                    If i > 0 AndAlso i = UBound(XPins) Then
                         If LandPatrn.TabStackArt IsNot Nothing Then
                             'artwork of the tab added to the last pin
                             For Each xArt As LPCore.Data.Structures.sArt In LandPatrn.TabStackArt
@@ -918,7 +928,7 @@ Friend Module Wizard
         'prepare a list of artworks (for keepout) and add a padstack for copper
         For Each xArt In Fiducial.Art
             ' Keepout is recognised by layer name only; every other artwork is treated as copper
-            ' and becomes a pad.
+            ' and becomes a pad when CreatePad builds one.
             If BldId.LayerNames(CInt(xArt.iLyr)) = "KEEPOUT TOP SIDE" Then
                 Dim xKeepoutCircle As New XCAMDLL.XCAMCircle(xLandPattern.Format, xLandPattern.ReadUnits, _
                                                              xLandPattern.StoreUnits, xLandPattern.ExtractUnits, _
@@ -942,7 +952,7 @@ Friend Module Wizard
                     ' creates it.
                     xFiducialPadstack.Username = Fiducial.StkName
                 End If
-                xFiducialPadstack.Add(xFiducialCopper)
+                If xFiducialCopper IsNot Nothing Then xFiducialPadstack.Add(xFiducialCopper)
             End If
         Next
 
@@ -995,7 +1005,7 @@ Friend Module Wizard
             ' rotation copies made in CopyPins2XPins do not apply to them, and their iStk is used
             ' as stored.
             For ii = 1 To UBound(LandPatrn.Mtg)
-                xMtg = CreatePin(xLandPattern, LandPatrn.Mtg(ii), ii)
+                xMtg = CreatePin(xLandPattern, LandPatrn.Mtg(ii), 0)
                 xLandPattern.Add(xMtg)
             Next ii
         End If
@@ -1003,7 +1013,7 @@ Friend Module Wizard
         'create and add XCAM keys
         If LandPatrn.Key IsNot Nothing Then
             For iv = 1 To UBound(LandPatrn.Key)
-                xKey = CreatePin(xLandPattern, LandPatrn.Key(iv), iv)
+                xKey = CreatePin(xLandPattern, LandPatrn.Key(iv), 0)
                 xLandPattern.Add(xKey)
             Next iv
         End If
