@@ -1469,7 +1469,7 @@ Module TOCalc
         ReDim Preserve LandPatrn.DimPts(x)
         LandPatrn.DimPts(x).iLyr = LayerNumber.ADT
         LandPatrn.DimPts(x).View = DimMod.Top
-        LandPatrn.DimPts(x).PtA.X = LandPatrn.DimPts(x).PtA.X + AssyRef.size.W + s1temp
+        LandPatrn.DimPts(x).PtA.X = BodyCtr.X + AssyRef.size.halfW + s1temp
         LandPatrn.DimPts(x).PtA.Y = -AssyRef.size.halfH
         LandPatrn.DimPts(x).PtB.X = LandPatrn.DimPts(x).PtA.X
         LandPatrn.DimPts(x).PtB.Y = AssyRef.size.halfH
