@@ -1549,7 +1549,7 @@ Module TOCalc
             LandPatrn.Dimens.halfR2 = CalcHalf(LandPatrn.Dimens.R2)
             crnr.Y = -LandPatrn.Dimens.halfR2
             'This limit (3W) prevents the corners from overlapping.
-            If s2Temp > 3 * ThisDoc.Draft.SilkLn Then   '3*silkwidth is quite arbitrary
+            If sGap > 3 * ThisDoc.Draft.SilkLn Then   '3*silkwidth is quite arbitrary
                 LandPatrn.Dimens.R1 = sGap
                 crnr.X = sWidth
 
