@@ -1676,7 +1676,7 @@ Module TOCalc
                 'Along y for Silkscreen ...
                 Y1temp = LandPatrn.Pins(1).Loc.Y - LandPatrn.Dimens.halfX1 - RelShift
                 loc.Y = RoundDown(Y1temp, ThisDoc.Proc.Setting.XYrnd) 'relief from the row end    
-                tmpvar = -(ThisDoc.Comp.Dimens.A.nom / 2) - RelShift
+                tmpvar = -(ThisDoc.Comp.Dimens.B.nom / 2) - RelShift
                 dtempX = LandPatrn.Pins(1).Loc.X - LandPatrn.Dimens.halfY1 + Post.D
                 If tmpvar < dtempX Then loc.X = RoundDown(tmpvar, ThisDoc.Proc.Setting.XYrnd) Else _
                     loc.X = RoundUp(dtempX, ThisDoc.Proc.Setting.XYrnd)
