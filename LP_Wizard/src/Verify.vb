@@ -320,7 +320,7 @@ lblPTHExit: 'exit subroutine as pseudodelegate and reference land pattern dimens
                     Else
                         ' For BGA the process entry is chosen by ball type rather than fixed at 0.
                         iProc = ThisDoc.Comp.Misc.BGABallType
-                        If ThisDoc.Proc.Setting.IsDefault Then
+                        If UsrPref.Calc.BGA.proc(iProc).Dflt Then
                             iBall = FindBallSize(DfltPref.Calc.BGA.proc(iProc).Proc, ThisDoc.Comp.Dimens.Ball.nom)
                         Else
                             iBall = FindBallSize(UsrPref.Calc.BGA.proc(iProc).Proc, ThisDoc.Comp.Dimens.Ball.nom)
