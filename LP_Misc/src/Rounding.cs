@@ -45,7 +45,7 @@ namespace LP_Misc
             double m = Round5(1 / nearestNumberToRound);
             double g = Round5(valueToBeRound * m);  
             
-            string roundInfo = nearestNumberToRound.ToString("0.00####");
+            string roundInfo = nearestNumberToRound.ToString("0.00####", System.Globalization.CultureInfo.InvariantCulture);
             //find position of the dot
             int position = roundInfo.Length - roundInfo.IndexOf(".") - 1;
    
