@@ -334,8 +334,9 @@ Partial Public Class WizIO
     Private Sub BtnAllScrFileDir_Click(ByVal sender As System.Object, _
           ByVal e As System.EventArgs) Handles BtnAllScrFileDir.Click, Button2.Click
         ErrorProvider1.SetError(TxtBxAllScrFileDir, "")
-        ' GetFolder's result replaces the text, so its TextChanged handler updates the tooltip.
-        TxtBxAllScrFileDir.Text = GetFolder()
+        ' A chosen folder replaces the text, so its TextChanged handler updates the tooltip.
+        Dim strDir As String = GetFolder()
+        If strDir <> "" Then TxtBxAllScrFileDir.Text = strDir
     End Sub
 
     Private Sub TxtBxAllSMT_TextChanged(ByVal sender As System.Object, _
@@ -407,7 +408,8 @@ Partial Public Class WizIO
     Private Sub BtnBdStaDir_Click(ByVal sender As System.Object, _
             ByVal e As System.EventArgs) Handles BtnBdStaDir.Click
         ErrorProvider1.SetError(TxtBxBdStaDir, "")
-        TxtBxBdStaDir.Text = GetFolder()
+        Dim strDir As String = GetFolder()
+        If strDir <> "" Then TxtBxBdStaDir.Text = strDir
     End Sub
 
     Private Sub TxtBxBdstaDir_TextChanged(ByVal sender As System.Object, _
@@ -441,7 +443,8 @@ Partial Public Class WizIO
     Private Sub BtnExpDir_Click(ByVal sender As System.Object, _
             ByVal e As System.EventArgs) Handles BtnExpDir.Click
         ErrorProvider1.SetError(TxtBxExpDir, "")
-        TxtBxExpDir.Text = GetFolder()
+        Dim strDir As String = GetFolder()
+        If strDir <> "" Then TxtBxExpDir.Text = strDir
     End Sub
 
     Private Sub TxtBxExpDir_TextChanged(ByVal sender As System.Object, _
@@ -463,7 +466,8 @@ Partial Public Class WizIO
     Private Sub BtnOrcadPcbScrFileDir_Click(ByVal sender As System.Object, _
             ByVal e As System.EventArgs) Handles BtnOrcadPcbScrFileDir.Click
         ErrorProvider1.SetError(TxtBxOrcadScrDir, "")
-        TxtBxOrcadScrDir.Text = GetFolder()
+        Dim strDir As String = GetFolder()
+        If strDir <> "" Then TxtBxOrcadScrDir.Text = strDir
     End Sub
 
     Private Sub TxtBxOrPSMT_TextChanged(ByVal sender As System.Object, _
@@ -606,7 +610,8 @@ Partial Public Class WizIO
     Private Sub BtnPadsDir_Click(ByVal sender As System.Object, _
             ByVal e As System.EventArgs) Handles BtnPadsDir.Click
         ErrorProvider1.SetError(TxtBxPadsDir, "")
-        TxtBxPadsDir.Text = GetFolder()
+        Dim strDir As String = GetFolder()
+        If strDir <> "" Then TxtBxPadsDir.Text = strDir
     End Sub
 
 #End Region
