@@ -15,7 +15,8 @@ Friend Module Wizard
     ''' </summary>
     Private XPins() As LPCore.Data.Structures.sPin
     ''' <summary>
-    ''' The land pattern pad stack that each XPadStacks position became; equal stacks share one.
+    ''' The land pattern pad stack that each XPadStacks position became (equal stacks share one),
+    ''' then the drill pattern's empty stack when there is one.
     ''' </summary>
     Private XStacks As List(Of XCAMDLL.XCAMPadstack)
 
@@ -504,9 +505,11 @@ Friend Module Wizard
             Dim s As XCAMDLL.XCAMPadstack = xLandPattern.FindPadstack(xTable)
             If s Is Nothing Then
                 xLandPattern.Add(xTable)
+                s = xTable
             Else
                 xLandPattern.Add(s)
             End If
+            XStacks.Add(s)
         End If
     End Sub
 
@@ -801,7 +804,6 @@ Friend Module Wizard
         '--------------------------------------------------------------------------------------
         'create an XCAM Pin from input data and their associated existing primitives
         '--------------------------------------------------------------------------------------
-        Dim xPadstacks As XCAMDLL.XCAMPadstacks = xLandPattern.Padstacks
         Dim xPin As New XCAMDLL.XCAMPin(xLandPattern.Format, xLandPattern.ReadUnits, _
                                 xLandPattern.StoreUnits, xLandPattern.ExtractUnits)
         With xPin
@@ -909,7 +911,7 @@ Friend Module Wizard
                     End If
                 Else
                     'add last padstack to all pins with show = false
-                    .Padstack = xPadstacks.Padstacks(xPadstacks.Padstacks.Count - 1)
+                    .Padstack = XStacks(XStacks.Count - 1)
                 End If
             End If
         End With
