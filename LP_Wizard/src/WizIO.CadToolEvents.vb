@@ -334,9 +334,8 @@ Partial Public Class WizIO
     Private Sub BtnAllScrFileDir_Click(ByVal sender As System.Object, _
           ByVal e As System.EventArgs) Handles BtnAllScrFileDir.Click, Button2.Click
         ErrorProvider1.SetError(TxtBxAllScrFileDir, "")
-        ' A chosen folder replaces the text, so its TextChanged handler updates the tooltip.
-        Dim strDir As String = GetFolder()
-        If strDir <> "" Then TxtBxAllScrFileDir.Text = strDir
+        ' GetFolder's result replaces the text, so its TextChanged handler updates the tooltip.
+        TxtBxAllScrFileDir.Text = GetFolder(TxtBxAllScrFileDir.Text)
     End Sub
 
     Private Sub TxtBxAllSMT_TextChanged(ByVal sender As System.Object, _
@@ -408,8 +407,7 @@ Partial Public Class WizIO
     Private Sub BtnBdStaDir_Click(ByVal sender As System.Object, _
             ByVal e As System.EventArgs) Handles BtnBdStaDir.Click
         ErrorProvider1.SetError(TxtBxBdStaDir, "")
-        Dim strDir As String = GetFolder()
-        If strDir <> "" Then TxtBxBdStaDir.Text = strDir
+        TxtBxBdStaDir.Text = GetFolder(TxtBxBdStaDir.Text)
     End Sub
 
     Private Sub TxtBxBdstaDir_TextChanged(ByVal sender As System.Object, _
@@ -443,8 +441,7 @@ Partial Public Class WizIO
     Private Sub BtnExpDir_Click(ByVal sender As System.Object, _
             ByVal e As System.EventArgs) Handles BtnExpDir.Click
         ErrorProvider1.SetError(TxtBxExpDir, "")
-        Dim strDir As String = GetFolder()
-        If strDir <> "" Then TxtBxExpDir.Text = strDir
+        TxtBxExpDir.Text = GetFolder(TxtBxExpDir.Text)
     End Sub
 
     Private Sub TxtBxExpDir_TextChanged(ByVal sender As System.Object, _
@@ -466,8 +463,7 @@ Partial Public Class WizIO
     Private Sub BtnOrcadPcbScrFileDir_Click(ByVal sender As System.Object, _
             ByVal e As System.EventArgs) Handles BtnOrcadPcbScrFileDir.Click
         ErrorProvider1.SetError(TxtBxOrcadScrDir, "")
-        Dim strDir As String = GetFolder()
-        If strDir <> "" Then TxtBxOrcadScrDir.Text = strDir
+        TxtBxOrcadScrDir.Text = GetFolder(TxtBxOrcadScrDir.Text)
     End Sub
 
     Private Sub TxtBxOrPSMT_TextChanged(ByVal sender As System.Object, _
@@ -610,8 +606,7 @@ Partial Public Class WizIO
     Private Sub BtnPadsDir_Click(ByVal sender As System.Object, _
             ByVal e As System.EventArgs) Handles BtnPadsDir.Click
         ErrorProvider1.SetError(TxtBxPadsDir, "")
-        Dim strDir As String = GetFolder()
-        If strDir <> "" Then TxtBxPadsDir.Text = strDir
+        TxtBxPadsDir.Text = GetFolder(TxtBxPadsDir.Text)
     End Sub
 
 #End Region

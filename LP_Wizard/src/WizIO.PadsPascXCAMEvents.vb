@@ -210,8 +210,7 @@ Partial Public Class WizIO
         ' Cleared explicitly because setting the same text again does not raise TextChanged, which
         ' is the other place the error is cleared.
         ErrorProvider1.SetError(TxtBxPascDir, "")
-        Dim strDir As String = GetFolder()
-        If strDir <> "" Then TxtBxPascDir.Text = strDir
+        TxtBxPascDir.Text = GetFolder(TxtBxPascDir.Text)
     End Sub
 
     ''' <summary>
@@ -341,8 +340,7 @@ Partial Public Class WizIO
     Private Sub BtnXCAMDir_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BtnXCAMDir.Click
         ' Cleared before the dialog because an unchanged path would not raise TextChanged.
         ErrorProvider1.SetError(TxtBxXCAMDir, "")
-        Dim strDir As String = GetFolder()
-        If strDir <> "" Then TxtBxXCAMDir.Text = strDir
+        TxtBxXCAMDir.Text = GetFolder(TxtBxXCAMDir.Text)
     End Sub
 
     'Called on typing into the XCAM TxtBoxes, this clear the ErrorProviders
@@ -355,12 +353,12 @@ Partial Public Class WizIO
 
 #Region "Support Routines"
     ''' <summary>
-    ''' Shows the folder browser and returns SelectedPath. On Cancel an empty string is returned,
-    ''' so the caller can keep its current text.
+    ''' Shows the folder browser and returns SelectedPath, or Dir unchanged on Cancel, as in the
+    ''' preferences.
     ''' </summary>
-    Private Function GetFolder() As String
+    Private Function GetFolder(ByVal Dir As String) As String
 
-        If FolderBrowserDialog1.ShowDialog() <> System.Windows.Forms.DialogResult.OK Then Return ""
+        If FolderBrowserDialog1.ShowDialog() <> System.Windows.Forms.DialogResult.OK Then Return Dir
         Return (FolderBrowserDialog1.SelectedPath)
 
     End Function
