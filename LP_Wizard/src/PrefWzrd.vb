@@ -290,14 +290,12 @@ Partial Public Class Pref
                     ' Create new plb file:
                     Dim newDir As String
                     Dim lngth As Integer
-                    Dim os As String
 
                     newDir = OpenFileDialog1.FileName
                     ' This splits off the folder. For "D:\Lib\My.plb09" the last backslash is at
-                    ' index 6, so os is "My.plb09" and newDir becomes "D:\Lib\". The separator is
-                    ' the system's: "/" where the dialog returns "/tmp/Lib/My.plb09".
+                    ' index 6, and newDir becomes "D:\Lib\". The separator is the system's: "/"
+                    ' where the dialog returns "/tmp/Lib/My.plb09".
                     lngth = newDir.LastIndexOf(Path.DirectorySeparatorChar)
-                    os = newDir.Remove(0, lngth + 1)
                     newDir = newDir.Remove(lngth + 1)
                     If Not Directory.Exists(newDir) Then Directory.CreateDirectory(newDir)
                     ' The header is plbFileHdr and a line break, then one tab-separated row. The
