@@ -65,7 +65,7 @@ Partial Public Class Pref
                     If y > 0 Then
                         'check data of value above this one
                         Dim vAbv As DataGridViewCell = DGVBGAUsr.Rows(y - 1).Cells(x)
-                        If Not vAbv.Value Is Nothing AndAlso IsNumeric(vAbv.Value) AndAlso Not String.IsNullOrEmpty(vAbv.Value.ToString) Then
+                        If Not vAbv.Value Is Nothing AndAlso IsNumeric(vAbv.Value) Then
                             u = CDbl(vAbv.Value)
                             'the current value should be smaller
                             If (v >= u) Then
@@ -79,7 +79,7 @@ Partial Public Class Pref
                     If y < DGVBGAUsr.Rows.Count - 1 Then
                         'check data of value below
                         Dim vBlw As DataGridViewCell = DGVBGAUsr.Rows(y + 1).Cells(x)
-                        If Not vBlw Is Nothing AndAlso Not vBlw.Value Is Nothing AndAlso IsNumeric(vBlw.Value) AndAlso Not String.IsNullOrEmpty(vBlw.Value.ToString) Then
+                        If Not vBlw Is Nothing AndAlso Not vBlw.Value Is Nothing AndAlso IsNumeric(vBlw.Value) Then
                             u = CDbl(vBlw.Value)
                             'the current value should be larger
                             If (v <= u) Then
