@@ -97,16 +97,14 @@ Module Utilities
 
                 End If
 
-                txtgrf.Dispose()
-                txtbx.Dispose()
-
             End If
 
         Catch ex As Exception
             ReportExceptionCatched(ex)
+            str = "error"
+        Finally
             If txtgrf IsNot Nothing Then txtgrf.Dispose()
             If txtbx IsNot Nothing Then txtbx.Dispose()
-            str = "error"
         End Try
 
         Return str
