@@ -642,7 +642,7 @@ End Class 'PadsReuse
         Try
 
             ' The error code is set before any work so the handler always has one to report.
-            myErrorCodes = CType(8, ErrorCodes)
+            myErrorCodes = ErrorCodes.TextReadError
 
             ' On entry MyLine holds the section header; this skips past it.
             MyLine = Parser.ReadLine()

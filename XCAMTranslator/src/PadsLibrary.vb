@@ -313,7 +313,7 @@ Public Class PadsLibrary
         ' With the zero version, the type and decal versions are reset to the defaults; any
         ' other value keeps those set by the constructor. Each new part below takes these
         ' versions, so they must be final before the loop.
-        If Version = CType(0, PadsVersion) Then
+        If Version = PadsVersion.PowerPCB_LibraryV4 Then
             Me.PartTypeVersion = PadsVersion.PowerPCB_LibraryPartTypesV4           ' *** Default
             Me.PartDecalVersion = PadsVersion.PowerPCB_LibraryPartDecalsV4          ' *** Default
         End If
@@ -337,14 +337,14 @@ Public Class PadsLibrary
     Public Function Export() As XCAMDLL.XCAMLibrary
         Dim Library As XCAMDLL.XCAMLibrary
         Dim ProgressCount As Integer = 1
-        Dim NewLibrary As XCAMDLL.XCAMLibrary = New XCAMDLL.XCAMLibrary(CType(3, PCBFormat), Units.Mils, Units.Mils, Units.Mils)
+        Dim NewLibrary As XCAMDLL.XCAMLibrary = New XCAMDLL.XCAMLibrary(PCBFormat.XCAM, Units.Mils, Units.Mils, Units.Mils)
 
         ' The new library keeps its own default name when this one has none.
         If Not Me.Name Is Nothing Then
             NewLibrary.Name = Me.Name
         End If
 
-        DisplayStatus_TS(CType(2, TranslationStatus))
+        DisplayStatus_TS(TranslationStatus.TranslatingData)
         If Not Parts Is Nothing Then
 
             ' The first call shows part 1 before any part is exported, and the loop reports
@@ -394,7 +394,7 @@ Public Class PadsLibrary
             Try
 
                 ' Set before parsing starts so the catch below has a code to report.
-                ErrorCode = CType(20, ErrorCodes)
+                ErrorCode = ErrorCodes.LoadError
                 ' Tokens are split on runs of spaces or tabs, or at end of line.
                 Parser = New PCBParser(PadsPartTypeFile, "([ \t]+|$)")
                 Dim PadsPartType As PadsPartType
@@ -508,7 +508,7 @@ Public Class PadsLibrary
             Dim Parser As PCBParser = Nothing
             Try
 
-                ErrorCode = CType(20, ErrorCodes)
+                ErrorCode = ErrorCodes.LoadError
                 Parser = New PCBParser(PadsPartDecalFile, "([ \t]+|$)")
                 Dim PadsPartDecal As PadsPartDecal
 
@@ -660,9 +660,9 @@ Public Class PadsLibrary
         ' A version not listed yields Nothing, and writing Nothing adds no text, so the file
         ' then starts with the two blank lines alone.
         Select Case Version
-            Case CType(0, PadsVersion)
+            Case PadsVersion.PowerPCB_LibraryV4
                 retStr = "*PADS-LIBRARY-PART-TYPES-V4*"
-            Case CType(3, PadsVersion)
+            Case PadsVersion.PowerPCB_LibraryV2007
                 retStr = "*PADS-LIBRARY-PART-TYPES-V2007*"
             Case PadsVersion.PowerPCB_LibraryV9
                 retStr = "*PADS-LIBRARY-PART-TYPES-V9*"
@@ -676,9 +676,9 @@ Public Class PadsLibrary
         Dim retStr As String = Nothing
 
         Select Case Version
-            Case CType(0, PadsVersion)
+            Case PadsVersion.PowerPCB_LibraryV4
                 retStr = "*PADS-LIBRARY-PCB-DECALS-V4*"
-            Case CType(3, PadsVersion)
+            Case PadsVersion.PowerPCB_LibraryV2007
                 retStr = "*PADS-LIBRARY-PCB-DECALS-V2007*"
             Case PadsVersion.PowerPCB_LibraryV9
                 retStr = "*PADS-LIBRARY-PCB-DECALS-V9*"
@@ -882,19 +882,19 @@ Public Class PadsLibrary
         ' part type and decal versions at the enum's zero value.
         If IsAscii = False Then
             Select Case pVersion
-                Case CType(21, PadsVersion)
-                    PartTypeVersion = CType(4, PadsVersion)
-                    PartDecalVersion = CType(5, PadsVersion)
-                    Version = CType(3, PadsVersion)
-                ' Covers every version from 13 to 17 inclusive.
-                Case CType(13, PadsVersion) To CType(17, PadsVersion)
-                    PartTypeVersion = CType(7, PadsVersion)
-                    PartDecalVersion = CType(8, PadsVersion)
+                Case PadsVersion.PowerPCB_V2007_0
+                    PartTypeVersion = PadsVersion.PowerPCB_LibraryPartTypesV2007
+                    PartDecalVersion = PadsVersion.PowerPCB_LibraryPartDecalsV2007
+                    Version = PadsVersion.PowerPCB_LibraryV2007
+                ' Covers every version from PowerPCB_V9_0 to PowerPCB_V9_4 inclusive.
+                Case PadsVersion.PowerPCB_V9_0 To PadsVersion.PowerPCB_V9_4
+                    PartTypeVersion = PadsVersion.PowerPCB_LibraryPartTypesV9
+                    PartDecalVersion = PadsVersion.PowerPCB_LibraryPartDecalsV9
                     Version = PadsVersion.PowerPCB_LibraryV9
                 Case Else
                     PartTypeVersion = PadsVersion.PowerPCB_LibraryPartTypesV4
                     PartDecalVersion = PadsVersion.PowerPCB_LibraryPartDecalsV4
-                    Version = CType(0, PadsVersion)
+                    Version = PadsVersion.PowerPCB_LibraryV4
             End Select               ' *** Default
         Else
             Version = pVersion
@@ -928,18 +928,18 @@ Public Class PadsLibrary
         IsAscii = pIsAscii
         If IsAscii = False Then
             Select Case pVersion
-                Case CType(21, PadsVersion)
-                    PartTypeVersion = CType(4, PadsVersion)
-                    PartDecalVersion = CType(5, PadsVersion)
-                    Version = CType(3, PadsVersion)
-                Case CType(13, PadsVersion) To CType(17, PadsVersion)
-                    PartTypeVersion = CType(7, PadsVersion)
-                    PartDecalVersion = CType(8, PadsVersion)
+                Case PadsVersion.PowerPCB_V2007_0
+                    PartTypeVersion = PadsVersion.PowerPCB_LibraryPartTypesV2007
+                    PartDecalVersion = PadsVersion.PowerPCB_LibraryPartDecalsV2007
+                    Version = PadsVersion.PowerPCB_LibraryV2007
+                Case PadsVersion.PowerPCB_V9_0 To PadsVersion.PowerPCB_V9_4
+                    PartTypeVersion = PadsVersion.PowerPCB_LibraryPartTypesV9
+                    PartDecalVersion = PadsVersion.PowerPCB_LibraryPartDecalsV9
                     Version = PadsVersion.PowerPCB_LibraryV9
                 Case Else
                     PartTypeVersion = PadsVersion.PowerPCB_LibraryPartTypesV4
                     PartDecalVersion = PadsVersion.PowerPCB_LibraryPartDecalsV4
-                    Version = CType(0, PadsVersion)
+                    Version = PadsVersion.PowerPCB_LibraryV4
             End Select              ' *** Default
         Else
             Version = pVersion
