@@ -1467,7 +1467,7 @@ Public Class PartData
             ' counts one per colon-separated decal name, e.g. DIP8:SO8 counts 2.
             Dim LineArray() As String = PartLine.Split(New Char() {" "c})
             If LineArray.Length > 2 Then
-                Dim DecalNames As String = CType(LineArray(1), String)
+                Dim DecalNames As String = LineArray(1)
                 Dim DecalNameArray() As String = DecalNames.Split(New Char() {":"c})
                 CalculatedNumberOfParts += DecalNameArray.Length
             Else
@@ -1792,19 +1792,19 @@ Public Class PartData
         int_units = txtLineArray(1).ToString
 
         ' Asserting that the decimal separator is a .. 
-        int_symbol_originx = CSng(Single.Parse(txtLineArray(2).ToString, Globalization.CultureInfo.InvariantCulture))
-        int_symbol_originy = CSng(Single.Parse(txtLineArray(3).ToString, Globalization.CultureInfo.InvariantCulture))
+        int_symbol_originx = Single.Parse(txtLineArray(2).ToString, Globalization.CultureInfo.InvariantCulture)
+        int_symbol_originy = Single.Parse(txtLineArray(3).ToString, Globalization.CultureInfo.InvariantCulture)
 
-        int_attribute_count = CSng(Single.Parse(txtLineArray(4).ToString, Globalization.CultureInfo.InvariantCulture))
-        int_Label_count = CSng(Single.Parse(txtLineArray(5).ToString, Globalization.CultureInfo.InvariantCulture))
-        int_drawing_count = CSng(Single.Parse(txtLineArray(6).ToString, Globalization.CultureInfo.InvariantCulture))
-        int_text_count = CSng(Single.Parse(txtLineArray(7).ToString, Globalization.CultureInfo.InvariantCulture))
-        int_pin_count = CSng(Single.Parse(txtLineArray(8).ToString, Globalization.CultureInfo.InvariantCulture))
-        int_pad_count = CSng(Single.Parse(txtLineArray(9).ToString, Globalization.CultureInfo.InvariantCulture))
+        int_attribute_count = Single.Parse(txtLineArray(4).ToString, Globalization.CultureInfo.InvariantCulture)
+        int_Label_count = Single.Parse(txtLineArray(5).ToString, Globalization.CultureInfo.InvariantCulture)
+        int_drawing_count = Single.Parse(txtLineArray(6).ToString, Globalization.CultureInfo.InvariantCulture)
+        int_text_count = Single.Parse(txtLineArray(7).ToString, Globalization.CultureInfo.InvariantCulture)
+        int_pin_count = Single.Parse(txtLineArray(8).ToString, Globalization.CultureInfo.InvariantCulture)
+        int_pad_count = Single.Parse(txtLineArray(9).ToString, Globalization.CultureInfo.InvariantCulture)
         int_extendedlayers = 0
         ' The extended layer count is read only when the header has exactly eleven fields;
         ' otherwise it stays 0.
-        If txtLineArray.Count = 11 Then int_extendedlayers = CSng(Single.Parse(txtLineArray(10).ToString, Globalization.CultureInfo.InvariantCulture))
+        If txtLineArray.Count = 11 Then int_extendedlayers = Single.Parse(txtLineArray(10).ToString, Globalization.CultureInfo.InvariantCulture)
     End Sub
 
     Private Sub ReadDecalAttributes(ByRef DecalLine As String)
@@ -1904,12 +1904,12 @@ ReadDecalAttributes1:
             Loop
             txtLineArray = CreateLineArray(DecalLine)
 
-            int_label_x(I) = CSng(Single.Parse(txtLineArray(0).ToString, Globalization.CultureInfo.InvariantCulture))
-            int_label_y(I) = CSng(Single.Parse(txtLineArray(1).ToString, Globalization.CultureInfo.InvariantCulture))
-            int_label_Rotation(I) = CSng(Single.Parse(txtLineArray(2).ToString, Globalization.CultureInfo.InvariantCulture))
-            int_label_mirror(I) = CSng(Single.Parse(txtLineArray(3).ToString, Globalization.CultureInfo.InvariantCulture))
-            int_label_height(I) = CSng(Single.Parse(txtLineArray(4).ToString, Globalization.CultureInfo.InvariantCulture))
-            int_label_width(I) = CSng(Single.Parse(txtLineArray(5).ToString, Globalization.CultureInfo.InvariantCulture))
+            int_label_x(I) = Single.Parse(txtLineArray(0).ToString, Globalization.CultureInfo.InvariantCulture)
+            int_label_y(I) = Single.Parse(txtLineArray(1).ToString, Globalization.CultureInfo.InvariantCulture)
+            int_label_Rotation(I) = Single.Parse(txtLineArray(2).ToString, Globalization.CultureInfo.InvariantCulture)
+            int_label_mirror(I) = Single.Parse(txtLineArray(3).ToString, Globalization.CultureInfo.InvariantCulture)
+            int_label_height(I) = Single.Parse(txtLineArray(4).ToString, Globalization.CultureInfo.InvariantCulture)
+            int_label_width(I) = Single.Parse(txtLineArray(5).ToString, Globalization.CultureInfo.InvariantCulture)
             int_label_layer_integer(I) = CInt(txtLineArray(6).ToString)
             int_label_layer(I) = map_layers(CInt(txtLineArray(6).ToString))
             int_label_unknown1(I) = CSng(txtLineArray(7).ToString)
@@ -1974,9 +1974,9 @@ ReadDecalLabels1:
                 ReDim Preserve int_AC_draw_type(AC_I)
                 int_AC_draw_type(AC_I) = (txtLineArray(0).ToString)
                 ReDim Preserve int_AC_draw_count(AC_I)
-                int_AC_draw_count(AC_I) = CSng(Single.Parse(txtLineArray(1).ToString, Globalization.CultureInfo.InvariantCulture))
+                int_AC_draw_count(AC_I) = Single.Parse(txtLineArray(1).ToString, Globalization.CultureInfo.InvariantCulture)
                 ReDim Preserve int_AC_draw_width(AC_I)
-                int_AC_draw_width(AC_I) = CSng(Single.Parse(txtLineArray(2).ToString, Globalization.CultureInfo.InvariantCulture))
+                int_AC_draw_width(AC_I) = Single.Parse(txtLineArray(2).ToString, Globalization.CultureInfo.InvariantCulture)
                 ReDim Preserve int_AC_draw_layer_integer(AC_I)
                 int_AC_draw_layer_integer(AC_I) = CInt(txtLineArray(3).ToString)
                 ReDim Preserve int_AC_draw_layer(AC_I)
@@ -2008,9 +2008,9 @@ ReadDecalLabels1:
                     ReDim Preserve int_AC_draw_pin(AC_I)
                     int_AC_draw_pin(AC_I) = Nothing
                     ReDim Preserve int_AC_draw_x(AC_I)
-                    int_AC_draw_x(AC_I) = CSng(Single.Parse(txtLineArray(0).ToString, Globalization.CultureInfo.InvariantCulture))
+                    int_AC_draw_x(AC_I) = Single.Parse(txtLineArray(0).ToString, Globalization.CultureInfo.InvariantCulture)
                     ReDim Preserve int_AC_draw_y(AC_I)
-                    int_AC_draw_y(AC_I) = CSng(Single.Parse(txtLineArray(1).ToString, Globalization.CultureInfo.InvariantCulture))
+                    int_AC_draw_y(AC_I) = Single.Parse(txtLineArray(1).ToString, Globalization.CultureInfo.InvariantCulture)
                     ReDim Preserve int_AC_draw_AB(AC_I)
                     int_AC_draw_AB(AC_I) = 0
                     ReDim Preserve int_AC_draw_AA(AC_I)
@@ -2029,12 +2029,12 @@ ReadDecalLabels1:
                     ' AY2). Any count above three is read as the eight-field form, so four to
                     ' seven fields throw.
                     If txtLineArray.Count > 3 Then
-                        int_AC_draw_AB(AC_I) = CSng(Single.Parse(txtLineArray(2).ToString, Globalization.CultureInfo.InvariantCulture))
-                        int_AC_draw_AA(AC_I) = CSng(Single.Parse(txtLineArray(3).ToString, Globalization.CultureInfo.InvariantCulture))
-                        int_AC_draw_AX1(AC_I) = CSng(Single.Parse(txtLineArray(4).ToString, Globalization.CultureInfo.InvariantCulture))
-                        int_AC_draw_AY1(AC_I) = CSng(Single.Parse(txtLineArray(5).ToString, Globalization.CultureInfo.InvariantCulture))
-                        int_AC_draw_AX2(AC_I) = CSng(Single.Parse(txtLineArray(6).ToString, Globalization.CultureInfo.InvariantCulture))
-                        int_AC_draw_AY2(AC_I) = CSng(Single.Parse(txtLineArray(7).ToString, Globalization.CultureInfo.InvariantCulture))
+                        int_AC_draw_AB(AC_I) = Single.Parse(txtLineArray(2).ToString, Globalization.CultureInfo.InvariantCulture)
+                        int_AC_draw_AA(AC_I) = Single.Parse(txtLineArray(3).ToString, Globalization.CultureInfo.InvariantCulture)
+                        int_AC_draw_AX1(AC_I) = Single.Parse(txtLineArray(4).ToString, Globalization.CultureInfo.InvariantCulture)
+                        int_AC_draw_AY1(AC_I) = Single.Parse(txtLineArray(5).ToString, Globalization.CultureInfo.InvariantCulture)
+                        int_AC_draw_AX2(AC_I) = Single.Parse(txtLineArray(6).ToString, Globalization.CultureInfo.InvariantCulture)
+                        int_AC_draw_AY2(AC_I) = Single.Parse(txtLineArray(7).ToString, Globalization.CultureInfo.InvariantCulture)
 
 
                     End If
@@ -2054,9 +2054,9 @@ ReadDecalLabels1:
                 ReDim Preserve int_AC_draw_type(AC_I)
                 int_AC_draw_type(AC_I) = (txtLineArray(0).ToString)
                 ReDim Preserve int_AC_draw_count(AC_I)
-                int_AC_draw_count(AC_I) = CSng(Single.Parse(txtLineArray(1).ToString, Globalization.CultureInfo.InvariantCulture))
+                int_AC_draw_count(AC_I) = Single.Parse(txtLineArray(1).ToString, Globalization.CultureInfo.InvariantCulture)
                 ReDim Preserve int_AC_draw_width(AC_I)
-                int_AC_draw_width(AC_I) = CSng(Single.Parse(txtLineArray(2).ToString, Globalization.CultureInfo.InvariantCulture))
+                int_AC_draw_width(AC_I) = Single.Parse(txtLineArray(2).ToString, Globalization.CultureInfo.InvariantCulture)
                 ReDim Preserve int_AC_draw_layer_integer(AC_I)
                 int_AC_draw_layer_integer(AC_I) = CInt(txtLineArray(3).ToString)
                 ReDim Preserve int_AC_draw_layer(AC_I)
@@ -2087,9 +2087,9 @@ ReadDecalLabels1:
                     ReDim Preserve int_AC_draw_pin(AC_I)
                     int_AC_draw_pin(AC_I) = Nothing
                     ReDim Preserve int_AC_draw_x(AC_I)
-                    int_AC_draw_x(AC_I) = CSng(Single.Parse(txtLineArray(0).ToString, Globalization.CultureInfo.InvariantCulture))
+                    int_AC_draw_x(AC_I) = Single.Parse(txtLineArray(0).ToString, Globalization.CultureInfo.InvariantCulture)
                     ReDim Preserve int_AC_draw_y(AC_I)
-                    int_AC_draw_y(AC_I) = CSng(Single.Parse(txtLineArray(1).ToString, Globalization.CultureInfo.InvariantCulture))
+                    int_AC_draw_y(AC_I) = Single.Parse(txtLineArray(1).ToString, Globalization.CultureInfo.InvariantCulture)
                     ReDim Preserve int_AC_draw_AB(AC_I)
                     int_AC_draw_AB(AC_I) = 0
                     ReDim Preserve int_AC_draw_AA(AC_I)
@@ -2105,12 +2105,12 @@ ReadDecalLabels1:
 
                     ' Same point format as above: two fields, or all eight.
                     If txtLineArray.Count > 3 Then
-                        int_AC_draw_AB(AC_I) = CSng(Single.Parse(txtLineArray(2).ToString, Globalization.CultureInfo.InvariantCulture))
-                        int_AC_draw_AA(AC_I) = CSng(Single.Parse(txtLineArray(3).ToString, Globalization.CultureInfo.InvariantCulture))
-                        int_AC_draw_AX1(AC_I) = CSng(Single.Parse(txtLineArray(4).ToString, Globalization.CultureInfo.InvariantCulture))
-                        int_AC_draw_AY1(AC_I) = CSng(Single.Parse(txtLineArray(5).ToString, Globalization.CultureInfo.InvariantCulture))
-                        int_AC_draw_AX2(AC_I) = CSng(Single.Parse(txtLineArray(6).ToString, Globalization.CultureInfo.InvariantCulture))
-                        int_AC_draw_AY2(AC_I) = CSng(Single.Parse(txtLineArray(7).ToString, Globalization.CultureInfo.InvariantCulture))
+                        int_AC_draw_AB(AC_I) = Single.Parse(txtLineArray(2).ToString, Globalization.CultureInfo.InvariantCulture)
+                        int_AC_draw_AA(AC_I) = Single.Parse(txtLineArray(3).ToString, Globalization.CultureInfo.InvariantCulture)
+                        int_AC_draw_AX1(AC_I) = Single.Parse(txtLineArray(4).ToString, Globalization.CultureInfo.InvariantCulture)
+                        int_AC_draw_AY1(AC_I) = Single.Parse(txtLineArray(5).ToString, Globalization.CultureInfo.InvariantCulture)
+                        int_AC_draw_AX2(AC_I) = Single.Parse(txtLineArray(6).ToString, Globalization.CultureInfo.InvariantCulture)
+                        int_AC_draw_AY2(AC_I) = Single.Parse(txtLineArray(7).ToString, Globalization.CultureInfo.InvariantCulture)
                     End If
 
                     J = J + 1
@@ -2125,13 +2125,13 @@ ReadDecalLabels1:
                 ReDim Preserve int_draw_type(I)
                 int_draw_type(I) = (txtLineArray(0).ToString)
                 ReDim Preserve int_draw_count(I)
-                int_draw_count(I) = CSng(Single.Parse(txtLineArray(1).ToString, Globalization.CultureInfo.InvariantCulture))
+                int_draw_count(I) = Single.Parse(txtLineArray(1).ToString, Globalization.CultureInfo.InvariantCulture)
                 ReDim Preserve int_draw_width(I)
-                int_draw_width(I) = CSng(Single.Parse(txtLineArray(2).ToString, Globalization.CultureInfo.InvariantCulture))
+                int_draw_width(I) = Single.Parse(txtLineArray(2).ToString, Globalization.CultureInfo.InvariantCulture)
                 ReDim Preserve int_draw_layer_integer(I)
                 ' The layer is parsed as Single and then stored in an Integer array, so a
                 ' fractional layer would be rounded.
-                int_draw_layer_integer(I) = CSng(Single.Parse(txtLineArray(3).ToString, Globalization.CultureInfo.InvariantCulture))
+                int_draw_layer_integer(I) = Single.Parse(txtLineArray(3).ToString, Globalization.CultureInfo.InvariantCulture)
                 ReDim Preserve int_draw_layer(I)
                 int_draw_layer(I) = map_layers(Single.Parse(txtLineArray(3).ToString, Globalization.CultureInfo.InvariantCulture))
 
@@ -2165,9 +2165,9 @@ ReadDecalLabels1:
                     ReDim Preserve int_draw_linestyle(I)
                     int_draw_linestyle(I) = Nothing
                     ReDim Preserve int_draw_x(I)
-                    int_draw_x(I) = CSng(Single.Parse(txtLineArray(0).ToString, Globalization.CultureInfo.InvariantCulture))
+                    int_draw_x(I) = Single.Parse(txtLineArray(0).ToString, Globalization.CultureInfo.InvariantCulture)
                     ReDim Preserve int_draw_y(I)
-                    int_draw_y(I) = CSng(Single.Parse(txtLineArray(1).ToString, Globalization.CultureInfo.InvariantCulture))
+                    int_draw_y(I) = Single.Parse(txtLineArray(1).ToString, Globalization.CultureInfo.InvariantCulture)
                     ReDim Preserve int_draw_AB(I)
                     int_draw_AB(I) = 0
                     ReDim Preserve int_draw_AA(I)
@@ -2183,12 +2183,12 @@ ReadDecalLabels1:
 
                     ' Same point format as the copper shapes: two fields, or all eight.
                     If txtLineArray.Count > 3 Then
-                        int_draw_AB(I) = CSng(Single.Parse(txtLineArray(2).ToString, Globalization.CultureInfo.InvariantCulture))
-                        int_draw_AA(I) = CSng(Single.Parse(txtLineArray(3).ToString, Globalization.CultureInfo.InvariantCulture))
-                        int_draw_AX1(I) = CSng(Single.Parse(txtLineArray(4).ToString, Globalization.CultureInfo.InvariantCulture))
-                        int_draw_AY1(I) = CSng(Single.Parse(txtLineArray(5).ToString, Globalization.CultureInfo.InvariantCulture))
-                        int_draw_AX2(I) = CSng(Single.Parse(txtLineArray(6).ToString, Globalization.CultureInfo.InvariantCulture))
-                        int_draw_AY2(I) = CSng(Single.Parse(txtLineArray(7).ToString, Globalization.CultureInfo.InvariantCulture))
+                        int_draw_AB(I) = Single.Parse(txtLineArray(2).ToString, Globalization.CultureInfo.InvariantCulture)
+                        int_draw_AA(I) = Single.Parse(txtLineArray(3).ToString, Globalization.CultureInfo.InvariantCulture)
+                        int_draw_AX1(I) = Single.Parse(txtLineArray(4).ToString, Globalization.CultureInfo.InvariantCulture)
+                        int_draw_AY1(I) = Single.Parse(txtLineArray(5).ToString, Globalization.CultureInfo.InvariantCulture)
+                        int_draw_AX2(I) = Single.Parse(txtLineArray(6).ToString, Globalization.CultureInfo.InvariantCulture)
+                        int_draw_AY2(I) = Single.Parse(txtLineArray(7).ToString, Globalization.CultureInfo.InvariantCulture)
                     End If
 
                     J = J + 1
@@ -2234,15 +2234,15 @@ ReadDecalLines3:
             txtLineArray = CreateLineArray(DecalLine)
 
 
-            int_text_x(I) = CSng(Single.Parse(txtLineArray(0).ToString, Globalization.CultureInfo.InvariantCulture))
-            int_text_y(I) = CSng(Single.Parse(txtLineArray(1).ToString, Globalization.CultureInfo.InvariantCulture))
-            int_text_Rotation(I) = CSng(Single.Parse(txtLineArray(2).ToString, Globalization.CultureInfo.InvariantCulture))
+            int_text_x(I) = Single.Parse(txtLineArray(0).ToString, Globalization.CultureInfo.InvariantCulture)
+            int_text_y(I) = Single.Parse(txtLineArray(1).ToString, Globalization.CultureInfo.InvariantCulture)
+            int_text_Rotation(I) = Single.Parse(txtLineArray(2).ToString, Globalization.CultureInfo.InvariantCulture)
             int_text_layer_integer(I) = CInt(txtLineArray(3).ToString)
             int_text_layer(I) = map_layers(CInt(txtLineArray(3).ToString))
-            int_text_height(I) = CSng(Single.Parse(txtLineArray(4).ToString, Globalization.CultureInfo.InvariantCulture))
-            int_text_width(I) = CSng(Single.Parse(txtLineArray(5).ToString, Globalization.CultureInfo.InvariantCulture))
-            int_text_mirror(I) = CSng(Single.Parse(txtLineArray(6).ToString, Globalization.CultureInfo.InvariantCulture))
-            int_text_justification(I) = CSng(Single.Parse(txtLineArray(7).ToString, Globalization.CultureInfo.InvariantCulture))
+            int_text_height(I) = Single.Parse(txtLineArray(4).ToString, Globalization.CultureInfo.InvariantCulture)
+            int_text_width(I) = Single.Parse(txtLineArray(5).ToString, Globalization.CultureInfo.InvariantCulture)
+            int_text_mirror(I) = Single.Parse(txtLineArray(6).ToString, Globalization.CultureInfo.InvariantCulture)
+            int_text_justification(I) = Single.Parse(txtLineArray(7).ToString, Globalization.CultureInfo.InvariantCulture)
 
             DecalLine = _DecalStreamRead.ReadLine()
             txtLineArray = CreateLineArray(DecalLine)
@@ -2272,11 +2272,11 @@ ReadDecalText1:
             'drop the first character
             DecalLine = DecalLine.Remove(0, 1)
             txtLineArray = CreateLineArray(DecalLine)
-            int_pin_x(I) = CSng(Single.Parse(txtLineArray(0).ToString, Globalization.CultureInfo.InvariantCulture))
-            int_pin_y(I) = CSng(Single.Parse(txtLineArray(1).ToString, Globalization.CultureInfo.InvariantCulture))
+            int_pin_x(I) = Single.Parse(txtLineArray(0).ToString, Globalization.CultureInfo.InvariantCulture)
+            int_pin_y(I) = Single.Parse(txtLineArray(1).ToString, Globalization.CultureInfo.InvariantCulture)
             ' The pin text position starts out equal to the pin position.
-            int_pintxt_x(I) = CSng(Single.Parse(txtLineArray(0).ToString, Globalization.CultureInfo.InvariantCulture))
-            int_pintxt_y(I) = CSng(Single.Parse(txtLineArray(1).ToString, Globalization.CultureInfo.InvariantCulture))
+            int_pintxt_x(I) = Single.Parse(txtLineArray(0).ToString, Globalization.CultureInfo.InvariantCulture)
+            int_pintxt_y(I) = Single.Parse(txtLineArray(1).ToString, Globalization.CultureInfo.InvariantCulture)
 
             ' A fifth field holds the pin's alphanumeric name, which is appended to alpha_array
             ' one entry per pin line. Once any pin has one, the alphanumeric pin count is set to
@@ -2321,23 +2321,23 @@ ReadDecalPins1:
             ReDim Preserve int_pad_number_count(J)
             ' Field 0 of the header is not stored. Slot fields 5-7 are present only for slotted
             ' holes, and finding one sets SlotFound for the whole decal.
-            int_pad_number_count(J) = CSng(Single.Parse(txtLineArray(1).ToString, Globalization.CultureInfo.InvariantCulture))
+            int_pad_number_count(J) = Single.Parse(txtLineArray(1).ToString, Globalization.CultureInfo.InvariantCulture)
             ReDim Preserve int_pad_layer_count(J)
-            int_pad_layer_count(J) = CSng(Single.Parse(txtLineArray(2).ToString, Globalization.CultureInfo.InvariantCulture))
+            int_pad_layer_count(J) = Single.Parse(txtLineArray(2).ToString, Globalization.CultureInfo.InvariantCulture)
             ReDim Preserve int_pad_plated(J)
-            int_pad_plated(J) = CType(txtLineArray(3).ToString, String)
+            int_pad_plated(J) = txtLineArray(3).ToString
             ReDim Preserve int_pad_drill(J)
-            int_pad_drill(J) = CSng(Single.Parse(txtLineArray(4).ToString, Globalization.CultureInfo.InvariantCulture))
+            int_pad_drill(J) = Single.Parse(txtLineArray(4).ToString, Globalization.CultureInfo.InvariantCulture)
 
 
             If txtLineArray.Count > 5 Then
                 SlotFound = True
                 ReDim Preserve slot_rotation(J)
-                slot_rotation(J) = CSng(Single.Parse(txtLineArray(5).ToString, Globalization.CultureInfo.InvariantCulture))
+                slot_rotation(J) = Single.Parse(txtLineArray(5).ToString, Globalization.CultureInfo.InvariantCulture)
                 ReDim Preserve slot_length(J)
-                slot_length(J) = CSng(Single.Parse(txtLineArray(6).ToString, Globalization.CultureInfo.InvariantCulture))
+                slot_length(J) = Single.Parse(txtLineArray(6).ToString, Globalization.CultureInfo.InvariantCulture)
                 ReDim Preserve slot_offset(J)
-                slot_offset(J) = CSng(Single.Parse(txtLineArray(7).ToString, Globalization.CultureInfo.InvariantCulture))
+                slot_offset(J) = Single.Parse(txtLineArray(7).ToString, Globalization.CultureInfo.InvariantCulture)
             End If
 
             TotalPadstackEntries = CInt(Me.int_pad_layer_count(J)) 'defined padstack entries
@@ -2374,7 +2374,7 @@ ReadDecalPins1:
                     ReDim Preserve int_pad_Layer(J)
                     int_pad_Layer(J) = map_layers(Single.Parse(txtLineArray(0).ToString, Globalization.CultureInfo.InvariantCulture))
                     ReDim Preserve int_pad_width(J)
-                    int_pad_width(J) = CSng(Single.Parse(txtLineArray(1).ToString, Globalization.CultureInfo.InvariantCulture))
+                    int_pad_width(J) = Single.Parse(txtLineArray(1).ToString, Globalization.CultureInfo.InvariantCulture)
 
                     ReDim Preserve int_pad_shape(J)
                     int_pad_shape(J) = Nothing
@@ -2398,14 +2398,14 @@ ReadDecalPins1:
                     Select Case CType(txtLineArray(2), String)
                         Case "OF"               'Flat Oblong Filled Pad {OF #pad-rotation# #width# #length# #length-offset#}
                             int_pad_shape(J) = "OF"
-                            int_pad_rot(J) = CSng(Single.Parse(txtLineArray(3).ToString, Globalization.CultureInfo.InvariantCulture))
-                            int_pad_length(J) = CSng(Single.Parse(txtLineArray(4).ToString, Globalization.CultureInfo.InvariantCulture))
-                            int_pad_offset(J) = CSng(Single.Parse(txtLineArray(5).ToString, Globalization.CultureInfo.InvariantCulture))
+                            int_pad_rot(J) = Single.Parse(txtLineArray(3).ToString, Globalization.CultureInfo.InvariantCulture)
+                            int_pad_length(J) = Single.Parse(txtLineArray(4).ToString, Globalization.CultureInfo.InvariantCulture)
+                            int_pad_offset(J) = Single.Parse(txtLineArray(5).ToString, Globalization.CultureInfo.InvariantCulture)
                         Case "RF"       'rectangle
                             int_pad_shape(J) = "RF"
-                            int_pad_rot(J) = CSng(Single.Parse(txtLineArray(3).ToString, Globalization.CultureInfo.InvariantCulture))
-                            int_pad_length(J) = CSng(Single.Parse(txtLineArray(4).ToString, Globalization.CultureInfo.InvariantCulture))
-                            int_pad_offset(J) = CSng(Single.Parse(txtLineArray(5).ToString, Globalization.CultureInfo.InvariantCulture))
+                            int_pad_rot(J) = Single.Parse(txtLineArray(3).ToString, Globalization.CultureInfo.InvariantCulture)
+                            int_pad_length(J) = Single.Parse(txtLineArray(4).ToString, Globalization.CultureInfo.InvariantCulture)
+                            int_pad_offset(J) = Single.Parse(txtLineArray(5).ToString, Globalization.CultureInfo.InvariantCulture)
                         Case "R"        ' round
                             int_pad_shape(J) = "R"
                         Case "S"       'Square Pad.  #side-length# 
@@ -2415,23 +2415,23 @@ ReadDecalPins1:
                             ' For thermal shapes, length and outer diameter are both taken from
                             ' field 4. Inner diameter is taken from field 1, the same field as the
                             ' width.
-                            int_pad_length(J) = CSng(Single.Parse(txtLineArray(4).ToString, Globalization.CultureInfo.InvariantCulture))
-                            int_pad_thermalspokeangle(J) = CSng(Single.Parse(txtLineArray(3).ToString, Globalization.CultureInfo.InvariantCulture))
-                            int_pad_thermalinnerdiameter(J) = CSng(Single.Parse(txtLineArray(1).ToString, Globalization.CultureInfo.InvariantCulture))
-                            int_pad_thermalouterdiameter(J) = CSng(Single.Parse(txtLineArray(4).ToString, Globalization.CultureInfo.InvariantCulture))
-                            int_pad_thermalspokewidth(J) = CSng(Single.Parse(txtLineArray(5).ToString, Globalization.CultureInfo.InvariantCulture))
-                            int_pad_thermalspokes(J) = CSng(Single.Parse(txtLineArray(6).ToString, Globalization.CultureInfo.InvariantCulture))
+                            int_pad_length(J) = Single.Parse(txtLineArray(4).ToString, Globalization.CultureInfo.InvariantCulture)
+                            int_pad_thermalspokeangle(J) = Single.Parse(txtLineArray(3).ToString, Globalization.CultureInfo.InvariantCulture)
+                            int_pad_thermalinnerdiameter(J) = Single.Parse(txtLineArray(1).ToString, Globalization.CultureInfo.InvariantCulture)
+                            int_pad_thermalouterdiameter(J) = Single.Parse(txtLineArray(4).ToString, Globalization.CultureInfo.InvariantCulture)
+                            int_pad_thermalspokewidth(J) = Single.Parse(txtLineArray(5).ToString, Globalization.CultureInfo.InvariantCulture)
+                            int_pad_thermalspokes(J) = Single.Parse(txtLineArray(6).ToString, Globalization.CultureInfo.InvariantCulture)
                         Case "RA"   'Round Anulus Pad    {RA #inner-diameter# #rotation# #num-spokes# #rotation# #outer-diameter# #spoke-width#}
                             ' RA is stored as "circle" and SA as "square", not by their own codes.
                             int_pad_shape(J) = "circle"
                         Case "ST"   'Square - Thermal Pad    {ST #inner-diameter# #rotation# #num-spokes# #rotation# #outer-diameter# #spoke-width#}
                             int_pad_shape(J) = "ST"
-                            int_pad_length(J) = CSng(Single.Parse(txtLineArray(4).ToString, Globalization.CultureInfo.InvariantCulture))
-                            int_pad_thermalspokeangle(J) = CSng(Single.Parse(txtLineArray(3).ToString, Globalization.CultureInfo.InvariantCulture))
-                            int_pad_thermalinnerdiameter(J) = CSng(Single.Parse(txtLineArray(1).ToString, Globalization.CultureInfo.InvariantCulture))
-                            int_pad_thermalouterdiameter(J) = CSng(Single.Parse(txtLineArray(4).ToString, Globalization.CultureInfo.InvariantCulture))
-                            int_pad_thermalspokewidth(J) = CSng(Single.Parse(txtLineArray(5).ToString, Globalization.CultureInfo.InvariantCulture))
-                            int_pad_thermalspokes(J) = CSng(Single.Parse(txtLineArray(6).ToString, Globalization.CultureInfo.InvariantCulture))
+                            int_pad_length(J) = Single.Parse(txtLineArray(4).ToString, Globalization.CultureInfo.InvariantCulture)
+                            int_pad_thermalspokeangle(J) = Single.Parse(txtLineArray(3).ToString, Globalization.CultureInfo.InvariantCulture)
+                            int_pad_thermalinnerdiameter(J) = Single.Parse(txtLineArray(1).ToString, Globalization.CultureInfo.InvariantCulture)
+                            int_pad_thermalouterdiameter(J) = Single.Parse(txtLineArray(4).ToString, Globalization.CultureInfo.InvariantCulture)
+                            int_pad_thermalspokewidth(J) = Single.Parse(txtLineArray(5).ToString, Globalization.CultureInfo.InvariantCulture)
+                            int_pad_thermalspokes(J) = Single.Parse(txtLineArray(6).ToString, Globalization.CultureInfo.InvariantCulture)
                         Case "SA" ' Square Annular (Finger)
                             int_pad_shape(J) = "square" 'SA
                         ' Unrecognised shapes are read as RF with rotation and length but no
@@ -2439,8 +2439,8 @@ ReadDecalPins1:
                         Case Else
                             'Flat Rectangle Filled Pad {RF #pad-rotation# #width# #length#}
                             int_pad_shape(J) = "RF"
-                            int_pad_rot(J) = CSng(Single.Parse(txtLineArray(3).ToString, Globalization.CultureInfo.InvariantCulture))
-                            int_pad_length(J) = CSng(Single.Parse(txtLineArray(4).ToString, Globalization.CultureInfo.InvariantCulture))
+                            int_pad_rot(J) = Single.Parse(txtLineArray(3).ToString, Globalization.CultureInfo.InvariantCulture)
+                            int_pad_length(J) = Single.Parse(txtLineArray(4).ToString, Globalization.CultureInfo.InvariantCulture)
                     End Select
 
                     K = K + 1
