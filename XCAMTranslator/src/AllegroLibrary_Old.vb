@@ -132,35 +132,35 @@ Partial Public Class AllegroLibrary_Old
 		' The bounds rise in order and the test is strictly less-than, so a height equal to a
 		' bound takes the next index. In mm, 1.5 is not below 1.27 but is below 1.6002, giving
 		' "3".
-		If textHeight < CDbl(set1) Then
+		If textHeight < set1 Then
 			textIndex = "1"
-		ElseIf textHeight < CDbl(set2) Then
+		ElseIf textHeight < set2 Then
 			textIndex = "2"
-		ElseIf textHeight < CDbl(set3) Then
+		ElseIf textHeight < set3 Then
 			textIndex = "3"
-		ElseIf textHeight < CDbl(set4) Then
+		ElseIf textHeight < set4 Then
 			textIndex = "4"
-		ElseIf textHeight < CDbl(set5) Then
+		ElseIf textHeight < set5 Then
 			textIndex = "5"
-		ElseIf textHeight < CDbl(set6) Then
+		ElseIf textHeight < set6 Then
 			textIndex = "6"
-		ElseIf textHeight < CDbl(set7) Then
+		ElseIf textHeight < set7 Then
 			textIndex = "7"
-		ElseIf textHeight < CDbl(set8) Then
+		ElseIf textHeight < set8 Then
 			textIndex = "8"
-		ElseIf textHeight < CDbl(set9) Then
+		ElseIf textHeight < set9 Then
 			textIndex = "9"
-		ElseIf textHeight < CDbl(set10) Then
+		ElseIf textHeight < set10 Then
 			textIndex = "10"
-		ElseIf textHeight < CDbl(set11) Then
+		ElseIf textHeight < set11 Then
 			textIndex = "11"
-		ElseIf textHeight < CDbl(set12) Then
+		ElseIf textHeight < set12 Then
 			textIndex = "12"
-		ElseIf textHeight < CDbl(set13) Then
+		ElseIf textHeight < set13 Then
 			textIndex = "13"
-		ElseIf textHeight < CDbl(set14) Then
+		ElseIf textHeight < set14 Then
 			textIndex = "14"
-		ElseIf textHeight < CDbl(set15) Then
+		ElseIf textHeight < set15 Then
 			textIndex = "15"
 		Else : textIndex = "16"
 		End If

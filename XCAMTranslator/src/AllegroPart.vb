@@ -295,7 +295,7 @@ Public Class AllegroPart
                     AddCommandSetWindow(AllegroFunctions.AllegroWindowType.PCB)
                     ' Placeholder text "REF" or "DEV" is picked at the origin, raised by half the
                     ' text height. A height of 50 puts it at (0, 25).
-                    AddCommandPick(0, CDbl(xTextArtwork.Height / CDbl(2)))
+                    AddCommandPick(0, xTextArtwork.Height / CDbl(2))
                     If xText.Source = XCAMDLL.XCAMTextSource.RefDes Then
                         AddCommandText("REF")
                     Else
@@ -534,7 +534,7 @@ Public Class AllegroPart
                     MatchingPinNumberText = FirstMatch.ToString
                     cPinIntNumber = CInt(MatchingPinNumberText)
                     cPinIntNumber = cPinIntNumber + 1
-                    NextPinName = CStr(PinPrefix) & CStr(cPinIntNumber)
+                    NextPinName = PinPrefix & CStr(cPinIntNumber)
                 End If
             End If
         End If

@@ -129,7 +129,7 @@ Public Class ExpeditionLibrary
         End If
         File.WriteLine(".VERSION ""02.00""")
         File.WriteLine(".CREATOR """ & My.Resources.GENERATED_BY_INFO & " " & WizardVersion & """")
-        File.WriteLine(".DATE """ & CStr(Today.ToString("D") & " " & TimeOfDay) & """")
+        File.WriteLine(".DATE """ & Today.ToString("D") & " " & TimeOfDay & """")
         File.WriteLine()
     End Sub
 

@@ -328,8 +328,8 @@ Public Class ExpeditionCell
             ' returned. A missing list gives Nothing.
             While (ePad Is Nothing) And (li < ePads.Count)
 
-                If CType(ePads(li), ExpeditionPad).Name = Name Then
-                    ePad = CType(ePads(li), ExpeditionPad)
+                If ePads(li).Name = Name Then
+                    ePad = ePads(li)
                 End If
 
                 li = li + 1

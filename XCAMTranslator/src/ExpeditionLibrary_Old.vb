@@ -1610,7 +1610,7 @@ ExitPoint:
         ' instead of returning -99.
         On Error GoTo ErrorHandler
 
-        PrintLine(Out, "Writing Mentor Expedition Started " & CStr(Today & " " & TimeOfDay))
+        PrintLine(Out, "Writing Mentor Expedition Started " & Today & " " & TimeOfDay)
 
         exitFunction = writeExpeditionPadstackHKP(b, LibraryName)
         ' A failed padstack file returns here, so no cell file is written and the end-of-run log
@@ -1622,7 +1622,7 @@ ExitPoint:
         exitFunction = writeExpeditionCellHKP(b, LibraryName)
 
 
-        PrintLine(Out, "Writing Mentor Expedition Ended " & CStr(Today & " " & TimeOfDay))
+        PrintLine(Out, "Writing Mentor Expedition Ended " & Today & " " & TimeOfDay)
 
         FileClose(Out)
 

@@ -871,9 +871,9 @@ Public Class ExpeditionCirclePath
         Dim dStartAngleRadians As Double
         ' Angles are in degrees, measured counter-clockwise from +X. Example: center (0, 0),
         ' radius 1, start 0 gives (1, 0).
-        dStartAngleRadians = CDbl(Me.StartAngle * Math.PI / 180)
-        dStartPointX = CDbl(Me.XY.X + Me.Radius * Math.Cos(dStartAngleRadians))
-        dStartPointY = CDbl(Me.XY.Y + Me.Radius * Math.Sin(dStartAngleRadians))
+        dStartAngleRadians = Me.StartAngle * Math.PI / 180
+        dStartPointX = Me.XY.X + Me.Radius * Math.Cos(dStartAngleRadians)
+        dStartPointY = Me.XY.Y + Me.Radius * Math.Sin(dStartAngleRadians)
     End Sub
 
     Public Sub EndPoint(ByRef dEndPointX As Double, ByRef dEndPointY As Double)
@@ -881,10 +881,10 @@ Public Class ExpeditionCirclePath
         Dim dEndAngleRadians As Double
         ' The end angle is StartAngle + SweepAngle. Example: start 0 and sweep 90 with radius 1
         ' about (0, 0) gives (0, 1); a negative sweep goes clockwise.
-        dEndAngleDegrees = CDbl(Me.StartAngle + Me.SweepAngle)
-        dEndAngleRadians = CDbl(dEndAngleDegrees * Math.PI / 180)
-        dEndPointX = CDbl(Me.XY.X + Me.Radius * Math.Cos(dEndAngleRadians))
-        dEndPointY = CDbl(Me.XY.Y + Me.Radius * Math.Sin(dEndAngleRadians))
+        dEndAngleDegrees = Me.StartAngle + Me.SweepAngle
+        dEndAngleRadians = dEndAngleDegrees * Math.PI / 180
+        dEndPointX = Me.XY.X + Me.Radius * Math.Cos(dEndAngleRadians)
+        dEndPointY = Me.XY.Y + Me.Radius * Math.Sin(dEndAngleRadians)
     End Sub
 
     Public Sub New(ByVal Format As PrilaRo.PCBFormat, _

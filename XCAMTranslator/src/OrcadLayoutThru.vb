@@ -191,7 +191,7 @@ Public Class OrcadLayoutThru
         BottomThruLayer = ThruLayers(1)
         Name = Nothing
         If Not ThruLayers(3).Pad Is Nothing Then
-            Name = "TH " & CStr(DrillSize.ToString("0.00"))
+            Name = "TH " & DrillSize.ToString("0.00")
             If Plated Then
                 Name = Name & "P"
             Else

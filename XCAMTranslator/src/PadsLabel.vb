@@ -182,7 +182,7 @@ Public Class PadsLabel
         Height = Math.Round(CType(pData.int_label_height(index), Double), 4)
         Width = Math.Round(CType(pData.int_label_width(index), Double), 4)
 
-        Layer = CType(pData.int_label_layer_integer(index), Integer)
+        Layer = pData.int_label_layer_integer(index)
         Unknown1 = pData.int_label_unknown1(index)
         Unknown2 = pData.int_label_unknown2(index)
         FontFace = pData.int_label_fontface(index)
@@ -202,7 +202,7 @@ Public Class PadsLabel
         pData.int_label_height(index) = CType(Height, Single)
         pData.int_label_width(index) = CType(Width, Single)
 
-        pData.int_label_layer_integer(index) = CType(Layer, Integer)
+        pData.int_label_layer_integer(index) = Layer
         pData.int_label_unknown1(index) = CType(Unknown1, Single)
         pData.int_label_unknown2(index) = CType(Unknown2, Single)
         pData.int_label_fontface(index) = FontFace

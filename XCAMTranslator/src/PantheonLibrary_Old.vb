@@ -79,7 +79,7 @@ Public Class PantheonLibrary_Old
         If System.Single.Parse(CStr(pad_diameter), System.Globalization.CultureInfo.InvariantCulture) = 0 Then
             MySubPadstackName.Append("Surf_")
         Else
-            MySubPadstackName.Append("Thru_" & CSng(pad_diameter * 100) & "x")
+            MySubPadstackName.Append("Thru_" & pad_diameter * 100 & "x")
         End If
 
         MySubPadstackName.Append(Thelineallayers(9)) 'dh_code

@@ -449,7 +449,7 @@ err_:
         Next
         ' Err.Raise jumps to err_ under On Error. A missing padstack is logged with error 800 and
         ' the function returns 0, not -1 as getPadIndexByName does.
-        Err.Raise(800, CStr("getPsIndexByName"), "Padstack " & quoteString(psName) & " not found.")
+        Err.Raise(800, "getPsIndexByName", "Padstack " & quoteString(psName) & " not found.")
         Exit Function
 err_:
         PrintLine(Out, "Unknown error in: mdlUtils.getPsIndexByName")
