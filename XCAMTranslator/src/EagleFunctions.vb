@@ -11,9 +11,8 @@ Public Module EagleFunctions
     ''' </summary>
     Public Function ConvertMilsToMM(ByVal Mil As Double) As Double
         Dim Inch As Double = Mil / 1000
-        Dim Millimeter As Double = Inch * 25.4
 
-        Return Millimeter
+        Return Inch * 25.4
     End Function
 
 #End Region

@@ -389,7 +389,7 @@ Public Class EagleLibrary
 	''' cleared, so callers must reset them for each pin.
 	''' </summary>
 	Private Function Generate_AssociatedCoppers(ByVal xPin As XCAMDLL.XCAMPin, ByRef CustomSoldermask As Boolean, ByRef CustomPastemask As Boolean) As List(Of EagleScriptShape)
-		Dim tmpCoppers As List(Of EagleScriptShape) = Nothing, tmpCoppers2 As List(Of EagleScriptShape)
+		Dim tmpCoppers As List(Of EagleScriptShape) = Nothing
 		Dim tmpVertices As List(Of XCAMDLL.XCAMVertex) = Nothing
 		Dim tmpArtwork As XCAMDLL.XCAMArtwork
 
@@ -469,8 +469,7 @@ Public Class EagleLibrary
 
 			Next
 		End If
-		tmpCoppers2 = tmpCoppers
-		Return tmpCoppers2
+		Return tmpCoppers
 	End Function
 
 	Private Sub Extract_Dimensions(ByVal xPin As XCAMDLL.XCAMPin, ByRef PadType As EaglePadType, ByRef Name As String, ByRef Length As Double, ByRef Width As Double, ByRef Shape As String, ByRef Roundness As Integer, ByRef DrillSize As Double, ByRef Rotation As Double, ByRef X As Double, ByRef Y As Double, ByVal MountedSide As PrilaRo.Side)

@@ -1070,9 +1070,7 @@ ExitPoint:
     ''' </summary>
     Private Function getPackageGroup(ByVal PCBL As String) As String
 
-        Dim grpName As String = "GENERAL"
-
-        getPackageGroup = grpName
+        getPackageGroup = "GENERAL"
 
     End Function
 

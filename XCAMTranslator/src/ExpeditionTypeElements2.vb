@@ -761,8 +761,7 @@ Public Class ExpeditionCirclePath
 
     Public Overrides Function NumVertexes() As Integer
         ' Counted as one vertex whether it is written as a circle or as a three-point arc.
-        Dim iRC As Integer = 1
-        Return iRC
+        Return 1
     End Function
 	
     Public Overrides Sub Write(ByVal CellFile As StreamWriter, ByRef Indent As Integer)

@@ -98,10 +98,7 @@ Public Class OrcadLayoutPart
     ''' Always 1, even when Symbol is Nothing.
     ''' </summary>
     Public Function NumSymbols() As Integer
-        Dim _num As Integer = 1
-
-
-        Return _num
+        Return 1
     End Function
 #End Region
 #Region "Import"

@@ -173,19 +173,16 @@ Public Class PCBParser
     'Regex string for a single DOUBLE number
 
     Private Function CalcDoubleRegexString() As String
-        Dim MyDoubleRegexString As String
         Dim MyINTstring As String
         Dim ExpString As String
         MyINTstring = "[+-]?[0-9]+"
         ExpString = "[0-9]*[eE]?[0-9]*"
-        MyDoubleRegexString = "\." & ExpString & "|" & MyINTstring & "\.?" & ExpString
-        Return MyDoubleRegexString
+        Return "\." & ExpString & "|" & MyINTstring & "\.?" & ExpString
     End Function
 
     'Get temp file
 
     Private Function Get_TempFilename(ByVal FullPathFilename As String) As String
-        Dim MyFilename As String = ""
         Dim MyRegex1 As New Regex("^.*\\(.*)$")
         Dim MyFileNameNoPath As String = ""
         Dim MyRegex2 As New Regex("^(.*)\\.*$")
@@ -199,8 +196,7 @@ Public Class PCBParser
         If myMatch.Success Then
             MyFileNameNoPath = myMatch.Groups(1).Captures(0).ToString()
         End If
-        MyFilename = Path.Combine(myPath, "PCBL-" & MyFileNameNoPath & ".tmp")
-        Return MyFilename
+        Return Path.Combine(myPath, "PCBL-" & MyFileNameNoPath & ".tmp")
 
     End Function
 

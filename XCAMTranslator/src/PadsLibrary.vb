@@ -215,11 +215,7 @@ Public Class PadsLibrary
     '
     ' *** VerifyLibraryIntegrity
     Public Function VerifyLibraryIntegrity() As Boolean
-        Dim retVal As Boolean
-        '
-        retVal = True
-        '
-        Return retVal
+        Return True
     End Function
 
     '
@@ -335,7 +331,6 @@ Public Class PadsLibrary
     '
     ' *** Export
     Public Function Export() As XCAMDLL.XCAMLibrary
-        Dim Library As XCAMDLL.XCAMLibrary
         Dim ProgressCount As Integer = 1
         Dim NewLibrary As XCAMDLL.XCAMLibrary = New XCAMDLL.XCAMLibrary(PCBFormat.XCAM, Units.Mils, Units.Mils, Units.Mils)
 
@@ -360,8 +355,7 @@ Public Class PadsLibrary
             Next
 
         End If
-        Library = NewLibrary
-        Return Library
+        Return NewLibrary
     End Function
     '
     ' *** UnrollPadstacks
@@ -593,14 +587,10 @@ Public Class PadsLibrary
     Public Function Load(ByVal iDirectory As String,
                          ByVal oDirectory As String,
                          ByVal LibName As String) As Boolean
-        Dim Successful As Boolean
-
         ' And, not AndAlso, so the decal file is loaded even when the part type load fails.
         ' The result is True only if both succeed. A missing .p or .d file is skipped and
         ' counts as success.
-        Successful = LoadPartTypes(iDirectory, LibName) And LoadPartDecals(iDirectory, LibName)
-
-        Return Successful
+        Return LoadPartTypes(iDirectory, LibName) And LoadPartDecals(iDirectory, LibName)
     End Function
 
     '

@@ -52,9 +52,7 @@ Partial Public Class RSI
 
     Public Property ProgressBar() As System.Windows.Forms.ProgressBar
         Get
-            Dim UpdateProgress As System.Windows.Forms.ProgressBar
-            UpdateProgress = _ProgressBar
-            Return UpdateProgress
+            Return _ProgressBar
         End Get
         Set(ByVal UpdateProgress As System.Windows.Forms.ProgressBar)
             _ProgressBar = UpdateProgress

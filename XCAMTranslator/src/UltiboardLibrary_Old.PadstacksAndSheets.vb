@@ -190,11 +190,7 @@ Public Class UltiboardExtenableObject
     End Function
 
     Public Function GenerateNode(ByVal XMLDoc As XmlDocument) As XmlNode
-        Dim eObject As XmlElement
-
-        eObject = XMLDoc.CreateElement(ElementName)
-
-        Return eObject
+        Return XMLDoc.CreateElement(ElementName)
     End Function
 
     ''' <summary>
@@ -253,11 +249,7 @@ Public Class UltiboardSheet
     End Function
 
     Public Function GenerateNode(ByVal XMLDoc As XmlDocument) As XmlNode
-        Dim eObject As XmlElement
-
-        eObject = XMLDoc.CreateElement(ElementName)
-
-        Return eObject
+        Return XMLDoc.CreateElement(ElementName)
     End Function
 
     Public Sub Write(ByVal XMLFilename As String)

@@ -17,7 +17,6 @@ Public Module XCAMTranslate
         Dim CommandLineParams() As String
         Dim CommandLineParam, ConfigFileName_Windows As String
         Dim ConfigFileName_Application As String
-        Dim result As String
         Dim Settings As Application_Settings
         Dim ApplicationSettingsFile As String = "XCAM Translator.settings"
 
@@ -61,8 +60,7 @@ Public Module XCAMTranslate
             ConfigFilename = ConfigFileName_Windows
         End If
 
-        result = ConfigFilename
-        Return result
+        Return ConfigFilename
     End Function
 
     ''' <summary>
