@@ -320,7 +320,6 @@ Public Class PadsLibrary
 
                 Dim LandPattern As XCAMDLL.XCAMLandPattern = Library.FindLandPattern(i)
                 Dim Part As PadsLibraryPart   '  *** Consolidate instances into Library
-                ' *** CR507
                 Part = New PadsLibraryPart(PartDecalVersion, PartTypeVersion, Units.Mils, Units.Mils, Units.Mils)
                 Part.Import(LandPattern, Version, ExportAscii, ExtendedLayers, AlphaLoc)
                 Me.Add(Part)
@@ -447,7 +446,6 @@ Public Class PadsLibrary
                         ' *** Librarian
                         Dim part As PadsLibraryPart = FindPart(PadsPartType.Name)
                         If part Is Nothing Then
-                            ' *** CR507
                             part = New PadsLibraryPart(PartDecalVersion, PartTypeVersion, Units.Mils, Units.Mils, Units.Mils)
                             Me.Add(part)
                         End If
@@ -550,7 +548,6 @@ Public Class PadsLibrary
                         ' *** Librarian
                         Dim part As PadsLibraryPart = FindPart(PadsPartDecal.Name)
                         If part Is Nothing Then
-                            ' *** CR507
                             part = New PadsLibraryPart(PartDecalVersion, PartTypeVersion, Units.Mils, Units.Mils, Units.Mils)
                             Me.Add(part)
                         End If
