@@ -278,7 +278,8 @@ Public Module AllegroFunctions
         Return sTemp
     End Function
     ''' <summary>
-    ''' Only the A16 family counts; V16_0, V16_1s009 and the other V16 values return False.
+    ''' True for the 16.x releases (Allegro16_0, Allegro16_01, Allegro16_2, Allegro16_3 and
+    ''' Allegro16_5); every other version gives False.
     ''' </summary>
     Public Function VersionIs16(ByVal Version As AllegroVersion) As Boolean
         Dim bVersionIs16 As Boolean = False

@@ -120,7 +120,7 @@ ErrHandler:
                 ' one to pick the location.
                 PrintLine(scr, "add pin")
                 PrintLine(scr, "setwindow form.mini")
-                ' ALG_16 uses the field name padname, and other versions use pad_name.
+                ' Allegro16_0 uses the field name padname, and other versions use pad_name.
                 If aVersion <> AllegroVersion.Allegro16_0 Then
                     PrintLine(scr, "FORM mini pad_name " & fixAllegroStr(pins(pinIndex).padstackName, 2, False, aVersion))
                 Else
@@ -286,7 +286,7 @@ ErrHandler:
                 End If
 
                 ' Offsets are reset only on the pin that opened the "add pin" command, and never
-                ' for ALG_16.
+                ' for Allegro16_0.
                 If aVersion <> AllegroVersion.Allegro16_0 And IssueAddPin_ForNextPin And pins(pinIndex).pinType = "ELECTRICAL" Then
                     PrintLine(scr, "FORM mini offsetx 0.00")
                     PrintLine(scr, "FORM mini offsety 0.00")

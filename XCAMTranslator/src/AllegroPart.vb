@@ -635,9 +635,9 @@ Public Class AllegroPart
                         NeedToSwitchToPCBWindow = True
                     End If
 
-                    ' xPinType starts as UndefinedType, so the first pin writes this setting
-                    ' unless its own type is undefined. Non-plated through-hole and mechanical
-                    ' pads are marked mechanical; every other type is not.
+                    ' xPinType starts as None, so the first pin writes this setting unless its
+                    ' own type is None. Mechanical pins are marked mechanical; every other type
+                    ' is not.
                     If xPinType <> aPin.PinType Then
                         xPinType = aPin.PinType
                         If aPin.PinType = XCAMDLL.XCAMPinType.Mechanical Or
@@ -650,7 +650,7 @@ Public Class AllegroPart
                     End If
 
                     ' Zero offsets are written once, and only when the first placed pin is
-                    ' through-hole.
+                    ' electrical.
                     If AVersion <> PrilaRo.AllegroVersion.Undefined And FirstPass = True And
                        aPin.PinType = XCAMDLL.XCAMPinType.Electrical Then
                         AddCommandMiniOffsetX(0)

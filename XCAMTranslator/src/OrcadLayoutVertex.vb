@@ -71,7 +71,7 @@ Public Class OrcadLayoutVertex
 
     Public Sub Write(ByVal ScriptStream As IO.StreamWriter, ByRef CurrentChar As Integer)
         Dim Line As String
-        ' NotSpecified writes no prefix. Any value other than CW is written as CCW.
+        ' None writes no prefix. Any value other than CW is written as CCW.
         If Me.Direction <> PrilaRo.Direction.None Then
             If Me.Direction = PrilaRo.Direction.Clockwise Then
                 Line = "(CW)"

@@ -1056,7 +1056,7 @@ Public Class PadsAsciiHeaderSection
         Dim bFoundEndOfSection As Boolean = False
         Try
             ' Errors is set once and never changed. Any failure in this section, whatever its
-            ' cause, is reported as InvalidToken.
+            ' cause, is reported as HeaderReadError.
             Errors = ErrorCodes.HeaderReadError
 
             Dim Selectable As Integer
@@ -1083,7 +1083,7 @@ Public Class PadsAsciiHeaderSection
                     Parser.Parse_String(MyLine, Type, StringType.NoQuotes, OptionalType.NotOptionalProp)
                     Parser.Parse_Integer(MyLine, Layer, OptionalType.NotOptionalProp)
                     ' Only codes 0, 1 and 2 are accepted. Any other code throws, and the whole
-                    ' section fails as InvalidToken.
+                    ' section fails as HeaderReadError.
                     Select Case Layer
                         Case 0
                             DesignUnits = Units.mils
@@ -1361,7 +1361,7 @@ Public Class PadsAsciiHeaderSection
                         End If
 
                         ' Parsed with the current culture; a non-numeric token throws and is
-                        ' reported as InvalidToken.
+                        ' reported as HeaderReadError.
                         MitreAngle.Add(Convert.ToDouble(Type))
                         Type = Nothing
                         Parser.Parse_String(MyLine, Type, StringType.NoQuotes, OptionalType.OptionalProp)

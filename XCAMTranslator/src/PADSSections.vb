@@ -686,8 +686,8 @@ Public Class PadsCAMDrillSymbol
         Dim PlatedString As String = ""
 
         Parser.Parse_String(MyLine, Me.Name, StringType.NoQuotes, OptionalType.NotOptionalProp)
-        ' The drill size is the only value in this file parsed with NotOptionalNoUnits; every
-        ' other number uses NotOptionalProp.
+        ' The drill size is parsed with NotOptionalProp, like the other required numbers in
+        ' this file.
         Parser.Parse_Double(MyLine, Me.DrillSize, OptionalType.NotOptionalProp)
 
         Parser.Parse_String(MyLine, PlatedString, StringType.NoQuotes, OptionalType.NotOptionalProp)

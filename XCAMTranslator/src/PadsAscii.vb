@@ -729,7 +729,7 @@ Public Class PadsAscii
             Case PrilaRo.PadsVersion.PowerPCB_V2005_0 : StreamWrite.Write("V2005.0")
             Case PrilaRo.PadsVersion.PowerPCB_V2005_2 : StreamWrite.Write("V2005.2")
             Case PrilaRo.PadsVersion.PowerPCB_V2007_0 : StreamWrite.Write("V2007.0")
-            ' V_9_1 has no header token of its own here; it is written as V9.0.
+            ' PowerPCB_V9_1 has no header token of its own here; it is written as V9.0.
             Case PrilaRo.PadsVersion.PowerPCB_V9_0,
                  PrilaRo.PadsVersion.PowerPCB_V9_1 : StreamWrite.Write("V9.0")
             Case PrilaRo.PadsVersion.PowerPCB_V9_2 : StreamWrite.Write("V9.2")
@@ -775,7 +775,7 @@ Public Class PadsAscii
             Dim SParser As New PCBParser(AsciiFilename, "([ \t]+|$)")
 
             ' ReadError isn't changed again after this point, so any failure past opening the
-            ' file, in any section, is reported under READ_HEADER_LINE.
+            ' file, in any section, is reported under HeaderReadError.
             ReadError = PrilaRo.ErrorCodes.HeaderReadError
 
             If LineRead Then

@@ -284,8 +284,8 @@ Module PadsFunctions
     End Function
 
     ''' <summary>
-    ''' Besides the library variants, Pads9xR3toR4LMC and ProtelIntermediate also count as library
-    ''' formats here.
+    ''' Only the PowerPCB_Library* variants (library, part types and part decals for V4, V2007 and
+    ''' V9) count as library formats here.
     ''' </summary>
     Public Function IsLibrary(ByVal Version As PadsVersion) As Boolean
 

@@ -36,8 +36,8 @@ Imports ConfigDLL
     Public Property PartDecalVersion As PadsVersion
     Public Property Version As PadsVersion
     Public Overloads Sub SetVersion(ByVal Version As PadsVersion)
-        ' Only PADSV9_0 changes formats, setting the part type to binary and the decal to
-        ' ASCII. Both PartType and PartDecal must be set for that call.
+        ' Only PowerPCB_LibraryV4 changes formats, setting both the part type and the decal
+        ' to PCBFormat.Pads. Both PartType and PartDecal must be set for that call.
         If Version = PadsVersion.PowerPCB_LibraryV4 Then
             Me.PartType.SetFormat(PCBFormat.Pads)
             Me.PartDecal.SetFormat(PCBFormat.Pads)

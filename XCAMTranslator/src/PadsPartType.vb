@@ -44,9 +44,9 @@ Public Class PadsPartType
 
     Public Property Units() As PrilaRo.Units
         Get
-            ' UNDEFINED_B means no units were set on the part itself, so the getter falls back to
-            ' the inherited ReadUnits. Callers never see UNDEFINED_B unless ReadUnits is also
-            ' undefined.
+            ' None means no units were set on the part itself, so the getter falls back to
+            ' the inherited ReadUnits. Callers never see None unless ReadUnits is also
+            ' None.
             If ppt_Units <> PrilaRo.Units.None Then
                 Units = ppt_Units
             Else

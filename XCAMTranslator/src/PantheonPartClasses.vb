@@ -325,7 +325,7 @@ Public Class PantheonPart
                                         Else
                                             xVertexGen = New XCAMVertexGenerator
                                             xVertexGen.Type = XCAMVertexType.AllPoints
-                                            ' ApproxArc is set just before generation and decides
+                                            ' Type is set just before generation and decides
                                             ' how the generator builds the vertices.
                                             xVertex = xVertexGen.GenerateVertexes_4SidedShape(New XCAMPoint(xPad.X, xPad.Y), _
                                                 xPad.Rotation, xRectangle.Length, xRectangle.Width, xRectangle.CornerStyle, _

@@ -488,7 +488,7 @@ errorTrap:
 
         ReDim Preserve b.geometry(thisGeom)
         b.geometry(thisGeom).geomName = pPartDecal.Name
-        ' Only Metric and MetricKiCAD set the geometry unit. docUnits applies to the whole
+        ' Only Metric and Mils set the geometry unit. docUnits applies to the whole
         ' document, so the last decal read decides it, and any unlisted unit falls back to Metric.
         If pPartDecal.Units = PrilaRo.Units.Metric Then
             b.geometry(thisGeom).unit = "M"

@@ -414,7 +414,7 @@ Public Class UniversalTranslator
                 With OutputConfig
                     ' The units suffix is appended to the folder name rather than added as a
                     ' subfolder. For example, library "LibA" in mils on the old code path ends in
-                    ' "LibA_th_OLD". Microns and ThousandthsMillioneth both use "_um", so the two
+                    ' "LibA_th_OLD". Microns and Micrometers both use "_um", so the two
                     ' share a folder; millimetres get no suffix.
                     Select Case .OutputUnits
                         Case Units.Millimeters
