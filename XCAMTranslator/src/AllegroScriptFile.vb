@@ -925,11 +925,11 @@ Public Class AllegroScriptFile
     End Sub
 
     ''' <summary>
-    ''' The aVersion parameter, not the file's own version, chooses the field name. A version whose
-    ''' enum value is 0 uses padname, and any other uses pad_name.
+    ''' The aVersion parameter, not the file's own version, chooses the field name. Allegro13_6
+    ''' uses padname, and any other version uses pad_name.
     ''' </summary>
     Public Sub AddCommandMiniPadName(ByVal aVersion As PrilaRo.AllegroVersion, ByVal CurrentPadstackName As String)
-        If aVersion <> 0 Then
+        If aVersion <> PrilaRo.AllegroVersion.Allegro13_6 Then
             AddCommand("FORM mini pad_name " & CurrentPadstackName)
         Else
             AddCommand("FORM mini padname " & CurrentPadstackName)

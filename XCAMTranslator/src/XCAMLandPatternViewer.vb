@@ -98,7 +98,7 @@ Public Class XCAMLandPatternViewer
         ' Rounded corners: the four edge points move inward by CornerLength along X, Corner1..4
         ' become the arc centres (inset by CornerLength on both axes), and CornerExtra1..4 are
         ' where each arc meets a vertical side.
-        If CornerStyle = 2 Then
+        If CornerStyle = XCAMCornerStyle.Round Then
             CornerExtra1 = New XCAMPoint(TopLeft.X, TopLeft.Y + CornerLength)
             CornerExtra2 = New XCAMPoint(TopRight.X, TopRight.Y + CornerLength)
             CornerExtra3 = New XCAMPoint(BottomLeft.X, BottomLeft.Y - CornerLength)
@@ -231,11 +231,11 @@ Public Class XCAMLandPatternViewer
 
         ' Begin Drawing Lines and Arcs (ArcClockWise)ArtworkLocationRotation
 
-        If CornerStyle = 1 Then
+        If CornerStyle = XCAMCornerStyle.Straight Then
             PathShape.AddLine(New PointF(TopLeft.X, TopLeft.Y), New PointF(TopRight.X, TopRight.Y))
             PathShape.AddLine(New PointF(TopRight.X, TopRight.Y), New PointF(BottomRight.X, BottomRight.Y))
             PathShape.AddLine(New PointF(BottomRight.X, BottomRight.Y), New PointF(BottomLeft.X, BottomLeft.Y))
-        ElseIf CornerStyle = 2 Then
+        ElseIf CornerStyle = XCAMCornerStyle.Round Then
             PathShape.AddLine(New PointF(TopLeft.X, TopLeft.Y), New PointF(TopRight.X, TopRight.Y))
             ' CInt rounds the start and sweep angles to whole degrees.
             PathShape.AddArc(bounds2, CInt(start2), CInt(sweep2))
