@@ -390,7 +390,7 @@ Partial Module ModuleCHPACalc
 
         ' The body outline is L1 by L2, centred on the origin. Goals go on layer 22, while the
         ' side-view dimensions use 21.
-        LandPatrn.Goals(iArtElem) = CreateRect(CType(22, LayerNumber), Loc, DimMod.Top, Outline, 0, "", False)
+        LandPatrn.Goals(iArtElem) = CreateRect(LayerNumber.Goal, Loc, DimMod.Top, Outline, 0, "", False)
 
         col = ThisDoc.Comp.Dimens.L1.nom / 2
 
@@ -432,7 +432,7 @@ Partial Module ModuleCHPACalc
 
                 iArtElem = AddGoalArt()
                 ReDim Preserve LandPatrn.Goals(iArtElem)
-                LandPatrn.Goals(iArtElem) = CreatePoly(CType(22, LayerNumber), Loc, DimMod.Top, pts, 0, OrientAngle, False, "", False)
+                LandPatrn.Goals(iArtElem) = CreatePoly(LayerNumber.Goal, Loc, DimMod.Top, pts, 0, OrientAngle, False, "", False)
             End If
         Next
 

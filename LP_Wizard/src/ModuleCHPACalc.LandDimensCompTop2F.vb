@@ -248,7 +248,7 @@ Partial Module ModuleCHPACalc
         i = GetCompArtSize()
         ReDim Preserve LandPatrn.Comp(i)
         ' The body rectangle is L1 by L2, centered on the origin.
-        LandPatrn.Comp(i) = CreateRect(CType(21, LayerNumber), Loc, DimMod.Top, Rect, 0, "", False)
+        LandPatrn.Comp(i) = CreateRect(LayerNumber.Comp, Loc, DimMod.Top, Rect, 0, "", False)
 
         ' CONSTRUCT THE BOX CORNER PINS
         xline = ThisDoc.Comp.Dimens.L1.nom / 2
@@ -283,7 +283,7 @@ Partial Module ModuleCHPACalc
                 End If
                 i = GetCompArtSize()
                 ReDim Preserve LandPatrn.Comp(i)
-                LandPatrn.Comp(i) = CreatePoly(CType(21, LayerNumber), Loc, DimMod.Top, Polygon, 0, ang, False, "H", False)
+                LandPatrn.Comp(i) = CreatePoly(LayerNumber.Comp, Loc, DimMod.Top, Polygon, 0, ang, False, "H", False)
             End If
         Next pin
 

@@ -834,7 +834,7 @@ Module ModuleCalcWire
 
         iCnt = GetCompArtSize()
         ReDim Preserve LandPatrn.Comp(iCnt)
-        LandPatrn.Comp(iCnt) = CreateCircle(CType(21, LPCore.LayerNumber), comp1, DimMod.Top, compC, 0, "", False)
+        LandPatrn.Comp(iCnt) = CreateCircle(LPCore.LayerNumber.Comp, comp1, DimMod.Top, compC, 0, "", False)
 
         comp1s.size.halfW = comp1s.size.W / 2
         comp1s.size.halfH = comp1s.size.H / 2
@@ -884,7 +884,7 @@ Module ModuleCalcWire
 
             iCnt = GetCompArtSize()
             ReDim Preserve LandPatrn.Comp(iCnt)
-            LandPatrn.Comp(iCnt) = CreateCircle(CType(21, LPCore.LayerNumber), comp1, DimMod.Top, compC, 0, "", False)
+            LandPatrn.Comp(iCnt) = CreateCircle(LPCore.LayerNumber.Comp, comp1, DimMod.Top, compC, 0, "", False)
 
             iCnt = GetDimArtSize()
             ReDim Preserve LandPatrn.DimPts(iCnt)
@@ -915,9 +915,9 @@ Module ModuleCalcWire
         iCnt = GetCompArtSize()
         ReDim Preserve LandPatrn.Comp(iCnt)
         If ThisDoc.Comp.Misc.LeadShp = LeadShp.Round Then
-            LandPatrn.Comp(iCnt) = CreateCircle(CType(21, LPCore.LayerNumber), comp1, DimMod.Top, compC, 0, CompName, False)
+            LandPatrn.Comp(iCnt) = CreateCircle(LPCore.LayerNumber.Comp, comp1, DimMod.Top, compC, 0, CompName, False)
         Else
-            LandPatrn.Comp(iCnt) = CreateRect(CType(21, LPCore.LayerNumber), comp1, DimMod.Top, comp1s, 0, CompName, False)
+            LandPatrn.Comp(iCnt) = CreateRect(LPCore.LayerNumber.Comp, comp1, DimMod.Top, comp1s, 0, CompName, False)
         End If
 
         'Add the component dimension
@@ -966,7 +966,7 @@ Module ModuleCalcWire
 
             iCnt = GetCompArtSize()
             ReDim Preserve LandPatrn.Comp(iCnt)
-            LandPatrn.Comp(iCnt) = CreateRect(CType(21, LPCore.LayerNumber), comp1, DimMod.Top, comp1s, 0, "H", False)
+            LandPatrn.Comp(iCnt) = CreateRect(LPCore.LayerNumber.Comp, comp1, DimMod.Top, comp1s, 0, "H", False)
 
             'Add the component dimension
             iCnt = GetDimArtSize()
@@ -1029,9 +1029,9 @@ Module ModuleCalcWire
             iCnt = GetCompArtSize()
             ReDim Preserve LandPatrn.Comp(iCnt)
             If ThisDoc.Comp.Misc.LeadShp = LeadShp.Round Then
-                LandPatrn.Comp(iCnt) = CreateCircle(CType(21, LPCore.LayerNumber), comp1, DimMod.Top, compC, 0, "", False)
+                LandPatrn.Comp(iCnt) = CreateCircle(LPCore.LayerNumber.Comp, comp1, DimMod.Top, compC, 0, "", False)
             Else
-                LandPatrn.Comp(iCnt) = CreateRect(CType(21, LPCore.LayerNumber), comp1, DimMod.Top, comp1s, 0, "", False)
+                LandPatrn.Comp(iCnt) = CreateRect(LPCore.LayerNumber.Comp, comp1, DimMod.Top, comp1s, 0, "", False)
             End If
 
             'Add the component dimension
@@ -1065,9 +1065,9 @@ Module ModuleCalcWire
         iCnt = GetCompArtSize()
         ReDim Preserve LandPatrn.Comp(iCnt)
         If ThisDoc.Comp.Misc.BodyStyle = BodyStyle.Round Then
-            LandPatrn.Comp(iCnt) = CreateCircle(CType(21, LPCore.LayerNumber), comp1, DimMod.Top, compC, 0, "", False)
+            LandPatrn.Comp(iCnt) = CreateCircle(LPCore.LayerNumber.Comp, comp1, DimMod.Top, compC, 0, "", False)
         Else
-            LandPatrn.Comp(iCnt) = CreateRect(CType(21, LPCore.LayerNumber), comp1, DimMod.Top, comp1s, 0, "", False)
+            LandPatrn.Comp(iCnt) = CreateRect(LPCore.LayerNumber.Comp, comp1, DimMod.Top, comp1s, 0, "", False)
         End If
 
         iCnt = GetDimArtSize()
@@ -1179,7 +1179,7 @@ Module ModuleCalcWire
         iCnt = GetArtworkSize()
         ReDim Preserve LandPatrn.Artworks(iCnt)
         If compC.D > 0 Then
-            LandPatrn.Artworks(iCnt) = CreateCircle(CType(14, LPCore.LayerNumber), comp1, "T", compC, ThisDoc.Draft.BdyOtl, "", False)
+            LandPatrn.Artworks(iCnt) = CreateCircle(LPCore.LayerNumber.Otl, comp1, "T", compC, ThisDoc.Draft.BdyOtl, "", False)
 
             'Add the component dimension
             iCnt = GetDimArtSize()
@@ -1209,7 +1209,7 @@ Module ModuleCalcWire
             End Select
 
         Else
-            LandPatrn.Artworks(iCnt) = CreateRect(CType(14, LPCore.LayerNumber), comp1, "T", comp1s, ThisDoc.Draft.BdyOtl, "", False)
+            LandPatrn.Artworks(iCnt) = CreateRect(LPCore.LayerNumber.Otl, comp1, "T", comp1s, ThisDoc.Draft.BdyOtl, "", False)
 
             'Add the component dimension (use the max value)
             iCnt = GetDimArtSize()
@@ -1304,24 +1304,24 @@ Module ModuleCalcWire
                         dimStr = "Hole"
                     End If
                     AssyRefOutline.R = AssyRefOutline.D / 2
-                    LandPatrn.Artworks(iCnt) = CreateCircle(CType(11, LPCore.LayerNumber), comp1, DimMod.Top, AssyRefOutline, ThisDoc.Draft.AsyLn, "", False)
+                    LandPatrn.Artworks(iCnt) = CreateCircle(LPCore.LayerNumber.ADT, comp1, DimMod.Top, AssyRefOutline, ThisDoc.Draft.AsyLn, "", False)
                     iCnt = GetArtworkSize()
                     ReDim Preserve LandPatrn.Artworks(iCnt)
-                    LandPatrn.Artworks(iCnt) = CreateCircle(CType(12, LPCore.LayerNumber), comp1, DimMod.Top, AssyRefOutline, ThisDoc.Draft.AsyLn, "", False)
+                    LandPatrn.Artworks(iCnt) = CreateCircle(LPCore.LayerNumber.ADB, comp1, DimMod.Top, AssyRefOutline, ThisDoc.Draft.AsyLn, "", False)
 
                 Case CompType.TestPt
 
                     If (ThisDoc.Comp.Misc.BodyStyle = BodyStyle.Round) Then
                         AssyRefOutline.D = AssyRef.size.W
                         AssyRefOutline.R = AssyRefOutline.D / 2
-                        LandPatrn.Artworks(iCnt) = CreateCircle(CType(11, LPCore.LayerNumber), comp1, DimMod.Top, AssyRefOutline, ThisDoc.Draft.AsyLn, "", False)
+                        LandPatrn.Artworks(iCnt) = CreateCircle(LPCore.LayerNumber.ADT, comp1, DimMod.Top, AssyRefOutline, ThisDoc.Draft.AsyLn, "", False)
                     Else
                         ' The rectangle uses A for both sides, so it is square.
                         AssyRefOutline1.size.H = AssyRef.size.W
                         AssyRefOutline1.size.halfH = AssyRefOutline1.size.H / 2
                         AssyRefOutline1.size.W = AssyRef.size.W
                         AssyRefOutline1.size.halfW = AssyRefOutline1.size.W / 2
-                        LandPatrn.Artworks(iCnt) = CreateRect(CType(11, LPCore.LayerNumber), comp1, DimMod.Top, AssyRefOutline1, ThisDoc.Draft.AsyLn, "", False)
+                        LandPatrn.Artworks(iCnt) = CreateRect(LPCore.LayerNumber.ADT, comp1, DimMod.Top, AssyRefOutline1, ThisDoc.Draft.AsyLn, "", False)
                     End If
 
                     dimStr = "D" & strName
@@ -1339,9 +1339,9 @@ Module ModuleCalcWire
                         iCnt = GetArtworkSize()
                         ReDim Preserve LandPatrn.Artworks(iCnt)
                         If ThisDoc.Proc.Setting.PadShape = PadShape.Rect Then
-                            LandPatrn.Artworks(iCnt) = CreateRect(CType(11, LPCore.LayerNumber), comp1, DimMod.Top, AssyRefOutline1, ThisDoc.Draft.AsyLn, "", False)
+                            LandPatrn.Artworks(iCnt) = CreateRect(LPCore.LayerNumber.ADT, comp1, DimMod.Top, AssyRefOutline1, ThisDoc.Draft.AsyLn, "", False)
                         Else
-                            LandPatrn.Artworks(iCnt) = CreateCircle(CType(11, LPCore.LayerNumber), comp1, DimMod.Top, AssyRefOutline, ThisDoc.Draft.AsyLn, "", False)
+                            LandPatrn.Artworks(iCnt) = CreateCircle(LPCore.LayerNumber.ADT, comp1, DimMod.Top, AssyRefOutline, ThisDoc.Draft.AsyLn, "", False)
                         End If
 
                     End If
@@ -1535,7 +1535,7 @@ Module ModuleCalcWire
         If ThisDoc.Draft.SilkTxt.H > 0 Then
             Dim iCnt As Integer = GetArtworkSize()
             ReDim Preserve LandPatrn.Artworks(iCnt)
-            LandPatrn.Artworks(iCnt) = CreateText(CType(9, LPCore.LayerNumber), comp1, "T", ThisDoc.Draft.SilkTxt.H, SilkSize, 0, strRefDes)
+            LandPatrn.Artworks(iCnt) = CreateText(LPCore.LayerNumber.SST, comp1, "T", ThisDoc.Draft.SilkTxt.H, SilkSize, 0, strRefDes)
         End If
     End Sub
 
@@ -1552,7 +1552,7 @@ Module ModuleCalcWire
 
         iCnt = GetArtworkSize()
         ReDim Preserve LandPatrn.Artworks(iCnt)
-        LandPatrn.Artworks(iCnt) = CreateCircle(CType(13, LPCore.LayerNumber), comp1, DimMod.Top, compC, ThisDoc.Draft.CyLn, "", False)
+        LandPatrn.Artworks(iCnt) = CreateCircle(LPCore.LayerNumber.CY, comp1, DimMod.Top, compC, ThisDoc.Draft.CyLn, "", False)
 
         iCnt = GetDimArtSize()
         ReDim Preserve LandPatrn.DimPts(iCnt)
@@ -1591,7 +1591,7 @@ Module ModuleCalcWire
 
         iCnt = GetArtworkSize()
         ReDim Preserve LandPatrn.Artworks(iCnt)
-        LandPatrn.Artworks(iCnt) = CreateRect(CType(13, LPCore.LayerNumber), comp1, "T", comp1s, ThisDoc.Draft.CyLn, "", False)
+        LandPatrn.Artworks(iCnt) = CreateRect(LPCore.LayerNumber.CY, comp1, "T", comp1s, ThisDoc.Draft.CyLn, "", False)
 
         iCnt = GetDimArtSize()
         ReDim Preserve LandPatrn.DimPts(iCnt)

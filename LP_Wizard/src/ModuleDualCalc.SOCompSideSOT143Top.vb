@@ -48,7 +48,7 @@ Partial Module ModuleDualCalc
             CompDim.size.W = ThisDoc.Comp.Dimens.H1.max
             iArt = GetCompArtSize()
             ReDim Preserve LandPatrn.Comp(iArt)
-            LandPatrn.Comp(iArt) = CreateRect(CType(21, LPCore.LayerNumber), Loc, DimMod.Side, CompDim)
+            LandPatrn.Comp(iArt) = CreateRect(LPCore.LayerNumber.Comp, Loc, DimMod.Side, CompDim)
             ' Shoulders are 0.1 wide and centred at X 0.05, so they sit on the left edge of the
             ' body.
             CompDim.size.W = 0.1
@@ -67,12 +67,12 @@ Partial Module ModuleDualCalc
                 If ThisDoc.Comp.Misc.PullBack Then
                     iArt = GetCompArtSize()
                     ReDim Preserve LandPatrn.Comp(iArt)
-                    LandPatrn.Comp(iArt) = CreateRect(CType(21, LPCore.LayerNumber), Loc, DimMod.Side, CompDim, 0.0#, "H")
+                    LandPatrn.Comp(iArt) = CreateRect(LPCore.LayerNumber.Comp, Loc, DimMod.Side, CompDim, 0.0#, "H")
                 Else
                     If ThisDoc.Comp.Pins.Pin(i).bShow = True Then
                         iArt = GetCompArtSize()
                         ReDim Preserve LandPatrn.Comp(iArt)
-                        LandPatrn.Comp(iArt) = CreateRect(CType(21, LPCore.LayerNumber), Loc, DimMod.Side, CompDim)
+                        LandPatrn.Comp(iArt) = CreateRect(LPCore.LayerNumber.Comp, Loc, DimMod.Side, CompDim)
                     End If
                 End If
 
@@ -144,7 +144,7 @@ Partial Module ModuleDualCalc
 
             iArt = GetCompArtSize()
             ReDim Preserve LandPatrn.Comp(iArt)
-            LandPatrn.Comp(iArt) = CreatePoly(CType(21, LPCore.LayerNumber), Loc, DimMod.Side, Poly)
+            LandPatrn.Comp(iArt) = CreatePoly(LPCore.LayerNumber.Comp, Loc, DimMod.Side, Poly)
 
             ' Each lead runs from X 0 to (H1.max + K.min)/2 + HalfRad.
             CompDim.size.W = ((ThisDoc.Comp.Dimens.H1.max + ThisDoc.Comp.Dimens.K.min) / 2) + HalfRad ' and width of pin of lead
@@ -159,7 +159,7 @@ Partial Module ModuleDualCalc
                     Loc.X = CompDim.size.W / 2.0#
                     iArt = GetCompArtSize()
                     ReDim Preserve LandPatrn.Comp(iArt)
-                    LandPatrn.Comp(iArt) = CreateRect(CType(21, LPCore.LayerNumber), Loc, DimMod.Side, CompDim)
+                    LandPatrn.Comp(iArt) = CreateRect(LPCore.LayerNumber.Comp, Loc, DimMod.Side, CompDim)
                     ' Vertical mark at X = Radius across the lead height. It is skipped for SOJ.
                     Loc.X = Radius
                     If i1stPin = False Then
@@ -173,7 +173,7 @@ Partial Module ModuleDualCalc
                     If ThisDoc.Calctype <> CompType.SOJ Then
                         iArt = GetCompArtSize()
                         ReDim Preserve LandPatrn.Comp(iArt)
-                        LandPatrn.Comp(iArt) = CreateLine(CType(21, LPCore.LayerNumber), Loc, DimMod.Side, Loc1stPin)
+                        LandPatrn.Comp(iArt) = CreateLine(LPCore.LayerNumber.Comp, Loc, DimMod.Side, Loc1stPin)
                     End If
                 Else
 
@@ -184,7 +184,7 @@ Partial Module ModuleDualCalc
                         Loc.X = CompDim.size.W / 2.0#
                         iArt = GetCompArtSize()
                         ReDim Preserve LandPatrn.Comp(iArt)
-                        LandPatrn.Comp(iArt) = CreateRect(CType(21, LPCore.LayerNumber), Loc, DimMod.Side, CompDim, 0.0#, "H")
+                        LandPatrn.Comp(iArt) = CreateRect(LPCore.LayerNumber.Comp, Loc, DimMod.Side, CompDim, 0.0#, "H")
                         If i1stPin = False Then
                             i1stPin = True
                             WID = -Loc.Y
@@ -198,7 +198,7 @@ Partial Module ModuleDualCalc
                         Loc1stPin.Y = ThisDoc.Comp.Dimens.W1.nom
                         iArt = GetCompArtSize()
                         ReDim Preserve LandPatrn.Comp(iArt)
-                        LandPatrn.Comp(iArt) = CreateLine(CType(21, LPCore.LayerNumber), Loc, DimMod.Side, Loc1stPin)
+                        LandPatrn.Comp(iArt) = CreateLine(LPCore.LayerNumber.Comp, Loc, DimMod.Side, Loc1stPin)
                     End If
 
                 End If
@@ -211,7 +211,7 @@ Partial Module ModuleDualCalc
                     Loc1stPin.Y = -Dim2
                     iArt = GetCompArtSize()
                     ReDim Preserve LandPatrn.Comp(iArt)
-                    LandPatrn.Comp(iArt) = CreateLine(CType(21, LPCore.LayerNumber), Loc, DimMod.Side, Loc1stPin)
+                    LandPatrn.Comp(iArt) = CreateLine(LPCore.LayerNumber.Comp, Loc, DimMod.Side, Loc1stPin)
                 End If
             Next i
         End If
@@ -303,14 +303,14 @@ Partial Module ModuleDualCalc
 
         iArt = GetCompArtSize()
         ReDim Preserve LandPatrn.Comp(iArt)
-        LandPatrn.Comp(iArt) = CreateRect(CType(21, LPCore.LayerNumber), Loc, DimMod.Top, CompDim)
+        LandPatrn.Comp(iArt) = CreateRect(LPCore.LayerNumber.Comp, Loc, DimMod.Top, CompDim)
 
         ' inner body outline
         CompDim.size.W = AatK
         CompDim.size.H = BatK
         iArt = GetCompArtSize()
         ReDim Preserve LandPatrn.Comp(iArt)
-        LandPatrn.Comp(iArt) = CreateRect(CType(21, LPCore.LayerNumber), Loc, DimMod.Top, CompDim)
+        LandPatrn.Comp(iArt) = CreateRect(LPCore.LayerNumber.Comp, Loc, DimMod.Top, CompDim)
 
         ' leads
         CompDim.size.W = (ThisDoc.Comp.Dimens.L1.nom - ThisDoc.Comp.Dimens.A.nom) / 2
@@ -337,7 +337,7 @@ Partial Module ModuleDualCalc
                 End If
                 iArt = GetCompArtSize()
                 ReDim Preserve LandPatrn.Comp(iArt)
-                LandPatrn.Comp(iArt) = CreateRect(CType(21, LPCore.LayerNumber), Loc, DimMod.Top, CompDim)
+                LandPatrn.Comp(iArt) = CreateRect(LPCore.LayerNumber.Comp, Loc, DimMod.Top, CompDim)
             End If
         Next
 

@@ -209,7 +209,7 @@ Partial Module ModuleOSCCalc
         ReDim Preserve LandPatrn.Goals(K)
         LandPatrn.Goals(K).View = "T"
         LandPatrn.Goals(K).Type = Shape.Rect.name
-        LandPatrn.Goals(K).iLyr = CType(22, LayerNumber)
+        LandPatrn.Goals(K).iLyr = LayerNumber.Goal
         LandPatrn.Goals(K).Rect.size.W = ThisDoc.Comp.Dimens.A.nom
         LandPatrn.Goals(K).Rect.size.H = ThisDoc.Comp.Dimens.B.nom
         ' Toe land centre from the body centre. Example: L1 5.0, T1 1.0 gives 2.0, so goals sit at
@@ -246,14 +246,14 @@ Partial Module ModuleOSCCalc
 
         Rslt = GetCompArtSize()
         ReDim Preserve LandPatrn.Comp(Rslt)
-        LandPatrn.Comp(Rslt) = CreateRect(CType(21, LayerNumber), PinLoc, DimMod.Top, ToeRct, 0, "", False)
+        LandPatrn.Comp(Rslt) = CreateRect(LayerNumber.Comp, PinLoc, DimMod.Top, ToeRct, 0, "", False)
 
         'base and pad 1 and last pad toe
         ToeRct.size.W = AatK
         ToeRct.size.H = BatK
         Rslt = GetCompArtSize()
         ReDim Preserve LandPatrn.Comp(Rslt)
-        LandPatrn.Comp(Rslt) = CreateRect(CType(21, LayerNumber), PinLoc, DimMod.Top, ToeRct, 0, "", False)
+        LandPatrn.Comp(Rslt) = CreateRect(LayerNumber.Comp, PinLoc, DimMod.Top, ToeRct, 0, "", False)
 
         'toe to X1 front outline
         ToeRct.size.H = ThisDoc.Comp.Dimens.W1.nom
@@ -283,7 +283,7 @@ Partial Module ModuleOSCCalc
                 End If
                 Rslt = GetCompArtSize()
                 ReDim Preserve LandPatrn.Comp(Rslt)
-                LandPatrn.Comp(Rslt) = CreateRect(CType(21, LayerNumber), PinLoc, DimMod.Top, ToeRct, 0, "", False)
+                LandPatrn.Comp(Rslt) = CreateRect(LayerNumber.Comp, PinLoc, DimMod.Top, ToeRct, 0, "", False)
             End If
         Next Lp
         'Add Body Top Centered rectangle & Top & Btm X1 line
@@ -320,7 +320,7 @@ Partial Module ModuleOSCCalc
         PinLoc.Y = FrontBdy.size.H / 2
         Rslt = GetCompArtSize()
         ReDim Preserve LandPatrn.Comp(Rslt)
-        LandPatrn.Comp(Rslt) = CreateRect(CType(21, LayerNumber), PinLoc, DimMod.Front, FrontBdy, 0, "T", False)
+        LandPatrn.Comp(Rslt) = CreateRect(LayerNumber.Comp, PinLoc, DimMod.Front, FrontBdy, 0, "T", False)
 
         PinLoc.X = -AatK / 2
         PinLoc.Y = ThisDoc.Comp.Dimens.K.min
@@ -346,7 +346,7 @@ Partial Module ModuleOSCCalc
         FrontBdy.size.H = (ThisDoc.Comp.Dimens.H1.max + ThisDoc.Comp.Dimens.K.min) / 2 + TTh2
         Rslt = GetCompArtSize()
         ReDim Preserve LandPatrn.Comp(Rslt)
-        LandPatrn.Comp(Rslt) = CreatePoly(CType(21, LayerNumber), PinLoc, DimMod.Front, FrontOtl, 0, 0, True, "", False)
+        LandPatrn.Comp(Rslt) = CreatePoly(LayerNumber.Comp, PinLoc, DimMod.Front, FrontOtl, 0, 0, True, "", False)
 
         'Add Leads
         PinLoc.X = -ThisDoc.Comp.Dimens.A.nom / 2

@@ -107,9 +107,9 @@ Partial Module ModuleQuadCalc
 
             ' Hidden pins get a plain line of the same length W1 instead of the arc pad.
             If LandPatrn.Pins(iPin).bShow Then
-                LandPatrn.Comp(iArtsize) = CreatePoly(CType(21, LayerNumber), ptT1, DimMod.Top, pad, 0, iPadFill, False, "", False)
+                LandPatrn.Comp(iArtsize) = CreatePoly(LayerNumber.Comp, ptT1, DimMod.Top, pad, 0, iPadFill, False, "", False)
             Else
-                LandPatrn.Comp(iArtsize) = CreateLine(CType(21, LayerNumber), ptT1, DimMod.Top, ptEnd, 0, "")
+                LandPatrn.Comp(iArtsize) = CreateLine(LayerNumber.Comp, ptT1, DimMod.Top, ptEnd, 0, "")
             End If
 
         Next iPin
@@ -126,12 +126,12 @@ Partial Module ModuleQuadCalc
             ptEnd.Y = -slT2ctr
             iArtsize = GetCompArtSize()
             ReDim Preserve LandPatrn.Comp(iArtsize)
-            LandPatrn.Comp(iArtsize) = CreateLine(CType(21, LayerNumber), ptT1, DimMod.Top, ptEnd, 0, "")
+            LandPatrn.Comp(iArtsize) = CreateLine(LayerNumber.Comp, ptT1, DimMod.Top, ptEnd, 0, "")
 
             ptT1.X = slL1
             iArtsize = GetCompArtSize()
             ReDim Preserve LandPatrn.Comp(iArtsize)
-            LandPatrn.Comp(iArtsize) = CreateLine(CType(21, LayerNumber), ptT1, DimMod.Top, ptEnd, 0, "")
+            LandPatrn.Comp(iArtsize) = CreateLine(LayerNumber.Comp, ptT1, DimMod.Top, ptEnd, 0, "")
             ptT1.Y = ptT1.Y - LandPatrn.Dimens.Pitch
         Next iPin
 
@@ -143,11 +143,11 @@ Partial Module ModuleQuadCalc
             ptEnd.Y = 0
             iArtsize = GetCompArtSize()
             ReDim Preserve LandPatrn.Comp(iArtsize)
-            LandPatrn.Comp(iArtsize) = CreateLine(CType(21, LayerNumber), ptT1, DimMod.Top, ptEnd, 0, "")
+            LandPatrn.Comp(iArtsize) = CreateLine(LayerNumber.Comp, ptT1, DimMod.Top, ptEnd, 0, "")
             ptT1.Y = slL2
             iArtsize = GetCompArtSize()
             ReDim Preserve LandPatrn.Comp(iArtsize)
-            LandPatrn.Comp(iArtsize) = CreateLine(CType(21, LayerNumber), ptT1, DimMod.Top, ptEnd, 0, "")
+            LandPatrn.Comp(iArtsize) = CreateLine(LayerNumber.Comp, ptT1, DimMod.Top, ptEnd, 0, "")
             ptT1.X = ptT1.X + LandPatrn.Dimens.Pitch
         Next iPin
 
@@ -195,7 +195,7 @@ Partial Module ModuleQuadCalc
                 End If
                 iArtsize = GetCompArtSize()
                 ReDim Preserve LandPatrn.Comp(iArtsize)
-                LandPatrn.Comp(iArtsize) = CreatePoly(CType(21, LayerNumber), ptT1, DimMod.Top, pad, 0, iPadFill, False, "H", False)
+                LandPatrn.Comp(iArtsize) = CreatePoly(LayerNumber.Comp, ptT1, DimMod.Top, pad, 0, iPadFill, False, "H", False)
             End If
         Next iPin
 
@@ -260,7 +260,7 @@ Partial Module ModuleQuadCalc
             End Select
             iArtsize = GetCompArtSize()
             ReDim Preserve LandPatrn.Comp(iArtsize)
-            LandPatrn.Comp(iArtsize) = CreatePoly(CType(21, LayerNumber), ptT1, DimMod.Top, pad, 0, 0, False, "", False)
+            LandPatrn.Comp(iArtsize) = CreatePoly(LayerNumber.Comp, ptT1, DimMod.Top, pad, 0, 0, False, "", False)
         Next iPin
 
     End Sub
@@ -294,7 +294,7 @@ Partial Module ModuleQuadCalc
 
         iArtsize = GetCompArtSize()
         ReDim Preserve LandPatrn.Comp(iArtsize)
-        LandPatrn.Comp(iArtsize) = CreateRect(CType(21, LayerNumber), ptL1, DimMod.Front, rctpad, 0, "", False)
+        LandPatrn.Comp(iArtsize) = CreateRect(LayerNumber.Comp, ptL1, DimMod.Front, rctpad, 0, "", False)
         ptL1.X = -ThisDoc.Comp.Dimens.L1.nom / 2 'center about 0,0
         ' The line starts at the left body end and its end point is the offset (L1, 0), so it
         ' spans the whole body width.
@@ -303,7 +303,7 @@ Partial Module ModuleQuadCalc
         ptT1.Y = 0
         iArtsize = GetCompArtSize()
         ReDim Preserve LandPatrn.Comp(iArtsize)
-        LandPatrn.Comp(iArtsize) = CreateLine(CType(21, LayerNumber), ptL1, DimMod.Front, ptT1, 0, "")
+        LandPatrn.Comp(iArtsize) = CreateLine(LayerNumber.Comp, ptL1, DimMod.Front, ptT1, 0, "")
 
         'Pins
         rctpad.size.H = ThisDoc.Comp.Dimens.H1.max - slThckns
@@ -316,7 +316,7 @@ Partial Module ModuleQuadCalc
             If ThisDoc.Comp.Pins.Pin(iPin).bShow Then
                 iArtsize = GetCompArtSize()
                 ReDim Preserve LandPatrn.Comp(iArtsize)
-                LandPatrn.Comp(iArtsize) = CreateRect(CType(21, LayerNumber), ptL1, DimMod.Front, rctpad, 0, "", False)
+                LandPatrn.Comp(iArtsize) = CreateRect(LayerNumber.Comp, ptL1, DimMod.Front, rctpad, 0, "", False)
             End If
         Next iPin
 
@@ -328,7 +328,7 @@ Partial Module ModuleQuadCalc
                 ptL1.X = ThisDoc.Comp.Pins.Pin(iPin).Loc.X 'center about original dimension.
                 iArtsize = GetCompArtSize()
                 ReDim Preserve LandPatrn.Comp(iArtsize)
-                LandPatrn.Comp(iArtsize) = CreateRect(CType(21, LayerNumber), ptL1, DimMod.Front, rctpad, 0, "", True)
+                LandPatrn.Comp(iArtsize) = CreateRect(LayerNumber.Comp, ptL1, DimMod.Front, rctpad, 0, "", True)
             End If
         Next iPin
 
@@ -338,11 +338,11 @@ Partial Module ModuleQuadCalc
         ptL1.X = -slBtwPns 'distance from center line to inside edge of pad
         iArtsize = GetCompArtSize()
         ReDim Preserve LandPatrn.Comp(iArtsize)
-        LandPatrn.Comp(iArtsize) = CreateRect(CType(21, LayerNumber), ptL1, DimMod.Front, rctpad, 0, "H", False)
+        LandPatrn.Comp(iArtsize) = CreateRect(LayerNumber.Comp, ptL1, DimMod.Front, rctpad, 0, "H", False)
         ptL1.X = slBtwPns
         iArtsize = GetCompArtSize()
         ReDim Preserve LandPatrn.Comp(iArtsize)
-        LandPatrn.Comp(iArtsize) = CreateRect(CType(21, LayerNumber), ptL1, DimMod.Front, rctpad, 0, "H", False)
+        LandPatrn.Comp(iArtsize) = CreateRect(LayerNumber.Comp, ptL1, DimMod.Front, rctpad, 0, "H", False)
 
         'Dimensions ****************************************************
         'L1

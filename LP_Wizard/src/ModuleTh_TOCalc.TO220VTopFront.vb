@@ -53,7 +53,7 @@ Partial Module ModuleTh_TOCalc
                 ' ReDim Preserve grows Comp to hold it before assignment.
                 i = GetCompArtSize()
                 ReDim Preserve LandPatrn.Comp(i)
-                LandPatrn.Comp(i) = CreateRect(CType(21, LayerNumber), Lead, DimMod.Top, tmp, 0, "H", False)
+                LandPatrn.Comp(i) = CreateRect(LayerNumber.Comp, Lead, DimMod.Top, tmp, 0, "H", False)
 
                 ' A pin exactly at the window center gets only the T1 by W1 rect at its location;
                 ' neither branch adds a run.
@@ -69,7 +69,7 @@ Partial Module ModuleTh_TOCalc
 
                         i = GetCompArtSize()
                         ReDim Preserve LandPatrn.Comp(i)
-                        LandPatrn.Comp(i) = CreateRect(CType(21, LayerNumber), Lead, DimMod.Top, tmp, 0, "H", False)
+                        LandPatrn.Comp(i) = CreateRect(LayerNumber.Comp, Lead, DimMod.Top, tmp, 0, "H", False)
 
                         tmp.size.W = Round5(BodyLt - LandPatrn.Pins(iPin).Loc.X + ThisDoc.Comp.Dimens.T1.half)
                         tmp.size.halfW = CalcHalf(tmp.size.W)
@@ -77,7 +77,7 @@ Partial Module ModuleTh_TOCalc
 
                         i = GetCompArtSize()
                         ReDim Preserve LandPatrn.Comp(i)
-                        LandPatrn.Comp(i) = CreateRect(CType(21, LayerNumber), Lead, DimMod.Top, tmp, 0, "", False)
+                        LandPatrn.Comp(i) = CreateRect(LayerNumber.Comp, Lead, DimMod.Top, tmp, 0, "", False)
                     Else
                         ' if pin totally left of body
                         tmp.size.W = Round5(LeadWindow.Loc.X - LandPatrn.Pins(iPin).Loc.X + ThisDoc.Comp.Dimens.T1.nom)
@@ -87,7 +87,7 @@ Partial Module ModuleTh_TOCalc
 
                         i = GetCompArtSize()
                         ReDim Preserve LandPatrn.Comp(i)
-                        LandPatrn.Comp(i) = CreateRect(CType(21, LayerNumber), Lead, DimMod.Top, tmp, 0, "H", False)
+                        LandPatrn.Comp(i) = CreateRect(LayerNumber.Comp, Lead, DimMod.Top, tmp, 0, "H", False)
                     End If
 
                 ElseIf LandPatrn.Pins(iPin).Loc.X > LeadWindow.Loc.X Then
@@ -104,7 +104,7 @@ Partial Module ModuleTh_TOCalc
 
                         i = GetCompArtSize()
                         ReDim Preserve LandPatrn.Comp(i)
-                        LandPatrn.Comp(i) = CreateRect(CType(21, LayerNumber), Lead, DimMod.Top, tmp, 0, "H", False)
+                        LandPatrn.Comp(i) = CreateRect(LayerNumber.Comp, Lead, DimMod.Top, tmp, 0, "H", False)
 
                         tmp.size.W = Round5(LandPatrn.Pins(iPin).Loc.X - TabRt + ThisDoc.Comp.Dimens.T1.half)
                         tmp.size.halfW = CalcHalf(tmp.size.W)
@@ -114,7 +114,7 @@ Partial Module ModuleTh_TOCalc
 
                         i = GetCompArtSize()
                         ReDim Preserve LandPatrn.Comp(i)
-                        LandPatrn.Comp(i) = CreateRect(CType(21, LayerNumber), Lead, DimMod.Top, tmp, 0, "", False)
+                        LandPatrn.Comp(i) = CreateRect(LayerNumber.Comp, Lead, DimMod.Top, tmp, 0, "", False)
                     Else
                         ' pin totally right of body
                         tmp.size.W = Round5(LandPatrn.Pins(iPin).Loc.X - LeadWindow.Loc.X + ThisDoc.Comp.Dimens.T1.nom)
@@ -123,7 +123,7 @@ Partial Module ModuleTh_TOCalc
 
                         i = GetCompArtSize()
                         ReDim Preserve LandPatrn.Comp(i)
-                        LandPatrn.Comp(i) = CreateRect(CType(21, LayerNumber), Lead, DimMod.Top, tmp, 0, "H", False)
+                        LandPatrn.Comp(i) = CreateRect(LayerNumber.Comp, Lead, DimMod.Top, tmp, 0, "H", False)
                     End If
                 End If
 
@@ -146,7 +146,7 @@ Partial Module ModuleTh_TOCalc
 
         i = GetCompArtSize()
         ReDim Preserve LandPatrn.Comp(i)
-        LandPatrn.Comp(i) = CreateRect(CType(21, LayerNumber), Lead, DimMod.Top, tmp, 0, "", False)
+        LandPatrn.Comp(i) = CreateRect(LayerNumber.Comp, Lead, DimMod.Top, tmp, 0, "", False)
 
         Lead.Y = 0
         Dim Angle As Double
@@ -184,7 +184,7 @@ Partial Module ModuleTh_TOCalc
 
         i = GetCompArtSize()
         ReDim Preserve LandPatrn.Comp(i)
-        LandPatrn.Comp(i) = CreatePoly(CType(21, LayerNumber), Lead, DimMod.Top, SgmntArr, 0, 0, False, "", False)
+        LandPatrn.Comp(i) = CreatePoly(LayerNumber.Comp, Lead, DimMod.Top, SgmntArr, 0, 0, False, "", False)
 
         If ThisDoc.Comp.Dimens.A.nom > ThisDoc.Comp.Dimens.A.nom Then
             Lead.X = ThisDoc.Comp.Dimens.H1.half - TabTh
@@ -195,14 +195,14 @@ Partial Module ModuleTh_TOCalc
 
             i = GetCompArtSize()
             ReDim Preserve LandPatrn.Comp(i)
-            LandPatrn.Comp(i) = CreateLine(CType(21, LayerNumber), Lead, DimMod.Top, Loc, 0, "")
+            LandPatrn.Comp(i) = CreateLine(LayerNumber.Comp, Lead, DimMod.Top, Loc, 0, "")
 
             Lead.Y = -tmp.size.halfH
             Loc.Y = -Loc.Y
 
             i = GetCompArtSize()
             ReDim Preserve LandPatrn.Comp(i)
-            LandPatrn.Comp(i) = CreateLine(CType(21, LayerNumber), Lead, DimMod.Top, Loc, 0, "")
+            LandPatrn.Comp(i) = CreateLine(LayerNumber.Comp, Lead, DimMod.Top, Loc, 0, "")
         End If
 
         i = GetDimArtSize()
@@ -309,7 +309,7 @@ Partial Module ModuleTh_TOCalc
 
             ctr = GetCompArtSize()
             ReDim Preserve LandPatrn.Comp(ctr)
-            LandPatrn.Comp(ctr) = CreateRect(CType(21, LayerNumber), Lead, DimMod.Front, tmp, 0, "", False)
+            LandPatrn.Comp(ctr) = CreateRect(LayerNumber.Comp, Lead, DimMod.Front, tmp, 0, "", False)
 
         ElseIf (ThisDoc.Comp.Pins.Pin(1).Loc.X = LeadWindow.Loc.X) _
             Or (ThisDoc.Comp.Pins.Pin(2).Loc.X = LeadWindow.Loc.X) Then
@@ -438,7 +438,7 @@ Partial Module ModuleTh_TOCalc
 
         ctr = GetCompArtSize()
         ReDim Preserve LandPatrn.Comp(ctr)
-        LandPatrn.Comp(ctr) = CreatePoly(CType(21, LayerNumber), Body, DimMod.Front, SgmntArr, 0, 0, True, "", False)
+        LandPatrn.Comp(ctr) = CreatePoly(LayerNumber.Comp, Body, DimMod.Front, SgmntArr, 0, 0, True, "", False)
 
         ' Add Tab
 
@@ -453,7 +453,7 @@ Partial Module ModuleTh_TOCalc
 
         ctr = GetCompArtSize()
         ReDim Preserve LandPatrn.Comp(ctr)
-        LandPatrn.Comp(ctr) = CreateRect(CType(21, LayerNumber), Body, DimMod.Front, Tab, 0, "", False)
+        LandPatrn.Comp(ctr) = CreateRect(LayerNumber.Comp, Body, DimMod.Front, Tab, 0, "", False)
 
         ' Plastic Shim Line
 
@@ -465,7 +465,7 @@ Partial Module ModuleTh_TOCalc
         Shim.Y = 0
         ctr = GetCompArtSize()
         ReDim Preserve LandPatrn.Comp(ctr)
-        LandPatrn.Comp(ctr) = CreateLine(CType(21, LayerNumber), Body, DimMod.Front, Shim, 0, "H")
+        LandPatrn.Comp(ctr) = CreateLine(LayerNumber.Comp, Body, DimMod.Front, Shim, 0, "H")
 
         ' Add K dimension
 

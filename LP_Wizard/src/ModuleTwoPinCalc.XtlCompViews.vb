@@ -26,7 +26,7 @@ Partial Module ModuleTwoPinCalc
             iArt = GetCompArtSize()
             ' Preserve keeps the shapes already added; a plain ReDim would clear them.
             ReDim Preserve LandPatrn.Comp(iArt)
-            LandPatrn.Comp(iArt) = CreateRect(CType(21, LPCore.LayerNumber), Loc, DimMod.Top, Rect, 0, "", False)
+            LandPatrn.Comp(iArt) = CreateRect(LPCore.LayerNumber.Comp, Loc, DimMod.Top, Rect, 0, "", False)
 
             Dim dHalfBdy As Double = (.Comp.Dimens.A.nom - 0.2) / 2
             Dim dArc As Double = (.Comp.Dimens.B.nom - 0.2) / 2
@@ -58,7 +58,7 @@ Partial Module ModuleTwoPinCalc
             '
             iArt = GetCompArtSize()
             ReDim Preserve LandPatrn.Comp(iArt)
-            LandPatrn.Comp(iArt) = CreatePoly(CType(21, LPCore.LayerNumber), Loc, DimMod.Top, PlySgmnt, 0, 0, True, "", False)
+            LandPatrn.Comp(iArt) = CreatePoly(LPCore.LayerNumber.Comp, Loc, DimMod.Top, PlySgmnt, 0, 0, True, "", False)
         End With
 
         With ThisDoc
@@ -73,12 +73,12 @@ Partial Module ModuleTwoPinCalc
             Loc.Y = 0
             iArt = GetCompArtSize()
             ReDim Preserve LandPatrn.Comp(iArt)
-            LandPatrn.Comp(iArt) = CreateRect(CType(21, LPCore.LayerNumber), Loc, DimMod.Top, Rect, 0, "", False)
+            LandPatrn.Comp(iArt) = CreateRect(LPCore.LayerNumber.Comp, Loc, DimMod.Top, Rect, 0, "", False)
 
             Loc.X = X
             iArt = GetCompArtSize()
             ReDim Preserve LandPatrn.Comp(iArt)
-            LandPatrn.Comp(iArt) = CreateRect(CType(21, LPCore.LayerNumber), Loc, DimMod.Top, Rect, 0, "", False)
+            LandPatrn.Comp(iArt) = CreateRect(LPCore.LayerNumber.Comp, Loc, DimMod.Top, Rect, 0, "", False)
 
             ' How far the T1-long lead end reaches past the body edge; with L1 = 5, A = 4 and T1 =
             ' 0.8 this is 0.3.
@@ -103,7 +103,7 @@ Partial Module ModuleTwoPinCalc
             '
             iArt = GetCompArtSize()
             ReDim Preserve LandPatrn.Comp(iArt)
-            LandPatrn.Comp(iArt) = CreatePoly(CType(21, LPCore.LayerNumber), Loc, DimMod.Top, PlySgmnt, 0, 0, True, "H", False)
+            LandPatrn.Comp(iArt) = CreatePoly(LPCore.LayerNumber.Comp, Loc, DimMod.Top, PlySgmnt, 0, 0, True, "H", False)
 
             Loc.X = .Comp.Dimens.A.nom / 2
             'line, right
@@ -114,7 +114,7 @@ Partial Module ModuleTwoPinCalc
             '
             iArt = GetCompArtSize()
             ReDim Preserve LandPatrn.Comp(iArt)
-            LandPatrn.Comp(iArt) = CreatePoly(CType(21, LPCore.LayerNumber), Loc, DimMod.Top, PlySgmnt, 0, 0, True, "H", False)
+            LandPatrn.Comp(iArt) = CreatePoly(LPCore.LayerNumber.Comp, Loc, DimMod.Top, PlySgmnt, 0, 0, True, "H", False)
 
             X = .Comp.Dimens.L1.nom / 2
             Dim Y As Double = .Comp.Dimens.W1.nom / 2
@@ -205,7 +205,7 @@ Partial Module ModuleTwoPinCalc
 
             iArt = GetCompArtSize()
             ReDim Preserve LandPatrn.Comp(iArt)
-            LandPatrn.Comp(iArt) = CreatePoly(CType(21, LPCore.LayerNumber), Loc, DimMod.Front, PlySgmnt, 0, 0, True, "", False)
+            LandPatrn.Comp(iArt) = CreatePoly(LPCore.LayerNumber.Comp, Loc, DimMod.Front, PlySgmnt, 0, 0, True, "", False)
 
             Loc.X = .Comp.Dimens.L1.nom / 2 - .Comp.Dimens.T1.nom
 
@@ -218,7 +218,7 @@ Partial Module ModuleTwoPinCalc
 
             iArt = GetCompArtSize()
             ReDim Preserve LandPatrn.Comp(iArt)
-            LandPatrn.Comp(iArt) = CreatePoly(CType(21, LPCore.LayerNumber), Loc, DimMod.Front, PlySgmnt, 0, 0, True, "", False)
+            LandPatrn.Comp(iArt) = CreatePoly(LPCore.LayerNumber.Comp, Loc, DimMod.Front, PlySgmnt, 0, 0, True, "", False)
 
             '.Next drawing
             dXW2 = .Comp.Dimens.A.nom / 2
@@ -229,7 +229,7 @@ Partial Module ModuleTwoPinCalc
             Loc.Y = dStdOff + dBdyH / 2
             iArt = GetCompArtSize()
             ReDim Preserve LandPatrn.Comp(iArt)
-            LandPatrn.Comp(iArt) = CreateRect(CType(21, LPCore.LayerNumber), Loc, DimMod.Front, Rect, 0, "", False)
+            LandPatrn.Comp(iArt) = CreateRect(LPCore.LayerNumber.Comp, Loc, DimMod.Front, Rect, 0, "", False)
 
             Rect.size.H = dH3
             ' The band is inset by dC2 = 0.2 on each side of the body.
@@ -239,7 +239,7 @@ Partial Module ModuleTwoPinCalc
             Loc.Y = dStdOff + dBdyH + dH3 / 2
             iArt = GetCompArtSize()
             ReDim Preserve LandPatrn.Comp(iArt)
-            LandPatrn.Comp(iArt) = CreateRect(CType(21, LPCore.LayerNumber), Loc, DimMod.Front, Rect, 0, "", False)
+            LandPatrn.Comp(iArt) = CreateRect(LPCore.LayerNumber.Comp, Loc, DimMod.Front, Rect, 0, "", False)
 
             dXW2 = -(.Comp.Dimens.L1.nom / 2)
             dYW2 = .Comp.Dimens.H1.max
@@ -325,7 +325,7 @@ Partial Module ModuleTwoPinCalc
         Loc.Y = 0
         iArt = GetCompArtSize()
         ReDim Preserve LandPatrn.Comp(iArt)
-        LandPatrn.Comp(iArt) = CreateRect(CType(21, LPCore.LayerNumber), Loc, DimMod.Side, Rect, 0, "", False)
+        LandPatrn.Comp(iArt) = CreateRect(LPCore.LayerNumber.Comp, Loc, DimMod.Side, Rect, 0, "", False)
 
         Rect.size.W = dH1
         Rect.size.H = ThisDoc.Comp.Dimens.W1.nom
@@ -333,7 +333,7 @@ Partial Module ModuleTwoPinCalc
         Loc.Y = 0
         iArt = GetCompArtSize()
         ReDim Preserve LandPatrn.Comp(iArt)
-        LandPatrn.Comp(iArt) = CreateRect(CType(21, LPCore.LayerNumber), Loc, DimMod.Side, Rect, 0, "", False)
+        LandPatrn.Comp(iArt) = CreateRect(LPCore.LayerNumber.Comp, Loc, DimMod.Side, Rect, 0, "", False)
 
         Rect.size.W = dBdyH
         Rect.size.H = ThisDoc.Comp.Dimens.B.nom
@@ -341,7 +341,7 @@ Partial Module ModuleTwoPinCalc
         Loc.Y = 0
         iArt = GetCompArtSize()
         ReDim Preserve LandPatrn.Comp(iArt)
-        LandPatrn.Comp(iArt) = CreateRect(CType(21, LPCore.LayerNumber), Loc, DimMod.Side, Rect, 0, "", False)
+        LandPatrn.Comp(iArt) = CreateRect(LPCore.LayerNumber.Comp, Loc, DimMod.Side, Rect, 0, "", False)
 
         Rect.size.W = H3
         ' 0.1 narrower on each side, matching the inset outline in the top view.
@@ -350,7 +350,7 @@ Partial Module ModuleTwoPinCalc
         Loc.X = dH1 + dBdyH + H3 / 2
         iArt = GetCompArtSize()
         ReDim Preserve LandPatrn.Comp(iArt)
-        LandPatrn.Comp(iArt) = CreateRect(CType(21, LPCore.LayerNumber), Loc, DimMod.Side, Rect, 0, "", False)
+        LandPatrn.Comp(iArt) = CreateRect(LPCore.LayerNumber.Comp, Loc, DimMod.Side, Rect, 0, "", False)
 
         ' B is taken at the top of the body, 0.3 + 0.5 = 0.8.
         dYW2 = dH1 + dBdyH

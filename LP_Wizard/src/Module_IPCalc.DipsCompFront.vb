@@ -37,7 +37,7 @@ Partial Module Module_IPCalc
                 c = GetCompArtSize()
                 ' ReDim Preserve keeps the shapes already stored while it resizes Comp to index c.
                 ReDim Preserve Globals.LandPatrn.Comp(c)
-                Globals.LandPatrn.Comp(c) = CreateRect(CType(21, LPCore.LayerNumber), FrptA, Globals.DimMod.Front, Rect, 0, "", False)
+                Globals.LandPatrn.Comp(c) = CreateRect(LPCore.LayerNumber.Comp, FrptA, Globals.DimMod.Front, Rect, 0, "", False)
                 ' Build keeps the body's top edge, because the pads are stacked from it.
                 Build = FrptA.Y + Rect.size.halfH
 
@@ -52,12 +52,12 @@ Partial Module Module_IPCalc
                 ' Left pad
                 c = GetCompArtSize()
                 ReDim Preserve Globals.LandPatrn.Comp(c)
-                Globals.LandPatrn.Comp(c) = CreateRect(CType(21, LPCore.LayerNumber), FrptA, Globals.DimMod.Front, Rect, 0, "", False)
+                Globals.LandPatrn.Comp(c) = CreateRect(LPCore.LayerNumber.Comp, FrptA, Globals.DimMod.Front, Rect, 0, "", False)
                 ' Right pad
                 FrptA.X = Globals.LandPatrn.Dimens.halfC1
                 c = GetCompArtSize()
                 ReDim Preserve Globals.LandPatrn.Comp(c)
-                Globals.LandPatrn.Comp(c) = CreateRect(CType(21, LPCore.LayerNumber), FrptA, Globals.DimMod.Front, Rect, 0, "", False)
+                Globals.LandPatrn.Comp(c) = CreateRect(LPCore.LayerNumber.Comp, FrptA, Globals.DimMod.Front, Rect, 0, "", False)
 
                 Rect.size.H = Globals.ThisDoc.Comp.Dimens.K.min
                 ' A standoff is 2.5 * d2 wide. The K callout's PtB at halfC1 + 1.25 * d2 uses this
@@ -70,12 +70,12 @@ Partial Module Module_IPCalc
                 ' Left standoff
                 c = GetCompArtSize()
                 ReDim Preserve Globals.LandPatrn.Comp(c)
-                Globals.LandPatrn.Comp(c) = CreateRect(CType(21, LPCore.LayerNumber), FrptA, Globals.DimMod.Front, Rect, 0, "", False)
+                Globals.LandPatrn.Comp(c) = CreateRect(LPCore.LayerNumber.Comp, FrptA, Globals.DimMod.Front, Rect, 0, "", False)
                 ' Right standoff
                 FrptA.X = Globals.LandPatrn.Dimens.halfC1
                 c = GetCompArtSize()
                 ReDim Preserve Globals.LandPatrn.Comp(c)
-                Globals.LandPatrn.Comp(c) = CreateRect(CType(21, LPCore.LayerNumber), FrptA, Globals.DimMod.Front, Rect, 0, "", False)
+                Globals.LandPatrn.Comp(c) = CreateRect(LPCore.LayerNumber.Comp, FrptA, Globals.DimMod.Front, Rect, 0, "", False)
 
                 ' Leads
                 ReDim Pts(2)
@@ -101,14 +101,14 @@ Partial Module Module_IPCalc
 
                 c = GetCompArtSize()
                 ReDim Preserve Globals.LandPatrn.Comp(c)
-                Globals.LandPatrn.Comp(c) = CreatePoly(CType(21, LPCore.LayerNumber), FrptA, Globals.DimMod.Front, Pts, 0, 0, True, "", False)
+                Globals.LandPatrn.Comp(c) = CreatePoly(LPCore.LayerNumber.Comp, FrptA, Globals.DimMod.Front, Pts, 0, 0, True, "", False)
 
                 ' The same offsets are reused, so the right lead is an exact copy moved to
                 ' +halfC1.
                 FrptA.X = Globals.LandPatrn.Dimens.halfC1 - Globals.ThisDoc.Comp.Dimens.d2.half
                 c = GetCompArtSize()
                 ReDim Preserve Globals.LandPatrn.Comp(c)
-                Globals.LandPatrn.Comp(c) = CreatePoly(CType(21, LPCore.LayerNumber), FrptA, Globals.DimMod.Front, Pts, 0, 0, True, "", False)
+                Globals.LandPatrn.Comp(c) = CreatePoly(LPCore.LayerNumber.Comp, FrptA, Globals.DimMod.Front, Pts, 0, 0, True, "", False)
 
                 ' Dimensions
                 ' A
@@ -186,7 +186,7 @@ Partial Module Module_IPCalc
                 FrptA.Y = Globals.ThisDoc.Comp.Dimens.h2.max
                 c = GetCompArtSize()
                 ReDim Preserve Globals.LandPatrn.Comp(c)
-                Globals.LandPatrn.Comp(c) = CreatePoly(CType(21, LPCore.LayerNumber), FrptA, Globals.DimMod.Front, Pts, 0, 0, True, "", False)
+                Globals.LandPatrn.Comp(c) = CreatePoly(LPCore.LayerNumber.Comp, FrptA, Globals.DimMod.Front, Pts, 0, 0, True, "", False)
 
                 ' Component Pin 1/ Lead 1 Indicator
                 Rect.size.H = Globals.ThisDoc.Comp.Dimens.K.min
@@ -200,7 +200,7 @@ Partial Module Module_IPCalc
                 FrptA.Y = Globals.ThisDoc.Comp.Dimens.h2.max + Rect.size.halfH
                 c = GetCompArtSize()
                 ReDim Preserve Globals.LandPatrn.Comp(c)
-                Globals.LandPatrn.Comp(c) = CreateRect(CType(21, LPCore.LayerNumber), FrptA, Globals.DimMod.Front, Rect, 0, "", False)
+                Globals.LandPatrn.Comp(c) = CreateRect(LPCore.LayerNumber.Comp, FrptA, Globals.DimMod.Front, Rect, 0, "", False)
 
                 If Globals.ThisDoc.Comp.Misc.LeadShp = 1 Then
                     ReDim Pts(3)
@@ -230,12 +230,12 @@ Partial Module Module_IPCalc
 
                     c = GetCompArtSize()
                     ReDim Preserve Globals.LandPatrn.Comp(c)
-                    Globals.LandPatrn.Comp(c) = CreatePoly(CType(21, LPCore.LayerNumber), FrptA, Globals.DimMod.Front, Pts, 0, 0, True, "", False)
+                    Globals.LandPatrn.Comp(c) = CreatePoly(LPCore.LayerNumber.Comp, FrptA, Globals.DimMod.Front, Pts, 0, 0, True, "", False)
 
                     FrptA.X = Globals.LandPatrn.Dimens.halfC1 - Globals.ThisDoc.Comp.Dimens.W1.half
                     c = GetCompArtSize()
                     ReDim Preserve Globals.LandPatrn.Comp(c)
-                    Globals.LandPatrn.Comp(c) = CreatePoly(CType(21, LPCore.LayerNumber), FrptA, Globals.DimMod.Front, Pts, 0, 0, True, "", False)
+                    Globals.LandPatrn.Comp(c) = CreatePoly(LPCore.LayerNumber.Comp, FrptA, Globals.DimMod.Front, Pts, 0, 0, True, "", False)
                 Else
                     LeadLength = Globals.LandPatrn.Dimens.halfC1
                     ' The lead spans zero to h2.max + K.min. The centre point at halfH gives that
@@ -251,12 +251,12 @@ Partial Module Module_IPCalc
                     FrptA.Y = Rect.size.halfH
                     c = GetCompArtSize()
                     ReDim Preserve Globals.LandPatrn.Comp(c)
-                    Globals.LandPatrn.Comp(c) = CreateRect(CType(21, LPCore.LayerNumber), FrptA, Globals.DimMod.Front, Rect, 0, "", False)
+                    Globals.LandPatrn.Comp(c) = CreateRect(LPCore.LayerNumber.Comp, FrptA, Globals.DimMod.Front, Rect, 0, "", False)
 
                     FrptA.X = LeadLength
                     c = GetCompArtSize()
                     ReDim Preserve Globals.LandPatrn.Comp(c)
-                    Globals.LandPatrn.Comp(c) = CreateRect(CType(21, LPCore.LayerNumber), FrptA, Globals.DimMod.Front, Rect, 0, "", False)
+                    Globals.LandPatrn.Comp(c) = CreateRect(LPCore.LayerNumber.Comp, FrptA, Globals.DimMod.Front, Rect, 0, "", False)
                 End If
 
                 ' Dimensions
