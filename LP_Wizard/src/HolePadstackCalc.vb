@@ -420,7 +420,7 @@ Public Class HolePadstackCalc
                 ' Equal sides use the diagonal: a 1.00 square gives 1.414 + 0.2 = 1.614 before
                 ' rounding.
                 LeadSqrt = (Math.Sqrt(2 * Math.Pow(Lead.x, 2)))
-                TempDec = CDec(LeadSqrt) + FabLvls(4).HoleOverLead
+                TempDec = LeadSqrt + FabLvls(4).HoleOverLead
                 MinFinHoleD = RoundOff(CDbl(TempDec), 0.05)
                 TempX = Lead.x
                 LeadD = TempX

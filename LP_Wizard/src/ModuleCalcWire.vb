@@ -354,7 +354,7 @@ Module ModuleCalcWire
                 LandPatrn.Pins(iCnt).Rot = 0
                 ' Via names run VIA1 to VIAn because the loop index is one ahead of the via
                 ' number.
-                LandPatrn.Pins(iCnt).Name = CStr("VIA" & iCnt - 1)
+                LandPatrn.Pins(iCnt).Name = "VIA" & iCnt - 1
                 LandPatrn.Pins(iCnt).Hole.DX = ThisDoc.Comp.Misc.SatVia.Hole
                 LandPatrn.Pins(iCnt).Hole.Plate = True
                 LandPatrn.Pins(iCnt).bShow = True

@@ -204,7 +204,7 @@ Partial Module ModuleQuadCalc
             PinFile = PinFile + 1
             'Assign Global Stacks
             ReDim Preserve Globals.LandPatrn.LandRef.Stacks(PinFile)
-            Globals.LandPatrn.LandRef.Stacks(PinFile).Pins = "pin_" & CStr(Globals.LandPatrn.Pins(Globals.ThisDoc.Comp.Pins.TtlPos).Name)
+            Globals.LandPatrn.LandRef.Stacks(PinFile).Pins = "pin_" & Globals.LandPatrn.Pins(Globals.ThisDoc.Comp.Pins.TtlPos).Name
             Globals.LandPatrn.LandRef.Stacks(PinFile).Name = Globals.LandPatrn.PadStacks(TabIndx).Name
             Globals.LandPatrn.LandRef.Stacks(PinFile).Sym = Globals.LandPatrn.PadStacks(TabIndx).Sym
         End If

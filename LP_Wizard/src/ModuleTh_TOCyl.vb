@@ -558,7 +558,7 @@ Module ModuleTh_TOCyl
 
                 p.X = LandPatrn.OriginOffset.X : p.Y = LandPatrn.OriginOffset.Y
                 Circ1.D = AssyRef.size.W : d = Calculations.ASin(AssyRef.size.W, Tab.Y)
-                Circ1.Sweep = CDbl(0.0) : Circ1.StartAngle = CDbl(0.0)
+                Circ1.Sweep = 0.0 : Circ1.StartAngle = 0.0
                 'Circ section
                 i = Artwork.GetArtworkSize()
                 ReDim Preserve LandPatrn.Artworks(i)
@@ -671,7 +671,7 @@ Module ModuleTh_TOCyl
 
             p.X = LandPatrn.OriginOffset.X : p.Y = LandPatrn.OriginOffset.Y
             d = Calculations.ASin(Circ1.D, Tab.Y)
-            Circ1.Sweep = CDbl(0.0) : Circ1.StartAngle = CDbl(0.0)
+            Circ1.Sweep = 0.0 : Circ1.StartAngle = 0.0
             'Circ section
             i = Artwork.GetArtworkSize()
             ReDim Preserve LandPatrn.Artworks(i)
@@ -817,10 +817,10 @@ Module ModuleTh_TOCyl
         ' Endpoints are relative to p. The cap is B.nom wide and Hat tall, with corners of radius
         ' Flange: the arcs have diameter 2 x Flange and turn 90 degrees each.
         BtmLn1(0).Type = Shape.Line.Name : BtmLn1(0).Line.Endpoint.Y = Hat - Flange : BtmLn1(0).Line.Endpoint.X = 0.0
-        BtmLn1(1).Type = Shape.Circ.Name : BtmLn1(1).Circ.D = Z : BtmLn1(1).Circ.StartAngle = CDbl(180.0) : BtmLn1(1).Circ.Sweep = 90.0
+        BtmLn1(1).Type = Shape.Circ.Name : BtmLn1(1).Circ.D = Z : BtmLn1(1).Circ.StartAngle = 180.0 : BtmLn1(1).Circ.Sweep = 90.0
         BtmLn1(2).Type = Shape.Line.Name : BtmLn1(2).Line.Endpoint.Y = Hat : BtmLn1(2).Line.Endpoint.X = ThisDoc.Comp.Dimens.B.nom - Flange
-        BtmLn1(3).Type = Shape.Circ.Name : BtmLn1(3).Circ.D = Z : BtmLn1(3).Circ.StartAngle = CDbl(270.0) : BtmLn1(3).Circ.Sweep = 90.0
-        BtmLn1(4).Type = Shape.Line.Name : BtmLn1(4).Line.Endpoint.Y = CDbl(0.0) : BtmLn1(4).Line.Endpoint.X = ThisDoc.Comp.Dimens.B.nom
+        BtmLn1(3).Type = Shape.Circ.Name : BtmLn1(3).Circ.D = Z : BtmLn1(3).Circ.StartAngle = 270.0 : BtmLn1(3).Circ.Sweep = 90.0
+        BtmLn1(4).Type = Shape.Line.Name : BtmLn1(4).Line.Endpoint.Y = 0.0 : BtmLn1(4).Line.Endpoint.X = ThisDoc.Comp.Dimens.B.nom
 
         Cnt = Artwork.GetCompArtSize()
         ReDim Preserve LandPatrn.Comp(Cnt)
@@ -1016,10 +1016,10 @@ Module ModuleTh_TOCyl
         'Generate main channel
         ReDim BtmLn1(4) : Z = 2.0 * Flange
         BtmLn1(0).Type = Shape.Line.Name : BtmLn1(0).Line.Endpoint.X = Hat - Flange : BtmLn1(0).Line.Endpoint.Y = 0.0
-        BtmLn1(1).Type = Shape.Circ.Name : BtmLn1(1).Circ.D = Z : BtmLn1(1).Circ.StartAngle = CDbl(270.0) : BtmLn1(1).Circ.Sweep = 90.0
+        BtmLn1(1).Type = Shape.Circ.Name : BtmLn1(1).Circ.D = Z : BtmLn1(1).Circ.StartAngle = 270.0 : BtmLn1(1).Circ.Sweep = 90.0
         BtmLn1(2).Type = Shape.Line.Name : BtmLn1(2).Line.Endpoint.X = Hat : BtmLn1(2).Line.Endpoint.Y = -ThisDoc.Comp.Dimens.B.nom + Flange
-        BtmLn1(3).Type = Shape.Circ.Name : BtmLn1(3).Circ.D = Z : BtmLn1(3).Circ.StartAngle = CDbl(0.0) : BtmLn1(3).Circ.Sweep = 90.0
-        BtmLn1(4).Type = Shape.Line.Name : BtmLn1(4).Line.Endpoint.X = CDbl(0.0) : BtmLn1(4).Line.Endpoint.Y = -ThisDoc.Comp.Dimens.B.nom
+        BtmLn1(3).Type = Shape.Circ.Name : BtmLn1(3).Circ.D = Z : BtmLn1(3).Circ.StartAngle = 0.0 : BtmLn1(3).Circ.Sweep = 90.0
+        BtmLn1(4).Type = Shape.Line.Name : BtmLn1(4).Line.Endpoint.X = 0.0 : BtmLn1(4).Line.Endpoint.Y = -ThisDoc.Comp.Dimens.B.nom
 
         Cnt = Artwork.GetCompArtSize()
         ReDim Preserve LandPatrn.Comp(Cnt)

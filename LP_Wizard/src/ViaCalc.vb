@@ -220,9 +220,9 @@ ValNOK: Me.ErrorProvider1.SetError(NumUDPad2ViaSp, "Value must be > " & NumUDPad
             Dim Current, Temp As Double
             ' This uses the stored FinishedHole in mm, not the displayed text, so the result does
             ' not depend on the display unit.
-            Temp = ((FinishedHole + 0.0504) * CDbl(1 / 25.4) / 0.002)
+            Temp = ((FinishedHole + 0.0504) * (1 / 25.4) / 0.002)
             Area55 = Math.PI * (Temp ^ 2)
-            Temp = (FinishedHole * CDbl(1 / 25.4) / 0.002)
+            Temp = (FinishedHole * (1 / 25.4) / 0.002)
             Area20 = Math.PI * (Temp ^ 2)
             Dim AreaPlated As Double = Area55 - Area20
             Current = Rounding.RoundOff(0.066101488880116 * (AreaPlated ^ 0.725), 0.01)
@@ -756,9 +756,9 @@ CalcNg: Dim PadSizeFont As Font = New Font("Microsoft Sans Serif", 16, FontStyle
         ' Diameter in mm divided by 25.4 and then by 0.002 gives the radius in mils, so both areas
         ' are in square mils. The plated area is the ring between the hole and a diameter 0.0504
         ' mm smaller.
-        Temp1 = (Utilities.CurUnit_str_2_mm_n(txtFinishedHole.Text, CurrentUnit) - 0.0504) * CDbl(1 / 25.4) / 0.002
+        Temp1 = (Utilities.CurUnit_str_2_mm_n(txtFinishedHole.Text, CurrentUnit) - 0.0504) * (1 / 25.4) / 0.002
         InnerArea = Math.PI * (Temp1 ^ 2)
-        Temp1 = Utilities.CurUnit_str_2_mm_n(txtFinishedHole.Text, CurrentUnit) * CDbl(1 / 25.4) / 0.002
+        Temp1 = Utilities.CurUnit_str_2_mm_n(txtFinishedHole.Text, CurrentUnit) * (1 / 25.4) / 0.002
 
         OuterArea = Math.PI * (Temp1 ^ 2)
         Temp4 = OuterArea - InnerArea
@@ -829,7 +829,7 @@ CalcNg: Dim PadSizeFont As Font = New Font("Microsoft Sans Serif", 16, FontStyle
 
         ' Fits to width, so MaxW drawing units fill the picture box: 422 px over 211 gives a scale
         ' of 2.
-        DrawScale = CSng(WindowW / CInt(MaxW))
+        DrawScale = CSng(WindowW / MaxW)
 
         ' The origin is the window centre in drawing units plus the home offset, which Plot resets
         ' every time.
@@ -862,7 +862,7 @@ CalcNg: Dim PadSizeFont As Font = New Font("Microsoft Sans Serif", 16, FontStyle
             ' Dividing by DrawScale turns the pixel height into drawing units, so each trace spans
             ' the full box.
             Gr.DrawLine(Pn, StartW, 0, StartW, WindowH / DrawScale)
-            StartW = StartW + CInt(TraceW + SpaceW)
+            StartW = StartW + (TraceW + SpaceW)
         Next
 
         ' Painted back to front: antipads, then pads, then holes, each later fill covering the
@@ -895,7 +895,7 @@ CalcNg: Dim PadSizeFont As Font = New Font("Microsoft Sans Serif", 16, FontStyle
         If DrawBGA = False Then Exit Sub
         Pn = New Drawing.Pen(Drawing.Color.LightGray)
         ' One pixel wide after the scale transform.
-        Pn.Width = CSng(1 / DrawScale)
+        Pn.Width = 1 / DrawScale
 
         Dim I As Integer
 
