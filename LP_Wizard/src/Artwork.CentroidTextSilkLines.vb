@@ -30,12 +30,12 @@ Partial Module Artwork
         ReDim Preserve LandPatrn.Artworks(indx)
 
         'Add new Rectangle to array of Artworks
-        LandPatrn.Artworks(indx) = CreateRect(13, Loc, "T", Rect, ThisDoc.Draft.CyLn, "", False)
+        LandPatrn.Artworks(indx) = CreateRect(LayerNumber.CY, Loc, "T", Rect, ThisDoc.Draft.CyLn, "", False)
 
         '============================================================= Add Dimens
         indx = GetDimArtSize()
         ReDim Preserve LandPatrn.DimPts(indx)
-		LandPatrn.DimPts(indx).iLyr = 13
+		LandPatrn.DimPts(indx).iLyr = LayerNumber.CY
 		LandPatrn.DimPts(indx).View = "T"
 		LandPatrn.DimPts(indx).PtA.X = Loc.X - Rect.size.halfW
 		' Dimension points use the negated Y of the artwork location.
@@ -50,7 +50,7 @@ Partial Module Artwork
 
         indx = GetDimArtSize()
         ReDim Preserve LandPatrn.DimPts(indx)
-		LandPatrn.DimPts(indx).iLyr = 13
+		LandPatrn.DimPts(indx).iLyr = LayerNumber.CY
 		LandPatrn.DimPts(indx).View = "T"
 		LandPatrn.DimPts(indx).PtA.X = Loc.X + Rect.size.halfW + CxCY
 		LandPatrn.DimPts(indx).PtA.Y = -Loc.Y - Rect.size.halfH
@@ -87,7 +87,7 @@ Partial Module Artwork
 
 		indx = GetArtworkSize()
 		ReDim Preserve LandPatrn.Artworks(indx)
-		LandPatrn.Artworks(indx) = CreateCircle(13, Loc2, "T", Circ, ThisDoc.Draft.CyLn, "", False)
+		LandPatrn.Artworks(indx) = CreateCircle(LayerNumber.CY, Loc2, "T", Circ, ThisDoc.Draft.CyLn, "", False)
 		LandPatrn.Artworks(indx).eEntityRepresentationType = Structures.sArt.EntityRepresentationType_e.WireFrame_e
 		LandPatrn.Artworks(indx).Centroid = True
 
@@ -99,7 +99,7 @@ Partial Module Artwork
 		Loc.Y = -2.0 * Loc2.Y
 		indx = GetArtworkSize()
 		ReDim Preserve LandPatrn.Artworks(indx)
-		LandPatrn.Artworks(indx) = CreateLine(13, Loc2, "T", Loc, ThisDoc.Draft.CyLn, "")
+		LandPatrn.Artworks(indx) = CreateLine(LayerNumber.CY, Loc2, "T", Loc, ThisDoc.Draft.CyLn, "")
 
 		Loc2.X = -0.5
 		Loc2.Y = 0.0#
@@ -107,7 +107,7 @@ Partial Module Artwork
 		Loc.Y = Loc2.Y
 		indx = GetArtworkSize()
 		ReDim Preserve LandPatrn.Artworks(indx)
-		LandPatrn.Artworks(indx) = CreateLine(13, Loc2, "T", Loc, ThisDoc.Draft.CyLn, "")
+		LandPatrn.Artworks(indx) = CreateLine(LayerNumber.CY, Loc2, "T", Loc, ThisDoc.Draft.CyLn, "")
 
 	End Sub
 
@@ -127,11 +127,11 @@ Partial Module Artwork
         indx = GetArtworkSize()
         ReDim Preserve LandPatrn.Artworks(indx)
         'Add new Rectangle to array of Artworks
-        LandPatrn.Artworks(indx) = CreateRect(14, Loc, "T", Rect, ThisDoc.Draft.BdyOtl, "", False)
+        LandPatrn.Artworks(indx) = CreateRect(LayerNumber.Otl, Loc, "T", Rect, ThisDoc.Draft.BdyOtl, "", False)
 
 		indx = GetDimArtSize()
 		ReDim Preserve LandPatrn.DimPts(indx)
-		LandPatrn.DimPts(indx).iLyr = 14
+		LandPatrn.DimPts(indx).iLyr = LayerNumber.Otl
 		LandPatrn.DimPts(indx).View = "T"
         LandPatrn.DimPts(indx).PtA.X = -Rect.size.W / 2.0#
         LandPatrn.DimPts(indx).PtA.Y = -Rect.size.H / 2.0#
@@ -147,7 +147,7 @@ Partial Module Artwork
 
 		indx = GetDimArtSize()
 		ReDim Preserve LandPatrn.DimPts(indx)
-		LandPatrn.DimPts(indx).iLyr = 14
+		LandPatrn.DimPts(indx).iLyr = LayerNumber.Otl
 		LandPatrn.DimPts(indx).View = "T"
         LandPatrn.DimPts(indx).PtA.X = Rect.size.W / 2.0#
         LandPatrn.DimPts(indx).PtA.Y = -Rect.size.H / 2.0#
@@ -194,7 +194,7 @@ Partial Module Artwork
 			indx = GetArtworkSize()
 			ReDim Preserve LandPatrn.Artworks(indx)
 			'Add text to the array of Artworks
-			LandPatrn.Artworks(indx) = CreateText(9, Loc, "T", ThisDoc.Draft.SilkTxt.H, Ht, Ang, strRefDes)
+			LandPatrn.Artworks(indx) = CreateText(LayerNumber.SST, Loc, "T", ThisDoc.Draft.SilkTxt.H, Ht, Ang, strRefDes)
 		End If
 
 	End Sub
@@ -253,7 +253,7 @@ Partial Module Artwork
         If Ht > 0.0# Then
 			indx = GetArtworkSize()
 			ReDim Preserve LandPatrn.Artworks(indx)
-			LandPatrn.Artworks(indx) = CreateText(11, Loc, "T", Ht, lngWd, Ang, strRefDes)
+			LandPatrn.Artworks(indx) = CreateText(LayerNumber.ADT, Loc, "T", Ht, lngWd, Ang, strRefDes)
 		End If
 
     End Sub
@@ -300,7 +300,7 @@ Partial Module Artwork
             ' Origin steps by n before each line, so the first line sits at Origin.X + n rather
             ' than at Origin.X.
             Origin.X = LP_Misc.Rounding.Round5(Origin.X + n)
-			LandPatrn.Artworks(indx) = CreateLine(11, Origin, DimMod.Top, Loc2, ThisDoc.Draft.AsyLn, "")
+			LandPatrn.Artworks(indx) = CreateLine(LayerNumber.ADT, Origin, DimMod.Top, Loc2, ThisDoc.Draft.AsyLn, "")
 		Next i
 
     End Sub
@@ -386,7 +386,7 @@ Partial Module Artwork
         '============================================================ Add height dimens
         indx = GetDimArtSize()
         ReDim Preserve LandPatrn.DimPts(indx)
-        LandPatrn.DimPts(indx).iLyr = 9
+        LandPatrn.DimPts(indx).iLyr = LayerNumber.SST
         LandPatrn.DimPts(indx).View = DimMod.Top
         'Add Height 1 Dim
         LandPatrn.DimPts(indx).PtA.X = Origin.X - Rect.size.halfW
@@ -402,7 +402,7 @@ Partial Module Artwork
 
         indx = GetDimArtSize()
         ReDim Preserve LandPatrn.DimPts(indx)
-        LandPatrn.DimPts(indx).iLyr = 9
+        LandPatrn.DimPts(indx).iLyr = LayerNumber.SST
         LandPatrn.DimPts(indx).View = DimMod.Top
         'Add Width 2 dimens
         LandPatrn.DimPts(indx).PtA.X = Origin.X + Rect.size.halfW - adj
@@ -630,7 +630,7 @@ Partial Module Artwork
                     RtnSuccess = False
                     indx = GetArtworkSize()
                     ReDim Preserve LandPatrn.Artworks(indx)
-                    LandPatrn.Artworks(indx) = CreateLine(9, NewLine.Startpoint, "T", PadCoord, ThisDoc.Draft.SilkLn, "")
+                    LandPatrn.Artworks(indx) = CreateLine(LayerNumber.SST, NewLine.Startpoint, "T", PadCoord, ThisDoc.Draft.SilkLn, "")
                 End If
             Next k
         End If

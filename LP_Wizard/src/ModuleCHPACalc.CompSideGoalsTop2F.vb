@@ -91,7 +91,7 @@ Partial Module ModuleCHPACalc
                 dim1 = 0
                 iArtElem = GetDimArtSize()
                 ReDim Preserve LandPatrn.DimPts(iArtElem)
-                LandPatrn.DimPts(iArtElem).iLyr = 21
+                LandPatrn.DimPts(iArtElem).iLyr = LayerNumber.Comp
                 LandPatrn.DimPts(iArtElem).View = DimMod.Side
                 LandPatrn.DimPts(iArtElem).PtA.X = dim1
                 ' Dimension points use the negated pin Y, the opposite sign to the Loc.Y passed to
@@ -114,7 +114,7 @@ Partial Module ModuleCHPACalc
             dim2 = ThisDoc.Comp.Dimens.W1.nom / 2
             iArtElem = GetDimArtSize()
             ReDim Preserve LandPatrn.DimPts(iArtElem)
-            LandPatrn.DimPts(iArtElem).iLyr = 21
+            LandPatrn.DimPts(iArtElem).iLyr = LayerNumber.Comp
             LandPatrn.DimPts(iArtElem).View = DimMod.Side
             LandPatrn.DimPts(iArtElem).PtA.X = dim1
             LandPatrn.DimPts(iArtElem).PtA.Y = RowOffset - dim2
@@ -169,7 +169,7 @@ Partial Module ModuleCHPACalc
                 iArtElem = GetDimArtSize()
                 ReDim Preserve LandPatrn.DimPts(iArtElem)
                 LandPatrn.DimPts(iArtElem).Value = "W1"
-                LandPatrn.DimPts(iArtElem).iLyr = 21
+                LandPatrn.DimPts(iArtElem).iLyr = LayerNumber.Comp
                 LandPatrn.DimPts(iArtElem).View = DimMod.Side
                 LandPatrn.DimPts(iArtElem).PtA.X = dim1
                 LandPatrn.DimPts(iArtElem).PtA.Y = DimVal - dim2
@@ -187,7 +187,7 @@ Partial Module ModuleCHPACalc
             dim1 = 0
             iArtElem = GetDimArtSize()
             ReDim Preserve LandPatrn.DimPts(iArtElem)
-            LandPatrn.DimPts(iArtElem).iLyr = 21
+            LandPatrn.DimPts(iArtElem).iLyr = LayerNumber.Comp
             LandPatrn.DimPts(iArtElem).View = DimMod.Side
             LandPatrn.DimPts(iArtElem).PtA.X = dim1
             LandPatrn.DimPts(iArtElem).PtA.Y = -ThisDoc.Comp.Pins.Pin(iPin).Loc.Y
@@ -207,7 +207,7 @@ Partial Module ModuleCHPACalc
             iArtElem = GetDimArtSize()
             ReDim Preserve LandPatrn.DimPts(iArtElem)
             LandPatrn.DimPts(iArtElem).Value = "W2"
-            LandPatrn.DimPts(iArtElem).iLyr = 21
+            LandPatrn.DimPts(iArtElem).iLyr = LayerNumber.Comp
             LandPatrn.DimPts(iArtElem).View = DimMod.Side
             LandPatrn.DimPts(iArtElem).PtA.X = dim1
             LandPatrn.DimPts(iArtElem).PtA.Y = DimVal - dim2
@@ -258,7 +258,7 @@ Partial Module ModuleCHPACalc
                 dim1 = 0
                 iArtElem = GetDimArtSize()
                 ReDim Preserve LandPatrn.DimPts(iArtElem)
-                LandPatrn.DimPts(iArtElem).iLyr = 21
+                LandPatrn.DimPts(iArtElem).iLyr = LayerNumber.Comp
                 LandPatrn.DimPts(iArtElem).View = DimMod.Side
                 LandPatrn.DimPts(iArtElem).PtA.X = dim1
                 LandPatrn.DimPts(iArtElem).PtA.Y = -ThisDoc.Comp.Pins.Pin(iPin).Loc.Y
@@ -277,7 +277,7 @@ Partial Module ModuleCHPACalc
             dim2 = ThisDoc.Comp.Dimens.W1.nom / 2
             iArtElem = GetDimArtSize()
             ReDim Preserve LandPatrn.DimPts(iArtElem)
-            LandPatrn.DimPts(iArtElem).iLyr = 21
+            LandPatrn.DimPts(iArtElem).iLyr = LayerNumber.Comp
             LandPatrn.DimPts(iArtElem).View = DimMod.Side
             LandPatrn.DimPts(iArtElem).PtA.X = dim1
             LandPatrn.DimPts(iArtElem).PtA.Y = RowOffset - dim2
@@ -312,7 +312,7 @@ Partial Module ModuleCHPACalc
                 dim1 = 0
                 iArtElem = GetDimArtSize()
                 ReDim Preserve LandPatrn.DimPts(iArtElem)
-                LandPatrn.DimPts(iArtElem).iLyr = 21
+                LandPatrn.DimPts(iArtElem).iLyr = LayerNumber.Comp
                 LandPatrn.DimPts(iArtElem).View = DimMod.Side
                 LandPatrn.DimPts(iArtElem).PtA.X = dim1
                 LandPatrn.DimPts(iArtElem).PtA.Y = -ThisDoc.Comp.Pins.Pin(iPin).Loc.Y
@@ -331,7 +331,7 @@ Partial Module ModuleCHPACalc
             dim2 = ThisDoc.Comp.Dimens.W1.nom / 2
             iArtElem = GetDimArtSize()
             ReDim Preserve LandPatrn.DimPts(iArtElem)
-            LandPatrn.DimPts(iArtElem).iLyr = 21
+            LandPatrn.DimPts(iArtElem).iLyr = LayerNumber.Comp
             LandPatrn.DimPts(iArtElem).View = DimMod.Side
             LandPatrn.DimPts(iArtElem).PtA.X = dim1
             LandPatrn.DimPts(iArtElem).PtA.Y = RowOffset - dim2
@@ -352,7 +352,7 @@ Partial Module ModuleCHPACalc
         dim2 = ThisDoc.Comp.Dimens.L2.nom / 2
         iArtElem = GetDimArtSize()
         ReDim Preserve LandPatrn.DimPts(iArtElem)
-        LandPatrn.DimPts(iArtElem).iLyr = 21 'LayerNumber.Comp
+        LandPatrn.DimPts(iArtElem).iLyr = LayerNumber.Comp
         LandPatrn.DimPts(iArtElem).View = DimMod.Side
         LandPatrn.DimPts(iArtElem).PtA.X = DimVal
         LandPatrn.DimPts(iArtElem).PtA.Y = -dim2

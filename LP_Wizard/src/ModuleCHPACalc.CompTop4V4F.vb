@@ -95,12 +95,12 @@ Partial Module ModuleCHPACalc
             ReDim Preserve LandPatrn.Comp(ArtSize)
             If LandPatrn.Pins(Pad).bShow Then
                 If LandPatrn.Pins(Pad).Map = 1 Or LandPatrn.Pins(Pad).Map = iPad Then
-                    LandPatrn.Comp(ArtSize) = CreatePoly(21, Pin, DimMod.Top, Poly2D4, 0, Rotate, False, "", False)
+                    LandPatrn.Comp(ArtSize) = CreatePoly(LayerNumber.Comp, Pin, DimMod.Top, Poly2D4, 0, Rotate, False, "", False)
                 Else
-                    LandPatrn.Comp(ArtSize) = CreatePoly(21, Pin, DimMod.Top, Poly2D, 0, Rotate, False, "", False)
+                    LandPatrn.Comp(ArtSize) = CreatePoly(LayerNumber.Comp, Pin, DimMod.Top, Poly2D, 0, Rotate, False, "", False)
                 End If
             Else
-                LandPatrn.Comp(ArtSize) = CreateLine(21, Pin, DimMod.Top, LineEnd, 0, "")
+                LandPatrn.Comp(ArtSize) = CreateLine(LayerNumber.Comp, Pin, DimMod.Top, LineEnd, 0, "")
             End If
         Next
 
@@ -115,11 +115,11 @@ Partial Module ModuleCHPACalc
             LineEnd.Y = -PadSize
             ArtSize = GetCompArtSize()
             ReDim Preserve LandPatrn.Comp(ArtSize)
-            LandPatrn.Comp(ArtSize) = CreateLine(21, Pin, DimMod.Top, LineEnd, 0, "")
+            LandPatrn.Comp(ArtSize) = CreateLine(LayerNumber.Comp, Pin, DimMod.Top, LineEnd, 0, "")
             Pin.X = HousingHalfW1
             ArtSize = GetCompArtSize()
             ReDim Preserve LandPatrn.Comp(ArtSize)
-            LandPatrn.Comp(ArtSize) = CreateLine(21, Pin, DimMod.Top, LineEnd, 0, "")
+            LandPatrn.Comp(ArtSize) = CreateLine(LayerNumber.Comp, Pin, DimMod.Top, LineEnd, 0, "")
             Pin.Y = Pin.Y - ThisDoc.Comp.Dimens.Pitch
         Next
 
@@ -174,9 +174,9 @@ Partial Module ModuleCHPACalc
                 ArtSize = GetCompArtSize()
                 ReDim Preserve LandPatrn.Comp(ArtSize)
                 If LandPatrn.Pins(Pad).Map = 1 Or LandPatrn.Pins(Pad).Map = iPad Then
-                    LandPatrn.Comp(ArtSize) = CreatePoly(21, Pin, DimMod.Top, Poly2D4, 0, Rotate, False, "H", False)
+                    LandPatrn.Comp(ArtSize) = CreatePoly(LayerNumber.Comp, Pin, DimMod.Top, Poly2D4, 0, Rotate, False, "H", False)
                 Else
-                    LandPatrn.Comp(ArtSize) = CreatePoly(21, Pin, DimMod.Top, Poly2D, 0, Rotate, False, "H", False)
+                    LandPatrn.Comp(ArtSize) = CreatePoly(LayerNumber.Comp, Pin, DimMod.Top, Poly2D, 0, Rotate, False, "H", False)
                 End If
             End If
         Next
@@ -220,7 +220,7 @@ Partial Module ModuleCHPACalc
 
             ArtSize = GetCompArtSize()
             ReDim Preserve LandPatrn.Comp(ArtSize)
-            LandPatrn.Comp(ArtSize) = CreatePoly(21, Pin, DimMod.Top, Poly2D, 0, 0, False, "", False)
+            LandPatrn.Comp(ArtSize) = CreatePoly(LayerNumber.Comp, Pin, DimMod.Top, Poly2D, 0, 0, False, "", False)
         Next
 
         HousingHalfW1 = -ThisDoc.Comp.Dimens.L1.nom / 2
@@ -231,7 +231,7 @@ Partial Module ModuleCHPACalc
         ' as a Rotate 0 foot.
         ArtSize = GetDimArtSize()
         ReDim Preserve LandPatrn.DimPts(ArtSize)
-        LandPatrn.DimPts(ArtSize).iLyr = 21
+        LandPatrn.DimPts(ArtSize).iLyr = LayerNumber.Comp
         LandPatrn.DimPts(ArtSize).View = DimMod.Top
         LandPatrn.DimPts(ArtSize).PtA.X = HousingHalfW1
         LandPatrn.DimPts(ArtSize).PtA.Y = HousingHalfW2
@@ -250,7 +250,7 @@ Partial Module ModuleCHPACalc
         HousingHalfW2 = ThisDoc.Comp.Dimens.L2.nom / 2
         ArtSize = GetDimArtSize()
         ReDim Preserve LandPatrn.DimPts(ArtSize)
-        LandPatrn.DimPts(ArtSize).iLyr = 21
+        LandPatrn.DimPts(ArtSize).iLyr = LayerNumber.Comp
         LandPatrn.DimPts(ArtSize).View = DimMod.Top
         ' T2 is measured on the top edge, from L2/2 - T2 up to the housing edge at L2/2.
         LandPatrn.DimPts(ArtSize).PtA.X = HousingHalfW1
@@ -284,7 +284,7 @@ Partial Module ModuleCHPACalc
         ReDim Preserve LandPatrn.Comp(ArtSize)
         ' Hinge is still at the origin here, so the rectangle is placed about the pattern origin.
         ' Hinge is then reused as each lead's origin.
-        LandPatrn.Comp(ArtSize) = Artwork.CreateRect(21, Hinge, DimMod.Top, Housing, 0, "", False)
+        LandPatrn.Comp(ArtSize) = Artwork.CreateRect(LayerNumber.Comp, Hinge, DimMod.Top, Housing, 0, "", False)
 
         Dim Rotate As Integer
         Dim HousingHalfW1 As Double = ThisDoc.Comp.Dimens.L1.nom / 2
@@ -340,9 +340,9 @@ Partial Module ModuleCHPACalc
                 ArtSize = GetCompArtSize()
                 ReDim Preserve LandPatrn.Comp(ArtSize)
                 If LandPatrn.Pins(PadNum).Map = 1 Or LandPatrn.Pins(PadNum).Map = iPad Then
-                    LandPatrn.Comp(ArtSize) = CreatePoly(21, Hinge, DimMod.Top, Poly2D4, 0, Rotate, False, "H", False)
+                    LandPatrn.Comp(ArtSize) = CreatePoly(LayerNumber.Comp, Hinge, DimMod.Top, Poly2D4, 0, Rotate, False, "H", False)
                 Else
-                    LandPatrn.Comp(ArtSize) = CreatePoly(21, Hinge, DimMod.Top, Poly2D, 0, Rotate, False, "H", False)
+                    LandPatrn.Comp(ArtSize) = CreatePoly(LayerNumber.Comp, Hinge, DimMod.Top, Poly2D, 0, Rotate, False, "H", False)
                 End If
             End If
         Next
@@ -353,7 +353,7 @@ Partial Module ModuleCHPACalc
         HousingHalfW2 = -(ThisDoc.Comp.Pins.Pin(PadNum).Loc.Y - ThisDoc.Comp.Dimens.W1.nom / 2)
         ArtSize = GetDimArtSize()
         ReDim Preserve LandPatrn.DimPts(ArtSize)
-        LandPatrn.DimPts(ArtSize).iLyr = 21
+        LandPatrn.DimPts(ArtSize).iLyr = LayerNumber.Comp
         LandPatrn.DimPts(ArtSize).View = DimMod.Top
         LandPatrn.DimPts(ArtSize).PtA.X = HousingHalfW1
         LandPatrn.DimPts(ArtSize).PtA.Y = HousingHalfW2
@@ -370,7 +370,7 @@ Partial Module ModuleCHPACalc
         HousingHalfW2 = ThisDoc.Comp.Dimens.L2.nom / 2
         ArtSize = GetDimArtSize()
         ReDim Preserve LandPatrn.DimPts(ArtSize)
-        LandPatrn.DimPts(ArtSize).iLyr = 21
+        LandPatrn.DimPts(ArtSize).iLyr = LayerNumber.Comp
         LandPatrn.DimPts(ArtSize).View = DimMod.Top
         LandPatrn.DimPts(ArtSize).PtA.X = HousingHalfW1
         LandPatrn.DimPts(ArtSize).PtA.Y = HousingHalfW2 - ThisDoc.Comp.Dimens.T2.nom

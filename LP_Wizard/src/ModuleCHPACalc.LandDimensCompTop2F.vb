@@ -296,7 +296,7 @@ Partial Module ModuleCHPACalc
         ReDim Preserve LandPatrn.DimPts(i)
         ' Layer 21 matches the outline and pin shapes, unlike the land pattern dimensions, which
         ' use layer 0.
-        LandPatrn.DimPts(i).iLyr = 21
+        LandPatrn.DimPts(i).iLyr = LayerNumber.Comp
         LandPatrn.DimPts(i).View = DimMod.Top
         LandPatrn.DimPts(i).PtA.X = xline
         LandPatrn.DimPts(i).PtA.Y = yline

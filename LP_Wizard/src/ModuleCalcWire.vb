@@ -842,7 +842,7 @@ Module ModuleCalcWire
         'Add the component dimension
         iCnt = GetDimArtSize()
         ReDim Preserve LandPatrn.DimPts(iCnt)
-        LandPatrn.DimPts(iCnt).iLyr = 21
+        LandPatrn.DimPts(iCnt).iLyr = LPCore.LayerNumber.Comp
         LandPatrn.DimPts(iCnt).View = DimMod.Top
         LandPatrn.DimPts(iCnt).PtA.X = comp1.X - comp1s.size.halfW
         LandPatrn.DimPts(iCnt).PtA.Y = 0
@@ -888,7 +888,7 @@ Module ModuleCalcWire
 
             iCnt = GetDimArtSize()
             ReDim Preserve LandPatrn.DimPts(iCnt)
-            LandPatrn.DimPts(iCnt).iLyr = 21
+            LandPatrn.DimPts(iCnt).iLyr = LPCore.LayerNumber.Comp
             LandPatrn.DimPts(iCnt).View = DimMod.Top
             LandPatrn.DimPts(iCnt).PtA.X = -comp1s.size.halfW
             LandPatrn.DimPts(iCnt).PtA.Y = 0
@@ -923,7 +923,7 @@ Module ModuleCalcWire
         'Add the component dimension
         iCnt = GetDimArtSize()
         ReDim Preserve LandPatrn.DimPts(iCnt)
-        LandPatrn.DimPts(iCnt).iLyr = 21
+        LandPatrn.DimPts(iCnt).iLyr = LPCore.LayerNumber.Comp
         LandPatrn.DimPts(iCnt).View = DimMod.Top
         LandPatrn.DimPts(iCnt).PtA.X = 0
         LandPatrn.DimPts(iCnt).PtA.Y = -comp1s.size.halfH
@@ -971,7 +971,7 @@ Module ModuleCalcWire
             'Add the component dimension
             iCnt = GetDimArtSize()
             ReDim Preserve LandPatrn.DimPts(iCnt)
-            LandPatrn.DimPts(iCnt).iLyr = 21
+            LandPatrn.DimPts(iCnt).iLyr = LPCore.LayerNumber.Comp
             LandPatrn.DimPts(iCnt).View = DimMod.Top
             LandPatrn.DimPts(iCnt).PtA.X = ThisDoc.Comp.Dimens.A.nom / 2
             LandPatrn.DimPts(iCnt).PtA.Y = -ThisDoc.Comp.Dimens.B.nom / 2
@@ -985,7 +985,7 @@ Module ModuleCalcWire
 
             iCnt = GetDimArtSize()
             ReDim Preserve LandPatrn.DimPts(iCnt)
-            LandPatrn.DimPts(iCnt).iLyr = 21
+            LandPatrn.DimPts(iCnt).iLyr = LPCore.LayerNumber.Comp
             LandPatrn.DimPts(iCnt).View = DimMod.Top
             LandPatrn.DimPts(iCnt).PtA.X = -comp1s.size.halfW
             ' When the lead is as wide as the body, the T dimension moves to the body edge at B/2.
@@ -1006,7 +1006,7 @@ Module ModuleCalcWire
             'Add the component dimension
             iCnt = GetDimArtSize()
             ReDim Preserve LandPatrn.DimPts(iCnt)
-            LandPatrn.DimPts(iCnt).iLyr = 21
+            LandPatrn.DimPts(iCnt).iLyr = LPCore.LayerNumber.Comp
             LandPatrn.DimPts(iCnt).View = DimMod.Top
             LandPatrn.DimPts(iCnt).PtA.X = -comp1s.size.halfW
             LandPatrn.DimPts(iCnt).PtA.Y = -comp1s.size.halfH
@@ -1037,7 +1037,7 @@ Module ModuleCalcWire
             'Add the component dimension
             iCnt = GetDimArtSize()
             ReDim Preserve LandPatrn.DimPts(iCnt)
-            LandPatrn.DimPts(iCnt).iLyr = 21
+            LandPatrn.DimPts(iCnt).iLyr = LPCore.LayerNumber.Comp
             LandPatrn.DimPts(iCnt).View = DimMod.Top
             If ThisDoc.Comp.Misc.LeadShp = LeadShp.Round Then
                 LandPatrn.DimPts(iCnt).PtA.X = 0
@@ -1072,7 +1072,7 @@ Module ModuleCalcWire
 
         iCnt = GetDimArtSize()
         ReDim Preserve LandPatrn.DimPts(iCnt)
-        LandPatrn.DimPts(iCnt).iLyr = 21
+        LandPatrn.DimPts(iCnt).iLyr = LPCore.LayerNumber.Comp
         LandPatrn.DimPts(iCnt).View = DimMod.Top
         LandPatrn.DimPts(iCnt).PtA.X = -comp1s.size.halfW
         If ThisDoc.Comp.Misc.BodyStyle = BodyStyle.Round Then
@@ -1094,7 +1094,7 @@ Module ModuleCalcWire
 
         iCnt = GetCmntArtSize()
         ReDim Preserve LandPatrn.Cmnts(iCnt)
-        LandPatrn.Cmnts(iCnt).iLyr = 21
+        LandPatrn.Cmnts(iCnt).iLyr = LPCore.LayerNumber.Comp
         LandPatrn.Cmnts(iCnt).View = DimMod.Top
         ' The note sits at the top-left corner of the courtyard.
         LandPatrn.Cmnts(iCnt).Origin.X = -((LandPatrn.Dimens.V1 + ThisDoc.Draft.CyLn) / 2)
@@ -1184,7 +1184,7 @@ Module ModuleCalcWire
             'Add the component dimension
             iCnt = GetDimArtSize()
             ReDim Preserve LandPatrn.DimPts(iCnt)
-            LandPatrn.DimPts(iCnt).iLyr = 14
+            LandPatrn.DimPts(iCnt).iLyr = LPCore.LayerNumber.Otl
             LandPatrn.DimPts(iCnt).View = DimMod.Top
             LandPatrn.DimPts(iCnt).PtA.X = -compC.R
             LandPatrn.DimPts(iCnt).PtA.Y = 0
@@ -1214,7 +1214,7 @@ Module ModuleCalcWire
             'Add the component dimension (use the max value)
             iCnt = GetDimArtSize()
             ReDim Preserve LandPatrn.DimPts(iCnt)
-            LandPatrn.DimPts(iCnt).iLyr = 14
+            LandPatrn.DimPts(iCnt).iLyr = LPCore.LayerNumber.Otl
             LandPatrn.DimPts(iCnt).View = DimMod.Top
             LandPatrn.DimPts(iCnt).PtA.X = -comp1s.size.halfW
             ' The extra half line width puts the dimension on the outer edge of the stroke.
@@ -1351,7 +1351,7 @@ Module ModuleCalcWire
             iCnt = GetDimArtSize()
             ReDim Preserve LandPatrn.DimPts(iCnt)
             'setup the dimension marker
-            LandPatrn.DimPts(iCnt).iLyr = 11
+            LandPatrn.DimPts(iCnt).iLyr = LPCore.LayerNumber.ADT
 
             ' Wires have a round body, so they take this branch and are measured across the circle
             ' through the centre.
@@ -1431,7 +1431,7 @@ Module ModuleCalcWire
                     ' Add the dimension marker
                     iCnt = GetDimArtSize()
                     ReDim Preserve LandPatrn.DimPts(iCnt)
-                    LandPatrn.DimPts(iCnt).iLyr = 9
+                    LandPatrn.DimPts(iCnt).iLyr = LPCore.LayerNumber.SST
                     LandPatrn.DimPts(iCnt).View = DimMod.Top
                     LandPatrn.DimPts(iCnt).PtA.X = ThisDoc.Draft.SilkLn
                     LandPatrn.DimPts(iCnt).PtA.Y = -LandPatrn.Dimens.halfR1
@@ -1480,7 +1480,7 @@ Module ModuleCalcWire
                         ' Add the dimension marker
                         iCnt = GetDimArtSize()
                         ReDim Preserve LandPatrn.DimPts(iCnt)
-                        LandPatrn.DimPts(iCnt).iLyr = 9
+                        LandPatrn.DimPts(iCnt).iLyr = LPCore.LayerNumber.SST
                         LandPatrn.DimPts(iCnt).View = DimMod.Top
                         LandPatrn.DimPts(iCnt).PtA.X = -LandPatrn.Dimens.halfR1
                         LandPatrn.DimPts(iCnt).PtA.Y = -LandPatrn.Dimens.halfR2 - (ThisDoc.Draft.SilkLn / 2)
@@ -1501,7 +1501,7 @@ Module ModuleCalcWire
                             'Now part 2
                             iCnt = GetDimArtSize()
                             ReDim Preserve LandPatrn.DimPts(iCnt)
-                            LandPatrn.DimPts(iCnt).iLyr = 9
+                            LandPatrn.DimPts(iCnt).iLyr = LPCore.LayerNumber.SST
                             LandPatrn.DimPts(iCnt).View = DimMod.Top
                             LandPatrn.DimPts(iCnt).PtA.X = LandPatrn.Dimens.halfR1 + ThisDoc.Draft.SilkLn / 2
                             LandPatrn.DimPts(iCnt).PtA.Y = -LandPatrn.Dimens.halfR2
@@ -1556,7 +1556,7 @@ Module ModuleCalcWire
 
         iCnt = GetDimArtSize()
         ReDim Preserve LandPatrn.DimPts(iCnt)
-        LandPatrn.DimPts(iCnt).iLyr = 13
+        LandPatrn.DimPts(iCnt).iLyr = LPCore.LayerNumber.CY
         LandPatrn.DimPts(iCnt).View = "T"
         LandPatrn.DimPts(iCnt).PtA.X = -compC.R
         ' The dimension sits one line width below centre.
@@ -1595,7 +1595,7 @@ Module ModuleCalcWire
 
         iCnt = GetDimArtSize()
         ReDim Preserve LandPatrn.DimPts(iCnt)
-        LandPatrn.DimPts(iCnt).iLyr = 13
+        LandPatrn.DimPts(iCnt).iLyr = LPCore.LayerNumber.CY
         LandPatrn.DimPts(iCnt).View = "T"
         LandPatrn.DimPts(iCnt).PtA.X = comp1.X - comp1s.size.halfW
         ' Half a line width below the bottom edge puts the dimension on the outside of the stroke.
@@ -1615,7 +1615,7 @@ Module ModuleCalcWire
             'Now part 2
             iCnt = GetDimArtSize()
             ReDim Preserve LandPatrn.DimPts(iCnt)
-            LandPatrn.DimPts(iCnt).iLyr = 13
+            LandPatrn.DimPts(iCnt).iLyr = LPCore.LayerNumber.CY
             LandPatrn.DimPts(iCnt).View = "T"
             LandPatrn.DimPts(iCnt).PtA.X = comp1.X + comp1s.size.halfW + Offset
             LandPatrn.DimPts(iCnt).PtA.Y = -comp1.Y - comp1s.size.halfH

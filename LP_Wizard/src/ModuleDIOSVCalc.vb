@@ -429,11 +429,11 @@ Module ModuleDIOSVCalc
 
         idx = Artwork.GetArtworkSize()
         ReDim Preserve LandPatrn.Artworks(idx)
-        LandPatrn.Artworks(idx) = Artwork.CreateRect(14, Center, "T", Body, ThisDoc.Draft.BdyOtl, "", False)
+        LandPatrn.Artworks(idx) = Artwork.CreateRect(LayerNumber.Otl, Center, "T", Body, ThisDoc.Draft.BdyOtl, "", False)
 
         idx = Artwork.GetDimArtSize()
         ReDim Preserve LandPatrn.DimPts(idx)
-        LandPatrn.DimPts(idx).iLyr = 14
+        LandPatrn.DimPts(idx).iLyr = LayerNumber.Otl
         LandPatrn.DimPts(idx).View = "T"
         LandPatrn.DimPts(idx).PtA.X = -Body.size.W / 2
         LandPatrn.DimPts(idx).PtA.Y = -Body.size.H / 2
@@ -447,7 +447,7 @@ Module ModuleDIOSVCalc
 
         idx = Artwork.GetDimArtSize()
         ReDim Preserve LandPatrn.DimPts(idx)
-        LandPatrn.DimPts(idx).iLyr = 14
+        LandPatrn.DimPts(idx).iLyr = LayerNumber.Otl
         LandPatrn.DimPts(idx).View = "T"
         LandPatrn.DimPts(idx).PtA.X = Body.size.W / 2
         LandPatrn.DimPts(idx).PtA.Y = -Body.size.H / 2
@@ -499,11 +499,11 @@ Module ModuleDIOSVCalc
             Loc.Y = 0
             idx = Artwork.GetArtworkSize()
             ReDim Preserve LandPatrn.Artworks(idx)
-            LandPatrn.Artworks(idx) = Artwork.CreateRect(11, Loc, "T", AssyRef, ThisDoc.Draft.AsyLn, "", False)
+            LandPatrn.Artworks(idx) = Artwork.CreateRect(LayerNumber.ADT, Loc, "T", AssyRef, ThisDoc.Draft.AsyLn, "", False)
 
             idx = Artwork.GetDimArtSize()
             ReDim Preserve LandPatrn.DimPts(idx)
-            LandPatrn.DimPts(idx).iLyr = 11
+            LandPatrn.DimPts(idx).iLyr = LayerNumber.ADT
             LandPatrn.DimPts(idx).View = "T"
             LandPatrn.DimPts(idx).PtA.X = -AssyRef.size.halfW
             ' The callout points are moved out by half the line width so the arrows meet the outer
@@ -519,7 +519,7 @@ Module ModuleDIOSVCalc
 
             idx = Artwork.GetDimArtSize()
             ReDim Preserve LandPatrn.DimPts(idx)
-            LandPatrn.DimPts(idx).iLyr = 11
+            LandPatrn.DimPts(idx).iLyr = LayerNumber.ADT
             LandPatrn.DimPts(idx).View = "T"
             LandPatrn.DimPts(idx).PtA.X = AssyRef.size.halfW + ThisDoc.Draft.AsyLn / 2
             LandPatrn.DimPts(idx).PtA.Y = -AssyRef.size.halfH
@@ -558,7 +558,7 @@ Module ModuleDIOSVCalc
                 Loc.Y = halfH
                 Rot = 0
             End If
-            Artwork.CreatePolTriangle(11, Loc, Rot, TriSize)
+            Artwork.CreatePolTriangle(LayerNumber.ADT, Loc, Rot, TriSize)
         End If
     End Sub
 
@@ -668,13 +668,13 @@ Module ModuleDIOSVCalc
             ReDim Preserve LandPatrn.Comp(idx)
             ' The same outline serves both sides. The right copy starts at the lower terminal edge
             ' and is turned 180 degrees.
-            LandPatrn.Comp(idx) = Artwork.CreatePoly(21, Origin, DimMod.Top, Segs, 0, Rot, False, "", False)
+            LandPatrn.Comp(idx) = Artwork.CreatePoly(LayerNumber.Comp, Origin, DimMod.Top, Segs, 0, Rot, False, "", False)
             Origin.Y = LandPatrn.Pins(i).Loc.Y + ThisDoc.Comp.Dimens.W1.nom / 2
             Origin.X = -halfL1
             Rot = 0
             idx = Artwork.GetCompArtSize()
             ReDim Preserve LandPatrn.Comp(idx)
-            LandPatrn.Comp(idx) = Artwork.CreatePoly(21, Origin, DimMod.Top, Segs, 0, Rot, False, "", False)
+            LandPatrn.Comp(idx) = Artwork.CreatePoly(LayerNumber.Comp, Origin, DimMod.Top, Segs, 0, Rot, False, "", False)
         Next
 
         ' Wall lines fill the pitch minus terminal width between adjacent terminals. There are B-1
@@ -687,11 +687,11 @@ Module ModuleDIOSVCalc
             LineEnd.Y = -Gap
             idx = Artwork.GetCompArtSize()
             ReDim Preserve LandPatrn.Comp(idx)
-            LandPatrn.Comp(idx) = Artwork.CreateLine(21, Origin, DimMod.Top, LineEnd, 0, "")
+            LandPatrn.Comp(idx) = Artwork.CreateLine(LayerNumber.Comp, Origin, DimMod.Top, LineEnd, 0, "")
             Origin.X = halfL1
             idx = Artwork.GetCompArtSize()
             ReDim Preserve LandPatrn.Comp(idx)
-            LandPatrn.Comp(idx) = Artwork.CreateLine(21, Origin, DimMod.Top, LineEnd, 0, "")
+            LandPatrn.Comp(idx) = Artwork.CreateLine(LayerNumber.Comp, Origin, DimMod.Top, LineEnd, 0, "")
             Origin.Y = Origin.Y - ThisDoc.Comp.Dimens.Pitch
         Next
 
@@ -712,13 +712,13 @@ Module ModuleDIOSVCalc
             Rot = 0
             idx = Artwork.GetCompArtSize()
             ReDim Preserve LandPatrn.Comp(idx)
-            LandPatrn.Comp(idx) = Artwork.CreatePoly(21, Origin, DimMod.Top, Segs, 0, Rot, False, "H", False)
+            LandPatrn.Comp(idx) = Artwork.CreatePoly(LayerNumber.Comp, Origin, DimMod.Top, Segs, 0, Rot, False, "H", False)
             Origin.Y = LandPatrn.Pins(i).Loc.Y - ThisDoc.Comp.Dimens.W1.nom / 2
             Origin.X = halfL1
             Rot = 180
             idx = Artwork.GetCompArtSize()
             ReDim Preserve LandPatrn.Comp(idx)
-            LandPatrn.Comp(idx) = Artwork.CreatePoly(21, Origin, DimMod.Top, Segs, 0, Rot, False, "H", False)
+            LandPatrn.Comp(idx) = Artwork.CreatePoly(LayerNumber.Comp, Origin, DimMod.Top, Segs, 0, Rot, False, "H", False)
         Next
 
         BodyW = ThisDoc.Comp.Dimens.L1.nom
@@ -745,21 +745,21 @@ Module ModuleDIOSVCalc
         Segs(2).Line.Endpoint.Y = 0
         idx = Artwork.GetCompArtSize()
         ReDim Preserve LandPatrn.Comp(idx)
-        LandPatrn.Comp(idx) = Artwork.CreatePoly(21, Origin, DimMod.Top, Segs, 0, 0, False, "", False)
+        LandPatrn.Comp(idx) = Artwork.CreatePoly(LayerNumber.Comp, Origin, DimMod.Top, Segs, 0, 0, False, "", False)
 
         Origin.Y = -halfL2
         Segs(0).Line.Endpoint.Y = -Segs(0).Line.Endpoint.Y
         Segs(1).Line.Endpoint.Y = Segs(0).Line.Endpoint.Y
         idx = Artwork.GetCompArtSize()
         ReDim Preserve LandPatrn.Comp(idx)
-        LandPatrn.Comp(idx) = Artwork.CreatePoly(21, Origin, DimMod.Top, Segs, 0, 0, False, "", False)
+        LandPatrn.Comp(idx) = Artwork.CreatePoly(LayerNumber.Comp, Origin, DimMod.Top, Segs, 0, 0, False, "", False)
 
         ' halfL1 is negated and reused as the left body edge for the T callout.
         halfL1 = -ThisDoc.Comp.Dimens.L1.nom / 2
 
         idx = Artwork.GetDimArtSize()
         ReDim Preserve LandPatrn.DimPts(idx)
-        LandPatrn.DimPts(idx).iLyr = 21
+        LandPatrn.DimPts(idx).iLyr = LayerNumber.Comp
         LandPatrn.DimPts(idx).View = DimMod.Top
         LandPatrn.DimPts(idx).PtA.X = halfL1
         LandPatrn.DimPts(idx).PtA.Y = halfL2
@@ -793,7 +793,7 @@ Module ModuleDIOSVCalc
             Origin.Y = Base / 2
             idx = Artwork.GetCompArtSize()
             ReDim Preserve LandPatrn.Comp(idx)
-            LandPatrn.Comp(idx) = Artwork.CreateRect(21, Origin, DimMod.Front, Body, 0, "", False)
+            LandPatrn.Comp(idx) = Artwork.CreateRect(LayerNumber.Comp, Origin, DimMod.Front, Body, 0, "", False)
 
             Body.size.H = ThisDoc.Comp.Dimens.H1.max - Body.size.H
             Body.size.W = ThisDoc.Comp.Dimens.L1.nom - 2 * ThisDoc.Comp.Dimens.T1.nom
@@ -827,7 +827,7 @@ Module ModuleDIOSVCalc
             Origin.Y = Base
             idx = Artwork.GetCompArtSize()
             ReDim Preserve LandPatrn.Comp(idx)
-            LandPatrn.Comp(idx) = Artwork.CreatePoly(21, Origin, DimMod.Front, Segs, 0, 0, False, "", False)
+            LandPatrn.Comp(idx) = Artwork.CreatePoly(LayerNumber.Comp, Origin, DimMod.Front, Segs, 0, 0, False, "", False)
             ' Edge is reused as the x offset where the flat lens top begins, so the H callout
             ' starts there.
             Edge = Body.size.halfW - Edge
@@ -838,14 +838,14 @@ Module ModuleDIOSVCalc
             Origin.Y = Body.size.H / 2
             idx = Artwork.GetCompArtSize()
             ReDim Preserve LandPatrn.Comp(idx)
-            LandPatrn.Comp(idx) = Artwork.CreateRect(21, Origin, DimMod.Front, Body, 0, "", False)
+            LandPatrn.Comp(idx) = Artwork.CreateRect(LayerNumber.Comp, Origin, DimMod.Front, Body, 0, "", False)
             Base = ThisDoc.Comp.Dimens.H1.max
             Edge = ThisDoc.Comp.Dimens.L1.half
         End If
 
         idx = Artwork.GetDimArtSize()
         ReDim Preserve LandPatrn.DimPts(idx)
-        LandPatrn.DimPts(idx).iLyr = 21
+        LandPatrn.DimPts(idx).iLyr = LayerNumber.Comp
         LandPatrn.DimPts(idx).View = "F"
         LandPatrn.DimPts(idx).PtA.X = -ThisDoc.Comp.Dimens.L1.half
         LandPatrn.DimPts(idx).PtA.Y = -Base
@@ -859,7 +859,7 @@ Module ModuleDIOSVCalc
 
         idx = Artwork.GetDimArtSize()
         ReDim Preserve LandPatrn.DimPts(idx)
-        LandPatrn.DimPts(idx).iLyr = 21
+        LandPatrn.DimPts(idx).iLyr = LayerNumber.Comp
         LandPatrn.DimPts(idx).View = DimMod.Front
         LandPatrn.DimPts(idx).PtA.X = -Edge
         LandPatrn.DimPts(idx).PtA.Y = -ThisDoc.Comp.Dimens.H1.max
@@ -896,7 +896,7 @@ Module ModuleDIOSVCalc
             Origin.Y = 0
             idx = Artwork.GetCompArtSize()
             ReDim Preserve LandPatrn.Comp(idx)
-            LandPatrn.Comp(idx) = Artwork.CreateRect(21, Origin, DimMod.Side, Body, 0, "", False)
+            LandPatrn.Comp(idx) = Artwork.CreateRect(LayerNumber.Comp, Origin, DimMod.Side, Body, 0, "", False)
 
             Body.size.W = ThisDoc.Comp.Dimens.H1.max - Body.size.W
             Body.size.H = ThisDoc.Comp.Dimens.W1.nom
@@ -931,7 +931,7 @@ Module ModuleDIOSVCalc
             For i = 1 To ThisDoc.Comp.Pins.B
                 idx = Artwork.GetCompArtSize()
                 ReDim Preserve LandPatrn.Comp(idx)
-                LandPatrn.Comp(idx) = Artwork.CreatePoly(21, Origin, DimMod.Side, Segs, 0, 0, False, "", False)
+                LandPatrn.Comp(idx) = Artwork.CreatePoly(LayerNumber.Comp, Origin, DimMod.Side, Segs, 0, 0, False, "", False)
                 Origin.Y = Origin.Y - ThisDoc.Comp.Dimens.Pitch
             Next
             ' Half is overwritten below before it is read, so this value never reaches a callout.
@@ -943,7 +943,7 @@ Module ModuleDIOSVCalc
             Origin.Y = 0
             idx = Artwork.GetCompArtSize()
             ReDim Preserve LandPatrn.Comp(idx)
-            LandPatrn.Comp(idx) = Artwork.CreateRect(21, Origin, DimMod.Side, Body, 0, "", False)
+            LandPatrn.Comp(idx) = Artwork.CreateRect(LayerNumber.Comp, Origin, DimMod.Side, Body, 0, "", False)
             Wid = ThisDoc.Comp.Dimens.H1.max
             Half = ThisDoc.Comp.Dimens.L2.half
         End If
@@ -955,7 +955,7 @@ Module ModuleDIOSVCalc
         For i = 1 To ThisDoc.Comp.Pins.B
             idx = Artwork.GetCompArtSize()
             ReDim Preserve LandPatrn.Comp(idx)
-            LandPatrn.Comp(idx) = Artwork.CreateRect(21, Origin, DimMod.Side, Body, 0, "", False)
+            LandPatrn.Comp(idx) = Artwork.CreateRect(LayerNumber.Comp, Origin, DimMod.Side, Body, 0, "", False)
             Origin.Y = Origin.Y - ThisDoc.Comp.Dimens.Pitch
         Next
 
@@ -965,14 +965,14 @@ Module ModuleDIOSVCalc
         For i = 1 To ThisDoc.Comp.Pins.B
             idx = Artwork.GetCompArtSize()
             ReDim Preserve LandPatrn.Comp(idx)
-            LandPatrn.Comp(idx) = Artwork.CreateRect(21, Origin, DimMod.Side, Body, 0, "", True)
+            LandPatrn.Comp(idx) = Artwork.CreateRect(LayerNumber.Comp, Origin, DimMod.Side, Body, 0, "", True)
             Origin.Y = Origin.Y - ThisDoc.Comp.Dimens.Pitch
         Next
 
         Half = ThisDoc.Comp.Dimens.L2.nom / 2
         idx = Artwork.GetDimArtSize()
         ReDim Preserve LandPatrn.DimPts(idx)
-        LandPatrn.DimPts(idx).iLyr = 21
+        LandPatrn.DimPts(idx).iLyr = LayerNumber.Comp
         LandPatrn.DimPts(idx).View = DimMod.Side
         LandPatrn.DimPts(idx).PtA.X = Wid
         LandPatrn.DimPts(idx).PtA.Y = -Half
@@ -989,7 +989,7 @@ Module ModuleDIOSVCalc
             Wid = 0
             idx = Artwork.GetDimArtSize()
             ReDim Preserve LandPatrn.DimPts(idx)
-            LandPatrn.DimPts(idx).iLyr = 21
+            LandPatrn.DimPts(idx).iLyr = LayerNumber.Comp
             LandPatrn.DimPts(idx).View = DimMod.Side
             LandPatrn.DimPts(idx).PtA.X = Wid
             LandPatrn.DimPts(idx).PtA.Y = -ThisDoc.Comp.Pins.Pin(1).Loc.Y
@@ -1007,7 +1007,7 @@ Module ModuleDIOSVCalc
         Half = ThisDoc.Comp.Dimens.W1.half
         idx = Artwork.GetDimArtSize()
         ReDim Preserve LandPatrn.DimPts(idx)
-        LandPatrn.DimPts(idx).iLyr = 21
+        LandPatrn.DimPts(idx).iLyr = LayerNumber.Comp
         LandPatrn.DimPts(idx).View = DimMod.Side
         LandPatrn.DimPts(idx).PtA.X = Wid
         LandPatrn.DimPts(idx).PtA.Y = -ThisDoc.Comp.Pins.Pin(1).Loc.Y - Half
@@ -1065,13 +1065,13 @@ Module ModuleDIOSVCalc
             Rot = 0
             idx = Artwork.AddGoalArt()
             ReDim Preserve LandPatrn.Goals(idx)
-            LandPatrn.Goals(idx) = Artwork.CreatePoly(22, Origin, DimMod.Top, Segs, 0, Rot, False, "", False)
+            LandPatrn.Goals(idx) = Artwork.CreatePoly(LayerNumber.Goal, Origin, DimMod.Top, Segs, 0, Rot, False, "", False)
             Origin.Y = LandPatrn.Pins(i).Loc.Y - ThisDoc.Comp.Dimens.W1.nom / 2
             Origin.X = halfL1
             Rot = 180
             idx = Artwork.AddGoalArt()
             ReDim Preserve LandPatrn.Goals(idx)
-            LandPatrn.Goals(idx) = Artwork.CreatePoly(22, Origin, DimMod.Top, Segs, 0, Rot, False, "", False)
+            LandPatrn.Goals(idx) = Artwork.CreatePoly(LayerNumber.Goal, Origin, DimMod.Top, Segs, 0, Rot, False, "", False)
         Next
 
         Gap = ThisDoc.Comp.Dimens.Pitch - ThisDoc.Comp.Dimens.W1.nom
@@ -1082,11 +1082,11 @@ Module ModuleDIOSVCalc
             LineEnd.Y = -Gap
             idx = Artwork.AddGoalArt()
             ReDim Preserve LandPatrn.Goals(idx)
-            LandPatrn.Goals(idx) = Artwork.CreateLine(22, Origin, DimMod.Top, LineEnd, 0, "")
+            LandPatrn.Goals(idx) = Artwork.CreateLine(LayerNumber.Goal, Origin, DimMod.Top, LineEnd, 0, "")
             Origin.X = halfL1
             idx = Artwork.AddGoalArt()
             ReDim Preserve LandPatrn.Goals(idx)
-            LandPatrn.Goals(idx) = Artwork.CreateLine(22, Origin, DimMod.Top, LineEnd, 0, "")
+            LandPatrn.Goals(idx) = Artwork.CreateLine(LayerNumber.Goal, Origin, DimMod.Top, LineEnd, 0, "")
             Origin.Y = Origin.Y - ThisDoc.Comp.Dimens.Pitch
         Next
 
@@ -1107,13 +1107,13 @@ Module ModuleDIOSVCalc
             Rot = 0
             idx = Artwork.AddGoalArt()
             ReDim Preserve LandPatrn.Goals(idx)
-            LandPatrn.Goals(idx) = Artwork.CreatePoly(22, Origin, DimMod.Top, Segs, 0, Rot, False, "", False)
+            LandPatrn.Goals(idx) = Artwork.CreatePoly(LayerNumber.Goal, Origin, DimMod.Top, Segs, 0, Rot, False, "", False)
             Origin.Y = LandPatrn.Pins(i).Loc.Y - ThisDoc.Comp.Dimens.W1.nom / 2
             Origin.X = halfL1
             Rot = 180
             idx = Artwork.AddGoalArt()
             ReDim Preserve LandPatrn.Goals(idx)
-            LandPatrn.Goals(idx) = Artwork.CreatePoly(22, Origin, DimMod.Top, Segs, 0, Rot, False, "", False)
+            LandPatrn.Goals(idx) = Artwork.CreatePoly(LayerNumber.Goal, Origin, DimMod.Top, Segs, 0, Rot, False, "", False)
         Next
 
         BodyW = ThisDoc.Comp.Dimens.L1.nom
@@ -1135,14 +1135,14 @@ Module ModuleDIOSVCalc
         Segs(2).Line.Endpoint.Y = 0
         idx = Artwork.AddGoalArt()
         ReDim Preserve LandPatrn.Goals(idx)
-        LandPatrn.Goals(idx) = Artwork.CreatePoly(22, Origin, DimMod.Top, Segs, 0, 0, False, "", False)
+        LandPatrn.Goals(idx) = Artwork.CreatePoly(LayerNumber.Goal, Origin, DimMod.Top, Segs, 0, 0, False, "", False)
 
         Origin.Y = -halfL2
         Segs(0).Line.Endpoint.Y = -Segs(0).Line.Endpoint.Y
         Segs(1).Line.Endpoint.Y = Segs(0).Line.Endpoint.Y
         idx = Artwork.AddGoalArt()
         ReDim Preserve LandPatrn.Goals(idx)
-        LandPatrn.Goals(idx) = Artwork.CreatePoly(22, Origin, DimMod.Top, Segs, 0, 0, False, "", False)
+        LandPatrn.Goals(idx) = Artwork.CreatePoly(LayerNumber.Goal, Origin, DimMod.Top, Segs, 0, 0, False, "", False)
     End Sub
 
     ''' <summary>
@@ -1195,7 +1195,7 @@ Module ModuleDIOSVCalc
                 Rect.size.H = LandPatrn.Dimens.R2
                 idx = Artwork.GetArtworkSize()
                 ReDim Preserve LandPatrn.Artworks(idx)
-                LandPatrn.Artworks(idx) = Artwork.CreateRect(9, Origin, "T", Rect, ThisDoc.Draft.SilkLn, "", False)
+                LandPatrn.Artworks(idx) = Artwork.CreateRect(LayerNumber.SST, Origin, "T", Rect, ThisDoc.Draft.SilkLn, "", False)
             ElseIf Gap > ThisDoc.Draft.SilkLn Then
                 LandPatrn.Warn.SilkOtl = False
                 Clear = ThisDoc.Draft.SilkLn + 2 * ThisDoc.Rule.Silk2Pad
@@ -1215,7 +1215,7 @@ Module ModuleDIOSVCalc
                 Segs(2).Line.Endpoint.Y = Segs(1).Line.Endpoint.Y - Segs(0).Line.Endpoint.Y
                 idx = Artwork.GetArtworkSize()
                 ReDim Preserve LandPatrn.Artworks(idx)
-                LandPatrn.Artworks(idx) = Artwork.CreatePoly(9, Origin, "T", Segs, ThisDoc.Draft.SilkLn, 0, False, "", False)
+                LandPatrn.Artworks(idx) = Artwork.CreatePoly(LayerNumber.SST, Origin, "T", Segs, ThisDoc.Draft.SilkLn, 0, False, "", False)
 
                 ' The lower bracket is the upper one mirrored in Y, so all three endpoints and the
                 ' origin change sign.
@@ -1225,7 +1225,7 @@ Module ModuleDIOSVCalc
                 Segs(2).Line.Endpoint.Y = -Segs(2).Line.Endpoint.Y
                 idx = Artwork.GetArtworkSize()
                 ReDim Preserve LandPatrn.Artworks(idx)
-                LandPatrn.Artworks(idx) = Artwork.CreatePoly(9, Origin, "T", Segs, ThisDoc.Draft.SilkLn, 0, False, "", False)
+                LandPatrn.Artworks(idx) = Artwork.CreatePoly(LayerNumber.SST, Origin, "T", Segs, ThisDoc.Draft.SilkLn, 0, False, "", False)
 
                 If LandPatrn.Dimens.G1min > 3 * polsize And LandPatrn.Dimens.R2 > 4 * polsize Then
                     PolMode = 0
@@ -1250,7 +1250,7 @@ Module ModuleDIOSVCalc
                     Rect.size.H = LandPatrn.Dimens.R2
                     idx = Artwork.GetArtworkSize()
                     ReDim Preserve LandPatrn.Artworks(idx)
-                    LandPatrn.Artworks(idx) = Artwork.CreateRect(9, Origin, "T", Rect, ThisDoc.Draft.SilkLn, "", False)
+                    LandPatrn.Artworks(idx) = Artwork.CreateRect(LayerNumber.SST, Origin, "T", Rect, ThisDoc.Draft.SilkLn, "", False)
                 Else
                     Clear = 2 * ThisDoc.Rule.Silk2Pad + ThisDoc.Draft.SilkLn
                     Clear = LP_Misc.Rounding.RoundUp(Clear, ThisDoc.Draft.SilkRnd)
@@ -1265,7 +1265,7 @@ Module ModuleDIOSVCalc
                         LineEnd(0).Y = LandPatrn.Dimens.R2
                         idx = Artwork.GetArtworkSize()
                         ReDim Preserve LandPatrn.Artworks(idx)
-                        LandPatrn.Artworks(idx) = Artwork.CreateLine(9, Origin, "T", LineEnd(0), ThisDoc.Draft.SilkLn, "")
+                        LandPatrn.Artworks(idx) = Artwork.CreateLine(LayerNumber.SST, Origin, "T", LineEnd(0), ThisDoc.Draft.SilkLn, "")
                     Else
                         ' No silk outline fits. The warning is raised, and R1 and R2 are zeroed so
                         ' Add2SideSilkDims draws no callouts for them.
@@ -1290,7 +1290,7 @@ Module ModuleDIOSVCalc
         If LandPatrn.Dimens.R1 <> 0 Then
             idx = Artwork.GetDimArtSize()
             ReDim Preserve LandPatrn.DimPts(idx)
-            LandPatrn.DimPts(idx).iLyr = 9
+            LandPatrn.DimPts(idx).iLyr = LayerNumber.SST
             LandPatrn.DimPts(idx).View = "T"
             LandPatrn.DimPts(idx).PtA.X = -LandPatrn.Dimens.halfR1
             LandPatrn.DimPts(idx).PtA.Y = -LandPatrn.Dimens.halfR2 - ThisDoc.Draft.SilkLn / 2
@@ -1306,7 +1306,7 @@ Module ModuleDIOSVCalc
         If LandPatrn.Dimens.R2 <> 0 Then
             idx = Artwork.GetDimArtSize()
             ReDim Preserve LandPatrn.DimPts(idx)
-            LandPatrn.DimPts(idx).iLyr = 9
+            LandPatrn.DimPts(idx).iLyr = LayerNumber.SST
             LandPatrn.DimPts(idx).View = "T"
             LandPatrn.DimPts(idx).PtA.X = LandPatrn.Dimens.halfR1
             ' The half-line shift is applied only when the outline is wider than one line. A
@@ -1365,7 +1365,7 @@ Module ModuleDIOSVCalc
 
         idx = Artwork.GetArtworkSize()
         ReDim Preserve LandPatrn.Artworks(idx)
-        LandPatrn.Artworks(idx) = Artwork.CreateCircle(9, Loc, "T", Dot, Dot.D, "", False)
+        LandPatrn.Artworks(idx) = Artwork.CreateCircle(LayerNumber.SST, Loc, "T", Dot, Dot.D, "", False)
     End Sub
 
     ''' <summary>

@@ -221,7 +221,7 @@ Partial Module ModuleDualCalc
         Dim2 = ThisDoc.Comp.Dimens.B.nom / 2
         iArt = GetDimArtSize()
         ReDim Preserve LandPatrn.DimPts(iArt)
-        LandPatrn.DimPts(iArt).iLyr = 21
+        LandPatrn.DimPts(iArt).iLyr = LPCore.LayerNumber.Comp
         LandPatrn.DimPts(iArt).View = DimMod.Side
         ' B dimension is centred on Y 0 and runs from -B.nom/2 to B.nom/2.
         LandPatrn.DimPts(iArt).PtA.X = Dim1
@@ -240,7 +240,7 @@ Partial Module ModuleDualCalc
                 Dim1 = 0.0#
                 iArt = GetDimArtSize()
                 ReDim Preserve LandPatrn.DimPts(iArt)
-                LandPatrn.DimPts(iArt).iLyr = 21
+                LandPatrn.DimPts(iArt).iLyr = LPCore.LayerNumber.Comp
                 LandPatrn.DimPts(iArt).View = DimMod.Side
                 LandPatrn.DimPts(iArt).PtA.X = Dim1
                 LandPatrn.DimPts(iArt).PtA.Y = -ThisDoc.Comp.Pins.Pin(1).Loc.Y
@@ -261,7 +261,7 @@ Partial Module ModuleDualCalc
         Dim2 = ThisDoc.Comp.Dimens.W1.nom / 2
         iArt = GetDimArtSize()
         ReDim Preserve LandPatrn.DimPts(iArt)
-        LandPatrn.DimPts(iArt).iLyr = 21
+        LandPatrn.DimPts(iArt).iLyr = LPCore.LayerNumber.Comp
         LandPatrn.DimPts(iArt).View = DimMod.Side
         LandPatrn.DimPts(iArt).PtA.X = Dim1
         ' W spans one lead, W1.nom tall, centred on the first pin drawn.
@@ -346,7 +346,7 @@ Partial Module ModuleDualCalc
         ' P spans -Pitch/2 to Pitch/2 at the X of the lead tips.
         iArt = GetDimArtSize()
         ReDim Preserve LandPatrn.DimPts(iArt)
-        LandPatrn.DimPts(iArt).iLyr = 21
+        LandPatrn.DimPts(iArt).iLyr = LPCore.LayerNumber.Comp
         LandPatrn.DimPts(iArt).View = DimMod.Top
         LandPatrn.DimPts(iArt).PtA.X = ThisDoc.Comp.Dimens.L1.half
         LandPatrn.DimPts(iArt).PtA.Y = -Dimen
@@ -364,7 +364,7 @@ Partial Module ModuleDualCalc
         Dimen = -(ThisDoc.Comp.Dimens.Pitch + ThisDoc.Comp.Dimens.W1.nom) / 2
         iArt = GetDimArtSize()
         ReDim Preserve LandPatrn.DimPts(iArt)
-        LandPatrn.DimPts(iArt).iLyr = 21
+        LandPatrn.DimPts(iArt).iLyr = LPCore.LayerNumber.Comp
         LandPatrn.DimPts(iArt).View = DimMod.Top
         LandPatrn.DimPts(iArt).PtA.X = -DimOff
         LandPatrn.DimPts(iArt).PtA.Y = Dimen

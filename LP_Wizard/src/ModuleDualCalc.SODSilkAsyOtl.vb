@@ -462,7 +462,7 @@ Partial Module ModuleDualCalc
             ' right edge, labelled A and B with the size basis.
             artIdx = GetDimArtSize()
             ReDim Preserve LandPatrn.DimPts(artIdx)
-            LandPatrn.DimPts(artIdx).iLyr = 11
+            LandPatrn.DimPts(artIdx).iLyr = LayerNumber.ADT
             LandPatrn.DimPts(artIdx).View = "T"
             LandPatrn.DimPts(artIdx).PtA.X = -RectRef2.size.W / 2
             LandPatrn.DimPts(artIdx).PtA.Y = -RectRef2.size.H / 2
@@ -476,7 +476,7 @@ Partial Module ModuleDualCalc
 
             artIdx = GetDimArtSize()
             ReDim Preserve LandPatrn.DimPts(artIdx)
-            LandPatrn.DimPts(artIdx).iLyr = 11
+            LandPatrn.DimPts(artIdx).iLyr = LayerNumber.ADT
             LandPatrn.DimPts(artIdx).View = "T"
             LandPatrn.DimPts(artIdx).PtA.X = RectRef2.size.W / 2
             LandPatrn.DimPts(artIdx).PtA.Y = -RectRef2.size.H / 2

@@ -76,7 +76,7 @@ Partial Module ModuleHdrCalc
 
         PtrA = Artwork.GetDimArtSize
         ReDim Preserve LandPatrn.DimPts(PtrA)
-        LandPatrn.DimPts(PtrA).iLyr = 13
+        LandPatrn.DimPts(PtrA).iLyr = LPCore.LayerNumber.CY
         LandPatrn.DimPts(PtrA).View = Globals.DimMod.Top
         LandPatrn.DimPts(PtrA).PtA.X = LocCY.X - CY.size.halfW
         ' Dimension points use the negated Y of the artwork location.
@@ -93,7 +93,7 @@ Partial Module ModuleHdrCalc
 
         PtrA = Artwork.GetDimArtSize
         ReDim Preserve LandPatrn.DimPts(PtrA)
-        LandPatrn.DimPts(PtrA).iLyr = 13
+        LandPatrn.DimPts(PtrA).iLyr = LPCore.LayerNumber.CY
         LandPatrn.DimPts(PtrA).View = Globals.DimMod.Top
         LandPatrn.DimPts(PtrA).PtA.X = LocCY.X + CY.size.halfW
         LandPatrn.DimPts(PtrA).PtA.Y = -LocCY.Y - CY.size.halfH
@@ -133,7 +133,7 @@ Partial Module ModuleHdrCalc
 
         g = Artwork.GetDimArtSize
         ReDim Preserve LandPatrn.DimPts(g)
-        LandPatrn.DimPts(g).iLyr = 14
+        LandPatrn.DimPts(g).iLyr = LPCore.LayerNumber.Otl
         LandPatrn.DimPts(g).View = Globals.DimMod.Top
         LandPatrn.DimPts(g).PtA.X = Loc.X - Bdy.size.halfW
         LandPatrn.DimPts(g).PtA.Y = -Loc.Y - Bdy.size.halfH
@@ -150,7 +150,7 @@ Partial Module ModuleHdrCalc
 
         g = Artwork.GetDimArtSize
         ReDim Preserve LandPatrn.DimPts(g)
-        LandPatrn.DimPts(g).iLyr = 14
+        LandPatrn.DimPts(g).iLyr = LPCore.LayerNumber.Otl
         LandPatrn.DimPts(g).View = Globals.DimMod.Top
         LandPatrn.DimPts(g).PtA.X = Loc.X + Bdy.size.halfW
         LandPatrn.DimPts(g).PtA.Y = -Loc.Y - Bdy.size.halfH
@@ -226,7 +226,7 @@ Partial Module ModuleHdrCalc
 
             g = Artwork.GetDimArtSize
             ReDim Preserve LandPatrn.DimPts(g)
-            LandPatrn.DimPts(g).iLyr = 21
+            LandPatrn.DimPts(g).iLyr = LPCore.LayerNumber.Comp
             LandPatrn.DimPts(g).View = Globals.DimMod.Top
             LandPatrn.DimPts(g).PtA.X = PinLoc.X - Pin.size.halfW
             LandPatrn.DimPts(g).PtA.Y = -PinLoc.Y - Pin.size.halfH
@@ -240,7 +240,7 @@ Partial Module ModuleHdrCalc
 
             g = Artwork.GetDimArtSize
             ReDim Preserve LandPatrn.DimPts(g)
-            LandPatrn.DimPts(g).iLyr = 21
+            LandPatrn.DimPts(g).iLyr = LPCore.LayerNumber.Comp
             LandPatrn.DimPts(g).View = Globals.DimMod.Top
             LandPatrn.DimPts(g).PtA.X = PinLoc.X + Pin.size.halfW
             LandPatrn.DimPts(g).PtA.Y = -PinLoc.Y - Pin.size.halfH
@@ -281,7 +281,7 @@ Partial Module ModuleHdrCalc
 
             g = Artwork.GetDimArtSize
             ReDim Preserve LandPatrn.DimPts(g)
-            LandPatrn.DimPts(g).iLyr = 21
+            LandPatrn.DimPts(g).iLyr = LPCore.LayerNumber.Comp
             LandPatrn.DimPts(g).View = Globals.DimMod.Top
             LandPatrn.DimPts(g).PtA.X = PinLoc.X + Pin.size.halfW
             LandPatrn.DimPts(g).PtA.Y = -PinLoc.Y - Pin.size.halfH
@@ -364,7 +364,7 @@ Partial Module ModuleHdrCalc
             x = LandPatrn.OriginOffset.X - LandPatrn.Dimens.halfC1 - ThisDoc.Comp.Dimens.d2.half
             g = Artwork.GetDimArtSize
             ReDim Preserve LandPatrn.DimPts(g)
-            LandPatrn.DimPts(g).iLyr = 21
+            LandPatrn.DimPts(g).iLyr = LPCore.LayerNumber.Comp
             LandPatrn.DimPts(g).View = Globals.DimMod.Top
             LandPatrn.DimPts(g).PtA.X = x
             LandPatrn.DimPts(g).PtA.Y = -TopRowY

@@ -291,7 +291,7 @@ Partial Module ModuleOSCCalc
         HIdx = ThisDoc.Comp.Dimens.W1.nom / 2
         Rslt = GetDimArtSize()
         ReDim Preserve LandPatrn.DimPts(Rslt)
-        LandPatrn.DimPts(Rslt).iLyr = 21
+        LandPatrn.DimPts(Rslt).iLyr = LayerNumber.Comp
         LandPatrn.DimPts(Rslt).View = DimMod.Top
         LandPatrn.DimPts(Rslt).PtA.X = -Ofst
         ' The point sits half a lead width past the outermost pin centre, with Y negated.
@@ -368,7 +368,7 @@ Partial Module ModuleOSCCalc
         Idx = ThisDoc.Comp.Dimens.A.nom / 2
         Rslt = GetDimArtSize()
         ReDim Preserve LandPatrn.DimPts(Rslt)
-        LandPatrn.DimPts(Rslt).iLyr = 21
+        LandPatrn.DimPts(Rslt).iLyr = LayerNumber.Comp
         LandPatrn.DimPts(Rslt).View = "F"
         LandPatrn.DimPts(Rslt).PtA.X = -Idx
         LandPatrn.DimPts(Rslt).PtA.Y = -HIdx - TTh2
@@ -385,7 +385,7 @@ Partial Module ModuleOSCCalc
         HIdx = ThisDoc.Comp.Dimens.H1.max
         Rslt = GetDimArtSize()
         ReDim Preserve LandPatrn.DimPts(Rslt)
-        LandPatrn.DimPts(Rslt).iLyr = 21
+        LandPatrn.DimPts(Rslt).iLyr = LayerNumber.Comp
         LandPatrn.DimPts(Rslt).View = DimMod.Front
         LandPatrn.DimPts(Rslt).PtA.X = -Idx
         LandPatrn.DimPts(Rslt).PtA.Y = -HIdx
@@ -409,7 +409,7 @@ Partial Module ModuleOSCCalc
         HIdx = 0
         Rslt = GetDimArtSize()
         ReDim Preserve LandPatrn.DimPts(Rslt)
-        LandPatrn.DimPts(Rslt).iLyr = 21
+        LandPatrn.DimPts(Rslt).iLyr = LayerNumber.Comp
         LandPatrn.DimPts(Rslt).View = DimMod.Front
         LandPatrn.DimPts(Rslt).PtA.X = -Idx
         LandPatrn.DimPts(Rslt).PtA.Y = HIdx

@@ -95,10 +95,10 @@ Partial Module ModuleOSCCalc
             ReDim Preserve LandPatrn.Comp(nID)
 
             If LandPatrn.Pins(iID).bShow Then
-                LandPatrn.Comp(nID) = Artwork.CreatePoly(21, Loc, DimMod.Top, Lead, , iStart)
+                LandPatrn.Comp(nID) = Artwork.CreatePoly(LayerNumber.Comp, Loc, DimMod.Top, Lead, , iStart)
             Else
                 ShowLine.Y = If(iStart = 180, ThisDoc.Comp.Dimens.W1.nom, -ThisDoc.Comp.Dimens.W1.nom)
-                LandPatrn.Comp(nID) = Artwork.CreateLine(21, Loc, DimMod.Top, ShowLine)
+                LandPatrn.Comp(nID) = Artwork.CreateLine(LayerNumber.Comp, Loc, DimMod.Top, ShowLine)
             End If
         Next
 
@@ -116,12 +116,12 @@ Partial Module ModuleOSCCalc
             ShowLine.Y = -Span
             nID = Artwork.GetCompArtSize
             ReDim Preserve LandPatrn.Comp(nID)
-            LandPatrn.Comp(nID) = Artwork.CreateLine(21, Loc, DimMod.Top, ShowLine)
+            LandPatrn.Comp(nID) = Artwork.CreateLine(LayerNumber.Comp, Loc, DimMod.Top, ShowLine)
 
             Loc.X = Base
             nID = Artwork.GetCompArtSize
             ReDim Preserve LandPatrn.Comp(nID)
-            LandPatrn.Comp(nID) = Artwork.CreateLine(21, Loc, DimMod.Top, ShowLine)
+            LandPatrn.Comp(nID) = Artwork.CreateLine(LayerNumber.Comp, Loc, DimMod.Top, ShowLine)
             Loc.Y = Loc.Y - ThisDoc.Comp.Dimens.Pitch
         Next
 
@@ -158,7 +158,7 @@ Partial Module ModuleOSCCalc
 
                 nID = Artwork.GetCompArtSize
                 ReDim Preserve LandPatrn.Comp(nID)
-                LandPatrn.Comp(nID) = Artwork.CreatePoly(21, Loc, DimMod.Top, Lead, , iStart, False, "H")
+                LandPatrn.Comp(nID) = Artwork.CreatePoly(LayerNumber.Comp, Loc, DimMod.Top, Lead, , iStart, False, "H")
             End If
         Next
 
@@ -193,7 +193,7 @@ Partial Module ModuleOSCCalc
 
         nID = Artwork.GetCompArtSize
         ReDim Preserve LandPatrn.Comp(nID)
-        LandPatrn.Comp(nID) = Artwork.CreatePoly(21, Loc, DimMod.Top, Lead)
+        LandPatrn.Comp(nID) = Artwork.CreatePoly(LayerNumber.Comp, Loc, DimMod.Top, Lead)
         Loc.Y = -Dist
 
         'More outline.
@@ -201,7 +201,7 @@ Partial Module ModuleOSCCalc
         Lead(1).Line.Endpoint.Y = Lead(0).Line.Endpoint.Y
         nID = Artwork.GetCompArtSize
         ReDim Preserve LandPatrn.Comp(nID)
-        LandPatrn.Comp(nID) = Artwork.CreatePoly(21, Loc, DimMod.Top, Lead)
+        LandPatrn.Comp(nID) = Artwork.CreatePoly(LayerNumber.Comp, Loc, DimMod.Top, Lead)
 
         'BUILD DIMENSIONS
         Base = -ThisDoc.Comp.Dimens.L1.nom / 2
@@ -211,7 +211,7 @@ Partial Module ModuleOSCCalc
 
         nID = Artwork.GetDimArtSize
         ReDim Preserve LandPatrn.DimPts(nID)
-        LandPatrn.DimPts(nID).iLyr = 21
+        LandPatrn.DimPts(nID).iLyr = LayerNumber.Comp
         LandPatrn.DimPts(nID).View = DimMod.Top
         LandPatrn.DimPts(nID).PtA.X = Base
         LandPatrn.DimPts(nID).PtA.Y = Dist
@@ -250,14 +250,14 @@ Partial Module ModuleOSCCalc
 
         nID = Artwork.GetCompArtSize
         ReDim Preserve LandPatrn.Comp(nID)
-        LandPatrn.Comp(nID) = Artwork.CreateRect(21, Loc, DimMod.Front, LP, , "")
+        LandPatrn.Comp(nID) = Artwork.CreateRect(LayerNumber.Comp, Loc, DimMod.Front, LP, , "")
 
         YLoc = ThisDoc.Comp.Dimens.H1.max
         XLoc = ThisDoc.Comp.Dimens.L1.nom / 2
 
         nID = Artwork.GetDimArtSize
         ReDim Preserve LandPatrn.DimPts(nID)
-        LandPatrn.DimPts(nID).iLyr = 21
+        LandPatrn.DimPts(nID).iLyr = LayerNumber.Comp
         LandPatrn.DimPts(nID).View = "F"
         LandPatrn.DimPts(nID).PtA.X = -XLoc
         LandPatrn.DimPts(nID).PtA.Y = -YLoc
@@ -271,7 +271,7 @@ Partial Module ModuleOSCCalc
 
         nID = Artwork.GetDimArtSize
         ReDim Preserve LandPatrn.DimPts(nID)
-        LandPatrn.DimPts(nID).iLyr = 21
+        LandPatrn.DimPts(nID).iLyr = LayerNumber.Comp
         LandPatrn.DimPts(nID).View = DimMod.Front
         LandPatrn.DimPts(nID).PtA.X = -XLoc
         LandPatrn.DimPts(nID).PtA.Y = -YLoc
@@ -318,7 +318,7 @@ Partial Module ModuleOSCCalc
 
         nID = Artwork.GetCompArtSize
         ReDim Preserve LandPatrn.Comp(nID)
-        LandPatrn.Comp(nID) = Artwork.CreateRect(21, Loc, DimMod.Side, LP, , "")
+        LandPatrn.Comp(nID) = Artwork.CreateRect(LayerNumber.Comp, Loc, DimMod.Side, LP, , "")
 
         'Next, outline each of the pins.
         LP.size.W = ThisDoc.Comp.Dimens.H1.max
@@ -341,7 +341,7 @@ Partial Module ModuleOSCCalc
 
             nID = Artwork.GetCompArtSize
             ReDim Preserve LandPatrn.Comp(nID)
-            LandPatrn.Comp(nID) = Artwork.CreateRect(21, Loc, DimMod.Side, LP)
+            LandPatrn.Comp(nID) = Artwork.CreateRect(LayerNumber.Comp, Loc, DimMod.Side, LP)
         Next
 
         'Now outline the body of the oscillator.
@@ -356,7 +356,7 @@ Partial Module ModuleOSCCalc
             Loc.Y = ThisDoc.Comp.Pins.Pin(pID).Loc.Y
             nID = Artwork.GetCompArtSize
             ReDim Preserve LandPatrn.Comp(nID)
-            LandPatrn.Comp(nID) = Artwork.CreateRect(21, Loc, DimMod.Side, LP, , "", True)
+            LandPatrn.Comp(nID) = Artwork.CreateRect(LayerNumber.Comp, Loc, DimMod.Side, LP, , "", True)
         Next
 
         'POSITION DIMENSIONS
@@ -367,7 +367,7 @@ Partial Module ModuleOSCCalc
 
             nID = Artwork.GetDimArtSize
             ReDim Preserve LandPatrn.DimPts(nID)
-            LandPatrn.DimPts(nID).iLyr = 21
+            LandPatrn.DimPts(nID).iLyr = LayerNumber.Comp
             LandPatrn.DimPts(nID).View = DimMod.Side
             LandPatrn.DimPts(nID).PtA.X = YLoc
             LandPatrn.DimPts(nID).PtA.Y = -ThisDoc.Comp.Pins.Pin(pID).Loc.Y
@@ -387,7 +387,7 @@ Partial Module ModuleOSCCalc
 
         nID = Artwork.GetDimArtSize
         ReDim Preserve LandPatrn.DimPts(nID)
-        LandPatrn.DimPts(nID).iLyr = 21
+        LandPatrn.DimPts(nID).iLyr = LayerNumber.Comp
         LandPatrn.DimPts(nID).View = DimMod.Side
         LandPatrn.DimPts(nID).PtA.X = XLoc
         LandPatrn.DimPts(nID).PtA.Y = Padding - YLoc
@@ -406,7 +406,7 @@ Partial Module ModuleOSCCalc
 
         nID = Artwork.GetDimArtSize
         ReDim Preserve LandPatrn.DimPts(nID)
-        LandPatrn.DimPts(nID).iLyr = 21
+        LandPatrn.DimPts(nID).iLyr = LayerNumber.Comp
         LandPatrn.DimPts(nID).View = DimMod.Side
         LandPatrn.DimPts(nID).PtA.X = XLoc
         LandPatrn.DimPts(nID).PtA.Y = -YLoc

@@ -85,10 +85,10 @@ Partial Module ModuleOSCCalc
             ' Preserve keeps the goals already added while the array is grown to hold GoalNum.
             ReDim Preserve Globals.LandPatrn.Goals(GoalNum)
             If Globals.LandPatrn.Pins(TelePin).bShow = True Then
-                Globals.LandPatrn.Goals(GoalNum) = Artwork.CreatePoly(22, PinLoc, Globals.DimMod.Top, Teles, 0, Rotation, False, "", False)
+                Globals.LandPatrn.Goals(GoalNum) = Artwork.CreatePoly(LayerNumber.Goal, PinLoc, Globals.DimMod.Top, Teles, 0, Rotation, False, "", False)
             Else
                 ' Hidden pins get only a straight line W1 long instead of the arc outline.
-                Globals.LandPatrn.Goals(GoalNum) = Artwork.CreateLine(22, PinLoc, Globals.DimMod.Top, LineLoc, 0, "")
+                Globals.LandPatrn.Goals(GoalNum) = Artwork.CreateLine(LayerNumber.Goal, PinLoc, Globals.DimMod.Top, LineLoc, 0, "")
             End If
         Next
 
@@ -105,13 +105,13 @@ Partial Module ModuleOSCCalc
 
             GoalNum = Artwork.AddGoalArt()
             ReDim Preserve Globals.LandPatrn.Goals(GoalNum)
-            Globals.LandPatrn.Goals(GoalNum) = Artwork.CreateLine(22, PinLoc, Globals.DimMod.Top, LineLoc, 0, "")
+            Globals.LandPatrn.Goals(GoalNum) = Artwork.CreateLine(LayerNumber.Goal, PinLoc, Globals.DimMod.Top, LineLoc, 0, "")
 
             PinLoc.X = L1Over2
 
             GoalNum = Artwork.AddGoalArt()
             ReDim Preserve Globals.LandPatrn.Goals(GoalNum)
-            Globals.LandPatrn.Goals(GoalNum) = Artwork.CreateLine(22, PinLoc, Globals.DimMod.Top, LineLoc, 0, "")
+            Globals.LandPatrn.Goals(GoalNum) = Artwork.CreateLine(LayerNumber.Goal, PinLoc, Globals.DimMod.Top, LineLoc, 0, "")
 
             PinLoc.Y = PinLoc.Y - Globals.ThisDoc.Comp.Dimens.Pitch
         Next
@@ -145,7 +145,7 @@ Partial Module ModuleOSCCalc
                 End If
                 GoalNum = Artwork.AddGoalArt()
                 ReDim Preserve Globals.LandPatrn.Goals(GoalNum)
-                Globals.LandPatrn.Goals(GoalNum) = Artwork.CreatePoly(22, PinLoc, Globals.DimMod.Top, Teles, 0, Rotation, False, "", False)
+                Globals.LandPatrn.Goals(GoalNum) = Artwork.CreatePoly(LayerNumber.Goal, PinLoc, Globals.DimMod.Top, Teles, 0, Rotation, False, "", False)
             End If
         Next
         'W1.Nom is to make room for pin 1 tab
@@ -182,7 +182,7 @@ Partial Module ModuleOSCCalc
 
         GoalNum = Artwork.AddGoalArt()
         ReDim Preserve Globals.LandPatrn.Goals(GoalNum)
-        Globals.LandPatrn.Goals(GoalNum) = Artwork.CreatePoly(22, PinLoc, Globals.DimMod.Top, GoalTeles, 0, 0, False, "", False)
+        Globals.LandPatrn.Goals(GoalNum) = Artwork.CreatePoly(LayerNumber.Goal, PinLoc, Globals.DimMod.Top, GoalTeles, 0, 0, False, "", False)
 
         ' bottom....just copies position of the top tele
 
@@ -194,7 +194,7 @@ Partial Module ModuleOSCCalc
 
         GoalNum = Artwork.AddGoalArt()
         ReDim Preserve Globals.LandPatrn.Goals(GoalNum)
-        Globals.LandPatrn.Goals(GoalNum) = Artwork.CreatePoly(22, PinLoc, Globals.DimMod.Top, GoalTeles, 0, 0, False, "", False)
+        Globals.LandPatrn.Goals(GoalNum) = Artwork.CreatePoly(LayerNumber.Goal, PinLoc, Globals.DimMod.Top, GoalTeles, 0, 0, False, "", False)
 
 
     End Sub

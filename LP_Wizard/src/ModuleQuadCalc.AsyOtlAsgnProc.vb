@@ -51,10 +51,10 @@ Partial Module ModuleQuadCalc
             ALoc.Y = 0
             i = GetArtworkSize()
             ReDim Preserve LandPatrn.Artworks(i)
-            LandPatrn.Artworks(i) = CreateRect(11, ALoc, "T", AssyRef, ThisDoc.Draft.AsyLn, "", False)
+            LandPatrn.Artworks(i) = CreateRect(LayerNumber.ADT, ALoc, "T", AssyRef, ThisDoc.Draft.AsyLn, "", False)
             i = GetDimArtSize()
             ReDim Preserve LandPatrn.DimPts(i)
-            LandPatrn.DimPts(i).iLyr = 11
+            LandPatrn.DimPts(i).iLyr = LayerNumber.ADT
             LandPatrn.DimPts(i).View = "T"
             ' The width dimension runs along the bottom edge. Example: W 10 and H 8 give the
             ' points (-5,-4) and (5,-4).
@@ -71,7 +71,7 @@ Partial Module ModuleQuadCalc
             LandPatrn.DimPts(i).Value = "A" & RefTxt
             i = GetDimArtSize()
             ReDim Preserve LandPatrn.DimPts(i)
-            LandPatrn.DimPts(i).iLyr = 11
+            LandPatrn.DimPts(i).iLyr = LayerNumber.ADT
             LandPatrn.DimPts(i).View = "T"
             ' The height dimension runs up the right edge, placed at half of V1 plus the line
             ' width.
@@ -144,9 +144,9 @@ Partial Module ModuleQuadCalc
                         CirC.D = Pad4x4
                         i = GetArtworkSize()
                         ReDim Preserve LandPatrn.Artworks(i)
-                        LandPatrn.Artworks(i) = CreateCircle(11, ALoc, "T", CirC, ThisDoc.Draft.AsyLn, "", False)
+                        LandPatrn.Artworks(i) = CreateCircle(LayerNumber.ADT, ALoc, "T", CirC, ThisDoc.Draft.AsyLn, "", False)
                     Case 1
-                        CreatePolTriangle(11, ALoc, 0, Pad4x4)
+                        CreatePolTriangle(LayerNumber.ADT, ALoc, 0, Pad4x4)
                 End Select
             ElseIf ThisDoc.Comp.Pins.Pin1Loc = ThisDoc.Comp.Pins.B Or ThisDoc.Comp.Pins.Pin1Loc = ThisDoc.Comp.Pins.B + 1 Then
                 ALoc.X = -RefDistX
@@ -159,9 +159,9 @@ Partial Module ModuleQuadCalc
                         CirC.D = Pad4x4
                         i = GetArtworkSize()
                         ReDim Preserve LandPatrn.Artworks(i)
-                        LandPatrn.Artworks(i) = CreateCircle(11, ALoc, "T", CirC, ThisDoc.Draft.AsyLn, "", False)
+                        LandPatrn.Artworks(i) = CreateCircle(LayerNumber.ADT, ALoc, "T", CirC, ThisDoc.Draft.AsyLn, "", False)
                     Case 1
-                        CreatePolTriangle(11, ALoc, 270, Pad4x4)
+                        CreatePolTriangle(LayerNumber.ADT, ALoc, 270, Pad4x4)
                 End Select
             ElseIf ThisDoc.Comp.Pins.Pin1Loc = ThisDoc.Comp.Pins.B + ThisDoc.Comp.Pins.A Or ThisDoc.Comp.Pins.Pin1Loc = ThisDoc.Comp.Pins.B + ThisDoc.Comp.Pins.A + 1 Then
                 ALoc.X = RefDistX
@@ -174,9 +174,9 @@ Partial Module ModuleQuadCalc
                         CirC.D = Pad4x4
                         i = GetArtworkSize()
                         ReDim Preserve LandPatrn.Artworks(i)
-                        LandPatrn.Artworks(i) = CreateCircle(11, ALoc, "T", CirC, ThisDoc.Draft.AsyLn, "", False)
+                        LandPatrn.Artworks(i) = CreateCircle(LayerNumber.ADT, ALoc, "T", CirC, ThisDoc.Draft.AsyLn, "", False)
                     Case 1
-                        CreatePolTriangle(11, ALoc, 180, Pad4x4)
+                        CreatePolTriangle(LayerNumber.ADT, ALoc, 180, Pad4x4)
                 End Select
             ElseIf ThisDoc.Comp.Pins.Pin1Loc = (2 * ThisDoc.Comp.Pins.B + ThisDoc.Comp.Pins.A) Or ThisDoc.Comp.Pins.Pin1Loc = (2 * ThisDoc.Comp.Pins.B + ThisDoc.Comp.Pins.A + 1) Then
                 ALoc.X = RefDistX
@@ -189,9 +189,9 @@ Partial Module ModuleQuadCalc
                         CirC.D = Pad4x4
                         i = GetArtworkSize()
                         ReDim Preserve LandPatrn.Artworks(i)
-                        LandPatrn.Artworks(i) = CreateCircle(11, ALoc, "T", CirC, ThisDoc.Draft.AsyLn, "", False)
+                        LandPatrn.Artworks(i) = CreateCircle(LayerNumber.ADT, ALoc, "T", CirC, ThisDoc.Draft.AsyLn, "", False)
                     Case 1
-                        CreatePolTriangle(11, ALoc, 90, Pad4x4)
+                        CreatePolTriangle(LayerNumber.ADT, ALoc, 90, Pad4x4)
                 End Select
             ElseIf ThisDoc.Comp.Pins.Pin1Loc > 1 And ThisDoc.Comp.Pins.Pin1Loc < ThisDoc.Comp.Pins.B Then
                 ALoc.X = -RefDistX + Pad4x4
@@ -201,28 +201,28 @@ Partial Module ModuleQuadCalc
                 CirC.D = Pad4x4
                 i = GetArtworkSize()
                 ReDim Preserve LandPatrn.Artworks(i)
-                LandPatrn.Artworks(i) = CreateCircle(11, ALoc, "T", CirC, ThisDoc.Draft.AsyLn, "", False)
+                LandPatrn.Artworks(i) = CreateCircle(LayerNumber.ADT, ALoc, "T", CirC, ThisDoc.Draft.AsyLn, "", False)
             ElseIf ThisDoc.Comp.Pins.Pin1Loc > ThisDoc.Comp.Pins.B + 1 And ThisDoc.Comp.Pins.Pin1Loc < (ThisDoc.Comp.Pins.B + ThisDoc.Comp.Pins.A) Then
                 ALoc.X = LandPatrn.Pins(1).Loc.X
                 ALoc.Y = -RefDistY + Pad4x4
                 CirC.D = Pad4x4
                 i = GetArtworkSize()
                 ReDim Preserve LandPatrn.Artworks(i)
-                LandPatrn.Artworks(i) = CreateCircle(11, ALoc, "T", CirC, ThisDoc.Draft.AsyLn, "", False)
+                LandPatrn.Artworks(i) = CreateCircle(LayerNumber.ADT, ALoc, "T", CirC, ThisDoc.Draft.AsyLn, "", False)
             ElseIf ThisDoc.Comp.Pins.Pin1Loc > ThisDoc.Comp.Pins.B + ThisDoc.Comp.Pins.A + 1 And ThisDoc.Comp.Pins.Pin1Loc < (ThisDoc.Comp.Pins.B + ThisDoc.Comp.Pins.A + ThisDoc.Comp.Pins.B) Then
                 ALoc.X = RefDistX - Pad4x4
                 ALoc.Y = LandPatrn.Pins(1).Loc.Y
                 CirC.D = Pad4x4
                 i = GetArtworkSize()
                 ReDim Preserve LandPatrn.Artworks(i)
-                LandPatrn.Artworks(i) = CreateCircle(11, ALoc, "T", CirC, ThisDoc.Draft.AsyLn, "", False)
+                LandPatrn.Artworks(i) = CreateCircle(LayerNumber.ADT, ALoc, "T", CirC, ThisDoc.Draft.AsyLn, "", False)
             ElseIf ThisDoc.Comp.Pins.Pin1Loc > (ThisDoc.Comp.Pins.B + ThisDoc.Comp.Pins.A + ThisDoc.Comp.Pins.B + 1) And ThisDoc.Comp.Pins.Pin1Loc < ThisDoc.Comp.Pins.SigPos Then
                 ALoc.X = LandPatrn.Pins(1).Loc.X
                 ALoc.Y = RefDistY - Pad4x4
                 CirC.D = Pad4x4
                 i = GetArtworkSize()
                 ReDim Preserve LandPatrn.Artworks(i)
-                LandPatrn.Artworks(i) = CreateCircle(11, ALoc, "T", CirC, ThisDoc.Draft.AsyLn, "", False)
+                LandPatrn.Artworks(i) = CreateCircle(LayerNumber.ADT, ALoc, "T", CirC, ThisDoc.Draft.AsyLn, "", False)
             End If
 
             '*************************
@@ -256,7 +256,7 @@ Partial Module ModuleQuadCalc
                                 ' and AsyLn 0.1 give a width of 1.4.
                                 ARect.size.W = LandPatrn.Dimens.Y1 - ThisDoc.Draft.AsyLn
                                 ARect.size.H = LandPatrn.Dimens.X1 - ThisDoc.Draft.AsyLn
-                                LandPatrn.Artworks(i) = CreateObl(11, ALoc, DimMod.Top, ARect, ThisDoc.Draft.AsyLn, LandPatrn.Pins(iPad).Rot)
+                                LandPatrn.Artworks(i) = CreateObl(LayerNumber.ADT, ALoc, DimMod.Top, ARect, ThisDoc.Draft.AsyLn, LandPatrn.Pins(iPad).Rot)
                             Else
                                 ' Rectangles swap width and height for rotated pins. Oblongs pass
                                 ' the rotation to CreateObl instead.
@@ -268,9 +268,9 @@ Partial Module ModuleQuadCalc
                                     ARect.size.W = LandPatrn.Dimens.X1 - ThisDoc.Draft.AsyLn
                                 End If
                                 If LType = 2 Then
-                                    LandPatrn.Artworks(i) = CreateRndRect(11, ALoc, DimMod.Top, ARect, ThisDoc.Draft.AsyLn, ThisDoc.Proc.Setting.CornerRad, False)
+                                    LandPatrn.Artworks(i) = CreateRndRect(LayerNumber.ADT, ALoc, DimMod.Top, ARect, ThisDoc.Draft.AsyLn, ThisDoc.Proc.Setting.CornerRad, False)
                                 Else
-                                    LandPatrn.Artworks(i) = CreateRect(11, ALoc, DimMod.Top, ARect, ThisDoc.Draft.AsyLn, "", False)
+                                    LandPatrn.Artworks(i) = CreateRect(LayerNumber.ADT, ALoc, DimMod.Top, ARect, ThisDoc.Draft.AsyLn, "", False)
                                 End If
                             End If
                         End If

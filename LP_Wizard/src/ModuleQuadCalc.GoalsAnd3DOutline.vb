@@ -18,7 +18,7 @@ Partial Module ModuleQuadCalc
         ReDim Preserve LandPatrn.Goals(Cnt)
         LandPatrn.Goals(Cnt).View = "T"
         LandPatrn.Goals(Cnt).Type = Shape.Rect.Name
-        LandPatrn.Goals(Cnt).iLyr = 22
+        LandPatrn.Goals(Cnt).iLyr = LayerNumber.Goal
         LandPatrn.Goals(Cnt).Rect.Size.W = ThisDoc.Comp.Dimens.A.nom
         LandPatrn.Goals(Cnt).Rect.Size.H = ThisDoc.Comp.Dimens.B.nom
 
@@ -98,7 +98,7 @@ Partial Module ModuleQuadCalc
                         End If
                         Cnt = Cnt + 1
                         ReDim Preserve LandPatrn.Goals(Cnt)
-                        LandPatrn.Goals(Cnt) = Artwork.CreateRect(22, PinLoc, DimMod.Top, Size)
+                        LandPatrn.Goals(Cnt) = Artwork.CreateRect(LayerNumber.Goal, PinLoc, DimMod.Top, Size)
                         LandPatrn.Goals(Cnt).Rot = Ang
                     End If
                 Next Indx
@@ -181,7 +181,7 @@ Partial Module ModuleQuadCalc
                         End If
                         Cnt = Cnt + 1
                         ReDim Preserve LandPatrn.Goals(Cnt)
-                        LandPatrn.Goals(Cnt) = Artwork.CreatePoly(22, PinLoc, DimMod.Top, Line, 0, Ang, True)
+                        LandPatrn.Goals(Cnt) = Artwork.CreatePoly(LayerNumber.Goal, PinLoc, DimMod.Top, Line, 0, Ang, True)
                     End If
                 Next 'Indx
             End If 'Type of body
@@ -210,27 +210,27 @@ Partial Module ModuleQuadCalc
                     ' anywhere else, the tab has no chamfer.
                     Select Case ThisDoc.Comp.Pins.Pin1Loc
                         Case 1, ThisDoc.Comp.Pins.SigPos
-                            LandPatrn.Goals(Cnt) = Artwork.CreateTabChamfer(22, PinLoc, DimMod.Top, Size, 0, ChamferSide, 0, ThisDoc.Comp.Dimens.TabR.nom)
+                            LandPatrn.Goals(Cnt) = Artwork.CreateTabChamfer(LayerNumber.Goal, PinLoc, DimMod.Top, Size, 0, ChamferSide, 0, ThisDoc.Comp.Dimens.TabR.nom)
                         Case Indx, Indx + 1
-                            LandPatrn.Goals(Cnt) = Artwork.CreateTabChamfer(22, PinLoc, DimMod.Top, Size, 0, ChamferSide, 1, ThisDoc.Comp.Dimens.TabR.nom)
+                            LandPatrn.Goals(Cnt) = Artwork.CreateTabChamfer(LayerNumber.Goal, PinLoc, DimMod.Top, Size, 0, ChamferSide, 1, ThisDoc.Comp.Dimens.TabR.nom)
                         Case Indx + ThisDoc.Comp.Pins.A, Indx + 1 + ThisDoc.Comp.Pins.A
-                            LandPatrn.Goals(Cnt) = Artwork.CreateTabChamfer(22, PinLoc, DimMod.Top, Size, 0, ChamferSide, 2, ThisDoc.Comp.Dimens.TabR.nom)
+                            LandPatrn.Goals(Cnt) = Artwork.CreateTabChamfer(LayerNumber.Goal, PinLoc, DimMod.Top, Size, 0, ChamferSide, 2, ThisDoc.Comp.Dimens.TabR.nom)
                         Case ThisDoc.Comp.Pins.SigPos - ThisDoc.Comp.Pins.A, ThisDoc.Comp.Pins.SigPos - ThisDoc.Comp.Pins.A + 1
-                            LandPatrn.Goals(Cnt) = Artwork.CreateTabChamfer(22, PinLoc, DimMod.Top, Size, 0, ChamferSide, 3, ThisDoc.Comp.Dimens.TabR.nom)
+                            LandPatrn.Goals(Cnt) = Artwork.CreateTabChamfer(LayerNumber.Goal, PinLoc, DimMod.Top, Size, 0, ChamferSide, 3, ThisDoc.Comp.Dimens.TabR.nom)
                         Case Else
                             If ThisDoc.Comp.Dimens.TabR.nom > 0 Then
-                                LandPatrn.Goals(Cnt) = Artwork.CreateRndRect(22, PinLoc, DimMod.Top, Size, 0, ThisDoc.Comp.Dimens.TabR.nom)
+                                LandPatrn.Goals(Cnt) = Artwork.CreateRndRect(LayerNumber.Goal, PinLoc, DimMod.Top, Size, 0, ThisDoc.Comp.Dimens.TabR.nom)
                             Else
-                                LandPatrn.Goals(Cnt) = Artwork.CreateRect(22, PinLoc, DimMod.Top, Size)
+                                LandPatrn.Goals(Cnt) = Artwork.CreateRect(LayerNumber.Goal, PinLoc, DimMod.Top, Size)
                             End If
                     End Select
                 Else
                     Cnt = UBound(LandPatrn.Goals) + 1
                     ReDim Preserve LandPatrn.Goals(Cnt)
                     If ThisDoc.Comp.Dimens.TabR.nom > 0 Then
-                        LandPatrn.Goals(Cnt) = Artwork.CreateRndRect(22, PinLoc, DimMod.Top, Size, 0, ThisDoc.Comp.Dimens.TabR.nom)
+                        LandPatrn.Goals(Cnt) = Artwork.CreateRndRect(LayerNumber.Goal, PinLoc, DimMod.Top, Size, 0, ThisDoc.Comp.Dimens.TabR.nom)
                     Else
-                        LandPatrn.Goals(Cnt) = Artwork.CreateRect(22, PinLoc, DimMod.Top, Size)
+                        LandPatrn.Goals(Cnt) = Artwork.CreateRect(LayerNumber.Goal, PinLoc, DimMod.Top, Size)
                     End If
                 End If
 
@@ -290,7 +290,7 @@ Partial Module ModuleQuadCalc
                     End If
                     Cnt = Cnt + 1
                     ReDim Preserve LandPatrn.Goals(Cnt)
-                    LandPatrn.Goals(Cnt) = Artwork.CreateRect(22, PinLoc, DimMod.Top, Size)
+                    LandPatrn.Goals(Cnt) = Artwork.CreateRect(LayerNumber.Goal, PinLoc, DimMod.Top, Size)
                     ' In this branch the rotation comes from each pin, not from its side.
                     LandPatrn.Goals(Cnt).Rot = LandPatrn.Pins(Indx).Rot
                 End If
@@ -308,7 +308,7 @@ Partial Module ModuleQuadCalc
                 PinLoc.X = 0
                 PinLoc.Y = 0
                 ' In this branch the tab is always a plain rectangle, with no chamfer or rounding.
-                LandPatrn.Goals(Cnt) = Artwork.CreateRect(22, PinLoc, DimMod.Top, Size, 0)
+                LandPatrn.Goals(Cnt) = Artwork.CreateRect(LayerNumber.Goal, PinLoc, DimMod.Top, Size, 0)
             End If
 
         End If 'QFN-DFN
@@ -330,12 +330,12 @@ Partial Module ModuleQuadCalc
             ' Ind becomes the new upper bound, so it must be the index of the slot being filled.
             Ind = Artwork.GetArtworkSize()
             ReDim Preserve LandPatrn.Artworks(Ind)
-            LandPatrn.Artworks(Ind) = Artwork.CreateRect(14, Loc, "T", Size, ThisDoc.Draft.BdyOtl)
+            LandPatrn.Artworks(Ind) = Artwork.CreateRect(LayerNumber.Otl, Loc, "T", Size, ThisDoc.Draft.BdyOtl)
 
             'Amax
             Ind = Artwork.GetDimArtSize()
             ReDim Preserve LandPatrn.DimPts(Ind)
-            LandPatrn.DimPts(Ind).iLyr = 14
+            LandPatrn.DimPts(Ind).iLyr = LayerNumber.Otl
             LandPatrn.DimPts(Ind).View = "T"
             ' Amax runs along the bottom edge of the maximum body, and Bmax runs along its right
             ' edge.
@@ -352,7 +352,7 @@ Partial Module ModuleQuadCalc
             'Bmax gets added only for qfn/dfn
             Ind = Artwork.GetDimArtSize()
             ReDim Preserve LandPatrn.DimPts(Ind)
-            LandPatrn.DimPts(Ind).iLyr = 14
+            LandPatrn.DimPts(Ind).iLyr = LayerNumber.Otl
             LandPatrn.DimPts(Ind).View = "T"
             LandPatrn.DimPts(Ind).PtA.X = Size.Size.W / 2
             LandPatrn.DimPts(Ind).PtA.Y = -Size.Size.H / 2
@@ -465,9 +465,9 @@ Partial Module ModuleQuadCalc
             ' A hidden pin still gets a straight line W1 long on the body edge, so the drawn
             ' outline stays unbroken.
             If LandPatrn.Pins(S).bShow Then
-                LandPatrn.Goals(C) = Artwork.CreatePoly(22, Loc, DimMod.Top, Line, 0, Angle, True)
+                LandPatrn.Goals(C) = Artwork.CreatePoly(LayerNumber.Goal, Loc, DimMod.Top, Line, 0, Angle, True)
             Else
-                LandPatrn.Goals(C) = Artwork.CreateLine(22, Loc, DimMod.Top, Size)
+                LandPatrn.Goals(C) = Artwork.CreateLine(LayerNumber.Goal, Loc, DimMod.Top, Size)
             End If
         Next
 
@@ -486,12 +486,12 @@ Partial Module ModuleQuadCalc
             Size.Y = -ExpVal
             C = Artwork.AddGoalArt()
             ReDim Preserve LandPatrn.Goals(C)
-            LandPatrn.Goals(C) = Artwork.CreateLine(22, Loc, DimMod.Top, Size)
+            LandPatrn.Goals(C) = Artwork.CreateLine(LayerNumber.Goal, Loc, DimMod.Top, Size)
 
             Loc.X = PullBackL
             C = Artwork.AddGoalArt()
             ReDim Preserve LandPatrn.Goals(C)
-            LandPatrn.Goals(C) = Artwork.CreateLine(22, Loc, DimMod.Top, Size)
+            LandPatrn.Goals(C) = Artwork.CreateLine(LayerNumber.Goal, Loc, DimMod.Top, Size)
 
             Loc.Y = Loc.Y - LandPatrn.Dimens.Pitch
         Next S
@@ -506,12 +506,12 @@ Partial Module ModuleQuadCalc
 
             C = Artwork.AddGoalArt()
             ReDim Preserve LandPatrn.Goals(C)
-            LandPatrn.Goals(C) = Artwork.CreateLine(22, Loc, DimMod.Top, Size)
+            LandPatrn.Goals(C) = Artwork.CreateLine(LayerNumber.Goal, Loc, DimMod.Top, Size)
 
             Loc.Y = PullBackW
             C = Artwork.AddGoalArt()
             ReDim Preserve LandPatrn.Goals(C)
-            LandPatrn.Goals(C) = Artwork.CreateLine(22, Loc, DimMod.Top, Size)
+            LandPatrn.Goals(C) = Artwork.CreateLine(LayerNumber.Goal, Loc, DimMod.Top, Size)
 
             Loc.X = Loc.X + LandPatrn.Dimens.Pitch
         Next S
@@ -588,7 +588,7 @@ Partial Module ModuleQuadCalc
             End Select
             C = Artwork.AddGoalArt()
             ReDim Preserve LandPatrn.Goals(C)
-            LandPatrn.Goals(C) = Artwork.CreatePoly(22, Loc, DimMod.Top, Line)
+            LandPatrn.Goals(C) = Artwork.CreatePoly(LayerNumber.Goal, Loc, DimMod.Top, Line)
         Next S
 
     End Sub 'Lccs

@@ -351,7 +351,7 @@ Partial Module ModuleQuadCalc
         'near-side dropline (typ ref dim)
         iArtsize = GetDimArtSize()
         ReDim Preserve LandPatrn.DimPts(iArtsize)
-        LandPatrn.DimPts(iArtsize).iLyr = 21
+        LandPatrn.DimPts(iArtsize).iLyr = LayerNumber.Comp
         LandPatrn.DimPts(iArtsize).View = "F"
         ' The points span ±A.nom/2 at Y = -H1.max, below the body.
         LandPatrn.DimPts(iArtsize).PtA.X = -slBtwPns
@@ -369,7 +369,7 @@ Partial Module ModuleQuadCalc
         slThckns = ThisDoc.Comp.Dimens.H1.max
         iArtsize = GetDimArtSize()
         ReDim Preserve LandPatrn.DimPts(iArtsize)
-        LandPatrn.DimPts(iArtsize).iLyr = 21
+        LandPatrn.DimPts(iArtsize).iLyr = LayerNumber.Comp
         LandPatrn.DimPts(iArtsize).View = DimMod.Front
         ' The vertical dimension runs from -H1.max to 0 and is aligned at the left body end.
         LandPatrn.DimPts(iArtsize).PtA.X = -slBtwPns
@@ -388,7 +388,7 @@ Partial Module ModuleQuadCalc
         slThckns = 0
         iArtsize = GetDimArtSize()
         ReDim Preserve LandPatrn.DimPts(iArtsize)
-        LandPatrn.DimPts(iArtsize).iLyr = 21
+        LandPatrn.DimPts(iArtsize).iLyr = LayerNumber.Comp
         LandPatrn.DimPts(iArtsize).View = DimMod.Front
         ' Starts at the left body end and spans T1, the termination width used for every pin
         ' except pin 1.

@@ -46,7 +46,7 @@ Partial Module ModuleQuadCalc
             Pt.Y = Size.size.H / 2
             i = GetCompArtSize()
             ReDim Preserve LandPatrn.Comp(i)
-            LandPatrn.Comp(i) = Artwork.CreateRect(21, Pt, DimMod.Front, Size)
+            LandPatrn.Comp(i) = Artwork.CreateRect(LayerNumber.Comp, Pt, DimMod.Front, Size)
 
             ' pad
             Size.size.H = 0.1
@@ -63,12 +63,12 @@ Partial Module ModuleQuadCalc
                 If ThisDoc.Comp.Misc.PullBack Then
                     i = GetCompArtSize()
                     ReDim Preserve LandPatrn.Comp(i)
-                    LandPatrn.Comp(i) = Artwork.CreateRect(21, Pt, DimMod.Front, Size, , "H")
+                    LandPatrn.Comp(i) = Artwork.CreateRect(LayerNumber.Comp, Pt, DimMod.Front, Size, , "H")
                 Else
                     If ThisDoc.Comp.Pins.Pin(k).bShow Then
                         i = GetCompArtSize()
                         ReDim Preserve LandPatrn.Comp(i)
-                        LandPatrn.Comp(i) = Artwork.CreateRect(21, Pt, DimMod.Front, Size, )
+                        LandPatrn.Comp(i) = Artwork.CreateRect(LayerNumber.Comp, Pt, DimMod.Front, Size, )
                     End If
                 End If
             Next j
@@ -80,19 +80,19 @@ Partial Module ModuleQuadCalc
             Pt.X = -bend
             i = GetCompArtSize()
             ReDim Preserve LandPatrn.Comp(i)
-            LandPatrn.Comp(i) = Artwork.CreateRect(21, Pt, DimMod.Front, Size, 0, "H")
+            LandPatrn.Comp(i) = Artwork.CreateRect(LayerNumber.Comp, Pt, DimMod.Front, Size, 0, "H")
 
             Pt.X = bend
             i = GetCompArtSize()
             ReDim Preserve LandPatrn.Comp(i)
-            LandPatrn.Comp(i) = Artwork.CreateRect(21, Pt, DimMod.Front, Size, 0, "H")
+            LandPatrn.Comp(i) = Artwork.CreateRect(LayerNumber.Comp, Pt, DimMod.Front, Size, 0, "H")
 
             bend = ThisDoc.Comp.Dimens.L1.nom / 2
             ' add pullback dimension
             i = GetDimArtSize()
             ReDim Preserve LandPatrn.DimPts(i)
 
-            LandPatrn.DimPts(i).iLyr = 21
+            LandPatrn.DimPts(i).iLyr = LayerNumber.Comp
             LandPatrn.DimPts(i).View = "F"
             ' make dimension length its pullback + face T1 which fits lead contact
             LandPatrn.DimPts(i).PtA.X = bend
@@ -119,7 +119,7 @@ Partial Module ModuleQuadCalc
 
                 i = GetCompArtSize()
                 ReDim Preserve LandPatrn.Comp(i)
-                LandPatrn.Comp(i) = Artwork.CreateRect(21, Pt, DimMod.Front, Size, )
+                LandPatrn.Comp(i) = Artwork.CreateRect(LayerNumber.Comp, Pt, DimMod.Front, Size, )
             Else
                 Pt.Y = ThisDoc.Comp.Dimens.K.min
                 ' The polygon origin is the left edge of the first front pin at the K.min level.
@@ -162,7 +162,7 @@ Partial Module ModuleQuadCalc
 
                 i = GetCompArtSize()
                 ReDim Preserve LandPatrn.Comp(i)
-                LandPatrn.Comp(i) = Artwork.CreatePoly(21, Pt, DimMod.Front, Ply, , , False)
+                LandPatrn.Comp(i) = Artwork.CreatePoly(LayerNumber.Comp, Pt, DimMod.Front, Ply, , , False)
             End If
             '.. rect end
 
@@ -206,7 +206,7 @@ Partial Module ModuleQuadCalc
                     i = GetDimArtSize()
                     ReDim Preserve LandPatrn.DimPts(i)
 
-                    LandPatrn.DimPts(i).iLyr = 21
+                    LandPatrn.DimPts(i).iLyr = LayerNumber.Comp
                     LandPatrn.DimPts(i).View = DimMod.Front
                     LandPatrn.DimPts(i).PtA.X = bend
                     LandPatrn.DimPts(i).PtA.Y = rad
@@ -241,7 +241,7 @@ Partial Module ModuleQuadCalc
                     Pt.Y = Size.size.H / 2
                     i = GetCompArtSize()
                     ReDim Preserve LandPatrn.Comp(i)
-                    LandPatrn.Comp(i) = Artwork.CreateRect(21, Pt, DimMod.Front, Size, )
+                    LandPatrn.Comp(i) = Artwork.CreateRect(LayerNumber.Comp, Pt, DimMod.Front, Size, )
                     Pt.Y = Ro
                     If ShoulderLead = -1 Then
                         ShoulderLead = -Pt.X
@@ -255,7 +255,7 @@ Partial Module ModuleQuadCalc
                     If Not ThisDoc.Calctype = CompType.PLC Then
                         i = GetCompArtSize()
                         ReDim Preserve LandPatrn.Comp(i)
-                        LandPatrn.Comp(i) = Artwork.CreateLine(21, Pt, DimMod.Front, sq, )
+                        LandPatrn.Comp(i) = Artwork.CreateLine(LayerNumber.Comp, Pt, DimMod.Front, sq, )
                     End If
 
                 Else
@@ -266,7 +266,7 @@ Partial Module ModuleQuadCalc
 
                     i = GetCompArtSize()
                     ReDim Preserve LandPatrn.Comp(i)
-                    LandPatrn.Comp(i) = Artwork.CreateLine(21, Pt, DimMod.Front, sq, )
+                    LandPatrn.Comp(i) = Artwork.CreateLine(LayerNumber.Comp, Pt, DimMod.Front, sq, )
                 End If
 
                 If j < ThisDoc.Comp.Pins.A Then
@@ -276,7 +276,7 @@ Partial Module ModuleQuadCalc
 
                     i = GetCompArtSize()
                     ReDim Preserve LandPatrn.Comp(i)
-                    LandPatrn.Comp(i) = Artwork.CreateLine(21, Pt, DimMod.Front, sq, )
+                    LandPatrn.Comp(i) = Artwork.CreateLine(LayerNumber.Comp, Pt, DimMod.Front, sq, )
                 End If
             Next j
 
@@ -295,7 +295,7 @@ Partial Module ModuleQuadCalc
         i = GetDimArtSize()
         ReDim Preserve LandPatrn.DimPts(i)
 
-        LandPatrn.DimPts(i).iLyr = 21
+        LandPatrn.DimPts(i).iLyr = LayerNumber.Comp
         LandPatrn.DimPts(i).View = "F"
         LandPatrn.DimPts(i).PtA.X = -bend
         LandPatrn.DimPts(i).PtA.Y = -Radius
@@ -315,7 +315,7 @@ Partial Module ModuleQuadCalc
         i = GetDimArtSize()
         ReDim Preserve LandPatrn.DimPts(i)
 
-        LandPatrn.DimPts(i).iLyr = 21
+        LandPatrn.DimPts(i).iLyr = LayerNumber.Comp
         LandPatrn.DimPts(i).View = DimMod.Front
         LandPatrn.DimPts(i).PtA.X = -bend
         LandPatrn.DimPts(i).PtA.Y = -Radius
@@ -352,7 +352,7 @@ Partial Module ModuleQuadCalc
         If ThisDoc.Calctype = CompType.PLC Then
 
             bend = 0
-            LandPatrn.DimPts(i).iLyr = 21
+            LandPatrn.DimPts(i).iLyr = LayerNumber.Comp
             LandPatrn.DimPts(i).View = DimMod.Front
             LandPatrn.DimPts(i).PtA.X = bend
             LandPatrn.DimPts(i).PtA.Y = Radius
@@ -368,7 +368,7 @@ Partial Module ModuleQuadCalc
         Else
             bend = -ThisDoc.Comp.Dimens.L1.nom / 2
 
-            LandPatrn.DimPts(i).iLyr = 21
+            LandPatrn.DimPts(i).iLyr = LayerNumber.Comp
             LandPatrn.DimPts(i).View = DimMod.Front
             LandPatrn.DimPts(i).PtA.X = bend
             LandPatrn.DimPts(i).PtA.Y = Radius

@@ -728,7 +728,7 @@ Module ModuleRadialCalc
                 'Add diameter dimension
                 nArt = GetDimArtSize()
                 ReDim Preserve LandPatrn.DimPts(nArt)
-                LandPatrn.DimPts(nArt).iLyr = 13
+                LandPatrn.DimPts(nArt).iLyr = LayerNumber.CY
                 LandPatrn.DimPts(nArt).View = "T"
                 ' The V1 dimension runs vertically across the circle at X = CyLn.
                 LandPatrn.DimPts(nArt).PtA.X = ThisDoc.Draft.CyLn
@@ -778,7 +778,7 @@ Module ModuleRadialCalc
             nArt = GetDimArtSize()
 
             ReDim Preserve LandPatrn.DimPts(nArt)
-            LandPatrn.DimPts(nArt).iLyr = 14
+            LandPatrn.DimPts(nArt).iLyr = LayerNumber.Otl
             LandPatrn.DimPts(nArt).View = DimMod.Top
             LandPatrn.DimPts(nArt).PtA.X = -CirZ.R
             LandPatrn.DimPts(nArt).PtA.Y = -ThisDoc.Draft.BdyOtl
@@ -851,7 +851,7 @@ Module ModuleRadialCalc
                 nArt = GetDimArtSize()
 
                 ReDim Preserve LandPatrn.DimPts(nArt)
-                LandPatrn.DimPts(nArt).iLyr = 14
+                LandPatrn.DimPts(nArt).iLyr = LayerNumber.Otl
                 LandPatrn.DimPts(nArt).View = "T"
                 LandPatrn.DimPts(nArt).PtA.X = -BdyRect.size.halfW
                 LandPatrn.DimPts(nArt).PtA.Y = (-BdyRect.size.halfH) + BodyCornerRad
@@ -867,7 +867,7 @@ Module ModuleRadialCalc
                 nArt = GetDimArtSize()
 
                 ReDim Preserve LandPatrn.DimPts(nArt)
-                LandPatrn.DimPts(nArt).iLyr = 14
+                LandPatrn.DimPts(nArt).iLyr = LayerNumber.Otl
                 LandPatrn.DimPts(nArt).View = "T"
                 LandPatrn.DimPts(nArt).PtA.X = BdyRect.size.halfW - BodyCornerRad
                 LandPatrn.DimPts(nArt).PtA.Y = -BdyRect.size.halfH
@@ -959,7 +959,7 @@ Module ModuleRadialCalc
 
             nArt = GetDimArtSize()
             ReDim Preserve LandPatrn.DimPts(nArt)
-            LandPatrn.DimPts(nArt).iLyr = 11
+            LandPatrn.DimPts(nArt).iLyr = LayerNumber.ADT
             LandPatrn.DimPts(nArt).View = "T"
             LandPatrn.DimPts(nArt).PtA.X = ThisDoc.Draft.AsyLn
             LandPatrn.DimPts(nArt).PtA.Y = -Asy.R
@@ -988,7 +988,7 @@ Module ModuleRadialCalc
 
                 nArt = GetDimArtSize()
                 ReDim Preserve LandPatrn.DimPts(nArt)
-                LandPatrn.DimPts(nArt).iLyr = 11
+                LandPatrn.DimPts(nArt).iLyr = LayerNumber.ADT
                 LandPatrn.DimPts(nArt).View = DimMod.Top
                 LandPatrn.DimPts(nArt).PtA.X = (-BodyRect.size.halfW)
                 LandPatrn.DimPts(nArt).PtA.Y = (-BodyRect.size.halfH) - ThisDoc.Draft.BdyOtl
@@ -1002,7 +1002,7 @@ Module ModuleRadialCalc
 
                 nArt = GetDimArtSize()
                 ReDim Preserve LandPatrn.DimPts(nArt)
-                LandPatrn.DimPts(nArt).iLyr = 11
+                LandPatrn.DimPts(nArt).iLyr = LayerNumber.ADT
                 LandPatrn.DimPts(nArt).View = DimMod.Top
                 LandPatrn.DimPts(nArt).PtA.X = BodyRect.size.halfW
                 LandPatrn.DimPts(nArt).PtA.Y = (-BodyRect.size.halfH) - ThisDoc.Draft.BdyOtl
@@ -1054,7 +1054,7 @@ Module ModuleRadialCalc
                 nArt = GetDimArtSize()
                 'A Dimension Left
                 ReDim Preserve LandPatrn.DimPts(nArt)
-                LandPatrn.DimPts(nArt).iLyr = 11
+                LandPatrn.DimPts(nArt).iLyr = LayerNumber.ADT
                 LandPatrn.DimPts(nArt).View = "T"
                 LandPatrn.DimPts(nArt).PtA.X = -BodyRect.size.halfW
                 LandPatrn.DimPts(nArt).PtA.Y = (-BodyRect.size.halfH) + BodyCornerRad
@@ -1069,7 +1069,7 @@ Module ModuleRadialCalc
                 nArt = GetDimArtSize()
                 'B Dimension Right
                 ReDim Preserve LandPatrn.DimPts(nArt)
-                LandPatrn.DimPts(nArt).iLyr = 11
+                LandPatrn.DimPts(nArt).iLyr = LayerNumber.ADT
                 LandPatrn.DimPts(nArt).View = "T"
                 LandPatrn.DimPts(nArt).PtA.X = BodyRect.size.halfW - BodyCornerRad
                 LandPatrn.DimPts(nArt).PtA.Y = -BodyRect.size.halfH
@@ -2021,7 +2021,7 @@ Exit_CreateRadAsyOtl:
 
             CompArtSz = GetDimArtSize()
             ReDim Preserve LandPatrn.DimPts(CompArtSz)
-            LandPatrn.DimPts(CompArtSz).iLyr = 21
+            LandPatrn.DimPts(CompArtSz).iLyr = LayerNumber.Comp
             LandPatrn.DimPts(CompArtSz).View = DimMod.Front
             LandPatrn.DimPts(CompArtSz).PtA.X = -ThisDoc.Comp.Dimens.A.half
             LandPatrn.DimPts(CompArtSz).PtA.Y = y
@@ -2045,7 +2045,7 @@ Exit_CreateRadAsyOtl:
         'K dim
         CompArtSz = GetDimArtSize()
         ReDim Preserve LandPatrn.DimPts(CompArtSz)
-        LandPatrn.DimPts(CompArtSz).iLyr = 21
+        LandPatrn.DimPts(CompArtSz).iLyr = LayerNumber.Comp
         LandPatrn.DimPts(CompArtSz).View = DimMod.Front
         LandPatrn.DimPts(CompArtSz).PtA.X = x
         LandPatrn.DimPts(CompArtSz).PtA.Y = -LenThruBoard - ThisDoc.Comp.Dimens.K.min
@@ -2069,7 +2069,7 @@ Exit_CreateRadAsyOtl:
         End If
         CompArtSz = GetDimArtSize()
         ReDim Preserve LandPatrn.DimPts(CompArtSz)
-        LandPatrn.DimPts(CompArtSz).iLyr = 21
+        LandPatrn.DimPts(CompArtSz).iLyr = LayerNumber.Comp
         LandPatrn.DimPts(CompArtSz).View = DimMod.Front
         LandPatrn.DimPts(CompArtSz).PtA.X = x
         LandPatrn.DimPts(CompArtSz).PtA.Y = -LenThruBoard - ThisDoc.Comp.Dimens.H1.max
@@ -2102,7 +2102,7 @@ Exit_CreateRadAsyOtl:
         ' L is the pitch, measured at the board's far side.
         CompArtSz = GetDimArtSize()
         ReDim Preserve LandPatrn.DimPts(CompArtSz)
-        LandPatrn.DimPts(CompArtSz).iLyr = 21
+        LandPatrn.DimPts(CompArtSz).iLyr = LayerNumber.Comp
         LandPatrn.DimPts(CompArtSz).View = DimMod.Front
         LandPatrn.DimPts(CompArtSz).PtA.X = -LandPatrn.Dimens.halfC1
         LandPatrn.DimPts(CompArtSz).PtA.Y = 0.0#
@@ -2276,7 +2276,7 @@ Exit_CreateRadAsyOtl:
 
         nArt = GetDimArtSize()
         ReDim Preserve LandPatrn.DimPts(nArt)
-        LandPatrn.DimPts(nArt).iLyr = 21
+        LandPatrn.DimPts(nArt).iLyr = LayerNumber.Comp
         LandPatrn.DimPts(nArt).View = DimMod.Side
         LandPatrn.DimPts(nArt).PtA.X = x
         LandPatrn.DimPts(nArt).PtA.Y = -ThisDoc.Comp.Dimens.B.half
@@ -2299,7 +2299,7 @@ Exit_CreateRadAsyOtl:
             'Add indication of center of the leads away from the center of the pin
             nArt = GetDimArtSize()
             ReDim Preserve LandPatrn.DimPts(nArt)
-            LandPatrn.DimPts(nArt).iLyr = 21
+            LandPatrn.DimPts(nArt).iLyr = LayerNumber.Comp
             LandPatrn.DimPts(nArt).View = DimMod.Side
             LandPatrn.DimPts(nArt).PtA.X = x
             LandPatrn.DimPts(nArt).PtA.Y = -ThisDoc.Comp.Pins.Pin(1).Loc.Y - ThisDoc.Comp.Dimens.d2.half
@@ -2317,7 +2317,7 @@ Exit_CreateRadAsyOtl:
                 'Add W dimension
                 nArt = GetDimArtSize()
                 ReDim Preserve LandPatrn.DimPts(nArt)
-                LandPatrn.DimPts(nArt).iLyr = 21
+                LandPatrn.DimPts(nArt).iLyr = LayerNumber.Comp
                 LandPatrn.DimPts(nArt).View = DimMod.Side
                 LandPatrn.DimPts(nArt).Align = x
                 LandPatrn.DimPts(nArt).Offset = DimMod.Lt + DimMod.Lt
@@ -2332,7 +2332,7 @@ Exit_CreateRadAsyOtl:
         Else
             nArt = GetDimArtSize()
             ReDim Preserve LandPatrn.DimPts(nArt)
-            LandPatrn.DimPts(nArt).iLyr = 21
+            LandPatrn.DimPts(nArt).iLyr = LayerNumber.Comp
             LandPatrn.DimPts(nArt).View = DimMod.Side
             LandPatrn.DimPts(nArt).PtA.X = x
             LandPatrn.DimPts(nArt).PtA.Y = -ThisDoc.Comp.Pins.Pin(1).Loc.Y - ThisDoc.Comp.Dimens.d2.half
@@ -2355,7 +2355,7 @@ Exit_CreateRadAsyOtl:
                 'Add W dimension
                 nArt = GetDimArtSize()
                 ReDim Preserve LandPatrn.DimPts(nArt)
-                LandPatrn.DimPts(nArt).iLyr = 21
+                LandPatrn.DimPts(nArt).iLyr = LayerNumber.Comp
                 LandPatrn.DimPts(nArt).View = DimMod.Side
                 LandPatrn.DimPts(nArt).Align = x
                 LandPatrn.DimPts(nArt).Offset = DimMod.Lt + DimMod.Lt
@@ -2585,7 +2585,7 @@ Exit_CreateRadAsyOtl:
             If LandPatrn.Warn.SilkOtl = False Then
                 nArt = GetDimArtSize()
                 ReDim Preserve LandPatrn.DimPts(nArt)
-                LandPatrn.DimPts(nArt).iLyr = 9
+                LandPatrn.DimPts(nArt).iLyr = LayerNumber.SST
                 LandPatrn.DimPts(nArt).View = DimMod.Top
                 LandPatrn.DimPts(nArt).PtA.X = ThisDoc.Draft.SilkLn
                 LandPatrn.DimPts(nArt).PtA.Y = (-LandPatrn.Dimens.halfR1)

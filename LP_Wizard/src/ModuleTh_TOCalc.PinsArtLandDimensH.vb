@@ -401,7 +401,7 @@ Partial Module ModuleTh_TOCalc
 
         ArtSize = GetDimArtSize()
         ReDim Preserve LandPatrn.DimPts(ArtSize)
-        LandPatrn.DimPts(ArtSize).iLyr = 14
+        LandPatrn.DimPts(ArtSize).iLyr = LayerNumber.Otl
         LandPatrn.DimPts(ArtSize).View = "T"
         LandPatrn.DimPts(ArtSize).PtA.X = Loc.X - Rect.size.halfW
         LandPatrn.DimPts(ArtSize).PtA.Y = -Loc.Y - Rect.size.halfH
@@ -415,7 +415,7 @@ Partial Module ModuleTh_TOCalc
 
         ArtSize = GetDimArtSize()
         ReDim Preserve LandPatrn.DimPts(ArtSize)
-        LandPatrn.DimPts(ArtSize).iLyr = 14
+        LandPatrn.DimPts(ArtSize).iLyr = LayerNumber.Otl
         LandPatrn.DimPts(ArtSize).View = "T"
         LandPatrn.DimPts(ArtSize).PtA.X = Loc.X + Rect.size.halfW
         LandPatrn.DimPts(ArtSize).PtA.Y = -Loc.Y - Rect.size.halfH

@@ -208,7 +208,7 @@ Partial Module ModuleTh_TOCalc
         i = GetDimArtSize()
         ReDim Preserve LandPatrn.DimPts(i)
         With LandPatrn.DimPts(i)
-            .iLyr = 21
+            .iLyr = LayerNumber.Comp
             .View = DimMod.Top
 
             ' Callout Y values are the negatives of the art Y values used above.
@@ -228,7 +228,7 @@ Partial Module ModuleTh_TOCalc
         i = GetDimArtSize()
         ReDim Preserve LandPatrn.DimPts(i)
         With LandPatrn.DimPts(i)
-            .iLyr = 21
+            .iLyr = LayerNumber.Comp
             .View = DimMod.Top
 
             .PtA.X = TabRt
@@ -251,7 +251,7 @@ Partial Module ModuleTh_TOCalc
         i = GetDimArtSize()
         ReDim Preserve LandPatrn.DimPts(i)
         With LandPatrn.DimPts(i)
-            .iLyr = 21
+            .iLyr = LayerNumber.Comp
             .View = DimMod.Top
 
             .PtA.X = BodyLt
@@ -472,7 +472,7 @@ Partial Module ModuleTh_TOCalc
         ctr = GetDimArtSize()
         ReDim Preserve LandPatrn.DimPts(ctr)
         With LandPatrn.DimPts(ctr)
-            .iLyr = 21
+            .iLyr = LayerNumber.Comp
             .View = DimMod.Front
 
             .PtA.X = TabRt
@@ -506,7 +506,7 @@ Partial Module ModuleTh_TOCalc
         ctr = GetDimArtSize()
         ReDim Preserve LandPatrn.DimPts(ctr)
         With LandPatrn.DimPts(ctr)
-            .iLyr = 21
+            .iLyr = LayerNumber.Comp
             .View = DimMod.Front
 
             .PtA.X = T1Win
@@ -529,7 +529,7 @@ Partial Module ModuleTh_TOCalc
             ctr = GetDimArtSize()
             ReDim Preserve LandPatrn.DimPts(ctr)
             With LandPatrn.DimPts(ctr)
-                .iLyr = 21
+                .iLyr = LayerNumber.Comp
                 .View = DimMod.Front
 
                 .PtA.X = T1Win

@@ -78,7 +78,7 @@ Partial Module ModuleTwoPinCalc
         ' ReDim Preserve keeps the existing artwork and grows the array so that index iAry exists
         ' for the new element.
         ReDim Preserve LandPatrn.Artworks(iAry)
-        LandPatrn.Artworks(iAry) = Artwork.CreateCircle(9, newLoc, "T", newDot, newDot.D, "", False)
+        LandPatrn.Artworks(iAry) = Artwork.CreateCircle(LayerNumber.SST, newLoc, "T", newDot, newDot.D, "", False)
 
     End Sub
     ''' <summary>
@@ -153,7 +153,7 @@ Partial Module ModuleTwoPinCalc
                 otlpoly(4).Line.Endpoint.Y = -vOff
                 iAry = Artwork.GetArtworkSize()
                 ReDim Preserve LandPatrn.Artworks(iAry)
-                LandPatrn.Artworks(iAry) = Artwork.CreatePoly(11, otlLoc, DimMod.Top, otlpoly, ThisDoc.Draft.AsyLn, 0#, True, "", False)
+                LandPatrn.Artworks(iAry) = Artwork.CreatePoly(LayerNumber.ADT, otlLoc, DimMod.Top, otlpoly, ThisDoc.Draft.AsyLn, 0#, True, "", False)
                 ' Prepare for the dim line.
                 c = -AssyRef.size.H / 4
                 vOff = AssyRef.size.halfW
@@ -191,7 +191,7 @@ Partial Module ModuleTwoPinCalc
                 otlRec.size.H = 2 * -hOff
                 iAry = Artwork.GetArtworkSize()
                 ReDim Preserve LandPatrn.Artworks(iAry)
-                LandPatrn.Artworks(iAry) = Artwork.CreateRect(11, otlLoc, DimMod.Top, otlRec, ThisDoc.Draft.AsyLn, "", False)
+                LandPatrn.Artworks(iAry) = Artwork.CreateRect(LayerNumber.ADT, otlLoc, DimMod.Top, otlRec, ThisDoc.Draft.AsyLn, "", False)
 
                 ' Add the polarity symbol to the outline.
                 If ThisDoc.Comp.Misc.Polarized Then
@@ -217,7 +217,7 @@ Partial Module ModuleTwoPinCalc
             ' Add assy outline dims
             iAry = Artwork.GetDimArtSize()
             ReDim Preserve LandPatrn.DimPts(iAry)
-            LandPatrn.DimPts(iAry).iLyr = 11
+            LandPatrn.DimPts(iAry).iLyr = LayerNumber.ADT
             LandPatrn.DimPts(iAry).View = DimMod.Top
             LandPatrn.DimPts(iAry).PtA.X = -vOff
             ' Both points shift by half the outline width.
@@ -231,7 +231,7 @@ Partial Module ModuleTwoPinCalc
             LandPatrn.DimPts(iAry).Value = hDim
             iAry = Artwork.GetDimArtSize()
             ReDim Preserve LandPatrn.DimPts(iAry)
-            LandPatrn.DimPts(iAry).iLyr = 11
+            LandPatrn.DimPts(iAry).iLyr = LayerNumber.ADT
             LandPatrn.DimPts(iAry).View = DimMod.Top
             LandPatrn.DimPts(iAry).PtA.X = vOff + ThisDoc.Draft.AsyLn / 2
             LandPatrn.DimPts(iAry).PtA.Y = hOff

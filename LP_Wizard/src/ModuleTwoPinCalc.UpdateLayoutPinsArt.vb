@@ -416,7 +416,7 @@ Partial Module ModuleTwoPinCalc
 
         iArt = GetDimArtSize()
         ReDim Preserve LandPatrn.DimPts(iArt)
-        LandPatrn.DimPts(iArt).iLyr = 14
+        LandPatrn.DimPts(iArt).iLyr = LPCore.LayerNumber.Otl
         LandPatrn.DimPts(iArt).View = "T"
         LandPatrn.DimPts(iArt).PtA.X = -Art.size.W / 2
         LandPatrn.DimPts(iArt).PtA.Y = -Art.size.H / 2
@@ -431,7 +431,7 @@ Partial Module ModuleTwoPinCalc
 
         iArt = GetDimArtSize()
         ReDim Preserve LandPatrn.DimPts(iArt)
-        LandPatrn.DimPts(iArt).iLyr = 14
+        LandPatrn.DimPts(iArt).iLyr = LPCore.LayerNumber.Otl
         LandPatrn.DimPts(iArt).View = "T"
         LandPatrn.DimPts(iArt).PtA.X = Art.size.W / 2
         LandPatrn.DimPts(iArt).PtA.Y = -Art.size.H / 2

@@ -122,7 +122,7 @@ Partial Module ModuleTwoPinCalc
             iArt = GetDimArtSize()
             ReDim Preserve LandPatrn.DimPts(iArt)
             With LandPatrn.DimPts(iArt)
-                .iLyr = 21
+                .iLyr = LPCore.LayerNumber.Comp
                 .View = DimMod.Top
                 .PtA.X = -X
                 .PtA.Y = -Y
@@ -140,7 +140,7 @@ Partial Module ModuleTwoPinCalc
             iArt = GetDimArtSize()
             ReDim Preserve LandPatrn.DimPts(iArt)
             With LandPatrn.DimPts(iArt)
-                .iLyr = 21
+                .iLyr = LPCore.LayerNumber.Comp
                 .View = DimMod.Top
                 .PtA.X = -X
                 .PtA.Y = Y
@@ -248,7 +248,7 @@ Partial Module ModuleTwoPinCalc
             iArt = GetDimArtSize()
             ReDim Preserve LandPatrn.DimPts(iArt)
             With LandPatrn.DimPts(iArt)
-                .iLyr = 21
+                .iLyr = LPCore.LayerNumber.Comp
                 .View = DimMod.Front
                 ' H is measured from the inset band's corner at full height H1.max.
                 .PtA.X = -(ThisDoc.Comp.Dimens.A.nom - (dC2 * 2)) / 2
@@ -266,7 +266,7 @@ Partial Module ModuleTwoPinCalc
             iArt = GetDimArtSize()
             ReDim Preserve LandPatrn.DimPts(iArt)
             With LandPatrn.DimPts(iArt)
-                .iLyr = 21
+                .iLyr = LPCore.LayerNumber.Comp
                 .View = DimMod.Front
                 .PtA.X = -ThisDoc.Comp.Dimens.L1.nom / 2
                 .PtA.Y = 0
@@ -286,7 +286,7 @@ Partial Module ModuleTwoPinCalc
             iArt = GetDimArtSize()
             ReDim Preserve LandPatrn.DimPts(iArt)
             With LandPatrn.DimPts(iArt)
-                .iLyr = 21
+                .iLyr = LPCore.LayerNumber.Comp
                 .View = DimMod.Front
                 .PtA.X = -dXW2
                 .PtA.Y = dYW2
@@ -358,7 +358,7 @@ Partial Module ModuleTwoPinCalc
         iArt = GetDimArtSize()
         ReDim Preserve LandPatrn.DimPts(iArt)
         With LandPatrn.DimPts(iArt)
-            .iLyr = 21
+            .iLyr = LPCore.LayerNumber.Comp
             .View = DimMod.Side
             .PtA.X = dYW2
             .PtA.Y = -dZW2
@@ -376,7 +376,7 @@ Partial Module ModuleTwoPinCalc
         iArt = GetDimArtSize()
         ReDim Preserve LandPatrn.DimPts(iArt)
         With LandPatrn.DimPts(iArt)
-            .iLyr = 21
+            .iLyr = LPCore.LayerNumber.Comp
             .View = DimMod.Side
             .PtA.X = dYW2
             .PtA.Y = -dZW2

@@ -106,7 +106,7 @@ Partial Module Module_IPCalc
             If LandPatrn.Dimens.R1 > ThisDoc.Draft.SilkLn Then
                 i = Artwork.GetDimArtSize()
                 ReDim Preserve LandPatrn.DimPts(i)
-                LandPatrn.DimPts(i).iLyr = 9
+                LandPatrn.DimPts(i).iLyr = LayerNumber.SST
                 LandPatrn.DimPts(i).View = "T"
                 LandPatrn.DimPts(i).PtA.X = -LandPatrn.Dimens.R1 / 2.0#
                 LandPatrn.DimPts(i).PtA.Y = -LandPatrn.Dimens.R2 / 2.0#
@@ -125,7 +125,7 @@ Partial Module Module_IPCalc
         If LandPatrn.Dimens.R2 <> 0 Then
             i = Artwork.GetDimArtSize()
             ReDim Preserve LandPatrn.DimPts(i)
-            LandPatrn.DimPts(i).iLyr = 9
+            LandPatrn.DimPts(i).iLyr = LayerNumber.SST
             LandPatrn.DimPts(i).View = "T"
             LandPatrn.DimPts(i).PtA.X = LandPatrn.Dimens.R1 / 2.0#
             LandPatrn.DimPts(i).PtA.Y = -LandPatrn.Dimens.R2 / 2.0#
@@ -405,7 +405,7 @@ Partial Module Module_IPCalc
         'Dim Measurement
         j = Artwork.GetDimArtSize()
         ReDim Preserve LandPatrn.DimPts(j)
-        LandPatrn.DimPts(j).iLyr = 11
+        LandPatrn.DimPts(j).iLyr = LayerNumber.ADT
         LandPatrn.DimPts(j).View = "T"
         LandPatrn.DimPts(j).PtA.X = -(otl.size.W / 2.0#)
         LandPatrn.DimPts(j).PtA.Y = -(otl.size.H / 2.0#)
@@ -419,7 +419,7 @@ Partial Module Module_IPCalc
 
         j = Artwork.GetDimArtSize()
         ReDim Preserve LandPatrn.DimPts(j)
-        LandPatrn.DimPts(j).iLyr = 11
+        LandPatrn.DimPts(j).iLyr = LayerNumber.ADT
         LandPatrn.DimPts(j).View = "T"
         LandPatrn.DimPts(j).PtA.X = otl.size.W / 2.0#
         LandPatrn.DimPts(j).PtA.Y = -(otl.size.H / 2.0#)
@@ -498,7 +498,7 @@ Partial Module Module_IPCalc
         x = ThisDoc.Comp.Dimens.A.half
         j = Artwork.GetDimArtSize()
         ReDim Preserve LandPatrn.DimPts(j)
-        LandPatrn.DimPts(j).iLyr = 21
+        LandPatrn.DimPts(j).iLyr = LayerNumber.Comp
         LandPatrn.DimPts(j).View = DimMod.Top
         LandPatrn.DimPts(j).PtA.X = -x
         LandPatrn.DimPts(j).PtA.Y = y
@@ -512,7 +512,7 @@ Partial Module Module_IPCalc
 
         j = Artwork.GetDimArtSize()
         ReDim Preserve LandPatrn.DimPts(j)
-        LandPatrn.DimPts(j).iLyr = 21
+        LandPatrn.DimPts(j).iLyr = LayerNumber.Comp
         LandPatrn.DimPts(j).View = DimMod.Top
         LandPatrn.DimPts(j).PtA.X = x
         LandPatrn.DimPts(j).PtA.Y = y

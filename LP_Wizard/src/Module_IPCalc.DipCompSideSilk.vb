@@ -70,7 +70,7 @@ Partial Module Module_IPCalc
         ' Ai from GetCompArtSize is used as the new upper bound, and ReDim Preserve keeps earlier
         ' art while adding the slot. Every append below follows this order.
         ReDim Preserve LandPatrn.Comp(Ai)
-        LandPatrn.Comp(Ai) = CreatePoly(21, OrgLoc, DimMod.Side, Segment, 0, 0, False, "", False)
+        LandPatrn.Comp(Ai) = CreatePoly(LayerNumber.Comp, OrgLoc, DimMod.Side, Segment, 0, 0, False, "", False)
 
         ' Gap between neighbouring leads: Pitch 2.54 with W2.nom 1.5 gives a 1.04 line between
         ' each pair.
@@ -88,7 +88,7 @@ Partial Module Module_IPCalc
 
             Ai = GetCompArtSize()
             ReDim Preserve LandPatrn.Comp(Ai)
-            LandPatrn.Comp(Ai) = CreateLine(21, OrgLoc, DimMod.Side, SgLoc, 0, "")
+            LandPatrn.Comp(Ai) = CreateLine(LayerNumber.Comp, OrgLoc, DimMod.Side, SgLoc, 0, "")
         Next
 
         ' From here PinRect holds one lead width, not the gap. halfH moves PtLoc from the pin
@@ -168,7 +168,7 @@ Partial Module Module_IPCalc
 
                 Ai = GetCompArtSize()
                 ReDim Preserve LandPatrn.Comp(Ai)
-                LandPatrn.Comp(Ai) = CreatePoly(21, PtLoc, DimMod.Side, Segment, 0, 0, False, "", False)
+                LandPatrn.Comp(Ai) = CreatePoly(LayerNumber.Comp, PtLoc, DimMod.Side, Segment, 0, 0, False, "", False)
 
                 If ThisDoc.Comp.Pins.Pin(PinAi).bShow Then
                     ReDim Segment(2)
@@ -198,7 +198,7 @@ Partial Module Module_IPCalc
 
                     Ai = GetCompArtSize()
                     ReDim Preserve LandPatrn.Comp(Ai)
-                    LandPatrn.Comp(Ai) = CreatePoly(21, PtLoc, DimMod.Side, Segment, 0, 0, False, "", False)
+                    LandPatrn.Comp(Ai) = CreatePoly(LayerNumber.Comp, PtLoc, DimMod.Side, Segment, 0, 0, False, "", False)
                 Else
                     SgLoc.X = 0
                     If y2 = CornerPins(0).Y Then
@@ -210,7 +210,7 @@ Partial Module Module_IPCalc
                     End If
                     Ai = GetCompArtSize()
                     ReDim Preserve LandPatrn.Comp(Ai)
-                    LandPatrn.Comp(Ai) = CreateLine(21, PtLoc, DimMod.Side, SgLoc, 0, "")
+                    LandPatrn.Comp(Ai) = CreateLine(LayerNumber.Comp, PtLoc, DimMod.Side, SgLoc, 0, "")
                 End If
 
             Else
@@ -228,7 +228,7 @@ Partial Module Module_IPCalc
 
                 Ai = GetCompArtSize()
                 ReDim Preserve LandPatrn.Comp(Ai)
-                LandPatrn.Comp(Ai) = CreateLine(21, PtLoc, DimMod.Side, SgLoc, 0, "")
+                LandPatrn.Comp(Ai) = CreateLine(LayerNumber.Comp, PtLoc, DimMod.Side, SgLoc, 0, "")
             End If
             SigAi = SigAi - 1
         Next
@@ -239,7 +239,7 @@ Partial Module Module_IPCalc
 
         Ai = GetDimArtSize()
         ReDim Preserve LandPatrn.DimPts(Ai)
-        LandPatrn.DimPts(Ai).iLyr = 21
+        LandPatrn.DimPts(Ai).iLyr = LayerNumber.Comp
         LandPatrn.DimPts(Ai).View = DimMod.Side
         LandPatrn.DimPts(Ai).PtA.X = x
         LandPatrn.DimPts(Ai).PtA.Y = -y2
@@ -256,7 +256,7 @@ Partial Module Module_IPCalc
             x = 0
             Ai = GetDimArtSize()
             ReDim Preserve LandPatrn.DimPts(Ai)
-            LandPatrn.DimPts(Ai).iLyr = 21
+            LandPatrn.DimPts(Ai).iLyr = LayerNumber.Comp
             LandPatrn.DimPts(Ai).View = DimMod.Side
             LandPatrn.DimPts(Ai).PtA.X = x
             ' Dimension points negate pin Y, the opposite sign from the art origins above.
@@ -278,7 +278,7 @@ Partial Module Module_IPCalc
 
         Ai = GetDimArtSize()
         ReDim Preserve LandPatrn.DimPts(Ai)
-        LandPatrn.DimPts(Ai).iLyr = 21
+        LandPatrn.DimPts(Ai).iLyr = LayerNumber.Comp
         LandPatrn.DimPts(Ai).View = DimMod.Side
         LandPatrn.DimPts(Ai).PtA.X = x
         LandPatrn.DimPts(Ai).PtA.Y = -(CornerPins(0).Y) - y2
@@ -293,7 +293,7 @@ Partial Module Module_IPCalc
 
         Ai = GetDimArtSize()
         ReDim Preserve LandPatrn.DimPts(Ai)
-        LandPatrn.DimPts(Ai).iLyr = 21
+        LandPatrn.DimPts(Ai).iLyr = LayerNumber.Comp
         LandPatrn.DimPts(Ai).View = DimMod.Side
         LandPatrn.DimPts(Ai).PtA.X = ThisDoc.Comp.Dimens.h2.max
         LandPatrn.DimPts(Ai).PtA.Y = -(CornerPins(1).Y) + ThisDoc.Comp.Dimens.W1.half
@@ -307,7 +307,7 @@ Partial Module Module_IPCalc
 
         Ai = GetDimArtSize()
         ReDim Preserve LandPatrn.DimPts(Ai)
-        LandPatrn.DimPts(Ai).iLyr = 21
+        LandPatrn.DimPts(Ai).iLyr = LayerNumber.Comp
         LandPatrn.DimPts(Ai).View = DimMod.Side
         LandPatrn.DimPts(Ai).PtA.X = 0
         LandPatrn.DimPts(Ai).PtA.Y = -(CornerPins(1).Y) + ThisDoc.Comp.Dimens.W1.half
@@ -379,7 +379,7 @@ Partial Module Module_IPCalc
 
             Ai = GetArtworkSize()
             ReDim Preserve LandPatrn.Artworks(Ai)
-            LandPatrn.Artworks(Ai) = CreateRect(9, SilkOrg, "T", Shape, ThisDoc.Draft.SilkLn, "", False)
+            LandPatrn.Artworks(Ai) = CreateRect(LayerNumber.SST, SilkOrg, "T", Shape, ThisDoc.Draft.SilkLn, "", False)
         Else
             SilkW = 2 * ThisDoc.Rule.Silk2Pad + ThisDoc.Draft.SilkLn
             SilkW = RoundUp(SilkW, ThisDoc.Draft.SilkRnd)
@@ -400,7 +400,7 @@ Partial Module Module_IPCalc
 
                 Ai = GetArtworkSize()
                 ReDim Preserve LandPatrn.Artworks(Ai)
-                LandPatrn.Artworks(Ai) = CreateLine(9, SilkOrg, "T", Locs(0), ThisDoc.Draft.SilkLn, "")
+                LandPatrn.Artworks(Ai) = CreateLine(LayerNumber.SST, SilkOrg, "T", Locs(0), ThisDoc.Draft.SilkLn, "")
             Else
                 ' No outline fits. Zero R1 and R2 make the polarity check skip the mark whenever
                 ' polsize is positive.

@@ -33,7 +33,7 @@ Partial Module Module_IPCalc
         ' GetCompArtSize gives the index to fill, and ReDim Preserve grows the array to it while
         ' keeping earlier items.
         ReDim Preserve LandPatrn.Comp(I)
-        LandPatrn.Comp(I) = CreateRect(21, Pt, DimMod.Top, Sz, 0, "", False)
+        LandPatrn.Comp(I) = CreateRect(LayerNumber.Comp, Pt, DimMod.Top, Sz, 0, "", False)
 
         'place inside blue rectangle
         Sz.size.W = AatK
@@ -42,7 +42,7 @@ Partial Module Module_IPCalc
         'place rectangle on top layer
         I = GetCompArtSize()
         ReDim Preserve LandPatrn.Comp(I)
-        LandPatrn.Comp(I) = CreateRect(21, Pt, DimMod.Top, Sz, 0, "", False)
+        LandPatrn.Comp(I) = CreateRect(LayerNumber.Comp, Pt, DimMod.Top, Sz, 0, "", False)
 
         'place pads on the blue connector area
         Sz.size.H = ThisDoc.Comp.Dimens.W1.nom           'default small w value
@@ -93,7 +93,7 @@ Partial Module Module_IPCalc
                 'Create Pads
                 I = GetCompArtSize()
                 ReDim Preserve LandPatrn.Comp(I)
-                LandPatrn.Comp(I) = CreateRect(21, Pt, DimMod.Top, Sz, 0, "", False)
+                LandPatrn.Comp(I) = CreateRect(LayerNumber.Comp, Pt, DimMod.Top, Sz, 0, "", False)
 
                 'find dimension min, max points
                 If PinPt.X < 0 Then
@@ -120,7 +120,7 @@ Partial Module Module_IPCalc
         I = GetDimArtSize()
         ReDim Preserve LandPatrn.DimPts(I)
         With LandPatrn.DimPts(I)
-            .iLyr = 21                          '**
+            .iLyr = LayerNumber.Comp                          '**
             .View = DimMod.Top
             .PtA.X = -ThisDoc.Comp.Dimens.TC.half
             .PtA.Y = -yMinV
@@ -182,7 +182,7 @@ Partial Module Module_IPCalc
 
         r = GetCompArtSize()
         ReDim Preserve LandPatrn.Comp(r)
-        LandPatrn.Comp(r) = CreatePoly(21, Pt, DimMod.Front, Seg, 0, 0, True, "", False)
+        LandPatrn.Comp(r) = CreatePoly(LayerNumber.Comp, Pt, DimMod.Front, Seg, 0, 0, True, "", False)
 
         'Draw rectangle outline
         Pt.X = -ThisDoc.Comp.Dimens.A.nom / 2                                       'aatk for inset, but outline uses "A" dimension
@@ -226,7 +226,7 @@ Partial Module Module_IPCalc
 
             r = GetCompArtSize()
             ReDim Preserve LandPatrn.Comp(r)
-            LandPatrn.Comp(r) = CreatePoly(21, Pt, DimMod.Front, Seg, 0, 0, True, "", False)
+            LandPatrn.Comp(r) = CreatePoly(LayerNumber.Comp, Pt, DimMod.Front, Seg, 0, 0, True, "", False)
 
             ' The mirrored copy reuses Seg, and only X endpoints and sweeps change sign. Seg(1)
             ' keeps StartAngle 270 because a left-right mirror maps 270 to itself (180 - 270 =
@@ -265,7 +265,7 @@ Partial Module Module_IPCalc
 
             r = GetCompArtSize()
             ReDim Preserve LandPatrn.Comp(r)
-            LandPatrn.Comp(r) = CreatePoly(21, Pt, DimMod.Front, Seg, 0, 0, True, "", False)
+            LandPatrn.Comp(r) = CreatePoly(LayerNumber.Comp, Pt, DimMod.Front, Seg, 0, 0, True, "", False)
             Pt.X = -Pt.X
             Seg(0).Circ.Sweep = -Seg(0).Circ.Sweep
             Seg(1).Line.Endpoint.X = -Seg(1).Line.Endpoint.X
@@ -276,14 +276,14 @@ Partial Module Module_IPCalc
         'Create the figure
         r = GetCompArtSize()
         ReDim Preserve LandPatrn.Comp(r)
-        LandPatrn.Comp(r) = CreatePoly(21, Pt, DimMod.Front, Seg, 0, 0, True, "", False)
+        LandPatrn.Comp(r) = CreatePoly(LayerNumber.Comp, Pt, DimMod.Front, Seg, 0, 0, True, "", False)
 
         'Place T Dimension Line
         Dir = 0        '***  Note:  Offset for T line should be zero (0)
         r = GetDimArtSize()
         ReDim Preserve LandPatrn.DimPts(r)
         With LandPatrn.DimPts(r)
-            .iLyr = 21                          '**
+            .iLyr = LayerNumber.Comp                          '**
             .View = DimMod.Front
             .PtA.X = Dist
             .PtA.Y = Dir
@@ -302,7 +302,7 @@ Partial Module Module_IPCalc
         r = GetDimArtSize()
         ReDim Preserve LandPatrn.DimPts(r)
         With LandPatrn.DimPts(r)
-            .iLyr = 21                          '**
+            .iLyr = LayerNumber.Comp                          '**
             .View = DimMod.Front
             .PtA.X = -Dist
             ' These Y values read Pt.Y as set for the outline origin above. Pt.X has been negated
@@ -324,7 +324,7 @@ Partial Module Module_IPCalc
         Sz.Y = 0
         r = GetCompArtSize()
         ReDim Preserve LandPatrn.Comp(r)
-        LandPatrn.Comp(r) = CreateLine(21, Pt, DimMod.Front, Sz, 0, "H")
+        LandPatrn.Comp(r) = CreateLine(LayerNumber.Comp, Pt, DimMod.Front, Sz, 0, "H")
 
         'Place K line
         Dist = AatK / 2
@@ -332,7 +332,7 @@ Partial Module Module_IPCalc
         r = GetDimArtSize()
         ReDim Preserve LandPatrn.DimPts(r)
         With LandPatrn.DimPts(r)
-            .iLyr = 21                          '**
+            .iLyr = LayerNumber.Comp                          '**
             .View = DimMod.Front
             ' K runs vertically from the body underside at h2.max + K.min down to h2.max, so it
             ' measures K.min.

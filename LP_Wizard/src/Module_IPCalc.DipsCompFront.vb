@@ -118,7 +118,7 @@ Partial Module Module_IPCalc
                 c = GetDimArtSize()
                 ReDim Preserve Globals.LandPatrn.DimPts(c)
                 With Globals.LandPatrn.DimPts(c)
-                    .iLyr = 21
+                    .iLyr = LPCore.LayerNumber.Comp
                     .View = Globals.DimMod.Front
                     .PtA.X = -LeadLength
                     .PtA.Y = Build
@@ -136,7 +136,7 @@ Partial Module Module_IPCalc
                 c = GetDimArtSize()
                 ReDim Preserve Globals.LandPatrn.DimPts(c)
                 With Globals.LandPatrn.DimPts(c)
-                    .iLyr = 21
+                    .iLyr = LPCore.LayerNumber.Comp
                     .View = Globals.DimMod.Front
                     .PtA.X = Globals.ThisDoc.Comp.Dimens.A.half
                     .PtA.Y = -Globals.ThisDoc.Comp.Dimens.h2.max - Globals.ThisDoc.Comp.Dimens.K.min
@@ -269,7 +269,7 @@ Partial Module Module_IPCalc
                 c = GetDimArtSize()
                 ReDim Preserve Globals.LandPatrn.DimPts(c)
                 With Globals.LandPatrn.DimPts(c)
-                    .iLyr = 21
+                    .iLyr = LPCore.LayerNumber.Comp
                     .View = Globals.DimMod.Front
                     .PtA.X = -LeadLength
                     .PtA.Y = Build
@@ -286,7 +286,7 @@ Partial Module Module_IPCalc
                 c = GetDimArtSize()
                 ReDim Preserve Globals.LandPatrn.DimPts(c)
                 With Globals.LandPatrn.DimPts(c)
-                    .iLyr = 21
+                    .iLyr = LPCore.LayerNumber.Comp
                     .View = Globals.DimMod.Front
                     .PtA.X = -Globals.ThisDoc.Comp.Dimens.A.half
                     .PtA.Y = -Globals.ThisDoc.Comp.Dimens.h2.max - Globals.ThisDoc.Comp.Dimens.H1.max
@@ -305,7 +305,7 @@ Partial Module Module_IPCalc
                 c = GetDimArtSize()
                 ReDim Preserve Globals.LandPatrn.DimPts(c)
                 With Globals.LandPatrn.DimPts(c)
-                    .iLyr = 21
+                    .iLyr = LPCore.LayerNumber.Comp
                     .View = Globals.DimMod.Front
                     ' Both points sit at x = A/2, the body's right edge, so K measures only the
                     ' vertical standoff gap.
@@ -328,7 +328,7 @@ Partial Module Module_IPCalc
                     c = GetDimArtSize()
                     ReDim Preserve Globals.LandPatrn.DimPts(c)
                     With Globals.LandPatrn.DimPts(c)
-                        .iLyr = 21
+                        .iLyr = LPCore.LayerNumber.Comp
                         .View = Globals.DimMod.Front
                         .PtA.X = LeadLength
                         .PtA.Y = Build

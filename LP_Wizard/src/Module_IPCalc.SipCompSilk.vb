@@ -46,7 +46,7 @@ Partial Module Module_IPCalc
         HalfA = ThisDoc.Comp.Dimens.A.nom / 2
         UpperBound = GetDimArtSize()
         ReDim Preserve LandPatrn.DimPts(UpperBound)
-        LandPatrn.DimPts(UpperBound).iLyr = 21
+        LandPatrn.DimPts(UpperBound).iLyr = LPCore.LayerNumber.Comp
         LandPatrn.DimPts(UpperBound).View = DimMod.Front
         LandPatrn.DimPts(UpperBound).PtA.X = -HalfA
         LandPatrn.DimPts(UpperBound).PtA.Y = loc2
@@ -62,7 +62,7 @@ Partial Module Module_IPCalc
         loc2 = 0
         UpperBound = GetDimArtSize()
         ReDim Preserve LandPatrn.DimPts(UpperBound)
-        LandPatrn.DimPts(UpperBound).iLyr = 21
+        LandPatrn.DimPts(UpperBound).iLyr = LPCore.LayerNumber.Comp
         LandPatrn.DimPts(UpperBound).View = DimMod.Front
         LandPatrn.DimPts(UpperBound).PtA.X = loc1
         LandPatrn.DimPts(UpperBound).PtA.Y = loc2
@@ -88,7 +88,7 @@ Partial Module Module_IPCalc
         loc2 = -ThisDoc.Comp.Dimens.h2.max - ThisDoc.Comp.Dimens.K.min
         UpperBound = GetDimArtSize()
         ReDim Preserve LandPatrn.DimPts(UpperBound)
-        LandPatrn.DimPts(UpperBound).iLyr = 21
+        LandPatrn.DimPts(UpperBound).iLyr = LPCore.LayerNumber.Comp
         LandPatrn.DimPts(UpperBound).View = DimMod.Front
         LandPatrn.DimPts(UpperBound).PtA.X = loc1
         LandPatrn.DimPts(UpperBound).PtA.Y = loc2
@@ -216,7 +216,7 @@ Partial Module Module_IPCalc
             HalfZ = 0
             i = GetDimArtSize()
             ReDim Preserve LandPatrn.DimPts(i)
-            LandPatrn.DimPts(i).iLyr = 21 'temp - find common layer
+            LandPatrn.DimPts(i).iLyr = LPCore.LayerNumber.Comp 'temp - find common layer
             LandPatrn.DimPts(i).View = DimMod.Side
             LandPatrn.DimPts(i).PtA.X = HalfZ
             LandPatrn.DimPts(i).PtA.Y = -ThisDoc.Comp.Pins.Pin(1).Loc.Y
@@ -235,7 +235,7 @@ Partial Module Module_IPCalc
         Z = ThisDoc.Comp.Dimens.W1.nom / 2
         i = GetDimArtSize()
         ReDim Preserve LandPatrn.DimPts(i)
-        LandPatrn.DimPts(i).iLyr = 21 'temp - find common layer
+        LandPatrn.DimPts(i).iLyr = LPCore.LayerNumber.Comp 'temp - find common layer
         LandPatrn.DimPts(i).View = DimMod.Side
         LandPatrn.DimPts(i).PtA.X = HalfZ
         ' Z is reused as half of W1, so this callout spans W1 centred on corner pin 0. Y is
@@ -253,7 +253,7 @@ Partial Module Module_IPCalc
         'S2 dimension
         i = GetDimArtSize()
         ReDim Preserve LandPatrn.DimPts(i)
-        LandPatrn.DimPts(i).iLyr = 21 'temp - find common layer
+        LandPatrn.DimPts(i).iLyr = LPCore.LayerNumber.Comp 'temp - find common layer
         LandPatrn.DimPts(i).View = DimMod.Side
         LandPatrn.DimPts(i).PtA.X = 0
         LandPatrn.DimPts(i).PtA.Y = -CornerPins(1).Y + ThisDoc.Comp.Dimens.W1.half
@@ -319,14 +319,14 @@ Partial Module Module_IPCalc
         SizeSilk.size.H = LandPatrn.Dimens.R2 'keep silk as large as we can get away with
         i = GetArtworkSize()
         ReDim Preserve LandPatrn.Artworks(i)
-        LandPatrn.Artworks(i) = CreateRect(9, PtA, DimMod.Top, SizeSilk, ThisDoc.Draft.SilkLn, "", False)
+        LandPatrn.Artworks(i) = CreateRect(LPCore.LayerNumber.SST, PtA, DimMod.Top, SizeSilk, ThisDoc.Draft.SilkLn, "", False)
         'Keep V1 big enough to fit the rectangles
         If LandPatrn.Dimens.R1 > LandPatrn.Dimens.V1 Then LandPatrn.Dimens.V1 = LandPatrn.Dimens.R1
         If LandPatrn.Dimens.R2 > LandPatrn.Dimens.V2 Then LandPatrn.Dimens.V2 = LandPatrn.Dimens.R2
 
         i = GetDimArtSize()
         ReDim Preserve LandPatrn.DimPts(i)
-        LandPatrn.DimPts(i).iLyr = 9
+        LandPatrn.DimPts(i).iLyr = LPCore.LayerNumber.SST
         LandPatrn.DimPts(i).View = DimMod.Top
         LandPatrn.DimPts(i).PtA.X = -LandPatrn.Dimens.halfR1
         LandPatrn.DimPts(i).PtA.Y = -LandPatrn.Dimens.halfR2
@@ -342,7 +342,7 @@ Partial Module Module_IPCalc
 
         i = GetDimArtSize() 'term S2 = R2 stackup
         ReDim Preserve LandPatrn.DimPts(i)
-        LandPatrn.DimPts(i).iLyr = 9
+        LandPatrn.DimPts(i).iLyr = LPCore.LayerNumber.SST
         LandPatrn.DimPts(i).View = DimMod.Top
         LandPatrn.DimPts(i).PtA.X = PtA.X + LandPatrn.Dimens.halfR1
         LandPatrn.DimPts(i).PtA.Y = -PtA.Y - LandPatrn.Dimens.halfR2
@@ -386,12 +386,12 @@ Partial Module Module_IPCalc
             PtB.Y = 0
             i = GetArtworkSize()
             ReDim Preserve LandPatrn.Artworks(i)
-            LandPatrn.Artworks(i) = CreateLine(9, PtA, DimMod.Top, PtB, ThisDoc.Draft.SilkLn, "")
+            LandPatrn.Artworks(i) = CreateLine(LPCore.LayerNumber.SST, PtA, DimMod.Top, PtB, ThisDoc.Draft.SilkLn, "")
             If Not (LandPatrn.Pins(1).Loc.Y = CornerPins(0).Y Or LandPatrn.Pins(1).Loc.Y = CornerPins(1).Y) Then
                 PtA.Y = PtA.Y - ThisDoc.Comp.Dimens.Pitch
                 i = GetArtworkSize()
                 ReDim Preserve LandPatrn.Artworks(i)
-                LandPatrn.Artworks(i) = CreateLine(9, PtA, DimMod.Top, PtB, ThisDoc.Draft.SilkLn, "")
+                LandPatrn.Artworks(i) = CreateLine(LPCore.LayerNumber.SST, PtA, DimMod.Top, PtB, ThisDoc.Draft.SilkLn, "")
             End If
         Else
             'Leave as is - tuck away in components table...
@@ -423,7 +423,7 @@ Partial Module Module_IPCalc
         SizeCirc.D = 2 * DiamCircle
         i = GetArtworkSize()
         ReDim Preserve LandPatrn.Artworks(i)
-        LandPatrn.Artworks(i) = CreateCircle(9, PtA, "T", SizeCirc, SizeCirc.D, "", False)
+        LandPatrn.Artworks(i) = CreateCircle(LPCore.LayerNumber.SST, PtA, "T", SizeCirc, SizeCirc.D, "", False)
     End Sub
 #End Region
 
