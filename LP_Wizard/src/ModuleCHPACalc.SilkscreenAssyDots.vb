@@ -36,7 +36,7 @@ Partial Module ModuleCHPACalc
         With ThisDoc
 
             'Set assy dot diameter and line width...
-            If ThisDoc.Unit > 1 Then
+            If ThisDoc.Unit >= iUnit.Inches Then
                 W = 0.127
             Else
                 W = 0.125
@@ -301,7 +301,7 @@ Partial Module ModuleCHPACalc
         With ThisDoc
 
             'Set assy dot diameter and line width...
-            If ThisDoc.Unit > 1 Then
+            If ThisDoc.Unit >= iUnit.Inches Then
                 W = 0.127
             Else
                 W = 0.125

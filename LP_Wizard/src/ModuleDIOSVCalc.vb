@@ -533,7 +533,7 @@ Module ModuleDIOSVCalc
 
             halfW = AssyRef.size.halfW
             halfH = AssyRef.size.halfH
-            If ThisDoc.Unit > 1 Then
+            If ThisDoc.Unit >= iUnit.Inches Then
                 TriSize = 1.27
             Else
                 TriSize = 1
@@ -1334,7 +1334,7 @@ Module ModuleDIOSVCalc
         Dim idx As Integer
         Dim Dot As sCirc
         Dim DotR As Double
-        If ThisDoc.Unit > 1 Then
+        If ThisDoc.Unit >= iUnit.Inches Then
             DotR = 0.127
         Else
             DotR = 0.125

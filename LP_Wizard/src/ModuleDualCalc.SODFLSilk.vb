@@ -508,7 +508,7 @@ Partial Module ModuleDualCalc
 
                 ' Bars are added only when the part declares a polarity.
                 If ThisDoc.Comp.Pins.PinPol <> PolOrient.None Then
-                    If ThisDoc.Unit > 1 Then
+                    If ThisDoc.Unit >= iUnit.Inches Then
                         ' Art is the polarity bar width in document units. Which constant applies
                         ' depends on the order of the Units enumeration values.
                         Art = 14 / 28

@@ -61,7 +61,7 @@ Partial Module ModuleDualCalc
             wT = 2 * ThisDoc.Rule.Silk2Pad + ThisDoc.Draft.SilkLn
             wT = RoundUp(wT, ThisDoc.Draft.SilkRnd)
             tmpVal = CalcHalf(RoundOff(wT / 2, ThisDoc.Draft.SilkRnd))
-            If ThisDoc.Unit > 1 Then
+            If ThisDoc.Unit >= iUnit.Inches Then
                 UnitValue = 0.5
             Else
                 UnitValue = 0.635

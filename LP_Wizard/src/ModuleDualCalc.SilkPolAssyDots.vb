@@ -161,7 +161,7 @@ Partial Module ModuleDualCalc
     Dim pinrel As Double
 
     ' Unit above 1 gives 0.127 and any other unit gives 0.125. The dot size is twice this value.
-    If ThisDoc.Unit > 1 Then
+    If ThisDoc.Unit >= iUnit.Inches Then
       dia = 0.127
     Else
       dia = 5 / 40
@@ -287,7 +287,7 @@ Partial Module ModuleDualCalc
     Dim xpos As Double
     Dim pinrel As Double
 
-    If ThisDoc.Unit > 1 Then
+    If ThisDoc.Unit >= iUnit.Inches Then
       dia = 0.127
     Else
       dia = 5 / 40

@@ -311,7 +311,7 @@ Partial Module ModuleHdrCalc
 			' The pin-one dot is added only when SigPos is above 1. Its diameter is 2 × pad2Pad,
 			' and it is drawn with a line as wide as the dot.
 			If ThisDoc.Comp.Pins.SigPos > 1 Then
-				If ThisDoc.Unit > 1 Then
+				If ThisDoc.Unit >= iUnit.Inches Then
 					pad2Pad = 0.127
 				Else
 					pad2Pad = 0.125

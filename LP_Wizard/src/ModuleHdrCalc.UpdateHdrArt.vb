@@ -15,7 +15,7 @@ Partial Module ModuleHdrCalc
         Dim PtrA As Integer
         Dim R, y, DotLoc As Double
 
-        If ThisDoc.Unit > 1 Then
+        If ThisDoc.Unit >= iUnit.Inches Then
             y = 0.127
         Else
             y = 0.125

@@ -97,7 +97,7 @@ Partial Module ModuleOSCCalc
             End If
 
             'Create Pin 1 and Pad 1 ID
-            If ThisDoc.Unit > 1 Then
+            If ThisDoc.Unit >= iUnit.Inches Then
                 TBar = 1.27
             Else
                 TBar = 1
@@ -289,7 +289,7 @@ Partial Module ModuleOSCCalc
         Dim Off1 As Double
         Dim Off2 As Double
 
-        If ThisDoc.Unit > 1 Then
+        If ThisDoc.Unit >= iUnit.Inches Then
             IDot = 0.127
         Else
             IDot = 0.125

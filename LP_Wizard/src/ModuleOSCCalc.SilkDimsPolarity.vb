@@ -389,7 +389,7 @@ Partial Module ModuleOSCCalc
 
 
         ' Unit values above Milimeters take 1.27; all others take 1.
-        If ThisDoc.Unit > 1 Then
+        If ThisDoc.Unit >= iUnit.Inches Then
             'Minimum size Polygon for Inspection
             PolLt = 1.27
         Else

@@ -965,7 +965,7 @@ PostSilk:
         ' Different approach for placing the Pin1 circle identifier 
         ' Also apply maximum and minimum y locus location to avoid
         ' overlaping or floating too far from the pin1 location
-        If ThisDoc.Unit > 1 Then  ' the PAD1 Hole radius is .125 for mils and .127 for all other units
+        If ThisDoc.Unit >= iUnit.Inches Then  ' the PAD1 Hole radius is .125 for mils and .127 for all other units
             ' The dot diameter is 0.254 when Unit is above 1, and 0.25 otherwise.
             dotDia = 0.127 * 2
         Else

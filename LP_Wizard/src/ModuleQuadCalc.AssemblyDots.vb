@@ -24,7 +24,7 @@ Partial Module ModuleQuadCalc
 
         ' Unit > 1 gives a radius of 0.127, and any other unit gives 0.125. That makes the
         ' diameter 0.254 or 0.25.
-        If Globals.ThisDoc.Unit > 1 Then
+        If Globals.ThisDoc.Unit >= iUnit.Inches Then
             DotRad = 0.127
         Else
             DotRad = 0.125
@@ -243,7 +243,7 @@ Partial Module ModuleQuadCalc
         Dim Circles As Structures.sCirc
         Dim DotRad As Double
 
-        If Globals.ThisDoc.Unit > 1 Then
+        If Globals.ThisDoc.Unit >= iUnit.Inches Then
             DotRad = 0.127
         Else
             DotRad = 0.125

@@ -3003,7 +3003,7 @@ Exit_AddRadSilk:
         Dim DotLoc As LPCore.Data.Structures.sLoc
 
         'Add a post assy dot
-        If ThisDoc.Unit > 1 Then
+        If ThisDoc.Unit >= iUnit.Inches Then
             ' 5 x 2.54 / 100 gives 0.127; the dot diameter is twice this value.
             Dia = 5.0 * 2.54 / 100.0
         Else

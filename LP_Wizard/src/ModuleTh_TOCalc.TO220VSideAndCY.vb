@@ -337,7 +337,7 @@ Partial Module ModuleTh_TOCalc
         Dim r, cDotMin As Double
 
         ' Assy Dot
-        If ThisDoc.Unit > 1 Then
+        If ThisDoc.Unit >= iUnit.Inches Then
             cDotMin = 0.127
         Else
             cDotMin = 0.125

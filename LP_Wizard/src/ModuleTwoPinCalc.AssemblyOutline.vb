@@ -23,7 +23,7 @@ Partial Module ModuleTwoPinCalc
         If Not ThisDoc.Comp.Misc.Polarized Then Exit Sub
 
         ' Ensure the dot diameter has a min value.
-        If ThisDoc.Unit > 1 Then
+        If ThisDoc.Unit >= iUnit.Inches Then
             ' b is the dot radius; the diameter is 2 * b.
             b = 0.127 ' 5 mils
         Else

@@ -591,7 +591,7 @@ Partial Module ModuleTwoPinCalc
                             ' and steps left. Any other nonzero value starts at the left end and
                             ' steps right.
                             If ThisDoc.Comp.Pins.PinPol <> 0 Then
-                                If ThisDoc.Unit > 1 Then
+                                If ThisDoc.Unit >= iUnit.Inches Then
                                     pYp = 0.5
                                 Else
                                     pYp = 0.635

@@ -1415,7 +1415,7 @@ Module Module_GACalc
         Dim FldA As sLoc ' We create the needed structure
 
         ' The dot diameter is 0.254 when Unit > 1, otherwise 0.25.
-        If ThisDoc.Unit > 1 Then
+        If ThisDoc.Unit >= iUnit.Inches Then
             tmpdiff = 0.127
         Else
             tmpdiff = 0.5 * 0.25

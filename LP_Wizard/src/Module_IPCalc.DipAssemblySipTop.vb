@@ -152,7 +152,7 @@ Partial Module Module_IPCalc
         PinB = ThisDoc.Comp.Pins.B
 
         ' Units beyond inches take 0.127 and others 0.125, so the dot is 0.254 or 0.25 across.
-        If ThisDoc.Unit > 1 Then
+        If ThisDoc.Unit >= iUnit.Inches Then
             diameter = 0.127
         Else
             diameter = 0.125

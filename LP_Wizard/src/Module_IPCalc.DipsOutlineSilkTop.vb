@@ -184,7 +184,7 @@ Partial Module Module_IPCalc
 
     Private Sub AddDipsPostAssyDot()
         Dim Cir As LPCore.Data.Structures.sCirc
-        If ThisDoc.Unit > 1 Then
+        If ThisDoc.Unit >= iUnit.Inches Then
             Cir.R = 0.127
         Else
             Cir.R = 0.125

@@ -406,7 +406,7 @@ Partial Module Module_IPCalc
         Dim PtA As LPCore.Data.Structures.sLoc
 
         ' Unit above 1 gives a 0.254 dot diameter, otherwise 0.25.
-        If ThisDoc.Unit > 1 Then
+        If ThisDoc.Unit >= iUnit.Inches Then
             DiamCircle = 0.127
         Else
             DiamCircle = 0.125

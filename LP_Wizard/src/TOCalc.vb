@@ -1642,7 +1642,7 @@ Module TOCalc
         Dim Post As sCirc                   'Values for the pin-1 dot circle
         Dim RelShift As Double              'Clearance of the dot from the land
         Dim Dtemp As Double                 'Radius of the dot
-        If ThisDoc.Unit > 1 Then
+        If ThisDoc.Unit >= iUnit.Inches Then
             Dtemp = 0.127                   '0.005 inches
         Else
             Dtemp = 0.125
