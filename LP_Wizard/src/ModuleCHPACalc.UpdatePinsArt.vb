@@ -441,7 +441,7 @@ Partial Module ModuleCHPACalc ' Rev 6.1
             Dim lx, ly As Double
             lx = AssyRef.size.halfW ' Rev 7.4 ' Rev 10
             ly = AssyRef.size.halfH ' Rev 7.4 ' Rev 10
-            ' Unit values above 1 use 1.27 as the starting marker size, and the others use 1.
+            ' Inch and mil units use 1.27 as the starting marker size, and the others use 1.
             If (ThisDoc.Unit >= iUnit.Inches) Then 'RevB ' Rev 10
                 toler = 1.27 'RevB ' Rev 10
             Else 'RevB ' Rev 10

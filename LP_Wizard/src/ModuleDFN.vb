@@ -1155,7 +1155,7 @@ Module ModuleDFN
          ' xGap is the body overhang beyond Z1max on each side, negative when the pads reach past
          ' the body. A width of 2.5 with Z1max 2.3 gives 0.1.
          xGap = Round5((SilkRef.size.W - LandPatrn.Dimens.Z1max) / 2)
-         ' The pin-1 dot is 0.254 for Unit above 1 and 0.25 otherwise.
+         ' The pin-1 dot is 0.254 for inch and mil units and 0.25 otherwise.
          If ThisDoc.Unit >= iUnit.Inches Then
             y1 = 0.127
          Else

@@ -510,7 +510,7 @@ Partial Module ModuleDualCalc
                 If ThisDoc.Comp.Pins.PinPol <> PolOrient.None Then
                     If ThisDoc.Unit >= iUnit.Inches Then
                         ' Art is the polarity bar width in document units. Which constant applies
-                        ' depends on the order of the Units enumeration values.
+                        ' depends on the order of the iUnit enumeration values.
                         Art = 14 / 28
                     Else
                         Art = 0.635

@@ -388,7 +388,7 @@ Partial Module ModuleOSCCalc
         Dim PolLt As Double
 
 
-        ' Unit values above Milimeters take 1.27; all others take 1.
+        ' Inch and mil units take 1.27; all others take 1.
         If ThisDoc.Unit >= iUnit.Inches Then
             'Minimum size Polygon for Inspection
             PolLt = 1.27

@@ -965,8 +965,8 @@ PostSilk:
         ' Different approach for placing the Pin1 circle identifier 
         ' Also apply maximum and minimum y locus location to avoid
         ' overlaping or floating too far from the pin1 location
-        If ThisDoc.Unit >= iUnit.Inches Then  ' the PAD1 Hole radius is .125 for mils and .127 for all other units
-            ' The dot diameter is 0.254 when Unit is above 1, and 0.25 otherwise.
+        If ThisDoc.Unit >= iUnit.Inches Then  ' the pin-1 dot radius is .127 for inches and mils and .125 for the metric units
+            ' The dot diameter is 0.254 for inch and mil units, and 0.25 otherwise.
             dotDia = 0.127 * 2
         Else
             dotDia = 0.125 * 2

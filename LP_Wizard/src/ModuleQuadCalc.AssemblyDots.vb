@@ -22,7 +22,7 @@ Partial Module ModuleQuadCalc
         Dim Circles As Structures.sCirc
         Dim DotRad As Double
 
-        ' Unit > 1 gives a radius of 0.127, and any other unit gives 0.125. That makes the
+        ' Inch and mil units give a radius of 0.127, and any other unit gives 0.125. That makes the
         ' diameter 0.254 or 0.25.
         If Globals.ThisDoc.Unit >= iUnit.Inches Then
             DotRad = 0.127

@@ -41,7 +41,7 @@ Partial Module ModuleTwoPinCalc
         Dim maxPin = ThisDoc.Comp.Pins.B
         Dim dotOff As Double
         ' The clearance is the silk-to-pad rule plus one full dot diameter. For example, 0.2 +
-        ' 0.254 = 0.454 when Unit > 1.
+        ' 0.254 = 0.454 for inch and mil units.
         dotOff = ThisDoc.Rule.Silk2Pad + newDot.D
         If ThisDoc.Calctype = CompType.CAE Then
             ' CAE

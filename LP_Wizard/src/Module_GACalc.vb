@@ -1414,7 +1414,7 @@ Module Module_GACalc
         Dim pol As Double
         Dim FldA As sLoc ' We create the needed structure
 
-        ' The dot diameter is 0.254 when Unit > 1, otherwise 0.25.
+        ' The dot diameter is 0.254 for inch and mil units, otherwise 0.25.
         If ThisDoc.Unit >= iUnit.Inches Then
             tmpdiff = 0.127
         Else

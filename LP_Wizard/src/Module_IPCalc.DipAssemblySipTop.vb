@@ -151,7 +151,7 @@ Partial Module Module_IPCalc
         rL = RoundOff(rL, (ThisDoc.Draft.SilkRnd / 2.0#))
         PinB = ThisDoc.Comp.Pins.B
 
-        ' Units beyond inches take 0.127 and others 0.125, so the dot is 0.254 or 0.25 across.
+        ' Inch and mil units take 0.127 and others 0.125, so the dot is 0.254 or 0.25 across.
         If ThisDoc.Unit >= iUnit.Inches Then
             diameter = 0.127
         Else

@@ -405,7 +405,7 @@ Partial Module Module_IPCalc
         Dim zTemp As Double
         Dim PtA As LPCore.Data.Structures.sLoc
 
-        ' Unit above 1 gives a 0.254 dot diameter, otherwise 0.25.
+        ' Inch and mil units give a 0.254 dot diameter, otherwise 0.25.
         If ThisDoc.Unit >= iUnit.Inches Then
             DiamCircle = 0.127
         Else
