@@ -469,7 +469,7 @@ Module Calculations
     ''' </summary>
     Public Function FindArcSweep(ByVal StartPt As sLoc, ByVal EndPt As sLoc, ByVal Circ As sCirc) As Double
         Dim Adjcent As Double
-        Dim StartAngle, EndAngle, ArcSweep As Double
+        Dim StartAngle, EndAngle As Double
 
         Adjcent = StartPt.Y - Circ.Loc.Y
         StartAngle = ASin(Circ.R, Adjcent)
@@ -492,9 +492,7 @@ Module Calculations
             EndAngle = 180 - EndAngle
         End If
         'find sweep angle
-        ArcSweep = EndAngle - StartAngle
-
-        Return ArcSweep
+        Return EndAngle - StartAngle
 
     End Function
 
@@ -644,7 +642,7 @@ Module Calculations
     ''' and S1 are filled.
     ''' </summary>
     Public Function CalcS(ByVal L As sSpec, ByVal T As sSpec) As sCompDimens
-        Dim C2E, Dimens As sCompDimens
+        Dim C2E As sCompDimens
         Dim E As Double
         C2E.L1.nom = (L.min + L.max) / 2
         C2E.L1.range = L.max - L.min
@@ -659,8 +657,7 @@ Module Calculations
         C2E.S1.max = RoundOff(C2E.S1.nom + E, 0.01)
         C2E.S1.range = C2E.S1.max - C2E.S1.min
         C2E.S1.half = CalcHalf(C2E.S1.nom)
-        Dimens = C2E
-        Return Dimens
+        Return C2E
     End Function
 
     ''' <summary>
@@ -700,9 +697,7 @@ Module Calculations
     End Function
 
     Public Function CalcHalf(ByVal num As Double) As Double
-        Dim Result As Double
-        Result = Round5(num / 2)
-        Return Result
+        Return Round5(num / 2)
     End Function
 
     ''' <summary>
@@ -1023,9 +1018,7 @@ Module Calculations
     ''' Only the letter M is removed, so the rest must parse as a number: "M3.5" gives 3.5.
     ''' </summary>
     Public Function MetricLead(ByVal strSize As String) As Double
-        Dim dblSize As Double
-        dblSize = CDbl(strSize.Replace("M", ""))
-        Return dblSize
+        Return CDbl(strSize.Replace("M", ""))
     End Function
 
     Public Sub AddMetric(ByRef CboBx As Windows.Forms.ComboBox)

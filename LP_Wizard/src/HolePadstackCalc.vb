@@ -941,9 +941,7 @@ Public Class HolePadstackCalc
         Dim BMP As New Bitmap(PictureBoxViewer.Width, PictureBoxViewer.Height) 'associates graphics class with picturebox
         PictureBoxViewer.Image = BMP
         If OldImage IsNot Nothing Then OldImage.Dispose()
-        Dim GR As Graphics = Graphics.FromImage(BMP)
-
-        Return GR
+        Return Graphics.FromImage(BMP)
 
     End Function
 

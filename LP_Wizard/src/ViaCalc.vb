@@ -844,8 +844,7 @@ CalcNg: Dim PadSizeFont As Font = New Font("Microsoft Sans Serif", 16, FontStyle
         '--------------------------------------------------------------------------------------------------------
         Dim B As New Drawing.Bitmap(PictureBoxViewer.Width, PictureBoxViewer.Height)
         PictureBoxViewer.Image = B
-        Dim G As Drawing.Graphics = Drawing.Graphics.FromImage(B)
-        Return G
+        Return Drawing.Graphics.FromImage(B)
     End Function
 
 
