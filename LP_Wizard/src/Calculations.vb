@@ -33,7 +33,6 @@ Module Calculations
     End Sub
 
     Public Sub Calculate()
-        ' Change as per CR0132
         If ThisDoc.Proc.Setting.CornerRadius < 0.1 Then
             If ((ThisDoc.Unit = iUnit.Milimeters) Or (ThisDoc.Unit = iUnit.Micrometers)) Then
                 ThisDoc.Draft.CyRnd = 0.1 'min radius 0.1mm

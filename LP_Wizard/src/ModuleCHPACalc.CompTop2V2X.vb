@@ -154,7 +154,7 @@ Partial Module ModuleCHPACalc
             End If 'PIN SHOW
         Next iPins
 
-        'Horizontal line over the component (Feature #12)
+        'Horizontal line over the component
         HalfT1 = ThisDoc.Comp.Dimens.L1.nom
         ' Span from the outer edge of the first terminal to the outer edge of the last. For B = 4,
         ' Pitch = 0.5, W1 = 0.3 this is 1.8; with L2 = 2.0, HalfE is 0.1 and HalfL2 is 0.9.

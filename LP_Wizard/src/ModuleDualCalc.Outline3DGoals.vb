@@ -333,13 +333,12 @@ Partial Module ModuleDualCalc
          Loc.X = 0
          Loc.Y = 0
          '=================== Tab Paste Goal ====================
-         ' Bug 3076
          ' The Paste tab goal is half of the physical tab size in the y axis.
          ' issue: paste and tab goal should be same shape and size. This too many goal bodiees in cadence.
 
          Dim r As sRect
          ' The tab goal is X2 wide and TabY tall, centered at the origin.
-         r.size.W = LandPatrn.Dimens.X2 ' Bug 3233
+         r.size.W = LandPatrn.Dimens.X2
          r.size.H = TabY
 
          '---poly for outline of goal
