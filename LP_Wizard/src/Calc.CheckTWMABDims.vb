@@ -39,7 +39,7 @@ Partial Public Class Calc
 
             If Check.T1 Then
                 If Check.NomTol Then
-                    ErrDescr = LP_Wizard.Messages.ChkTol(TxtBxT1NomTol.Text, TxtBxT1tolM.Text, TxtBxT1tolP.Text, CType(0, LP_Wizard.Messages.Ignor))
+                    ErrDescr = LP_Wizard.Messages.ChkTol(TxtBxT1NomTol.Text, TxtBxT1tolM.Text, TxtBxT1tolP.Text, LP_Wizard.Messages.Ignor.None)
                     Select Case ErrDescr.focus
                         Case LP_Wizard.Messages.Focus.Nom
                             ErrorProvider1.SetError(TxtBxT1NomTol, ErrDescr.Desc)
@@ -82,7 +82,7 @@ skipT1:
 
             If Check.T2 Then
                 If Check.NomTol Then
-                    ErrDescr = LP_Wizard.Messages.ChkTol(TxtBxT2nom.Text, TxtBxT2tolM.Text, TxtBxT2tolP.Text, CType(0, LP_Wizard.Messages.Ignor))
+                    ErrDescr = LP_Wizard.Messages.ChkTol(TxtBxT2nom.Text, TxtBxT2tolM.Text, TxtBxT2tolP.Text, LP_Wizard.Messages.Ignor.None)
                     Select Case ErrDescr.focus
                         Case LP_Wizard.Messages.Focus.Nom
                             ErrorProvider1.SetError(TxtBxT2nom, ErrDescr.Desc)
@@ -217,7 +217,7 @@ skipT2:
 
             If Check.T3 Then
                 If Check.NomTol Then
-                    ErrDescr = LP_Wizard.Messages.ChkTol(TxtBxT3nom.Text, TxtBxT3tolM.Text, TxtBxT3tolP.Text, CType(0, LP_Wizard.Messages.Ignor))
+                    ErrDescr = LP_Wizard.Messages.ChkTol(TxtBxT3nom.Text, TxtBxT3tolM.Text, TxtBxT3tolP.Text, LP_Wizard.Messages.Ignor.None)
                     Select Case ErrDescr.focus
                         Case LP_Wizard.Messages.Focus.Nom
                             ErrorProvider1.SetError(TxtBxT3nom, ErrDescr.Desc)
@@ -263,7 +263,7 @@ skipT3:
         Try
             If Check.W1 Then
                 If Check.NomTol Then
-                    ErrDescr = LP_Wizard.Messages.ChkTol(TxtBxW1nom.Text, TxtBxW1tolM.Text, TxtBxW1tolP.Text, CType(0, LP_Wizard.Messages.Ignor))
+                    ErrDescr = LP_Wizard.Messages.ChkTol(TxtBxW1nom.Text, TxtBxW1tolM.Text, TxtBxW1tolP.Text, LP_Wizard.Messages.Ignor.None)
                     Select Case ErrDescr.focus
                         Case LP_Wizard.Messages.Focus.Nom
                             ErrorProvider1.SetError(TxtBxW1nom, ErrDescr.Desc)
@@ -295,7 +295,7 @@ skipW1:
 
             If Check.W2 Then
                 If Check.NomTol Then
-                    ErrDescr = LP_Wizard.Messages.ChkTol(TxtBxW2NomTol.Text, TxtBxW2TolM.Text, TxtBxW2tolP.Text, CType(0, LP_Wizard.Messages.Ignor))
+                    ErrDescr = LP_Wizard.Messages.ChkTol(TxtBxW2NomTol.Text, TxtBxW2TolM.Text, TxtBxW2tolP.Text, LP_Wizard.Messages.Ignor.None)
                     Select Case ErrDescr.focus
                         Case LP_Wizard.Messages.Focus.Nom
                             ErrorProvider1.SetError(TxtBxW2NomTol, ErrDescr.Desc)
@@ -338,7 +338,7 @@ skipW2:
         Dim RetBool As Boolean = False
         Try
             If Check.NomTol Then
-                ErrDescr = LP_Wizard.Messages.ChkTol(TxtBxD1NomTol.Text, TxtBxD1tolM.Text, TxtBxD1tolP.Text, CType(0, LP_Wizard.Messages.Ignor))
+                ErrDescr = LP_Wizard.Messages.ChkTol(TxtBxD1NomTol.Text, TxtBxD1tolM.Text, TxtBxD1tolP.Text, LP_Wizard.Messages.Ignor.None)
                 Select Case ErrDescr.focus
                     Case LP_Wizard.Messages.Focus.Nom
                         ErrorProvider1.SetError(TxtBxD1NomTol, ErrDescr.Desc)
@@ -380,7 +380,7 @@ skipD1:
         Dim RetBool As Boolean = False
         Try
             If Check.NomTol Then
-                ErrDescr = LP_Wizard.Messages.ChkTol(TxtBxd2NomTol.Text, TxtBxd2tolM.Text, TxtBxd2tolP.Text, CType(0, LP_Wizard.Messages.Ignor))
+                ErrDescr = LP_Wizard.Messages.ChkTol(TxtBxd2NomTol.Text, TxtBxd2tolM.Text, TxtBxd2tolP.Text, LP_Wizard.Messages.Ignor.None)
                 Select Case ErrDescr.focus
                     Case LP_Wizard.Messages.Focus.Nom
                         ErrorProvider1.SetError(TxtBxd2NomTol, ErrDescr.Desc)
@@ -426,7 +426,7 @@ skipd2:
             If Check.NomTol Then
                 Select Case CalcType
                     Case CompType.TH_TO220
-                        ErrDescr = LP_Wizard.Messages.ChkTol(TxtBxMNomTol.Text, TxtBxMtolM.Text, TxtBxMtolP.Text, CType(0, LP_Wizard.Messages.Ignor))
+                        ErrDescr = LP_Wizard.Messages.ChkTol(TxtBxMNomTol.Text, TxtBxMtolM.Text, TxtBxMtolP.Text, LP_Wizard.Messages.Ignor.None)
                         Select Case ErrDescr.focus
                             Case LP_Wizard.Messages.Focus.Nom
                                 ErrorProvider1.SetError(TxtBxMNomTol, ErrDescr.Desc)
@@ -529,7 +529,7 @@ skiph2:
         Dim RetBool As Boolean = False
         Try
             If Check.NomTol Then
-                ErrDescr = LP_Wizard.Messages.ChkTol(TxtBxANomTol.Text, TxtBxAtolM.Text, TxtBxAtolP.Text, CType(0, LP_Wizard.Messages.Ignor))
+                ErrDescr = LP_Wizard.Messages.ChkTol(TxtBxANomTol.Text, TxtBxAtolM.Text, TxtBxAtolP.Text, LP_Wizard.Messages.Ignor.None)
                 Select Case ErrDescr.focus
                     Case LP_Wizard.Messages.Focus.Nom
                         ErrorProvider1.SetError(TxtBxANomTol, ErrDescr.Desc)
@@ -601,7 +601,7 @@ skipA:
         Dim RetBool As Boolean = False
         Try
             If Check.NomTol Then
-                ErrDescr = LP_Wizard.Messages.ChkTol(TxtBxBNomTol.Text, TxtBxBtolM.Text, TxtBxBtolP.Text, CType(0, LP_Wizard.Messages.Ignor))
+                ErrDescr = LP_Wizard.Messages.ChkTol(TxtBxBNomTol.Text, TxtBxBtolM.Text, TxtBxBtolP.Text, LP_Wizard.Messages.Ignor.None)
                 Select Case ErrDescr.focus
                     Case LP_Wizard.Messages.Focus.Nom
                         ErrorProvider1.SetError(TxtBxBNomTol, ErrDescr.Desc)

@@ -475,7 +475,7 @@ Partial Public Class Calc
                         Case iUnit.Micrometers
                             doc.ChangeUnits(UnitType.Extract, Units.Microns, RecursionType.Recurse)
                         Case iUnit.Inches
-                            doc.ChangeUnits(UnitType.Extract, CType(8, Units), RecursionType.Recurse)
+                            doc.ChangeUnits(UnitType.Extract, Units.Inches, RecursionType.Recurse)
                         Case iUnit.Mils
                             doc.ChangeUnits(UnitType.Extract, Units.Mils, RecursionType.Recurse)
                         Case Else
