@@ -11,7 +11,7 @@ Partial Public Class Calc
 
        ' The error is cleared before the InhibitInp check, so text set by code never keeps a
        ' stale error mark.
-       ErrorProvider1.SetError(CType(Me.TxtBx_GARowCnt, Control), "")
+       ErrorProvider1.SetError(Me.TxtBx_GARowCnt, "")
        If Me.InhibitInp = True Then Exit Sub
        Me.ComponentChanged()
 
@@ -95,7 +95,7 @@ Partial Public Class Calc
 
    Private Sub TxtBx_GAColCnt_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TxtBx_GAColCnt.TextChanged
        Dim ErrMsg As String
-       ErrorProvider1.SetError(CType(Me.TxtBx_GAColCnt, Control), "")
+       ErrorProvider1.SetError(Me.TxtBx_GAColCnt, "")
        If Me.InhibitInp = True Then Exit Sub
 
        Me.ComponentChanged()
@@ -321,7 +321,7 @@ Partial Public Class Calc
 #Region " Pin Patrn & Numbering "
 
    Private Sub NumUDPinPatrn_ValueChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles NumUDPinPatrn.ValueChanged
-       ErrorProvider1.SetError(CType(Me.LblPinPatrnImage, Control), "")
+       ErrorProvider1.SetError(Me.LblPinPatrnImage, "")
        If Not Me.LblPinPatrnImage.ImageList Is Nothing Then
            ' An index past the end of the image list leaves the previous image shown.
            If Me.NumUDPinPatrn.Value <= Me.LblPinPatrnImage.ImageList.Images.Count - 1 Then
@@ -343,7 +343,7 @@ Partial Public Class Calc
 
    Private Sub AssignHdrPinPatrn(ByVal Order As Integer, ByVal Alpha As Integer, ByRef Label As Label, ByRef NumUD As NumericUpDown)
        Dim iCntX, RowCnt, ColCnt As Integer
-       ErrorProvider1.SetError(CType(Label, Control), "")
+       ErrorProvider1.SetError(Label, "")
        Try
            RowCnt = ThisDoc.Comp.Pins.Row
            ColCnt = ThisDoc.Comp.Pins.Col
@@ -479,7 +479,7 @@ Partial Public Class Calc
    End Sub
 
    Private Sub TxtBx_GAColPitch_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TxtBx_GAColPitch.TextChanged
-       ErrorProvider1.SetError(CType(Me.TxtBx_GAColPitch, Control), "")
+       ErrorProvider1.SetError(Me.TxtBx_GAColPitch, "")
        If Me.InhibitInp = True Then Exit Sub
        ' Non-numeric text is ignored without an error mark and without marking the component
        ' changed.
@@ -519,7 +519,7 @@ Partial Public Class Calc
 #Region " BGA & CGA "
 
    Private Sub TxtBxBGABall_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TxtBxBGABall.TextChanged
-       ErrorProvider1.SetError(CType(Me.TxtBxBGABall, Control), "")
+       ErrorProvider1.SetError(Me.TxtBxBGABall, "")
        If Me.InhibitInp = True Then Exit Sub
 
        UpdateFiducialsWithGlobalsSettings(CompType.BGA)
@@ -565,10 +565,10 @@ Partial Public Class Calc
    Private Sub CboBxMtgHdwrType_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CboBxMtgHdwrType.SelectedIndexChanged
        Dim LInhibitInp As Boolean
 
-       ErrorProvider1.SetError(CType(Me.CboBxMtgHdwrType, Control), "")
-       ErrorProvider1.SetError(CType(Me.CboBxMtgHdwrSize, Control), "")
-       ErrorProvider1.SetError(CType(Me.TxtBxMtgHdwrDia, Control), "")
-       ErrorProvider1.SetError(CType(Me.TxtBxMtgAppDia, Control), "")
+       ErrorProvider1.SetError(Me.CboBxMtgHdwrType, "")
+       ErrorProvider1.SetError(Me.CboBxMtgHdwrSize, "")
+       ErrorProvider1.SetError(Me.TxtBxMtgHdwrDia, "")
+       ErrorProvider1.SetError(Me.TxtBxMtgAppDia, "")
 
 
        ' The caller's inhibit state is saved and input is forced off while the lists are rebuilt,
