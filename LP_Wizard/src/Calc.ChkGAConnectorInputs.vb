@@ -509,7 +509,7 @@ Partial Public Class Calc
 
         Try
 
-            ThisDoc.Comp.Misc.MountStyle = CInt(CboBxGeneric1.SelectedIndex)
+            ThisDoc.Comp.Misc.MountStyle = CboBxGeneric1.SelectedIndex
 
             kRet = ChkGenericPins()
 
@@ -681,7 +681,7 @@ Partial Public Class Calc
         Dim kRet As Boolean = False
 
         Try
-            ThisDoc.Comp.Misc.MountStyle = CInt(CboBxGeneric1.SelectedIndex)
+            ThisDoc.Comp.Misc.MountStyle = CboBxGeneric1.SelectedIndex
 
             ' With no item selected, SelectedItem is Nothing and ToString throws. The Catch then
             ' reports an error.

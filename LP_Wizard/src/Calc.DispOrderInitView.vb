@@ -509,7 +509,7 @@ Partial Public Class Calc
     Private Function IsSthToDraw(ByRef LandPattern As sLandPat) As Boolean
         ' This returns False before SetDispOrder has run, because DispOrder is still Nothing, and
         ' also when there are no pad stacks.
-        If CObj(LandPatrn) Is Nothing OrElse LandPatrn.PadStacks Is Nothing OrElse DispOrder Is Nothing Then
+        If LandPatrn Is Nothing OrElse LandPatrn.PadStacks Is Nothing OrElse DispOrder Is Nothing Then
             Return False
         End If
         Return True

@@ -101,7 +101,7 @@ Partial Public Class Calc
         ' Turning about the circle center makes the horizontal diameter run from lower left to
         ' upper right.
         Gr.RotateTransform(-45)
-        Gr.DrawLine(ThisPen, CSng(Loc1.X), CSng(Loc1.Y), Sz, 0)
+        Gr.DrawLine(ThisPen, Loc1.X, Loc1.Y, Sz, 0)
         ThisPen.Dispose()
     End Sub
 

@@ -419,7 +419,7 @@ Partial Public Class Calc
         Dim Alpha As String = My.Resources.ABC
         Select Case CalcType
             Case CompType.BGA, CompType.CGA, CompType.LGA, CompType.PGA
-                Select Case CInt(CboBx_GAAlpha.SelectedIndex)
+                Select Case CboBx_GAAlpha.SelectedIndex
                     Case 1
                         Lbl_GARow.Text = Row & Num
                         Lbl_GACol.Text = Col & Alpha

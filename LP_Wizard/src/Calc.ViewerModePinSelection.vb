@@ -699,7 +699,7 @@ CleanUp:
             If DGVSearch.Rows.Count > 0 Then
                 DGVSearch.AutoResizeRows()
                 ' All rows are assumed to be as tall as the first row.
-                i = CInt(CboBxLibFiles.Height + DGVSearch.ColumnHeadersHeight + DGVSearch.Rows.Count * DGVSearch.Rows(0).Height)
+                i = CboBxLibFiles.Height + DGVSearch.ColumnHeadersHeight + DGVSearch.Rows.Count * DGVSearch.Rows(0).Height
                 If w > DGVSearch.Width Then i = i + 18
                 If i > 200 Then i = 200
                 LibPnlH = i

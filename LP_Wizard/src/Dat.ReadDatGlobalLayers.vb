@@ -189,9 +189,9 @@ BaildOut:
           Case DatId.GangMask : If XmlReader.Value = Shape.Block.Label Then UsrPref.Rule.GangMskShp = eGangMaskShp.Block Else UsrPref.Rule.GangMskShp = eGangMaskShp.Contour
           Case DatId.TrmAtK : UsrPref.Rule.TrmAtK = CDbl(XmlReader.Value)
           Case DatId.GlblEnv : UsrPref.Glbl.iEnv = CInt(XmlReader.Value)
-          Case DatId.eSufx : UsrPref.Glbl.eSufx(3) = CStr(XmlReader.Value)
+          Case DatId.eSufx : UsrPref.Glbl.eSufx(3) = XmlReader.Value
           Case DatId.GlblFabLvl : UsrPref.Glbl.iFabLvl = CInt(XmlReader.Value)
-          Case DatId.fSufx : UsrPref.Glbl.fSufx(3) = CStr(XmlReader.Value)
+          Case DatId.fSufx : UsrPref.Glbl.fSufx(3) = XmlReader.Value
           Case DatId.WarnUnsavedCalcExit : UsrPref.Glbl.WarnUnsavedCalcExit = CBool(XmlReader.Value)
         End Select
       Next
@@ -210,7 +210,7 @@ BaildOut:
                     Case DatId.Attrib
                       ReDim Preserve UsrPref.Glbl.Attribs(i)
                       XmlReader.MoveToNextAttribute()
-                      UsrPref.Glbl.Attribs(i).Name = CStr(XmlReader.Value)
+                      UsrPref.Glbl.Attribs(i).Name = XmlReader.Value
                       XmlReader.MoveToNextAttribute()
                       UsrPref.Glbl.Attribs(i).include = CBool(XmlReader.Value)
                       ' The count carries across all attribute lists in the section, so entries
@@ -247,7 +247,7 @@ BaildOut:
           Case DatId.FidLandSize : UsrPref.Fiducial.Land = CDbl(XmlReader.Value)
           Case DatId.FidMaskSize : UsrPref.Fiducial.Mask = CDbl(XmlReader.Value)
           Case DatId.FidKptSize : UsrPref.Fiducial.KpOut = CDbl(XmlReader.Value)
-          Case DatId.FidLndShp : UsrPref.Fiducial.Shape = CStr(XmlReader.Value)
+          Case DatId.FidLndShp : UsrPref.Fiducial.Shape = XmlReader.Value
           Case DatId.FidLndRot : UsrPref.Fiducial.Rot = CInt(XmlReader.Value)
           Case DatId.FidBgaAdd : UsrPref.Fiducial.BGAAdd = CDbl(XmlReader.Value)
           Case DatId.FidQfpAdd : UsrPref.Fiducial.QFPAdd = CDbl(XmlReader.Value)

@@ -146,8 +146,8 @@ Partial Public Module Dat
         sTmp = "<" + DatId.WzrdPref
         sTmp = sTmp + MakeLine(DatId.WrtPlb, UsrPref.Wzrd.WrtPlb.ToString)
         sTmp = sTmp + MakeLine(DatId.eMail, UsrPref.Wzrd.eMail.ToString)
-        sTmp = sTmp + MakeLine(DatId.plbName, CStr(UsrPref.Wzrd.plbName))
-        sTmp = sTmp + MakeLine(DatId.CadType, CStr(UsrPref.Wzrd.CadType))
+        sTmp = sTmp + MakeLine(DatId.plbName, UsrPref.Wzrd.plbName)
+        sTmp = sTmp + MakeLine(DatId.CadType, UsrPref.Wzrd.CadType)
         sTmp = sTmp + MakeLine(DatId.AllChkOut, UsrPref.Wzrd.CheckoutAll.ToString)
         sTmp = sTmp + ">"
         'allegro
