@@ -433,19 +433,13 @@ Partial Public Class Calc
     End Function
 
     Private Function Show_GAPins(ByVal Loc As Point) As System.Drawing.Point
-        Dim pLoc As Point
-
         ' Both this and ShowHdrPins share the one grid pins panel, so showing either places the
         ' same controls.
-        pLoc = ShowGridPins(Loc)
-        Return pLoc
+        Return ShowGridPins(Loc)
     End Function
 
     Private Function ShowHdrPins(ByVal Loc As Point) As System.Drawing.Point
-        Dim pLoc As Point
-
-        pLoc = ShowGridPins(Loc)
-        Return pLoc
+        Return ShowGridPins(Loc)
     End Function
 
     Private Function ShowGridPins(ByVal Loc As Point) As System.Drawing.Point
@@ -474,22 +468,18 @@ Partial Public Class Calc
 
     'BGABall
     Private Function ShowBGABall(ByVal Loc As Point) As System.Drawing.Point
-        Dim pLoc As Point
         ' BGA balls and LGA leads share PnlBGABall, and only this caption differs. Both paths set
         ' Check.BGABall.
         LblBGABallNom.Text = My.Resources.BallSizeNom
 
-        pLoc = ShowBall(Loc)
-        Return pLoc
+        Return ShowBall(Loc)
     End Function
 
     'LGALeadType
     Private Function ShowLGALead(ByVal Loc As Point) As System.Drawing.Point
-        Dim pLoc As Point
         LblBGABallNom.Text = My.Resources.LeadSizeNom
 
-        pLoc = ShowBall(Loc)
-        Return pLoc
+        Return ShowBall(Loc)
     End Function
 
     Private Function ShowBall(ByVal Loc As Point) As System.Drawing.Point
