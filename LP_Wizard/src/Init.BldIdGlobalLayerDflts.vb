@@ -297,7 +297,7 @@ Partial Module Init
       DfltPref.Rule.GangMskShp = eGangMaskShp.Contour
       DfltPref.Rule.TrmAtK = 0.15
 
-      ' Creates new plbFiles array  PRG-WZ-REQ-002
+      ' Creates new plbFiles array
       Dim NewRow As DataRow
       Dim dsPlb As New DataSet
       Dim dtPlb As New DataTable("New")
