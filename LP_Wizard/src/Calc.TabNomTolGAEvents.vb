@@ -446,14 +446,14 @@ Partial Public Class Calc
 		Inp.min = ""
 		Inp.max = ""
 		If Not IsNumeric(Inp.nom) Then Exit Sub
-		Dim nt1 As Double = CDbl(Inp.nom)
+		Dim NomVal As Double = CDbl(Inp.nom)
 		If IsNumeric(Inp.tolm) Then
-			Dim tolm11 As Double = CDbl(Inp.tolm)
-			Inp.min = (FmtCurUnit_n_to_str(nt1 + tolm11, ThisDoc.Unit))
+			Dim TolMVal As Double = CDbl(Inp.tolm)
+			Inp.min = (FmtCurUnit_n_to_str(NomVal + TolMVal, ThisDoc.Unit))
 		End If
 		If IsNumeric(Inp.tolp) Then
-			Dim tolp11 As Double = CDbl(Inp.tolp)
-			Inp.max = (FmtCurUnit_n_to_str(nt1 + tolp11, ThisDoc.Unit))
+			Dim TolPVal As Double = CDbl(Inp.tolp)
+			Inp.max = (FmtCurUnit_n_to_str(NomVal + TolPVal, ThisDoc.Unit))
 		End If
 
 	End Sub
@@ -469,10 +469,10 @@ Partial Public Class Calc
 		Inp.tolm = ""
 		If Not IsNumeric(Inp.min) Then Exit Sub
 		If Not IsNumeric(Inp.max) Then Exit Sub
-		Dim tt1 As Double = Math.Abs(CDbl(Inp.min))
-		Dim Ten_Eleven As Double = Math.Abs(CDbl(Inp.max))
-		Inp.nom = (FmtCurUnit_n_to_str((tt1 + Ten_Eleven) / 2, ThisDoc.Unit))
-		Inp.tolp = (FmtCurUnit_n_to_str((Ten_Eleven - tt1) / 2, ThisDoc.Unit))
+		Dim MinVal As Double = Math.Abs(CDbl(Inp.min))
+		Dim MaxVal As Double = Math.Abs(CDbl(Inp.max))
+		Inp.nom = (FmtCurUnit_n_to_str((MinVal + MaxVal) / 2, ThisDoc.Unit))
+		Inp.tolp = (FmtCurUnit_n_to_str((MaxVal - MinVal) / 2, ThisDoc.Unit))
 		' The minus tolerance is built as text by prefixing the plus tolerance, so the two are
 		' always equal in size.
 		Inp.tolm = "-" & Inp.tolp
