@@ -651,10 +651,10 @@ Partial Public Class Calc
 
         Dim ThisClr As Integer
         PrintInBGColor = Color.FromArgb(Globals.UsrPref.Lyr(ilyr).PtrCol.A, Globals.UsrPref.Lyr(ilyr).PtrCol.R, Globals.UsrPref.Lyr(ilyr).PtrCol.G, Globals.UsrPref.Lyr(ilyr).PtrCol.B)
-        If Filled And ilyr = 21 Then
+        If Filled And ilyr = LayerNumber.Comp Then
             Select Case Globals.CalcType
                 Case Globals.CompType.TH_TO220
-                    ThisClr = 19
+                    ThisClr = LayerNumber.BG
                     PrintInBGColor = Color.FromArgb(Globals.UsrPref.Lyr(ThisClr).PtrCol.A, Globals.UsrPref.Lyr(ThisClr).PtrCol.R, Globals.UsrPref.Lyr(ThisClr).PtrCol.G, Globals.UsrPref.Lyr(ThisClr).PtrCol.B)
             End Select
 

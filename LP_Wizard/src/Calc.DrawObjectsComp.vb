@@ -108,9 +108,9 @@ Partial Public Class Calc
                 ElseIf Shp = Shape.Text.Name Then
                   ' Text artwork is drawn only on layer 9 with SilkText set or layer 11 with
                   ' AssyText set; text on any other layer never appears.
-                  If CInt(DispOrder(sk)) = 9 And DispLyrs.SilkText Then
+                  If CInt(DispOrder(sk)) = LayerNumber.SST And DispLyrs.SilkText Then
                     DrawText(LandPatrn.Artworks(a))
-                  ElseIf CInt(DispOrder(sk)) = 11 And DispLyrs.AssyText Then
+                  ElseIf CInt(DispOrder(sk)) = LayerNumber.ADT And DispLyrs.AssyText Then
                     DrawText(LandPatrn.Artworks(a))
                   End If
                 End If
@@ -152,18 +152,18 @@ Partial Public Class Calc
                 For Each Pad In LandPatrn.PadStacks(pp).iArt
                   If Pad.iLyr = CInt(DispOrder(sk)) Then
                     DrawPad(LandPatrn.Pins(p), Pad, pp, CInt(DispOrder(sk)))
-                  ElseIf Pad.iLyr = 1 Then
-                    If CInt(DispOrder(sk)) = 2 Then
+                  ElseIf Pad.iLyr = LayerNumber.InrP Then
+                    If CInt(DispOrder(sk)) = LayerNumber.InrAP Then
                       If Pad.Antipad > 0.0# Then
                         DrawPad(LandPatrn.Pins(p), Pad, pp, CInt(DispOrder(sk)))
                       End If
-                    ElseIf CInt(DispOrder(sk)) = 3 Then
+                    ElseIf CInt(DispOrder(sk)) = LayerNumber.InrTh Then
                       If Pad.Thrml.IDX > 0.0# Then
                         DrawPad(LandPatrn.Pins(p), Pad, pp, CInt(DispOrder(sk)))
                       End If
                     End If
-                  ElseIf Pad.iLyr = 18 Then
-                    If CInt(DispOrder(sk)) = 15 Then
+                  ElseIf Pad.iLyr = LayerNumber.KA Then
+                    If CInt(DispOrder(sk)) = LayerNumber.KT Then
                       DrawCircle(Pad)
                     End If
                   End If
@@ -189,18 +189,18 @@ Partial Public Class Calc
               For Each mPad In LandPatrn.PadStacks(pp).iArt
                 If mPad.iLyr = CInt(DispOrder(sk)) Then
                   DrawPad(LandPatrn.Mtg(p), mPad, pp, CInt(DispOrder(sk)))
-                ElseIf mPad.iLyr = 1 Then
-                  If CInt(DispOrder(sk)) = 2 Then
+                ElseIf mPad.iLyr = LayerNumber.InrP Then
+                  If CInt(DispOrder(sk)) = LayerNumber.InrAP Then
                     If mPad.Antipad > 0.0# Then
                       DrawPad(LandPatrn.Mtg(p), mPad, pp, CInt(DispOrder(sk)))
                     End If
-                  ElseIf CInt(DispOrder(sk)) = 3 Then
+                  ElseIf CInt(DispOrder(sk)) = LayerNumber.InrTh Then
                     If mPad.Thrml.IDX > 0.0# Then
                       DrawPad(LandPatrn.Mtg(p), mPad, pp, CInt(DispOrder(sk)))
                     End If
                   End If
-                ElseIf mPad.iLyr = 18 Then
-                  If CInt(DispOrder(sk)) = 15 Then
+                ElseIf mPad.iLyr = LayerNumber.KA Then
+                  If CInt(DispOrder(sk)) = LayerNumber.KT Then
                     DrawCircle(mPad)
                   End If
                 End If
@@ -215,18 +215,18 @@ Partial Public Class Calc
               For Each kPad In LandPatrn.PadStacks(pp).iArt
                 If kPad.iLyr = CInt(DispOrder(sk)) Then
                   DrawPad(LandPatrn.Key(p), kPad, pp, CInt(DispOrder(sk)))
-                ElseIf kPad.iLyr = 1 Then
-                  If CInt(DispOrder(sk)) = 2 Then
+                ElseIf kPad.iLyr = LayerNumber.InrP Then
+                  If CInt(DispOrder(sk)) = LayerNumber.InrAP Then
                     If kPad.Antipad > 0.0# Then
                       DrawPad(LandPatrn.Key(p), kPad, pp, CInt(DispOrder(sk)))
                     End If
-                  ElseIf CInt(DispOrder(sk)) = 3 Then
+                  ElseIf CInt(DispOrder(sk)) = LayerNumber.InrTh Then
                     If kPad.Thrml.IDX > 0.0# Then
                       DrawPad(LandPatrn.Key(p), kPad, pp, CInt(DispOrder(sk)))
                     End If
                   End If
-                ElseIf kPad.iLyr = 18 Then
-                  If CInt(DispOrder(sk)) = 15 Then
+                ElseIf kPad.iLyr = LayerNumber.KA Then
+                  If CInt(DispOrder(sk)) = LayerNumber.KT Then
                     DrawCircle(kPad)
                   End If
                 End If
@@ -251,11 +251,11 @@ Partial Public Class Calc
 
           ' Goals and the component body have no layer field of their own; they are painted when
           ' the pass reaches layers 22 and 21.
-          If CInt(DispOrder(sk)) = 22 Then
+          If CInt(DispOrder(sk)) = LayerNumber.Goal Then
             If Not LandPatrn.Goals Is Nothing Then
               DrawGoals()
             End If
-          ElseIf CInt(DispOrder(sk)) = 21 Then
+          ElseIf CInt(DispOrder(sk)) = LayerNumber.Comp Then
             If Not LandPatrn.Comp Is Nothing Then
               DrawComp()
             End If

@@ -112,13 +112,13 @@ Partial Public Class Calc
 
         DrawInBGColor = PctrBxViewer._layerColors(ilyr)
 
-        If Filled And ilyr = 21 Then
+        If Filled And ilyr = LayerNumber.Comp Then
             'Only End lead arc segments are drawn with the BackgroundColor; the End Cylinders (and non-filled shapes) are not.
             Select Case CalcType
                 ' For these two types only, filled layer-21 art takes layer 19's color. Any other
                 ' type, layer or unfilled shape keeps its own layer color.
                 Case CompType.TH_TO220, CompType.TH_TOCyl
-                    DrawInBGColor = PctrBxViewer._layerColors(19)
+                    DrawInBGColor = PctrBxViewer._layerColors(LayerNumber.BG)
             End Select
         End If
     End Function
@@ -501,14 +501,14 @@ Partial Public Class Calc
         PrintPads(True)
         PrintGoals()
         For i = 0 To UBound(LandPatrn.DimPts)
-            If LandPatrn.DimPts(i).iLyr = 22 Then PrintDimens(LandPatrn.DimPts(i))
+            If LandPatrn.DimPts(i).iLyr = LayerNumber.Goal Then PrintDimens(LandPatrn.DimPts(i))
         Next
         ThisPrint.Origin.X = PtrPoints.Origin(2).X
         ThisPrint.Origin.Y = PtrPoints.Origin(2).Y
         PrintPinNo = True
         PrintPads(False)
         For i = 0 To UBound(LandPatrn.DimPts)
-            If LandPatrn.DimPts(i).iLyr = 0 Then PrintDimens(LandPatrn.DimPts(i))
+            If LandPatrn.DimPts(i).iLyr = LayerNumber.Top Then PrintDimens(LandPatrn.DimPts(i))
         Next
     End Sub
 
@@ -601,14 +601,14 @@ Partial Public Class Calc
         PrintPads(True)
         PrintGoals()
         For i = 0 To UBound(LandPatrn.DimPts)
-            If LandPatrn.DimPts(i).iLyr = 22 Then PrintDimens(LandPatrn.DimPts(i))
+            If LandPatrn.DimPts(i).iLyr = LayerNumber.Goal Then PrintDimens(LandPatrn.DimPts(i))
         Next
         ThisPrint.Origin.X = PtrPoints.Origin(2).X
         ThisPrint.Origin.Y = PtrPoints.Origin(2).Y
         PrintPinNo = True
         PrintPads(False)
         For i = 0 To UBound(LandPatrn.DimPts)
-            If LandPatrn.DimPts(i).iLyr = 0 Then PrintDimens(LandPatrn.DimPts(i))
+            If LandPatrn.DimPts(i).iLyr = LayerNumber.Top Then PrintDimens(LandPatrn.DimPts(i))
         Next
     End Sub
 

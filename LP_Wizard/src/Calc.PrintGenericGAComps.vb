@@ -215,11 +215,11 @@ Partial Public Class Calc
             PrintPinNo = False
             PrintPads(False)
             'Print Silkscreen
-            PrintArt(9)
+            PrintArt(LayerNumber.SST)
             For i = 0 To UBound(LandPatrn.DimPts)
                 ' Scans every dimension point and prints only those on the silkscreen layer; the
                 ' same filter repeats below for layers 11 and 13.
-                If LandPatrn.DimPts(i).iLyr = 9 Then PrintDimens(LandPatrn.DimPts(i))
+                If LandPatrn.DimPts(i).iLyr = LayerNumber.SST Then PrintDimens(LandPatrn.DimPts(i))
             Next
 
             'Print Assembly Dimenmsions
@@ -227,9 +227,9 @@ Partial Public Class Calc
             ThisPrint.Origin.Y = PtrPoints.Origin(1).Y
             PrintPinNo = False
             PrintPads(False)
-            PrintArt(11)
+            PrintArt(LayerNumber.ADT)
             For i = 0 To UBound(LandPatrn.DimPts)
-                If LandPatrn.DimPts(i).iLyr = 11 Then PrintDimens(LandPatrn.DimPts(i))
+                If LandPatrn.DimPts(i).iLyr = LayerNumber.ADT Then PrintDimens(LandPatrn.DimPts(i))
             Next
 
             'Print Courtyard Dimenmsions
@@ -237,9 +237,9 @@ Partial Public Class Calc
             ThisPrint.Origin.Y = PtrPoints.Origin(2).Y
             PrintPinNo = False
             PrintPads(False)
-            PrintArt(13)
+            PrintArt(LayerNumber.CY)
             For i = 0 To UBound(LandPatrn.DimPts)
-                If LandPatrn.DimPts(i).iLyr = 13 Then PrintDimens(LandPatrn.DimPts(i))
+                If LandPatrn.DimPts(i).iLyr = LayerNumber.CY Then PrintDimens(LandPatrn.DimPts(i))
             Next
 
         End With

@@ -148,7 +148,7 @@ Partial Public Class Calc
 
             RectPen = New Pen(Color.Black)
 
-            TextBrush = New SolidBrush(Color.FromArgb(UsrPref.Lyr(19).PtrCol.A, UsrPref.Lyr(19).PtrCol.R, UsrPref.Lyr(19).PtrCol.G, UsrPref.Lyr(19).PtrCol.B))
+            TextBrush = New SolidBrush(Color.FromArgb(UsrPref.Lyr(LayerNumber.BG).PtrCol.A, UsrPref.Lyr(LayerNumber.BG).PtrCol.R, UsrPref.Lyr(LayerNumber.BG).PtrCol.G, UsrPref.Lyr(LayerNumber.BG).PtrCol.B))
             ' A zero-width pen draws the thinnest line the device can, whatever the scale
             ' transform.
             RectPen.Width = 0
@@ -262,7 +262,7 @@ Partial Public Class Calc
                     End If
                 End If
                 ' Only dimensions on layer 21 are printed; every other layer is skipped here.
-                If LandPatrn.DimPts(ii).iLyr = 21 Then
+                If LandPatrn.DimPts(ii).iLyr = LayerNumber.Comp Then
                     PrintDimens(LandPatrn.DimPts(ii))
                 End If
             Next
@@ -284,7 +284,7 @@ Partial Public Class Calc
                         ThisPrint.Origin.Y = AbsOrigin.Y - lpext.Y - PtrXess6 + dblSize.Y
                 End Select
                 ' Only comments on layer 21 are printed.
-                If LandPatrn.Cmnts(ii).iLyr = 21 Then
+                If LandPatrn.Cmnts(ii).iLyr = LayerNumber.Comp Then
                     PrintComment(LandPatrn.Cmnts(ii))
                 End If
             Next

@@ -109,7 +109,7 @@ Partial Public Class Calc
         ' Only dimension points on layer 22 belong to this figure. An empty DimPts array skips the
         ' loop.
         For i = 0 To LandPatrn.DimPts.GetUpperBound(0)
-            If LandPatrn.DimPts(i).iLyr = 22 Then PrintDimens(LandPatrn.DimPts(i))
+            If LandPatrn.DimPts(i).iLyr = LayerNumber.Goal Then PrintDimens(LandPatrn.DimPts(i))
         Next
         Return NoLines
     End Function
@@ -236,7 +236,7 @@ Partial Public Class Calc
         ' print the pads
         PrintPads(False)
         ' The silkscreen art is drawn over the pads, and only layer 9 dimensions are added.
-        PrintArt(9)
+        PrintArt(LayerNumber.SST)
         'print land dimensions
         For i = 0 To LandPatrn.DimPts.GetUpperBound(0)
             Select Case LandPatrn.DimPts(i).iLyr
@@ -339,7 +339,7 @@ Partial Public Class Calc
         ' print the pads
         PrintPads(False)
         ' print the assy art
-        PrintArt(11)
+        PrintArt(LayerNumber.ADT)
         'print land dimensions
         For i = 0 To LandPatrn.DimPts.GetUpperBound(0)
             Select Case LandPatrn.DimPts(i).iLyr
@@ -384,7 +384,7 @@ Partial Public Class Calc
         ' print the lands
         PrintPads(False)
         ' print the courtyard art
-        PrintArt(13)
+        PrintArt(LayerNumber.CY)
         'print land dimensions
         For i = 0 To LandPatrn.DimPts.GetUpperBound(0)
             Select Case LandPatrn.DimPts(i).iLyr

@@ -71,10 +71,10 @@ Partial Public Class Calc
          And LandPatrn.PadStacks(iStk).Hole.DX > Art.Circ.D Then
 
             ThisColor = New System.Drawing.Color
-            ThisColor = Color.FromArgb(UsrPref.Lyr(19).PtrCol.A, _
-                                          UsrPref.Lyr(19).PtrCol.R, _
-                                          UsrPref.Lyr(19).PtrCol.G, _
-                                          UsrPref.Lyr(19).PtrCol.B)
+            ThisColor = Color.FromArgb(UsrPref.Lyr(LayerNumber.BG).PtrCol.A, _
+                                          UsrPref.Lyr(LayerNumber.BG).PtrCol.R, _
+                                          UsrPref.Lyr(LayerNumber.BG).PtrCol.G, _
+                                          UsrPref.Lyr(LayerNumber.BG).PtrCol.B)
             If LandPatrn.PadStacks(iStk).Hole.DY = 0 Then
                 ThisBrush = New System.Drawing.SolidBrush(ThisColor)
                 R = LandPatrn.PadStacks(iStk).Hole.DX / 2
@@ -95,7 +95,7 @@ Partial Public Class Calc
         ThePen.StartCap = Drawing2D.LineCap.Round
         ThePen.EndCap = Drawing2D.LineCap.Round
         ' On these two layers the shape comes from Art.Thrml or Art.Antipad, not from Art.Type.
-        If iLyr = 3 Then 'thermal
+        If iLyr = LayerNumber.InrTh Then 'thermal
             ' The pen spans the ring between inner and outer diameters and is drawn along the mean
             ' diameter.
             ThePen.Width = (Art.Thrml.ODX - Art.Thrml.IDX) / 2
@@ -119,7 +119,7 @@ Partial Public Class Calc
                 End If
                 a2 += 90
             Next
-        ElseIf iLyr = 2 Then 'antipad
+        ElseIf iLyr = LayerNumber.InrAP Then 'antipad
             Dim1 = Art.Antipad
             R = Dim1 / 2
             ' A positive sweep prints only that arc of the antipad. Zero or a negative sweep fills
@@ -228,10 +228,10 @@ Partial Public Class Calc
       (Art.Type = Shape.Circ.Name And LandPatrn.PadStacks(iStk).Hole.DX > 0 _
        And LandPatrn.PadStacks(iStk).Hole.DX < Art.Circ.D) Then
             ThisColor = New System.Drawing.Color
-            ThisColor = Color.FromArgb(UsrPref.Lyr(19).PtrCol.A, _
-                                          UsrPref.Lyr(19).PtrCol.R, _
-                                          UsrPref.Lyr(19).PtrCol.G, _
-                                          UsrPref.Lyr(19).PtrCol.B)
+            ThisColor = Color.FromArgb(UsrPref.Lyr(LayerNumber.BG).PtrCol.A, _
+                                          UsrPref.Lyr(LayerNumber.BG).PtrCol.R, _
+                                          UsrPref.Lyr(LayerNumber.BG).PtrCol.G, _
+                                          UsrPref.Lyr(LayerNumber.BG).PtrCol.B)
             If LandPatrn.PadStacks(iStk).Hole.DY = 0 Then
                 ThisBrush = New System.Drawing.SolidBrush(ThisColor)
                 R = LandPatrn.PadStacks(iStk).Hole.DX / 2
@@ -266,7 +266,7 @@ Partial Public Class Calc
             eGr.Graphics.RotateTransform(0)
 
             ' iLyr is ByVal, so reusing it leaves the caller's value untouched.
-            iLyr = 24
+            iLyr = LayerNumber.PinNo
             ThisColor = New System.Drawing.Color
             ThisColor = Color.FromArgb(UsrPref.Lyr(iLyr).PtrCol.A, _
                                        UsrPref.Lyr(iLyr).PtrCol.R, _
