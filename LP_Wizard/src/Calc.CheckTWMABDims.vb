@@ -484,7 +484,7 @@ skipM:
 
     ''' <summary>
     ''' Only h2.max is stored. In min/max mode only the max box is checked, for being non-zero.
-    ''' ChkTol gets Ignor.M here, where most entries pass the enum's zero value.
+    ''' ChkTol gets Ignor.M here, where most entries pass Ignor.None.
     ''' </summary>
     Private Function Checkh2() As Boolean
         Dim ErrDescr As LP_Wizard.Messages.sErrHndl
