@@ -101,11 +101,11 @@ NextArtRec:
 
     Private Sub DrawPad(ByVal Pin As sPin, ByVal Art As sArt, ByVal iStk As Integer, ByVal iLyr As LayerNumber)
         Dim R As Single
-        Dim R5 As Single
-        Dim R501 As Single
-        Dim R51 As Single
+        Dim RingRad As Single
+        Dim Rad As Single
+        Dim ArcSweep As Single
         Dim R59 As Single
-        Dim R59OffSet As Single
+        Dim ArcStart As Single
         Dim CtrB As sGrPt
         Dim Dim2 As sGrPt
         Dim Scl As Single
@@ -159,61 +159,61 @@ NextArtRec:
                 ' The pen width is the radial thickness of the ring between ODX and IDX.
                 apad.Width = (Art.Thrml.ODX - Art.Thrml.IDX) / 2
                 R = (Art.Thrml.ODX + Art.Thrml.IDX) / 2
-                R5 = R / 2
+                RingRad = R / 2
                 Dim2 = New sGrPt
                 Dim Cir As Double = PI * R
                 ' R is the mid-ring diameter, so Cir is its circumference. Each quarter of the
                 ' ring loses the spoke width plus the pen width, because the two round caps each
-                ' add half a pen width. R51 is what is left, in degrees. Example: ODX 2, IDX 1 and
-                ' SpokeW 0.3 give a width of 0.5, R 1.5, Cir 4.712, and R51 = 360 × (1.178 − 0.8)
+                ' add half a pen width. ArcSweep is what is left, in degrees. Example: ODX 2, IDX 1 and
+                ' SpokeW 0.3 give a width of 0.5, R 1.5, Cir 4.712, and ArcSweep = 360 × (1.178 − 0.8)
                 ' / 4.712 ≈ 28.9.
-                R51 = 360 * (Cir / 4 - (Art.Thrml.SpokeW + apad.Width)) / Cir
+                ArcSweep = 360 * (Cir / 4 - (Art.Thrml.SpokeW + apad.Width)) / Cir
                 ' Starts the first arc so it is centred on 90 degrees, running from 75.55 to
                 ' 104.45 in the example above. The gaps between arcs, which are the spokes, then
                 ' fall at 45, 135, 225 and 315 degrees before the pin rotation is applied.
-                R59OffSet = 45 + (90 - R51) / 2
+                ArcStart = 45 + (90 - ArcSweep) / 2
                 For I = 1 To Art.Thrml.NoSpokes
-                    ' When the spokes and caps use up the whole quarter, R51 is zero or negative
+                    ' When the spokes and caps use up the whole quarter, ArcSweep is zero or negative
                     ' and a filled disc of diameter R is drawn instead of arcs.
-                    If R51 > 0 Then
-                        Gr.DrawArc(apad, -R5, -R5, R, R, R59OffSet, R51)
+                    If ArcSweep > 0 Then
+                        Gr.DrawArc(apad, -RingRad, -RingRad, R, R, ArcStart, ArcSweep)
                     Else
-                        Gr.FillEllipse(ColorBrush, -R5, -R5, R, R)
+                        Gr.FillEllipse(ColorBrush, -RingRad, -RingRad, R, R)
                     End If
                     ' Each pass moves on a quarter turn, whatever NoSpokes is.
-                    R59OffSet += 90
+                    ArcStart += 90
                 Next I
 
             Case LayerNumber.InrAP
                 R = Art.Antipad
-                R501 = R / 2
+                Rad = R / 2
 
                 If Art.Circ.Sweep > 0 Then
-                    Gr.DrawArc(apad, -R501, -R501, R, R, CSng(Art.Circ.StartAngle), CSng(Art.Circ.Sweep))
+                    Gr.DrawArc(apad, -Rad, -Rad, R, R, CSng(Art.Circ.StartAngle), CSng(Art.Circ.Sweep))
                 Else
-                    Gr.FillEllipse(ColorBrush, -R501, -R501, R, R)
+                    Gr.FillEllipse(ColorBrush, -Rad, -Rad, R, R)
                 End If
 
             Case LayerNumber.KA
                 R = Art.Circ.D
-                R501 = R / 2
+                Rad = R / 2
 
                 If Art.Circ.Sweep > 0 Then
-                    Gr.DrawArc(apad, -R501, -R501, R, R, CSng(Art.Circ.StartAngle), CSng(Art.Circ.Sweep))
+                    Gr.DrawArc(apad, -Rad, -Rad, R, R, CSng(Art.Circ.StartAngle), CSng(Art.Circ.Sweep))
                 Else
-                    Gr.FillEllipse(ColorBrush, -R501, -R501, R, R)
+                    Gr.FillEllipse(ColorBrush, -Rad, -Rad, R, R)
                 End If
 
             Case Else
                 Select Case Art.Type
                     Case Shape.Circ.Name
                         R = Art.Circ.D
-                        R501 = R / 2
+                        Rad = R / 2
 
                         If Art.Circ.Sweep > 0 Then
-                            Gr.DrawArc(apad, -R501, -R501, R, R, CSng(Art.Circ.StartAngle), CSng(Art.Circ.Sweep))
+                            Gr.DrawArc(apad, -Rad, -Rad, R, R, CSng(Art.Circ.StartAngle), CSng(Art.Circ.Sweep))
                         Else
-                            Gr.FillEllipse(ColorBrush, -R501, -R501, R, R)
+                            Gr.FillEllipse(ColorBrush, -Rad, -Rad, R, R)
                         End If
 
                     Case Shape.Rect.Name
@@ -316,9 +316,9 @@ NextArtRec:
             If LandPatrn.PadStacks(iStk).Hole.DY <= LandPatrn.PadStacks(iStk).Hole.DX Then
                 ColorBrush.Dispose()
                 ColorBrush = New SolidBrush(LineColor)
-                R501 = LandPatrn.PadStacks(iStk).Hole.DX / 2
+                Rad = LandPatrn.PadStacks(iStk).Hole.DX / 2
                 R = LandPatrn.PadStacks(iStk).Hole.DX
-                Gr.FillEllipse(ColorBrush, -R501, -R501, R, R)
+                Gr.FillEllipse(ColorBrush, -Rad, -Rad, R, R)
             End If
 
             ' AnnularRingSize later becomes the pin-number font size. It is 0.7 of the drill
@@ -522,7 +522,7 @@ NextArtRec:
 
     Private Sub DrawCircle(ByVal Art As sArt)
         Dim R As Single
-        Dim R5 As Single
+        Dim Rad As Single
         Dim R501 As Single
         Dim CtrB As sGrPt
         Dim Dim2 As sGrPt
@@ -574,7 +574,7 @@ NextArtRec:
         ThisPic.Origin.Y = PctrBxViewer.ThisPicture.Origin.Y - Art.Origin.Y
 
 
-        R5 = Art.Circ.D / 2
+        Rad = Art.Circ.D / 2
         Diam = Art.Circ.D
         StartAngl = Art.Circ.StartAngle
         Sweep = Art.Circ.Sweep
@@ -587,19 +587,19 @@ NextArtRec:
             ' A width of 0 draws a one-pixel outline whatever the scale. The hatch uses alpha 80
             ' so what lies beneath stays visible.
             adPen.Width = 0
-            Gr.DrawEllipse(adPen, -R5, -R5, Diam, Diam)
+            Gr.DrawEllipse(adPen, -Rad, -Rad, Diam, Diam)
             LineColor = Color.FromArgb(80, PctrBxViewer._layerColors(Q).R, PctrBxViewer._layerColors(Q).G, PctrBxViewer._layerColors(Q).B)
             hB = New Drawing2D.HatchBrush(HatchStyle.ForwardDiagonal, LineColor, Color.Transparent)
-            Gr.FillEllipse(hB, -R5, -R5, Diam, Diam)
+            Gr.FillEllipse(hB, -Rad, -Rad, Diam, Diam)
         Else
             If Art.Filled = True Or Art.ArtType = "K" Then
-                Gr.FillEllipse(ColorBrush, -R5, -R5, Diam, Diam)
+                Gr.FillEllipse(ColorBrush, -Rad, -Rad, Diam, Diam)
             Else
                 ' A Sweep of 0 means a full circle.
                 If Art.Circ.Sweep = 0 Then
-                    Gr.DrawEllipse(adPen, -R5, -R5, Diam, Diam)
+                    Gr.DrawEllipse(adPen, -Rad, -Rad, Diam, Diam)
                 Else
-                    Gr.DrawArc(adPen, -R5, -R5, Diam, Diam, StartAngl, Sweep)
+                    Gr.DrawArc(adPen, -Rad, -Rad, Diam, Diam, StartAngl, Sweep)
                 End If
             End If
         End If
