@@ -501,7 +501,7 @@ Friend Module Wizard
         If ThisDoc.Comp.Pins.ShowType = 2 Then
             ' Built with fixed format and unit codes rather than those of xLandPattern, and holds
             ' no pads.
-            Dim xTable As New XCAMDLL.XCAMPadstack(CType(3, PrilaRo.PCBFormat), CType(1, PrilaRo.Units), CType(1, PrilaRo.Units), CType(1, PrilaRo.Units))
+            Dim xTable As New XCAMDLL.XCAMPadstack(PrilaRo.PCBFormat.XCAM, PrilaRo.Units.Millimeters, PrilaRo.Units.Millimeters, PrilaRo.Units.Millimeters)
             Dim s As XCAMDLL.XCAMPadstack = xLandPattern.FindPadstack(xTable)
             If s Is Nothing Then
                 xLandPattern.Add(xTable)
@@ -1058,10 +1058,10 @@ Friend Module Wizard
                 Else
                     ' User data is built with fixed format and unit codes rather than those of the
                     ' land pattern.
-                    xUserData = New XCAMDLL.XCAMUserData(CType(3, PrilaRo.PCBFormat), _
-                                         CType(1, PrilaRo.Units), _
-                                         CType(1, PrilaRo.Units), _
-                                         CType(1, PrilaRo.Units))
+                    xUserData = New XCAMDLL.XCAMUserData(PrilaRo.PCBFormat.XCAM, _
+                                         PrilaRo.Units.Millimeters, _
+                                         PrilaRo.Units.Millimeters, _
+                                         PrilaRo.Units.Millimeters)
                     xUserData.Name = xAttrib.Name
                     xUserData.Value = xAttrib.Value.ToString
                     xLandPattern.Add(xUserData)
@@ -1078,14 +1078,14 @@ Friend Module Wizard
         'set the land pattern units, name and family
         Select Case ThisDoc.Unit
             Case Globals.iUnit.Micrometers
-                xLandPattern.LandPatternUnits = CType(7, PrilaRo.Units)
+                xLandPattern.LandPatternUnits = PrilaRo.Units.Microns
             Case Globals.iUnit.Inches
-                xLandPattern.LandPatternUnits = CType(8, PrilaRo.Units)
+                xLandPattern.LandPatternUnits = PrilaRo.Units.Inches
             Case Globals.iUnit.Mils
-                xLandPattern.LandPatternUnits = CType(6, PrilaRo.Units)
-            ' Any other unit falls back to code 1.
+                xLandPattern.LandPatternUnits = PrilaRo.Units.Mils
+            ' Any other unit falls back to millimeters.
             Case Else
-                xLandPattern.LandPatternUnits = CType(1, PrilaRo.Units)
+                xLandPattern.LandPatternUnits = PrilaRo.Units.Millimeters
         End Select
         xLandPattern.Name = LandPatrn.Name
         xLandPattern.Family = ThisDoc.Comp.LogicFamily
