@@ -63,7 +63,7 @@ Public Class PulsonixOutputConfig
         Read = True
         Try
             XmlDoc.Load(XMLFilename)
-            Read = Me.Read(CType(XmlDoc.DocumentElement, XmlNode))
+            Read = Me.Read(XmlDoc.DocumentElement)
         Catch Err As Exception
             MsgBox(My.Resources.UnableToLoadXMLFile)
             Trace.WriteLine(Err.ToString)

@@ -46,7 +46,7 @@ Public Class UltiboardOutputConfig
         Read = True
         Try
             XmlDoc.Load(XMLFilename)
-            Read = Me.Read(CType(XmlDoc.DocumentElement, XmlNode))
+            Read = Me.Read(XmlDoc.DocumentElement)
         Catch Err As Exception
             MsgBox(My.Resources.UnableToLoadXMLFile)
             Trace.WriteLine(Err.ToString)

@@ -18,7 +18,7 @@ Public Class XCAMInputConfig
         Read = True
         Try
             XmlDoc.Load(XMLFilename)
-            Read = Read(CType(XmlDoc.DocumentElement, XmlNode))
+            Read = Read(XmlDoc.DocumentElement)
         Catch Err As Exception
             MsgBox(My.Resources.UnableToLoadXMLFile)
             Trace.WriteLine(Err.ToString)

@@ -237,7 +237,7 @@ Public Class IPC7x51PadstackAntipadPad
 
         If IncludeLayer Then
             n = LayerChar
-            n += CStr(MyBase.ToString)
+            n += MyBase.ToString
         End If
 
         Return n
@@ -303,7 +303,7 @@ Public Class IPC7x51PadstackAssemblyTopPad
 
         If IncludeLayer Then
             n = LayerChar
-            n += CStr(MyBase.ToString)
+            n += MyBase.ToString
         End If
 
         Return n

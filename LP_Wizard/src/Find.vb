@@ -58,7 +58,7 @@ Public Class Find
             i = 0
             CboBxLook.Items.Clear()
             For c = 0 To LibMgr.FindRepl.arrLook.Count - 1
-                str = CStr(LibMgr.FindRepl.arrLook(c).ToString)
+                str = LibMgr.FindRepl.arrLook(c).ToString
                 CboBxLook.Items.Add(str)
                 ' Reselects the last scope used; when none matches, the first entry is selected.
                 If str = LibMgr.FindRepl.strLook Then i = c

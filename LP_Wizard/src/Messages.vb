@@ -71,8 +71,8 @@ Module Messages
         ' CInt rounds halves to even, so an entry of 2.5 becomes 2 and passes. Values beyond the
         ' Integer range make CInt throw.
         iValue = CInt(strInput)
-        iEven = CInt(RoundDown(CDbl(iValue / 2), 1))
-        iOdd = CInt(RoundUp(CDbl(iValue / 2), 1))
+        iEven = CInt(RoundDown(iValue / 2, 1))
+        iOdd = CInt(RoundUp(iValue / 2, 1))
         If Not iEven = iOdd Then ChkIsEven = My.Resources.EntryMustBeAnEvenNumber
 
 

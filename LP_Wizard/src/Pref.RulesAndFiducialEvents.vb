@@ -134,7 +134,7 @@ Pref_Exit:
         ' The label is refreshed before this check, so it also follows unit changes made by code.
         If InhibitInp Then Exit Sub
         '2.3.2 add same unit test
-        If CType(IntrmPref.Glbl.Unit.CurrentUnit, Integer) <> CInt(CbobxUnits.SelectedIndex) Then
+        If CType(IntrmPref.Glbl.Unit.CurrentUnit, Integer) <> CbobxUnits.SelectedIndex Then
             ' While the values are converted, the text rewrites must not each count as user edits.
             ' A single InputChanged follows.
             InhibitInp = True

@@ -377,7 +377,7 @@ Partial Public Class Pref
             With Me
                 .CboBxIPCLeadSubType.Items.Clear()
                 For i = 0 To UBound(DfltType.proc) 'add the IPC lead subtypes to the combo box
-                    .CboBxIPCLeadSubType.Items.Add(CType(DfltType.proc(i).Descryption, System.Object))
+                    .CboBxIPCLeadSubType.Items.Add(DfltType.proc(i).Descryption)
                 Next i
                 ' Resetting i is required because the For loop leaves it at UBound + 1, which is
                 ' past the end of proc. The first subtype is always the one loaded.

@@ -288,7 +288,7 @@ Module Utilities
     Public Function nIsEven(ByVal i As Integer) As Boolean
 
         'If a num is even, the round dn & up values are the same
-        If RoundDown(CDbl(i / 2), 1) = RoundUp(CDbl(i / 2), 1) Then Return True Else Return False
+        If RoundDown(i / 2, 1) = RoundUp(i / 2, 1) Then Return True Else Return False
 
     End Function
 

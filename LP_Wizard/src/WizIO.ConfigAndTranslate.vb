@@ -68,7 +68,7 @@ Partial Public Class WizIO
                     AllegroOutput.Version = DfltPref.Wzrd.CadTool.Allegro.AllegroVersions(CboBxAllVer.SelectedIndex)
                     AllegroOutput.AllegroAsOrcad = False
                     ' The checkbox is inverted: when it is checked, file names are not upper case.
-                    AllegroOutput.UpperCase = Not CBool(ChkBxAllFileCase.Checked)
+                    AllegroOutput.UpperCase = Not ChkBxAllFileCase.Checked
                     AllegroOutput.AllegroImport = ChkBxAllRunBat.Checked
                     AllegroOutput.AllegroGraphics = True
                     AllegroOutput.DirectoryStructure = False
@@ -163,7 +163,7 @@ Partial Public Class WizIO
                     AllegroOutput.AllegroAsOrcad = True
                     AllegroOutput.AllegroImport = ChkBxOrcadPcbAutoRn.Checked
                     ' The checkbox is inverted: checking it turns graphics off.
-                    AllegroOutput.AllegroGraphics = (Not CBool(ChkBxOcadPcbNoGraph.Checked))
+                    AllegroOutput.AllegroGraphics = (Not ChkBxOcadPcbNoGraph.Checked)
                     AllegroOutput.DirectoryStructure = False
                     AllegroOutput.LibraryGenerate = False
 
@@ -322,8 +322,8 @@ Partial Public Class WizIO
         api.PadsDecalName = PadsDecalName
         api.ThisVer = CboBxPadsVer.SelectedItem.ToString
         api.PadsLib = TxtBxPadsLib.Text
-        api.ExportPadsPType = CBool(ChkBxPadsPType.Checked)
-        api.ExportPadsDecal = CBool(ChkBxPadsDecal.Checked)
+        api.ExportPadsPType = ChkBxPadsPType.Checked
+        api.ExportPadsDecal = ChkBxPadsDecal.Checked
         api.AutoImport()
 
     End Sub

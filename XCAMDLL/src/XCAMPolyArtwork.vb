@@ -153,7 +153,7 @@ Public Class XCAMPolyArtwork
             xDoc.Load(XMLFilename)
             ' The result of the node read is returned. Read also returns False when loading or
             ' parsing throws.
-            Read = Read(CType(xDoc.DocumentElement, XmlNode))
+            Read = Read(xDoc.DocumentElement)
         Catch ex As Exception
             MsgBox(My.Resources.UnableToLoadXMLFile)
             Trace.WriteLine(ex.ToString)
@@ -225,7 +225,7 @@ Public Class XCAMPolyArtwork
 
         If ID IsNot Nothing Then
             xAttrib = XMLDoc.CreateAttribute("ID")
-            xAttrib.Value = CStr(ID)
+            xAttrib.Value = ID
             xElement.SetAttributeNode(xAttrib)
         End If
 

@@ -111,7 +111,7 @@ Public Class XCAMPolys
 
         ' Unlike RemoveAt, an index out of range gives Nothing instead of throwing.
         If Polys IsNot Nothing AndAlso index >= 0 AndAlso index < Polys.Count Then
-            FindPoly = CType(Polys.Item(index), XCAMPoly)
+            FindPoly = Polys.Item(index)
         End If
     End Function
 
@@ -133,7 +133,7 @@ Public Class XCAMPolys
         Try
             xDoc.Load(XMLFilename)
             ' The node result is returned. A load or parse exception also returns False.
-            Read = Read(CType(xDoc.DocumentElement, XmlNode))
+            Read = Read(xDoc.DocumentElement)
         Catch ex As Exception
             MsgBox(My.Resources.UnableToLoadXMLFile)
             Trace.WriteLine(ex.ToString)
