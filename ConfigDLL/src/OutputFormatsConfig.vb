@@ -152,7 +152,6 @@ Public Class OutputFormatsConfig
     ''' Nothing list gives an empty OutputFormats element, which Read turns back into no entries.
     ''' </summary>
     Public Function GenerateNode(ByVal XMLDoc As XmlDocument) As XmlNode
-        Dim Node As XmlNode
         Dim ChildNode As XmlNode
         Dim Element As XmlElement
         Dim OutputFormatConfig As OutputFormatConfig
@@ -165,8 +164,7 @@ Public Class OutputFormatsConfig
             Next
         End If
 
-        Node = Element
-        Return Node
+        Return Element
     End Function
 
     Public Sub Write(ByVal XMLFilename As String)

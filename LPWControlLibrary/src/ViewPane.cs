@@ -621,11 +621,9 @@ namespace LPWControlLibrary
         public Graphics GetGRaphicsObject()
         {
             Bitmap tempPicture;
-            Graphics newDrawSurface;
             tempPicture = new Bitmap(_viewerPane.Width, _viewerPane.Height);
             _viewerPane.Image = tempPicture;
-            newDrawSurface = Graphics.FromImage(tempPicture);
-            return newDrawSurface;
+            return Graphics.FromImage(tempPicture);
         }
 
     }

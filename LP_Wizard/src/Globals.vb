@@ -1191,8 +1191,7 @@ Module Globals
         ''' fully apart from the original.
         ''' </summary>
         Public Function Clone() As Object Implements ICloneable.Clone
-            Dim c As sUnit = CType(MemberwiseClone(), sUnit)
-            Return c
+            Return CType(MemberwiseClone(), sUnit)
         End Function
 
         ''' <summary>

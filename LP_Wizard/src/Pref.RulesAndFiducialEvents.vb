@@ -693,8 +693,7 @@ Pref_Exit:
         PctrBxFid.Image = tempbitmap
         If oldImage IsNot Nothing Then oldImage.Dispose()
         'create graphics object from the image
-        Dim g As Graphics = System.Drawing.Graphics.FromImage(tempbitmap)
-        GetGRaphicsObject = g
+        GetGRaphicsObject = System.Drawing.Graphics.FromImage(tempbitmap)
     End Function
 
 #Region "Mouse Up Down"

@@ -13,9 +13,7 @@ Public Class XCAMRectangleArtwork
     Protected ElementName As String
 
     Public Overrides Function DetermineLayer() As String
-        Dim tLayer As String
-        tLayer = Me.Layer
-        Return tLayer
+        Return Me.Layer
     End Function
 
     Public Overrides Sub SetLayer(LayerName As String)

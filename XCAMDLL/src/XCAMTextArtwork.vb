@@ -25,9 +25,7 @@ Public Class XCAMTextArtwork
     ''' </summary>
     Public Property Height() As Double
         Get
-            Dim tHeight As Double
-            tHeight = ConvertUnits(_Height, StoreUnits, ExtractUnits)
-            Return tHeight
+            Return ConvertUnits(_Height, StoreUnits, ExtractUnits)
         End Get
 
         Set(ByVal Value As Double)
@@ -37,9 +35,7 @@ Public Class XCAMTextArtwork
 
     Public Property Width() As Double
         Get
-            Dim tWidth As Double
-            tWidth = ConvertUnits(_Width, StoreUnits, ExtractUnits)
-            Return tWidth
+            Return ConvertUnits(_Width, StoreUnits, ExtractUnits)
         End Get
 
         Set(ByVal Value As Double)
@@ -49,9 +45,7 @@ Public Class XCAMTextArtwork
 
     Public Property Rotation() As Double
         Get
-            Dim tRotation As Double
-            tRotation = _Rotation
-            Return tRotation
+            Return _Rotation
         End Get
 
         Set(ByVal Value As Double)
@@ -61,9 +55,7 @@ Public Class XCAMTextArtwork
 
     Public Property Mirror() As Boolean
         Get
-            Dim tMirror As Boolean
-            tMirror = _Mirror
-            Return tMirror
+            Return _Mirror
         End Get
 
         Set(ByVal Value As Boolean)
@@ -73,9 +65,7 @@ Public Class XCAMTextArtwork
 
     Public Property Layer() As String
         Get
-            Dim tLayer As String
-            tLayer = _Layer
-            Return tLayer
+            Return _Layer
         End Get
 
         Set(ByVal Value As String)
@@ -84,9 +74,7 @@ Public Class XCAMTextArtwork
     End Property
 
     Public Overrides Function DetermineLayer() As String
-        Dim tLayer As String
-        tLayer = Layer
-        Return tLayer
+        Return Layer
     End Function
 
     Public Overrides Sub SetLayer(ByVal LayerName As String)

@@ -17,9 +17,7 @@ Public Class XCAMTexts
 
     Public Property Texts() As List(Of XCAMText)
         Get
-            Dim tText As List(Of XCAMText)
-            tText = _Texts
-            Return tText
+            Return _Texts
         End Get
 
         Set(ByVal Value As List(Of XCAMText))

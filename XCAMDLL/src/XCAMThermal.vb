@@ -24,9 +24,7 @@ Public Class XCAMThermal
     ''' </summary>
     Public Property InnerDiameter() As Double
         Get
-            Dim iDiameter As Double
-            iDiameter = ConvertUnits(_InnerDiameter, StoreUnits, ExtractUnits)
-            Return iDiameter
+            Return ConvertUnits(_InnerDiameter, StoreUnits, ExtractUnits)
         End Get
 
         Set(ByVal Value As Double)
@@ -36,9 +34,7 @@ Public Class XCAMThermal
 
     Public Property OuterDiameter() As Double
         Get
-            Dim oDiameter As Double
-            oDiameter = ConvertUnits(_OuterDiameter, StoreUnits, ExtractUnits)
-            Return oDiameter
+            Return ConvertUnits(_OuterDiameter, StoreUnits, ExtractUnits)
         End Get
 
         Set(ByVal Value As Double)
@@ -48,9 +44,7 @@ Public Class XCAMThermal
 
     Public Property Spokes() As Integer
         Get
-            Dim tSpokes As Integer
-            tSpokes = _Spokes
-            Return tSpokes
+            Return _Spokes
         End Get
 
         Set(ByVal Value As Integer)
@@ -60,9 +54,7 @@ Public Class XCAMThermal
 
     Public Property SpokeAngle() As Double
         Get
-            Dim tSpokeAngle As Double
-            tSpokeAngle = _SpokeAngle
-            Return tSpokeAngle
+            Return _SpokeAngle
         End Get
 
         Set(ByVal Value As Double)
@@ -72,9 +64,7 @@ Public Class XCAMThermal
 
     Public Property SpokeWidth() As Double
         Get
-            Dim tSpokeWidth As Double
-            tSpokeWidth = ConvertUnits(_SpokeWidth, StoreUnits, ExtractUnits)
-            Return tSpokeWidth
+            Return ConvertUnits(_SpokeWidth, StoreUnits, ExtractUnits)
         End Get
 
         Set(ByVal Value As Double)
