@@ -100,7 +100,7 @@ Partial Public Class WizIO
                                     ' PADS names are checked with "-/", while the other targets at
                                     ' the Else below pass only "-".
                                     problem = Messages.Chk4IllegalChr(PadsPartName, "-/") 'declare for balloon tips
-                                    If problem <> "" Then 'fix bug report 3031179
+                                    If problem <> "" Then
                                         temp = True
                                         point = New Point(-2, -2)
                                         cell = DataGridView1.Rows(iRowPtyp).Cells(2)
@@ -146,7 +146,7 @@ Partial Public Class WizIO
                                     End If
                                 Else
                                     problem = Messages.Chk4IllegalChr(PadsDecalName, "-/") 'declare for balloon tips
-                                    If problem <> "" Then 'fix bug report 3031179
+                                    If problem <> "" Then
                                         temp = True
                                         point = New Point(-2, -2)
                                         cell = DataGridView1.Rows(iRowDcmp).Cells(2)
@@ -451,7 +451,7 @@ Partial Public Class WizIO
                     Wizard.CreateXLandPattern(xl, attribs)
                     xc.Add(xl)
 
-                    ' bug 3105467
+                    ' The extract units follow the document's unit.
                     Select Case ThisDoc.Unit
                         Case iUnit.Micrometers
                             xc.ChangeUnits(PrilaRo.UnitType.Extract, _
@@ -572,7 +572,7 @@ Partial Public Class WizIO
                         TT.ReshowDelay = 0
                         TT.Active = True
                     End If
-                    'bug 3098158 
+                    ' The first row with a blank name becomes the current cell.
                     If DataGridView1.CurrentCell Is Nothing Then
                         DataGridView1.CurrentCell = DataGridView1.Rows(I).Cells(1)
                     End If
