@@ -441,8 +441,8 @@ Partial Public Class WizIO
                         End If
                     Next
                     xc = New XCAMDLL.XCAM
-                    ' The land pattern is built in English units in all three slots. The block
-                    ' below converts packages to the document's unit and keeps English for any
+                    ' The land pattern is built in millimetres in all three slots. The block
+                    ' below converts packages to the document's unit and keeps millimetres for any
                     ' other unit.
                     xl = New XCAMDLL.XCAMLandPattern(PrilaRo.PCBFormat.XCAM, _
                                                      PrilaRo.Units.Millimeters, _

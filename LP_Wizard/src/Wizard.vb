@@ -1083,7 +1083,7 @@ Friend Module Wizard
                 xLandPattern.LandPatternUnits = PrilaRo.Units.Inches
             Case Globals.iUnit.Mils
                 xLandPattern.LandPatternUnits = PrilaRo.Units.Mils
-            ' Any other unit falls back to millimeters.
+            ' Any other unit falls back to millimetres.
             Case Else
                 xLandPattern.LandPatternUnits = PrilaRo.Units.Millimeters
         End Select

@@ -1,14 +1,14 @@
 Option Compare Text
 
-''' <summary>
-''' None is 0, so an unset Units field reads as None rather than a real unit.
-''' </summary>
 Public Enum UnitType
     Read
     Store
     Extract
 End Enum
 
+''' <summary>
+''' None is 0, so an unset Units field reads as None rather than a real unit.
+''' </summary>
 Public Enum Units
     None
     Millimeters
