@@ -1268,7 +1268,7 @@ Public Class XCAMLandPattern
 
 #Region "Inits"
 
-    Public Sub New(Optional ByVal Format As PCBFormat = 3, Optional ByVal rUnits As Units = Units.Millimeters, Optional ByVal sUnits As Units = Units.Millimeters, Optional ByVal eUnits As Units = Units.Millimeters)
+    Public Sub New(Optional ByVal Format As PCBFormat = PCBFormat.XCAM, Optional ByVal rUnits As Units = Units.Millimeters, Optional ByVal sUnits As Units = Units.Millimeters, Optional ByVal eUnits As Units = Units.Millimeters)
 
         MyBase.New(Format, rUnits, sUnits, eUnits)
         ' -1 marks Height and Clearance as unset for GenerateNode. Height is stored directly, so
