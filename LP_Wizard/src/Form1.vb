@@ -358,19 +358,19 @@ Public Partial Class Form1
     End Sub
 
     Private Sub SMDCalculatorToolStripMICalcSMD_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles ToolstripMISMDCalc.Click
-        OpenCalc(0)
+        OpenCalc(Technology.SMD_PART)
     End Sub
 
     Private Sub PTHCalculatorToolStripMICalcPTH_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles ToolstripMIPTHCalc.Click
-        OpenCalc(1)
+        OpenCalc(Technology.PTH_PART)
     End Sub
 
     Private Sub SMDCalculatorToolstripMICalcConn_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles ToolstripMISMDConnCalc.Click
-        OpenCalc(2)
+        OpenCalc(Technology.SMD_CONN)
     End Sub
 
     Private Sub PTHCalculatorToolStripMICalcConn_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles ToolstripMIPTHConnCalc.Click
-        OpenCalc(3)
+        OpenCalc(Technology.PTH_CONN)
     End Sub
 
     Private Sub HoleSizeCalculatorToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles HoleSizeCalculatorToolStripMenuItem.Click

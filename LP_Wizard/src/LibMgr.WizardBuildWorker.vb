@@ -177,7 +177,7 @@ Partial Public Class LibMgr
                                         ' 5, so the name becomes "SOIC8" plus the new global
                                         ' suffix.
                                         BldInfoErr = 0   ' Index of occurence of the global suffix in the footprint name
-                                        If ThisDoc.Technology = 0 Then
+                                        If ThisDoc.Technology = Technology.SMD_PART Then
                                             If MultiPtOpt.OldeSufx <> "" And sRow.EndsWith(MultiPtOpt.OldeSufx) Then
                                                 ' The footprint name ends with the global electrical suffix - strip it
                                                 BldInfoErr = sRow.LastIndexOf(MultiPtOpt.OldeSufx)
@@ -196,10 +196,10 @@ Partial Public Class LibMgr
                                         Else
                                             WizOutErrCode = 130
                                             LandPatrn.Name = sRow.Substring(0, BldInfoErr)
-                                            ' Technology 0 takes the electrical suffix indexed by
+                                            ' SMD_PART takes the electrical suffix indexed by
                                             ' environment. Any other value takes the fabrication
                                             ' suffix indexed by fabrication level.
-                                            If ThisDoc.Technology = 0 Then
+                                            If ThisDoc.Technology = Technology.SMD_PART Then
                                                 LandPatrn.Name &= UsrPref.Glbl.eSufx(ThisDoc.Proc.iEnv)
                                             Else
                                                 LandPatrn.Name &= UsrPref.Glbl.fSufx(ThisDoc.Proc.iFabLvl)

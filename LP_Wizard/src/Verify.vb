@@ -3,12 +3,12 @@ Imports LP_Wizard.Module_GACalc
 
 Module Verify
     ''' <summary>
-    ''' Technology 1 and 3 take the through-hole path, and every other value goes to the
+    ''' PTH_PART and PTH_CONN take the through-hole path, and every other value goes to the
     ''' surface-mount check.
     ''' </summary>
     Public Sub VerifyLP()
-        If (ThisDoc.Technology = 1 _
-             Or ThisDoc.Technology = 3) Then
+        If (ThisDoc.Technology = Technology.PTH_PART _
+             Or ThisDoc.Technology = Technology.PTH_CONN) Then
             VerifyPTH()
         Else
             VerifySM()
