@@ -892,12 +892,12 @@ Friend Module Wizard
                                         Else
                                             'otherwise more than one artwork (or an explicit displacement from pad stack rotation center)
                                             'so an artwork
-                                            Dim xSaware As XCAMDLL.XCAMSquareArtwork = CreateSquareArtwork(
+                                            Dim xSquareArtwork As XCAMDLL.XCAMSquareArtwork = CreateSquareArtwork(
                                             xLandPattern, xArt.Origin.X, xArt.Origin.Y,
                                                 BldId.LayerNames(CInt(xArt.iLyr)), xArt.Size.W, xArt.Filled,
                                                 xArt.Rot, xDefaultSquare)
                                             'link the artwork to the pin
-                                            .Add(xSaware)
+                                            .Add(xSquareArtwork)
                                         End If
                                     ' A polyline tab always becomes a pin artwork, never a pad;
                                     ' tab artworks of other types are ignored.
