@@ -200,7 +200,7 @@ Module Messages
             ChkTol.Desc = ChkNotZero(nom)           'nom must be > zero
         End If
 
-        ChkTol.focus = 0
+        ChkTol.focus = Focus.Nom
         If ChkTol.Desc <> "" Then Exit Function
 
         'At this point nom > 0 else exit
@@ -210,7 +210,7 @@ Module Messages
         If dnom = 0 Then Exit Function
 
         If ignor <> Ignor.M Then                                    'Don't ignor tolm
-            ChkTol.focus = 1
+            ChkTol.focus = Focus.Min
             ChkTol.Desc = ChkNotPos(tolm)                          'tolm <= 0
             If ChkTol.Desc <> "" Then Exit Function                 'tolm <> a pos/neg number
             Dim dtola As Double = Math.Abs(CDbl(tolm))      'Don't care if neg/pos value
@@ -223,7 +223,7 @@ Module Messages
         End If
 
         If ignor <> Ignor.P Then
-            ChkTol.focus = 2
+            ChkTol.focus = Focus.Max
             ' The plus tolerance must be zero or more and below the nominal. A nominal of 1.0
             ' accepts 0.3 but rejects 1.0.
             ChkTol.Desc = ChkNotNeg(tolp)
