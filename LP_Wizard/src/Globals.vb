@@ -115,7 +115,7 @@ Module Globals
     ''' </summary>
     <Serializable()> Public Enum Fit : Press = -1 : Norm = 1 : Usrdef = 0 : Tight = 1 : Loose = 2 : End Enum
 
-    <Serializable()> Public Enum SMEnvironment 'rem 46
+    <Serializable()> Public Enum SMEnvironment
         Most
     Nom
     Least
@@ -125,7 +125,7 @@ Module Globals
     ''' <summary>
     ''' This shares Most to User, 0 to 3, with SMEnvironment and adds Prop as 4.
     ''' </summary>
-    <Serializable()> Public Enum PthFabLevel 'rem 46
+    <Serializable()> Public Enum PthFabLevel
         Most
     Nom
     Least
@@ -513,8 +513,8 @@ Module Globals
         Public iFabLvl As Integer
         Public fSufx As String
         Public Comp As sComp
-        Public _GAProc As s_GAProc 'rem 46
-        Public Proc As sProc 'rem 46
+        Public _GAProc As s_GAProc
+        Public Proc As sProc
         Public Rule As sRule
         Public Draft As sDrft
         Public LandRef As sLandRef
@@ -548,16 +548,16 @@ Module Globals
     ''' sProcType.
     ''' </summary>
     <Serializable()> Public Structure sCalcPref '31
-        Public BGA As s_GAProcType 'rem 46
+        Public BGA As s_GAProcType
         Public CAE As sProcType
-        Public CGA As s_GAProcType 'rem 46
+        Public CGA As s_GAProcType
         Public CHP As sProcType
         Public CHPA As sProcType
         Public DFN As sProcType
         Public DIOSV As sProcType
         Public XTL As sProcType
         Public LCC As sProcType
-        Public LGA As s_GAProcType 'rem 46
+        Public LGA As s_GAProcType
         Public MLF As sProcType
         Public MLD As sProcType
         Public OSC As sProcType
@@ -597,7 +597,7 @@ Module Globals
         Public mil As Boolean
     End Structure
     <Serializable()> Public Structure sCdTls : Dim Allegro As sAll : Dim BoardStation As sBdSta : Dim Expedition As sExp : Dim Orcad_PCB As sAll : Dim Pads As sPads : Dim Pads_Ascii As sPasc : Dim XCam As sXCam : End Structure
-    <Serializable()> Public Structure sChk 'rem 43
+    <Serializable()> Public Structure sChk
         Public BGABall As Boolean
         Public BGABallType As Boolean
         Public LGALeadType As Boolean
@@ -674,7 +674,7 @@ Module Globals
     <Serializable()> Public Structure sCol : Dim A As Integer : Dim R As Integer : Dim G As Integer : Dim B As Integer : End Structure
     <Serializable()> Public Structure sComp : Dim ErrCode As Integer : Dim Type As String : Dim Family As String : Dim LandPrefix As String : Dim LogicFamily As String : Dim Dimens As sCompDimens : Dim Pins As sPins : Dim Misc As sCompMisc : End Structure
     <Serializable()> Public Structure sCompDimens
-        Public Units As Integer 'rem 46
+        Public Units As Integer
         Public Pitch As Double
         Public PitchRow As Double
         Public PitchCol As Double
@@ -968,7 +968,7 @@ Module Globals
     End Structure
     <Serializable()> Public Structure sLogic : Dim Dio As String : Dim Cap As String : Dim Fuse As String : Dim Ind As String : Dim Led As String : Dim Res As String : Dim Trans As String : End Structure
     <Serializable()> Public Structure sLyrOpt : Dim DispCol As sCol : Dim PtrCol As sCol : End Structure
-    <Serializable()> Public Structure sMPOpt 'rem 46
+    <Serializable()> Public Structure sMPOpt
         Public PartInSingleMode As Boolean
         Public OnePartSelectedInMultiPartWizard As Boolean
         Public KeepName As Boolean
@@ -1067,7 +1067,7 @@ Module Globals
         Public Calc As sCalcPref
         Public Wzrd As sWzrd
         Public Lyr() As sLyrOpt
-        Public Proc As sProc 'rem 46
+        Public Proc As sProc
         Public Rule As sRule
         Public Fiducial As sFid
     End Structure
@@ -1143,7 +1143,7 @@ Module Globals
     End Structure
     <Serializable()> Public Structure sShp : Dim Circ As sShpId : Dim Cham As sShpId : Dim Hole As sShpId : Dim Slot As sShpId : Dim Line As sShpId : Dim Oblong As sShpId : Dim PolyLn As sShpId : Dim Rect As sShpId : Dim RndRect As sShpId : Dim DRect As sShpId : Dim Separator As sShpId : Dim Sqr As sShpId : Dim Text As sShpId : Dim CircThrml As sShpId : Dim Contour As sShpId : Dim Block As sShpId : End Structure
     Public Structure sShpId : Dim sym As String : Dim Name As String : Dim Label As String : End Structure
-    <Serializable()> Public Structure sSpec 'rem 43
+    <Serializable()> Public Structure sSpec
         Public min As Double
         Public nom As Double
         Public max As Double
@@ -1162,10 +1162,10 @@ Module Globals
         Public Heel As sSpec
         Public Side As sSpec
         Public Pphy As sSpec
-        Public G1 As sSpec 'rem 43
-        Public G2 As sSpec 'rem 43
-        Public Z1 As sSpec 'rem 43
-        Public Z2 As sSpec 'rem 43
+        Public G1 As sSpec
+        Public G2 As sSpec
+        Public Z1 As sSpec
+        Public Z2 As sSpec
         Public GX As sSpec
         Public GY As sSpec
         Public MatlCond As sSpec
@@ -1224,7 +1224,7 @@ Module Globals
     <Serializable()> Public Structure sViewDat : Dim calctype As String : Dim plbLand As String : Dim Attribs() As sAttrib : Dim plbComp As String : Dim plbBld As String : Dim plbLink As String : Dim plbarch As String : End Structure
     <Serializable()> Public Structure sWizIO : Dim TargetSys As String : Dim PlbFile As String : End Structure
     <Serializable()> Public Structure sWzrd
-        Public WrtPlb As Boolean 'rem 46
+        Public WrtPlb As Boolean
         Public plbName As String
         Public eMail As Boolean
         Public CadType As String
@@ -1241,15 +1241,15 @@ Module Globals
         Public Term As String
         Public Dflt As Boolean
         Public TableSize As Integer
-        Public Proc() As sProc 'rem 46
+        Public Proc() As sProc
         Public RowIdx As Integer
         Public RowSize As Double
     End Structure
-    <Serializable()> Public Structure s_GAProcType 'rem 44
+    <Serializable()> Public Structure s_GAProcType
         Public Desc As String
         Public DfltRLib As String
         Public DfltWLib As String
-        Public proc() As s_GAProc 'rem 46
+        Public proc() As s_GAProc
     End Structure
     <Serializable()> Public Structure sbldID
         Public LayerNames() As String
