@@ -28,9 +28,9 @@ Public Class ConvUnits
 
         If IsNumeric(TxtBxMetric.Text) Then
             mm = CDbl(TxtBxMetric.Text)
-            TxtBxMicron.Text = mm2CurUnit(mm, 1).ToString
-            TxtBxInch.Text = mm2CurUnit(mm, 2).ToString
-            TxtBxMils.Text = mm2CurUnit(mm, 3).ToString
+            TxtBxMicron.Text = mm2CurUnit(mm, iUnit.Micrometers).ToString
+            TxtBxInch.Text = mm2CurUnit(mm, iUnit.Inches).ToString
+            TxtBxMils.Text = mm2CurUnit(mm, iUnit.Mils).ToString
         Else
             TxtBxMicron.Text = "" : TxtBxInch.Text = "" : TxtBxMils.Text = ""
         End If
@@ -46,10 +46,10 @@ Public Class ConvUnits
         InhibitInp = True
 
         If IsNumeric(TxtBxMicron.Text) Then
-            mm = CurUnit_str_2_mm_n(TxtBxMicron.Text, 1)
+            mm = CurUnit_str_2_mm_n(TxtBxMicron.Text, iUnit.Micrometers)
             TxtBxMetric.Text = mm.ToString
-            TxtBxInch.Text = mm2CurUnit(mm, 2).ToString
-            TxtBxMils.Text = mm2CurUnit(mm, 3).ToString
+            TxtBxInch.Text = mm2CurUnit(mm, iUnit.Inches).ToString
+            TxtBxMils.Text = mm2CurUnit(mm, iUnit.Mils).ToString
         Else
             TxtBxMetric.Text = "" : TxtBxMils.Text = "" : TxtBxInch.Text = ""
         End If
@@ -63,10 +63,10 @@ Public Class ConvUnits
         InhibitInp = True
 
         If ChkIsNum(TxtBxInch.Text) = "" Then
-            mm = CurUnit_str_2_mm_n(TxtBxInch.Text, 2)
+            mm = CurUnit_str_2_mm_n(TxtBxInch.Text, iUnit.Inches)
             TxtBxMetric.Text = mm.ToString
-            TxtBxMicron.Text = mm2CurUnit(mm, 1).ToString
-            TxtBxMils.Text = mm2CurUnit(mm, 3).ToString
+            TxtBxMicron.Text = mm2CurUnit(mm, iUnit.Micrometers).ToString
+            TxtBxMils.Text = mm2CurUnit(mm, iUnit.Mils).ToString
         Else
             TxtBxMetric.Text = "" : TxtBxMicron.Text = "" : TxtBxMils.Text = ""
         End If
@@ -81,10 +81,10 @@ Public Class ConvUnits
         InhibitInp = True
 
         If ChkIsNum(TxtBxMils.Text) = "" Then
-            mm = CurUnit_str_2_mm_n(TxtBxMils.Text, 3)
+            mm = CurUnit_str_2_mm_n(TxtBxMils.Text, iUnit.Mils)
             TxtBxMetric.Text = mm.ToString
-            TxtBxMicron.Text = mm2CurUnit(mm, 1).ToString
-            TxtBxInch.Text = mm2CurUnit(mm, 2).ToString
+            TxtBxMicron.Text = mm2CurUnit(mm, iUnit.Micrometers).ToString
+            TxtBxInch.Text = mm2CurUnit(mm, iUnit.Inches).ToString
         Else
             TxtBxMetric.Text = "" : TxtBxMicron.Text = "" : TxtBxInch.Text = ""
         End If
@@ -100,13 +100,13 @@ Public Class ConvUnits
     Private Function mm2CurUnit(ByVal n As Double, ByVal u As Integer) As String
         'Mode: 1 = Micron, 2 = Inch, 3 = Mils
         Select Case u
-            Case 1
+            Case iUnit.Micrometers
                 Return (Round5(n * Convmm2u)).ToString("0.#")
-            Case 2
+            Case iUnit.Inches
                 ' Rounded to seven decimals with at least three always shown: 0.5 gives "0.500"
                 ' and 0.12345678 gives "0.1234568".
                 Return (Math.Round(n * Convmm2Inch, 7, MidpointRounding.AwayFromZero)).ToString("0.000####")
-            Case 3
+            Case iUnit.Mils
                 Return (Round5(n * Convmm2Mil)).ToString("0.####")
             Case Else
                 Return (Round5(n)).ToString("0.00##")
