@@ -214,13 +214,13 @@ Module Utilities
         Return Round5(mm)
     End Function
     Public Function mm_n_2CurUnit_str(ByVal n As Double, ByVal units As iUnit) As String
-        Dim sng As iUnit
+        Dim oldUnit As iUnit
         ' The global current unit is switched for this call only, so that ConvertToString formats
         ' in units, and is then put back.
-        sng = UsrPref.Glbl.Unit.CurrentUnit
+        oldUnit = UsrPref.Glbl.Unit.CurrentUnit
         UsrPref.Glbl.Unit.CurrentUnit = units
         mm_n_2CurUnit_str = UsrPref.Glbl.Unit.ConvertToString(n)
-        UsrPref.Glbl.Unit.CurrentUnit = sng
+        UsrPref.Glbl.Unit.CurrentUnit = oldUnit
 
     End Function
     Public Function mm_n_2_inch_n(ByVal n As Double) As Double

@@ -549,7 +549,7 @@ Partial Public Class WizIO
         Dim TT As ToolTip
         '
         If numRows < 0 Then Return errFound ' CAM350 package has 0 attributes
-        ' need to define cell
+        ' Cleared here, so that the first row in error becomes the current cell below.
         DataGridView1.CurrentCell = Nothing
         For I As Integer = 0 To numRows
             TT = Nothing
