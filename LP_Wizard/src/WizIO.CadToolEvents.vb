@@ -106,7 +106,7 @@ Partial Public Class WizIO
         XY.Y = Me.XY.Y
 
         PnlLibName.Visible = False
-        ' The library name panel appears only for a single part with a real target system
+        ' The library name panel appears only in multi-part mode with a real target system
         ' selected.
         If MultiPtOpt.PartInSingleMode = False Then 'off in multimode
             If WizOut.TargetSys <> strNone Then
