@@ -164,17 +164,17 @@ NextArtRec:
                 Dim Cir As Double = PI * R
                 ' R is the mid-ring diameter, so Cir is its circumference. Each quarter of the
                 ' ring loses the spoke width plus the pen width, because the two round caps each
-                ' add half a pen width. ArcSweep is what is left, in degrees. Example: ODX 2, IDX 1 and
-                ' SpokeW 0.3 give a width of 0.5, R 1.5, Cir 4.712, and ArcSweep = 360 × (1.178 − 0.8)
-                ' / 4.712 ≈ 28.9.
+                ' add half a pen width. ArcSweep is what is left, in degrees. Example: ODX 2, IDX 1
+                ' and SpokeW 0.3 give a width of 0.5, R 1.5, Cir 4.712, and
+                ' ArcSweep = 360 × (1.178 − 0.8) / 4.712 ≈ 28.9.
                 ArcSweep = 360 * (Cir / 4 - (Art.Thrml.SpokeW + apad.Width)) / Cir
                 ' Starts the first arc so it is centred on 90 degrees, running from 75.55 to
                 ' 104.45 in the example above. The gaps between arcs, which are the spokes, then
                 ' fall at 45, 135, 225 and 315 degrees before the pin rotation is applied.
                 ArcStart = 45 + (90 - ArcSweep) / 2
                 For I = 1 To Art.Thrml.NoSpokes
-                    ' When the spokes and caps use up the whole quarter, ArcSweep is zero or negative
-                    ' and a filled disc of diameter R is drawn instead of arcs.
+                    ' When the spokes and caps use up the whole quarter, ArcSweep is zero or
+                    ' negative and a filled disc of diameter R is drawn instead of arcs.
                     If ArcSweep > 0 Then
                         Gr.DrawArc(apad, -RingRad, -RingRad, R, R, ArcStart, ArcSweep)
                     Else

@@ -160,7 +160,8 @@ Partial Module ModuleDualCalc
     Dim pinsB As Integer
     Dim pinrel As Double
 
-    ' Inch and mil units give 0.127 and any other unit gives 0.125. The dot size is twice this value.
+    ' Inch and mil units give 0.127 and any other unit gives 0.125. The dot size is twice this
+    ' value.
     If ThisDoc.Unit >= iUnit.Inches Then
       dia = 0.127
     Else

@@ -267,9 +267,9 @@ Public Class PadsArc
         StreamWrite.Write(Convert.ToString(System.Math.Round(Y, 3)))
         StreamWrite.Write(" ")
 
-        ' For ASCII or PowerPCB_LibraryPartDecalsV2007 the angle is written in tenths of a degree as a whole number.
-        ' For example, 45.25 becomes 452.5, which Math.Round rounds to even, giving 452. Other
-        ' versions write degrees to one decimal, so 45.25 is written as 45.2.
+        ' For ASCII or PowerPCB_LibraryPartDecalsV2007 the angle is written in tenths of a degree
+        ' as a whole number. For example, 45.25 becomes 452.5, which Math.Round rounds to even,
+        ' giving 452. Other versions write degrees to one decimal, so 45.25 is written as 45.2.
         If PadsFunctions.IsAscii(Version) Or (Version = PadsVersion.PowerPCB_LibraryPartDecalsV2007) Then
             ' ASCII FORMAT
             ' These angles should be in tenths of degrees for ASCII ONLY
