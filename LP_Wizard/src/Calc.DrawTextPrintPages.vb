@@ -508,7 +508,7 @@ Partial Public Class Calc
         PrintPinNo = True
         PrintPads(False)
         For i = 0 To UBound(LandPatrn.DimPts)
-            If LandPatrn.DimPts(i).iLyr = LayerNumber.Top Then PrintDimens(LandPatrn.DimPts(i))
+            If LandPatrn.DimPts(i).iLyr = 0 Then PrintDimens(LandPatrn.DimPts(i))
         Next
     End Sub
 
@@ -608,7 +608,7 @@ Partial Public Class Calc
         PrintPinNo = True
         PrintPads(False)
         For i = 0 To UBound(LandPatrn.DimPts)
-            If LandPatrn.DimPts(i).iLyr = LayerNumber.Top Then PrintDimens(LandPatrn.DimPts(i))
+            If LandPatrn.DimPts(i).iLyr = 0 Then PrintDimens(LandPatrn.DimPts(i))
         Next
     End Sub
 
