@@ -135,4 +135,13 @@ Public Class XCAMDLLTests
     Public Sub IPCPadstackName_HoleWithoutLayerSpan_IsWrittenBackUnchanged()
         Assert.Equal("c150hc100", New IPC7x51PadstackName.IPC7x51PSName("c150hc100").ToString())
     End Sub
+
+    ''' <summary>Changing a board's units with recursion scales the lengths of its land patterns.</summary>
+    <Fact>
+    Public Sub Board_ChangeUnitsWithRecursion_ScalesItsLandPatterns()
+        Dim lp = NewPart().LandPatterns(0), mm = Lengths(lp), board As New XCAMBoard
+        board.Add(lp)
+        board.ChangeUnits(UnitType.Extract, Units.Mils, RecursionType.Recurse)
+        Assert.Equal(mm.Select(Function(v) v * MilsPerMm).ToArray(), Lengths(lp), Function(a, b) Math.Abs(a - b) < 0.000001)
+    End Sub
 End Class

@@ -205,9 +205,9 @@ Public Class XCAMBoard
             Case UnitType.Store : Me.StoreUnits = xUnits
         End Select
 
-        ' The children get the same arguments only when Recurse is RecursionType.NoRecurse. Any other
+        ' The children get the same arguments only when Recurse is RecursionType.Recurse. Any other
         ' value changes this board alone.
-        If Recurse = RecursionType.NoRecurse Then
+        If Recurse = RecursionType.Recurse Then
             If Not Me.LandPatterns Is Nothing Then Me.LandPatterns.ChangeUnits(uType, xUnits, Recurse)
             If Not Me.Graphics Is Nothing Then Me.Graphics.ChangeUnits(uType, xUnits, Recurse)
             If Not Me.LandPatternPlacements Is Nothing Then Me.LandPatternPlacements.ChangeUnits(uType, xUnits, Recurse)
