@@ -136,12 +136,13 @@ Public Class XCAMDLLTests
         Assert.Equal("c150hc100", New IPC7x51PadstackName.IPC7x51PSName("c150hc100").ToString())
     End Sub
 
-    ''' <summary>Changing a board's units with recursion scales the lengths of its land patterns.</summary>
+    ''' <summary>Changing a board's units with recursion scales its land patterns' lengths and gives its graphics the new units.</summary>
     <Fact>
-    Public Sub Board_ChangeUnitsWithRecursion_ScalesItsLandPatterns()
-        Dim lp = NewPart().LandPatterns(0), mm = Lengths(lp), board As New XCAMBoard
-        board.Add(lp)
+    Public Sub Board_ChangeUnitsWithRecursion_ChangesItsLandPatternsAndGraphics()
+        Dim lp = NewPart().LandPatterns(0), mm = Lengths(lp), board As New XCAMBoard, g As New XCAMGraphic(PCBFormat.XCAM)
+        board.Add(lp) : board.Add(g)
         board.ChangeUnits(UnitType.Extract, Units.Mils, RecursionType.Recurse)
         Assert.Equal(mm.Select(Function(v) v * MilsPerMm).ToArray(), Lengths(lp), Function(a, b) Math.Abs(a - b) < 0.000001)
+        Assert.Equal(Units.Mils, g.ExtractUnits)
     End Sub
 End Class

@@ -156,9 +156,9 @@ Public Class XCAMGraphicPlacement
             Case UnitType.Store : StoreUnits = xUnits
         End Select
 
-        ' Children get the same change only when Recurse is RecursionType.NoRecurse, and they receive
+        ' Children get the same change only when Recurse is RecursionType.Recurse, and they receive
         ' that same value. Any other value changes this object's units alone.
-        If Recurse = RecursionType.NoRecurse Then
+        If Recurse = RecursionType.Recurse Then
             If Graphic IsNot Nothing Then
                 Graphic.ChangeUnits(uType, xUnits, Recurse)
             End If
@@ -390,8 +390,8 @@ Public Class XCAMGraphicPlacements
         End Select
 
         ' Same rule as for a single placement: the list passes the change to its entries only when
-        ' Recurse is None.
-        If Recurse = RecursionType.NoRecurse Then
+        ' Recurse is RecursionType.Recurse.
+        If Recurse = RecursionType.Recurse Then
 
             If GraphicPlacements IsNot Nothing Then
                 Dim GraphicPlacement As XCAMGraphicPlacement
@@ -594,8 +594,8 @@ Public Class XCAMGraphics
             Case UnitType.Store : StoreUnits = xUnits
         End Select
 
-        ' Graphics receive the change only when Recurse is None, as with the other lists.
-        If Recurse = RecursionType.NoRecurse Then
+        ' Graphics receive the change only with RecursionType.Recurse, as with the other lists.
+        If Recurse = RecursionType.Recurse Then
 
             If Graphics IsNot Nothing Then
                 Dim LandPatternGraphic As XCAMGraphic
@@ -832,8 +832,8 @@ Public Class XCAMHole
             Case UnitType.Store : StoreUnits = xUnits
         End Select
 
-        ' Primitive and padstack follow the same rule: they change only when Recurse is None.
-        If Recurse = RecursionType.NoRecurse Then
+        ' Primitive and padstack follow the same rule: they change only with RecursionType.Recurse.
+        If Recurse = RecursionType.Recurse Then
 
             If Primitive IsNot Nothing Then
                 Primitive.ChangeUnits(uType, xUnits, Recurse)
