@@ -136,6 +136,14 @@ Public Class XCAMDLLTests
         Assert.Equal("c150hc100", New IPC7x51PadstackName.IPC7x51PSName("c150hc100").ToString())
     End Sub
 
+    ''' <summary>A padstack name with a chamfered corner pattern, flag 1 or 0, is written back as it was read.</summary>
+    <Theory>
+    <InlineData("r150_80c1_10")>
+    <InlineData("r150_80c0_10")>
+    Public Sub IPCPadstackName_ChamferedCornerPattern_IsWrittenBackUnchanged(name As String)
+        Assert.Equal(name, New IPC7x51PadstackName.IPC7x51PSName(name).ToString())
+    End Sub
+
     ''' <summary>Changing a board's units with recursion scales its land patterns' lengths and gives its graphics the new units.</summary>
     <Fact>
     Public Sub Board_ChangeUnitsWithRecursion_ChangesItsLandPatternsAndGraphics()

@@ -39,35 +39,35 @@ Public Class IPC7x51PadstackLandShape
         Corners.Add(Corner)
     End Sub
     ''' <summary>
-    ''' Appends four Rounded corners in the order ul, ur, bl, br to any existing list; ToString
+    ''' Appends four corners of ShapeType in the order ul, ur, bl, br to any existing list; ToString
     ''' writes corner entries in this order. The caller passes the Corners property ByRef, so
     ''' Visual Basic writes the new list back to the property after the call.
     ''' </summary>
     Private Sub SetCorners(ByRef Corners As List(Of IPC7x51PadstackLandShapeCorner), ByVal ShapeType As IPC7x51CornersShapeType)
         Dim NewCorner As New IPC7x51PadstackLandShapeCorner
         With NewCorner
-            .CornerShapeType = IPC7x51CornersShapeType.Rounded
+            .CornerShapeType = ShapeType
             .CornerType = PrilaRo.PCBFunctions.CornerSwitchType.UpperLeft
         End With
         If Corners Is Nothing Then Corners = New List(Of IPC7x51PadstackLandShapeCorner)
         Corners.Add(NewCorner)
         NewCorner = New IPC7x51PadstackLandShapeCorner
         With NewCorner
-            .CornerShapeType = IPC7x51CornersShapeType.Rounded
+            .CornerShapeType = ShapeType
             .CornerType = PrilaRo.PCBFunctions.CornerSwitchType.UpperRight
         End With
         If Corners Is Nothing Then Corners = New List(Of IPC7x51PadstackLandShapeCorner)
         Corners.Add(NewCorner)
         NewCorner = New IPC7x51PadstackLandShapeCorner
         With NewCorner
-            .CornerShapeType = IPC7x51CornersShapeType.Rounded
+            .CornerShapeType = ShapeType
             .CornerType = PrilaRo.PCBFunctions.CornerSwitchType.LowerLeft
         End With
         If Corners Is Nothing Then Corners = New List(Of IPC7x51PadstackLandShapeCorner)
         Corners.Add(NewCorner)
         NewCorner = New IPC7x51PadstackLandShapeCorner
         With NewCorner
-            .CornerShapeType = IPC7x51CornersShapeType.Rounded
+            .CornerShapeType = ShapeType
             .CornerType = PrilaRo.PCBFunctions.CornerSwitchType.LowerRight
         End With
         If Corners Is Nothing Then Corners = New List(Of IPC7x51PadstackLandShapeCorner)
@@ -256,7 +256,7 @@ Public Class IPC7x51PadstackLandShape
                                 Me.CornerBoolean = False
                                 ' Both flag values build the four corners; only CornerBoolean
                                 ' differs between them.
-                                SetCorners(Corners, IPC7x51CornersShapeType.None)
+                                SetCorners(Corners, CornerShapeType)
                             Case 1
                                 Me.CornerBoolean = True
                                 SetCorners(Corners, CornerShapeType)
