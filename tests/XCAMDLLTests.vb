@@ -153,4 +153,16 @@ Public Class XCAMDLLTests
         Assert.Equal(mm.Select(Function(v) v * MilsPerMm).ToArray(), Lengths(lp), Function(a, b) Math.Abs(a - b) < 0.000001)
         Assert.Equal(Units.Mils, g.ExtractUnits)
     End Sub
+
+    ''' <summary>A poly of four lines tracing a 2 by 1 rectangle clockwise is measured as 2 by 1.</summary>
+    <Theory>
+    <InlineData(2.0, 0.0, 0.0, -1.0, -2.0, 0.0, 0.0, 1.0)>
+    Public Sub Poly_FourLinesTracingARectangle_IsThatRectangle(ParamArray ends As Double())
+        Dim mm = Units.Millimeters, f = PCBFormat.XCAM, poly As New XCAMPoly(f, mm, mm, mm)
+        For i = 0 To ends.Length - 1 Step 2
+            poly.Add(New XCAMLine(f, mm, mm, mm, ends(i), ends(i + 1)))
+        Next
+        Dim shape = poly.DetermineShape(poly.Primitives)
+        Assert.Equal({2.0, 1.0}, {shape.Length, shape.Width})
+    End Sub
 End Class

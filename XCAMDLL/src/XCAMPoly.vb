@@ -361,7 +361,7 @@ Public Class XCAMPoly
                 ' Here the distance is added before the corner length is taken, so the recorded
                 ' corner length includes this segment. This is the reverse of the order used when
                 ' leaving a diagonal.
-                EastDistanceTravelled += xLine.EndPointY - CurrentPoint.Y
+                EastDistanceTravelled += xLine.EndPointX - CurrentPoint.X
                 NorthWestCornerLength = EastDistanceTravelled
                 NorthWestCornerStyle = XCAMCornerStyle.Straight
                 NorthEdge = xLine.EndPointX
@@ -369,7 +369,7 @@ Public Class XCAMPoly
                 Compass = CompassDirection.West
                 PathDirection = Direction.Counterclockwise
                 NumCompassChanges += 1
-                WestDistanceTravelled += CurrentPoint.Y - xLine.EndPointY
+                WestDistanceTravelled += CurrentPoint.X - xLine.EndPointX
                 NorthEastCornerLength = WestDistanceTravelled
                 NorthEastCornerStyle = XCAMCornerStyle.Straight
                 NorthEdge = xLine.EndPointX
@@ -379,7 +379,7 @@ Public Class XCAMPoly
                 Compass = CompassDirection.East
                 PathDirection = Direction.Clockwise
                 NumCompassChanges += 1
-                EastDistanceTravelled += xLine.EndPointY - CurrentPoint.Y
+                EastDistanceTravelled += xLine.EndPointX - CurrentPoint.X
                 NorthWestCornerLength = EastDistanceTravelled
                 NorthWestCornerStyle = XCAMCornerStyle.Straight
                 NorthEdge = xLine.EndPointX
@@ -389,7 +389,7 @@ Public Class XCAMPoly
                 Compass = CompassDirection.West
                 PathDirection = Direction.Counterclockwise
                 NumCompassChanges += 1
-                WestDistanceTravelled += CurrentPoint.Y - xLine.EndPointY
+                WestDistanceTravelled += CurrentPoint.X - xLine.EndPointX
                 NorthEastCornerLength = WestDistanceTravelled
                 NorthEastCornerStyle = XCAMCornerStyle.Straight
                 NorthEdge = xLine.EndPointX
@@ -409,7 +409,7 @@ Public Class XCAMPoly
                 Compass = CompassDirection.East
                 PathDirection = Direction.Counterclockwise
                 NumCompassChanges += 1
-                EastDistanceTravelled += xLine.EndPointY - CurrentPoint.Y
+                EastDistanceTravelled += xLine.EndPointX - CurrentPoint.X
                 SouthWestCornerLength = EastDistanceTravelled
                 SouthWestCornerStyle = XCAMCornerStyle.Straight
                 SouthEdge = xLine.EndPointX
@@ -417,7 +417,7 @@ Public Class XCAMPoly
                 Compass = CompassDirection.West
                 PathDirection = Direction.Clockwise
                 NumCompassChanges += 1
-                WestDistanceTravelled += CurrentPoint.Y - xLine.EndPointY
+                WestDistanceTravelled += CurrentPoint.X - xLine.EndPointX
                 SouthEastCornerLength = WestDistanceTravelled
                 SouthEastCornerStyle = XCAMCornerStyle.Straight
                 SouthEdge = xLine.EndPointX
@@ -427,7 +427,7 @@ Public Class XCAMPoly
                 Compass = CompassDirection.West
                 PathDirection = Direction.Clockwise
                 NumCompassChanges += 1
-                WestDistanceTravelled += CurrentPoint.Y - xLine.EndPointY
+                WestDistanceTravelled += CurrentPoint.X - xLine.EndPointX
                 SouthEastCornerLength = WestDistanceTravelled
                 SouthEastCornerStyle = XCAMCornerStyle.Straight
                 SouthEdge = xLine.EndPointX
@@ -437,7 +437,7 @@ Public Class XCAMPoly
                 Compass = CompassDirection.East
                 PathDirection = Direction.Counterclockwise
                 NumCompassChanges += 1
-                EastDistanceTravelled += xLine.EndPointY - CurrentPoint.Y
+                EastDistanceTravelled += xLine.EndPointX - CurrentPoint.X
                 SouthWestCornerLength = EastDistanceTravelled
                 SouthWestCornerStyle = XCAMCornerStyle.Straight
                 SouthEdge = xLine.EndPointX
