@@ -154,9 +154,10 @@ Public Class XCAMDLLTests
         Assert.Equal(Units.Mils, g.ExtractUnits)
     End Sub
 
-    ''' <summary>A poly of four lines tracing a 2 by 1 rectangle clockwise is measured as 2 by 1.</summary>
+    ''' <summary>A poly of four lines tracing a 2 by 1 rectangle, clockwise or counterclockwise from a south run, is measured as 2 by 1.</summary>
     <Theory>
     <InlineData(2.0, 0.0, 0.0, -1.0, -2.0, 0.0, 0.0, 1.0)>
+    <InlineData(0.0, -1.0, 2.0, 0.0, 0.0, 1.0, -2.0, 0.0)>
     Public Sub Poly_FourLinesTracingARectangle_IsThatRectangle(ParamArray ends As Double())
         Dim mm = Units.Millimeters, f = PCBFormat.XCAM, poly As New XCAMPoly(f, mm, mm, mm)
         For i = 0 To ends.Length - 1 Step 2

@@ -482,7 +482,7 @@ Public Class XCAMPoly
             End If
         ElseIf PathDirection = Direction.Counterclockwise Then
             If xLine.EndPointY > CurrentPoint.Y Then                                'If the LineTo point is greater than the current point then continue along
-                Compass = CompassDirection.South
+                Compass = CompassDirection.North
                 PathDirection = Direction.Counterclockwise
                 NumCompassChanges += 1
                 NorthDistanceTravelled += xLine.EndPointY - CurrentPoint.Y
