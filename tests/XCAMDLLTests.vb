@@ -154,7 +154,7 @@ Public Class XCAMDLLTests
         Assert.Equal(Units.Mils, g.ExtractUnits)
     End Sub
 
-    ''' <summary>A poly of four lines tracing a 2 by 1 rectangle, clockwise or counterclockwise from a south run, is measured as 2 by 1.</summary>
+    ''' <summary>A poly of four lines tracing a 2 by 1 rectangle, clockwise or counterclockwise from a south run, interpolates to a 2 by 1 rectangle.</summary>
     <Theory>
     <InlineData(2.0, 0.0, 0.0, -1.0, -2.0, 0.0, 0.0, 1.0)>
     <InlineData(0.0, -1.0, 2.0, 0.0, 0.0, 1.0, -2.0, 0.0)>
@@ -163,7 +163,7 @@ Public Class XCAMDLLTests
         For i = 0 To ends.Length - 1 Step 2
             poly.Add(New XCAMLine(f, mm, mm, mm, ends(i), ends(i + 1)))
         Next
-        Dim shape = poly.DetermineShape(poly.Primitives)
-        Assert.Equal({2.0, 1.0}, {shape.Length, shape.Width})
+        Dim rect = Assert.IsType(Of XCAMRectangle)(poly.Interpolate())
+        Assert.Equal({2.0, 1.0}, {rect.Length, rect.Width})
     End Sub
 End Class

@@ -1037,9 +1037,9 @@ Public Class XCAMPoly
                         ' Count is above three here, so the index 0 read at the start of
                         ' DetermineRect is in range.
                         ShapeInfo = DetermineRect(xPrimitives)
-                        ' The PrimitiveType from DetermineRect is replaced with Poly. The size,
-                        ' corner data and centre it filled in are kept.
-                        ShapeInfo.PrimitiveType = XCAMPrimitiveType.Poly
+                        ' A Rectangle or Square from DetermineRect is kept; None becomes Poly.
+                        ' The size, corner data and centre it filled in are kept.
+                        If ShapeInfo.PrimitiveType = XCAMPrimitiveType.None Then ShapeInfo.PrimitiveType = XCAMPrimitiveType.Poly
                     End If
 
                 End If
