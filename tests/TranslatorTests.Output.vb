@@ -174,4 +174,20 @@ Partial Public Class TranslatorTests
         Dim Seen As List(Of String) = Nothing
         AssertHolds(Run(Dir, New XCAMInputConfig, "XCAMSource", New CADSTAROutputConfig With {.NewCodeVersion = True}, Seen), {"(ROUNDED 100000 0 0 20000"}, Seen)
     End Sub
+
+    ''' <summary>The chip with a free text "X1" on ASSEMBLY TOP and no labels, to Expedition's older writer: the cell is written to its end, the text on ASSEMBLY.</summary>
+    <Fact>
+    Public Sub ExpeditionOld_FreeText_InTheCell()
+        Dim Dir = NewDir("exp old text")
+        Dim mm = Units.Millimeters, f = PCBFormat.XCAM
+        Dim lp = Chip("CAPC2013X130N")
+        Dim Text As New XCAMText(f, mm, mm, mm, XCAMTextSource.Value) With {.Value = "X1"}
+        lp.Add(Text)
+        lp.Add(New XCAMTextArtwork(f, mm, mm, mm, 0, 1, "ASSEMBLY TOP", 0, 1.0, 0.1, False) With {.Primitive = Text})
+        Dim Doc As New XCAM
+        Doc.Add(lp)
+        Doc.Write(Path.Combine(Dir, "XCAMSource.XML"))
+        Dim Seen As List(Of String) = Nothing
+        AssertHolds(Run(Dir, New XCAMInputConfig, "XCAMSource", New ExpeditionOutputConfig With {.NewCodeVersion = False}, Seen), {"....TEXT_LYR ASSEMBLY"}, Seen)
+    End Sub
 End Class

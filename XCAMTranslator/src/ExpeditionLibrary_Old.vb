@@ -1290,7 +1290,7 @@ ExitPoint:
                     hkp.WriteLine("  ...TEXT_TYPE USER_TYPE")
                     hkp.WriteLine("  ...DISPLAY_ATTR")
                     hkp.WriteLine("   ....XY (" & CStr(b.geometry(j).geomText(i).insertPoint.x_loc) & "," & CStr(b.geometry(j).geomText(i).insertPoint.y_loc) & ")")
-                    If b.geometry(j).attribs(i).layer <> padsSilkscreenLayer Then
+                    If b.geometry(j).geomText(i).layer <> padsSilkscreenLayer Then
                         hkp.WriteLine("   ....TEXT_LYR ASSEMBLY")
                     Else
                         hkp.WriteLine("   ....TEXT_LYR SILKSCREEN_MNT_SIDE")
