@@ -175,6 +175,19 @@ Partial Public Class TranslatorTests
         AssertHolds(Run(Dir, New XCAMInputConfig, "XCAMSource", New CADSTAROutputConfig With {.NewCodeVersion = True}, Seen), {"(ROUNDED 100000 0 0 20000"}, Seen)
     End Sub
 
+    ''' <summary>The chip with a third pin naming a padstack the part lacks, to Expedition's writer: the cell file is still written.</summary>
+    <Fact>
+    Public Sub Expedition_PinWithoutPadstack_CellWritten()
+        Dim Dir = NewDir("exp no padstack")
+        Dim lp = Chip("CAPC2013X130N")
+        lp.Add(New XCAMPin(PCBFormat.XCAM, Units.Millimeters, Units.Millimeters, Units.Millimeters) With {.Name = "3", .PadstackID = "none"})
+        Dim Doc As New XCAM
+        Doc.Add(lp)
+        Doc.Write(Path.Combine(Dir, "XCAMSource.XML"))
+        Dim Seen As List(Of String) = Nothing
+        AssertHolds(Run(Dir, New XCAMInputConfig, "XCAMSource", New ExpeditionOutputConfig, Seen), {"CAPC2013X130N_Cell.hkp"}, Seen)
+    End Sub
+
     ''' <summary>The chip with a free text "X1" on ASSEMBLY TOP and no labels, to Expedition's older writer: the cell is written to its end, the text on ASSEMBLY.</summary>
     <Fact>
     Public Sub ExpeditionOld_FreeText_InTheCell()

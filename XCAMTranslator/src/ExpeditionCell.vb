@@ -188,6 +188,8 @@ Public Class ExpeditionCell
         If (Pins IsNot Nothing) Then
             If (Pins.Pins IsNot Nothing) Then
                 For Each Pin As XCAMPin In Pins.Pins
+                    ' A pin without a padstack is skipped, as ImportPins skips it.
+                    If Pin.Padstack Is Nothing Then Continue For
                     ' A hole is checked first, so a pin with a hole counts as through-hole
                     ' whatever its PinType is.
                     If Pin.Padstack.Hole IsNot Nothing Then
