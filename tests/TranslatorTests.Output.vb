@@ -175,6 +175,15 @@ Partial Public Class TranslatorTests
         AssertHolds(Run(Dir, New XCAMInputConfig, "XCAMSource", New CADSTAROutputConfig With {.NewCodeVersion = True}, Seen), {"(ROUNDED 100000 0 0 20000"}, Seen)
     End Sub
 
+    ''' <summary>A PADS DFT configuration in mils written out: its UNITS line ends, and the closing brace stands on its own line.</summary>
+    <Fact>
+    Public Sub PadsDFTConfiguration_InMils_UnitsLineEnds()
+        Dim Stream As New MemoryStream, Writer As New StreamWriter(Stream)
+        Call New XCAMTranslator.PadsDFTConfiguration(PCBFormat.Pads, Units.Mils, Units.Mils, Units.Mils) With {.Units = Units.Mils}.Write(Writer)
+        Writer.Flush()
+        Assert.Equal({"DFT_CONFIGURATION PARENT", "{", "UNITS ", "}", ""}, Text.Encoding.UTF8.GetString(Stream.ToArray()).Split({vbCrLf, vbLf}, StringSplitOptions.None))
+    End Sub
+
     ''' <summary>The chip with a third pin naming a padstack the part lacks, to Expedition's writer: the cell file is still written.</summary>
     <Fact>
     Public Sub Expedition_PinWithoutPadstack_CellWritten()

@@ -578,6 +578,8 @@ Public Class PadsDFTConfiguration
         StreamWrite.Write("UNITS ")
         If Me.Units = PrilaRo.Units.Millimeters Then
             StreamWrite.WriteLine("METRIC")
+        Else
+            StreamWrite.WriteLine()
         End If
         ' A block that is Nothing, for example because it was absent when read, is left out
         ' entirely.
