@@ -175,6 +175,14 @@ Partial Public Class TranslatorTests
         AssertHolds(Run(Dir, New XCAMInputConfig, "XCAMSource", New CADSTAROutputConfig With {.NewCodeVersion = True}, Seen), {"(ROUNDED 100000 0 0 20000"}, Seen)
     End Sub
 
+    ''' <summary>The CR5000 translator handed no model: it adds no library and throws nothing.</summary>
+    <Fact>
+    Public Sub CR5000_NoModel_AddsNothing()
+        Dim Libraries As List(Of XCAMTranslator.CR5000Library) = Nothing
+        Call New XCAMTranslator.CR5000Translator().Translate_XCAM_To_CR5000(CType(Nothing, XCAM), Libraries, New CR5000OutputConfig)
+        Assert.Null(Libraries)
+    End Sub
+
     ''' <summary>A PADS DFT configuration in mils written out: its UNITS line ends, and the closing brace stands on its own line.</summary>
     <Fact>
     Public Sub PadsDFTConfiguration_InMils_UnitsLineEnds()

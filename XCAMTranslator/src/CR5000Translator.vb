@@ -11,10 +11,10 @@ Imports ConfigDLL
 Public Class CR5000Translator : Inherits Translator
     Public Sub Translate_XCAM_To_CR5000(ByVal xXCAM As XCAMDLL.XCAM, ByRef CR5000 As List(Of CR5000Library), ByVal crOutputConfig As CR5000OutputConfig)
 
-        ' Geometry is converted to millimetres first, matching the MM units assigned to every
-        ' library built below.
-        xXCAM.ChangeUnits(PrilaRo.UnitType.Extract, PrilaRo.Units.Millimeters, RecursionType.NoRecurse)
         If xXCAM IsNot Nothing Then
+            ' Geometry is converted to millimetres first, matching the MM units assigned to every
+            ' library built below.
+            xXCAM.ChangeUnits(PrilaRo.UnitType.Extract, PrilaRo.Units.Millimeters, RecursionType.NoRecurse)
             DisplayStatus_TS(TranslationStatus.ReadingInput)
 
 
