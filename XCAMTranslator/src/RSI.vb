@@ -354,10 +354,10 @@ err_:
         ' Purpose: rotates a point (x1,y1) [absolute] around centre (cX,cY).
         Dim r, t As Double
 
-        ' The point must differ from the centre, because r is used as a divisor in the next step.
+        ' A point on the centre has r = 0; its angle is taken as 0, so it stays on the centre.
         r = getCord(x1 - cX, y1 - cY)
         ' calculate rotated angle
-        t = Arccos((x1 - cX) / r, (y1 - cY))
+        t = Arccos(If(r = 0, 1, (x1 - cX) / r), (y1 - cY))
         t = t + rot
         ' calculate relative RX, RY
         X2 = Math.Round(Math.Cos(d2r(t)) * r + cX, 4)

@@ -1,0 +1,19 @@
+Imports System.IO
+Imports System.Reflection
+Imports ConfigDLL
+Imports PrilaRo
+Imports XCAMDLL
+
+''' <summary>
+''' The pad and outline geometry cases of the Pantheon, RSI and Ultiboard writers.
+''' </summary>
+Partial Public Class TranslatorTests
+
+    ''' <summary>A complex pad's vertex at the pin's origin, turned 90 degrees (RSI.rotatePoint): it stays at (0, 0).</summary>
+    <Fact>
+    Public Sub RSI_PointOnTheCentre_StaysThere()
+        Dim Args As Object() = {0.0, 0.0, 90.0, 0.0, 0.0, 1.0, 1.0}
+        GetType(XCAMTranslator.RSI).GetMethod("rotatePoint", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(New XCAMTranslator.RSI, Args)
+        Assert.Equal({0.0, 0.0}, {Args(5), Args(6)})
+    End Sub
+End Class
