@@ -16,4 +16,18 @@ Partial Public Class TranslatorTests
         GetType(XCAMTranslator.RSI).GetMethod("rotatePoint", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(New XCAMTranslator.RSI, Args)
         Assert.Equal({0.0, 0.0}, {Args(5), Args(6)})
     End Sub
+
+    ''' <summary>The chip to Ultiboard's older writer: its silkscreen line, the last outline, is written once.</summary>
+    <Fact>
+    Public Sub UltiboardOld_LastOutline_WrittenOnce()
+        Dim Dir = NewDir("ulti outline")
+        Dim lp = Chip("CHIP")
+        lp.Height = 0.6
+        Dim Doc As New XCAM
+        Doc.Add(lp)
+        Doc.Write(Path.Combine(Dir, "XCAMSource.XML"))
+        Dim Seen As List(Of String) = Nothing
+        Dim Text = Run(Dir, New XCAMInputConfig, "XCAMSource", New UltiboardOutputConfig With {.NewCodeVersion = False}, Seen)
+        Assert.Equal(1, Text.Split({"<Polyline Class=""CDrawPolyline"""}, StringSplitOptions.None).Length - 1)
+    End Sub
 End Class

@@ -842,6 +842,7 @@ skip_draw:
 
         int_counter_3 = 0
         draw_array_count = 0
+        ULTI_Line_Join = ""
 
         If Not pData.int_AC_draw_count Is Nothing Then
 
