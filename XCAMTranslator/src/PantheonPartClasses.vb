@@ -349,8 +349,10 @@ Public Class PantheonPart
                                             PLP = New PantheonPartLinePath(Me.Format, Me.ReadUnits, Me.StoreUnits, Me.ExtractUnits)
                                             PLP.Layer = PantheonFunctions.Map_XCAMLayer(xPad.Layer, Pantheon, ThruHole)
                                             PLP.LineWidth = xSquare.Size
-                                            PLP.Add(New XCAMVertex(-xSquare.Size / 2, 0))
-                                            PLP.Add(New XCAMVertex(xSquare.Size / 2, 0))
+                                            ' Length and width are both Size, so the ends
+                                            ' meet at the centre and the stroke spans Size.
+                                            PLP.Add(New XCAMVertex(0, 0))
+                                            PLP.Add(New XCAMVertex(0, 0))
                                             Me.Add(PLP)
                                         Else
                                             xVertexGen = New XCAMVertexGenerator
