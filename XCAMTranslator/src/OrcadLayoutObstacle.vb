@@ -332,7 +332,7 @@ Public Class OrcadLayoutObstacle
                                     Dim xLine As XCAMLine = xPrimitive
                                     ' Each line end point is added to the previous vertex, so the
                                     ' segments chain from the artwork position.
-                                    xVertex = New OrcadLayoutVertex(LastVertex.X + (Origin.X + xLine.EndPointX) * 1000000, LastVertex.Y + (Origin.Y + xLine.EndPointY) * 1000000, Direction.None)
+                                    xVertex = New OrcadLayoutVertex(LastVertex.X + xLine.EndPointX * 1000000, LastVertex.Y + xLine.EndPointY * 1000000, Direction.None)
                                     Add(xVertex)
 
                                 Case XCAMPrimitiveType.Circle
