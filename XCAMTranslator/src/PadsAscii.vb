@@ -644,7 +644,7 @@ Public Class PadsAscii
 
     End Function
 
-    Private Function ReadHeaderLine(ByRef MyLine As String, ByVal Version As PrilaRo.PadsVersion) As Boolean
+    Private Function ReadHeaderLine(ByRef MyLine As String, ByRef Version As PrilaRo.PadsVersion) As Boolean
         ' The lazy groups split the header at its dashes, so "!PADS-POWERPCB-V9.4-METRIC!
         ' DESIGN..." gives group 1 "V9.4" and group 2 "METRIC". Group 2 stops at the next dash
         ' or at the "!" that WriteHeaderLine writes right after the units word.
@@ -789,7 +789,7 @@ Public Class PadsAscii
                     ' StartsWith is a .NET call and, unlike the = and Select Case comparisons
                     ' in this file, is not made case-insensitive by Option Compare Text.
                     If Line.StartsWith("!PADS-POWERPCB") Then
-                        LineRead = ReadHeaderLine(Line, Version)
+                        LineRead = ReadHeaderLine(Line, Me.Version)
                         ' The header branch advances Line itself, but the section branches
                         ' below don't. Each section's Read must move the parser past its own
                         ' data, or the same header is matched again on the next pass.
