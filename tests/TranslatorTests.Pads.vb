@@ -33,4 +33,24 @@ Partial Public Class TranslatorTests
         Design.Write(Dir, "out.asc")
         Assert.StartsWith("!PADS-POWERPCB-V9.4-METRIC!", File.ReadAllText(Path.Combine(Dir, "out.asc")))
     End Sub
+
+    ''' <summary>
+    ''' Two PADS 2005 stack lines read one after the other: the 1.5 square keeps its corner radius 0.25 and
+    ''' drill 0.8, the 60 round (which has no corner radius) its drill 35.
+    ''' </summary>
+    <Fact>
+    Public Sub PadsStackLine_2005_KeepsCornerRadiusAndDrill()
+        Dim Asc = Path.Combine(NewDir("stack line"), "pads.asc")
+        File.WriteAllText(Asc, "-2 1.5 S 0.25 0.8" & vbCrLf & "-2 60 R 35" & vbCrLf & "*END*" & vbCrLf)
+        Dim Values As New List(Of Double)
+        Using Parser As New XCAMTranslator.PCBParser(Asc, "([ \t]+|$)")
+            Dim Line = Parser.ReadLine()
+            For i = 1 To 2
+                Dim Stack As New XCAMTranslator.PadsStackLine(PCBFormat.Pads, Units.Millimeters, Units.Millimeters, Units.Millimeters)
+                Stack.Read(Line, Parser, False, PadsVersion.PowerPCB_V2005_0)
+                Values.AddRange({Stack.CornerRadius, Stack.Drill})
+            Next
+        End Using
+        Assert.Equal({0.25, 0.8, 0, 35}, Values)
+    End Sub
 End Class

@@ -670,8 +670,8 @@ Public Class PadsStackLine
                          ByVal Version As PadsVersion) As Boolean
 
         ' Each parser call consumes the next token of MyLine, so the fields must be read in this
-        ' order: layer, size, shape, corner radius for 2005 through 2011, the shape-dependent
-        ' fields, then the slot fields for ASCII versions.
+        ' order: layer, size, shape, a square's corner radius for 2005 through 2011, the
+        ' shape-dependent fields, then the slot fields for ASCII versions.
         Dim ParsedD As String = ""
 
         'Layer
@@ -687,8 +687,8 @@ Public Class PadsStackLine
         Me.Shape = Me.ConvertShape(ParsedD)
 
         'Corner raidus for rectangular pads (V2005 & up)
-        If Version = PadsVersion.PowerPCB_V2005_0 Or Version = PadsVersion.PowerPCB_V2007_0 Or Version = PadsVersion.PowerPCB_V9_0 Or Version = PadsVersion.PowerPCB_V9_4 Then
-            Parser.Parse_Integer(MyLine, CInt(Me.CornerRadius), OptionalType.NotOptionalProp)
+        If Me.Shape = PadsShapeType.Square And (Version = PadsVersion.PowerPCB_V2005_0 Or Version = PadsVersion.PowerPCB_V2007_0 Or Version = PadsVersion.PowerPCB_V9_0 Or Version = PadsVersion.PowerPCB_V9_4) Then
+            Parser.Parse_Double(MyLine, Me.CornerRadius, OptionalType.NotOptionalProp)
         End If
 
         'Shape
