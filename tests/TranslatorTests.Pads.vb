@@ -53,4 +53,16 @@ Partial Public Class TranslatorTests
         End Using
         Assert.Equal({0.25, 0.8, 0, 35}, Values)
     End Sub
+
+    ''' <summary>A PADS ASCII header whose TEARDROPDATA line ends with the flag C: the header holds Curved.</summary>
+    <Fact>
+    Public Sub PadsAsciiHeader_TeardropFlag_IsKept()
+        Dim Asc = Path.Combine(NewDir("teardrop"), "pads.asc")
+        File.WriteAllText(Asc, "*PCB*" & vbCrLf & "TEARDROPDATA 10 20 C" & vbCrLf & "*END*" & vbCrLf)
+        Dim Header As New XCAMTranslator.PadsAsciiHeaderSection(PCBFormat.Pads, Units.Millimeters, Units.Millimeters, Units.Millimeters)
+        Using Parser As New XCAMTranslator.PCBParser(Asc, "([ \t]+|$)")
+            Header.Read(Parser.ReadLine(), Parser)
+        End Using
+        Assert.Equal(XCAMTranslator.PadsTeardropDataFlags.Curved, Header.TeardropDataFlags)
+    End Sub
 End Class

@@ -1242,7 +1242,7 @@ Public Class PadsAsciiHeaderSection
                     Parser.Parse_String(MyLine, Temp, StringType.NoQuotes, OptionalType.OptionalProp)
 
 
-                    If Not Regex.IsMatch(MyLine, "^\s*") Then
+                    If Not Regex.IsMatch(Temp, "^\s*$") Then
                         Select Case Temp
                             Case "L" : TeardropDataFlags = PadsTeardropDataFlags.Lined
                             Case "C" : TeardropDataFlags = PadsTeardropDataFlags.Curved
