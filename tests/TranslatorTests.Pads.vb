@@ -65,4 +65,18 @@ Partial Public Class TranslatorTests
         End Using
         Assert.Equal(XCAMTranslator.PadsTeardropDataFlags.Curved, Header.TeardropDataFlags)
     End Sub
+
+    ''' <summary>
+    ''' The library header of an empty PADS 2005 SP2 decal, extended layers off: after its name, units and
+    ''' eight counts and coordinates comes the flag 0.
+    ''' </summary>
+    <Fact>
+    Public Sub PadsDecalLibraryHeader_2005SP2_EndsWithTheFlag()
+        Dim D = Path.Combine(NewDir("decal header"), "lib.d")
+        Dim Decal As New XCAMTranslator.PadsPartDecal(PCBFormat.Pads, Units.Millimeters, Units.Millimeters, Units.Millimeters) With {.Name = "DEC", .Units = Units.Millimeters, .Version = PadsVersion.PowerPCB_V2005_2}
+        Using Writer As New StreamWriter(D)
+            Decal.Write_DecalHeader_Library(Writer)
+        End Using
+        Assert.Equal("DEC M 0 0 0 0 0 0 0 0 0", File.ReadAllText(D).TrimEnd())
+    End Sub
 End Class

@@ -1633,7 +1633,7 @@ Public Class PadsPartDecal
         StreamWrite.Write(Convert.ToString(Me.Num_Padstacks))
         If Me.ExtendedLayers = True Then
             StreamWrite.Write(" 1")
-        ElseIf Me.Version = PadsVersion.PowerPCB_V2005_0 Or Me.Version = PadsVersion.PowerPCB_V2007_0 Or _
+        ElseIf Me.Version = PadsVersion.PowerPCB_V2005_0 Or Me.Version = PadsVersion.PowerPCB_V2005_2 Or _
             Me.Version = PadsVersion.PowerPCB_V2007_0 Or Me.Version = PadsVersion.PowerPCB_V9_0 Or _
             Me.Version = PadsVersion.PowerPCB_V9_1 Or Me.Version = PadsVersion.PowerPCB_V9_2 Then
             StreamWrite.Write(" 0")
