@@ -35,23 +35,24 @@ Partial Public Class TranslatorTests
     End Sub
 
     ''' <summary>
-    ''' Two PADS 2005 stack lines read one after the other: the 1.5 square keeps its corner radius 0.25 and
-    ''' drill 0.8, the 60 round (which has no corner radius) its drill 35.
+    ''' Three PADS 2005 stack lines read one after the other: the 1.5 square keeps its corner radius 0.25 and
+    ''' drill 0.8, the 60 round (which has no corner radius) its drill 35, and the rectangular finger, whose
+    ''' corner radius 0.1 follows its finger fields, its drill 0.3.
     ''' </summary>
     <Fact>
     Public Sub PadsStackLine_2005_KeepsCornerRadiusAndDrill()
         Dim Asc = Path.Combine(NewDir("stack line"), "pads.asc")
-        File.WriteAllText(Asc, "-2 1.5 S 0.25 0.8" & vbCrLf & "-2 60 R 35" & vbCrLf & "*END*" & vbCrLf)
+        File.WriteAllText(Asc, "-2 1.5 S 0.25 0.8" & vbCrLf & "-2 60 R 35" & vbCrLf & "-2 1 RF 90 2 0 0.1 0.3" & vbCrLf & "*END*" & vbCrLf)
         Dim Values As New List(Of Double)
         Using Parser As New XCAMTranslator.PCBParser(Asc, "([ \t]+|$)")
             Dim Line = Parser.ReadLine()
-            For i = 1 To 2
+            For i = 1 To 3
                 Dim Stack As New XCAMTranslator.PadsStackLine(PCBFormat.Pads, Units.Millimeters, Units.Millimeters, Units.Millimeters)
                 Stack.Read(Line, Parser, False, PadsVersion.PowerPCB_V2005_0)
                 Values.AddRange({Stack.CornerRadius, Stack.Drill})
             Next
         End Using
-        Assert.Equal({0.25, 0.8, 0, 35}, Values)
+        Assert.Equal({0.25, 0.8, 0, 35, 0.1, 0.3}, Values)
     End Sub
 
     ''' <summary>A PADS ASCII header whose TEARDROPDATA line ends with the flag C: the header holds Curved.</summary>

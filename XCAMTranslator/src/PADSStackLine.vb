@@ -716,6 +716,11 @@ Public Class PadsStackLine
             'Finger Offset
             Parser.Parse_Double(MyLine, Me.FingerOffset, OptionalType.NotOptionalProp)
 
+            ' A rectangular finger's corner radius follows the finger fields in these versions.
+            If Me.Shape = PadsShapeType.RectFinger And (Version = PadsVersion.PowerPCB_V2005_0 Or Version = PadsVersion.PowerPCB_V2007_0 Or Version = PadsVersion.PowerPCB_V9_0 Or Version = PadsVersion.PowerPCB_V9_4) Then
+                Parser.Parse_Double(MyLine, Me.CornerRadius, OptionalType.NotOptionalProp)
+            End If
+
             'Drill
             Me.Read_Drill(MyLine, Parser)
 
