@@ -202,16 +202,17 @@ Partial Module Artwork
         If Rect.size.W < Width And Rect.size.W > -Width Then
 
             ' A pad narrower than the lead, in either sign, gets no bent outline. A plain
-            ' rectangle Width wide and Lead + H + Lead tall is drawn instead, Origin is replaced
-            ' by the half sizes, and Rot and Fill are not used in this branch.
+            ' rectangle Width wide and Lead + H + Lead tall is drawn instead, its foot on the
+            ' lead's foot at Origin (left of Origin when mirrored), and Rot and Fill are not used
+            ' in this branch.
             Rect.size.W = Width
             Rect.size.H = Rounding.Round5(Lead + Rect.size.H + Lead)
 
             Rect.size.halfW = Calculations.CalcHalf(Rect.size.W) 'make adjustments to refelect pad as Supplied as Half.
             Rect.size.halfH = Calculations.CalcHalf(Rect.size.H) 'make adjustments to refelect pad as Supplied as Half.
 
-            Origin.X = Rect.size.halfW
-            Origin.Y = Rect.size.halfH
+            Origin.X = Origin.X + If(Mirror, -Rect.size.halfW, Rect.size.halfW)
+            Origin.Y = Origin.Y + Rect.size.halfH
             i = GetCompArtSize()
             ReDim Preserve LandPatrn.Comp(i)
             LandPatrn.Comp(i) = CreateRect(LayerNumber.Comp, Origin, View, Rect, 0, "", False)
