@@ -483,7 +483,7 @@ Partial Public Class Calc
             Case Family.Led.Desc : Add2Srch(1, Family.Led.RadID, "")
             Case Else : Trace.TraceError("unexpected Radial subfamily detected:" + CboBxCompA.SelectedItem.ToString)
         End Select
-        ' W1nom at 4 is the first dimension here, and positions 9 and 10 are never written.
+        ' W1nom at 4 is the first dimension here. Positions 9 and 10 hold B, sent only with A.
         Add2Srch(4, TxtBxW1nom.Text, cu)
         Add2Srch(5, TxtBxL1min.Text, cu)
         Add2Srch(6, TxtBxL1max.Text, cu)
@@ -493,8 +493,8 @@ Partial Public Class Calc
         Else
             Add2Srch(7, TxtBxAmin.Text, cu)
             Add2Srch(8, TxtBxAmax.Text, cu)
-            Add2Srch(7, TxtBxBmin.Text, cu)
-            Add2Srch(8, TxtBxBmax.Text, cu)
+            Add2Srch(9, TxtBxBmin.Text, cu)
+            Add2Srch(10, TxtBxBmax.Text, cu)
         End If
         Add2Srch(11, TxtBxd2min.Text, cu)
         Add2Srch(12, TxtBxd2max.Text, cu)
