@@ -1,4 +1,5 @@
 Imports System.IO
+Imports System.Reflection
 Imports System.Windows.Forms
 Imports LP_Wizard
 
@@ -20,5 +21,20 @@ Partial Public Class CalculatorEntryTests
     Public Sub RadialRectangularBody_FindListsThePartByAAndB()
         Dim Window = RadialFind("RADPART")
         Assert.Equal({"RADPART"}, Window.DGVSearch.Rows.Cast(Of DataGridViewRow)().Select(Function(r) r.Cells(2).Value))
+    End Sub
+
+    ''' <summary>Two found parts, both rows selected (the grid in multi-part mode): the selection
+    ''' is taken as several parts, not as one.</summary>
+    <Fact>
+    Public Sub SearchGrid_TwoWholeRowsSelected_AreSeveralParts()
+        Dim Window = RadialFind("RADPART1", "RADPART2")
+        Dialogs.Run(Sub()
+                        Window.DGVSearch.MultiSelect = True
+                        Window.DGVSearch.ClearSelection()
+                        Window.DGVSearch.Rows(0).Selected = True
+                        Window.DGVSearch.Rows(1).Selected = True
+                    End Sub)
+        Assert.Equal(2, Window.DGVSearch.SelectedRows.Count)
+        Assert.False(CBool(GetType(Calc).GetField("MultiPtOnePt", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(Window)))
     End Sub
 End Class

@@ -410,9 +410,9 @@ Partial Public Class Calc
         Dim i, j, PickedRow As Integer
 
         Try
-            If DGVSearch.SelectedRows.Count > 0 Then
-                ' Any selected row means a single part. A selection made of cells counts as one
-                ' part only when all cells share a row.
+            If DGVSearch.SelectedRows.Count = 1 Then
+                ' One selected row means a single part, several mean several parts. A selection
+                ' made of cells counts as one part only when all cells share a row.
                 MultiPtOnePt = True
             ElseIf DGVSearch.SelectedRows.Count > 1 Then
                 MultiPtOnePt = False
