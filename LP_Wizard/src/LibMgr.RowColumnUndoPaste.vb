@@ -46,6 +46,9 @@ Partial Class LibMgr
             If tmpUndo.dt.Columns(iCol).ColumnName = strIndxHdr Then dr.Item(tmpUndo.dt.Columns(iCol).ColumnName) = strIndx
         Next iCol
         dtPLB.Rows.Add(dr)
+        ' A new library's grid gets its first sort here, once it has a row, and not from BeginEdit,
+        ' whose sort would then rebuild the rows under the cell being edited. A sorted grid stays.
+        DataGridView1.Sort(DataGridView1.Columns(0), System.ComponentModel.ListSortDirection.Ascending)
         irec = dtPLB.Rows.Count - 1
         DataGridView1.Rows(irec).Selected = True
 
