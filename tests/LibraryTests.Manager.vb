@@ -13,4 +13,18 @@ Partial Public Class LibraryTests
         Assert.Equal({"NEWPART"}, CType(Field(E, "dtPLB"), DataTable).Rows.Cast(Of DataRow)().Select(Function(r) CStr(r("Land Pattern"))))
         Answer(AddressOf E.Close)
     End Sub
+
+    ''' <summary>Two rows copied from another editor and pasted into a new library: a pasted
+    ''' row's cell takes what is typed into it.</summary>
+    <Fact>
+    Public Sub Editor_NewLibraryPastedRows_ACellEdits()
+        Dim E1 = Open("EditorToolStripMenuItem_Click", Library("newlibfrom", Cap, Res)), E2 = Open("EditorToolStripMenuItem_Click", Library("newlibinto", Big))
+        Answer(Sub() E2.CboBxLibFiles.SelectedIndex = E2.CboBxLibFiles.Items.Count - 1)
+        E1.DataGridView1.Rows(0).Selected = True : E1.DataGridView1.Rows(1).Selected = True
+        Click(E1, "CntxtMICopy_Click")
+        Answer(Sub() Click(E2, "CntxtMIPaste_Click"), DialogResult.Yes)
+        Edit(E2, 1, "Land Pattern", "NEWPART")
+        Assert.Equal({"CAPC2013X100M", "NEWPART"}, CType(Field(E2, "dtPLB"), DataTable).Rows.Cast(Of DataRow)().Select(Function(r) CStr(r("Land Pattern"))))
+        Answer(AddressOf E1.Close) : Answer(AddressOf E2.Close)
+    End Sub
 End Class

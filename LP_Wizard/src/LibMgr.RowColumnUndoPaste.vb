@@ -604,6 +604,8 @@ DuplicatesChecked:
                                     End If
                                 Next
                                 dtPLB.Rows.Add(ur)
+                                ' Sorted as a new row is (CntxtMINewRow_Click), for a paste into a new library.
+                                DataGridView1.Sort(DataGridView1.Columns(0), System.ComponentModel.ListSortDirection.Ascending)
                                 remCol = dtPLB.Rows.Count - 1
                                 Me.DataGridView1.Rows(remCol).Selected = True
 
