@@ -27,4 +27,16 @@ Partial Public Class LibraryTests
         Assert.Equal({"CAPC2013X100M", "NEWPART"}, CType(Field(E2, "dtPLB"), DataTable).Rows.Cast(Of DataRow)().Select(Function(r) CStr(r("Land Pattern"))))
         Answer(AddressOf E1.Close) : Answer(AddressOf E2.Close)
     End Sub
+
+    ''' <summary>A sort by a column header click, undone: a cell then takes what is typed into it.</summary>
+    <Fact>
+    Public Sub Editor_ColumnSortUndone_ACellEdits()
+        Dim E = Open("EditorToolStripMenuItem_Click", Library("sortundo", Big, Cap, Res))
+        Dim Desc = Column(E, "Description")
+        E.GetType().GetMethod("DataGridView1_ColumnHeaderMouseClick", Any).Invoke(E, {E.DataGridView1, New DataGridViewCellMouseEventArgs(Desc, -1, 0, 0, New MouseEventArgs(MouseButtons.Left, 1, 0, 0, 0))})
+        Click(E, "ToolStripButtonUndo_Click")
+        Edit(E, 0, "Description", "Capacitor")
+        Assert.Equal({"Capacitor", "Resistor;Chip;0603", "Resistor;Chip;1206"}, E.DataGridView1.Rows.Cast(Of DataGridViewRow)().Select(Function(r) CStr(r.Cells(Desc).Value)))
+        Answer(AddressOf E.Close)
+    End Sub
 End Class

@@ -297,6 +297,7 @@ Partial Class LibMgr
                 ' find "Plb" because DataSet table lookup falls back to a case-insensitive match.
                 dtPLB.AcceptChanges()
                 DataGridView1.DataSource = dsPLB.Tables("Plb")
+                DataGridView1.Sort(DataGridView1.Columns(0), System.ComponentModel.ListSortDirection.Ascending)
         End Select
 
         Undoing = False
