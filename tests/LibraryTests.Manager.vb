@@ -28,15 +28,28 @@ Partial Public Class LibraryTests
         Answer(AddressOf E1.Close) : Answer(AddressOf E2.Close)
     End Sub
 
-    ''' <summary>A sort by a column header click, undone: a cell then takes what is typed into it.</summary>
+    ''' <summary>A sort by a column header click, undone, or undone and redone: a cell then takes
+    ''' what is typed into it.</summary>
     <Fact>
     Public Sub Editor_ColumnSortUndone_ACellEdits()
-        Dim E = Open("EditorToolStripMenuItem_Click", Library("sortundo", Big, Cap, Res))
+        Assert.Equal({"Capacitor", "Resistor;Chip;0603", "Resistor;Chip;1206"}, SortUndoEdit("sortundo", "ToolStripButtonUndo_Click"))
+    End Sub
+
+    <Fact>
+    Public Sub Editor_ColumnSortRedone_ACellEdits()
+        Assert.Equal({"Capacitor", "Resistor;Chip;0603", "Resistor;Chip;1206"}, SortUndoEdit("sortredo", "ToolStripButtonUndo_Click", "ToolStripButtonRedo_Click"))
+    End Sub
+
+    ''' <summary>Sorts by Description, clicks the Undo/Redo buttons given, types "Capacitor" into the
+    ''' first row's Description; returns the Descriptions shown.</summary>
+    Private Shared Function SortUndoEdit(Name As String, ParamArray Buttons As String()) As String()
+        Dim E = Open("EditorToolStripMenuItem_Click", Library(Name, Big, Cap, Res))
         Dim Desc = Column(E, "Description")
         E.GetType().GetMethod("DataGridView1_ColumnHeaderMouseClick", Any).Invoke(E, {E.DataGridView1, New DataGridViewCellMouseEventArgs(Desc, -1, 0, 0, New MouseEventArgs(MouseButtons.Left, 1, 0, 0, 0))})
-        Click(E, "ToolStripButtonUndo_Click")
+        For Each B In Buttons : Click(E, B) : Next
         Edit(E, 0, "Description", "Capacitor")
-        Assert.Equal({"Capacitor", "Resistor;Chip;0603", "Resistor;Chip;1206"}, E.DataGridView1.Rows.Cast(Of DataGridViewRow)().Select(Function(r) CStr(r.Cells(Desc).Value)))
+        Dim Shown = E.DataGridView1.Rows.Cast(Of DataGridViewRow)().Select(Function(r) CStr(r.Cells(Desc).Value)).ToArray()
         Answer(AddressOf E.Close)
-    End Sub
+        Return Shown
+    End Function
 End Class

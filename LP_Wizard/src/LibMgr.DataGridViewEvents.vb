@@ -116,6 +116,7 @@ Partial Public Class LibMgr
                 Next
                 dtPLB.AcceptChanges()
                 DataGridView1.DataSource = dsPLB.Tables("Plb")
+                DataGridView1.Sort(DataGridView1.Columns(0), ComponentModel.ListSortDirection.Ascending)
 
         End Select
 
