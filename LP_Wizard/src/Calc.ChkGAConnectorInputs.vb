@@ -513,11 +513,11 @@ Partial Public Class Calc
 
             kRet = ChkGenericPins()
 
-            kRet = ChkGenericPinOS()
+            kRet = kRet Or ChkGenericPinOS()
 
-            kRet = ChkGenericHole()
+            kRet = kRet Or ChkGenericHole()
 
-            kRet = ChkGenericHeight()
+            kRet = kRet Or ChkGenericHeight()
 
             ' On a pin-block error, the pins page is shown if it was not already, and Exit Try
             ' skips the body, mount and key checks. The function still returns True.
