@@ -599,7 +599,7 @@ Partial Public Class Calc
             ThisDoc.Comp.Pins.SigPos = CInt(CboBxGeneric4.SelectedItem)
 
             kRet = ChkGenericHole()
-            kRet = ChkGenericHeight()
+            kRet = kRet Or ChkGenericHeight()
 
             If kRet Then
                 If ToolStripBtnGenericPins.Checked = False Then
@@ -644,7 +644,7 @@ Partial Public Class Calc
             ThisDoc.Comp.Misc.MountStyle = 0 'clear all
 
             kRet = ChkGenericHole()
-            kRet = ChkGenericHeight()
+            kRet = kRet Or ChkGenericHeight()
 
             If ChkDsub() Then
                 If ToolStripBtnGenericPins.Checked = False Then
@@ -688,7 +688,7 @@ Partial Public Class Calc
             ThisDoc.Comp.Pins.SigPos = CInt(CboBxGeneric2.SelectedItem.ToString)
 
             kRet = ChkGenericHole()
-            kRet = ChkGenericHeight()
+            kRet = kRet Or ChkGenericHeight()
 
             If kRet Then
                 If ToolStripBtnGenericPins.Checked = False Then
