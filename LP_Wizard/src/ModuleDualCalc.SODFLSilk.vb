@@ -455,6 +455,15 @@ Partial Module ModuleDualCalc
                     A = GetArtworkSize()
                     ReDim Preserve LandPatrn.Artworks(A)
                     LandPatrn.Artworks(A) = CreateLine(LayerNumber.SST, CtrPt, "T", Pt, ThisDoc.Draft.SilkLn, "")
+
+                    LwrLft.X = CtrPt.X
+                    LwrLft.Y = -LandPatrn.Dimens.halfR2
+                    LwrRgt.X = CtrPt.X + LandPatrn.Dimens.R1
+                    LwrRgt.Y = LwrLft.Y
+                    UprRgt.X = LwrRgt.X
+                    UprRgt.Y = -LandPatrn.Dimens.halfR2
+                    UprLft.X = LwrRgt.X
+                    UprLft.Y = -UprRgt.Y
                 End If
             Else
                 ' Mirror of the branch above: the line starts at +A/2 and runs left, limited by
@@ -475,6 +484,15 @@ Partial Module ModuleDualCalc
                 A = GetArtworkSize()
                 ReDim Preserve LandPatrn.Artworks(A)
                 LandPatrn.Artworks(A) = CreateLine(LayerNumber.SST, CtrPt, "T", Pt, ThisDoc.Draft.SilkLn, "")
+
+                LwrLft.X = CtrPt.X - LandPatrn.Dimens.R1
+                LwrLft.Y = -LandPatrn.Dimens.halfR2
+                LwrRgt.X = CtrPt.X
+                LwrRgt.Y = LwrLft.Y
+                UprRgt.X = LwrRgt.X
+                UprRgt.Y = -LandPatrn.Dimens.halfR2
+                UprLft.X = LwrRgt.X
+                UprLft.Y = -UprRgt.Y
             End If
 
         Else
