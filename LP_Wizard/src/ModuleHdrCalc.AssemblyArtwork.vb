@@ -70,6 +70,13 @@ Partial Module ModuleHdrCalc
             iArt = GetArtworkSize()
             ReDim Preserve LandPatrn.Artworks(iArt)
             LandPatrn.Artworks(iArt) = CreatePoly(LayerNumber.ADT, p, "T", Seg, ThisDoc.Draft.AsyLn, 0, True)
+            ' The dimensions below take the body's size from Rect and its centre from p.
+            Rect.size.W = ThisDoc.Comp.Dimens.A.nom
+            Rect.size.halfW = Rect.size.W / 2
+            Rect.size.H = ThisDoc.Comp.Dimens.B.nom
+            Rect.size.halfH = Rect.size.H / 2
+            p.X = p.X + Rect.size.halfW
+            p.Y = p.Y - Circ.R + Rect.size.halfH
         Else 'if generic rectangular body then...
             Rect.size.W = ThisDoc.Comp.Dimens.A.nom
             Rect.size.halfW = Rect.size.W / 2
