@@ -15,4 +15,12 @@ Partial Public Class PTHCalculatorTests
         Assert.Equal("-20.8914,-4.8526 9.9186,-4.8526", Span("Anom"))
         Assert.Equal("9.9186,-4.8526 9.9186,7.6974", Span("Bnom"))
     End Sub
+
+    ''' <summary>The 8-position right-angle jack's description names its mount style and pin count
+    ''' once, then the body.</summary>
+    <Fact>
+    Public Sub ModularJack_DescriptionNamesMountAndPinsOnce()
+        SampleDemo(Conn, "RJ", "")
+        Assert.Equal("Modular Jack (RJ),right angle,recept.;8 pin,15.90mm L X 21.30mm W X 13.50mm H", ThisDoc.plb.desc)
+    End Sub
 End Class

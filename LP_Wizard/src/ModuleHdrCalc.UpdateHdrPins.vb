@@ -61,18 +61,21 @@ Partial Module ModuleHdrCalc
                         End If
                         str = str & ","
                         str = str & "recept."
-                        str = str & ";" & (CurrentDoc.Comp.Pins.SigPos) & " pin"
+                        str = str & ";" & (CurrentDoc.Comp.Pins.SigPos) & " pin,"
                     Case CompType.SMA
                         str = Components.GetDescByCompType(CalcType)
                 End Select
-                str = str & ","
-                If CurrentDoc.Comp.Misc.MountStyle = MountStyle.Vert Then
-                    str = str & "vertical"
-                Else
-                    str = str & "right angle"
+                ' RJ has written its mount style and pin count above.
+                If CalcType <> CompType.RJ Then
+                    str = str & ","
+                    If CurrentDoc.Comp.Misc.MountStyle = MountStyle.Vert Then
+                        str = str & "vertical"
+                    Else
+                        str = str & "right angle"
+                    End If
+                    str = str & ";"
+                    str = str & CurrentDoc.Comp.Pins.SigTtl.ToString & " pins,"
                 End If
-                str = str & ";"
-                str = str & CurrentDoc.Comp.Pins.SigTtl.ToString & " pins,"
                 ' Length and width appear only when A is positive; height is always written.
                 If CurrentDoc.Comp.Dimens.A.nom > 0 Then
                     str = str & mm2UnitDesc(CurrentDoc.Comp.Dimens.A.nom) & " L X "
