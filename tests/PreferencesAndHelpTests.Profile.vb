@@ -26,4 +26,23 @@ Partial Public Class PreferencesAndHelpTests
         Dialogs.Run(Sub() Dat.GetDfltDat())
         Assert.Equal("Mine.plb09", UsrPref.Calc.CHP.WriteToLibraryName)
     End Sub
+
+    ''' <summary>PADS layers: solder mask top 25 and route 5 entered, extended layers ticked (125 and 105),
+    ''' then cleared again: the numbers entered come back (25 and 5), not the defaults (21 and 1).</summary>
+    <Fact>
+    Public Sub Preferences_PadsExtendedLayersTickedThenCleared_KeepTheLayersEntered()
+        Dim Prefs = OpenPreferences()
+        Dim Shown As Decimal()
+        Try
+            Prefs.NumUDPadsSMT.Value = 25
+            Prefs.NumUDPadsRDT.Value = 5
+            Prefs.ChkBxPadsExtLyr.Checked = True
+            Shown = {Prefs.NumUDPadsSMT.Value, Prefs.NumUDPadsRDT.Value, 0, 0}
+            Prefs.ChkBxPadsExtLyr.Checked = False
+            Shown(2) = Prefs.NumUDPadsSMT.Value : Shown(3) = Prefs.NumUDPadsRDT.Value
+        Finally
+            Prefs.Close()
+        End Try
+        Assert.Equal({125D, 105D, 25D, 5D}, Shown)
+    End Sub
 End Class

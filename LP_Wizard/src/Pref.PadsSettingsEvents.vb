@@ -126,20 +126,20 @@ Partial Public Class Pref
         LblPadsExtLyrs.Text = strPadsMaxLyr & intLyrMax.ToString
 
         ' Maximum is raised before any Value below is assigned, because a NumericUpDown throws
-        ' when Value exceeds Maximum. Lowering it to 30 also clamps any extended value still
-        ' shown, and that clamping fires the ValueChanged handlers.
-        NumUDPadsSMT.Maximum = intLyrMax
-        NumUDPadsSMB.Maximum = intLyrMax
-        NumUDPadsPMT.Maximum = intLyrMax
-        NumUDPadsPMB.Maximum = intLyrMax
-        NumUDPadsSST.Maximum = intLyrMax
-        NumUDPadsSSB.Maximum = intLyrMax
-        NumUDPadsRDT.Maximum = intLyrMax
-        NumUDPadsPTT.Maximum = intLyrMax
-        NumUDPadsADT.Maximum = intLyrMax
-        NumUDPadsADB.Maximum = intLyrMax
-        NumUDPadsCY.Maximum = intLyrMax
-        NumUDPads3D.Maximum = intLyrMax
+        ' when Value exceeds Maximum. It is lowered to 30 only once the extended values have been
+        ' brought down below, because lowering it clamps any value still above 30.
+        NumUDPadsSMT.Maximum = 250
+        NumUDPadsSMB.Maximum = 250
+        NumUDPadsPMT.Maximum = 250
+        NumUDPadsPMB.Maximum = 250
+        NumUDPadsSST.Maximum = 250
+        NumUDPadsSSB.Maximum = 250
+        NumUDPadsRDT.Maximum = 250
+        NumUDPadsPTT.Maximum = 250
+        NumUDPadsADT.Maximum = 250
+        NumUDPadsADB.Maximum = 250
+        NumUDPadsCY.Maximum = 250
+        NumUDPads3D.Maximum = 250
 
         If ChkBxPadsExtLyr.Checked = False Then 'Save extended layers and display non-extended layers
 
@@ -150,18 +150,30 @@ Partial Public Class Pref
             SetPadsNonExtendedLayer(NumUDPadsSST, DfltPref.Wzrd.CadTool.Pads.LyrNos(4))
             SetPadsNonExtendedLayer(NumUDPadsSSB, DfltPref.Wzrd.CadTool.Pads.LyrNos(5))
 
-            ' For RDT and PTT, the user's saved value decides: a value of 1 or less is shown as
+            ' For RDT and PTT, the value shown decides: a value of 1 or less is shown as
             ' is, with no range handling, in either mode. The same rule keeps 0 and 1 unshifted in
             ' the defaults button.
-            intLyrMax = CInt(UsrPref.Wzrd.CadTool.Pads.LyrNos(10))
+            intLyrMax = CInt(NumUDPadsRDT.Value)
             If intLyrMax > 1 Then SetPadsNonExtendedLayer(NumUDPadsRDT, DfltPref.Wzrd.CadTool.Pads.LyrNos(10)) Else NumUDPadsRDT.Value = intLyrMax
-            intLyrMax = CInt(UsrPref.Wzrd.CadTool.Pads.LyrNos(11))
+            intLyrMax = CInt(NumUDPadsPTT.Value)
             If intLyrMax > 1 Then SetPadsNonExtendedLayer(NumUDPadsPTT, DfltPref.Wzrd.CadTool.Pads.LyrNos(11)) Else NumUDPadsPTT.Value = intLyrMax
 
             SetPadsNonExtendedLayer(NumUDPadsADT, DfltPref.Wzrd.CadTool.Pads.LyrNos(6))
             SetPadsNonExtendedLayer(NumUDPadsADB, DfltPref.Wzrd.CadTool.Pads.LyrNos(7))
             SetPadsNonExtendedLayer(NumUDPadsCY, DfltPref.Wzrd.CadTool.Pads.LyrNos(8))
             SetPadsNonExtendedLayer(NumUDPads3D, DfltPref.Wzrd.CadTool.Pads.LyrNos(9))
+            NumUDPadsSMT.Maximum = 30
+            NumUDPadsSMB.Maximum = 30
+            NumUDPadsPMT.Maximum = 30
+            NumUDPadsPMB.Maximum = 30
+            NumUDPadsSST.Maximum = 30
+            NumUDPadsSSB.Maximum = 30
+            NumUDPadsRDT.Maximum = 30
+            NumUDPadsPTT.Maximum = 30
+            NumUDPadsADT.Maximum = 30
+            NumUDPadsADB.Maximum = 30
+            NumUDPadsCY.Maximum = 30
+            NumUDPads3D.Maximum = 30
         Else 'Save non-extended layers and display extended layers
             SetPadsExtendedLayer(NumUDPadsSMT, UsrPref.Wzrd.CadTool.Pads.LyrNos(0))
             SetPadsExtendedLayer(NumUDPadsSMB, UsrPref.Wzrd.CadTool.Pads.LyrNos(1))
@@ -170,9 +182,9 @@ Partial Public Class Pref
             SetPadsExtendedLayer(NumUDPadsSST, UsrPref.Wzrd.CadTool.Pads.LyrNos(4))
             SetPadsExtendedLayer(NumUDPadsSSB, UsrPref.Wzrd.CadTool.Pads.LyrNos(5))
 
-            intLyrMax = CInt(UsrPref.Wzrd.CadTool.Pads.LyrNos(10))
+            intLyrMax = CInt(NumUDPadsRDT.Value)
             If intLyrMax > 1 Then SetPadsExtendedLayer(NumUDPadsRDT, UsrPref.Wzrd.CadTool.Pads.LyrNos(10)) Else NumUDPadsRDT.Value = intLyrMax
-            intLyrMax = CInt(UsrPref.Wzrd.CadTool.Pads.LyrNos(11))
+            intLyrMax = CInt(NumUDPadsPTT.Value)
             If intLyrMax > 1 Then SetPadsExtendedLayer(NumUDPadsPTT, UsrPref.Wzrd.CadTool.Pads.LyrNos(11)) Else NumUDPadsPTT.Value = intLyrMax
 
             SetPadsExtendedLayer(NumUDPadsADT, UsrPref.Wzrd.CadTool.Pads.LyrNos(6))

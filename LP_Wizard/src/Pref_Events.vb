@@ -22,21 +22,21 @@ Partial Public Class Pref
             MaxValue = 250
         End If
         LblPascLyrs.Text = strPascMaxLyr & MaxValue.ToString
-        ' The maximums are set before any value is assigned, because a NumericUpDown rejects a
-        ' value above its Maximum. Lowering a Maximum also clamps the current value, which raises
-        ' ValueChanged and stores the clamped number.
-        NumUDPascSMT.Maximum = MaxValue
-        NumUDPascSMB.Maximum = MaxValue
-        NumUDPascPMT.Maximum = MaxValue
-        NumUDPascPMB.Maximum = MaxValue
-        NumUDPascSST.Maximum = MaxValue
-        NumUDPascSSB.Maximum = MaxValue
-        NumUDPascRDT.Maximum = MaxValue
-        NumUDPascPTT.Maximum = MaxValue
-        NumUDPascADT.Maximum = MaxValue
-        NumUDPascADB.Maximum = MaxValue
-        NumUDPascCY.Maximum = MaxValue
-        NumUDPasc3D.Maximum = MaxValue
+        ' The maximums are raised before any value is assigned, because a NumericUpDown rejects a
+        ' value above its Maximum. They are lowered to 30 only once the extended values have been
+        ' brought down below, because lowering a Maximum clamps the current value.
+        NumUDPascSMT.Maximum = 250
+        NumUDPascSMB.Maximum = 250
+        NumUDPascPMT.Maximum = 250
+        NumUDPascPMB.Maximum = 250
+        NumUDPascSST.Maximum = 250
+        NumUDPascSSB.Maximum = 250
+        NumUDPascRDT.Maximum = 250
+        NumUDPascPTT.Maximum = 250
+        NumUDPascADT.Maximum = 250
+        NumUDPascADB.Maximum = 250
+        NumUDPascCY.Maximum = 250
+        NumUDPasc3D.Maximum = 250
         ' The normal range is filled from the default preferences, while the extended range below
         ' is filled from the user's preferences.
         If ChkBxPascExtLyr.Checked = False Then
@@ -47,15 +47,15 @@ Partial Public Class Pref
             SetPadsNonExtendedLayer(NumUDPascSST, CInt(DfltPref.Wzrd.CadTool.Pads_Ascii.LyrNos(4)))
             SetPadsNonExtendedLayer(NumUDPascSSB, CInt(DfltPref.Wzrd.CadTool.Pads_Ascii.LyrNos(5)))
             ' From here MaxValue is reused as a temporary and no longer holds the maximum. For the
-            ' RDT and PTT layers, a user value of 0 or 1 is written unchanged, and only values
+            ' RDT and PTT layers, a shown value of 0 or 1 is written unchanged, and only values
             ' above 1 go through SetPadsNonExtendedLayer.
-            MaxValue = CInt(UsrPref.Wzrd.CadTool.Pads_Ascii.LyrNos(10))
+            MaxValue = CInt(NumUDPascRDT.Value)
             If MaxValue > 1 Then
                 SetPadsNonExtendedLayer(NumUDPascRDT, CInt(DfltPref.Wzrd.CadTool.Pads_Ascii.LyrNos(10)))
             Else
                 NumUDPascRDT.Value = MaxValue
             End If
-            MaxValue = CInt(UsrPref.Wzrd.CadTool.Pads_Ascii.LyrNos(11))
+            MaxValue = CInt(NumUDPascPTT.Value)
             If MaxValue > 1 Then
                 SetPadsNonExtendedLayer(NumUDPascPTT, CInt(DfltPref.Wzrd.CadTool.Pads_Ascii.LyrNos(11)))
             Else
@@ -65,6 +65,18 @@ Partial Public Class Pref
             SetPadsNonExtendedLayer(NumUDPascADB, CInt(DfltPref.Wzrd.CadTool.Pads_Ascii.LyrNos(7)))
             SetPadsNonExtendedLayer(NumUDPascCY, CInt(DfltPref.Wzrd.CadTool.Pads_Ascii.LyrNos(8)))
             SetPadsNonExtendedLayer(NumUDPasc3D, CInt(DfltPref.Wzrd.CadTool.Pads_Ascii.LyrNos(9)))
+            NumUDPascSMT.Maximum = 30
+            NumUDPascSMB.Maximum = 30
+            NumUDPascPMT.Maximum = 30
+            NumUDPascPMB.Maximum = 30
+            NumUDPascSST.Maximum = 30
+            NumUDPascSSB.Maximum = 30
+            NumUDPascRDT.Maximum = 30
+            NumUDPascPTT.Maximum = 30
+            NumUDPascADT.Maximum = 30
+            NumUDPascADB.Maximum = 30
+            NumUDPascCY.Maximum = 30
+            NumUDPasc3D.Maximum = 30
         Else
             ' Same slot order as above: indices 0 to 5, then 10 and 11, then 6 to 9.
             SetPadsExtendedLayer(NumUDPascSMT, CInt(UsrPref.Wzrd.CadTool.Pads_Ascii.LyrNos(0)))
@@ -73,13 +85,13 @@ Partial Public Class Pref
             SetPadsExtendedLayer(NumUDPascPMB, CInt(UsrPref.Wzrd.CadTool.Pads_Ascii.LyrNos(3)))
             SetPadsExtendedLayer(NumUDPascSST, CInt(UsrPref.Wzrd.CadTool.Pads_Ascii.LyrNos(4)))
             SetPadsExtendedLayer(NumUDPascSSB, CInt(UsrPref.Wzrd.CadTool.Pads_Ascii.LyrNos(5)))
-            MaxValue = CInt(UsrPref.Wzrd.CadTool.Pads_Ascii.LyrNos(10))
+            MaxValue = CInt(NumUDPascRDT.Value)
             If MaxValue > 1 Then
                 SetPadsExtendedLayer(NumUDPascRDT, CInt(UsrPref.Wzrd.CadTool.Pads_Ascii.LyrNos(10)))
             Else
                 NumUDPascRDT.Value = MaxValue
             End If
-            MaxValue = CInt(UsrPref.Wzrd.CadTool.Pads_Ascii.LyrNos(11))
+            MaxValue = CInt(NumUDPascPTT.Value)
             If MaxValue > 1 Then
                 SetPadsExtendedLayer(NumUDPascPTT, CInt(UsrPref.Wzrd.CadTool.Pads_Ascii.LyrNos(11)))
             Else

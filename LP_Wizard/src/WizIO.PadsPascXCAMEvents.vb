@@ -32,20 +32,20 @@ Partial Public Class WizIO
         ' or "250".
         LblPadsExtLyrs.Text = strPadsMaxLyr & layer.ToString
         ' Maximum must be set before any Value below. Assigning a Value above Maximum throws
-        ' ArgumentOutOfRangeException. Lowering Maximum to 30 first clamps any larger current
-        ' value down to 30.
-        NumUDPadsSMT.Maximum = layer
-        NumUDPadsSMB.Maximum = layer
-        NumUDPadsPMT.Maximum = layer
-        NumUDPadsPMB.Maximum = layer
-        NumUDPadsSST.Maximum = layer
-        NumUDPadsSSB.Maximum = layer
-        NumUDPadsRDT.Maximum = layer
-        NumUDPadsPTT.Maximum = layer
-        NumUDPadsADT.Maximum = layer
-        NumUDPadsADB.Maximum = layer
-        NumUDPadsCY.Maximum = layer
-        NumUDPads3D.Maximum = layer
+        ' ArgumentOutOfRangeException. It is lowered to 30 only once the extended values have
+        ' been brought down below, because lowering it clamps any larger current value to 30.
+        NumUDPadsSMT.Maximum = 250
+        NumUDPadsSMB.Maximum = 250
+        NumUDPadsPMT.Maximum = 250
+        NumUDPadsPMB.Maximum = 250
+        NumUDPadsSST.Maximum = 250
+        NumUDPadsSSB.Maximum = 250
+        NumUDPadsRDT.Maximum = 250
+        NumUDPadsPTT.Maximum = 250
+        NumUDPadsADT.Maximum = 250
+        NumUDPadsADB.Maximum = 250
+        NumUDPadsCY.Maximum = 250
+        NumUDPads3D.Maximum = 250
 
         ' LyrNos index per control: 0 SMT, 1 SMB, 2 PMT, 3 PMB, 4 SST, 5 SSB, 6 ADT, 7 ADB, 8 CY,
         ' 9 3D, 10 RDT, 11 PTT. The same mapping is used in both branches and by the defaults
@@ -58,9 +58,9 @@ Partial Public Class WizIO
             SetPadsNonExtendedLayer(NumUDPadsSST, DfltPref.Wzrd.CadTool.Pads.LyrNos(4))
             SetPadsNonExtendedLayer(NumUDPadsSSB, DfltPref.Wzrd.CadTool.Pads.LyrNos(5))
 
-            ' The user's stored value decides what happens to RDT. A value above 1 goes through
-            ' the layer setter with the default, while 0 or 1 is written unchanged.
-            layer = UsrPref.Wzrd.CadTool.Pads.LyrNos(10)
+            ' The value shown decides what happens to RDT. A value above 1 goes through the
+            ' layer setter with the default, while 0 or 1 is written unchanged.
+            layer = CInt(NumUDPadsRDT.Value)
             If layer > 1 Then
                 SetPadsNonExtendedLayer(NumUDPadsRDT, DfltPref.Wzrd.CadTool.Pads.LyrNos(10))
             Else
@@ -68,9 +68,9 @@ Partial Public Class WizIO
                 NumUDPadsRDT.Value = CDec(layer)
             End If
 
-            ' PTT follows the same rule as RDT: only a stored value above 1 is passed through the
+            ' PTT follows the same rule as RDT: only a shown value above 1 is passed through the
             ' setter.
-            layer = UsrPref.Wzrd.CadTool.Pads.LyrNos(11)
+            layer = CInt(NumUDPadsPTT.Value)
             If layer > 1 Then
                 SetPadsNonExtendedLayer(NumUDPadsPTT, DfltPref.Wzrd.CadTool.Pads.LyrNos(11))
             Else
@@ -81,6 +81,18 @@ Partial Public Class WizIO
             SetPadsNonExtendedLayer(NumUDPadsADB, DfltPref.Wzrd.CadTool.Pads.LyrNos(7))
             SetPadsNonExtendedLayer(NumUDPadsCY, DfltPref.Wzrd.CadTool.Pads.LyrNos(8))
             SetPadsNonExtendedLayer(NumUDPads3D, DfltPref.Wzrd.CadTool.Pads.LyrNos(9))
+            NumUDPadsSMT.Maximum = 30
+            NumUDPadsSMB.Maximum = 30
+            NumUDPadsPMT.Maximum = 30
+            NumUDPadsPMB.Maximum = 30
+            NumUDPadsSST.Maximum = 30
+            NumUDPadsSSB.Maximum = 30
+            NumUDPadsRDT.Maximum = 30
+            NumUDPadsPTT.Maximum = 30
+            NumUDPadsADT.Maximum = 30
+            NumUDPadsADB.Maximum = 30
+            NumUDPadsCY.Maximum = 30
+            NumUDPads3D.Maximum = 30
         Else
             ' In extended mode the user's own stored numbers are used rather than the defaults.
             SetPadsExtendedLayer(NumUDPadsSMT, UsrPref.Wzrd.CadTool.Pads.LyrNos(0))
@@ -90,14 +102,14 @@ Partial Public Class WizIO
             SetPadsExtendedLayer(NumUDPadsSST, UsrPref.Wzrd.CadTool.Pads.LyrNos(4))
             SetPadsExtendedLayer(NumUDPadsSSB, UsrPref.Wzrd.CadTool.Pads.LyrNos(5))
 
-            layer = UsrPref.Wzrd.CadTool.Pads.LyrNos(10)
+            layer = CInt(NumUDPadsRDT.Value)
             If layer > 1 Then
                 SetPadsExtendedLayer(NumUDPadsRDT, UsrPref.Wzrd.CadTool.Pads.LyrNos(10))
             Else
                 NumUDPadsRDT.Value = CDec(layer)
             End If
 
-            layer = UsrPref.Wzrd.CadTool.Pads.LyrNos(11)
+            layer = CInt(NumUDPadsPTT.Value)
             If layer > 1 Then
                 SetPadsExtendedLayer(NumUDPadsPTT, UsrPref.Wzrd.CadTool.Pads.LyrNos(11))
             Else
@@ -229,18 +241,18 @@ Partial Public Class WizIO
         End If
 
         LblPascLyrs.Text = strPascMaxLyr & layer.ToString
-        NumUDPascSMT.Maximum = layer
-        NumUDPascSMB.Maximum = layer
-        NumUDPascPMT.Maximum = layer
-        NumUDPascPMB.Maximum = layer
-        NumUDPascSST.Maximum = layer
-        NumUDPascSSB.Maximum = layer
-        NumUDPascRDT.Maximum = layer
-        NumUDPascPTT.Maximum = layer
-        NumUDPascADT.Maximum = layer
-        NumUDPascADB.Maximum = layer
-        NumUDPascCY.Maximum = layer
-        NumUDPasc3D.Maximum = layer
+        NumUDPascSMT.Maximum = 250
+        NumUDPascSMB.Maximum = 250
+        NumUDPascPMT.Maximum = 250
+        NumUDPascPMB.Maximum = 250
+        NumUDPascSST.Maximum = 250
+        NumUDPascSSB.Maximum = 250
+        NumUDPascRDT.Maximum = 250
+        NumUDPascPTT.Maximum = 250
+        NumUDPascADT.Maximum = 250
+        NumUDPascADB.Maximum = 250
+        NumUDPascCY.Maximum = 250
+        NumUDPasc3D.Maximum = 250
 
         If (ChkBxPascExtLyr.Checked = False) Then 'layer numbers should be in the Range (1 - 30)
             SetPadsNonExtendedLayer(NumUDPascSMT, DfltPref.Wzrd.CadTool.Pads_Ascii.LyrNos(0))
@@ -250,16 +262,16 @@ Partial Public Class WizIO
             SetPadsNonExtendedLayer(NumUDPascSST, DfltPref.Wzrd.CadTool.Pads_Ascii.LyrNos(4))
             SetPadsNonExtendedLayer(NumUDPascSSB, DfltPref.Wzrd.CadTool.Pads_Ascii.LyrNos(5))
 
-            ' As with Pads, only a stored RDT or PTT value above 1 goes through the setter; 0 or 1
+            ' As with Pads, only a shown RDT or PTT value above 1 goes through the setter; 0 or 1
             ' is kept.
-            layer = UsrPref.Wzrd.CadTool.Pads_Ascii.LyrNos(10)
+            layer = CInt(NumUDPascRDT.Value)
             If layer > 1 Then
                 SetPadsNonExtendedLayer(NumUDPascRDT, DfltPref.Wzrd.CadTool.Pads_Ascii.LyrNos(10))
             Else
                 NumUDPascRDT.Value = CDec(layer)
             End If
 
-            layer = UsrPref.Wzrd.CadTool.Pads_Ascii.LyrNos(11)
+            layer = CInt(NumUDPascPTT.Value)
             If layer > 1 Then
                 SetPadsNonExtendedLayer(NumUDPascPTT, DfltPref.Wzrd.CadTool.Pads_Ascii.LyrNos(11))
             Else
@@ -270,6 +282,18 @@ Partial Public Class WizIO
             SetPadsNonExtendedLayer(NumUDPascADB, DfltPref.Wzrd.CadTool.Pads_Ascii.LyrNos(7))
             SetPadsNonExtendedLayer(NumUDPascCY, DfltPref.Wzrd.CadTool.Pads_Ascii.LyrNos(8))
             SetPadsNonExtendedLayer(NumUDPasc3D, DfltPref.Wzrd.CadTool.Pads_Ascii.LyrNos(9))
+            NumUDPascSMT.Maximum = 30
+            NumUDPascSMB.Maximum = 30
+            NumUDPascPMT.Maximum = 30
+            NumUDPascPMB.Maximum = 30
+            NumUDPascSST.Maximum = 30
+            NumUDPascSSB.Maximum = 30
+            NumUDPascRDT.Maximum = 30
+            NumUDPascPTT.Maximum = 30
+            NumUDPascADT.Maximum = 30
+            NumUDPascADB.Maximum = 30
+            NumUDPascCY.Maximum = 30
+            NumUDPasc3D.Maximum = 30
         Else
             SetPadsExtendedLayer(NumUDPascSMT, UsrPref.Wzrd.CadTool.Pads_Ascii.LyrNos(0))
             SetPadsExtendedLayer(NumUDPascSMB, UsrPref.Wzrd.CadTool.Pads_Ascii.LyrNos(1))
@@ -278,14 +302,14 @@ Partial Public Class WizIO
             SetPadsExtendedLayer(NumUDPascSST, UsrPref.Wzrd.CadTool.Pads_Ascii.LyrNos(4))
             SetPadsExtendedLayer(NumUDPascSSB, UsrPref.Wzrd.CadTool.Pads_Ascii.LyrNos(5))
 
-            layer = UsrPref.Wzrd.CadTool.Pads_Ascii.LyrNos(10)
+            layer = CInt(NumUDPascRDT.Value)
             If layer > 1 Then
                 SetPadsExtendedLayer(NumUDPascRDT, UsrPref.Wzrd.CadTool.Pads_Ascii.LyrNos(10))
             Else
                 NumUDPascRDT.Value = CDec(layer)
             End If
 
-            layer = UsrPref.Wzrd.CadTool.Pads_Ascii.LyrNos(11)
+            layer = CInt(NumUDPascPTT.Value)
             If layer > 1 Then
                 SetPadsExtendedLayer(NumUDPascPTT, UsrPref.Wzrd.CadTool.Pads_Ascii.LyrNos(11))
             Else
