@@ -41,4 +41,23 @@ Partial Public Class WizardTests
                End Sub)
         Assert.Equal(21D, Shown)
     End Sub
+
+    ''' <summary>Extended layers saved in the profile, then the Pads layer defaults: the part type
+    ''' text layer default 1 stays 1, as the reference designator's and the Pads ASCII defaults' do, not 101.
+    ''' </summary>
+    <Fact>
+    Public Sub PadsLayerDefaults_WithExtendedLayers_KeepThePartTypeLayerOne()
+        Dim Shown As Decimal(), Saved = UsrPref.Wzrd.CadTool.Pads.ExtLyr
+        UsrPref.Wzrd.CadTool.Pads.ExtLyr = True
+        Try
+            Wizard(Sub(w)
+                       Offer(w, "Pads", NewFolder("PadsPttDflt"))
+                       w.ButtonPadsLayerDflt.PerformClick()
+                       Shown = {w.NumUDPadsSMT.Value, w.NumUDPadsRDT.Value, w.NumUDPadsPTT.Value}
+                   End Sub)
+        Finally
+            UsrPref.Wzrd.CadTool.Pads.ExtLyr = Saved
+        End Try
+        Assert.Equal({121D, 1D, 1D}, Shown)
+    End Sub
 End Class

@@ -155,7 +155,8 @@ Partial Public Class WizIO
         ' RDT is only shifted when its default is above 1, so a default of 0 or 1 stays as it is
         ' in both modes.
         If NumUDPadsRDT.Value > 1 Then NumUDPadsRDT.Value += layer
-        NumUDPadsPTT.Value = CInt(DfltPref.Wzrd.CadTool.Pads.LyrNos(11)) + layer
+        NumUDPadsPTT.Value = CInt(DfltPref.Wzrd.CadTool.Pads.LyrNos(11))
+        If NumUDPadsPTT.Value > 1 Then NumUDPadsPTT.Value += layer
         NumUDPadsADT.Value = CInt(DfltPref.Wzrd.CadTool.Pads.LyrNos(6)) + layer
         NumUDPadsADB.Value = CInt(DfltPref.Wzrd.CadTool.Pads.LyrNos(7)) + layer
         NumUDPadsCY.Value = CInt(DfltPref.Wzrd.CadTool.Pads.LyrNos(8)) + layer
