@@ -37,4 +37,15 @@ Partial Public Class HoleViaUnitsTests
         Assert.DoesNotContain("28  ", Asc)
         f.Close()
     End Sub
+
+    ''' <summary>In mils, a BGA pitch of 50 (1.27 mm) routes one trace, as in mm, and gives via v65h35; a trace
+    ''' count shown in mils (39.37) asks for 39 traces, no solution, and leaves the opening v50h25.</summary>
+    <Fact>
+    Public Sub Via_PitchChangedInMils_RoutesOneTrace()
+        Dim f = Open(Of LP_Wizard.ViaCalc)()
+        Pick(f, "CbobxUnits", 3)
+        Box(f, "NumUDPitch").Text = "50"
+        Assert.Equal({"1", "v65h35"}, {Box(f, "NumUDNoTraces").Text, Box(f, "TextBoxViaName").Text})
+        f.Close()
+    End Sub
 End Class

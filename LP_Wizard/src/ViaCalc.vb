@@ -583,7 +583,7 @@ ValNOK: Me.ErrorProvider1.SetError(NumUDViaGrid, "Value must be > " & NumUDViaGr
             ' Calculate call below runs once they are all set.
             EnableCalc = False
             txtBGAViaPadSize.Text = Utilities.mm_n_2CurUnit_str(ViaPad, CurrentUnit)
-            NumUDNoTraces.Text = Utilities.mm_n_2CurUnit_str(Traces, CurrentUnit)
+            NumUDNoTraces.Text = Traces.ToString
             NumUDTraceWidth.Text = Utilities.mm_n_2CurUnit_str(TraceWidth, CurrentUnit)
             NumUDSpaceWidth.Text = Utilities.mm_n_2CurUnit_str(SpaceWidth, CurrentUnit)
             RoutingGrid = BGAPitch
