@@ -77,4 +77,22 @@ Partial Public Class WizardTests
         Assert.StartsWith(Old & vbTab, Lines(2))   ' the new attribute columns added, empty
         Assert.Equal("CAPC1608X95N", Lines.Last().Split(ControlChars.Tab)(2))
     End Sub
+    ''' <summary>
+    ''' A single tab rectangle at the origin of the chip's last pin is a pad of that pin's stack alone:
+    ''' pin 1, on the same r100_90 stack, keeps its three pads (copper, mask, paste).
+    ''' </summary>
+    <Fact>
+    Public Sub TabAtTheOriginOfTheLastPin_IsNotAddedToTheOtherPins()
+        Calculator()
+        Dim Tab As New LPCore.Data.Structures.sRect : Tab.size.W = 2 : Tab.size.H = 1
+        LandPatrn.TabStackArt = {Artwork.CreateRect(LPCore.LayerNumber.SMT, New LPCore.Data.Structures.sLoc, "T", Tab, 0.1, "", True)}
+        Dim xl As New XCAMDLL.XCAMLandPattern(PrilaRo.PCBFormat.XCAM, PrilaRo.Units.Millimeters, PrilaRo.Units.Millimeters, PrilaRo.Units.Millimeters)
+        Try
+            LP_Wizard.Wizard.CreateXLandPattern(xl, Nothing)
+        Finally
+            LandPatrn.TabStackArt = Nothing
+        End Try
+        Assert.Equal({3, 4}, xl.Pins.Pins.Select(Function(p) p.Padstack.Pads.Count))
+        Assert.Contains(xl.Pins.Pins(1).Padstack, xl.Padstacks.Padstacks)
+    End Sub
 End Class

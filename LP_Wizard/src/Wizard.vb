@@ -864,8 +864,11 @@ Friend Module Wizard
                                             Dim xPad As XCAMDLL.XCAMPad = CreatePad(xLandPattern, xArt.Origin.X, xArt.Origin.Y,
                                                              BldId.LayerNames(CInt(xArt.iLyr)), xArt.Filled,
                                                              xArt.Rot, xDefaultRectangle)
-                                            'link it to the pin padstack
-                                            .Padstack.Add(xPad)
+                                            'link it to a copy of the pin padstack, which other pins may share
+                                            Dim xTabStack As XCAMDLL.XCAMPadstack = .Padstack.Clone
+                                            xTabStack.Add(xPad)
+                                            xLandPattern.Add(xTabStack)
+                                            .Padstack = xLandPattern.FindPadstack(xTabStack)
                                         Else
                                             'otherwise more than one artwork (or an explicit displacement from pad stack rotation center)
                                             'so an artwork
@@ -887,8 +890,11 @@ Friend Module Wizard
                                             Dim xPad As XCAMDLL.XCAMPad = CreatePad(xLandPattern, xArt.Origin.X, xArt.Origin.Y,
                                                              BldId.LayerNames(CInt(xArt.iLyr)), xArt.Filled,
                                                              xArt.Rot, xDefaultSquare)
-                                            'link the pad to the pin padstack
-                                            .Padstack.Add(xPad)
+                                            'link the pad to a copy of the pin padstack, which other pins may share
+                                            Dim xTabStack As XCAMDLL.XCAMPadstack = .Padstack.Clone
+                                            xTabStack.Add(xPad)
+                                            xLandPattern.Add(xTabStack)
+                                            .Padstack = xLandPattern.FindPadstack(xTabStack)
                                         Else
                                             'otherwise more than one artwork (or an explicit displacement from pad stack rotation center)
                                             'so an artwork
