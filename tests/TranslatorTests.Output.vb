@@ -220,4 +220,23 @@ Partial Public Class TranslatorTests
         Dim Seen As List(Of String) = Nothing
         AssertHolds(Run(Dir, New XCAMInputConfig, "XCAMSource", New ExpeditionOutputConfig With {.NewCodeVersion = False}, Seen), {"....TEXT_LYR ASSEMBLY"}, Seen)
     End Sub
+
+    ''' <summary>
+    ''' The chip to CADSTAR's older writer with the layer names and maps of the translator's default
+    ''' configuration (silk "Top Silk" on LAY16): LAY16, a top-side layer (NONELEC 1) in the stack, carries
+    ''' the top silk name, and LAY13, on side 2, the bottom one.
+    ''' </summary>
+    <Fact>
+    Public Sub CadstarOld_TopSilkLayer_OnTheTopSide()
+        Dim Dir = NewDir("cadstar silk")
+        Dim lp = Chip("CAPC2013X130N")
+        lp.Height = 0.6
+        Dim Doc As New XCAM
+        Doc.Add(lp)
+        Doc.Write(Path.Combine(Dir, "XCAMSource.XML"))
+        Dim Seen As List(Of String) = Nothing
+        Dim Output As New CADSTAROutputConfig With {.NewCodeVersion = False, .usrLayerNameSilk = "Top Silk", .Layer_map_silk = "LAY16"}
+        Dim Text = Run(Dir, New XCAMInputConfig, "XCAMSource", Output, Seen).Replace(vbCr, "")
+        AssertHolds(Text, {"(LAYER LAY16 ""Top Silk""" & vbLf & "    (NONELEC 1)", "(LAYER LAY13 ""Bottom Silk""" & vbLf & "    (NONELEC 2)"}, Seen)
+    End Sub
 End Class

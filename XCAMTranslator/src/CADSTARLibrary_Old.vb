@@ -516,10 +516,10 @@ Public Class CADSTARLibrary_Old
         writeobject_1.WriteLine("    (LASUBTYP LAYERSUBTYPE_ASSEMBLY)")
         writeobject_1.WriteLine("   )")
         'Layer 13
-        If Not Config.usrLayerNameSilk Is Nothing Then
-            writeobject_1.WriteLine("   (LAYER LAY13 " & Chr(34) & Config.usrLayerNameSilk & Chr(34))
+        If Not Config.usrLayerNameSilkb Is Nothing Then
+            writeobject_1.WriteLine("   (LAYER LAY13 " & Chr(34) & Config.usrLayerNameSilkb & Chr(34))
         Else
-            writeobject_1.WriteLine("   (LAYER LAY13 " & Chr(34) & "Top Silk" & Chr(34))
+            writeobject_1.WriteLine("   (LAYER LAY13 " & Chr(34) & "Bottom Silk" & Chr(34))
         End If
         writeobject_1.WriteLine("    (NONELEC 2)")
         writeobject_1.WriteLine("    (LASUBTYP LAYERSUBTYPE_SILKSCREEN)")
@@ -538,10 +538,10 @@ Public Class CADSTARLibrary_Old
         writeobject_1.WriteLine("    (LASUBTYP LAYERSUBTYPE_PLACEMENT)")
         writeobject_1.WriteLine("   )")
         'Layer 16     
-        If Not Config.usrLayerNameSilkb Is Nothing Then
-            writeobject_1.WriteLine("   (LAYER LAY16 " & Chr(34) & Config.usrLayerNameSilkb & Chr(34))
+        If Not Config.usrLayerNameSilk Is Nothing Then
+            writeobject_1.WriteLine("   (LAYER LAY16 " & Chr(34) & Config.usrLayerNameSilk & Chr(34))
         Else
-            writeobject_1.WriteLine("   (LAYER LAY16 " & Chr(34) & "Bottom Silk" & Chr(34))
+            writeobject_1.WriteLine("   (LAYER LAY16 " & Chr(34) & "Top Silk" & Chr(34))
         End If
         writeobject_1.WriteLine("    (NONELEC 1)")
         writeobject_1.WriteLine("    (LASUBTYP LAYERSUBTYPE_SILKSCREEN)")
