@@ -239,4 +239,20 @@ Partial Public Class TranslatorTests
         Dim Text = Run(Dir, New XCAMInputConfig, "XCAMSource", Output, Seen).Replace(vbCr, "")
         AssertHolds(Text, {"(LAYER LAY16 ""Top Silk""" & vbLf & "    (NONELEC 1)", "(LAYER LAY13 ""Bottom Silk""" & vbLf & "    (NONELEC 2)"}, Seen)
     End Sub
+
+    ''' <summary>
+    ''' The chip with pin 1's pad turned 180 degrees, to OrCAD Layout: the 1.25 x 0.65 rectangle keeps its
+    ''' orientation, half sizes Rect 625000 325000 in nm, as at 0 degrees.
+    ''' </summary>
+    <Fact>
+    Public Sub Orcad_RectPadTurned180_KeepsItsOrientation()
+        Dim Dir = NewDir("orcad 180")
+        Dim lp = Chip("CAPC2013X130N")
+        lp.Pins.Pins(0).Padstack.Pads(0).Rotation = 180
+        Dim Doc As New XCAM
+        Doc.Add(lp)
+        Doc.Write(Path.Combine(Dir, "XCAMSource.XML"))
+        Dim Seen As List(Of String) = Nothing
+        AssertHolds(Run(Dir, New XCAMInputConfig, "XCAMSource", New OrcadOutputConfig, Seen), {"(L 1(Rect 625000 325000 625000 325000))"}, Seen)
+    End Sub
 End Class

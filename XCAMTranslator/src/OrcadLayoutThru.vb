@@ -259,9 +259,9 @@ Public Class OrcadLayoutThru
                             (xRect.CornerSwitch(0) And xRect.CornerSwitch(1) And xRect.CornerSwitch(2) And _
                             xRect.CornerSwitch(3)) Then
                             OblongPad = New OrcadLayoutOblongPad
-                            ' Any non-zero rotation swaps length and width, not only 90 degrees.
+                            ' A rotation that is not a multiple of 180 swaps length and width, not only 90 degrees.
                             ' Dimension3 and Dimension4 repeat Dimension1 and Dimension2.
-                            If xPad.Rotation = 0 Then
+                            If xPad.Rotation Mod 180 = 0 Then
                                 OblongPad.Dimension1 = CInt(xRect.Length / 2 * 1000000)
                                 OblongPad.Dimension2 = CInt(xRect.Width / 2 * 1000000)
                                 OblongPad.Dimension3 = CInt(xRect.Length / 2 * 1000000)
@@ -275,7 +275,7 @@ Public Class OrcadLayoutThru
                             Pad = OblongPad
                         Else
                             RectPad = New OrcadLayoutRectPad
-                            If xPad.Rotation = 0 Then
+                            If xPad.Rotation Mod 180 = 0 Then
                                 RectPad.Dimension1 = CInt(xRect.Length / 2 * 1000000)
                                 RectPad.Dimension2 = CInt(xRect.Width / 2 * 1000000)
                                 RectPad.Dimension3 = CInt(xRect.Length / 2 * 1000000)
