@@ -255,4 +255,26 @@ Partial Public Class TranslatorTests
         Dim Seen As List(Of String) = Nothing
         AssertHolds(Run(Dir, New XCAMInputConfig, "XCAMSource", New OrcadOutputConfig, Seen), {"(L 1(Rect 625000 325000 625000 325000))"}, Seen)
     End Sub
+
+    ''' <summary>
+    ''' PADS 2005 stack lines read and given back as text: a square's corner radius 0.25 stands as its own
+    ''' field after S, a round has none, and a rectangular finger's 0.1 follows its finger fields, as the reader
+    ''' takes them.
+    ''' </summary>
+    <Fact>
+    Public Sub PadsStackLine_2005_WrittenAsText_AsRead()
+        Dim Lines = {"-2 1.5 S 0.25 0.8", "-2 60 R 35", "-2 1 RF 90 2 0 0.1 0.3"}
+        Dim Asc = Path.Combine(NewDir("stack line text"), "pads.asc")
+        File.WriteAllText(Asc, String.Join(vbCrLf, Lines) & vbCrLf & "*END*" & vbCrLf)
+        Dim Written As New List(Of String)
+        Using Parser As New XCAMTranslator.PCBParser(Asc, "([ \t]+|$)")
+            Dim Line = Parser.ReadLine()
+            For i = 1 To 3
+                Dim Stack As New XCAMTranslator.PadsStackLine(PCBFormat.Pads, Units.Millimeters, Units.Millimeters, Units.Millimeters)
+                Stack.Read(Line, Parser, False, PadsVersion.PowerPCB_V2005_0)
+                Written.Add(Stack.Write(PadsVersion.PowerPCB_V2005_0))
+            Next
+        End Using
+        Assert.Equal(Lines, Written)
+    End Sub
 End Class

@@ -803,8 +803,8 @@ Public Class PadsStackLine
         End Select
 
         'Square Rectangular pad radius
-        If Version = PadsVersion.PowerPCB_V2005_0 Or Version = PadsVersion.PowerPCB_V2007_0 Or Version = PadsVersion.PowerPCB_V9_0 Or Version = PadsVersion.PowerPCB_V9_4 Then
-            Write += Me.CornerRadius.ToString
+        If Me.Shape = PadsShapeType.Square And (Version = PadsVersion.PowerPCB_V2005_0 Or Version = PadsVersion.PowerPCB_V2007_0 Or Version = PadsVersion.PowerPCB_V9_0 Or Version = PadsVersion.PowerPCB_V9_4) Then
+            Write += " " + Me.CornerRadius.ToString
         End If
 
         'Shape
@@ -847,6 +847,11 @@ Public Class PadsStackLine
                 Write += " " + CType(Me.FingerLength, String)
                 Write += " " + CType(Me.FingerOffset, String)
 
+            End If
+
+            ' A rectangular finger's corner radius follows its finger fields in these versions.
+            If Me.Shape = PadsShapeType.RectFinger And (Version = PadsVersion.PowerPCB_V2005_0 Or Version = PadsVersion.PowerPCB_V2007_0 Or Version = PadsVersion.PowerPCB_V9_0 Or Version = PadsVersion.PowerPCB_V9_4) Then
+                Write += " " + Me.CornerRadius.ToString
             End If
 
             'Drill
