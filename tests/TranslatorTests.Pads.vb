@@ -80,4 +80,19 @@ Partial Public Class TranslatorTests
         End Using
         Assert.Equal("DEC M 0 0 0 0 0 0 0 0 0", File.ReadAllText(D).TrimEnd())
     End Sub
+
+    ''' <summary>
+    ''' A 1.5 mm square pad with a thermal and an antipad, imported into a PADS padstack: its thermal and
+    ''' antipad lines are the square ones, ST and SA, as the pad is square (beside the round placeholders of the other layers).
+    ''' </summary>
+    <Fact>
+    Public Sub PadsPadstack_SquarePad_GetsSquareThermalAndAntipad()
+        Dim mm = Units.Millimeters, f = PCBFormat.XCAM
+        Dim Stack As New XCAMPadstack(f, mm, mm, mm)
+        Stack.Add(New XCAMPad(f, mm, mm, mm) With {.Layer = "TOP", .Filled = True, .Primitive = New XCAMSquare(f, mm, mm, mm, 1.5),
+                  .Thermal = New XCAMThermal(f, mm, mm, mm, 1.6, 2.0, 4, 45, 0.2), .Antipad = New XCAMAntipad(f, mm, mm, mm, 2.2)})
+        Dim Padstack As New XCAMTranslator.PadsPadstack(PCBFormat.Pads, mm, mm, mm)
+        Padstack.Import(Stack, PadsVersion.PowerPCB_V2005_0)
+        Assert.Equal({"R", "R", "S", "SA", "ST"}, Padstack.StackLines.Select(Function(l) l.ConvertShape()).OrderBy(Function(c) c))
+    End Sub
 End Class

@@ -422,10 +422,9 @@ Public Class PadsPadstack
             For Each Pad In Padstack.Pads
                 StackLine = New PadsStackLine(Format, ReadUnits, StoreUnits, ExtractUnits)
                 StackLine.Layer = PadsFunctions.MapPadLayer(Pad.Layer)
-                ' Taken before StackLine.Import runs, so it holds the fresh line's shape, not
-                ' the imported one.
-                Dim myShape As PadsShapeType = StackLine.Shape
                 StackLine.Import(Pad, Version)
+                ' Taken after StackLine.Import runs, so it holds the imported pad's shape.
+                Dim myShape As PadsShapeType = StackLine.Shape
                 Add(StackLine)
 
 
