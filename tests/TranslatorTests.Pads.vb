@@ -95,4 +95,20 @@ Partial Public Class TranslatorTests
         Padstack.Import(Stack, PadsVersion.PowerPCB_V2005_0)
         Assert.Equal({"R", "R", "S", "SA", "ST"}, Padstack.StackLines.Select(Function(l) l.ConvertShape()).OrderBy(Function(c) c))
     End Sub
+
+    ''' <summary>
+    ''' A poly outline, the lines (1, 0) and (0, 1) mm, imported into a PADS 2005 decal: its piece and the
+    ''' piece's segments are in the decal's format, PADS.
+    ''' </summary>
+    <Fact>
+    Public Sub PadsDecal_PolyArtwork_KeepsTheDecalFormat()
+        Dim mm = Units.Millimeters, f = PCBFormat.XCAM
+        Dim Poly As New XCAMPoly(f, mm, mm, mm, False)
+        Poly.Add(New XCAMLine(f, mm, mm, mm, 1.0, 0.0))
+        Poly.Add(New XCAMLine(f, mm, mm, mm, 0.0, 1.0))
+        Dim Decal As New XCAMTranslator.PadsPartDecal(PCBFormat.Pads, mm, mm, mm)
+        Decal.ImportArtwork(New XCAMPolyArtwork(Poly, "SILKSCREEN TOP", 0.2, False, 0, 0, 0), PadsVersion.PowerPCB_V2005_0, True, False)
+        Dim Piece = Decal.Pieces.Single()
+        Assert.Equal({"Pads", "Pads", "Pads", "Pads"}, {Piece.Format}.Concat(Piece.Elements.Select(Function(e) e.Format)).Select(Function(v) v.ToString()))
+    End Sub
 End Class

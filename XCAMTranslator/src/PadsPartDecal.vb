@@ -1176,8 +1176,8 @@ Public Class PadsPartDecal
                 Me.Add(Piece)
             Case XCAMArtworkType.Poly
                 If PinNumber <> -1 Then
-                    Piece = Me.ImportPolyArtwork(Artwork, Artwork.Primitive, Version, ExtendedLayers, PinNumber - 1)
-                Else : Piece = Me.ImportPolyArtwork(Artwork, Artwork.Primitive, Version, ExtendedLayers, PinNumber)
+                    Piece = Me.ImportPolyArtwork(Artwork, Artwork.Primitive, Format, ExtendedLayers, PinNumber - 1)
+                Else : Piece = Me.ImportPolyArtwork(Artwork, Artwork.Primitive, Format, ExtendedLayers, PinNumber)
                 End If
                 Me.Add(Piece)
             Case XCAMArtworkType.Line
